@@ -1,0 +1,8 @@
+namespace altatec.liveupdate
+{
+    using System.Windows;
+
+    public partial class App : Application
+    {
+    }
+}

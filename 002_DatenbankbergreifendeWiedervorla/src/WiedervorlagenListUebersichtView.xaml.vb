@@ -1,0 +1,8 @@
+Imports System.Windows.Controls
+
+''' <summary>
+''' Code-behind is empty. MainWindowViewModel.LoadWiedervorlagen assigns the DataContext.
+''' </summary>
+Public Class WiedervorlagenListÜbersichtView
+
+End Class

@@ -1,0 +1,3 @@
+Public Class WiedervorlagenView
+
+End Class

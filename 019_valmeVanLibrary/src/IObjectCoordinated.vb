@@ -1,0 +1,6 @@
+Public Interface IObjectCoordinated
+	''' <summary>
+	''' Non-generic EventHandler, so handlers receive only sender and EventArgs.
+	''' </summary>
+	Event ObjectChanged As EventHandler
+End Interface

@@ -1,0 +1,9 @@
+namespace altatec.Database.Entity
+{
+	public class Loader
+	{
+		public Loader ()
+		{
+		}
+	}
+}

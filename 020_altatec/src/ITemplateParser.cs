@@ -1,0 +1,10 @@
+using altatec.GUI.Messages;
+using System.Collections.Generic;
+
+namespace altatec
+{
+    public interface ITemplateParser
+    {
+        string Parse(params Dictionary<string,object>[] data);
+    }
+}

@@ -1,0 +1,791 @@
+Partial Public Class auftrag0
+    Inherits altatec.MVVM.EntitieBase
+
+
+    Public Function Update(ByVal AnlegenWennNeu As Boolean, Optional Datenbank As altatec.Database.Database = Nothing) As Boolean
+
+        Dim bolNeuerDatensatz As Boolean = altatec.Database.MySql.existsRecord("auftrag0", "Nummer", 0, Nothing)
+
+        Dim strCommand As String = String.Empty
+
+        If bolNeuerDatensatz = False And AnlegenWennNeu = True Then
+
+            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("auftrag0")
+
+            strCommand = "INSERT INTO auftrag0(" &
+            "Nummer, " &
+            "Auftragsnummer, " &
+            "BestellDatumKunde, " &
+            "Rechnungsnummer, " &
+            "Mahnstufe, " &
+            "Auftragstext1, " &
+            "ALTATECNummer, " &
+            "FB1, " &
+            "ASP, " &
+            "Adresse, " &
+            "Anrede, " &
+            "Telefon, " &
+            "Telefax, " &
+            "TelefaxAnwahlString, " &
+            "OrtUndDatum, " &
+            "DruckAnwender, " &
+            "Zahlungsbedingungen, " &
+            "Rabatt1, " &
+            "Rabatt2, " &
+            "Rabatt3, " &
+            "Rabatt4, " &
+            "Kundenbestellnummer, " &
+            "Lieferbedingungen, " &
+            "Lieferart, " &
+            "Lieferwoche, " &
+            "Liefertag, " &
+            "Nettowert, " &
+            "NettowertEuro, " &
+            "Portowert, " &
+            "PortowertEuro, " &
+            "Bruttowert, " &
+            "Eurowert, " &
+            "MwSt, " &
+            "MwStBetragDM, " &
+            "MwStBetragEuro, " &
+            "Bearbeiter, " &
+            "RngDruckDatum, " &
+            "AuftragsbDruckDatum, " &
+            "LieferDruckDatum, " &
+            "Mahnung1DruckDatum, " &
+            "Mahnung2DruckDatum, " &
+            "Mahnung3DruckDatum, " &
+            "Mahnung4DruckDatum, " &
+            "GutschriftDruckDatum, " &
+            "Abgeschlossen, " &
+            "Geliefert, " &
+            "Berechnet, " &
+            "Bezahlt, " &
+            "Geändert_Von, " &
+            "Geändert_Am, " &
+            "Angelegt_Von, " &
+            "Angelegt_Am, " &
+            "Angelegt_Am2, " &
+            "Angebot1, " &
+            "Angebot2, " &
+            "Auftrag1, " &
+            "Auftrag2, " &
+            "Lieferschein1, " &
+            "Lieferschein2, " &
+            "Rechnung1, " &
+            "Rechnung2, " &
+            "Gutschrift1, " &
+            "Gutschrift2, " &
+            "Mahnung1_1, " &
+            "Mahnung1_2, " &
+            "Mahnung2_1, " &
+            "Mahnung2_2, " &
+            "Mahnung3_1, " &
+            "Mahnung3_2, " &
+            "Mahnung4_1, " &
+            "Mahnung4_2, " &
+            "Bezahlt_Am, " &
+            "BezahltBetragDM, " &
+            "BezahltBetragEuro, " &
+            "BezahltBetragProzent, " &
+            "Waehrung, " &
+            "Kostenstelle, " &
+            "KundeMatchCode, " &
+            "LiefAdresse, " &
+            "LiefAnrede, " &
+            "Vertreter, " &
+            "Packliste, " &
+            "Gefertigt, " &
+            "RechAdresse, " &
+            "RechAnrede, " &
+            "AnzahlPackStuecke, " &
+            "AnzahlPaletten, " &
+            "GewichtDerSendung, " &
+            "Mandant, " &
+            "AuftragNrAlt, " &
+            "DruckBetragNetto, " &
+            "DruckBetragBrutto, " &
+            "DruckBetragMwSt, " &
+            "DruckBetragPorto, " &
+            "Kundenart, " &
+            "Bezahlung, " &
+            "OffenBetragDM, " &
+            "OffenBetragEuro, " &
+            "Trackingnummer, " &
+            "Ueberfaellig, " &
+            "dblDruckBrutto, " &
+            "dblDruckNetto, " &
+            "dblDruckOffen, " &
+            "dblDruckBruttoEuro, " &
+            "dblDruckNettoEuro, " &
+            "dblDruckOffenEuro, " &
+            "Bemerkung, " &
+            "Lieferscheinnummer, " &
+            "A1DruckDatum, " &
+            "A2DruckDatum, " &
+            "SRDruckDatum, " &
+            "PDruckDatum, " &
+            "PRechnung1, " &
+            "PRechnung2, " &
+            "A1Rechnung1, " &
+            "A1Rechnung2, " &
+            "A2Rechnung1, " &
+            "A2Rechnung2, " &
+            "SRRechnung1, " &
+            "SRRechnung2, " &
+            "A1RechnungsNummer, " &
+            "A2RechnungsNummer, " &
+            "SRRechnungsNummer, " &
+            "A1RechnungBetrag, " &
+            "A2RechnungBetrag, " &
+            "SRRechnungBetrag, " &
+            "A1RechnungBezahlt, " &
+            "A2RechnungBezahlt, " &
+            "SRRechnungBezahlt, " &
+            "A1RechnungBetragMwSt, " &
+            "A2RechnungBetragMwSt, " &
+            "SRRechnungBetragMwSt, " &
+            "Mahngebühren, " &
+            "MahngebührenPlusOffen, " &
+            "ZahlscheinWaehrung, " &
+            "ZahlscheinBetrag, " &
+            "Skonto1, " &
+            "Skonto2, " &
+            "DruckSelektion, " &
+            "DruckMahnung, " &
+            "Sammelrechnung, " &
+            "ProvisionJN, " &
+            "ProvisionFuer, " &
+            "ProvisionProzent, " &
+            "FIBU, " &
+            "AuftragZusatzText, " &
+            "SammelrechnungJN, " &
+            "ALTATECNummerLieferanschrift, " &
+            "SteuerSchluessel, " &
+            "Skonto1Betrag, " &
+            "Skonto2Betrag, " &
+            "Tage1, " &
+            "Tage2, " &
+            "Skonto1AnzeigenJN, " &
+            "Skonto2AnzeigenJN, " &
+            "UstIDNr_Kunde, " &
+            "Kurs, " &
+            "LK_Netto, " &
+            "LK_Brutto, " &
+            "LK_Porto, " &
+            "LK_MwSt, " &
+            "SonstigesJN01, " &
+            "SonstigesJN02, " &
+            "SonstigesJN03, " &
+            "SonstigesJN04, " &
+            "SonstigesJN05, " &
+            "SonstigesJN06, " &
+            "SonstigesJN07, " &
+            "SonstigesJN08, " &
+            "SonstigesJN09, " &
+            "SonstigesJN10, " &
+            "SonstigesText01, " &
+            "SonstigesText02, " &
+            "SonstigesText03, " &
+            "SonstigesText04, " &
+            "SonstigesText05, " &
+            "SonstigesText06, " &
+            "SonstigesText07, " &
+            "SonstigesText08, " &
+            "SonstigesText09, " &
+            "SonstigesText10, " &
+            "SonstigesMemo01, " &
+            "SonstigesMemo02, " &
+            "SonstigesMemo03, " &
+            "SonstigesMemo04, " &
+            "SonstigesMemo05, " &
+            "SonstigesMemo06, " &
+            "SonstigesMemo07, " &
+            "SonstigesMemo08, " &
+            "SonstigesMemo09, " &
+            "SonstigesMemo10, " &
+            "Projektnummer, " &
+            "BackeinzugJobNr, " &
+            "Sprache, " &
+            "DruckLogo, " &
+            "BankeinzugBetrag, " &
+            "BankeinzugDatum, " &
+            "BankeinzugText1, " &
+            "BankeinzugText2, " &
+            "Status, " &
+            "WasDrucken, " &
+            "DruckenMandant, " &
+            "ProvisionProzent1, " &
+            "ProvisionFuer1, " &
+            "ProvisionProzent2, " &
+            "ProvisionFuer2, " &
+            "ProvisionProzent3, " &
+            "ProvisionFuer3, " &
+            "ProvisionProzent4, " &
+            "ProvisionFuer4, " &
+            "ProvisionProzent5, " &
+            "ProvisionFuer5, " &
+            "RabattBetrag, " &
+            "LK_RabattBetrag, " &
+            "MwSt1, " &
+            "MwSt2, " &
+            "AuftragsNummerAlt, " &
+            "strAuftragsNummer, " &
+            "LiefRechAbw, " &
+            "WEBBestellNr, " &
+            "BestellNo, " &
+            "AngebotNo, " &
+            "IRT, " &
+            "BStatus, " &
+            "dblEK, " &
+            "dblMarsche, " &
+            "PortowertEuro2, " &
+            "PortowertEuro3, " &
+            "PortowertEuro4, " &
+            "Zollnummer, " &
+            "LiefAdr, " &
+            "RechAdr, " &
+            "Erzeugnisgruppe, " &
+            "IhreNachricht, " &
+            "IhrZeichen, " &
+            "KommissionsNo, " &
+            "RngDuplikat, " &
+            "TransportversProzenz, " &
+            "LK_Porto1, " &
+            "LK_Porto2, " &
+            "LK_Porto3, " &
+            "LK_Porto4, " &
+            "ASPNummer, " &
+            "Kommissionskiste, " &
+            "AuftragGestoppt, " &
+            "dblDurchschnittsGPreis, " &
+            "Faellig_Ab, " &
+            "dblBetragErhalten, " &
+            "Prio, " &
+            "sAuftragsnummer, " &
+            "TelefaxBuchhaltung, " &
+            "LStatus, " &
+            "MwSt3, " &
+            "Fertigstellungstermin" &
+        ") VALUES (" &
+            Nummer & ", " &
+            Auftragsnummer & ", '" &
+            BestellDatumKunde & "', '" &
+            Rechnungsnummer & "', " &
+            Mahnstufe & ", '" &
+            Auftragstext1 & "', " &
+            ALTATECNummer & ", '" &
+            FB1 & "', '" &
+            ASP & "', '" &
+            Adresse & "', '" &
+            Anrede & "', '" &
+            Telefon & "', '" &
+            Telefax & "', '" &
+            TelefaxAnwahlString & "', '" &
+            OrtUndDatum & "', '" &
+            DruckAnwender & "', '" &
+            Zahlungsbedingungen & "', " &
+            Rabatt1 & ", " &
+            Rabatt2 & ", " &
+            Rabatt3 & ", " &
+            Rabatt4 & ", '" &
+            Kundenbestellnummer & "', '" &
+            Lieferbedingungen & "', '" &
+            Lieferart & "', '" &
+            Lieferwoche & "', '" &
+            Liefertag & "', '" &
+            Nettowert & "', '" &
+            NettowertEuro & "', '" &
+            Portowert & "', '" &
+            PortowertEuro & "', '" &
+            Bruttowert & "', '" &
+            Eurowert & "', '" &
+            MwSt & "', '" &
+            MwStBetragDM & "', '" &
+            MwStBetragEuro & "', '" &
+            Bearbeiter & "', '" &
+            RngDruckDatum & "', '" &
+            AuftragsbDruckDatum & "', '" &
+            LieferDruckDatum & "', '" &
+            Mahnung1DruckDatum & "', '" &
+            Mahnung2DruckDatum & "', '" &
+            Mahnung3DruckDatum & "', '" &
+            Mahnung4DruckDatum & "', '" &
+            GutschriftDruckDatum & "', " &
+            Abgeschlossen & ", " &
+            Geliefert & ", " &
+            Berechnet & ", " &
+            Bezahlt & ", '" &
+            Geändert_Von & "', '" &
+            Geändert_Am & "', '" &
+            Angelegt_Von & "', '" &
+            Angelegt_Am & "', '" &
+            Angelegt_Am2 & "', '" &
+            Angebot1 & "', '" &
+            Angebot2 & "', '" &
+            Auftrag1 & "', '" &
+            Auftrag2 & "', '" &
+            Lieferschein1 & "', '" &
+            Lieferschein2 & "', '" &
+            Rechnung1 & "', '" &
+            Rechnung2 & "', '" &
+            Gutschrift1 & "', '" &
+            Gutschrift2 & "', '" &
+            Mahnung1_1 & "', '" &
+            Mahnung1_2 & "', '" &
+            Mahnung2_1 & "', '" &
+            Mahnung2_2 & "', '" &
+            Mahnung3_1 & "', '" &
+            Mahnung3_2 & "', '" &
+            Mahnung4_1 & "', '" &
+            Mahnung4_2 & "', '" &
+            Bezahlt_Am & "', '" &
+            BezahltBetragDM & "', '" &
+            BezahltBetragEuro & "', '" &
+            BezahltBetragProzent & "', '" &
+            Waehrung & "', '" &
+            Kostenstelle & "', '" &
+            KundeMatchCode & "', '" &
+            LiefAdresse & "', '" &
+            LiefAnrede & "', '" &
+            Vertreter & "', " &
+            Packliste & ", " &
+            Gefertigt & ", '" &
+            RechAdresse & "', '" &
+            RechAnrede & "', '" &
+            AnzahlPackStuecke & "', '" &
+            AnzahlPaletten & "', '" &
+            GewichtDerSendung & "', " &
+            Mandant & ", " &
+            AuftragNrAlt & ", '" &
+            DruckBetragNetto & "', '" &
+            DruckBetragBrutto & "', '" &
+            DruckBetragMwSt & "', '" &
+            DruckBetragPorto & "', " &
+            Kundenart & ", '" &
+            Bezahlung & "', '" &
+            OffenBetragDM & "', '" &
+            OffenBetragEuro & "', '" &
+            Trackingnummer & "', " &
+            Ueberfaellig & ", " &
+            dblDruckBrutto & ", " &
+            dblDruckNetto & ", " &
+            dblDruckOffen & ", " &
+            dblDruckBruttoEuro & ", " &
+            dblDruckNettoEuro & ", " &
+            dblDruckOffenEuro & ", '" &
+            Bemerkung & "', " &
+            Lieferscheinnummer & ", '" &
+            A1DruckDatum & "', '" &
+            A2DruckDatum & "', '" &
+            SRDruckDatum & "', '" &
+            PDruckDatum & "', '" &
+            PRechnung1 & "', '" &
+            PRechnung2 & "', '" &
+            A1Rechnung1 & "', '" &
+            A1Rechnung2 & "', '" &
+            A2Rechnung1 & "', '" &
+            A2Rechnung2 & "', '" &
+            SRRechnung1 & "', '" &
+            SRRechnung2 & "', '" &
+            A1RechnungsNummer & "', '" &
+            A2RechnungsNummer & "', '" &
+            SRRechnungsNummer & "', '" &
+            A1RechnungBetrag & "', '" &
+            A2RechnungBetrag & "', '" &
+            SRRechnungBetrag & "', '" &
+            A1RechnungBezahlt & "', '" &
+            A2RechnungBezahlt & "', '" &
+            SRRechnungBezahlt & "', '" &
+            A1RechnungBetragMwSt & "', '" &
+            A2RechnungBetragMwSt & "', '" &
+            SRRechnungBetragMwSt & "', '" &
+            Mahngebühren & "', '" &
+            MahngebührenPlusOffen & "', '" &
+            ZahlscheinWaehrung & "', '" &
+            ZahlscheinBetrag & "', '" &
+            Skonto1 & "', '" &
+            Skonto2 & "', " &
+            DruckSelektion & ", " &
+            DruckMahnung & ", " &
+            Sammelrechnung & ", " &
+            ProvisionJN & ", '" &
+            ProvisionFuer & "', " &
+            ProvisionProzent & ", " &
+            FIBU & ", '" &
+            AuftragZusatzText & "', " &
+            SammelrechnungJN & ", " &
+            ALTATECNummerLieferanschrift & ", " &
+            SteuerSchluessel & ", " &
+            Skonto1Betrag & ", " &
+            Skonto2Betrag & ", '" &
+            Tage1 & "', '" &
+            Tage2 & "', " &
+            Skonto1AnzeigenJN & ", " &
+            Skonto2AnzeigenJN & ", '" &
+            UstIDNr_Kunde & "', " &
+            Kurs & ", " &
+            LK_Netto & ", " &
+            LK_Brutto & ", " &
+            LK_Porto & ", " &
+            LK_MwSt & ", " &
+            SonstigesJN01 & ", " &
+            SonstigesJN02 & ", " &
+            SonstigesJN03 & ", " &
+            SonstigesJN04 & ", " &
+            SonstigesJN05 & ", " &
+            SonstigesJN06 & ", " &
+            SonstigesJN07 & ", " &
+            SonstigesJN08 & ", " &
+            SonstigesJN09 & ", " &
+            SonstigesJN10 & ", '" &
+            SonstigesText01 & "', '" &
+            SonstigesText02 & "', '" &
+            SonstigesText03 & "', '" &
+            SonstigesText04 & "', '" &
+            SonstigesText05 & "', '" &
+            SonstigesText06 & "', '" &
+            SonstigesText07 & "', '" &
+            SonstigesText08 & "', '" &
+            SonstigesText09 & "', '" &
+            SonstigesText10 & "', '" &
+            SonstigesMemo01 & "', '" &
+            SonstigesMemo02 & "', '" &
+            SonstigesMemo03 & "', '" &
+            SonstigesMemo04 & "', '" &
+            SonstigesMemo05 & "', '" &
+            SonstigesMemo06 & "', '" &
+            SonstigesMemo07 & "', '" &
+            SonstigesMemo08 & "', '" &
+            SonstigesMemo09 & "', '" &
+            SonstigesMemo10 & "', '" &
+            Projektnummer & "', " &
+            BackeinzugJobNr & ", '" &
+            Sprache & "', " &
+            DruckLogo & ", " &
+            BankeinzugBetrag & ", '" &
+            BankeinzugDatum & "', '" &
+            BankeinzugText1 & "', '" &
+            BankeinzugText2 & "', " &
+            Status & ", " &
+            WasDrucken & ", " &
+            DruckenMandant & ", " &
+            ProvisionProzent1 & ", '" &
+            ProvisionFuer1 & "', " &
+            ProvisionProzent2 & ", '" &
+            ProvisionFuer2 & "', " &
+            ProvisionProzent3 & ", '" &
+            ProvisionFuer3 & "', " &
+            ProvisionProzent4 & ", '" &
+            ProvisionFuer4 & "', " &
+            ProvisionProzent5 & ", '" &
+            ProvisionFuer5 & "', '" &
+            RabattBetrag & "', " &
+            LK_RabattBetrag & ", " &
+            MwSt1 & ", " &
+            MwSt2 & ", " &
+            AuftragsNummerAlt & ", '" &
+            strAuftragsNummer & "', '" &
+            LiefRechAbw & "', '" &
+            WEBBestellNr & "', " &
+            BestellNo & ", " &
+            AngebotNo & ", '" &
+            IRT & "', " &
+            BStatus & ", " &
+            dblEK & ", " &
+            dblMarsche & ", '" &
+            PortowertEuro2 & "', '" &
+            PortowertEuro3 & "', '" &
+            PortowertEuro4 & "', '" &
+            Zollnummer & "', " &
+            LiefAdr & ", " &
+            RechAdr & ", '" &
+            Erzeugnisgruppe & "', '" &
+            IhreNachricht & "', '" &
+            IhrZeichen & "', '" &
+            KommissionsNo & "', '" &
+            RngDuplikat & "', " &
+            TransportversProzenz & ", " &
+            LK_Porto1 & ", " &
+            LK_Porto2 & ", " &
+            LK_Porto3 & ", " &
+            LK_Porto4 & ", " &
+            ASPNummer & ", '" &
+            Kommissionskiste & "', " &
+            AuftragGestoppt & ", " &
+            dblDurchschnittsGPreis & ", '" &
+            Faellig_Ab & "', " &
+            dblBetragErhalten & ", '" &
+            Prio & "', '" &
+            sAuftragsnummer & "', '" &
+            TelefaxBuchhaltung & "', " &
+            LStatus & ", " &
+            MwSt3 & ", '" &
+            Fertigstellungstermin &
+        "');"
+
+        Else
+
+            strCommand = "UPDATE auftrag0 SET " &
+            "Nummer = " & Nummer & ", " &
+            "Auftragsnummer = " & Auftragsnummer & ", " &
+            "BestellDatumKunde = '" & BestellDatumKunde & "', " &
+            "Rechnungsnummer = '" & Rechnungsnummer & "', " &
+            "Mahnstufe = " & Mahnstufe & ", " &
+            "Auftragstext1 = '" & Auftragstext1 & "', " &
+            "ALTATECNummer = " & ALTATECNummer & ", " &
+            "FB1 = '" & FB1 & "', " &
+            "ASP = '" & ASP & "', " &
+            "Adresse = '" & Adresse & "', " &
+            "Anrede = '" & Anrede & "', " &
+            "Telefon = '" & Telefon & "', " &
+            "Telefax = '" & Telefax & "', " &
+            "TelefaxAnwahlString = '" & TelefaxAnwahlString & "', " &
+            "OrtUndDatum = '" & OrtUndDatum & "', " &
+            "DruckAnwender = '" & DruckAnwender & "', " &
+            "Zahlungsbedingungen = '" & Zahlungsbedingungen & "', " &
+            "Rabatt1 = " & Rabatt1 & ", " &
+            "Rabatt2 = " & Rabatt2 & ", " &
+            "Rabatt3 = " & Rabatt3 & ", " &
+            "Rabatt4 = " & Rabatt4 & ", " &
+            "Kundenbestellnummer = '" & Kundenbestellnummer & "', " &
+            "Lieferbedingungen = '" & Lieferbedingungen & "', " &
+            "Lieferart = '" & Lieferart & "', " &
+            "Lieferwoche = '" & Lieferwoche & "', " &
+            "Liefertag = '" & Liefertag & "', " &
+            "Nettowert = '" & Nettowert & "', " &
+            "NettowertEuro = '" & NettowertEuro & "', " &
+            "Portowert = '" & Portowert & "', " &
+            "PortowertEuro = '" & PortowertEuro & "', " &
+            "Bruttowert = '" & Bruttowert & "', " &
+            "Eurowert = '" & Eurowert & "', " &
+            "MwSt = '" & MwSt & "', " &
+            "MwStBetragDM = '" & MwStBetragDM & "', " &
+            "MwStBetragEuro = '" & MwStBetragEuro & "', " &
+            "Bearbeiter = '" & Bearbeiter & "', " &
+            "RngDruckDatum = '" & RngDruckDatum & "', " &
+            "AuftragsbDruckDatum = '" & AuftragsbDruckDatum & "', " &
+            "LieferDruckDatum = '" & LieferDruckDatum & "', " &
+            "Mahnung1DruckDatum = '" & Mahnung1DruckDatum & "', " &
+            "Mahnung2DruckDatum = '" & Mahnung2DruckDatum & "', " &
+            "Mahnung3DruckDatum = '" & Mahnung3DruckDatum & "', " &
+            "Mahnung4DruckDatum = '" & Mahnung4DruckDatum & "', " &
+            "GutschriftDruckDatum = '" & GutschriftDruckDatum & "', " &
+            "Abgeschlossen = " & Abgeschlossen & ", " &
+            "Geliefert = " & Geliefert & ", " &
+            "Berechnet = " & Berechnet & ", " &
+            "Bezahlt = " & Bezahlt & ", " &
+            "Geändert_Von = '" & Geändert_Von & "', " &
+            "Geändert_Am = '" & Geändert_Am & "', " &
+            "Angelegt_Von = '" & Angelegt_Von & "', " &
+            "Angelegt_Am = '" & Angelegt_Am & "', " &
+            "Angelegt_Am2 = '" & Angelegt_Am2 & "', " &
+            "Angebot1 = '" & Angebot1 & "', " &
+            "Angebot2 = '" & Angebot2 & "', " &
+            "Auftrag1 = '" & Auftrag1 & "', " &
+            "Auftrag2 = '" & Auftrag2 & "', " &
+            "Lieferschein1 = '" & Lieferschein1 & "', " &
+            "Lieferschein2 = '" & Lieferschein2 & "', " &
+            "Rechnung1 = '" & Rechnung1 & "', " &
+            "Rechnung2 = '" & Rechnung2 & "', " &
+            "Gutschrift1 = '" & Gutschrift1 & "', " &
+            "Gutschrift2 = '" & Gutschrift2 & "', " &
+            "Mahnung1_1 = '" & Mahnung1_1 & "', " &
+            "Mahnung1_2 = '" & Mahnung1_2 & "', " &
+            "Mahnung2_1 = '" & Mahnung2_1 & "', " &
+            "Mahnung2_2 = '" & Mahnung2_2 & "', " &
+            "Mahnung3_1 = '" & Mahnung3_1 & "', " &
+            "Mahnung3_2 = '" & Mahnung3_2 & "', " &
+            "Mahnung4_1 = '" & Mahnung4_1 & "', " &
+            "Mahnung4_2 = '" & Mahnung4_2 & "', " &
+            "Bezahlt_Am = '" & Bezahlt_Am & "', " &
+            "BezahltBetragDM = '" & BezahltBetragDM & "', " &
+            "BezahltBetragEuro = '" & BezahltBetragEuro & "', " &
+            "BezahltBetragProzent = '" & BezahltBetragProzent & "', " &
+            "Waehrung = '" & Waehrung & "', " &
+            "Kostenstelle = '" & Kostenstelle & "', " &
+            "KundeMatchCode = '" & KundeMatchCode & "', " &
+            "LiefAdresse = '" & LiefAdresse & "', " &
+            "LiefAnrede = '" & LiefAnrede & "', " &
+            "Vertreter = '" & Vertreter & "', " &
+            "Packliste = " & Packliste & ", " &
+            "Gefertigt = " & Gefertigt & ", " &
+            "RechAdresse = '" & RechAdresse & "', " &
+            "RechAnrede = '" & RechAnrede & "', " &
+            "AnzahlPackStuecke = '" & AnzahlPackStuecke & "', " &
+            "AnzahlPaletten = '" & AnzahlPaletten & "', " &
+            "GewichtDerSendung = '" & GewichtDerSendung & "', " &
+            "Mandant = " & Mandant & ", " &
+            "AuftragNrAlt = " & AuftragNrAlt & ", " &
+            "DruckBetragNetto = '" & DruckBetragNetto & "', " &
+            "DruckBetragBrutto = '" & DruckBetragBrutto & "', " &
+            "DruckBetragMwSt = '" & DruckBetragMwSt & "', " &
+            "DruckBetragPorto = '" & DruckBetragPorto & "', " &
+            "Kundenart = " & Kundenart & ", " &
+            "Bezahlung = '" & Bezahlung & "', " &
+            "OffenBetragDM = '" & OffenBetragDM & "', " &
+            "OffenBetragEuro = '" & OffenBetragEuro & "', " &
+            "Trackingnummer = '" & Trackingnummer & "', " &
+            "Ueberfaellig = " & Ueberfaellig & ", " &
+            "dblDruckBrutto = " & dblDruckBrutto & ", " &
+            "dblDruckNetto = " & dblDruckNetto & ", " &
+            "dblDruckOffen = " & dblDruckOffen & ", " &
+            "dblDruckBruttoEuro = " & dblDruckBruttoEuro & ", " &
+            "dblDruckNettoEuro = " & dblDruckNettoEuro & ", " &
+            "dblDruckOffenEuro = " & dblDruckOffenEuro & ", " &
+            "Bemerkung = '" & Bemerkung & "', " &
+            "Lieferscheinnummer = " & Lieferscheinnummer & ", " &
+            "A1DruckDatum = '" & A1DruckDatum & "', " &
+            "A2DruckDatum = '" & A2DruckDatum & "', " &
+            "SRDruckDatum = '" & SRDruckDatum & "', " &
+            "PDruckDatum = '" & PDruckDatum & "', " &
+            "PRechnung1 = '" & PRechnung1 & "', " &
+            "PRechnung2 = '" & PRechnung2 & "', " &
+            "A1Rechnung1 = '" & A1Rechnung1 & "', " &
+            "A1Rechnung2 = '" & A1Rechnung2 & "', " &
+            "A2Rechnung1 = '" & A2Rechnung1 & "', " &
+            "A2Rechnung2 = '" & A2Rechnung2 & "', " &
+            "SRRechnung1 = '" & SRRechnung1 & "', " &
+            "SRRechnung2 = '" & SRRechnung2 & "', " &
+            "A1RechnungsNummer = '" & A1RechnungsNummer & "', " &
+            "A2RechnungsNummer = '" & A2RechnungsNummer & "', " &
+            "SRRechnungsNummer = '" & SRRechnungsNummer & "', " &
+            "A1RechnungBetrag = '" & A1RechnungBetrag & "', " &
+            "A2RechnungBetrag = '" & A2RechnungBetrag & "', " &
+            "SRRechnungBetrag = '" & SRRechnungBetrag & "', " &
+            "A1RechnungBezahlt = '" & A1RechnungBezahlt & "', " &
+            "A2RechnungBezahlt = '" & A2RechnungBezahlt & "', " &
+            "SRRechnungBezahlt = '" & SRRechnungBezahlt & "', " &
+            "A1RechnungBetragMwSt = '" & A1RechnungBetragMwSt & "', " &
+            "A2RechnungBetragMwSt = '" & A2RechnungBetragMwSt & "', " &
+            "SRRechnungBetragMwSt = '" & SRRechnungBetragMwSt & "', " &
+            "Mahngebühren = '" & Mahngebühren & "', " &
+            "MahngebührenPlusOffen = '" & MahngebührenPlusOffen & "', " &
+            "ZahlscheinWaehrung = '" & ZahlscheinWaehrung & "', " &
+            "ZahlscheinBetrag = '" & ZahlscheinBetrag & "', " &
+            "Skonto1 = '" & Skonto1 & "', " &
+            "Skonto2 = '" & Skonto2 & "', " &
+            "DruckSelektion = " & DruckSelektion & ", " &
+            "DruckMahnung = " & DruckMahnung & ", " &
+            "Sammelrechnung = " & Sammelrechnung & ", " &
+            "ProvisionJN = " & ProvisionJN & ", " &
+            "ProvisionFuer = '" & ProvisionFuer & "', " &
+            "ProvisionProzent = " & ProvisionProzent & ", " &
+            "FIBU = " & FIBU & ", " &
+            "AuftragZusatzText = '" & AuftragZusatzText & "', " &
+            "SammelrechnungJN = " & SammelrechnungJN & ", " &
+            "ALTATECNummerLieferanschrift = " & ALTATECNummerLieferanschrift & ", " &
+            "SteuerSchluessel = " & SteuerSchluessel & ", " &
+            "Skonto1Betrag = " & Skonto1Betrag & ", " &
+            "Skonto2Betrag = " & Skonto2Betrag & ", " &
+            "Tage1 = '" & Tage1 & "', " &
+            "Tage2 = '" & Tage2 & "', " &
+            "Skonto1AnzeigenJN = " & Skonto1AnzeigenJN & ", " &
+            "Skonto2AnzeigenJN = " & Skonto2AnzeigenJN & ", " &
+            "UstIDNr_Kunde = '" & UstIDNr_Kunde & "', " &
+            "Kurs = " & Kurs & ", " &
+            "LK_Netto = " & LK_Netto & ", " &
+            "LK_Brutto = " & LK_Brutto & ", " &
+            "LK_Porto = " & LK_Porto & ", " &
+            "LK_MwSt = " & LK_MwSt & ", " &
+            "SonstigesJN01 = " & SonstigesJN01 & ", " &
+            "SonstigesJN02 = " & SonstigesJN02 & ", " &
+            "SonstigesJN03 = " & SonstigesJN03 & ", " &
+            "SonstigesJN04 = " & SonstigesJN04 & ", " &
+            "SonstigesJN05 = " & SonstigesJN05 & ", " &
+            "SonstigesJN06 = " & SonstigesJN06 & ", " &
+            "SonstigesJN07 = " & SonstigesJN07 & ", " &
+            "SonstigesJN08 = " & SonstigesJN08 & ", " &
+            "SonstigesJN09 = " & SonstigesJN09 & ", " &
+            "SonstigesJN10 = " & SonstigesJN10 & ", " &
+            "SonstigesText01 = '" & SonstigesText01 & "', " &
+            "SonstigesText02 = '" & SonstigesText02 & "', " &
+            "SonstigesText03 = '" & SonstigesText03 & "', " &
+            "SonstigesText04 = '" & SonstigesText04 & "', " &
+            "SonstigesText05 = '" & SonstigesText05 & "', " &
+            "SonstigesText06 = '" & SonstigesText06 & "', " &
+            "SonstigesText07 = '" & SonstigesText07 & "', " &
+            "SonstigesText08 = '" & SonstigesText08 & "', " &
+            "SonstigesText09 = '" & SonstigesText09 & "', " &
+            "SonstigesText10 = '" & SonstigesText10 & "', " &
+            "SonstigesMemo01 = '" & SonstigesMemo01 & "', " &
+            "SonstigesMemo02 = '" & SonstigesMemo02 & "', " &
+            "SonstigesMemo03 = '" & SonstigesMemo03 & "', " &
+            "SonstigesMemo04 = '" & SonstigesMemo04 & "', " &
+            "SonstigesMemo05 = '" & SonstigesMemo05 & "', " &
+            "SonstigesMemo06 = '" & SonstigesMemo06 & "', " &
+            "SonstigesMemo07 = '" & SonstigesMemo07 & "', " &
+            "SonstigesMemo08 = '" & SonstigesMemo08 & "', " &
+            "SonstigesMemo09 = '" & SonstigesMemo09 & "', " &
+            "SonstigesMemo10 = '" & SonstigesMemo10 & "', " &
+            "Projektnummer = '" & Projektnummer & "', " &
+            "BackeinzugJobNr = " & BackeinzugJobNr & ", " &
+            "Sprache = '" & Sprache & "', " &
+            "DruckLogo = " & DruckLogo & ", " &
+            "BankeinzugBetrag = " & BankeinzugBetrag & ", " &
+            "BankeinzugDatum = '" & BankeinzugDatum & "', " &
+            "BankeinzugText1 = '" & BankeinzugText1 & "', " &
+            "BankeinzugText2 = '" & BankeinzugText2 & "', " &
+            "Status = " & Status & ", " &
+            "WasDrucken = " & WasDrucken & ", " &
+            "DruckenMandant = " & DruckenMandant & ", " &
+            "ProvisionProzent1 = " & ProvisionProzent1 & ", " &
+            "ProvisionFuer1 = '" & ProvisionFuer1 & "', " &
+            "ProvisionProzent2 = " & ProvisionProzent2 & ", " &
+            "ProvisionFuer2 = '" & ProvisionFuer2 & "', " &
+            "ProvisionProzent3 = " & ProvisionProzent3 & ", " &
+            "ProvisionFuer3 = '" & ProvisionFuer3 & "', " &
+            "ProvisionProzent4 = " & ProvisionProzent4 & ", " &
+            "ProvisionFuer4 = '" & ProvisionFuer4 & "', " &
+            "ProvisionProzent5 = " & ProvisionProzent5 & ", " &
+            "ProvisionFuer5 = '" & ProvisionFuer5 & "', " &
+            "RabattBetrag = '" & RabattBetrag & "', " &
+            "LK_RabattBetrag = " & LK_RabattBetrag & ", " &
+            "MwSt1 = " & MwSt1 & ", " &
+            "MwSt2 = " & MwSt2 & ", " &
+            "AuftragsNummerAlt = " & AuftragsNummerAlt & ", " &
+            "strAuftragsNummer = '" & strAuftragsNummer & "', " &
+            "LiefRechAbw = '" & LiefRechAbw & "', " &
+            "WEBBestellNr = '" & WEBBestellNr & "', " &
+            "BestellNo = " & BestellNo & ", " &
+            "AngebotNo = " & AngebotNo & ", " &
+            "IRT = '" & IRT & "', " &
+            "BStatus = " & BStatus & ", " &
+            "dblEK = " & dblEK & ", " &
+            "dblMarsche = " & dblMarsche & ", " &
+            "PortowertEuro2 = '" & PortowertEuro2 & "', " &
+            "PortowertEuro3 = '" & PortowertEuro3 & "', " &
+            "PortowertEuro4 = '" & PortowertEuro4 & "', " &
+            "Zollnummer = '" & Zollnummer & "', " &
+            "LiefAdr = " & LiefAdr & ", " &
+            "RechAdr = " & RechAdr & ", " &
+            "Erzeugnisgruppe = '" & Erzeugnisgruppe & "', " &
+            "IhreNachricht = '" & IhreNachricht & "', " &
+            "IhrZeichen = '" & IhrZeichen & "', " &
+            "KommissionsNo = '" & KommissionsNo & "', " &
+            "RngDuplikat = '" & RngDuplikat & "', " &
+            "TransportversProzenz = " & TransportversProzenz & ", " &
+            "LK_Porto1 = " & LK_Porto1 & ", " &
+            "LK_Porto2 = " & LK_Porto2 & ", " &
+            "LK_Porto3 = " & LK_Porto3 & ", " &
+            "LK_Porto4 = " & LK_Porto4 & ", " &
+            "ASPNummer = " & ASPNummer & ", " &
+            "Kommissionskiste = '" & Kommissionskiste & "', " &
+            "AuftragGestoppt = " & AuftragGestoppt & ", " &
+            "dblDurchschnittsGPreis = " & dblDurchschnittsGPreis & ", " &
+            "Faellig_Ab = '" & Faellig_Ab & "', " &
+            "dblBetragErhalten = " & dblBetragErhalten & ", " &
+            "Prio = '" & Prio & "', " &
+            "sAuftragsnummer = '" & sAuftragsnummer & "', " &
+            "TelefaxBuchhaltung = '" & TelefaxBuchhaltung & "', " &
+            "LStatus = " & LStatus & ", " &
+            "MwSt3 = " & MwSt3 & ", " &
+            "Fertigstellungstermin = '" & Fertigstellungstermin & "'" &
+        " WHERE Nummer = " & Nummer & ";"
+        End If
+
+        Return altatec.Database.MySql.ExecuteNonQuery(strCommand, Datenbank)
+
+    End Function
+
+End Class

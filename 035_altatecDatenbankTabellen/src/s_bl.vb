@@ -1,0 +1,164 @@
+Public Class s_bl
+    Inherits altatec.MVVM.EntitieBase
+
+    Private _Nummer As Long = -1
+    Private _PLZ As String
+    Private _Bundesland As Integer
+    Private _Land As String
+    Private _TStamp As DateTime
+
+    Public Sub New()
+
+    End Sub
+
+    Public Sub New(nummer As Long, plz As String, bundesland As Integer, land As String, tstamp As DateTime)
+        _Nummer = nummer
+        _PLZ = plz
+        _Bundesland = bundesland
+        _Land = land
+        _TStamp = tstamp
+    End Sub
+
+    Property Nummer() As Long
+        Get
+            Return _Nummer
+        End Get
+        Set(value As Long)
+            _Nummer = value
+            Me.NotifyPropertyChanged("Nummer")
+        End Set
+    End Property
+
+    Property PLZ() As String
+        Get
+            Return _PLZ
+        End Get
+        Set(value As String)
+            _PLZ = value
+            Me.NotifyPropertyChanged("PLZ")
+        End Set
+    End Property
+
+    Property Bundesland() As Integer
+        Get
+            Return _Bundesland
+        End Get
+        Set(value As Integer)
+            _Bundesland = value
+            Me.NotifyPropertyChanged("Bundesland")
+        End Set
+    End Property
+
+    Property Land() As String
+        Get
+            Return _Land
+        End Get
+        Set(value As String)
+            _Land = value
+            Me.NotifyPropertyChanged("Land")
+        End Set
+    End Property
+
+    Property TStamp() As DateTime
+        Get
+            Return _TStamp
+        End Get
+        Set(value As DateTime)
+            _TStamp = value
+            Me.NotifyPropertyChanged("TStamp")
+        End Set
+    End Property
+
+    Public Function Gets_bl(sFelder As String, WhereBediengung As String, Datenbank As Database.Database) As System.Collections.ObjectModel.ObservableCollection(Of altatec.Datenbank.Tabellen.s_bl)
+        Dim ret As New System.Collections.ObjectModel.ObservableCollection(Of s_bl)
+
+        altatec.altatecClient.Init(Nothing)
+
+        Dim myBefehl As String = String.Empty 'Das SQL Statement
+
+        Dim listOfFields() = Split(sFelder.ToUpper.Replace("S_BL.", ""), ",")
+
+        If sFelder = "*" Then
+            If WhereBediengung = String.Empty Then
+                myBefehl = "SELECT * FROM s_bl;"
+            Else
+                myBefehl = String.Format("SELECT * FROM s_bl WHERE {0}; ", WhereBediengung)
+            End If
+        ElseIf WhereBediengung = String.Empty Then
+            myBefehl = String.Format("SELECT {0} FROM s_bl;", sFelder)
+        Else
+            myBefehl = String.Format("SELECT {0} FROM s_bl WHERE {1}; ", sFelder, WhereBediengung)
+        End If
+
+        If WhereBediengung = String.Empty Then
+            myBefehl = String.Format("SELECT {0} FROM s_bl;", sFelder)
+        Else
+            myBefehl = String.Format("SELECT {0} FROM s_bl WHERE {1}; ", sFelder, WhereBediengung)
+        End If
+
+        Using con = altatec.Database.MySql.GetContainer(myBefehl, Datenbank)
+            If con.Reader.HasRows Then
+                While con.Reader.Read = True
+                    Dim tmp As New s_bl
+
+
+                    If sFelder = "*" Then
+
+                        If Not con.Reader.IsDBNull(0) Then tmp.Nummer = CType(con.Reader.Item("Nummer"), Long)
+                        If Not con.Reader.IsDBNull(1) Then tmp.PLZ = con.Reader.Item("PLZ").ToString
+                        If Not con.Reader.IsDBNull(2) Then tmp.Bundesland = CType(con.Reader.Item("Bundesland"), Integer)
+                        If Not con.Reader.IsDBNull(3) Then tmp.Land = con.Reader.Item("Land").ToString
+                        If Not con.Reader.IsDBNull(4) Then tmp.TStamp = con.Reader.GetDateTime("TStamp")
+                    Else
+                        For Each feld As String In listOfFields
+                            Select Case feld.Trim
+                                Case "NUMMER"
+                                    If Not con.Reader.IsDBNull(0) Then tmp.Nummer = CType(con.Reader.Item("Nummer"), Long)
+                                Case "PLZ"
+                                    If Not con.Reader.IsDBNull(1) Then tmp.PLZ = con.Reader.Item("PLZ").ToString
+                                Case "BUNDESLAND"
+                                    If Not con.Reader.IsDBNull(2) Then tmp.Bundesland = CType(con.Reader.Item("Bundesland"), Integer)
+                                Case "LAND"
+                                    If Not con.Reader.IsDBNull(3) Then tmp.Land = con.Reader.Item("Land").ToString
+                                Case "TSTAMP"
+                                    If Not con.Reader.IsDBNull(4) Then tmp.TStamp = con.Reader.GetDateTime("TStamp")
+                            End Select
+                        Next
+                    End If
+
+                    tmp.Database = Datenbank
+                    ret.Add(tmp)
+                End While
+            End If
+        End Using
+        Return ret
+    End Function
+
+    Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("s_bl", "Nummer", 0, Nothing)
+        Dim myStatement As String = String.Empty
+        If exists = False And AnlegenWennNeu = True Then
+            If Me.Nummer = -1 Then
+                Me.Nummer = (New altatec.Database.Database).ZählerID("s_bl")
+            End If
+            myStatement = "INSERT INTO s_bl(Nummer, PLZ, Bundesland, Land) " &
+            "VALUES (" & Me.Nummer & ", '" & SqlText(Me.PLZ) & "', " & Me.Bundesland & ", '" & SqlText(Me.Land) & "');"
+        Else
+            myStatement = "UPDATE s_bl " &
+            "SET Nummer = " & Me.Nummer & ", PLZ = '" & SqlText(Me.PLZ) & "', Bundesland = " & Me.Bundesland & ", " &
+            "Land = '" & SqlText(Me.Land) & "' " &
+            "WHERE " &
+            "Nummer = " & Me.Nummer & ";"
+        End If
+        Return altatec.Database.MySql.ExecuteNonQuery(myStatement, Datenbank)
+    End Function
+
+    Public Function Delete(Datenbank As Database.Database) As Boolean
+        Return CType(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM s_bl WHERE Nummer = " & Me.Nummer, Datenbank), Boolean)
+    End Function
+
+    Private Shared Function SqlText(value As String) As String
+        If value Is Nothing Then Return value
+        Return Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(value)
+    End Function
+End Class

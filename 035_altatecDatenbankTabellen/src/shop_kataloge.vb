@@ -1,0 +1,164 @@
+Imports altatec.MVVM
+Imports altatec.Database
+Imports System.Collections.ObjectModel
+Imports MySql.Data.MySqlClient
+Public Class shop_kataloge
+    Inherits EntitieBase
+
+#Region "Konstruktor"
+    Public Sub New()
+
+    End Sub
+    Public Sub New(ByVal id As Long,
+                   ByVal name As String,
+                   ByVal sort As Long,
+                   ByVal mandant As Long,
+                   ByVal tstamp As DateTime)
+        MyBase.New()
+        _ID = id
+        _Name = name
+        _Sort = sort
+        _Mandant = mandant
+        _TStamp = tstamp
+    End Sub
+#End Region
+
+#Region "Properties"
+
+    Private _ID As Long = -1
+    Public Property ID() As Long
+        Get
+            Return _ID
+        End Get
+        Set(ByVal value As Long)
+            _ID = value
+            NotifyPropertyChanged("ID")
+        End Set
+    End Property
+
+    Private _Name As String
+    Public Property Name() As String
+        Get
+            Return _Name
+        End Get
+        Set(ByVal value As String)
+            _Name = value
+            NotifyPropertyChanged("Name")
+        End Set
+    End Property
+
+    Private _Sort As Long
+    Public Property Sort() As Long
+        Get
+            Return _Sort
+        End Get
+        Set(ByVal value As Long)
+            _Sort = value
+            NotifyPropertyChanged("Sort")
+        End Set
+    End Property
+
+    Private _Mandant As Long
+    Public Property Mandant() As Long
+        Get
+            Return _Mandant
+        End Get
+        Set(ByVal value As Long)
+            _Mandant = value
+            NotifyPropertyChanged("Mandant")
+        End Set
+    End Property
+
+    Private _TStamp As DateTime
+    Public Property TStamp() As DateTime
+        Get
+            Return _TStamp
+        End Get
+        Set(ByVal value As DateTime)
+            _TStamp = value
+            NotifyPropertyChanged("TStamp")
+        End Set
+    End Property
+
+#End Region
+
+#Region "SQL"
+
+    Public Function Getshop_kataloge(sFelder As String, WhereBediengung As String, Datenbank As Database.Database) As ObservableCollection(Of shop_kataloge)
+
+        Dim ret As New ObservableCollection(Of shop_kataloge)
+        altatecClient.Init(Nothing)
+        Dim stmt As String = String.Empty
+        Dim sParsFelder() As String = Split(sFelder.ToUpper.Replace("SHOP_KATALOGE" & ".", ""), ",")
+        Dim Eintrag As shop_kataloge
+        If sFelder = "*" Then
+            If WhereBediengung = String.Empty Then
+                stmt = "SELECT * FROM shop_kataloge;"
+            Else
+                stmt = String.Format("SELECT * FROM shop_kataloge WHERE {0}; ", WhereBediengung)
+            End If
+        Else
+            If WhereBediengung = String.Empty Then
+                stmt = String.Format("SELECT {0} FROM shop_kataloge;", sFelder)
+            Else
+                stmt = String.Format("SELECT {0} FROM shop_kataloge WHERE {1}; ", sFelder, WhereBediengung)
+            End If
+        End If
+        If WhereBediengung = String.Empty Then
+            stmt = String.Format("SELECT {0} FROM shop_kataloge;", sFelder)
+        Else
+            stmt = String.Format("SELECT {0} FROM shop_kataloge WHERE {1}; ", sFelder, WhereBediengung)
+        End If
+        Using Daten As DisposableContainer = altatec.Database.MySql.GetContainer(stmt, Datenbank)
+            If Daten.Reader.HasRows Then
+                While Daten.Reader.Read
+                    Eintrag = New shop_kataloge
+
+                    If sFelder = "*" Then
+                        If Not Daten.Reader.IsDBNull(0) Then Eintrag.ID = Daten.Reader.Item("ID")
+                        If Not Daten.Reader.IsDBNull(1) Then Eintrag.Name = Daten.Reader.Item("Name").ToString
+                        If Not Daten.Reader.IsDBNull(2) Then Eintrag.Sort = Daten.Reader.Item("Sort")
+                        If Not Daten.Reader.IsDBNull(3) Then Eintrag.Mandant = Daten.Reader.Item("Mandant")
+                        If Not Daten.Reader.IsDBNull(4) Then Eintrag.TStamp = Daten.Reader.GetDateTime("TStamp")
+                    Else
+                        For Each sFeld As String In sParsFelder
+                            Select Case sFeld.Trim
+                                Case "ID"
+                                    If Not Daten.Reader.IsDBNull(0) Then Eintrag.ID = Daten.Reader.Item("ID")
+                                Case "NAME"
+                                    If Not Daten.Reader.IsDBNull(1) Then Eintrag.Name = Daten.Reader.Item("Name").ToString
+                                Case "SORT"
+                                    If Not Daten.Reader.IsDBNull(2) Then Eintrag.Sort = Daten.Reader.Item("Sort")
+                                Case "MANDANT"
+                                    If Not Daten.Reader.IsDBNull(3) Then Eintrag.Mandant = Daten.Reader.Item("Mandant")
+                                Case "TSTAMP"
+                                    If Not Daten.Reader.IsDBNull(4) Then Eintrag.TStamp = Daten.Reader.GetDateTime("TStamp")
+                            End Select
+                        Next
+                    End If
+                    Eintrag.Database = Datenbank
+                    ret.Add(Eintrag)
+                End While
+            End If
+        End Using
+        Return ret
+    End Function
+
+    Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
+        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_kataloge", "ID", 0, Nothing)
+        Dim stmt As String = String.Empty
+        If Not isNew And AnlegenWennNeu Then
+            If ID = -1 Then ID = New Database.Database().ZählerID("shop_kataloge")
+            stmt = String.Concat("INSERT INTO shop_kataloge(ID, Name, Sort, Mandant", ") VALUES (", ID, ", '", MySqlHelper.EscapeString(If(Name, String.Empty)), "', ", Sort, ", ", Mandant, ");")
+        Else
+            stmt = String.Concat("UPDATE shop_kataloge SET ID = ", ID, ", Name = '", MySqlHelper.EscapeString(If(Name, String.Empty)), "', Sort = ", Sort, ", Mandant = ", Mandant, " WHERE ID = ", ID, ";")
+        End If
+        Return CBool(altatec.Database.MySql.ExecuteNonQuery(stmt, Datenbank))
+    End Function
+
+    Public Function Delete(Datenbank As Database.Database) As Boolean
+        Return CBool(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM shop_kataloge WHERE ID = " & ID, Datenbank))
+    End Function
+
+#End Region
+End Class

@@ -1,0 +1,10 @@
+Imports System.Windows.Controls
+
+
+Partial Public Class AddressSelectionWindow
+    Inherits System.Windows.Window
+
+
+
+
+End Class

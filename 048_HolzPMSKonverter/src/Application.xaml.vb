@@ -1,0 +1,4 @@
+Partial Public Class Application
+    Inherits System.Windows.Application
+
+End Class

@@ -1,0 +1,6 @@
+''' <summary>
+''' Interaktionslogik für AdminCloseWindow.xaml
+''' </summary>
+Partial Public Class AdminCloseWindow
+
+End Class

@@ -1,0 +1,17 @@
+Namespace GardeBex.Enums
+
+    ''' <summary>
+    ''' none has the value 0, so an uninitialised Theme field means no theme.
+    ''' </summary>
+    Public Enum Theme
+        none
+        dark
+        blue
+        light
+        gray
+        green
+        navy
+        pink
+        purple
+    End Enum
+End Namespace

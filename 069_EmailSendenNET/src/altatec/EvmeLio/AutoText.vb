@@ -1,0 +1,26 @@
+Imports brinoFen
+
+Namespace altatec.EvmeLio
+    Public Class AutoText
+        Public ReadOnly Property Result() As String
+            Get
+                Dim _res As String = altatecClass.getREG("ResultAT", "-1")
+                Return _res
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' Runs the external picker; Result re-reads ResultAT through getREG on every access and
+        ''' falls back to -1 when unset.
+        ''' </summary>
+        Public Function GetAutoText() As Boolean
+            altatecClass.Shell3("WordModul.exe", "AT", "", "", True, ProcessWindowStyle.Normal, True)
+
+            If altatecClass.IsValueSet(Result) = True Then
+                Return True
+            End If
+            Return False
+        End Function
+
+    End Class
+End Namespace

@@ -1,0 +1,4 @@
+Partial Public Class MainWindow
+    Inherits System.Windows.Window
+
+End Class

@@ -1,0 +1,14 @@
+Imports altatec.comcenter.NET
+Imports System.Runtime.InteropServices
+
+Namespace Global.mshtml
+''' <summary>
+''' Only body is declared; its DispId must match the COM interface.
+''' </summary>
+<ComImport(), Guid("332C4425-26CB-11D0-B483-00C04FD90119"), TypeLibType(CShort(4176))> _
+Public Interface IHTMLDocument2
+    Inherits IHTMLDocument
+    <DispId(1004)> ReadOnly Property body() As <MarshalAs(UnmanagedType.Interface)> IHTMLElement
+
+End Interface
+End Namespace
