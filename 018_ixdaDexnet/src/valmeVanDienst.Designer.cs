@@ -188,7 +188,7 @@ namespace ixdaDex.net
         [System.Diagnostics.DebuggerStepThrough]
         private void InitializeComponent()
         {
-            this.ServiceController1 = new System.ServiceProcess.ServiceController();
+            this.ServiceController1 = new System.ServiceProcess.ServiceController("valmeVanDienst");
             //ServiceController1
             this.ServiceName = "valmeVanDienst";
         }

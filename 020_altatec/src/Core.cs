@@ -80,19 +80,19 @@ namespace altatec
             switch(type)
             {
                 case ePathType.Server:
-                    return _paths.PROGRAMMPfad;
+                    return _paths.ProgrammPfad;
                 case ePathType.Wav:
-                    return _paths.WAVPfad;
+                    return _paths.WavPfad;
                 case ePathType.Scan:
-                    return _paths.SCANNPfad;
+                    return _paths.ScannPfad;
                 case ePathType.Report:
-                    return _paths.REPORTPfad;
+                    return _paths.ReportPfad;
                 case ePathType.Copies:
                     // Appended directly, so WAVPfad has to end with a backslash.
-                    return _paths.WAVPfad + @"Kopien\";
+                    return _paths.WavPfad + @"Kopien\";
                 // Unknown types fall back to the program path.
                 default:
-                    return _paths.PROGRAMMPfad;
+                    return _paths.ProgrammPfad;
             }
         }
 

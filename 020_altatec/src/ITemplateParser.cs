@@ -1,4 +1,3 @@
-using altatec.GUI.Messages;
 using System.Collections.Generic;
 
 namespace altatec

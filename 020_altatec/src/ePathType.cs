@@ -1,6 +1,5 @@
 using System.Windows.Forms;
 
-using altatec.GUI.Messages;
 
 namespace altatec {
     public enum ePathType {

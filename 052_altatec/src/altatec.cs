@@ -102,7 +102,6 @@ namespace altatec
             set { currentUser = value; }
         }
 
-        public static RuntimeManager Runtime { get; set; }
         public static Logging Logger { get; private set; }
 
         /// <summary>
@@ -127,7 +126,7 @@ namespace altatec
                     altatec.Settings.Config.FromRegistry("ODBCSERVER"),
                     altatec.Settings.Config.FromRegistry("ODBCDBName"),
                     altatec.Settings.Config.FromRegistry("ODBCUser"),
-                    Strings.Entschluesseln(altatec.Settings.Config.FromRegistry("ODBCKennwort")),
+                    altatec.Settings.Config.FromRegistry("ODBCKennwort"),
                     altatec.Settings.Config.FromRegistry("ODBCPORT")
                 );
             }
@@ -140,6 +139,11 @@ namespace altatec
             Logger = new Logging(Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location), "logfile.txt");
 
             return true;
+        }
+
+        public static bool Init()
+        {
+            return Init(null);
         }
 
         private static int _getClusterID()

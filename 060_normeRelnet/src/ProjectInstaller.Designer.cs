@@ -338,9 +338,7 @@ namespace normeRel.net
 		[DebuggerStepThrough()]
 		private void InitializeComponent()
 		{
-			this.ServiceController1 = new ServiceController();
-			//'ServiceController1
-			this.ServiceController1.ServiceName = "altatecAutostarterService";
+			this.ServiceController1 = new ServiceController("altatecAutostarterService");
 			//'altatecAutostarterService
 			this.ServiceName = "altatecAutostarterService";
 

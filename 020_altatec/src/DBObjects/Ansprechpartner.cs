@@ -2,7 +2,6 @@ using System;
 using System.Linq;
 using altatec.Database.Entities;
 using altatec.Database;
-using altatec.Database.Entities.Indices;
 using MySql.Data.MySqlClient;
 using Attribute = altatec.Database.Entities.Attribute;
 

@@ -351,6 +351,11 @@ namespace altatec.DBObjects
         /// <summary>
         /// Resets the position list to empty; it does not read stored positions.
         /// </summary>
+        protected override void loadRelations()
+        {
+            loadPositionen();
+        }
+
         private void loadPositionen()
         {
             this._positionen = new List<AuftragPos>();

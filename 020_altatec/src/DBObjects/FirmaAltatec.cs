@@ -1,7 +1,6 @@
 using System;
 using altatec.Database.Entities;
 using altatec.Database;
-using altatec.Exceptions;
 using MySql.Data.MySqlClient;
 
 namespace altatec.DBObjects

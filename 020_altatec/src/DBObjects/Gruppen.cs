@@ -44,6 +44,10 @@ namespace altatec.DBObjects
         /// lowercase, and two columns differing only in case would produce the same key. The third
         /// argument picks the MySQL parameter type for reading and writing that column.
         /// </summary>
+        protected override void loadRelations()
+        {
+        }
+
         protected override void addAttributes()
         {
             // Nummer is registered as an ordinary Int32 column alongside the key passed to the

@@ -20,6 +20,10 @@ namespace altatec.DBObjects
         {
         }
 
+        protected override void loadRelations()
+        {
+        }
+
         protected override void addAttributes()
         {
             _attributes.Add("Nummer".ToLower(), new Attribute(null, "Nummer", MySql.Data.MySqlClient.MySqlDbType.Int32));

@@ -6,7 +6,6 @@ using MySql.Data.MySqlClient;
 
 using altatec;
 using altatec.GUI.Forms;
-using altatec.GUI.Messages;
 using altatec.Settings;
 
 namespace altatec.Database

@@ -1,6 +1,6 @@
 using System;
 
-using altatec.ExtensionMethods;
+using ExtensionMethods;
 using MySql.Data.MySqlClient;
 
 namespace altatec.Helpers {

@@ -81,7 +81,7 @@ Namespace Entities
             End Set
         End Property
         <Column("SStufe")>
-        Public Property SStufe As Integer
+        Public Property SStufe As Integer Implements IAddressable.Sicherheitsstufe
             Get
                 Return GetValue(Of Integer)("SStufe")
             End Get
@@ -222,6 +222,18 @@ Namespace Entities
                 Return "Adresse"
             End Get
         End Property
+
+        Public ReadOnly Property Bemerkung As String Implements IAddressable.Bemerkung
+            Get
+                Return GetValue(Of String)("Bemerkung")
+            End Get
+        End Property
+
+        Public ReadOnly Property Creator As User Implements ICreatorReferencable.Creator
+            Get
+                Return User.GetByName(Username)
+            End Get
+        End Property
     End Class
 
 
@@ -358,7 +370,7 @@ Namespace Entities
             End Set
         End Property
         <Column("Bemerkung")>
-        Public Property Bemerkung As String
+        Public Property Bemerkung As String Implements IAddressable.Bemerkung
             Get
                 Return GetValue(Of String)("Bemerkung")
             End Get
@@ -517,5 +529,23 @@ Namespace Entities
         Public Overrides Function ToString() As String
             Return AnsprechpartnerVorname & " " & AnsprechpartnerNachname
         End Function
+
+        Public ReadOnly Property Sicherheitsstufe As Integer Implements IAddressable.Sicherheitsstufe
+            Get
+                Return GetValue(Of Integer)("SStufe")
+            End Get
+        End Property
+
+        Public ReadOnly Property Path As String Implements ICreatorReferencable.Path
+            Get
+                Return "Ansprechpartner"
+            End Get
+        End Property
+
+        Public ReadOnly Property Creator As User Implements ICreatorReferencable.Creator
+            Get
+                Return User.GetByName(Username)
+            End Get
+        End Property
     End Class
 End Namespace

@@ -113,6 +113,12 @@ Namespace Entities
             End Get
         End Property
 
+        Public ReadOnly Property EMail As String Implements brinoFen.Entities.Common.IAddressable.EMail
+            Get
+                Return GetValue(Of String)("EMail")
+            End Get
+        End Property
+
         <Column("Bemerkung", False)>
         Public Property Bemerkung As String Implements brinoFen.Entities.Common.IAddressable.Bemerkung
             Get

@@ -218,7 +218,7 @@ Public Class Infodb
     ''' Example: folder path "A / B" and title "X" give "A / B / X". Without a parent, or with an
     ''' empty parent path, only the title is returned.
     ''' </summary>
-    Public ReadOnly Property Path As String Implements IOrdnerReferenceable.Path
+    Public ReadOnly Property Path As String Implements IOrdnerReferenceable.Path, ICreatorReferencable.Path
         Get
             If Parent Is Nothing Then Return ToString()
             Dim ordnerpath = Parent.Path

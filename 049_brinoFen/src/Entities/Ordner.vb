@@ -59,7 +59,19 @@ Namespace Entities
             End Set
         End Property
 
-        Public Property ALTATECNummer As Long
+        Public ReadOnly Property EMail As String Implements IAddressable.EMail
+            Get
+                Return GetValue(Of String)("EMail")
+            End Get
+        End Property
+
+        Public ReadOnly Property Bemerkung As String Implements IAddressable.Bemerkung
+            Get
+                Return GetValue(Of String)("Bemerkung")
+            End Get
+        End Property
+
+        Public Property ALTATECNummer As Long Implements IAddressable.ALTATECNummer
             Get
                 Return GetValue(Of Long)("ALTATECNummer")
             End Get
@@ -83,7 +95,7 @@ Namespace Entities
 
 
         <Column("SicherheitsStufe", False)>
-        Public Property Sicherheitsstufe As Integer
+        Public Property Sicherheitsstufe As Integer Implements IAddressable.Sicherheitsstufe
             Get
                 Return GetValue(Of Integer)("SicherheitsStufe")
             End Get

@@ -14,7 +14,7 @@ namespace altatec.Database
         public int Id { get { return _Id; } }
         
         private string _connectionString { get; set; }
-        public string ConnectionString { get { return _connectionString; } }
+        public new string ConnectionString { get { return base.ConnectionString; } }
 
         private Database masterDatabase;
         public Database MasterDatabase { get { return this.masterDatabase; } set { this.masterDatabase = value; } }
@@ -85,7 +85,7 @@ namespace altatec.Database
                               container.Reader["db_host"].ToString(),
                               container.Reader["db_name"].ToString(),
                               container.Reader["db_user"].ToString(),
-                              Helpers.Strings.Entschluesseln(container.Reader["db_pass"].ToString()),
+                              container.Reader["db_pass"].ToString(),
                               container.Reader["db_port"].ToString()
                             );
             }
@@ -110,7 +110,7 @@ namespace altatec.Database
                                 container.Reader["db_host"].ToString(),
                                 container.Reader["db_name"].ToString(),
                                 container.Reader["db_user"].ToString(),
-                                Helpers.Strings.Entschluesseln(container.Reader["db_pass"].ToString()),
+                                container.Reader["db_pass"].ToString(),
                                 container.Reader["db_port"].ToString(),
                                 container.Reader.GetInt32("db_configid")));
                 }

@@ -147,9 +147,20 @@ namespace altatec.Settings
             DeleteRegistryKey(path, Registry.CurrentUser);
         }
      
+        /// <summary>
+        /// Abruf einer Einstellung aus der Tabelle config (config_key/config_value) der aktuellen Datenbank.
+        /// Fehlt die Zeile oder ihr Wert, so wird defaultValue geliefert.
+        /// </summary>
         public static string FromDatabase(string key, string defaultValue)
         {
-            return null;
+            using (MySql.Data.MySqlClient.MySqlConnection conn = new MySql.Data.MySqlClient.MySqlConnection(altatecClient.CurrentDatabase.ConnectionString))
+            using (MySql.Data.MySqlClient.MySqlCommand cmd = new MySql.Data.MySqlClient.MySqlCommand("SELECT config_value FROM config WHERE config_key = @key", conn))
+            {
+                cmd.Parameters.AddWithValue("@key", key);
+                conn.Open();
+                object value = cmd.ExecuteScalar();
+                return (value == null || value == DBNull.Value) ? defaultValue : value.ToString();
+            }
         }
     }
 }

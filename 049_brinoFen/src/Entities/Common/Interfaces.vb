@@ -26,4 +26,23 @@ Public Interface ISubjectContentContainable
     Property Content As String
 End Interface
 
+''' <summary>
+''' An entry that belongs to an address (adressen.ALTATECNummer).
+''' </summary>
+Public Interface IAddressable
+    ReadOnly Property ALTATECNummer As Long
+    ReadOnly Property EMail As String
+    ReadOnly Property Bemerkung As String
+    ReadOnly Property Sicherheitsstufe As Integer
+End Interface
+
+''' <summary>
+''' An entry that records the user who created it (Angelegt_von).
+''' </summary>
+Public Interface ICreatorReferencable
+    ReadOnly Property Username As String
+    ReadOnly Property Path As String
+    ReadOnly Property Creator As User
+End Interface
+
 End Namespace
