@@ -418,7 +418,7 @@ Public Class artikelse
             Sql = String.Format("SELECT {0} FROM artikelse WHERE {1}; ", sFelder, WhereBediengung)
         End If
 
-        Using conn As Database.DisposableContainer = Database.MySql.GetContainer(Sql, Datenbank)
+        Using conn As Database.DisposableContainer = altatec.Database.MySql.GetContainer(Sql, Datenbank)
             If conn.Reader.HasRows Then
                 While conn.Reader.Read
                     Dim eintrittDto As New artikelse
@@ -632,7 +632,7 @@ Public Class artikelse
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         ' den passenden Datensatz aus der Datenbank holen 
-        Dim existiert As Boolean = Database.MySql.existsRecord("artikelse", "Nummer", 0, Nothing)
+        Dim existiert As Boolean = altatec.Database.MySql.existsRecord("artikelse", "Nummer", 0, Nothing)
         Dim SQL As String = String.Empty
         If (Not existiert) And AnlegenWennNeu Then
             If (Me.Nummer = -1) Then
@@ -706,11 +706,11 @@ Public Class artikelse
             "WHERE Nummer = " & Nummer & ";"
         End If
         ' auf Datenbank ausführen
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery(SQL, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))
     End Function
     Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
         ' Diesen aus der Db löschen
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery("DELETE FROM artikelse WHERE Nummer = " & Nummer, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM artikelse WHERE Nummer = " & Nummer, Datenbank))
     End Function
 
 #End Region

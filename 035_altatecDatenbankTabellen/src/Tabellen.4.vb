@@ -92,7 +92,7 @@ Public Class ticketdateien
     ''' muss der Name des Datenfeldes mit dem Namen des Instanzfeldes übereinstimmen.</param>
     ''' <param name="WhereBediengung">Bedingung der WHERE-Klausel, leer für alle Einträge.</param>
     ''' <returns>Eine Liste vom Type ticketdateien, die den spezifizierten Kriterien entsprechen.</returns>
-    Public Function Getticketdateien(ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As Database) As ObjectModel.ObservableCollection(Of ticketdateien)
+    Public Function Getticketdateien(ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As Database.Database) As ObjectModel.ObservableCollection(Of ticketdateien)
 
         Dim coll As New ObjectModel.ObservableCollection(Of ticketdateien)
         altatecClient.Init(Nothing)
@@ -179,7 +179,7 @@ Public Class ticketdateien
         Return coll
     End Function
 
-    Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database) As Boolean
+    Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         Dim exists As Boolean = altatec.Database.MySql.existsRecord("ticketdateien", "Nummer", Nummer, Nothing)
         Dim sqlQuery As String = String.Empty
 
@@ -194,7 +194,7 @@ Public Class ticketdateien
         Return CBool(altatec.Database.MySql.ExecuteNonQuery(sqlQuery, Datenbank))
     End Function
 
-    Public Function Delete(ByVal Datenbank As Database) As Boolean
+    Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
         Dim sqlQuery As String = "DELETE FROM ticketdateien WHERE Nummer = " & Nummer
 
         Return CBool(altatec.Database.MySql.ExecuteNonQuery(sqlQuery, Datenbank))
@@ -376,7 +376,7 @@ Public Class tkabgleich
     ''' muss der Name des Datenfeldes mit dem Namen des Instanzfeldes übereinstimmen.</param>
     ''' <param name="WhereBediengung">Bedingung der WHERE-Klausel, leer für alle Einträge.</param>
     ''' <returns>Eine Liste vom Type tkabgleich, die den spezifizierten Kriterien entsprechen.</returns>
-    Public Function Gettkabgleich(ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As Database) As ObjectModel.ObservableCollection(Of tkabgleich)
+    Public Function Gettkabgleich(ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As Database.Database) As ObjectModel.ObservableCollection(Of tkabgleich)
 
         Dim coll As New ObjectModel.ObservableCollection(Of tkabgleich)
         altatecClient.Init(Nothing)
@@ -505,7 +505,7 @@ Public Class tkabgleich
         Return coll
     End Function
 
-    Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database) As Boolean
+    Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         Dim exists As Boolean = altatec.Database.MySql.existsRecord("tkabgleich", "Nummer", Nummer, Nothing)
         Dim sqlQuery As String = String.Empty
 
@@ -520,7 +520,7 @@ Public Class tkabgleich
         Return CBool(altatec.Database.MySql.ExecuteNonQuery(sqlQuery, Datenbank))
     End Function
 
-    Public Function Delete(ByVal Datenbank As Database) As Boolean
+    Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
         Dim sqlQuery As String = "DELETE FROM tkabgleich WHERE Nummer = " & Nummer
 
         Return CBool(altatec.Database.MySql.ExecuteNonQuery(sqlQuery, Datenbank))

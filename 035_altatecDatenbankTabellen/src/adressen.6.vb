@@ -6,7 +6,7 @@ Partial Public Class adressen
 #Region " Methods "
 
     Public Function Delete(Datenbank As Database.Database) As Boolean
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery("DELETE FROM adressen WHERE ALTATECNummer = " & ALTATECNummer, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM adressen WHERE ALTATECNummer = " & ALTATECNummer, Datenbank))
     End Function
 
 #End Region

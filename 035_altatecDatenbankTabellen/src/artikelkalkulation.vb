@@ -423,7 +423,7 @@ Public Class artikelkalkulation
             strSQL = String.Format("SELECT {0} FROM artikelkalkulation WHERE {1}; ", sFelder, WhereBediengung)
         End If
 
-        Using DB As DisposableContainer = Database.MySql.GetContainer(strSQL, Datenbank)
+        Using DB As DisposableContainer = altatec.Database.MySql.GetContainer(strSQL, Datenbank)
             If DB.Reader.HasRows Then
 
                 While DB.Reader.Read
@@ -576,7 +576,7 @@ Public Class artikelkalkulation
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim blExists As Boolean = Database.MySql.existsRecord("artikelkalkulation", "Nummer", Nummer, Nothing)
+        Dim blExists As Boolean = altatec.Database.MySql.existsRecord("artikelkalkulation", "Nummer", Nummer, Nothing)
         Dim strSQL As String = String.Empty
 
         If (Not blExists And AnlegenWennNeu) Then
@@ -587,11 +587,11 @@ Public Class artikelkalkulation
         Else
             strSQL = "UPDATE artikelkalkulation SET Nummer = " & CStr(Nummer) & ", ArtikelNummerIntern = " & CStr(ArtikelNummerIntern) & ", AngelegtAm = '" & CStr(AngelegtAm) & "', AngelegtVon = '" & SqlText(AngelegtVon) & "', GeaendertAm = '" & CStr(GeaendertAm) & "', GeaendertVon = '" & SqlText(GeaendertVon) & "', Bemerkung = '" & SqlText(Bemerkung) & "', EKDM = '" & SqlText(EKDM) & "', EKEuro = '" & SqlText(EKEuro) & "', RabattDM = '" & SqlText(RabattDM) & "', RabattEuro = '" & SqlText(RabattEuro) & "', RabattProzent = '" & SqlText(RabattProzent) & "', FrachtkostenDM = '" & SqlText(FrachtkostenDM) & "', FrachtkostenEuro = '" & SqlText(FrachtkostenEuro) & "', FrachtkostenProzent = '" & SqlText(FrachtkostenProzent) & "', LagerkostenDM = '" & SqlText(LagerkostenDM) & "', LagerkostenEuro = '" & SqlText(LagerkostenEuro) & "', LagerkostenProzent = '" & SqlText(LagerkostenProzent) & "', SonstigeDM = '" & SqlText(SonstigeDM) & "', SonstigeEuro = '" & SqlText(SonstigeEuro) & "', SonstigeProzent = '" & SqlText(SonstigeProzent) & "', GemeinkostenDM = '" & SqlText(GemeinkostenDM) & "', GemeinkostenEuro = '" & SqlText(GemeinkostenEuro) & "', GemeinkostenProzent = '" & SqlText(GemeinkostenProzent) & "', GewinnDM = '" & SqlText(GewinnDM) & "', GewinnEuro = '" & SqlText(GewinnEuro) & "', GewinnProzent = '" & SqlText(GewinnProzent) & "', VKDM = '" & SqlText(VKDM) & "', VKEuro = '" & SqlText(VKEuro) & "' WHERE Nummer = " & CStr(Nummer) & ";"
         End If
-        Return Database.MySql.ExecuteNonQuery(strSQL, Datenbank)
+        Return altatec.Database.MySql.ExecuteNonQuery(strSQL, Datenbank)
     End Function
 
     Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
-        Return Database.MySql.ExecuteNonQuery("DELETE FROM artikelkalkulation WHERE Nummer = " & CStr(Nummer), Datenbank)
+        Return altatec.Database.MySql.ExecuteNonQuery("DELETE FROM artikelkalkulation WHERE Nummer = " & CStr(Nummer), Datenbank)
     End Function
 
 #End Region

@@ -1457,7 +1457,7 @@ Public Class artikellieferant
     End Property
 
 
-    Public Function Getartikellieferant(ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As Database) As ObservableCollection(Of artikellieferant)
+    Public Function Getartikellieferant(ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As Database.Database) As ObservableCollection(Of artikellieferant)
         Getartikellieferant = New ObservableCollection(Of artikellieferant)
 
         altatecClient.Init(Nothing)
@@ -2282,7 +2282,7 @@ Public Class artikellieferant
         End Using
     End Function
 
-    Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database) As Boolean
+    Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         Dim bTableHatRecord As Boolean = MySql.existsRecord("artikellieferant", "Nummer", 0, Nothing)
         Dim strStmt As String = String.Empty
 
@@ -2300,7 +2300,7 @@ Public Class artikellieferant
         Return Convert.ToBoolean(MySql.ExecuteNonQuery(strStmt, Datenbank))
     End Function
 
-    Public Function Delete(ByVal Datenbank As Database) As Boolean
+    Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
         Return Convert.ToBoolean(MySql.ExecuteNonQuery("DELETE FROM artikellieferant WHERE Nummer = " & CType(Nummer, String), Datenbank))
     End Function
 

@@ -131,7 +131,7 @@ Public Class attachments
       NotifyPropertyChanged("Position")
     End Set
   End Property
-  Public Function Getattachments(ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As Database) As ObservableCollection(Of attachments)
+  Public Function Getattachments(ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As Database.Database) As ObservableCollection(Of attachments)
     Dim tmp As ObservableCollection(Of attachments) = New ObservableCollection(Of attachments)
     altatecClient.Init(Nothing)
     Dim sSql As String = String.Empty
@@ -202,7 +202,7 @@ Public Class attachments
     End Using
     Return tmp
   End Function
-  Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database) As Boolean
+  Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
     Dim mitAnlegen As Boolean = MySql.existsRecord("attachments", "Nummer", Me.Nummer, Nothing)
     Dim sSql As String = String.Empty
     If mitAnlegen = False And AnlegenWennNeu = True Then
@@ -218,7 +218,7 @@ Public Class attachments
     Dim ret = MySql.ExecuteNonQuery(sSql, Datenbank)
     Return CBool(ret)
   End Function
-  Public Function Delete(ByVal Datenbank As Database) As Boolean
+  Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
     Dim sSql As String = "DELETE FROM attachments WHERE Nummer = " & CType(Me.Nummer, String)
     Dim ret = MySql.ExecuteNonQuery(sSql, Datenbank)
     Return CBool(ret)

@@ -12,8 +12,8 @@ Partial Public Class auftrag0
 #End Region
 
 
-    Public Function Getauftrag0(sFelder As String, WhereBediengung As String, Datenbank As altatec.Database.Database) As Collections.ObjectModel.ObservableCollection(Of auftrag0)
-        Dim liste As New Collections.ObjectModel.ObservableCollection(Of auftrag0)
+    Public Function Getauftrag0(sFelder As String, WhereBediengung As String, Datenbank As altatec.Database.Database) As System.Collections.ObjectModel.ObservableCollection(Of auftrag0)
+        Dim liste As New System.Collections.ObjectModel.ObservableCollection(Of auftrag0)
         altatecClient.Init(Nothing)
         Dim Befehl As String = String.Empty
         Dim aFelder As String() = Split(sFelder.ToUpper.Replace("AUFTRAG0.", ""), ",")

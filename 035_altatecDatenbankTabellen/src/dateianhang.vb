@@ -226,7 +226,7 @@ Public Class dateianhang
             sSQLCMD = $"SELECT {sFelder} FROM dateianhang WHERE {WhereBediengung}; "
         End If
 
-        Using cn = Database.MySql.GetContainer(sSQLCMD, Datenbank)
+        Using cn = altatec.Database.MySql.GetContainer(sSQLCMD, Datenbank)
             If cn.Reader.HasRows Then
                 Do While cn.Reader.Read
 
@@ -360,7 +360,7 @@ Public Class dateianhang
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim bObjektexistiert = Database.MySql.existsRecord("dateianhang", "Nummer", Nummer, Nothing)
+        Dim bObjektexistiert = altatec.Database.MySql.existsRecord("dateianhang", "Nummer", Nummer, Nothing)
         Dim strSqlCmd = String.Empty
         If bObjektexistiert = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
@@ -370,11 +370,11 @@ Public Class dateianhang
         Else
             strSqlCmd = "UPDATE dateianhang SET Nummer = " & Nummer & ", DSNummer = " & DSNummer & ", Datei = '" & SqlText(Datei) & "', Betreff = '" & SqlText(Betreff) & "', Anwender = '" & SqlText(Anwender) & "', WAS = '" & SqlText(WAS) & "', Datum = '" & Datum & "', Sort = " & Sort & ", DateiPfad = '" & SqlText(DateiPfad) & "', Kennzeichnung = '" & SqlText(Kennzeichnung) & "', Status = '" & SqlText(Status) & "', Kategorie = '" & SqlText(Kategorie) & "', KorrespondenzID = " & KorrespondenzID & ", DruckJN = " & DruckJN & ", NichtSendenJN = " & NichtSendenJN & " WHERE Nummer = " & Nummer & ";"
         End If
-        Return Database.MySql.ExecuteNonQuery(strSqlCmd, Datenbank)
+        Return altatec.Database.MySql.ExecuteNonQuery(strSqlCmd, Datenbank)
     End Function
 
     Public Function Delete(Datenbank As Database.Database) As Boolean
-        Return Database.MySql.ExecuteNonQuery("DELETE FROM dateianhang WHERE Nummer = " & Nummer, Datenbank)
+        Return altatec.Database.MySql.ExecuteNonQuery("DELETE FROM dateianhang WHERE Nummer = " & Nummer, Datenbank)
     End Function
 
     Private Shared Function SqlText(wert As String) As String

@@ -225,7 +225,7 @@ Public Class eigenekonten : Inherits altatec.MVVM.EntitieBase
         Else : sSQL = String.Format("SELECT {0} FROM eigenekonten WHERE {1}; ", sFelder, WhereBediengung)
         End If
 
-        Using rst As Database.DisposableContainer = Database.MySql.GetContainer(sSQL, Datenbank)
+        Using rst As Database.DisposableContainer = altatec.Database.MySql.GetContainer(sSQL, Datenbank)
             If rst.Reader.HasRows Then
                 Do While rst.Reader.Read
                     Dim tmp As New eigenekonten
@@ -282,7 +282,7 @@ Public Class eigenekonten : Inherits altatec.MVVM.EntitieBase
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim RecordExists As Boolean = Database.MySql.existsRecord("eigenekonten", "Nummer", Nummer, Nothing)
+        Dim RecordExists As Boolean = altatec.Database.MySql.existsRecord("eigenekonten", "Nummer", Nummer, Nothing)
         Dim strSQL As String = String.Empty
 
         If Not RecordExists And AnlegenWennNeu Then
@@ -296,11 +296,11 @@ Public Class eigenekonten : Inherits altatec.MVVM.EntitieBase
             strSQL = "UPDATE eigenekonten SET Nummer = " & Nummer & ", Bank = '" & Esc(Bank) & "', BLZ = '" & Esc(BLZ) & "', Kontonummer = '" & Esc(Kontonummer) & "', Bemerkung = '" & Esc(Bemerkung) & "', Mandant = " & Mandant & ", Inhaber = '" & Esc(Inhaber) & "', FB = '" & Esc(FB) & "', Strasse = '" & Esc(Strasse) & "', Ort = '" & Esc(Ort) & "', dblKontostand = " & SqlZahl(dblKontostand) & ", dblKreditlinie = " & SqlZahl(dblKreditlinie) & ", LiquiJN = " & LiquiJN & ", LetzteAktualisierung = '" & Esc(LetzteAktualisierung) & "' WHERE Nummer = " & Nummer & ";"
         End If
 
-        Return Database.MySql.ExecuteNonQuery(strSQL, Datenbank)
+        Return altatec.Database.MySql.ExecuteNonQuery(strSQL, Datenbank)
     End Function
 
     Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
-        Return Database.MySql.ExecuteNonQuery("DELETE FROM eigenekonten WHERE Nummer = " & Nummer, Datenbank)
+        Return altatec.Database.MySql.ExecuteNonQuery("DELETE FROM eigenekonten WHERE Nummer = " & Nummer, Datenbank)
     End Function
 
     Private Shared Function Esc(ByVal value As String) As String

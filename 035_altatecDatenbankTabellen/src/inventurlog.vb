@@ -184,7 +184,7 @@ Public Class inventurlog
         End If
 
         'Die Datenbank kann übergeben werden
-        Using tmp = Database.MySql.GetContainer(Abfrage, Datenbank)
+        Using tmp = altatec.Database.MySql.GetContainer(Abfrage, Datenbank)
             If tmp.Reader.HasRows Then
                 While tmp.Reader.Read
                     Dim em = New inventurlog
@@ -237,7 +237,7 @@ Public Class inventurlog
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim existsRecord As Boolean = Database.MySql.existsRecord("inventurlog", "Nummer", Nummer, Nothing)
+        Dim existsRecord As Boolean = altatec.Database.MySql.existsRecord("inventurlog", "Nummer", Nummer, Nothing)
 
         Dim r As Boolean = False
         Dim sSQL As String = String.Empty
@@ -257,12 +257,12 @@ Public Class inventurlog
         Else
             sSQL = "UPDATE inventurlog SET " & "Nummer = " & Nummer & ", Computername = '" & SqlText(Computername) & "', Angelegt_VON = '" & SqlText(Angelegt_VON) & "', Angelegt_AM = '" & Angelegt_AM & "', ArtikelnummerKunde = '" & SqlText(ArtikelnummerKunde) & "', Artikelnummer = " & Artikelnummer & ", Bewegung = " & Bewegung & ", Stellplatz = '" & SqlText(Stellplatz) & "', BestandNeu = " & BestandNeu & ", BestandAlt = " & BestandAlt & " WHERE Nummer = " & Nummer & ";"
         End If
-        r = Database.MySql.ExecuteNonQuery(sSQL, Datenbank)
+        r = altatec.Database.MySql.ExecuteNonQuery(sSQL, Datenbank)
         Return r
     End Function
 
     Public Function Delete(Datenbank As Database.Database) As Boolean
-        Return Database.MySql.ExecuteNonQuery("DELETE FROM inventurlog WHERE Nummer = " & Nummer, Datenbank)
+        Return altatec.Database.MySql.ExecuteNonQuery("DELETE FROM inventurlog WHERE Nummer = " & Nummer, Datenbank)
     End Function
 
     Private Shared Function SqlText(value As String) As String

@@ -246,7 +246,7 @@ Public Class preisanfrageposlieferant
         End If
 
 
-        Using DBC As DisposableContainer = Database.MySql.GetContainer(SQL_SELC, Datenbank)
+        Using DBC As DisposableContainer = altatec.Database.MySql.GetContainer(SQL_SELC, Datenbank)
             If DBC.Reader.HasRows = True Then
                 While DBC.Reader.Read
                     Dim preisanfrageposlieferant As preisanfrageposlieferant = New preisanfrageposlieferant()
@@ -400,7 +400,7 @@ Public Class preisanfrageposlieferant
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
         'Bool zur Prüfung ob Datensatz bereits existiert
-        Dim schonVorhanden As Boolean = Database.MySql.existsRecord("preisanfrageposlieferant", "Nummer", Nothing, Nothing)
+        Dim schonVorhanden As Boolean = altatec.Database.MySql.existsRecord("preisanfrageposlieferant", "Nummer", Nothing, Nothing)
 
         'String mit SQL-Update Statement erzeugen
         Dim sql_insert As String = String.Empty
@@ -417,7 +417,7 @@ Public Class preisanfrageposlieferant
             sql_insert = "UPDATE preisanfrageposlieferant SET Nummer = " & CStr(Me.Nummer) & ", PreisanfrageNummer = " & CStr(Me.PreisanfrageNummer) & ", ALTATECNummer = " & CStr(Me.ALTATECNummer) & ", Anrede = '" & SqlText(Me.Anrede) & "', Adresse = '" & SqlText(Me.Adresse) & "', Email = '" & SqlText(Me.Email) & "', Telefax = '" & SqlText(Me.Telefax) & "', AngelegtAm = '" & SqlText(Me.AngelegtAm) & "', AngelegtVon = '" & SqlText(Me.AngelegtVon) & "', BestellKopfNummer = " & CStr(Me.BestellKopfNummer) & ", BestellPOSNummer = " & CStr(Me.BestellPOSNummer) & ", Telefon = '" & SqlText(Me.Telefon) & "', ASPNummer = " & CStr(Me.ASPNummer) & " WHERE Nummer = " & CStr(Me.Nummer) & ";"
         End If
 
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery(sql_insert, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sql_insert, Datenbank))
 
     End Function
 
@@ -428,7 +428,7 @@ Public Class preisanfrageposlieferant
     ''' <returns>Bool. True wenn Operation erfolgreich, false wenn Operation nicht erfolgreich.</returns>
     Public Function Delete(Datenbank As Database.Database) As Boolean
 
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery("DELETE FROM preisanfrageposlieferant WHERE Nummer = " & Me.Nummer, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM preisanfrageposlieferant WHERE Nummer = " & Me.Nummer, Datenbank))
 
     End Function
 

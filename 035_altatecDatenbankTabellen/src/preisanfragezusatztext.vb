@@ -155,7 +155,7 @@ Public Class preisanfragezusatztext
         End If
 
 
-        Using DBC As DisposableContainer = Database.MySql.GetContainer(SQL_SELC, Datenbank)
+        Using DBC As DisposableContainer = altatec.Database.MySql.GetContainer(SQL_SELC, Datenbank)
             If DBC.Reader.HasRows = True Then
                 While DBC.Reader.Read
                     Dim preisanfragezusatztext As preisanfragezusatztext = New preisanfragezusatztext()
@@ -253,7 +253,7 @@ Public Class preisanfragezusatztext
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
         'Bool zur Prüfung ob Datensatz bereits existiert
-        Dim schonVorhanden As Boolean = Database.MySql.existsRecord("preisanfragezusatztext", "Nummer", Nothing, Nothing)
+        Dim schonVorhanden As Boolean = altatec.Database.MySql.existsRecord("preisanfragezusatztext", "Nummer", Nothing, Nothing)
 
         'String mit SQL-Update Statement erzeugen
         Dim sql_insert As String = String.Empty
@@ -270,7 +270,7 @@ Public Class preisanfragezusatztext
             sql_insert = "UPDATE preisanfragezusatztext SET Nummer = " & CStr(Me.Nummer) & ", IPosNr = " & CStr(Me.IPosNr) & ", ZText1 = '" & SqlText(Me.ZText1) & "', ZText2 = '" & SqlText(Me.ZText2) & "', ZText3 = '" & SqlText(Me.ZText3) & "', ZText4 = '" & SqlText(Me.ZText4) & "' WHERE Nummer = " & CStr(Me.Nummer) & ";"
         End If
 
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery(sql_insert, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sql_insert, Datenbank))
 
     End Function
 
@@ -281,7 +281,7 @@ Public Class preisanfragezusatztext
     ''' <returns>Bool. True wenn Operation erfolgreich, false wenn Operation nicht erfolgreich.</returns>
     Public Function Delete(Datenbank As Database.Database) As Boolean
 
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery("DELETE FROM preisanfragezusatztext WHERE Nummer = " & Me.Nummer, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM preisanfragezusatztext WHERE Nummer = " & Me.Nummer, Datenbank))
 
     End Function
 

@@ -203,7 +203,7 @@ Public Class sprachen
             sSQL = String.Format("SELECT {0} FROM sprachen WHERE {1}; ", sFelder, WhereBediengung)
          End If
 
-      Using dbContainer As Database.DisposableContainer = Database.MySql.GetContainer(sSQL, Datenbank)
+      Using dbContainer As Database.DisposableContainer = altatec.Database.MySql.GetContainer(sSQL, Datenbank)
          If dbContainer.Reader.HasRows Then
             While dbContainer.Reader.Read
                Dim tbsprachen As New sprachen
@@ -264,7 +264,7 @@ Public Class sprachen
       Return ListtbSprachen
    End Function
    Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-      Dim bExists As Boolean = Database.MySql.existsRecord("sprachen", "Nummer", Nummer, Nothing)
+      Dim bExists As Boolean = altatec.Database.MySql.existsRecord("sprachen", "Nummer", Nummer, Nothing)
       Dim sSql As String = String.Empty
       If Not bExists And AnlegenWennNeu Then
          If Nummer = -1 Then Nummer = New Database.Database().ZählerID("sprachen")
@@ -272,10 +272,10 @@ Public Class sprachen
       Else
          sSql = "UPDATE sprachen SET Nummer = " & Nummer & ", Form = '" & SqlText(Form) & "', ControlName = '" & SqlText(ControlName) & "', ControlColumn = '" & SqlText(ControlColumn) & "', ControlIndex = " & ControlIndex & ", CaptionDE = '" & SqlText(CaptionDE) & "', ToolTipDE = '" & SqlText(ToolTipDE) & "', CaptionEN = '" & SqlText(CaptionEN) & "', ToolTipEN = '" & SqlText(ToolTipEN) & "', SSDBGridJN = " & SSDBGridJN & ", EXEProgramm = '" & SqlText(EXEProgramm) & "', MsgBoxJN = " & MsgBoxJN & ", UebersetztJN = " & UebersetztJN & " WHERE Nummer = " & Nummer & ";"
       End If
-      Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery(sSql, Datenbank))
+      Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sSql, Datenbank))
    End Function
    Public Function Delete(Datenbank As Database.Database) As Boolean
-      Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery("DELETE FROM sprachen WHERE Nummer = " & Nummer, Datenbank))
+      Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM sprachen WHERE Nummer = " & Nummer, Datenbank))
    End Function
    Private Shared Function SqlText(ByVal sWert As String) As String
       If sWert Is Nothing Then Return String.Empty

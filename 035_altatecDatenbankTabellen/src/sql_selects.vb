@@ -83,7 +83,7 @@ Public Class sql_selects
             sSQL = String.Format("SELECT {0} FROM sql_selects WHERE {1}; ", sFelder, WhereBediengung)
          End If
 
-      Using dbContainer As Database.DisposableContainer = Database.MySql.GetContainer(sSQL, Datenbank)
+      Using dbContainer As Database.DisposableContainer = altatec.Database.MySql.GetContainer(sSQL, Datenbank)
          If dbContainer.Reader.HasRows Then
             While dbContainer.Reader.Read
                Dim tbsql_selects As New sql_selects
@@ -114,7 +114,7 @@ Public Class sql_selects
       Return Listtbsql_selects
    End Function
    Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-      Dim bExists As Boolean = Database.MySql.existsRecord("sql_selects", "Nummer", Nummer, Nothing)
+      Dim bExists As Boolean = altatec.Database.MySql.existsRecord("sql_selects", "Nummer", Nummer, Nothing)
       Dim sSql As String = String.Empty
       If Not bExists And AnlegenWennNeu Then
          If Nummer = -1 Then Nummer = New Database.Database().ZählerID("sql_selects")
@@ -122,10 +122,10 @@ Public Class sql_selects
       Else
          sSql = "UPDATE sql_selects SET Nummer = " & Nummer & ", Beschreibung = '" & SqlText(Beschreibung) & "', SQL_Code = '" & SqlText(SQL_Code) & "' WHERE Nummer = " & Nummer & ";"
       End If
-      Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery(sSql, Datenbank))
+      Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sSql, Datenbank))
    End Function
    Public Function Delete(Datenbank As Database.Database) As Boolean
-      Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery("DELETE FROM sql_selects WHERE Nummer = " & Nummer, Datenbank))
+      Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM sql_selects WHERE Nummer = " & Nummer, Datenbank))
    End Function
    Private Shared Function SqlText(ByVal sWert As String) As String
       If sWert Is Nothing Then Return String.Empty

@@ -142,7 +142,7 @@ Public Class temproute
         Else
             Command = String.Format("SELECT {0} FROM temproute WHERE {1}; ", sFelder, WhereBediengung)
         End If
-        Using DC = Database.MySql.GetContainer(Command, Datenbank)
+        Using DC = altatec.Database.MySql.GetContainer(Command, Datenbank)
             If DC.Reader.HasRows Then
                 Do While DC.Reader.Read
                     Dim temp As New temproute
@@ -231,7 +231,7 @@ Public Class temproute
         Return olist
     End Function
     Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim ex As Boolean = Database.MySql.existsRecord("temproute", "Nummer", Nummer, Nothing)
+        Dim ex As Boolean = altatec.Database.MySql.existsRecord("temproute", "Nummer", Nummer, Nothing)
         Dim SQL As String = String.Empty
         If ex = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
@@ -241,10 +241,10 @@ Public Class temproute
         Else
             SQL = "UPDATE temproute SET Nummer = " & Nummer & ", FB1 = '" & SqlText(FB1) & "', Strasse = '" & SqlText(Strasse) & "', Hausnummer = '" & SqlText(Hausnummer) & "', PLZ = '" & SqlText(PLZ) & "', Ort = '" & SqlText(Ort) & "', Land = '" & SqlText(Land) & "', Computername = '" & SqlText(Computername) & "', Sort = " & Sort & " WHERE Nummer = " & Nummer & ";"
         End If
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery(SQL, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))
     End Function
     Function Delete(ByVal Datenbank As Database.Database) As Boolean
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery("DELETE FROM temproute WHERE Nummer = " & Nummer, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM temproute WHERE Nummer = " & Nummer, Datenbank))
     End Function
     Private Shared Function SqlText(ByVal value As String) As String
         If value Is Nothing Then
@@ -327,7 +327,7 @@ Public Class tempsbdruck
         Else
             Command = String.Format("SELECT {0} FROM tempsbdruck WHERE {1}; ", sFelder, WhereBediengung)
         End If
-        Using DC = Database.MySql.GetContainer(Command, Datenbank)
+        Using DC = altatec.Database.MySql.GetContainer(Command, Datenbank)
             If DC.Reader.HasRows Then
                 Do While DC.Reader.Read
                     Dim temp As New tempsbdruck
@@ -374,7 +374,7 @@ Public Class tempsbdruck
         Return olist
     End Function
     Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim ex As Boolean = Database.MySql.existsRecord("tempsbdruck", "Nummer", Nummer, Nothing)
+        Dim ex As Boolean = altatec.Database.MySql.existsRecord("tempsbdruck", "Nummer", Nummer, Nothing)
         Dim SQL As String = String.Empty
         If ex = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
@@ -384,10 +384,10 @@ Public Class tempsbdruck
         Else
             SQL = "UPDATE tempsbdruck SET Nummer = " & Nummer & ", ComputerName = '" & SqlText(ComputerName) & "', ASPNummer = " & ASPNummer & " WHERE Nummer = " & Nummer & ";"
         End If
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery(SQL, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))
     End Function
     Function Delete(ByVal Datenbank As Database.Database) As Boolean
-        Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery("DELETE FROM tempsbdruck WHERE Nummer = " & Nummer, Datenbank))
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM tempsbdruck WHERE Nummer = " & Nummer, Datenbank))
     End Function
     Private Shared Function SqlText(ByVal value As String) As String
         If value Is Nothing Then

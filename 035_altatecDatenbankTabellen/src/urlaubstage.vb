@@ -512,7 +512,7 @@ Public Class urlaubstage
 			SQLString = String.Format("SELECT {0} FROM urlaubstage WHERE {1}; ", sFelder, WhereBediengung)
 		End If
 
-		Using DiCo As DisposableContainer = Database.MySql.GetContainer(SQLString, Datenbank)
+		Using DiCo As DisposableContainer = altatec.Database.MySql.GetContainer(SQLString, Datenbank)
 			If DiCo.Reader.HasRows Then
 				Do While DiCo.Reader.Read
 					Dim Temp As New urlaubstage
@@ -792,7 +792,7 @@ Public Class urlaubstage
 	End Function
 
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-		Dim DatensatzVorhanden As Boolean = Database.MySql.existsRecord(Of urlaubstage)("urlaubstage", "Nummer", Nummer)
+		Dim DatensatzVorhanden As Boolean = altatec.Database.MySql.existsRecord(Of urlaubstage)("urlaubstage", "Nummer", Nummer)
 		Dim SQLStr As String = String.Empty
 
 		If Not DatensatzVorhanden And AnlegenWennNeu Then
@@ -809,13 +809,13 @@ Public Class urlaubstage
 			  " WHERE Nummer = " & Nummer & ";"
 		End If
 
-		Return Database.MySql.ExecuteNonQuery(SQLStr, Datenbank)
+		Return altatec.Database.MySql.ExecuteNonQuery(SQLStr, Datenbank)
 	End Function
 
 	Public Function Delete(Datenbank As Database.Database) As Boolean
 		Dim SQLStr As String = "DELETE FROM urlaubstage WHERE Nummer = " & Nummer
 
-		Return Convert.ToBoolean(Database.MySql.ExecuteNonQuery(SQLStr, Datenbank))
+		Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQLStr, Datenbank))
 	End Function
 
 	Private Shared Function SqlText(Wert As String) As String

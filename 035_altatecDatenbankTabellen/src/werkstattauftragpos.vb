@@ -248,7 +248,7 @@ Public Class werkstattauftragpos
 
 #Region "Methods"
 
-    Function Getwerkstattauftragpos(sFelder As String, WhereBediengung As String, Datenbank As altatec.Database.Database) As Collections.ObjectModel.ObservableCollection(Of werkstattauftragpos)
+    Function Getwerkstattauftragpos(sFelder As String, WhereBediengung As String, Datenbank As altatec.Database.Database) As System.Collections.ObjectModel.ObservableCollection(Of werkstattauftragpos)
         Dim Liste As New ObservableCollection(Of werkstattauftragpos)
         altatecClient.Init()
         Dim sSQL As String = String.Empty
