@@ -127,7 +127,7 @@ Public Property ZText4() As String
         'SQL bereit jetzt Daten holen
         'mit using stellen wir sicher das die ressourcen nach dem Codeblock
         'wieder frei gegeben werden
-        Using dc As DisposableContainer = altatec.Database.MySql.GetContainer(SQL:=SQL, Datenbank:=Datenbank)
+        Using dc As DisposableContainer = altatec.Database.MySql.GetContainer(SQL, Datenbank)
             If dc.Reader.HasRows Then
                 While dc.Reader.Read
 
@@ -170,7 +170,7 @@ Public Property ZText4() As String
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
 
         'gibt es schon einen Eintrag in der DB?
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord(tabl:="bestellposzusatztext", col:="Nummer", mID:=Nummer, Datenbank:=Nothing) 'id vergleich nach Nummer
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("bestellposzusatztext", "Nummer", Nummer, Nothing) 'id vergleich nach Nummer
 
         Dim SQL As String = String.Empty
         If exists = False And AnlegenWennNeu Then

@@ -184,7 +184,7 @@ Public Class ticketdateien
         Dim sqlQuery As String = String.Empty
 
         If exists = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = (New Database).ZählerID("ticketdateien")
+            If Nummer = -1 Then Nummer = (New Database.Database).ZählerID("ticketdateien")
             sqlQuery = "INSERT INTO ticketdateien(Nummer, TicketNummer, Datei, Dateiname) " & _
                        "VALUES (" & Nummer & ", " & TicketNummer & ", '" & SqlText(Datei) & "', '" & SqlText(Dateiname) & "');"
         Else
@@ -510,7 +510,7 @@ Public Class tkabgleich
         Dim sqlQuery As String = String.Empty
 
         If exists = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = (New Database).ZählerID("tkabgleich")
+            If Nummer = -1 Then Nummer = (New Database.Database).ZählerID("tkabgleich")
             sqlQuery = "INSERT INTO tkabgleich(Nummer, ALTATECNummer, ASPNummer, User, Name, Telefon, Mobil, PTelefon, PMobil, Palm) " & _
                        "VALUES (" & Nummer & ", " & ALTATECNummer & ", " & ASPNummer & ", '" & SqlText(User) & "', '" & SqlText(Name) & "', " & Telefon & ", " & Mobil & ", " & PTelefon & ", " & PMobil & ", " & Palm & ");"
         Else

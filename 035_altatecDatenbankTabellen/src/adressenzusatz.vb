@@ -489,7 +489,7 @@ Public Class adressenzusatz
     Public Function Getadressenzusatz(ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As altatec.Database.Database) As ObjectModel.ObservableCollection(Of adressenzusatz)
         Dim erg As New ObjectModel.ObservableCollection(Of adressenzusatz)
 
-        altatec.Database.altatecClient.Init()
+        altatec.altatecClient.Init()
         Dim Sel As String = String.Empty
         Dim FeldArray() As String = Split(sFelder.ToUpper.Replace("ADRESSENZUSATZ.", ""), ",")
         If sFelder = "*" Then

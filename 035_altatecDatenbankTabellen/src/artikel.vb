@@ -784,6 +784,7 @@ Partial Public Class artikel
     Private _dblBestelltBestand As Double
     Private _BarCode As String
     Private _EANCode As String
+    Private _products_id As Long
     Private _dblBestellt As Double
     Private _Bestellnummern As String
     Private _Option1 As Long
@@ -903,6 +904,7 @@ Partial Public Class artikel
     Private _TEMPBestLager As String
     Private _Zubehoergruppe As String
     Private _dblMittlerer24Mon As Double
+    Private _intrahandel_export_jn As Integer
     Private _EARKategorie As String
     Private _EARRücklaufquote As String
     Private _EARLebensdauer As String

@@ -154,7 +154,7 @@ Public Class attachments
     Else
       sSql = String.Format("SELECT {0} FROM attachments WHERE {1}; ", sFelder, WhereBediengung)
     End If
-    Using dispCon As DisposableContainer = MySql.GetContainer(sSql, Datenbank)
+    Using dispCon As DisposableContainer = altatec.Database.MySql.GetContainer(sSql, Datenbank)
       If dispCon.Reader.HasRows Then
         Do While (dispCon.Reader.Read())
           Dim act As attachments = New attachments
@@ -203,10 +203,10 @@ Public Class attachments
     Return tmp
   End Function
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-    Dim mitAnlegen As Boolean = MySql.existsRecord("attachments", "Nummer", Me.Nummer, Nothing)
+    Dim mitAnlegen As Boolean = altatec.Database.MySql.existsRecord("attachments", "Nummer", Me.Nummer, Nothing)
     Dim sSql As String = String.Empty
     If mitAnlegen = False And AnlegenWennNeu = True Then
-      If Me.Nummer = -1 Then Me.Nummer = (New Database).ZählerID("attachments")
+      If Me.Nummer = -1 Then Me.Nummer = (New Database.Database).ZählerID("attachments")
       sSql = "INSERT INTO attachments(Nummer, KorrNummer, Dateiname, Dateityp, Pfad, Dateigroesse, embeddedjn, Datei, Position) " & _
       String.Format("VALUES ({0}, {1}, '{2}', '{3}', '{4}', {5}, {6}, '{7}', {8});", _
                   Me.Nummer, Me.KorrNummer, SqlText(Me.Dateiname), SqlText(Me.Dateityp), SqlText(Me.Pfad), Me.Dateigroesse, Me.embeddedjn, SqlText(Me.Datei), Me.Position)
@@ -215,12 +215,12 @@ Public Class attachments
       String.Format("SET Nummer = {0}, KorrNummer = {1}, Dateiname = '{2}', Dateityp = '{3}', Pfad = '{4}', Dateigroesse = {5}, embeddedjn = {6}, Datei = '{7}', Position = {8} WHERE Nummer = {0};", _
                 Me.Nummer, Me.KorrNummer, SqlText(Me.Dateiname), SqlText(Me.Dateityp), SqlText(Me.Pfad), Me.Dateigroesse, Me.embeddedjn, SqlText(Me.Datei), Me.Position)
     End If
-    Dim ret = MySql.ExecuteNonQuery(sSql, Datenbank)
+    Dim ret = altatec.Database.MySql.ExecuteNonQuery(sSql, Datenbank)
     Return CBool(ret)
   End Function
   Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
     Dim sSql As String = "DELETE FROM attachments WHERE Nummer = " & CType(Me.Nummer, String)
-    Dim ret = MySql.ExecuteNonQuery(sSql, Datenbank)
+    Dim ret = altatec.Database.MySql.ExecuteNonQuery(sSql, Datenbank)
     Return CBool(ret)
   End Function
 

@@ -136,7 +136,7 @@ Public Class klickteltemp2
         Dim ListOfklickteltemp2 As New ObservableCollection(Of klickteltemp2)
 
         '// Zugriff auf den Altatec-Client holen.
-        Dim tAltatecClient As altatecClient = altatecClient.Init(Nothing)
+        Dim tAltatecClient As Boolean = altatecClient.Init(Nothing)
 
 
         '// Select String erstellen

@@ -147,7 +147,7 @@ Public Class s_plz
         Dim sql As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID
+                Nummer = New altatec.Database.Database().ZählerID("s_plz")
             End If
             sql = "INSERT INTO s_plz(Nummer, NeuePLZ, Stadt, Stadtteil, Land) VALUES (" & Nummer & ", '" & SqlText(NeuePLZ) & "', '" & SqlText(Stadt) & "', '" & SqlText(Stadtteil) & "', '" & SqlText(Land) & "');"
         Else

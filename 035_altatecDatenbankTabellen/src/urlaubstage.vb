@@ -792,7 +792,7 @@ Public Class urlaubstage
 	End Function
 
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-		Dim DatensatzVorhanden As Boolean = altatec.Database.MySql.existsRecord(Of urlaubstage)("urlaubstage", "Nummer", Nummer)
+		Dim DatensatzVorhanden As Boolean = altatec.Database.MySql.existsRecord("urlaubstage", "Nummer", Nummer)
 		Dim SQLStr As String = String.Empty
 
 		If Not DatensatzVorhanden And AnlegenWennNeu Then

@@ -3,12 +3,15 @@ Imports System.ComponentModel
 Public Enum EntityWriteMode
     Online = 0
     Offline = 1
+    Update = 2
+    [Static] = 3
 End Enum
 
 Public Enum FontAttribute
     Familly = 0
     Size = 1
     Color = 2
+    Face = Familly
 End Enum
 
 Public Enum GrafikenDownloaderStatus
@@ -177,6 +180,7 @@ Public Enum TextFormatTypes
     WWW = 4
     Datum = 5
     Zeit = 6
+    Keine = Text
 End Enum
 
 Public Enum altatecBackground

@@ -27,7 +27,7 @@ namespace ADODB
             using (DbCommand cmd = Build(ActiveConnection))
             using (DbDataReader reader = cmd.ExecuteReader())
             {
-                if (reader.FieldCount > 0) rs.Load(reader, ActiveConnection, LockTypeEnum.adLockReadOnly, null);
+                if (reader.FieldCount > 0) rs.Load(reader, ActiveConnection, LockTypeEnum.adLockReadOnly);
             }
             return rs;
         }

@@ -13,5 +13,9 @@ Namespace GardeBex.Enums
         navy
         pink
         purple
+        undefined
+        [default]
+        BLACK
+        Office2013
     End Enum
 End Namespace

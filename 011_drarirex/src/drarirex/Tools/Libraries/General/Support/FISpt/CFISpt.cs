@@ -71,10 +71,10 @@ namespace drarirex.Tools.Libraries.General.Support.FISpt
                 Processwd8Instance(wd8RegKey, true, wd8bbRegKey);
             }
 
-            // required COM interface
-            Type iCFISType = System.Type.GetTypeFromCLSID(new System.Guid(Constants.cs_wdFisClassID));
-            // Creates the native object by class id; this throws if the component is not
-            // registered.
+            // required COM interface: the component class of the referenced CoFISW assembly
+            // (there is no COM class registry to look a class id up in here).
+            Type iCFISType = typeof(CoFISW.CFIS);
+            // Creates the component object; this throws if the component cannot be created.
             m_iCoFIS = (CoFISW.CFIS) System.Activator.CreateInstance(iCFISType);
 
             // Construct the database path.
@@ -419,8 +419,7 @@ namespace drarirex.Tools.Libraries.General.Support.FISpt
             }
             catch (System.Exception ex)
             {
-                // On failure the BIC is an empty string, not null, so CreateIBAN fails later in
-                // Substring instead of on a null reference.
+                // On failure the BIC is an empty string, not null, and the exception comes along.
                 return new Tuple<string, Exception>(String.Empty, ex);
             }
         }
@@ -448,20 +447,23 @@ namespace drarirex.Tools.Libraries.General.Support.FISpt
                 //
                 // 1st step
                 // get the 8 char BIC of BankCode
-                string sBIC = this.GetBIC(unBankCode).Item1;
+                Tuple<string, Exception> tpBIC = this.GetBIC(unBankCode);
+                // A BIC lookup that failed (unknown bank code) ends here, so the error arrives
+                // through the catch below.
+                if (null != tpBIC.Item2)
+                {
+                    throw tpBIC.Item2;
+                }
+                string sBIC = tpBIC.Item1;
                 // Trailing whitespace is removed so an eight-character BIC padded to eleven
-                // compares as eight; the assert only fires in debug builds, so in release a
-                // shorter BIC still reaches Substring and may throw there.
+                // compares as eight; the assert only fires in debug builds.
                 sBIC = sBIC.TrimEnd(null);
-                // A BIC lookup that failed returns an empty string, which trips this assert and
-                // then makes Substring throw, so the error arrives through the catch below.
                 System.Diagnostics.Debug.Assert(8 == sBIC.Length);
 
                 //
                 // calc check digit...
-                string sBankInfo = sBIC.Substring(4);
-                // The BBAN is the four characters after the bank/country prefix of the BIC plus
-                // the account number left-padded with zeros to ten digits; an account of 12345
+                string sBankInfo = unBankCode.ToString().PadLeft(8, '0');
+                // The BBAN is the eight-digit bank code plus the account number left-padded with zeros to ten digits; an account of 12345
                 // becomes "0000012345".
                 string sBBAN = String.Concat(sBankInfo, ulAccountNo.ToString().PadLeft(10,'0'));                
                 // "131400" is the country code DE moved to the end with letters turned into
@@ -469,9 +471,8 @@ namespace drarirex.Tools.Libraries.General.Support.FISpt
                 // method requires.
                 string sTemp = String.Concat(sBBAN, "131400");
 
-                // The check digits are 98 minus the remainder in the usual rule; subtracting from
-                // 99 here gives a value one higher than that rule for every input.
-                int nRes = 99 - GetModulo97Result(sTemp);
+                // The check digits are 98 minus the remainder (ISO 7064 MOD 97-10).
+                int nRes = 98 - GetModulo97Result(sTemp);
                 // Pads single-digit results so the check part always has two characters, e.g. 7
                 // becomes "07".
                 string sChkSum = nRes.ToString().PadLeft(2, '0');
