@@ -5,7 +5,8 @@ USE ALTATEC;
 -- 033_altatecProcessWatcher: counters and the logged TeamViewer minutes
 CREATE TABLE IF NOT EXISTS zaehlerid (
   Nummer INT AUTO_INCREMENT PRIMARY KEY,
-  Gruppen BIGINT NOT NULL DEFAULT 0
+  Gruppen BIGINT NOT NULL DEFAULT 0,
+  s_plz BIGINT NOT NULL DEFAULT 1
 );
 INSERT IGNORE INTO zaehlerid (Nummer) VALUES (1);
 CREATE TABLE IF NOT EXISTS gruppen (
@@ -32,4 +33,21 @@ CREATE TABLE IF NOT EXISTS terminplaner (
   Betreff VARCHAR(255), Ort VARCHAR(255), ASP VARCHAR(255), Bemerkung TEXT, ALTATECNummer BIGINT, Fahrt VARCHAR(50),
   Ue49 VARCHAR(50), Ue50 VARCHAR(50), Kategorie VARCHAR(10), Telefonnummer VARCHAR(50),
   Privat TINYINT(1) NOT NULL DEFAULT 0, Errinnern TINYINT(1) NOT NULL DEFAULT 0
+);
+
+-- 052_altatec / 035_altatecDatenbankTabellen: company row with the licence, licence seats, settings, a table class
+CREATE TABLE IF NOT EXISTS firmaemis (
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, Lizenz TEXT, Validate VARCHAR(255)
+);
+INSERT IGNORE INTO firmaemis (Nummer) VALUES (1);
+CREATE TABLE IF NOT EXISTS license (ID INT PRIMARY KEY, value TEXT);
+CREATE TABLE IF NOT EXISTS session (ID INT AUTO_INCREMENT PRIMARY KEY, eID INT, value VARCHAR(255));
+CREATE TABLE IF NOT EXISTS devices (ID INT AUTO_INCREMENT PRIMARY KEY, Name VARCHAR(255));
+CREATE TABLE IF NOT EXISTS config (
+  config_id INT AUTO_INCREMENT PRIMARY KEY, config_key VARCHAR(64) UNIQUE, config_value TEXT, config_default_value TEXT,
+  config_type VARCHAR(32) NOT NULL DEFAULT 'general', config_comment TEXT
+);
+CREATE TABLE IF NOT EXISTS s_plz (
+  Nummer BIGINT PRIMARY KEY, NeuePLZ VARCHAR(10), Stadt VARCHAR(255), Stadtteil VARCHAR(255), Land VARCHAR(50),
+  TStamp TIMESTAMP NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP
 );

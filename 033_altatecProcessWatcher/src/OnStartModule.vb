@@ -20,9 +20,9 @@ Module OnStartModule
         Dim t1 As DateTime = Now
         Dim t2 As DateTime
         Dim List = My.Application.CommandLineArgs.ToList
-        Dim TvName = List.ElementAt(0)
-        Dim FEDI_ID = List.ElementAt(1)
-        Dim HelferID = List.ElementAt(2)
+        Dim TvName = List.ElementAtOrDefault(0) & ""
+        Dim FEDI_ID = List.ElementAtOrDefault(1) & ""
+        Dim HelferID = List.ElementAtOrDefault(2) & ""
         Dim ProcessName As String = ""
 
         'BUG 81 Löschen der Leerzeichen bei der Nummer
@@ -73,7 +73,7 @@ Module OnStartModule
         'Gruppen eintrag damit es ne Statistics gibt ;-)
         t2 = Now
         Dim Nummer As Integer = getZählerID("Gruppen")
-        Dim Beschreibung As String = "Teamviewerverbindung zu ''" & MySqlHelper.EscapeString(TvName) & "'' gestartet!" & vbCrLf & "FEDI ID: " & MySqlHelper.EscapeString(FEDI_ID) & vbCrLf & "Dauer: " & (t2 - t1).TotalMinutes.ToString.Substring(0, 4) & " Minuten" & If(String.IsNullOrEmpty(sMessage), "", vbCrLf & sMessage)
+        Dim Beschreibung As String = "Teamviewerverbindung zu ''" & MySqlHelper.EscapeString(TvName) & "'' gestartet!" & vbCrLf & "FEDI ID: " & MySqlHelper.EscapeString(FEDI_ID) & vbCrLf & "Dauer: " & Left((t2 - t1).TotalMinutes.ToString, 4) & " Minuten" & If(String.IsNullOrEmpty(sMessage), "", vbCrLf & sMessage)
 
         Dim dic As New Dictionary(Of String, String)
         dic.Add("Nummer", Nummer)

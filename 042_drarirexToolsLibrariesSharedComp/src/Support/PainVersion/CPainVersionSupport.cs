@@ -76,8 +76,8 @@ namespace drarirex.Tools.Libraries.SharedComponents.Support.PainVersion
                 // Cast to int, so the length is only correct for files below 2 GB.
                 iFileContentFileLength = (int)m_iInputFileHandle.Length;
 
-                // Reads in 8 KB chunks; the position arithmetic below assumes every chunk but the
-                // last is this full size.
+                // Reads in 8 KB chunks; the position arithmetic below uses the bytes read of each
+                // chunk, the last one being shorter.
                 dwLength = 8192;
                 adwReadBuffer = new byte[dwLength];
                 adwSlideBuffer = new byte[dwLength];
@@ -102,11 +102,11 @@ namespace drarirex.Tools.Libraries.SharedComponents.Support.PainVersion
 
                             // Position in the file
                             int filePointerBeforeMatch = (int)m_iInputFileHandle.Position;
-                            // Position points past the chunk just read, so subtracting the buffer
-                            // length gives the chunk start; adding curBufferPos + 1 gives the
+                            // Position points past the chunk just read, so subtracting the bytes read
+                            // gives the chunk start; adding curBufferPos + 1 gives the
                             // offset just after the matched byte. Example: second chunk, Position
                             // 16384, curBufferPos 100, gives 8192 + 101 = 8293.
-                            filePointerBeforeMatch -= adwReadBuffer.Length;
+                            filePointerBeforeMatch -= dwBuffer;
                             filePointerBeforeMatch += (curBufferPos + 1);
 
                             // no counter
@@ -274,7 +274,7 @@ namespace drarirex.Tools.Libraries.SharedComponents.Support.PainVersion
                             // get the file pointer right after the marked position
                             int filePointerBeforeMatch = (int)m_iInputFileHandle.Position;
                             // first correct the idicator for the buffer size and where we are in it
-                            filePointerBeforeMatch -= adwReadBuffer.Length;
+                            filePointerBeforeMatch -= dwBuffer;
                             // then get the position that we are in the 9th pain position, namely get['3']'.xsd'
                             filePointerBeforeMatch += (curBufferPos + 3);
 

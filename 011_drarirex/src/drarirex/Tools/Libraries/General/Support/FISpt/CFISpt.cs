@@ -463,8 +463,8 @@ namespace drarirex.Tools.Libraries.General.Support.FISpt
                 //
                 // calc check digit...
                 string sBankInfo = unBankCode.ToString().PadLeft(8, '0');
-                // The BBAN is the eight-digit bank code plus the account number left-padded with zeros to ten digits; an account of 12345
-                // becomes "0000012345".
+                // The BBAN is the eight-digit bank code plus the account number left-padded with
+                // zeros to ten digits; an account of 12345 becomes "0000012345".
                 string sBBAN = String.Concat(sBankInfo, ulAccountNo.ToString().PadLeft(10,'0'));                
                 // "131400" is the country code DE moved to the end with letters turned into
                 // numbers (D=13, E=14) and a placeholder check digit pair of 00, as the mod 97
