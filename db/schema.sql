@@ -15,12 +15,56 @@ CREATE TABLE IF NOT EXISTS gruppen (
   Gruppenname VARCHAR(255), Gewicht DOUBLE, Datum DATETIME, Datum2 DATETIME, Beschreibung TEXT
 );
 
+-- 053_cyveDor: accounting settings (FIBU_*) that eRegistry.GetReg reads from row Nummer=1
+CREATE TABLE IF NOT EXISTS settings2 (
+  Nummer INT PRIMARY KEY, FIBU_Portokonto1 TEXT, FIBU_Portokonto2 TEXT, FIBU_Portokonto3 TEXT, FIBU_Portokonto4 TEXT,
+  FIBU_Porto2konto1 TEXT, FIBU_Porto2konto2 TEXT, FIBU_Porto2konto3 TEXT, FIBU_Porto2konto4 TEXT,
+  FIBU_Porto3konto1 TEXT, FIBU_Porto3konto2 TEXT, FIBU_Porto3konto3 TEXT, FIBU_Porto3konto4 TEXT,
+  FIBU_Porto4konto1 TEXT, FIBU_Porto4konto2 TEXT, FIBU_Porto4konto3 TEXT, FIBU_Porto4konto4 TEXT,
+  FIBU_KeinProtokoll TEXT, FIBU_POS_Netto TEXT, FIBU_KopfJN TEXT, FIBU_PortoNetto TEXT, FIBU_EmailAdresse TEXT,
+  FIBU_TeileSteuer TEXT, FIBU_KassenKonto TEXT, FIBU_DFormat TEXT, FIBU_Belegnummernkreis TEXT,
+  FIBU_Buchungstext TEXT, FIBU_Habenkonto1 TEXT, FIBU_Habenkonto2 TEXT, FIBU_Habenkonto3 TEXT, FIBU_Habenkonto4 TEXT,
+  FIBU_Barkonto TEXT, FIBU_CU1 TEXT, FIBU_CU2 TEXT, FIBU_CU3 TEXT, FIBU_CU4 TEXT, FIBU_CU TEXT, FIBU_KS1 TEXT,
+  FIBU_KS2 TEXT, FIBU_KS3 TEXT, FIBU_KS4 TEXT, FIBU_Software TEXT, FIBU_DFVKennzeichen TEXT, FIBU_Berater TEXT,
+  FIBU_Mandant TEXT, FIBU_Abrechnungsnummer TEXT, FIBU_AbrechnungsnummerK TEXT, FIBU_Sachkontonummernlänge TEXT,
+  FIBU_ZwischenKonto TEXT, FIBU_KontoGeloeschterArtikel TEXT, FIBU_AkontoAngeforderteAZ TEXT,
+  FIBU_AkontoGegenkontoAZ TEXT
+);
+INSERT IGNORE INTO settings2 (Nummer) VALUES (1);
+
 -- 019_valmeVanLibrary (push of open tasks, 018/031): users, follow-ups, appointments
 CREATE TABLE IF NOT EXISTS s_user (
   Nummer INT AUTO_INCREMENT PRIMARY KEY, Username VARCHAR(50), Unterschrift VARCHAR(255), Anrede VARCHAR(50),
   Passwort VARCHAR(255), Telefon VARCHAR(50), Telefax VARCHAR(50), Mobil VARCHAR(50), UserEMail VARCHAR(255),
   AnwenderInaktiv TINYINT(1) NOT NULL DEFAULT 0, SMSAntwort VARCHAR(255), SMSUsername VARCHAR(50), SMSKennwort VARCHAR(255),
-  SicherheitsStufe INT, SSicherheitsstufe INT, NurVtrAdressenJN TINYINT(1) DEFAULT 0, Recht18 TINYINT(1) DEFAULT 0
+  SicherheitsStufe INT, SSicherheitsstufe VARCHAR(50), NurVtrAdressenJN TINYINT(1) DEFAULT 0, Recht18 TINYINT(1) DEFAULT 0,
+  -- 053_cyveDor: the rest of the user record (UserManager)
+  Titel TEXT, StandardSprache TEXT, HomePfad TEXT, Admin INT, Aussendienst INT, Durchwahl TEXT, Serienbrief INT,
+  LoeschenMoeglich INT, DemoUser INT, AdressenEditieren INT, GespraechsnotizenEditieren INT, P_Strasse TEXT,
+  P_Land TEXT, P_PLZ TEXT, P_Ort TEXT, P_Bemerkung TEXT, P_Telefon TEXT, P_Telefax TEXT, `P_E-Mail` TEXT,
+  P_Internet TEXT, P_Mobil TEXT, Bild TEXT, PAdresse INT, Geburtstag DATE, AuftragEditJN INT, AuftragViewJN INT,
+  PinBoard TEXT, IPAdresse TEXT, PortNummer TEXT, GebText TEXT, Farbe TEXT, UrlaubAdmin INT, Recht1 INT, Recht2 INT,
+  Recht3 INT, Recht4 INT, Recht5 INT, Recht6 INT, Recht7 INT, Recht8 INT, Recht9 INT, Recht10 INT, Recht11 INT,
+  Recht12 INT, Recht13 INT, Recht14 INT, Recht15 INT, Recht16 INT, Recht17 INT, Recht19 INT, Recht20 INT,
+  Recht21 INT, Recht22 INT, Recht23 INT, Recht24 INT, Recht25 INT, Recht26 INT, Recht27 INT, Recht28 INT,
+  Recht29 INT, Recht30 INT, BarCode TEXT, BarCode2 TEXT, MandantArtikel TEXT, Zeichen TEXT, IPAdressen TEXT,
+  PinboardSecJN TEXT, PinboardSecPWD TEXT, WG01 DOUBLE, WG02 DOUBLE, WG03 DOUBLE, WG04 DOUBLE, WG05 DOUBLE,
+  WG06 DOUBLE, WG07 DOUBLE, WG08 DOUBLE, WG09 DOUBLE, WG10 DOUBLE, WG11 DOUBLE, WG12 DOUBLE, WG13 DOUBLE,
+  WG14 DOUBLE, WG15 DOUBLE, WG16 DOUBLE, WG17 DOUBLE, WG18 DOUBLE, WG19 DOUBLE, WG20 DOUBLE, EmailAdr1 TEXT,
+  EmailAdr2 TEXT, EmailAdr3 TEXT, EmailAdr4 TEXT, EmailAdr5 TEXT, FB1 TEXT, FB2 TEXT, Strasse TEXT, Land TEXT,
+  PLZ TEXT, Ort TEXT, Sort INT, HTMLEmailText TEXT, POP3Server TEXT, POP3MailFrom TEXT, POP3Username TEXT,
+  POP3UsernameAntwort TEXT, POP3Password TEXT, Abteilung TEXT, ControlingWV INT, ControlingGN INT, ControlingBB INT,
+  ControlingKorr INT, ControlingTelAn INT, ControlingTelAb INT, ControlingAuftrag INT, ControlingAngebot INT,
+  ControlingBestell INT, ControlingJN INT, ControlingAuftragNetto DOUBLE, ControlingAuftragMarge DOUBLE,
+  ControlingAngebotNetto DOUBLE, ControlingAngebotMarge DOUBLE, ControlingAngebotWertung DOUBLE, Stundensatz TEXT,
+  GehaltArt TEXT, Bank TEXT, KontoInhaber TEXT, BLZ TEXT, Kontonummer TEXT, Sozialversicherungsnummer TEXT,
+  Notfall TEXT, GesunheitlicheVermerke TEXT, Ausbildung TEXT, Eintrittdatum TEXT, Austrittdatum TEXT,
+  Austrittsgrund TEXT, TaeglicheArbeitszeit TEXT, WoechentlicheArbeitszeit TEXT, Resturlaub TEXT, Urlaub TEXT,
+  Urlaubgenommen TEXT, Staatsangehoerigkeit TEXT, Foto TEXT, UnterschriftEnglisch TEXT, BeanspruchterUrlaub TEXT,
+  ResturlaubVJ TEXT, UrlaubProJahr TEXT, EPOP3Server TEXT, EPOP3Username TEXT, EPOP3Password TEXT, ALTATECMailJN INT,
+  dFeld1 DOUBLE, dFeld2 DOUBLE, dFeld3 DOUBLE, dFeld4 DOUBLE, dFeld5 DOUBLE, dFeld6 DOUBLE, dFeld7 DOUBLE,
+  dFeld8 DOUBLE, Recht31 INT, Recht32 INT, Recht33 INT, Recht34 INT, Recht35 INT, Recht36 INT, Recht37 INT,
+  Recht38 INT, Recht39 INT, Recht40 INT
 );
 CREATE TABLE IF NOT EXISTS wiedervorlage (
   Nummer INT AUTO_INCREMENT PRIMARY KEY, von_mitarbeiter VARCHAR(50), an_mitarbeiter VARCHAR(50), Ue50 VARCHAR(10),

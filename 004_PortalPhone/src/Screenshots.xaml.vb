@@ -42,7 +42,7 @@ Partial Public Class Screenshots
         End If
 
         ' change image source
-        Me.myImage1.Source = Me.images(Math.Max(Threading.Interlocked.Increment(Me.nextImageIndex), Me.nextImageIndex - 1))
+        Me.myImage1.Source = Me.images(Math.Max(System.Threading.Interlocked.Increment(Me.nextImageIndex), Me.nextImageIndex - 1))
 
         ' start storyboard again
         Dim sb As Animation.Storyboard = TryCast(Me.FindResource("Storyboard2"), System.Windows.Media.Animation.Storyboard)
@@ -61,7 +61,7 @@ Partial Public Class Screenshots
         End If
 
         ' change image source
-        Me.myImage2.Source = Me.images(Math.Max(Threading.Interlocked.Increment(Me.nextImageIndex), Me.nextImageIndex - 1))
+        Me.myImage2.Source = Me.images(Math.Max(System.Threading.Interlocked.Increment(Me.nextImageIndex), Me.nextImageIndex - 1))
 
         ' start storyboard again
         Dim sb As Animation.Storyboard = TryCast(Me.FindResource("Storyboard1"), System.Windows.Media.Animation.Storyboard)

@@ -90,6 +90,9 @@ namespace altatec
                 case ePathType.Copies:
                     // Appended directly, so WAVPfad has to end with a backslash.
                     return _paths.WavPfad + @"Kopien\";
+                case ePathType.TemplatesPath:
+                    // Templates (e.g. ebay_template.html) lie in the folder of the Pfad_Vorlagen setting.
+                    return AltatecPath.addBackslash(Config.FromRegistry("Pfad_Vorlagen"));
                 // Unknown types fall back to the program path.
                 default:
                     return _paths.ProgrammPfad;

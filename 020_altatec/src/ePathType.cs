@@ -3,6 +3,6 @@ using System.Windows.Forms;
 
 namespace altatec {
     public enum ePathType {
-        Server, Wav, Scan, Report, Copies
+        Server, Wav, Scan, Report, Copies, TemplatesPath
     }
 }

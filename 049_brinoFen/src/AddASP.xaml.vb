@@ -4,7 +4,7 @@ Imports System.Security.AccessControl
 Imports System.Windows
 Imports System.Windows.Input
 Imports brinoFen.altatecClass
-Imports telerik = Telerik.Windows.Controls
+Imports Telerik.Windows.Controls
 
 Public Class AddASP
     Sub New()

@@ -505,7 +505,7 @@ Partial Public Class AdressSuchMaske
                 ' Example: database "altatec" and number 42 give "altatec_Adressen42.jpg" under
                 ' BilderPfad. If there is no number or no file, the generic company picture is
                 ' shown.
-                Dim picPath As String = IO.Path.Combine(AltatecClass.BilderPfad, AltatecClass.DB_Datenbank & "_Adressen" & adrNummer & ".jpg")
+                Dim picPath As String = System.IO.Path.Combine(AltatecClass.BilderPfad, AltatecClass.DB_Datenbank & "_Adressen" & adrNummer & ".jpg")
                 If adrNummer > 0 And AltatecClass.FileExists(picPath) Then
                     Me.Firmenlogo.Source = New BitmapImage(New Uri(picPath))
                 Else
@@ -513,7 +513,7 @@ Partial Public Class AdressSuchMaske
                 End If
             Else
                 Dim ansprNummer As Integer = DirectCast(Me.tabelle.SelectedItem, ASPEintrag2).ASPNummer
-                Dim picPath As String = IO.Path.Combine(AltatecClass.BilderPfad, AltatecClass.DB_Datenbank & "_Ansprechpartner" & ansprNummer & ".jpg")
+                Dim picPath As String = System.IO.Path.Combine(AltatecClass.BilderPfad, AltatecClass.DB_Datenbank & "_Ansprechpartner" & ansprNummer & ".jpg")
                 If ansprNummer > 0 And AltatecClass.FileExists(picPath) Then
                     Me.Firmenlogo.Source = New BitmapImage(New Uri(picPath))
                 Else

@@ -182,7 +182,7 @@ Partial Public Class FENVAVEL
 
                     oRecordset.Update()
                     ' Keeps the Windows Forms UI responsive during long imports.
-                    Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
                 Catch ex As Exception
                     altatecWriteLine(getErr(ex) & " | Loop" & vbCrLf & "Lieferant: " & Daten(0) & ", Artikelnr.: " & Daten(1), "rot", 600, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Statistik", False, True, False, "", "", 0)
                 End Try
@@ -256,7 +256,7 @@ Partial Public Class FENVAVEL
                     oRecordset.Fields("gesMenge").Value = Daten(19)
 
                     oRecordset.Update()
-                    Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
                 Catch ex As Exception
                     altatecWriteLine(getErr(ex) + vbCrLf & "Bestrellnr.: " & Daten(1) & ", Artikelnr.: " & Daten(3) & ", Kreditorennr.: " & Daten(0), "rot", 600, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Order", False, True, False, "", "", 0)
                 End Try

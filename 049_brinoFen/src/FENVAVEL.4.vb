@@ -186,7 +186,7 @@ Partial Public Class FENVAVEL
                 If aCount > 999 Then
                     myRecordset.UpdateBatch()
                     aCount = 0
-                    Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
                 End If
             Next
             ' This writes the last 0 to 999 pending rows. On an empty file it writes nothing and
@@ -289,7 +289,7 @@ Partial Public Class FENVAVEL
                 If aCount > 999 Then
                     myRecordset.UpdateBatch()
                     aCount = 0
-                    Application.DoEvents()
+                    System.Windows.Forms.Application.DoEvents()
                 End If
             Next
 

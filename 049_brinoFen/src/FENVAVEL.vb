@@ -44,7 +44,7 @@ Partial Public Class FENVAVEL
             End If
             If iFound = True Then
                 System.Console.WriteLine("  ALTATECNummer: " & ALTATECNummer & " wird erstellt...")
-                AddToDruckspooler(sRPTDatei, sFile, sRPTFormel, "", "", "", "", "", "", "", "", "", "", "", "", "", False, False, False, True)
+                Crystal_Report.AddToDruckspooler(sRPTDatei, sFile, sRPTFormel, "", "", "", "", "", "", "", "", "", "", "", "", "", False, False, False, True)
             End If
 
         Catch ex As Exception
@@ -215,7 +215,7 @@ Partial Public Class FENVAVEL
             If DatensaetzeExistsALTATECNummerJN(ALTATECNummer, iErrorCode) = True Then iFound = True Else iFound = False
             If iFound = True Then
                 System.Console.WriteLine("  ALTATECNummer: " & ALTATECNummer & " wird erstellt...")
-                AddToDruckspooler(sRPTDatei, sFile, sRPTFormel, "", "", "", "", "", "", "", "", "", "", "", "", "", False, False, False, True)
+                Crystal_Report.AddToDruckspooler(sRPTDatei, sFile, sRPTFormel, "", "", "", "", "", "", "", "", "", "", "", "", "", False, False, False, True)
             End If
         Catch ex As Exception
             ' As with the supplier sheet, errors stay here and the loop in FENVAVEL_KundenInfoblatt
@@ -257,7 +257,7 @@ Partial Public Class FENVAVEL
             Dim enc = System.Text.Encoding.GetEncoding(CodePage)
             ' Code page 850 is the OEM Western European DOS encoding. Every line is imported as
             ' data, including a possible header line.
-            Dim allData() As String = IO.File.ReadAllLines(gFENVAVEL_NaviKredPLPfad, enc)
+            Dim allData() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviKredPLPfad, enc)
 
             For Each sHeaderArr As String In allData
 

@@ -18,13 +18,13 @@ Public Class FileAssociation
     ''' </summary>
     Public Shared Function GetImageFromFile(ByVal application As Windows.Application, file As String, Optional getSmallIcon As Boolean = True, Optional useLnkIcon As Boolean = False) As Windows.Media.ImageSource
         ' The extension is lowercased first, so ".LNK" also matches.
-        If Not useLnkIcon AndAlso New IO.FileInfo(file).Extension.ToLower() = ".lnk" Then
+        If Not useLnkIcon AndAlso New System.IO.FileInfo(file).Extension.ToLower() = ".lnk" Then
             file = getLinkFromInk(file)
         End If
-        Dim extensionInfo As New FileAssociationInfo(IO.Path.GetExtension(file))
+        Dim extensionInfo As New FileAssociationInfo(System.IO.Path.GetExtension(file))
         Dim programInfo As New ProgramAssociationInfo(extensionInfo.ProgID)
 
-        Dim largeIcon As Icon = Nothing
+        Dim largeIcon As System.Drawing.Icon = Nothing
         Try
             largeIcon = If(getSmallIcon, ShellIcon.GetSmallIcon(file), ShellIcon.GetLargeIcon(file))
         Catch ex As Exception
@@ -34,10 +34,10 @@ Public Class FileAssociation
                 bmpImage.BeginInit()
                 ' The resource stream is closed below, so the image decodes from this in-memory
                 ' copy, which stays open.
-                Dim memoryStream = New IO.MemoryStream()
+                Dim memoryStream = New System.IO.MemoryStream()
                 fallbackImageStream.CopyTo(memoryStream)
                 ' CopyTo leaves the position at the end, so it is rewound before decoding.
-                memoryStream.Seek(0, IO.SeekOrigin.Begin)
+                memoryStream.Seek(0, System.IO.SeekOrigin.Begin)
                 bmpImage.StreamSource = memoryStream
                 bmpImage.EndInit()
 
@@ -73,13 +73,13 @@ Public NotInheritable Class Imaging
         End If
 
         Try
-            Using memoryStream As New IO.MemoryStream()
+            Using memoryStream As New System.IO.MemoryStream()
                 bitmap.Save(memoryStream, Drawing.Imaging.ImageFormat.Png)
-                memoryStream.Seek(0, IO.SeekOrigin.Begin)
+                memoryStream.Seek(0, System.IO.SeekOrigin.Begin)
                 ' Calls from another thread are marshalled synchronously with Dispatcher.Invoke,
                 ' so the stream is still inside Using while it is decoded.
                 If Imaging.InvokeRequired Then
-                    Return DirectCast(_Application.Dispatcher.Invoke(DirectCast(AddressOf Imaging.CreateBitmapSourceFromBitmap, Func(Of IO.Stream, Windows.Media.Imaging.BitmapSource)), System.Windows.Threading.DispatcherPriority.Normal, New Object() {memoryStream}), Windows.Media.Imaging.BitmapSource)
+                    Return DirectCast(_Application.Dispatcher.Invoke(DirectCast(AddressOf Imaging.CreateBitmapSourceFromBitmap, Func(Of System.IO.Stream, Windows.Media.Imaging.BitmapSource)), System.Windows.Threading.DispatcherPriority.Normal, New Object() {memoryStream}), Windows.Media.Imaging.BitmapSource)
                 Else
                     Return Imaging.CreateBitmapSourceFromBitmap(memoryStream)
                 End If
@@ -96,7 +96,7 @@ Public NotInheritable Class Imaging
         End Get
     End Property
 
-    Private Shared Function CreateBitmapSourceFromBitmap(stream As IO.Stream) As Windows.Media.Imaging.BitmapSource
+    Private Shared Function CreateBitmapSourceFromBitmap(stream As System.IO.Stream) As Windows.Media.Imaging.BitmapSource
         ' OnLoad reads all the pixels now, so the stream can be disposed once this returns.
         Dim bitmapDecoder As Windows.Media.Imaging.BitmapDecoder = Windows.Media.Imaging.BitmapDecoder.Create(stream, Windows.Media.Imaging.BitmapCreateOptions.PreservePixelFormat, Windows.Media.Imaging.BitmapCacheOption.OnLoad)
         Dim writeableBitmap As New Windows.Media.Imaging.WriteableBitmap(bitmapDecoder.Frames.Single)

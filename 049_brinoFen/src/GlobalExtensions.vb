@@ -1,12 +1,12 @@
 Imports System.ComponentModel
 Imports System.Reflection
 
-Public Class GlobalExtensions
+Public Module GlobalExtensions
     ''' <summary>
     ''' The Structure constraint also admits non-enum value types, so the enum check has to happen
     ''' at run time.
     ''' </summary>
-    Public Shared Function GetDescription(Of T As Structure)(ByVal enumerationValue As T) As String
+    <System.Runtime.CompilerServices.Extension> Public Function GetDescription(Of T As Structure)(ByVal enumerationValue As T) As String
         Dim type As Type = enumerationValue.GetType()
         If Not type.IsEnum Then
             Throw New ArgumentException("EnumerationValue must be of Enum type", "enumerationValue")
@@ -29,4 +29,4 @@ Public Class GlobalExtensions
         'If we have no description attribute, just return the ToString of the enum
         Return enumerationValue.ToString()
     End Function
-End Class
+End Module

@@ -20,7 +20,7 @@ Public Class ImageHelper
         bildConverter = New ImageConverter
         _images_dir = altatecClass.BilderPfad
         _dbName = altatecClass.getREG("ODBCDBName", "altatec_vk_entw")
-        path_prefix = IO.Path.Combine(_images_dir, _dbName)
+        path_prefix = System.IO.Path.Combine(_images_dir, _dbName)
         Call setASPNrsByNames()
     End Sub
 

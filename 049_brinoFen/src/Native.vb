@@ -78,7 +78,7 @@ Friend NotInheritable Class Native
         Function ResizeBorder(ByVal rect As COMRECT, <MarshalAs(UnmanagedType.Interface)> ByVal doc As Object, ByVal fFrameWindow As Boolean) As UInteger
 
         <PreserveSig>
-        Function TranslateAccelerator(ByRef msg As Message, ByRef group As Guid, ByVal nCmdID As Integer) As UInteger
+        Function TranslateAccelerator(ByRef msg As System.Windows.Forms.Message, ByRef group As Guid, ByVal nCmdID As Integer) As UInteger
         <PreserveSig>
         Function GetOptionKeyPath(<Out, MarshalAs(UnmanagedType.LPArray)> ByVal pbstrKey() As String, ByVal dw As Integer) As UInteger
         <PreserveSig>

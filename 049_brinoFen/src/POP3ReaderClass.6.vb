@@ -167,9 +167,9 @@ Partial Public Class POP3ReaderClass
                                         ' no second space is added.
                                         MailRules(idx).StartProgramm = MailRules(idx).StartProgramm & " "
                                     End If
-                                    Shell(MailRules(idx).StartProgramm & MailAcc.MailDir & KorrId & ".mail", vbNormalFocus)
+                                    Interaction.Shell(MailRules(idx).StartProgramm & MailAcc.MailDir & KorrId & ".mail", vbNormalFocus)
                                 Else
-                                    Shell(MailRules(idx).StartProgramm, vbNormalFocus)
+                                    Interaction.Shell(MailRules(idx).StartProgramm, vbNormalFocus)
                                 End If
                             End If
                             Exit For
@@ -433,7 +433,7 @@ Partial Public Class POP3ReaderClass
             End If
 
             Try
-                Dim AnrL As New IO.StreamWriter(ssOFile, False)
+                Dim AnrL As New System.IO.StreamWriter(ssOFile, False)
                 AnrL.WriteLine(CStr(Anzahl))
                 AnrL.Close()
             Catch ex As Exception

@@ -25,4 +25,13 @@ Public Class SafeDataTable
             End If
         End Get
     End Property
+
+    ''' <summary>
+    ''' The row at rowIndex, for callers that read dt(i)("Spalte").
+    ''' </summary>
+    Default Public Overloads ReadOnly Property Item(rowIndex As Integer) As DataRow
+        Get
+            Return Me.Rows(rowIndex)
+        End Get
+    End Property
 End Class

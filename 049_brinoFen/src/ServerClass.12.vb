@@ -364,10 +364,10 @@ Partial Public Class ServerClass
                 Dim sMinute As String = ""
                 Dim sALTATECNummer As String = ""
                 '// Dateien abziehen und nach Uhrzeit / ALTATEC-Nummer sortieren
-                Dim di As New IO.DirectoryInfo(sPfad)
-                Dim diar1 As IO.FileInfo() = di.GetFiles("S22C*.pdf")
+                Dim di As New System.IO.DirectoryInfo(sPfad)
+                Dim diar1 As System.IO.FileInfo() = di.GetFiles("S22C*.pdf")
                 Thread.Sleep(1000)
-                For Each dra As IO.FileInfo In diar1
+                For Each dra As System.IO.FileInfo In diar1
                     '// Vars zurückstellen
                     sDateiname = dra.Name
 

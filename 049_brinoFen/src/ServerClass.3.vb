@@ -73,8 +73,8 @@ Public Class ServerClass
             parser.Dispose()
             ' The file is deleted even when single rows failed, so those rows remain only in the
             ' log.
-            If IO.File.Exists(sDateiname) = True Then
-                IO.File.Delete(sDateiname)
+            If System.IO.File.Exists(sDateiname) = True Then
+                System.IO.File.Delete(sDateiname)
             End If
         Catch ex As Exception
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 6000, True, 0, "", "", "RALMELIN_TP_CSV_Einlesen_Importieren", False, True, False, "", "", 0L)

@@ -80,9 +80,9 @@ Public Class TelerikThemeSelection
     ''' </summary>
     Public Shared Function IsFileLocked(ByVal filePath As String) As Boolean
         Try
-            Using fs As IO.FileStream = IO.File.Open(filePath, IO.FileMode.Open)
+            Using fs As System.IO.FileStream = System.IO.File.Open(filePath, System.IO.FileMode.Open)
             End Using
-        Catch ex As IO.IOException
+        Catch ex As System.IO.IOException
             Dim errorCode As Integer = Runtime.InteropServices.Marshal.GetHRForException(ex) And ((1 << 16) - 1)
             Return errorCode = 32 OrElse errorCode = 33
         End Try
@@ -99,9 +99,9 @@ Public Class TelerikThemeSelection
             Dim accessControlList As FileSystemSecurity
 
             If FileExists(FilePath) Then
-                accessControlList = IO.File.GetAccessControl(FilePath)
+                accessControlList = System.IO.File.GetAccessControl(FilePath)
             Else
-                accessControlList = IO.Directory.GetAccessControl(IO.Path.GetDirectoryName(FilePath))
+                accessControlList = System.IO.Directory.GetAccessControl(System.IO.Path.GetDirectoryName(FilePath))
             End If
 
             If accessControlList Is Nothing Then
@@ -198,7 +198,7 @@ Public Class TelerikThemeSelection
             Dim stringUri As String = "/Telerik.Windows.Themes." & themeName & ";component/Themes/" & xamlFileName
             ' A theme file is merged only when the matching control assembly sits in the
             ' application base directory, so assemblies an application does not ship are skipped.
-            If FileExists(IO.Path.Combine(basisPath, xamlFileName.Replace(".xaml", ".dll"))) Then
+            If FileExists(System.IO.Path.Combine(basisPath, xamlFileName.Replace(".xaml", ".dll"))) Then
                 ' Setting Source loads the dictionary at once. A failing file is dropped silently
                 ' and the remaining files still load.
                 Try

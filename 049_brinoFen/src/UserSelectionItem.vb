@@ -3,6 +3,6 @@
 ''' (s_user.Username) that the item templates bind to.
 ''' </summary>
 Public Class UserSelectionItem
-    Public Property Bild As ImageSource
+    Public Property Bild As Media.ImageSource
     Public Property Name As String
 End Class

@@ -156,7 +156,7 @@ Partial Public Class altatecExchangeSyncStart
                 ' The file name is the export path plus Nummer plus ".eml". The path must end with
                 ' a separator, and FileMode.Create overwrites an existing file for the same
                 ' Nummer.
-                Dim FS_MailContent As New System.IO.FileStream(getREG("midano_Exportpfad", "") & gRS1.Fields("Nummer").Value & ".eml", IO.FileMode.Create)
+                Dim FS_MailContent As New System.IO.FileStream(getREG("midano_Exportpfad", "") & gRS1.Fields("Nummer").Value & ".eml", System.IO.FileMode.Create)
                 FS_MailContent.Write(MIMEContent.Content, 0, MIMEContent.Content.Length)
                 FS_MailContent.Close()
                 ' After export the mailbox copy is permanently removed, so this mode leaves no

@@ -342,7 +342,7 @@ Partial Public Class altatecExchangeSyncStart
                 End If
 
                 ' Keeps the Windows Forms UI responsive between rows.
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
 
                 rs.MoveNext()
 
@@ -406,7 +406,7 @@ Partial Public Class altatecExchangeSyncStart
 
                 AdresseInOLAnlegenEdit(service, True, rs, iExchangeVersion, bBilderAnlegen, sAnwender, sTeamMailboxEmailAdress)
 
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
 
                 rs.MoveNext()
 

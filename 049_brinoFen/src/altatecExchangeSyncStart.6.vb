@@ -122,7 +122,7 @@ Partial Public Class altatecExchangeSyncStart
                     altatecWriteLine(" Authentifizierung '" & gRS1.Fields("Emailadresse").Value & "' Nicht OK!", "drot", 1000, True, "0", "", gRS1.Fields("Anwender").Value, "altatecExchangeSync", False, True, False, "", "", 0)
                 End If
                 ' Lets the window handle pending messages between users.
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
 
                 gRS1.MoveNext()
             End While

@@ -153,13 +153,13 @@ Module mySQL_Backup_Restore
         sDateiname = sDateiname & "Text.txt"
 
         Try
-            IO.File.Delete(sDateiname)
+            System.IO.File.Delete(sDateiname)
         Catch ex As Exception
 
         End Try
 
         Try
-            Dim objWriter As New IO.StreamWriter(sDateiname)
+            Dim objWriter As New System.IO.StreamWriter(sDateiname)
 
             objWriter.WriteLine("Hello World")
             objWriter.Close()
@@ -188,7 +188,7 @@ Module mySQL_Backup_Restore
 
                 ' Removing the old dump keeps the size read below tied to this run; if the delete
                 ' fails, the > redirection truncates the file anyway.
-                If FileExists(sMysqlVariablen) Then IO.File.Delete(sMysqlVariablen)
+                If FileExists(sMysqlVariablen) Then System.IO.File.Delete(sMysqlVariablen)
             Catch ex As Exception
             End Try
 
@@ -284,7 +284,7 @@ Module mySQL_Backup_Restore
 
         Try
 
-            IO.File.Delete(sDateiname)
+            System.IO.File.Delete(sDateiname)
         Catch ex As Exception
             Dim x As String = ex.Message
         End Try
@@ -307,7 +307,7 @@ Module mySQL_Backup_Restore
         sDateiname = gWAVPfad & "Kopien\Sicherungslogbuch_" & s_SpoolerID & ".PDF"
 
         Try
-            IO.File.Delete(sDateiname)
+            System.IO.File.Delete(sDateiname)
         Catch ex As Exception
             Dim x As String = ex.Message
         End Try

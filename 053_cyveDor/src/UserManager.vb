@@ -247,7 +247,7 @@ Public Class UserManager
                     sNewRow.Item("Telefax") = oUser.Telefax
                     sNewRow.Item("Mobil") = oUser.Mobil
                     sNewRow.Item("UserEMail") = oUser.UserEMail
-                    sNewRow.Item("IsAdmin") = oUser.Admin
+                    sNewRow.Item("Admin") = oUser.Admin
                     sNewRow.Item("Aussendienst") = oUser.Aussendienst
                     sNewRow.Item("Durchwahl") = oUser.Durchwahl
                     sNewRow.Item("Serienbrief") = oUser.Serienbrief
@@ -262,7 +262,7 @@ Public Class UserManager
                     sNewRow.Item("P_Bemerkung") = oUser.P_Bemerkung
                     sNewRow.Item("P_Telefon") = oUser.P_Telefon
                     sNewRow.Item("P_Telefax") = oUser.P_Telefax
-                    sNewRow.Item("P_EMail") = oUser.P_EMail
+                    sNewRow.Item("P_E-Mail") = oUser.P_EMail
                     sNewRow.Item("P_Internet") = oUser.P_Internet
                     sNewRow.Item("P_Mobil") = oUser.P_Mobil
                     sNewRow.Item("Bild") = oUser.Bild

@@ -14,9 +14,9 @@ Module eCheck
                 sPath &= "\"
             End If
             'Verzeichnis anlegen
-            If Not IO.Directory.Exists(sPath) Then
+            If Not System.IO.Directory.Exists(sPath) Then
                 If MessageBox.Show("Das Verzeichnis: '" & sPath & "' existiert nicht! Soll das Verzeichnis erstellt werden?", "Verzeichnis erstellen", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
-                    IO.Directory.CreateDirectory(sPath)
+                    System.IO.Directory.CreateDirectory(sPath)
                 End If
             End If
             ' This is returned even when the user answered No, so the folder may still be missing.

@@ -6,7 +6,7 @@ Module modGlobal
     ''' These fields are shared by every caller in the library. GetSettingsfromDB assigns sCommand
     ''' and sDataAdapter.
     ''' </summary>
-    Public sConn As MySqlConnection
+    Public sConn As New MySqlConnection
     Public sCommand As MySqlCommand
     Public sDataAdapter As MySqlDataAdapter
     Public sCBuilder As MySqlCommandBuilder

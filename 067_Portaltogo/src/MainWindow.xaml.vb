@@ -66,7 +66,7 @@ Public Class MainWindow
 
         ' Increment runs first, so nextImageIndex - 1 sees the new value and Max always yields the
         ' incremented index.
-        myImage1.Source = images(Math.Max(Threading.Interlocked.Increment(nextImageIndex), nextImageIndex - 1))
+        myImage1.Source = images(Math.Max(System.Threading.Interlocked.Increment(nextImageIndex), nextImageIndex - 1))
 
         ' Storyboard1 and Storyboard2 chain into each other. They share one counter, so the two
         ' images take alternate slides.
@@ -79,7 +79,7 @@ Public Class MainWindow
             nextImageIndex = -1
         End If
 
-        myImage2.Source = images(Math.Max(Threading.Interlocked.Increment(nextImageIndex), nextImageIndex - 1))
+        myImage2.Source = images(Math.Max(System.Threading.Interlocked.Increment(nextImageIndex), nextImageIndex - 1))
 
         Dim std As Storyboard = TryCast(FindResource("Storyboard1"), Storyboard)
         std.Begin(Me)

@@ -45,6 +45,22 @@ namespace altatec.Tests
         }
 
         [Fact]
+        public void SettingIsReadFromTheDatabaseOrFallsBackToItsDefault()
+        {
+            string key = "t7_" + Guid.NewGuid().ToString("N").Substring(0, 8);
+            Db.ExecuteNonQuery(string.Format("INSERT INTO config (config_key, config_value) VALUES ('{0}', 'wert')", key));
+            try
+            {
+                Assert.Equal("wert", altatec.Settings.Config.FromDatabase(key, "vorgabe"));
+            }
+            finally
+            {
+                Db.ExecuteNonQuery(string.Format("DELETE FROM config WHERE config_key = '{0}'", key));
+            }
+            Assert.Equal("vorgabe", altatec.Settings.Config.FromDatabase(key, "vorgabe"));
+        }
+
+        [Fact]
         public void StoredValuesAreScrambledAndRestored()
         {
             // Each character becomes its code + 1 in three digits, written backwards: "A" (65) -> "066" -> "660".

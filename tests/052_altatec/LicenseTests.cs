@@ -1,5 +1,6 @@
 using System;
 using System.IO;
+using System.Linq;
 using altatec.Entities.Lizenzverwaltung;
 using MySql.Data.MySqlClient;
 using Xunit;
@@ -12,7 +13,7 @@ namespace altatec.Tests
         {
             Settings.Init();
             // The licence checker is looked for in the WAV folder: here the stand-in beside the tests.
-            altatecClient.Paths.WavPfad = AppDomain.CurrentDomain.BaseDirectory;
+            altatecClient.Paths.WavPfad = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar) + Path.DirectorySeparatorChar;
         }
 
         private static object Scalar(string sql, params object[] values)
@@ -43,7 +44,7 @@ namespace altatec.Tests
         public void ModuleIsRefusedOnceItsSeatsAreTaken()
         {
             string name = "t7seat" + Guid.NewGuid().ToString("N").Substring(0, 8);
-            int user = Convert.ToInt32(Scalar("INSERT INTO s_user (Username) VALUES (@p0); SELECT LAST_INSERT_ID();", name));
+            int user = Convert.ToInt32(Scalar("INSERT INTO s_user (Username, Anrede) VALUES (@p0, 'Herr'); SELECT LAST_INSERT_ID();", name));
             try
             {
                 // The seat of module T7S goes to the user, and the user signs in.
@@ -53,6 +54,7 @@ namespace altatec.Tests
                 Scalar("INSERT INTO session (eID, value) VALUES (@p0, @p1)", user, DateTime.Now.ToString());
 
                 var license = new License();
+                Assert.Contains(license.AllAltatecUsers, u => u.Name == name && u.Modules.Any(m => m.Token == "T7S"));
                 var module = new Module { Token = "T7S", Count = 1 };
                 license.ClassifiableLicenseModules.Add(module);
                 Assert.Contains(license.LoggedInUsers, u => u.Name == name);

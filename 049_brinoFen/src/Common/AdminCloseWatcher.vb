@@ -14,7 +14,7 @@ Public Class AdminCloseWatcher
     Public Event ExitRequest As Action
     Public ReadOnly Property FullPath As String
         Get
-            Return Path.Combine(altatecClass.gWAVPfad, _fileName)
+            Return System.IO.Path.Combine(altatecClass.gWAVPfad, _fileName)
         End Get
     End Property
 
@@ -42,7 +42,7 @@ Public Class AdminCloseWatcher
         End If
         Watcher = New FileSystemWatcher()
         Watcher.Path = DirectoryPath
-        Watcher.NotifyFilter = IO.NotifyFilters.LastWrite Or IO.NotifyFilters.LastAccess Or IO.NotifyFilters.FileName Or IO.NotifyFilters.DirectoryName Or IO.NotifyFilters.CreationTime
+        Watcher.NotifyFilter = System.IO.NotifyFilters.LastWrite Or System.IO.NotifyFilters.LastAccess Or System.IO.NotifyFilters.FileName Or System.IO.NotifyFilters.DirectoryName Or System.IO.NotifyFilters.CreationTime
         RegisterEvents()
         ' Begin watching.
         Watcher.EnableRaisingEvents = True
@@ -73,7 +73,7 @@ Public Class AdminCloseWatcher
     End Sub
 
     Public Sub CheckFile()
-        Dim filepath As String = Path.Combine(DirectoryPath, _fileName)
+        Dim filepath As String = System.IO.Path.Combine(DirectoryPath, _fileName)
         If altatecClass.FileExists(filepath) Then
             Dim contents As String = File.ReadAllText(filepath).Trim().Replace(vbCr, "").Replace(vbLf, "").Replace(vbCrLf, "")
             If IsNumeric(contents) Then

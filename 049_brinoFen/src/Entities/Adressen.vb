@@ -200,7 +200,7 @@ Namespace Entities
         End Sub
 
         Protected Overrides Sub SetImage()
-            Dim imagePath As String = IO.Path.Combine(ImageBaseDirectory, altatecClass.DB_Datenbank & "_Adressen" & ALTATECNummer & ".jpg")
+            Dim imagePath As String = System.IO.Path.Combine(ImageBaseDirectory, altatecClass.DB_Datenbank & "_Adressen" & ALTATECNummer & ".jpg")
             If altatecClass.FileExists(imagePath) Then
                 Image = New BitmapImage(New Uri(imagePath))
             Else
@@ -513,7 +513,7 @@ Namespace Entities
         End Property
 
         Protected Overrides Sub SetImage()
-            Dim imagePath As String = IO.Path.Combine(ImageBaseDirectory, altatecClass.DB_Datenbank & "_Ansprechpartner" & Zaehler & ".jpg")
+            Dim imagePath As String = System.IO.Path.Combine(ImageBaseDirectory, altatecClass.DB_Datenbank & "_Ansprechpartner" & Zaehler & ".jpg")
             If altatecClass.FileExists(imagePath) Then
                 Image = New BitmapImage(New Uri(imagePath))
             Else

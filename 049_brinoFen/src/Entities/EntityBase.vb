@@ -137,7 +137,7 @@ Namespace Entities
         Protected ReadOnly Property ImageBaseDirectory As String
             Get
                 ' Images live in an Images folder below the current user's Documents folder.
-                Return IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Images")
+                Return System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Images")
             End Get
         End Property
 

@@ -275,7 +275,7 @@ Namespace Entities
             Get
                 If Me.FEWAArt = "Remote Desktop" Then
                     If _remoteDesktopFile Is Nothing Then
-                        Dim path As String = IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", Me.ID & ".RDP")
+                        Dim path As String = System.IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", Me.ID & ".RDP")
                         _remoteDesktopFile = New RemoteDesktopFileHandler(path)
                     End If
 
@@ -318,7 +318,7 @@ Namespace Entities
 				If _teamViewerVideos Is Nothing Then
 					If Me.FEWAArt = "TeamViewer" Then
 
-                        Dim getTeamViewerVideosThread As New Threading.Thread(Sub()
+                        Dim getTeamViewerVideosThread As New System.Threading.Thread(Sub()
                                                                                   If Not String.IsNullOrEmpty(IPAdresse) AndAlso Not String.IsNullOrEmpty(IPAdresse.Replace(" ", "").Trim) Then
                                                                                       ' Spaces are removed from both the file name and the
                                                                                       ' address before matching, so address "12 34 56"
@@ -425,7 +425,7 @@ Namespace Entities
             If Not String.IsNullOrEmpty(Kennwort) Then
                 ' The password is encoded as UTF-16 bytes and encrypted with the machine store
                 ' option. X2 writes two uppercase hex digits per byte, so byte 10 becomes "0A".
-                Dim bin As Byte() = New DataProtector(DataProtector.Store.USE_MACHINE_STORE).Encrypt(Text.Encoding.Unicode.GetBytes(Kennwort), Nothing, "psw")
+                Dim bin As Byte() = New DataProtection.DataProtector(DataProtection.DataProtector.Store.USE_MACHINE_STORE).Encrypt(Text.Encoding.Unicode.GetBytes(Kennwort), Nothing, "psw")
                 rdpFile += "password 51:b:" & String.Concat(bin.Select(Function(b) b.ToString("X2"))) & vbNewLine
             End If
 
@@ -461,7 +461,7 @@ Namespace Entities
             Try
                 ' Overwrites the same file RemoteDesktopFile reads. Write errors are only shown as
                 ' a message and are not passed on.
-                Using _file As New StreamWriter(IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", Me.ID & ".RDP"), False)
+                Using _file As New StreamWriter(System.IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", Me.ID & ".RDP"), False)
                     _file.WriteLine(rdpFile)
                 End Using
             Catch ex As Exception

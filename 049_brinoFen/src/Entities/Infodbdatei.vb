@@ -123,7 +123,7 @@ Public Class Infodbdatei
             If IstImWAVVerzeichnis Then directory = gWAVPfad
             directory = Path.Combine(directory, Datei)
             ' Opens the file with the application the shell associates with its extension.
-            Diagnostics.Process.Start(directory)
+            System.Diagnostics.Process.Start(directory)
         Catch ex As Exception
             ' Failures are shown to the user and not rethrown.
             MsgBox2(ex.Message, , , , )
@@ -147,14 +147,14 @@ Public Class Infodbdatei
                 entitiy.IstImSCANNVerzeichnis = True
                 entitiy.IstImWAVVerzeichnis = False
         End Select
-        newFilepath = IO.Path.Combine(newFilepath, IO.Path.GetFileName(filePath))
+        newFilepath = System.IO.Path.Combine(newFilepath, System.IO.Path.GetFileName(filePath))
         ' Overwrite is on, so an existing file with the same name in the target directory is
         ' replaced.
-        IO.File.Copy(filePath, newFilepath, True)
+        System.IO.File.Copy(filePath, newFilepath, True)
         ' Nothing is returned only when the save fails. If the copy is not found, the entity is
         ' returned unsaved and without Datei.
         If FileExists(newFilepath) Then
-            entitiy.Datei = IO.Path.GetFileName(filePath)
+            entitiy.Datei = System.IO.Path.GetFileName(filePath)
             If Not entitiy.ToDatabase Then
                 Return Nothing
             End If

@@ -13,7 +13,7 @@ Namespace Entities
     ''' One recorded remote-support session file (.tvs) that can be shown in a list.
     ''' </summary>
     Public Class TeamViewerVideo
-        Inherits Common.BindableBase
+        Inherits brinoFen.Common.BindableBase
 
         ''' <summary>
         ''' A new command instance is created on every read.

@@ -203,10 +203,10 @@ Public Class User
         Else
             ' Without a picture file, the icon is chosen by the gender of the first word of
             ' Username. Any other Gender value leaves Image unchanged.
-            Select Case Gender(Username.Split(" ")(0))
-                Case Common.Gender.Male
+            Select Case altatecClass.Vorname_M_W(Username.Split(" ")(0))
+                Case "M"
                     Image = New ImageConverter().Convert("male.gif")
-                Case Common.Gender.Female
+                Case "W"
                     Image = New ImageConverter().Convert("female.gif")
                 Case Common.Gender.Undefined
                     Image = New ImageConverter().Convert("male_female.gif")
@@ -226,7 +226,7 @@ Public Class User
     ''' </summary>
     Public Shared Function GetByName(fullName As String) As User
         If String.IsNullOrEmpty(fullName) Then Return Nothing
-        Return EntitySelection(Of User).GetSingleEntity("WHERE TRIM(LOWER(Username)) = '" & fullName.ToLower.Trim.Replace("\", "\\").Replace("'", "''") & "'")
+        Return Database.EntitySelection(Of User).GetSingleEntity("WHERE TRIM(LOWER(Username)) = '" & fullName.ToLower.Trim.Replace("\", "\\").Replace("'", "''") & "'")
     End Function
 
 #End Region

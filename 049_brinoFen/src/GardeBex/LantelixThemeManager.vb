@@ -26,22 +26,22 @@ Namespace GardeBex
         ''' <summary>
         ''' A brush from a colour string such as "#505557".
         ''' </summary>
-        Public Shared Function ToBrush(color As String) As SolidColorBrush
-            Return New SolidColorBrush(CType(ColorConverter.ConvertFromString(color), Color))
+        Public Shared Function ToBrush(color As String) As Media.SolidColorBrush
+            Return New Media.SolidColorBrush(CType(Media.ColorConverter.ConvertFromString(color), Media.Color))
         End Function
 
         ''' <summary>
         ''' A brush from an OLE colour (as VB6 stored them: red in the low byte, then green, then blue).
         ''' </summary>
-        Public Shared Function ConvertOleToSolidBrush(oleColor As Integer) As SolidColorBrush
+        Public Shared Function ConvertOleToSolidBrush(oleColor As Integer) As Media.SolidColorBrush
             Dim c = System.Drawing.ColorTranslator.FromOle(oleColor)
-            Return New SolidColorBrush(Color.FromRgb(c.R, c.G, c.B))
+            Return New Media.SolidColorBrush(Media.Color.FromRgb(c.R, c.G, c.B))
         End Function
 
         ''' <summary>
         ''' "#RRGGBB" of a colour, as HTML and CSS take it.
         ''' </summary>
-        Public Shared Function ColorToHexString(color As Color) As String
+        Public Shared Function ColorToHexString(color As Media.Color) As String
             Return String.Format("#{0:X2}{1:X2}{2:X2}", color.R, color.G, color.B)
         End Function
     End Class

@@ -68,5 +68,13 @@ namespace altatec.Helpers
         public static char chr(int input) { return (char)input; }
 
         public static int asc(string input) { return Encoding.Default.GetBytes(input)[0]; }
+
+        public static string LeftSubStr(string input, int lenght)
+        {
+            if (input.Length > lenght)
+                return input.Substring(0, lenght);
+            else
+                return input;
+        }
     }
 }

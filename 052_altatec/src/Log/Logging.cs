@@ -39,7 +39,7 @@ namespace altatec.Log
                 // swallowed, so logging never throws to the caller.
                 StreamWriter logger = File.AppendText(Directory + "\\" + FileName);
 
-                logger.WriteLine();
+                logger.WriteLine(lifsm);
 
 				// Only the exception's Message is written, without stack trace or inner
 				// exceptions.

@@ -53,7 +53,7 @@ Public Class eRegistry
             'sonst registry entry
             'alle bis auf die von oben öffne unter hkcu
             'ohne HKLM
-            o = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\VB and VBA Program Settings\Musterfirma Software\")
+            o = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\VB and VBA Program Settings\Musterfirma Software\" & ordner)
             If Not IsNothing(o) Then
                 DeinWert = o.GetValue(Key, DefaultVal)
             Else
@@ -226,7 +226,7 @@ Public Class eRegistry
                     ' already exists, MySQL rejects it, and the error is shown.
                     sCommand = New MySql.Data.MySqlClient.MySqlCommand("ALTER TABLE `settings2` ADD COLUMN `" & Replace(Key, "`", "``") & "` VARCHAR(255) NULL;", sConn)
 
-                    sReader = sCommand.ExecuteReader
+                    sReader = sDataAdapter.SelectCommand.ExecuteReader
 
                     While sReader.Read
                         ' Returns the first row's value. ToString turns a NULL column into an

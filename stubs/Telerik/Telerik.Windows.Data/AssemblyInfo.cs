@@ -2,3 +2,5 @@
 using System.Windows.Markup;
 
 [assembly: XmlnsDefinition("http://schemas.telerik.com/2008/xaml/presentation", "Telerik.Windows.Data")]
+// The same namespaces under the spelling one page uses (XML namespaces are case-sensitive).
+[assembly: XmlnsDefinition("http://schemas.telerik.com/2008/XAML/Presentation", "Telerik.Windows.Data")]

@@ -70,7 +70,7 @@ Public Class CreateLauncherCommand
 
                                                         Return rdp.GetAction()
                                                     Else
-                                                        Dim FileName As String = IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", fedi.ID & ".rdp")
+                                                        Dim FileName As String = System.IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", fedi.ID & ".rdp")
                                                         Dim rdpfile As New Process()
                                                         rdpfile.StartInfo.FileName = FileName
                                                         Return Sub()

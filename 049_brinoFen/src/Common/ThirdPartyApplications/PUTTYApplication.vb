@@ -43,7 +43,7 @@ Friend Class PUTTYApplication
             psi.StartInfo = psiStartInfoNew
         End If
 
-        psi.StartInfo.FileName = IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", "putty.exe")
+        psi.StartInfo.FileName = System.IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", "putty.exe")
         psi.StartInfo.Arguments = GetParams()
         Return Sub()
                    psi.Start()

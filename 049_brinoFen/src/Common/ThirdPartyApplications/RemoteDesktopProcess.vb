@@ -86,9 +86,9 @@ Namespace Common.ThirdPartyApplications
             Else
                 Dim FilePath As String
                 If Server.ToLower.Contains(".rdp") Then
-                    FilePath = Path.Combine(altatecClass.gWAVPfad, Server)
+                    FilePath = System.IO.Path.Combine(altatecClass.gWAVPfad, Server)
                 Else
-                    FilePath = Path.Combine(altatecClass.gWAVPfad, "FEDI", CStr(FEDIID) & ".RDP")
+                    FilePath = System.IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", CStr(FEDIID) & ".RDP")
                 End If
 
                 If altatecClass.FileExists(FilePath) Then

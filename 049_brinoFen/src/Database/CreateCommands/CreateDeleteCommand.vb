@@ -32,7 +32,7 @@ Namespace Database.CreateCommands
             Next
             Dim deleteString As String = "DELETE FROM " & Args.TableName & " WHERE " & PrimaryKey & " = " & Args.ID
             If Args.Data IsNot Nothing Then
-                For Each str In Args.Data.Keys
+                For Each str As String In Args.Data.Keys
                     deleteString &= " AND " & str & " = " & Args.Data(str)
                 Next
             End If

@@ -35,7 +35,7 @@ Public Class LastAddresses
                                                         String.Join(",", _items.Select(Function(g) g.Gruppennummer)) &
                                                         ") ORDER BY ALTATECNummer")
             Else
-                Return New EntitySelection(Of Adressen)(Nothing)
+                Return New EntitySelection(Of Adressen)(CStr(Nothing))
             End If
         End Get
     End Property

@@ -715,7 +715,7 @@ Public Class Styling
     Public Sub Image(source As String)
         ' The Bitmap is loaded only to read the pixel size. It needs a file path that
         ' System.Drawing can open as an image, and throws otherwise.
-        Dim img As New Bitmap(source)
+        Dim img As New System.Drawing.Bitmap(source)
         Image(source, img.Width, img.Height)
     End Sub
 

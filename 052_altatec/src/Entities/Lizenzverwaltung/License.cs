@@ -361,13 +361,13 @@ namespace altatec.Entities.Lizenzverwaltung
                                 {
                                     while (cont2.Reader.Read())
                                     {
-                                        if (cont2.Reader["ID"] == cont1.Reader["Nummer"])
+                                        if (Convert.ToInt64(cont2.Reader["ID"]) == Convert.ToInt64(cont1.Reader["Nummer"]))
                                         {
                                             // Rows with an empty value are skipped before any
                                             // decryption is tried.
                                             if (!string.IsNullOrEmpty(cont2.Reader["value"].ToString()))
                                             {
-                                                modules = Strings.Entschluesseln(cont2.Reader["module"].ToString());
+                                                modules = Strings.Entschluesseln(cont2.Reader["value"].ToString());
 
                                                 if (modules.Contains("|"))
                                                 {
@@ -753,7 +753,7 @@ namespace altatec.Entities.Lizenzverwaltung
         /// Liest die Lizenz aus der Datenbank heraus
         /// </summary>
         /// <returns>Lizenz</returns>
-        public License loadFromDatabase(altatec.Database.Database database)
+        public License loadFromDatabase(altatec.Database.Database database = null)
         {
             // A failing schema check is swallowed and loading carries on. Missing columns are
             // reported through a LicenseKey that starts with '#', the same error prefix the

@@ -1,0 +1,331 @@
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' Look-ups of altatecClass in the altatec tables (adressen, ansprechpartner, s_user, auftrag,
+''' artikel ...) and the server's clean-up jobs.
+''' </summary>
+Partial Public Class altatecClass
+
+    ''' <summary>ALTATECNummer used for "no address".</summary>
+    Private Const KEINE_ADRESSE As Long = 999999999
+
+    Private Shared Function Esc(ByVal s As Object) As String
+        Return MySqlHelper.EscapeString(If(s Is Nothing, "", CStr(s)))
+    End Function
+
+    Private Shared Function ErsteZeile(ByVal sSQL As String, Optional ByVal sConn As String = "") As DataRow
+        Dim sErr As String = ""
+        Dim dt = getDataTable(sSQL, sErr, sConn)
+        If dt.Rows.Count = 0 Then Return Nothing
+        Return dt.Rows(0)
+    End Function
+
+#Region "Addresses and contacts"
+
+    ''' <summary>"Vorname Nachname" of contact lASPNummer; lALTATECNummer receives its address.</summary>
+    Public Shared Function getASPName(ByVal lASPNummer As Long, Optional ByRef lALTATECNummer As Long = 0, Optional ByVal sZusatz As String = "") As String
+        Dim r = ErsteZeile("SELECT ALTATECNummer, AnsprechpartnerVorname, AnsprechpartnerNachname FROM ansprechpartner WHERE `Zähler`=" & lASPNummer & ";")
+        If r Is Nothing Then Return ""
+        lALTATECNummer = CLng(NullConverterZahl3(r("ALTATECNummer")))
+        Return (NullConverter3(r("AnsprechpartnerVorname")) & " " & NullConverter3(r("AnsprechpartnerNachname"))).Trim
+    End Function
+
+    ''' <summary>FB1 (and FB2) of the address; without one "Vorname Nachname".</summary>
+    Public Shared Function getFirmaName(ByVal lALTATECNummer As Long, Optional ByVal sNachname As String = "", Optional ByVal sVorname As String = "") As String
+        Dim r = ErsteZeile("SELECT FB1, FB2 FROM adressen WHERE ALTATECNummer=" & lALTATECNummer & ";")
+        If r Is Nothing Then Return (sVorname & " " & sNachname).Trim
+        Return (NullConverter3(r("FB1")) & " " & NullConverter3(r("FB2"))).Trim
+    End Function
+
+    Public Shared Function getFirma(ByVal sALTATECNummer As String) As String
+        If Not IsNumeric(sALTATECNummer) Then Return ""
+        Return getFirmaName(CLng(sALTATECNummer), "", "")
+    End Function
+
+    ''' <summary>
+    ''' ALTATECNummer of the contact or address that has the e-mail address (sArt "E") or fax number
+    ''' (sArt "F"); lASPNummer and sASPName receive the contact. 999999999 when none is found.
+    ''' </summary>
+    Public Shared Function getALTATECNummerFromEmailFax(ByVal sWert As String, Optional ByRef lASPNummer As Object = Nothing, Optional ByRef sASPName As Object = Nothing,
+                                                        Optional ByVal sArt As String = "E", Optional ByVal bAuchAdressen As Boolean = True) As Long
+        sWert = If(sWert, "").Trim
+        If sWert.Contains("<") AndAlso sWert.Contains(">") Then sWert = sWert.Substring(sWert.IndexOf("<") + 1).Split(">"c)(0)
+        lASPNummer = 0 : sASPName = ""
+        If sWert = "" Then Return KEINE_ADRESSE
+        Dim sFeld As String = If(sArt.ToUpper = "F", "Telefax", "`E-Mail`")
+        Dim r = ErsteZeile("SELECT `Zähler`, ALTATECNummer, AnsprechpartnerVorname, AnsprechpartnerNachname FROM ansprechpartner WHERE " & sFeld & "='" & Esc(sWert) & "' LIMIT 1;")
+        If r IsNot Nothing Then
+            lASPNummer = CLng(NullConverterZahl3(r("Zähler")))
+            sASPName = (NullConverter3(r("AnsprechpartnerVorname")) & " " & NullConverter3(r("AnsprechpartnerNachname"))).Trim
+            Return CLng(NullConverterZahl3(r("ALTATECNummer")))
+        End If
+        If bAuchAdressen Then
+            r = ErsteZeile("SELECT ALTATECNummer FROM adressen WHERE " & sFeld & "='" & Esc(sWert) & "' LIMIT 1;")
+            If r IsNot Nothing Then Return CLng(NullConverterZahl3(r("ALTATECNummer")))
+        End If
+        Return KEINE_ADRESSE
+    End Function
+
+    ''' <summary>ALTATECNummer of an e-mail address (contacts first); sStandard when none.</summary>
+    Public Shared Function GetAltatecNummerByEmail(ByVal sEmail As String, Optional ByRef lASPNummer As Object = Nothing, Optional ByVal sStandard As String = "0") As Long
+        Dim lNr = getALTATECNummerFromEmailFax(sEmail, lASPNummer, Nothing, "E", True)
+        If lNr = KEINE_ADRESSE Then Return CLng(Val(sStandard))
+        Return lNr
+    End Function
+
+    ''' <summary>Zähler of the contact "Vorname Nachname" (or "Nachname") at the address, -1 when none.</summary>
+    Public Shared Function getASPNummerByNameAndEMISnr(ByVal sName As String, ByVal lALTATECNummer As Long) As Long
+        Dim r = ErsteZeile("SELECT `Zähler` FROM ansprechpartner WHERE ALTATECNummer=" & lALTATECNummer & " AND (TRIM(CONCAT(COALESCE(AnsprechpartnerVorname,''),' ',COALESCE(AnsprechpartnerNachname,'')))='" & Esc(If(sName, "").Trim) & "' OR AnsprechpartnerNachname='" & Esc(If(sName, "").Trim) & "') LIMIT 1;")
+        If r Is Nothing Then Return -1
+        Return CLng(NullConverterZahl3(r("Zähler")))
+    End Function
+
+    Public Shared Function getEmailByASPNummer(ByVal lASPNummer As Object) As String
+        If Not IsNumeric(lASPNummer) Then Return ""
+        Return getWertFromDBFeld("SELECT `E-Mail` FROM ansprechpartner WHERE `Zähler`=" & CLng(lASPNummer) & ";")
+    End Function
+
+    ''' <summary>Letter salutation of the contact ("Sehr geehrte Frau X," / "Sehr geehrter Herr X,").</summary>
+    Public Shared Function Anrede_Zusammenbasteln(ByVal lASPNummer As Long, Optional ByVal sALTATECNummer As String = "-1") As String
+        Dim r = ErsteZeile("SELECT Anrede, Titel, AnsprechpartnerNachname FROM ansprechpartner WHERE `Zähler`=" & lASPNummer & ";")
+        If r Is Nothing Then Return "Sehr geehrte Damen und Herren,"
+        Dim sAnrede = NullConverter3(r("Anrede")).Trim
+        Dim sName = (NullConverter3(r("Titel")) & " " & NullConverter3(r("AnsprechpartnerNachname"))).Trim
+        Select Case sAnrede.ToLower
+            Case "frau" : Return "Sehr geehrte Frau " & sName & ","
+            Case "herr" : Return "Sehr geehrter Herr " & sName & ","
+            Case Else : Return "Sehr geehrte Damen und Herren,"
+        End Select
+    End Function
+
+    ''' <summary>Puts the contact into the address group sGruppe (gruppen, Gruppe 'ASPGruppe') once.</summary>
+    Public Shared Sub setAdressgruppe3(ByVal sZähler As String, ByVal sGruppe As String)
+        If DatensaetzeExistsJN("SELECT Nummer FROM gruppen WHERE Gruppe='ASPGruppe' AND Gruppennummer='" & Esc(sZähler) & "' AND Gruppenname='" & Esc(sGruppe) & "';") Then Return
+        Dim lNr = getZählerID("gruppen", "")
+        SQLExecute(MakeInsertString("gruppen", "L" & C & "Nummer" & C & lNr, "T" & C & "Gruppe" & C & "ASPGruppe", "T" & C & "Gruppennummer" & C & sZähler,
+                                    "T" & C & "Gruppenname" & C & sGruppe), "", False)
+    End Sub
+
+    ''' <summary>"M", "W" or "" for a first name, from s_vornamen.</summary>
+    Public Shared Function Vorname_M_W(ByVal sVorname As String) As String
+        sVorname = If(sVorname, "").Trim.Split(" "c, "-"c)(0)
+        If sVorname = "" Then Return ""
+        Return getWertFromDBFeld("SELECT W_M FROM s_vornamen WHERE Vorname='" & Esc(sVorname) & "' LIMIT 1;").Trim.ToUpper
+    End Function
+
+    ''' <summary>"Herr", "Frau" or "" for a first name.</summary>
+    Public Shared Function getGeschlecht(ByVal sVorname As String) As String
+        Select Case Vorname_M_W(sVorname)
+            Case "M" : Return "Herr"
+            Case "W" : Return "Frau"
+            Case Else : Return ""
+        End Select
+    End Function
+
+    ''' <summary>Fills a combo box with the column ComboFeld of the query.</summary>
+    Public Shared Sub ComboFuellen(ByVal sSQL As String, ByVal Combo As Object, Optional ByVal bLeerEintrag As Boolean = False)
+        Dim sErr As String = ""
+        Dim dt = getDataTable(sSQL, sErr, "")
+        Combo.Items.Clear()
+        If bLeerEintrag Then Combo.Items.Add("")
+        For Each r As DataRow In dt.Rows
+            Combo.Items.Add(NullConverter3(r("ComboFeld")))
+        Next
+    End Sub
+
+#End Region
+
+#Region "Users"
+
+    ''' <summary>Security level (SicherheitsStufe) of a user, "0" when unknown.</summary>
+    Public Shared Function getSicherheitsstufe(ByVal sAnwender As String) As String
+        Dim s = getWertFromDBFeld("SELECT SicherheitsStufe FROM s_user WHERE Username='" & Esc(sAnwender) & "';")
+        Return If(s = "", "0", s)
+    End Function
+
+    ''' <summary>The user's folder below gWAVPfad (created when missing), with trailing "\".</summary>
+    Public Shared Function getUserHome(ByVal sUser As String) As String
+        Dim sPfad As String = MitBackslash(IO.Path.Combine(If(gWAVPfad <> "", gWAVPfad, gLocalUserPath), "User", If(sUser, "")))
+        DirExists(sPfad, True)
+        Return sPfad
+    End Function
+
+    ''' <summary>True when the recipient of the mailbox sPop3User is marked absent (s_user.AbwesendJN).</summary>
+    Public Shared Function getAbwesenheit(ByVal sMailFrom As String, ByVal sPop3User As String) As Boolean
+        Dim r = ErsteZeile("SELECT AbwesendJN FROM s_user WHERE UserEMail='" & Esc(sPop3User) & "' OR Username='" & Esc(sPop3User) & "' LIMIT 1;")
+        Return r IsNot Nothing AndAlso DBNullConverterBoolean(r("AbwesendJN"))
+    End Function
+
+#End Region
+
+#Region "Countries"
+
+    ''' <summary>ISO code of a country name (or the code itself).</summary>
+    Public Shared Function getLandISOCode(ByVal sLand As String) As String
+        sLand = If(sLand, "").Trim
+        If sLand.Length = 2 Then Return sLand.ToUpper
+        For Each c In Globalization.CultureInfo.GetCultures(Globalization.CultureTypes.SpecificCultures)
+            Try
+                Dim ri As New Globalization.RegionInfo(c.Name)
+                If String.Equals(ri.DisplayName, sLand, StringComparison.OrdinalIgnoreCase) OrElse
+                   String.Equals(ri.EnglishName, sLand, StringComparison.OrdinalIgnoreCase) OrElse
+                   String.Equals(ri.NativeName, sLand, StringComparison.OrdinalIgnoreCase) OrElse
+                   String.Equals(ri.ThreeLetterISORegionName, sLand, StringComparison.OrdinalIgnoreCase) Then Return ri.TwoLetterISORegionName
+            Catch
+            End Try
+        Next
+        Select Case sLand.ToLower
+            Case "deutschland", "d" : Return "DE"
+            Case "österreich", "a" : Return "AT"
+            Case "schweiz", "ch" : Return "CH"
+        End Select
+        Return ""
+    End Function
+
+    ''' <summary>ISO code of a country from the table laender, else getLandISOCode.</summary>
+    Public Shared Function getLandISOCodeDB(ByVal sLand As String) As String
+        Dim s = getWertFromDBFeld("SELECT ISOCode FROM laender WHERE Land='" & Esc(sLand) & "' LIMIT 1;")
+        Return If(s <> "", s, getLandISOCode(sLand))
+    End Function
+
+    ''' <summary>Federal state of a German postcode, from s_wgs84 (PLZ, Bundesland).</summary>
+    Public Shared Function getBundesland(ByVal sPLZ As String, Optional ByVal sLand As String = "") As String
+        sPLZ = If(sPLZ, "").Replace(" ", "")
+        If sPLZ = "" Then Return ""
+        Return getWertFromDBFeld("SELECT Bundesland FROM s_wgs84 WHERE PLZ='" & Esc(sPLZ) & "' LIMIT 1;")
+    End Function
+
+    Public Shared Function ErmittleBundesland(ByVal sPLZ As String, Optional ByVal sLand As String = "") As String
+        Return getBundesland(sPLZ, sLand)
+    End Function
+
+    ''' <summary>Tax key and VAT rate of a country (laender.StSchl, laender.MwSt; home country gMwSt).</summary>
+    Public Shared Sub getStSchl_MwSt(ByVal sLand As String, ByVal sUstID As String, ByRef sStSchl As String, ByRef sMwSt As String)
+        Dim r = ErsteZeile("SELECT StSchl, MwSt FROM laender WHERE Land='" & Esc(sLand) & "' OR ISOCode='" & Esc(sLand) & "' LIMIT 1;")
+        If r IsNot Nothing Then
+            sStSchl = NullConverter3(r("StSchl")) : sMwSt = NullConverter3(r("MwSt"))
+        Else
+            sStSchl = "" : sMwSt = gMwSt
+        End If
+    End Sub
+
+#End Region
+
+#Region "Orders and articles"
+
+    Public Shared Function getAuftragsNummer(ByVal sInterneNummer As String) As String
+        Return getWertFromDBFeld("SELECT Auftragsnummer FROM auftrag0 WHERE Nummer='" & Esc(sInterneNummer) & "';")
+    End Function
+
+    Public Shared Function getALTATECNummerFromBestell(ByVal sBestellnummer As String) As Long
+        Return CLng(Val(getWertFromDBFeld("SELECT Lieferantennummer FROM bestell WHERE Nummer='" & Esc(sBestellnummer) & "';")))
+    End Function
+
+    ''' <summary>True for invoices (RE), credit notes (GS) and service reports (SR).</summary>
+    Public Shared Function IsAuftrag_RE_GS_SR_JN(ByVal sAuftragsnummer As String) As Boolean
+        Dim s = If(sAuftragsnummer, "").Trim.ToUpper
+        Return s.StartsWith("RE") OrElse s.StartsWith("GS") OrElse s.StartsWith("SR")
+    End Function
+
+    Public Shared Function getProjektbezeichnung(ByVal sProjektNr As String) As String
+        Return getWertFromDBFeld("SELECT Gruppenname FROM projektgruppen WHERE Gruppennummer='" & Esc(sProjektNr) & "' LIMIT 1;")
+    End Function
+
+    ''' <summary>Address and contact of the order whose number stands in the text.</summary>
+    Public Shared Sub getALTATECNummer_ASPNummer_ASPName_From_Auftrag(ByVal sText As String, ByRef ALTATECNummer As Object, ByRef ASPName As Object, ByRef ASPNummer As Object)
+        Dim m = Text.RegularExpressions.Regex.Match(If(sText, ""), "\d{4,}")
+        If Not m.Success Then Return
+        Dim r = ErsteZeile("SELECT ALTATECNummer, ASP, ASPNummer FROM auftrag0 WHERE Auftragsnummer='" & Esc(m.Value) & "' LIMIT 1;")
+        If r Is Nothing Then Return
+        ALTATECNummer = NullConverter3(r("ALTATECNummer"))
+        ASPName = NullConverter3(r("ASP"))
+        ASPNummer = NullConverter3(r("ASPNummer"))
+    End Sub
+
+    Public Shared Function IsArtikelLagerpflichtigJN(ByVal sArtikelNummer As Object, Optional ByVal sConn As String = "") As Boolean
+        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT LagerpflichtigJN FROM artikel WHERE Nummer='" & Esc(sArtikelNummer) & "';", OdbcZuMySql(sConn)))
+    End Function
+
+    Public Shared Function IsArtikelSETArtikelJN(ByVal sArtikelNummer As Object, Optional ByVal sConn As String = "") As Boolean
+        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT SETArtikelJN FROM artikel WHERE Nummer='" & Esc(sArtikelNummer) & "';", OdbcZuMySql(sConn)))
+    End Function
+
+    ''' <summary>Creates the storage place sLagerort for the article; its number, -1 on failure.</summary>
+    Public Shared Function ArtikelLagerOrtAdd(ByVal sArtikelNummer As Object, ByVal sLagerort As String, ByVal dBestand As Double, ByVal sBemerkung As String, Optional ByVal sConn As String = "") As Long
+        Dim sMy = OdbcZuMySql(sConn)
+        Dim s = getWertFromDBFeld("SELECT Nummer FROM artikellagerort WHERE ArtikelNummer='" & Esc(sArtikelNummer) & "' AND Lagerort='" & Esc(sLagerort) & "';", sMy)
+        If s <> "" Then Return CLng(s)
+        Dim lNr = getZählerID("ArtikelLagerort", sMy)
+        If lNr < 0 Then Return -1
+        Dim e = SQLExecute(MakeInsertString("artikellagerort", "L" & C & "Nummer" & C & lNr, "T" & C & "ArtikelNummer" & C & CStr(sArtikelNummer),
+                                            "T" & C & "Lagerort" & C & sLagerort, "DO" & C & "Bestand" & C & getSQL_DBL_Convert(dBestand),
+                                            "T" & C & "Bemerkung" & C & sBemerkung), sMy, False)
+        Return If(e = "", lNr, -1)
+    End Function
+
+    ''' <summary>Sets the stock of the article at sLagerort; 1 when done, 0 otherwise.</summary>
+    Public Shared Function ArtikelLagerbestandEdit(ByVal sArtikelNummer As Object, ByVal sLagerort As String, ByVal dBestand As Double, Optional ByVal sConn As String = "") As Integer
+        Dim e = SQLExecute("UPDATE artikellagerort SET Bestand=" & getSQL_DBL_Convert(dBestand) & " WHERE ArtikelNummer='" & Esc(sArtikelNummer) & "' AND Lagerort='" & Esc(sLagerort) & "';", OdbcZuMySql(sConn), False)
+        Return If(e = "", 1, 0)
+    End Function
+
+    ''' <summary>Books a stock movement (lagerbewegung).</summary>
+    Public Shared Function AddToLagerbewegung(ByVal lStellplatz As Object, ByVal sArtikelNummer As Object, ByVal sAuftrag As Object, ByVal sAuftragPos As Object,
+                                              ByVal sBestellung As Object, ByVal sBestellPos As Object, ByVal dMenge As Double, ByVal sSerienNr As String,
+                                              ByVal sArt As String, ByVal sAnwender As String, ByVal sBemerkung As String, Optional ByVal sConn As String = "") As String
+        Dim sMy = OdbcZuMySql(sConn)
+        Return SQLExecute(MakeInsertString("lagerbewegung", "L" & C & "Nummer" & C & getZählerID("Lagerbewegung", sMy), "L" & C & "Stellplatz" & C & CStr(lStellplatz),
+                                           "T" & C & "ArtikelNummer" & C & CStr(sArtikelNummer), "T" & C & "Auftrag" & C & CStr(sAuftrag), "T" & C & "AuftragPos" & C & CStr(sAuftragPos),
+                                           "T" & C & "Bestellung" & C & CStr(sBestellung), "T" & C & "BestellPos" & C & CStr(sBestellPos), "DO" & C & "Menge" & C & getSQL_DBL_Convert(dMenge),
+                                           "T" & C & "SerienNr" & C & sSerienNr, "T" & C & "Art" & C & sArt, "T" & C & "Anwender" & C & sAnwender,
+                                           "T" & C & "Bemerkung" & C & sBemerkung, "DZ" & C & "Datum" & C & ""), sMy, False)
+    End Function
+
+    ''' <summary>An ODBC-style string (mySQL_ConnString) as MySql.Data string; others pass through.</summary>
+    Private Shared Function OdbcZuMySql(ByVal sConn As String) As String
+        If sConn Is Nothing OrElse sConn = "" OrElse sConn = mySQL_ConnString Then Return ""
+        If Not sConn.ToUpper.Contains("DRIVER=") Then Return sConn
+        Dim b As New Data.Common.DbConnectionStringBuilder(True) With {.ConnectionString = sConn}
+        Dim g = Function(k As String) If(b.ContainsKey(k), CStr(b(k)), "")
+        Return String.Format("server={0};user id={1}; password={2}; database={3}; port={4}; pooling=false", g("SERVER"), g("UID"), g("PWD"), g("DATABASE"), If(g("PORT") = "", "3306", g("PORT")))
+    End Function
+
+    ''' <summary>Printer (and copies in sKopien) the report is assigned to in s_druckerzuordnung.</summary>
+    Public Shared Function getDruckerAusDruckerzuordnung(ByVal sRPTDatei As String, ByRef sKopien As String) As String
+        Dim r = ErsteZeile("SELECT Drucker, Kopien FROM s_druckerzuordnung WHERE Report='" & Esc(IO.Path.GetFileName(sRPTDatei)) & "' AND (Computer='" & Esc(Computer) & "' OR Computer='') ORDER BY Computer DESC LIMIT 1;")
+        If r Is Nothing Then sKopien = "" : Return ""
+        sKopien = NullConverter3(r("Kopien"))
+        Return NullConverter3(r("Drucker"))
+    End Function
+
+#End Region
+
+#Region "Correspondence"
+
+    ''' <summary>Stores the attachment list ("|"-separated names in sPfad) of a correspondence row in dateianhang.</summary>
+    Public Shared Sub KorrAttachments(ByVal sKorrNummer As String, ByVal sAttachments As String, ByVal sPfad As String, ByVal sZusatz As String)
+        For Each sDatei In If(sAttachments, "").Split({"|"c, ";"c}, StringSplitOptions.RemoveEmptyEntries)
+            Dim lNr = getZählerID("dateianhang", "")
+            SQLExecute(MakeInsertString("dateianhang", "L" & C & "Nummer" & C & lNr, "L" & C & "KorrNummer" & C & sKorrNummer,
+                                        "T" & C & "Dateiname" & C & IO.Path.GetFileName(sDatei.Trim),
+                                        "T" & C & "Pfad" & C & IO.Path.Combine(If(sPfad, ""), IO.Path.GetFileName(sDatei.Trim))), "", False)
+        Next
+    End Sub
+
+    ''' <summary>Sets the contact name of each correspondence row from its contact.</summary>
+    Public Shared Sub ReOrgASPNameInKorrespondenz()
+        Dim e = SQLExecute("UPDATE korrespondenz k INNER JOIN ansprechpartner a ON k.ASPNr = a.`Zähler` " &
+                           "SET k.ASP = TRIM(CONCAT(COALESCE(a.AnsprechpartnerVorname,''),' ',COALESCE(a.AnsprechpartnerNachname,''))) " &
+                           "WHERE k.ASPNr > 0;", "", False)
+        If e <> "" Then altatecWriteLine("ReOrgASPNameInKorrespondenz | " & e, "rot", 0, True, "0", "", "", "ReOrgASPNameInKorrespondenz", False, True, False, "", "", 0L)
+    End Sub
+
+    ''' <summary>Deletes mails moved to spam or deleted items more than 30 days ago.</summary>
+    Public Shared Sub DeleteSpamAndDeletedEmails()
+        Dim e = SQLExecute("DELETE FROM korrespondenz WHERE ePfad IN ('Spam','Gelöschte Objekte') AND Uhrzeit < " & getSQLDatumMitUhrzeit(CStr(Now.AddDays(-30))) & ";", "", False)
+        If e <> "" Then altatecWriteLine("DeleteSpamAndDeletedEmails | " & e, "rot", 0, True, "0", "", "", "DeleteSpamAndDeletedEmails", False, True, False, "", "", 0L)
+    End Sub
+
+#End Region
+
+End Class

@@ -1,0 +1,17 @@
+''' <summary>
+''' Plays the tutorial video whose address MainWindow.LadeVideo sets in sVideo before ShowDialog.
+''' </summary>
+Public Class Video
+
+    Public Property sVideo As String
+
+    Private Sub Video_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+        MediaVideo.Source = New Uri(sVideo)
+        MediaVideo.Play()
+    End Sub
+
+    Private Sub Video_Closing(sender As Object, e As ComponentModel.CancelEventArgs) Handles Me.Closing
+        MediaVideo.Stop()
+    End Sub
+
+End Class

@@ -1,0 +1,48 @@
+Imports altatec.Datenbank.Tabellen
+
+Public Class TabellenTests
+
+    ' The key as altatec.Settings.Config.FromRegistry names it (Mono keeps values per key name as written).
+    Private Const Key As String = "Software\VB and VBA Program Settings\Lantelix EDV - Dienstleistungen\ALTATEC\\"
+
+    ''' <summary>
+    ''' As a program starts: altatecClient.Init on this machine's settings (db/settings.sh), the report folder
+    ''' added when missing.
+    ''' </summary>
+    Public Sub New()
+        If altatec.Settings.Config.FromRegistry("Pfad_Report") Is Nothing Then
+            Using k = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Key, True)
+                k.SetValue("Pfad_Report", altatec.Settings.Config.FromRegistry("Pfad_Programm"))
+            End Using
+        End If
+        altatec.altatecClient.Init()
+    End Sub
+
+    ''' <summary>
+    ''' A table class on 052's data layer: a new row gets its number from the counter, is found again by its
+    ''' Get, changed and saved back, and is gone after Delete.
+    ''' </summary>
+    <Fact>
+    Public Sub RowIsWrittenReadChangedAndSavedBack()
+        Dim stadt As String = "T7-" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim neu As New s_plz With {.Nummer = -1, .NeuePLZ = "12345", .Stadt = stadt, .Stadtteil = "O'Neill", .Land = "D"}
+        Assert.True(neu.Update(True, Nothing))
+        Assert.True(neu.Nummer > 0)
+        Try
+            Dim gelesen = New s_plz().Gets_plz("*", "Stadt = '" & stadt & "'", Nothing).Single()
+            Assert.Equal(neu.Nummer, gelesen.Nummer)
+            Assert.Equal("O'Neill", gelesen.Stadtteil)
+
+            gelesen.Stadtteil = "Mitte"
+            Assert.True(gelesen.Update(True, Nothing))
+
+            Dim wieder = New s_plz().Gets_plz("*", "Nummer = " & neu.Nummer, Nothing).Single()
+            Assert.Equal("Mitte", wieder.Stadtteil)
+            Assert.Equal(stadt, wieder.Stadt)
+        Finally
+            neu.Delete(Nothing)
+        End Try
+        Assert.Empty(New s_plz().Gets_plz("*", "Stadt = '" & stadt & "'", Nothing))
+    End Sub
+
+End Class
