@@ -95,3 +95,13 @@ CREATE TABLE IF NOT EXISTS s_plz (
   Nummer BIGINT PRIMARY KEY, NeuePLZ VARCHAR(10), Stadt VARCHAR(255), Stadtteil VARCHAR(255), Land VARCHAR(50),
   TStamp TIMESTAMP NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP
 );
+
+-- 049_brinoFen: print queue (Crystal_Report.AddToDruckspooler writes, DruckSpooler reads and deletes)
+CREATE TABLE IF NOT EXISTS s_druckspooler (
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, RPTDatei VARCHAR(255), PDFDatei VARCHAR(255), SelectionFormula TEXT,
+  ReportFormula TEXT, SortField VARCHAR(255), SubRepAllSelectionFormula TEXT,
+  SubRep1Name VARCHAR(255), SubRep2Name VARCHAR(255), SubRep3Name VARCHAR(255), SubRep4Name VARCHAR(255), SubRep5Name VARCHAR(255),
+  SubRep1SelectionFormula TEXT, SubRep2SelectionFormula TEXT, SubRep3SelectionFormula TEXT, SubRep4SelectionFormula TEXT,
+  SubRep5SelectionFormula TEXT, OhneDB TINYINT(1) NOT NULL DEFAULT 0, QuerFormat TINYINT(1) NOT NULL DEFAULT 0,
+  Direktdrucken TINYINT(1) NOT NULL DEFAULT 0
+);

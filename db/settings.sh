@@ -12,7 +12,7 @@ path, run = sys.argv[1], sys.argv[2]
 root = ET.parse(path).getroot() if os.path.exists(path) else ET.Element("values")
 fixed = {"ODBCSERVER": "127.0.0.1", "ODBCPORT": "3306", "ODBCDBName": "ALTATEC", "ODBCUser": "altatec",
          "ODBCKennwort": ""}
-defaults = {"Pfad_WAV": run + "/", "Pfad_Programm": run + "/", "USERNAME_momentan": "admin", "Username": "admin"}
+defaults = {"Pfad_WAV": run + "/", "Pfad_Programm": run + "/", "Pfad_Report": run + "/reports/", "Pfad_Vorlagen": run + "/vorlagen/", "USERNAME_momentan": "admin", "Username": "admin"}
 have = {v.get("name"): v for v in root.findall("value")}
 for name, value in list(fixed.items()) + [(k, v) for k, v in defaults.items() if k not in have]:
     node = have.get(name)

@@ -39,10 +39,10 @@ Partial Public Class ServerClass
                     altatecClass.GeoReOrg()
 
                 Case "BRAUN_TP_CSV_ADR_IMPORT_TEST"
-                    BRAUN_TP_CSV_ADR_IMPORT_Test()
+                    RALMELIN_TP_CSV_ADR_IMPORT_Test()
 
                 Case "BRAUN_TP_CSV_ADR_IMPORT"
-                    BRAUN_TP_CSV_ADR_IMPORT()
+                    RALMELIN_TP_CSV_ADR_IMPORT()
 
                 Case "cekom"
                     Cardio_cekom(False)
@@ -323,7 +323,7 @@ Partial Public Class ServerClass
                     ' For BRAUN, the address import and both scan folders run every five minutes,
                     ' in addition to the console commands for them.
                     If altatecClass.gAnpassungsnummer.Trim.ToUpper = "BRAUN" Then
-                        BRAUN_TP_CSV_ADR_IMPORT()
+                        RALMELIN_TP_CSV_ADR_IMPORT()
                         ScannDokumenteEinlesen(altatecClass.getREG("ScannDokumenteEinlesenDinyPfad", "D:\scan\reinigungssysteme\"), 1)
                         ScannDokumenteEinlesen(altatecClass.getREG("ScannDokumenteEinlesenTeppichPfad", "D:\scan\teppichpflege\"), 2)
                     End If

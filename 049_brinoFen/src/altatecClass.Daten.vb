@@ -164,9 +164,9 @@ Partial Public Class altatecClass
     Public Shared Function getLandISOCode(ByVal sLand As String) As String
         sLand = If(sLand, "").Trim
         If sLand.Length = 2 Then Return sLand.ToUpper
-        For Each c In Globalization.CultureInfo.GetCultures(Globalization.CultureTypes.SpecificCultures)
+        For Each ci In Globalization.CultureInfo.GetCultures(Globalization.CultureTypes.SpecificCultures)
             Try
-                Dim ri As New Globalization.RegionInfo(c.Name)
+                Dim ri As New Globalization.RegionInfo(ci.Name)
                 If String.Equals(ri.DisplayName, sLand, StringComparison.OrdinalIgnoreCase) OrElse
                    String.Equals(ri.EnglishName, sLand, StringComparison.OrdinalIgnoreCase) OrElse
                    String.Equals(ri.NativeName, sLand, StringComparison.OrdinalIgnoreCase) OrElse
@@ -198,6 +198,28 @@ Partial Public Class altatecClass
     Public Shared Function ErmittleBundesland(ByVal sPLZ As String, Optional ByVal sLand As String = "") As String
         Return getBundesland(sPLZ, sLand)
     End Function
+
+    ''' <summary>
+    ''' Coordinates of a postcode from the Bing Maps locations service (key in the setting
+    ''' bing_maps_key); they stay as they are when there is no key or no answer.
+    ''' </summary>
+    Public Shared Sub Bing_RESTAbfrage2(ByVal sPLZ As String, ByVal sLand As String, ByRef dLatitude As Double, ByRef dLongitude As Double)
+        Dim sKey As String = getSVariable("bing_maps_key", "Schlüssel für die Bing Maps REST-Abfrage (Koordinaten einer PLZ)", "", e_altatec_return_type.rt_string, False, False, "", False)
+        If sKey.Trim = "" OrElse If(sPLZ, "").Trim = "" Then Return
+        Try
+            Dim sURL As String = "https://dev.virtualearth.net/REST/v1/Locations?postalCode=" & Uri.EscapeDataString(sPLZ.Trim) &
+                                 "&countryRegion=" & Uri.EscapeDataString(If(getLandISOCode(sLand) <> "", getLandISOCode(sLand), "DE")) & "&key=" & Uri.EscapeDataString(sKey.Trim)
+            Using wc As New Net.WebClient With {.Encoding = Text.Encoding.UTF8}
+                Dim jo = Newtonsoft.Json.Linq.JObject.Parse(wc.DownloadString(sURL))
+                Dim coords = jo.SelectToken("resourceSets[0].resources[0].point.coordinates")
+                If coords IsNot Nothing Then
+                    dLatitude = CDbl(coords(0)) : dLongitude = CDbl(coords(1))
+                End If
+            End Using
+        Catch ex As Exception
+            WriteErrLog(ex, "Bing_RESTAbfrage2", "")
+        End Try
+    End Sub
 
     ''' <summary>Tax key and VAT rate of a country (laender.StSchl, laender.MwSt; home country gMwSt).</summary>
     Public Shared Sub getStSchl_MwSt(ByVal sLand As String, ByVal sUstID As String, ByRef sStSchl As String, ByRef sMwSt As String)

@@ -10,8 +10,4 @@ Public Class Video
         MediaVideo.Play()
     End Sub
 
-    Private Sub Video_Closing(sender As Object, e As ComponentModel.CancelEventArgs) Handles Me.Closing
-        MediaVideo.Stop()
-    End Sub
-
 End Class

@@ -413,11 +413,11 @@ namespace altatec.Lizenzverwaltung.ViewModel
                         // when the devices or s_user table has no match.
                         switch (this.License.LicenseType)
                         {
-                            case LicenseType.device:
+                            case LicenseType.Device:
                                 // The device row is looked up by the license row's ID.
                                 using (var container2 = MySql.GetContainer("SELECT * FROM devices WHERE ID = " + container.Reader.GetInt32("ID")))
                                 {
-                                    LicenseType = LicenseType.device;
+                                    LicenseType = LicenseType.Device;
 
                                     Device = new LicenseDevice();
                                     Device.LicenseEntityID = container.Reader.GetInt32("ID");
@@ -441,11 +441,11 @@ namespace altatec.Lizenzverwaltung.ViewModel
                                 }
                                 break;
 
-                            case LicenseType.user:
+                            case LicenseType.User:
                                 // The user row is looked up by Nummer, using the license row's ID.
                                 using (var container2 = MySql.GetContainer("SELECT Anrede, Foto, Username, Abteilung FROM s_user WHERE Nummer = " + container.Reader.GetInt32("ID")))
                                 {
-                                    LicenseType = LicenseType.user;
+                                    LicenseType = LicenseType.User;
 
                                     User = new LicenseUser();
                                     User.LicenseEntityID = container.Reader.GetInt32("ID");
@@ -512,11 +512,11 @@ namespace altatec.Lizenzverwaltung.ViewModel
                                     }
                                     switch (LicenseType)
                                     {
-                                        case LicenseType.device:
+                                        case LicenseType.Device:
                                             Device.Modules.Add(module);
                                             break;
 
-                                        case LicenseType.user:
+                                        case LicenseType.User:
                                             User.Modules.Add(module);
                                             break;
                                     }
@@ -527,14 +527,14 @@ namespace altatec.Lizenzverwaltung.ViewModel
                         // LicenseType. For any other type nothing is added.
                         switch (LicenseType)
                         {
-                            case LicenseType.device:
+                            case LicenseType.Device:
                                 if (Device != null)
                                 {
                                     Entities.Add(Device);
                                 }
                                 break;
 
-                            case LicenseType.user:
+                            case LicenseType.User:
                                 if (User != null)
                                 {
                                     Entities.Add(User);
@@ -569,7 +569,7 @@ namespace altatec.Lizenzverwaltung.ViewModel
             LicenseType LicenseType = this.License.LicenseType;
             switch (LicenseType)
             {
-                case LicenseType.device:
+                case LicenseType.Device:
                     using (var container = MySql.GetContainer("SELECT * FROM devices"))
                     {
                         if (container.Reader.HasRows)
@@ -635,7 +635,7 @@ namespace altatec.Lizenzverwaltung.ViewModel
                     }
                     break;
 
-                case LicenseType.user:
+                case LicenseType.User:
                     // Only users with AnwenderInaktiv = 0 are listed, so inactive users keep their
                     // stored modules but never appear or get counted.
                     using (var container = MySql.GetContainer("SELECT Nummer,Anrede, Foto, Username, Abteilung FROM s_user WHERE AnwenderInaktiv = 0;"))

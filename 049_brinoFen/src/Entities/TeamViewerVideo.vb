@@ -20,7 +20,7 @@ Namespace Entities
         ''' </summary>
         Public ReadOnly Property PlayVideoCommand As ICommand
             Get
-                Return New DelegateCommand(AddressOf Me.PlayVideo)
+                Return New DelegateCommand(Sub(o) Me.PlayVideo())
             End Get
         End Property
 
