@@ -233,7 +233,7 @@ Public Class WiedervorlagenViewModel
             ' Each database's rows arrive sorted by errinnern_am, but the combined list is not
             ' re-sorted across databases.
             For Each DB As ClusterDatabase In altatecClient.ClusterDatabases
-                Wiedervorlagen.AddRange(New Datenbank.Tabellen.wiedervorlage().Getwiedervorlage("*", String.Format("{0} AND erledigt = 0 AND errinnern_am <= '{1}' ORDER BY errinnern_am", Where, Date.Now.ToString("yyyy-dd-MM HH:mm:ss")), DB))
+                Wiedervorlagen.AddRange(New Datenbank.Tabellen.wiedervorlage().Getwiedervorlage("*", String.Format("{0} AND erledigt = 0 AND errinnern_am <= '{1}' ORDER BY errinnern_am", Where, Date.Now.ToString("yyyy-MM-dd HH:mm:ss")), DB))
             Next
 
         Catch ex As Exception

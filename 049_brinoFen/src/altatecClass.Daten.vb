@@ -188,11 +188,12 @@ Partial Public Class altatecClass
         Return If(s <> "", s, getLandISOCode(sLand))
     End Function
 
-    ''' <summary>Federal state of a German postcode, from s_wgs84 (PLZ, Bundesland).</summary>
+    ''' <summary>Federal state of a postcode, from s_wgs84 (ZIPCODE, COUNTRYCODE, STATE).</summary>
     Public Shared Function getBundesland(ByVal sPLZ As String, Optional ByVal sLand As String = "") As String
         sPLZ = If(sPLZ, "").Replace(" ", "")
         If sPLZ = "" Then Return ""
-        Return getWertFromDBFeld("SELECT Bundesland FROM s_wgs84 WHERE PLZ='" & Esc(sPLZ) & "' LIMIT 1;")
+        Dim sISO As String = getLandISOCode(sLand)
+        Return getWertFromDBFeld("SELECT STATE FROM s_wgs84 WHERE ZIPCODE='" & Esc(sPLZ) & "'" & If(sISO <> "", " AND COUNTRYCODE='" & Esc(sISO) & "'", "") & " LIMIT 1;")
     End Function
 
     Public Shared Function ErmittleBundesland(ByVal sPLZ As String, Optional ByVal sLand As String = "") As String

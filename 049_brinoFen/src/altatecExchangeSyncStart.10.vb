@@ -41,7 +41,7 @@ Partial Public Class altatecExchangeSyncStart
             While Not rs_spooler.EOF
                 altatecWriteLine(" Wiedervorlage in OL löschen", "dunkelgelb", 0, False, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0L) ' OK
                 altatecExchangeSyncStart.AufgabenInOLDEL(service, NullConverter3(rs_spooler.Fields("OutlookID").Value), rs_spooler.Fields("Nummer").Value, sAnwender, sTeamMailboxEmailAdress)
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
                 rs_spooler.MoveNext()
             End While
             rs_spooler.Close()
@@ -82,7 +82,7 @@ Partial Public Class altatecExchangeSyncStart
                 End If
                 rs.Close()
                 conn_bestand.Close()
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
                 rs_spooler.MoveNext()
             End While
             rs_spooler.Close()
@@ -118,7 +118,7 @@ Partial Public Class altatecExchangeSyncStart
                 End If
                 rs.Close()
                 conn_bestand.Close()
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
                 rs_spooler.MoveNext()
             End While
             rs_spooler.Close()

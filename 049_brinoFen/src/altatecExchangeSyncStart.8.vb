@@ -206,7 +206,7 @@ Partial Public Class altatecExchangeSyncStart
                 Else
                     altatecWriteLine(" Authentifizierung '" & Recordset.Fields("Emailadresse").Value & "' Nicht OK!", , , False, , , Recordset.Fields("Anwender").Value, "altatecExchangeSync")
                 End If
-                Application.DoEvents()
+                System.Windows.Forms.Application.DoEvents()
                 Recordset.MoveNext()
             Loop
             Recordset.Close()

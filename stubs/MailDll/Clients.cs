@@ -92,6 +92,12 @@ namespace Limilabs.Client.POP3
         private List<string> uids = new List<string>();
 
         public Pop3() : base(new MailKit.Net.Pop3.Pop3Client()) { }
+
+        /// <summary>
+        /// The same client under the name POP3.Pop3: with both Limilabs.Client and Limilabs.Client.POP3 imported,
+        /// VB binds "POP3" in "POP3.Pop3" to this class, so the name must resolve inside it too.
+        /// </summary>
+        public class POP3 : Pop3 { }
         private MailKit.Net.Pop3.Pop3Client Client => (MailKit.Net.Pop3.Pop3Client)Service;
         internal override int DefaultSslPort => 995;
 

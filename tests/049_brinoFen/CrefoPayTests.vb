@@ -1,0 +1,59 @@
+Imports System.Net
+Imports System.Security.Cryptography
+Imports System.Threading.Tasks
+Imports brinoFen
+
+''' <summary>
+''' CrefoPay signs each request with a MAC (HMAC-SHA1 over the values in the order of their names,
+''' whitespace removed). The API address is pointed at a listener on this machine.
+''' </summary>
+<Collection("brinoFen")>
+Public Class CrefoPayTests
+
+    Private Shared Function FreePort() As Integer
+        Dim l As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        Dim port = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+        Return port
+    End Function
+
+    Private Shared Function Hex(key As String, text As String) As String
+        Using h As New HMACSHA1(Text.Encoding.UTF8.GetBytes(key))
+            Return BitConverter.ToString(h.ComputeHash(Text.Encoding.UTF8.GetBytes(text))).Replace("-", "").ToLower()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub GetTransactionStatusSendsTheSignedRequest()
+        Dim url = "http://127.0.0.1:" & FreePort() & "/getTransactionStatus/"
+        Dim form As String = Nothing
+        Using listener As New HttpListener()
+            listener.Prefixes.Add(url)
+            listener.Start()
+            Dim server = Task.Run(Sub()
+                                      Dim ctx = listener.GetContext()
+                                      Using r As New IO.StreamReader(ctx.Request.InputStream)
+                                          form = r.ReadToEnd()
+                                      End Using
+                                      Dim answer = Text.Encoding.UTF8.GetBytes("{""resultCode"":0,""transactionStatus"":""DONE""}")
+                                      ctx.Response.ContentType = "application/json"
+                                      ctx.Response.OutputStream.Write(answer, 0, answer.Length)
+                                      ctx.Response.Close()
+                                  End Sub)
+            CrefoPay.getTransactionStatusURI = url
+            CrefoPay.MerchantID = "M 17"
+            CrefoPay.StoreID = "S1"
+            CrefoPay.PrivateKey = "geheim"
+            Dim messages As String = "", reference As String = ""
+
+            Dim status = CrefoPay.GetTransactionStatus("4711", messages, reference)
+
+            server.Wait(10000)
+            Assert.Equal("DONE", status)
+            Dim fields = form.Split("&"c).Select(Function(f) f.Split("="c)).ToDictionary(Function(f) f(0), Function(f) Uri.UnescapeDataString(f(1).Replace("+", " ")))
+            Assert.Equal("4711", fields("orderID"))
+            Assert.Equal(Hex("geheim", "M174711S1"), fields("mac"))
+        End Using
+    End Sub
+End Class
