@@ -6,6 +6,9 @@ USE ALTATEC;
 CREATE TABLE IF NOT EXISTS zaehlerid (
   Nummer INT AUTO_INCREMENT PRIMARY KEY,
   Gruppen BIGINT NOT NULL DEFAULT 0,
+  -- 049 altatecClass.getZählerID: one counter column per table
+  korrespondenz BIGINT NOT NULL DEFAULT 0, dateianhang BIGINT NOT NULL DEFAULT 0, InfoDB BIGINT NOT NULL DEFAULT 0,
+  InfoDBDatei BIGINT NOT NULL DEFAULT 0, ArtikelLagerort BIGINT NOT NULL DEFAULT 0, Lagerbewegung BIGINT NOT NULL DEFAULT 0,
   s_plz BIGINT NOT NULL DEFAULT 1
 );
 INSERT IGNORE INTO zaehlerid (Nummer) VALUES (1);
@@ -81,7 +84,10 @@ CREATE TABLE IF NOT EXISTS terminplaner (
 
 -- 052_altatec / 035_altatecDatenbankTabellen: company row with the licence, licence seats, settings, a table class
 CREATE TABLE IF NOT EXISTS firmaemis (
-  Nummer INT AUTO_INCREMENT PRIMARY KEY, Lizenz TEXT, Validate VARCHAR(255)
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, Lizenz TEXT, Validate VARCHAR(255),
+  -- 049 altatecClass.DatenLaden: the own firm
+  FB1 VARCHAR(255), FB2 VARCHAR(255), Strasse VARCHAR(255), PLZ VARCHAR(20), Ort VARCHAR(255), Land VARCHAR(50),
+  Telefon VARCHAR(50), Telefax VARCHAR(50), EMail VARCHAR(255), URL VARCHAR(255), Anpassungsnummer VARCHAR(50)
 );
 INSERT IGNORE INTO firmaemis (Nummer) VALUES (1);
 CREATE TABLE IF NOT EXISTS license (ID INT PRIMARY KEY, value TEXT);
@@ -104,4 +110,33 @@ CREATE TABLE IF NOT EXISTS s_druckspooler (
   SubRep1SelectionFormula TEXT, SubRep2SelectionFormula TEXT, SubRep3SelectionFormula TEXT, SubRep4SelectionFormula TEXT,
   SubRep5SelectionFormula TEXT, OhneDB TINYINT(1) NOT NULL DEFAULT 0, QuerFormat TINYINT(1) NOT NULL DEFAULT 0,
   Direktdrucken TINYINT(1) NOT NULL DEFAULT 0
+);
+
+-- 049 altatecClass: settings kept in the database (getSVariable/SetSVariable), the log (WriteLineToDBLog,
+-- altatecWriteLine), the mail queue and documents (Make_SMTP_Eintrag, SaveAdressDokumentInDokument), attachments
+CREATE TABLE IF NOT EXISTS s_variablen (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Name VARCHAR(255), Wert TEXT, WertM MEDIUMTEXT, StandardWert TEXT,
+  Beschreibung TEXT, TStamp TIMESTAMP NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP,
+  ComputerKonf INT NOT NULL DEFAULT 0, Computername VARCHAR(255) NOT NULL DEFAULT '', KEY (Name)
+);
+CREATE TABLE IF NOT EXISTS s_mail_log (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Betreff VARCHAR(255), Messages TEXT, Computer VARCHAR(255), Uhrzeit DATETIME,
+  `User` VARCHAR(50), App VARCHAR(255), Modul VARCHAR(255), KorrNummer BIGINT, KannDurchReOrgGeloeschtJN TINYINT NOT NULL DEFAULT 0
+);
+CREATE TABLE IF NOT EXISTS korrespondenz (
+  Nummer BIGINT PRIMARY KEY, ALTATECNummer BIGINT, ASPNr BIGINT, ASP VARCHAR(255), KZ VARCHAR(10), `STATUS` VARCHAR(50),
+  ePfad VARCHAR(255), Betreff VARCHAR(255), Bemerkungen TEXT, eText MEDIUMTEXT, eHTMLText MEDIUMTEXT, eFrom VARCHAR(255),
+  eReturnPath VARCHAR(255), eTo TEXT, eCc TEXT, eBCc TEXT, AttachmentFiles TEXT, EMAIL_HTML_JN TINYINT NOT NULL DEFAULT 0,
+  EMAIL_SHTML_JN TINYINT NOT NULL DEFAULT 0, Ue49 TINYINT NOT NULL DEFAULT 0, Profilname VARCHAR(255), Importance VARCHAR(10),
+  HohePrio INT NOT NULL DEFAULT 0, Anwender VARCHAR(50), SMTP_USER VARCHAR(255), SMTP_PWD VARCHAR(255), SMTP_SERVER VARCHAR(255),
+  Computer VARCHAR(255), WordPfad_TelefaxNummer VARCHAR(255), SicherheitsStufe INT, Uhrzeit DATETIME, DATUM_Erstelle DATETIME,
+  DATUM_Senden DATETIME, SendeFehler INT NOT NULL DEFAULT 0
+);
+CREATE TABLE IF NOT EXISTS dateianhang (
+  Nummer BIGINT PRIMARY KEY, DSNummer BIGINT, Datei VARCHAR(255), DateiPfad VARCHAR(500), Sicherheitsstufe INT,
+  Betreff VARCHAR(255), Anwender VARCHAR(50), WAS VARCHAR(50)
+);
+CREATE TABLE IF NOT EXISTS s_vornamen (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Vorname VARCHAR(100), W_M VARCHAR(1),
+  TStamp TIMESTAMP NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP
 );

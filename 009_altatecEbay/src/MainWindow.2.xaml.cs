@@ -86,8 +86,18 @@ namespace altatec.Ebay
 
                 // Core.Init runs after parsing so it receives the fully populated option set;
                 // EbayCore.Init then runs with the mode and values already set.
+                // Logging is set up first so the start and done entries around EbayCore.Init are
+                // recorded (the lines of MainWindow.xaml.cs, which stays out of the build).
+                altatec.LogDesktop.Init();
+
+                LogDesktop.Debug("EbayManager> start");
                 Core.Init(o);
+                // The eBay settings are read through altatec.Settings.Config.FromDatabase, which
+                // uses the client's current database.
+                altatecClient.Init(o);
                 EbayCore.Init();
+
+                LogDesktop.Debug("EbayManager> done");
             }
             catch (Exception e)
             {

@@ -50,8 +50,8 @@ namespace altatecServerSRV.net
         [DebuggerStepThrough()]
         private void InitializeComponent()
         {
-            ServiceController1 = new ServiceController();
-            ServiceName = "altatecServerService";
+            ServiceController1 = new ServiceController("altatecServerSRV.net");
+            ServiceName = "altatecServerSRV.net";
         }
 
         internal virtual System.ServiceProcess.ServiceController ServiceController1

@@ -224,9 +224,9 @@ namespace altatecSMTPMailerSRV.net
 		private void InitializeComponent()
 		{
 			this.EventLog1 = new EventLog();
-			this.ServiceController1 = new ServiceController();
+			this.ServiceController1 = new ServiceController("altatecSMTPMailServiceSerie");
 			((ISupportInitialize)this.EventLog1).BeginInit();
-			this.ServiceName = "altatecSMTPMailService";
+			this.ServiceName = "altatecSMTPMailServiceSerie";
 			((ISupportInitialize)this.EventLog1).EndInit();
 		}
 

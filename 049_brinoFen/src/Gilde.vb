@@ -2242,11 +2242,11 @@ Public Class Gilde
 
             Dim dBestandsDifferenz As Double = dBestandNach - dBestandVor
 
-            Dim sArtBez As String = brinoFen.getArtikelbezeichnung(iArtNo, "", True, True, False)
+            Dim sArtBez As String = altatecClass.getArtikelbezeichnung(iArtNo, "", True, True, False)
 
-            Dim sArtNr As String = brinoFen.getArtikelNummerKunde(iArtNo)
+            Dim sArtNr As String = altatecClass.getArtikelNummerKunde(iArtNo)
 
-            sErg = brinoFen.SQLExecute("INSERT INTO s_gilde_differenzliste (`iArtikelnummer`, `Artikelnummer`, `Artikelbezeichung`, `BestandVor`, `BestandNach`, `Differenz`, `Lagernummer`, `Lagerbezeichnung`, `Angelegt_Am`) VALUES (" &
+            sErg = altatecClass.SQLExecute("INSERT INTO s_gilde_differenzliste (`iArtikelnummer`, `Artikelnummer`, `Artikelbezeichung`, `BestandVor`, `BestandNach`, `Differenz`, `Lagernummer`, `Lagerbezeichnung`, `Angelegt_Am`) VALUES (" &
                                       iArtNo & ", '" & getSQLConvert(sArtNr) & "', '" & getSQLConvert(sArtBez) & "', " & getSQL_DBL_Convert(dBestandVor) & ", " & getSQL_DBL_Convert(dBestandNach) & ", " &
                                          getSQL_DBL_Convert(dBestandsDifferenz) & ", " & "0, " & "'" & getSQLConvert(Gilde_Gilde_reserviert) & "', " & "'" & Format(Date.Now, "yyyy-MM-dd HH:mm:ss") & "'" & ");", "", False)
 

@@ -145,7 +145,7 @@ Partial Public Class altatecClass
 
     ''' <summary>The user's folder below gWAVPfad (created when missing), with trailing "\".</summary>
     Public Shared Function getUserHome(ByVal sUser As String) As String
-        Dim sPfad As String = MitBackslash(IO.Path.Combine(If(gWAVPfad <> "", gWAVPfad, gLocalUserPath), "User", If(sUser, "")))
+        Dim sPfad As String = MitBackslash(System.IO.Path.Combine(If(gWAVPfad <> "", gWAVPfad, gLocalUserPath), "User", If(sUser, "")))
         DirExists(sPfad, True)
         Return sPfad
     End Function
@@ -315,7 +315,7 @@ Partial Public Class altatecClass
 
     ''' <summary>Printer (and copies in sKopien) the report is assigned to in s_druckerzuordnung.</summary>
     Public Shared Function getDruckerAusDruckerzuordnung(ByVal sRPTDatei As String, ByRef sKopien As String) As String
-        Dim r = ErsteZeile("SELECT Drucker, Kopien FROM s_druckerzuordnung WHERE Report='" & Esc(IO.Path.GetFileName(sRPTDatei)) & "' AND (Computer='" & Esc(Computer) & "' OR Computer='') ORDER BY Computer DESC LIMIT 1;")
+        Dim r = ErsteZeile("SELECT Drucker, Kopien FROM s_druckerzuordnung WHERE Report='" & Esc(System.IO.Path.GetFileName(sRPTDatei)) & "' AND (Computer='" & Esc(Computer) & "' OR Computer='') ORDER BY Computer DESC LIMIT 1;")
         If r Is Nothing Then sKopien = "" : Return ""
         sKopien = NullConverter3(r("Kopien"))
         Return NullConverter3(r("Drucker"))
@@ -325,13 +325,14 @@ Partial Public Class altatecClass
 
 #Region "Correspondence"
 
-    ''' <summary>Stores the attachment list ("|"-separated names in sPfad) of a correspondence row in dateianhang.</summary>
+    ''' <summary>Lists the attachments ("|"-separated names, files in sPfad) of a correspondence row in dateianhang (WAS 'Korrespondenz').</summary>
     Public Shared Sub KorrAttachments(ByVal sKorrNummer As String, ByVal sAttachments As String, ByVal sPfad As String, ByVal sZusatz As String)
         For Each sDatei In If(sAttachments, "").Split({"|"c, ";"c}, StringSplitOptions.RemoveEmptyEntries)
             Dim lNr = getZählerID("dateianhang", "")
-            SQLExecute(MakeInsertString("dateianhang", "L" & C & "Nummer" & C & lNr, "L" & C & "KorrNummer" & C & sKorrNummer,
-                                        "T" & C & "Dateiname" & C & IO.Path.GetFileName(sDatei.Trim),
-                                        "T" & C & "Pfad" & C & IO.Path.Combine(If(sPfad, ""), IO.Path.GetFileName(sDatei.Trim))), "", False)
+            SQLExecute(MakeInsertString("dateianhang", "L" & C & "Nummer" & C & lNr, "L" & C & "DSNummer" & C & sKorrNummer,
+                                        "T" & C & "Datei" & C & System.IO.Path.GetFileName(sDatei.Trim),
+                                        "T" & C & "DateiPfad" & C & System.IO.Path.Combine(If(sPfad, ""), System.IO.Path.GetFileName(sDatei.Trim)),
+                                        "T" & C & "Anwender" & C & Username, "T" & C & "WAS" & C & "Korrespondenz"), "", False)
         Next
     End Sub
 

@@ -92,6 +92,7 @@ Partial Public Class altatecClass
     ' Licensed modules: nothing in the code base sets them, so they stay off.
     Public Shared gZeiterfassungJN As Boolean = False
     Public Shared gServiceverwaltungJN As Boolean = False
+    ''' <summary>User right s_user.AuftragViewJN (set by the permission module 010), loaded by DatenLaden.</summary>
     Public Shared gAuftragViewJN As Boolean = False
 
     Public Enum e_altatec_return_type
@@ -204,7 +205,7 @@ Partial Public Class altatecClass
                 gUserMobil = Feld(r, "Mobil")
                 gUserZeichen = Feld(r, "Zeichen")
                 gUserUnterschriftD = Feld(r, "Unterschrift")
-                gUserUnterschriftE = Feld(r, "UnterschriftE")
+                gUserUnterschriftE = Feld(r, "UnterschriftEnglisch")
                 gUserSMSUsername = Feld(r, "SMSUsername")
                 gUserSMSKennwort = Entschlüsseln(Feld(r, "SMSKennwort"), 1)
                 gSicherheitsStufe = If(Feld(r, "SicherheitsStufe") = "", "0", Feld(r, "SicherheitsStufe"))
@@ -215,6 +216,7 @@ Partial Public Class altatecClass
                 gWEBAbfragePWD = Entschlüsseln(Feld(r, "WEBAbfragePWD"), 1)
                 gVPNConnection = Feld(r, "VPNConnection")
                 gRDC = Feld(r, "RDC")
+                gAuftragViewJN = Val(Feld(r, "AuftragViewJN")) <> 0
             End If
             dt = getDataTable("SELECT * FROM firmaemis WHERE Nummer=1;", sErr, "")
             If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then

@@ -75,7 +75,7 @@ namespace priteVel.net
         private void InitializeComponent()
         {
             this.EventLog1 = new System.Diagnostics.EventLog();
-            this.ServiceController1 = new System.ServiceProcess.ServiceController();
+            this.ServiceController1 = new System.ServiceProcess.ServiceController("altatecPOP3ReaderService");
             ((System.ComponentModel.ISupportInitialize)this.EventLog1).BeginInit();
             // 
             // altatecPOP3ReaderService

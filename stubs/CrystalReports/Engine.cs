@@ -111,6 +111,7 @@ namespace CrystalDecisions.CrystalReports.Engine
         public TableLogOnInfo LogOnInfo { get; private set; } = new TableLogOnInfo();
         public DatabaseFieldDefinitions Fields { get; } = new DatabaseFieldDefinitions();
         public void ApplyLogOnInfo(TableLogOnInfo logOnInfo) => LogOnInfo = logOnInfo;
+        public void Dispose() { }
     }
 
     public class Tables : NamedCollection<Table> { internal Tables() : base(t => t.Name) { } }

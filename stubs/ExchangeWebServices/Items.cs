@@ -101,10 +101,13 @@ namespace Microsoft.Exchange.WebServices.Data
     public enum EmailAddressKey { EmailAddress1, EmailAddress2, EmailAddress3 }
     public enum PhoneNumberKey { AssistantPhone, BusinessFax, BusinessPhone, BusinessPhone2, Callback, CarPhone, CompanyMainPhone, HomeFax, HomePhone, HomePhone2, Isdn, MobilePhone, OtherFax, OtherTelephone, Pager, PrimaryPhone, RadioPhone, Telex, TtyTddPhone }
     public enum PhysicalAddressKey { Business, Home, Other }
+    public enum ImAddressKey { ImAddress1, ImAddress2, ImAddress3 }
+    public enum FileAsMapping { None, Surname, SurnameCommaGivenName, GivenNameSpaceSurname, Company, SurnameCommaGivenNameCompany, CompanySurnameGivenName }
 
     public sealed class EmailAddressDictionary : DictionaryProperty<EmailAddressKey, EmailAddress> { }
     public sealed class PhoneNumberDictionary : DictionaryProperty<PhoneNumberKey, string> { }
     public sealed class PhysicalAddressDictionary : DictionaryProperty<PhysicalAddressKey, PhysicalAddressEntry> { }
+    public sealed class ImAddressDictionary : DictionaryProperty<ImAddressKey, string> { }
 
     public sealed class PhysicalAddressEntry
     {
@@ -214,6 +217,8 @@ namespace Microsoft.Exchange.WebServices.Data
             }
         }
 
+        public void Update(ConflictResolutionMode conflictResolutionMode, bool suppressReadReceipts) => Update(conflictResolutionMode);
+
         public void Delete(DeleteMode deleteMode)
         {
             lock (Store.Sync)
@@ -296,6 +301,8 @@ namespace Microsoft.Exchange.WebServices.Data
         public string Location { get; set; }
         public bool IsAllDayEvent { get; set; }
         public string ICalUid { get; private set; }
+        public TimeZoneInfo StartTimeZone { get; set; } = TimeZoneInfo.Local;
+        public TimeZoneInfo EndTimeZone { get; set; } = TimeZoneInfo.Local;
         internal override WellKnownFolderName DefaultFolder => WellKnownFolderName.Calendar;
 
         public void Save(FolderId destinationFolderId, SendInvitationsMode sendInvitationsMode) => Save(destinationFolderId);
@@ -325,6 +332,8 @@ namespace Microsoft.Exchange.WebServices.Data
         public EmailAddressDictionary EmailAddresses { get; } = new EmailAddressDictionary();
         public PhoneNumberDictionary PhoneNumbers { get; } = new PhoneNumberDictionary();
         public PhysicalAddressDictionary PhysicalAddresses { get; } = new PhysicalAddressDictionary();
+        public ImAddressDictionary ImAddresses { get; } = new ImAddressDictionary();
+        public FileAsMapping FileAsMapping { get; set; }
         public bool HasPicture => Attachments.OfType<FileAttachment>().Any(a => a.IsContactPhoto);
         internal override WellKnownFolderName DefaultFolder => WellKnownFolderName.Contacts;
     }

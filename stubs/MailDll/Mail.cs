@@ -19,6 +19,12 @@ namespace Limilabs.Mail
         string Subject { get; }
         string Text { get; }
         string Html { get; }
+        /// <summary>The message has a plain-text body.</summary>
+        bool IsText { get; }
+        /// <summary>The message has an HTML body.</summary>
+        bool IsHtml { get; }
+        /// <summary>The address of the Return-Path header, Nothing without one.</summary>
+        string ReturnPath { get; }
         DateTime? Date { get; }
         IList<MailBox> From { get; }
         IList<MailAddress> To { get; }
@@ -31,6 +37,12 @@ namespace Limilabs.Mail
         IList<MimeData> Visuals { get; }
         MimeDocument Document { get; }
         GenericPriority GetGenericPriority();
+        /// <summary>The text of the HTML body (tags removed, entities decoded).</summary>
+        string GetTextFromHtml();
+        /// <summary>The HTML body, or the text body made into HTML.</summary>
+        string GetBodyAsHtml();
+        /// <summary>Where a read receipt is asked to go (Disposition-Notification-To).</summary>
+        IList<MailBox> GetReadReceiptAddresses();
     }
 
     internal sealed class MailMessage : IMail
@@ -41,6 +53,24 @@ namespace Limilabs.Mail
         public string Subject => Message.Subject ?? "";
         public string Text => Message.TextBody ?? "";
         public string Html => Message.HtmlBody ?? "";
+        public bool IsText => Message.TextBody != null;
+        public bool IsHtml => Message.HtmlBody != null;
+        public string ReturnPath
+        {
+            get
+            {
+                string v = Message.Headers[HeaderId.ReturnPath];
+                return string.IsNullOrWhiteSpace(v) ? null : v.Trim().TrimStart('<').TrimEnd('>');
+            }
+        }
+        public string GetTextFromHtml() => HtmlText.ToText(Message.HtmlBody);
+        public string GetBodyAsHtml() => Message.HtmlBody ?? "<html><body>" + WebUtility.HtmlEncode(Message.TextBody ?? "").Replace("\r\n", "<br>").Replace("\n", "<br>") + "</body></html>";
+        public IList<MailBox> GetReadReceiptAddresses()
+        {
+            string v = Message.Headers[HeaderId.DispositionNotificationTo];
+            return string.IsNullOrWhiteSpace(v) || !InternetAddressList.TryParse(v, out InternetAddressList list)
+                ? new List<MailBox>() : list.Mailboxes.Select(m => (MailBox)MailAddress.FromMime(m)).ToList();
+        }
         public DateTime? Date => Message.Headers.Contains(HeaderId.Date) ? Message.Date.LocalDateTime : (DateTime?)null;
         public IList<MailBox> From => Message.From.Mailboxes.Select(m => (MailBox)MailAddress.FromMime(m)).ToList();
         public IList<MailAddress> To => Convert(Message.To);
@@ -64,6 +94,17 @@ namespace Limilabs.Mail
             Message.BodyParts.Where(p => !p.IsAttachment && !(p is TextPart) && !string.IsNullOrEmpty(p.ContentId));
 
         private static IList<MailAddress> Convert(InternetAddressList list) => list.Select(MailAddress.FromMime).ToList();
+    }
+
+    internal static class HtmlText
+    {
+        /// <summary>Text of HTML: no tags, scripts or styles; line breaks for br and block ends; entities decoded.</summary>
+        internal static string ToText(string html)
+        {
+            string s = Regex.Replace(html ?? "", @"<(script|style|head)[^>]*>.*?</\1>", "", RegexOptions.IgnoreCase | RegexOptions.Singleline);
+            s = Regex.Replace(s, @"<(br|/p|/div|/tr|/li|/h\d)[^>]*>", "\r\n", RegexOptions.IgnoreCase);
+            return WebUtility.HtmlDecode(Regex.Replace(s, "<[^>]*>", "")).Trim();
+        }
     }
 
     public class MailBuilder
@@ -110,7 +151,7 @@ namespace Limilabs.Mail
             if (readReceipt && m.From.Count > 0) m.Headers.Add(HeaderId.DispositionNotificationTo, m.From.ToString());
             var body = new BodyBuilder { HtmlBody = string.IsNullOrEmpty(Html) ? null : Html, TextBody = Text };
             if (string.IsNullOrEmpty(Text) && CreatePlainTextAutomatically && body.HtmlBody != null)
-                body.TextBody = WebUtility.HtmlDecode(Regex.Replace(Regex.Replace(Html, @"<(br|/p|/div|/tr)[^>]*>", "\r\n", RegexOptions.IgnoreCase), "<[^>]*>", ""));
+                body.TextBody = HtmlText.ToText(Html);
             foreach (MimeEntity part in attachments) body.Attachments.Add(part);
             m.Body = body.ToMessageBody();
             return new MailMessage(m);

@@ -26,6 +26,7 @@ namespace mshtml
         object height { get; set; }
         object width { get; set; }
         object cssText { get; set; }
+        object font { get; set; }
     }
 
     public interface IHTMLCurrentStyle
@@ -54,6 +55,9 @@ namespace mshtml
         object getAttribute(string strAttributeName, int lFlags = 0);
         void setAttribute(string strAttributeName, object AttributeValue, int lFlags = 1);
         void click();
+        IHTMLTxtRange createTextRange();
+        object appendChild(object newChild);
+        object insertRow(int index = -1);
     }
 
     public interface IHTMLElement2 : IHTMLElement
@@ -67,14 +71,14 @@ namespace mshtml
         object item(object name = null, object index = null);
     }
 
-    public interface IHTMLBodyElement : IHTMLElement { IHTMLTxtRange createTextRange(); }
+    public interface IHTMLBodyElement : IHTMLElement { }
     public interface IHTMLSpanElement : IHTMLElement { }
     public interface IHTMLImgElement : IHTMLElement { string src { get; set; } string alt { get; set; } string align { get; set; } object border { get; set; } int width { get; set; } int height { get; set; } }
     public interface IHTMLHRElement : IHTMLElement { object size { get; set; } object width { get; set; } string color { get; set; } bool noShade { get; set; } }
     public interface IHTMLLinkElement : IHTMLElement { string href { get; set; } }
     public interface IHTMLIFrameElement2 : IHTMLElement { object height { get; set; } object width { get; set; } }
     public interface IHTMLTableRow : IHTMLElement { IHTMLElementCollection cells { get; } object insertCell(int index = -1); }
-    public interface IHTMLTableSection : IHTMLElement { IHTMLElementCollection rows { get; } object insertRow(int index = -1); }
+    public interface IHTMLTableSection : IHTMLElement { IHTMLElementCollection rows { get; } }
     public interface IHTMLTable : IHTMLTableSection { object createTHead(); object border { get; set; } object width { get; set; } object cellPadding { get; set; } object cellSpacing { get; set; } }
 
     public interface IHTMLTxtRange
@@ -86,6 +90,7 @@ namespace mshtml
         void select();
         void moveToElementText(IHTMLElement element);
         void collapse(bool Start = true);
+        int move(string Unit, int Count = 1);
     }
 
     public interface IHTMLControlRange
@@ -189,6 +194,14 @@ namespace mshtml
         public IHTMLElementCollection rows => new HTMLElementCollection(children);
         public IHTMLElementCollection cells => new HTMLElementCollection(children);
         public object insertRow(int index = -1) => Insert("tr", index);
+        /// <summary>Adds a child element (its markup goes to the end of this element's markup).</summary>
+        public object appendChild(object newChild)
+        {
+            var child = (HTMLElementClass)newChild;
+            child.parentElement = this;
+            innerHTML += child.outerHTML;
+            return child;
+        }
         public object insertCell(int index = -1) => Insert("td", index);
         public object createTHead() => Insert("thead", 0);
 
@@ -231,6 +244,7 @@ namespace mshtml
         public object textDecoration { get => Get("text-decoration"); set => Set("text-decoration", value); }
         public object height { get => Get("height"); set => Set("height", value); }
         public object width { get => Get("width"); set => Set("width", value); }
+        public object font { get => Get("font"); set => Set("font", value); }
         public object cssText
         {
             get { var sb = new StringBuilder(); foreach (var kv in v) sb.Append(kv.Key).Append(": ").Append(kv.Value).Append("; "); return sb.ToString().Trim(); }

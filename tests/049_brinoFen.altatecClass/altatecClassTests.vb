@@ -1,0 +1,113 @@
+Imports brinoFen
+
+''' <summary>
+''' The jobs of brinoFen.altatecClass on this machine's MariaDB and the user's VB settings:
+''' start-up from the settings, settings kept in the database and in the registry, a counted
+''' insert and its query, the stored-password encoding, error texts and the start key.
+''' Every row and key carries the process id, so parallel runs do not meet.
+''' </summary>
+Public Class AltatecClassTests
+
+    Private Shared ReadOnly Tag As String = "actest" & Process.GetCurrentProcess().Id
+
+    Public Sub New()
+        ' The programs run with German settings: "2,5" is a number with a decimal comma.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        If altatecClass.DB_ConnString = "" Then altatecClass.InitAltatec(True)
+    End Sub
+
+    <Fact>
+    Public Sub InitAltatec_BuildsBothConnectionStringsFromTheSettings()
+        altatecClass.InitAltatec(True)
+        Assert.Equal(altatecClass.getREG("ODBCSERVER", "?"), altatecClass.DB_Server)
+        Assert.Equal(altatecClass.getREG("ODBCDBName", "?"), altatecClass.DB_Datenbank)
+        Assert.Contains("database=" & altatecClass.DB_Datenbank, altatecClass.DB_ConnString)
+        Assert.Contains("UID=" & altatecClass.DB_User, altatecClass.mySQL_ConnString)
+        Assert.Equal("", altatecClass.CheckDBVerbindung())
+    End Sub
+
+    <Fact>
+    Public Sub SVariable_MissingSettingIsCreatedWithDefault_ThenWrittenAndRead()
+        Dim sName = Tag & "_setting"
+        Assert.Equal("vorgabe", altatecClass.getSVariable(sName, "Testeinstellung", "vorgabe", altatecClass.e_altatec_return_type.rt_string, False, False, "", False))
+        Dim sErr As String = ""
+        Dim dt = altatecClass.getDataTable("SELECT Wert, StandardWert, Beschreibung FROM s_variablen WHERE Name='" & sName & "';", sErr, "")
+        Assert.Equal("", sErr)
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal("Testeinstellung", dt(0, "Beschreibung"))
+
+        Assert.Equal("", altatecClass.SetSVariable(sName, "neu", "", "", False, "", False))
+        Assert.Equal("neu", altatecClass.getSVariable(sName, "Testeinstellung", "vorgabe", altatecClass.e_altatec_return_type.rt_string, False, False, "", False))
+        ' per user: a value of its own, the plain one stays
+        altatecClass.SetSVariable(sName, "nur fuer mich", "", "", True, "tester", False)
+        Assert.Equal("nur fuer mich", altatecClass.getSVariable(sName, "", "", altatecClass.e_altatec_return_type.rt_string, False, True, "tester", False))
+        Assert.Equal("neu", altatecClass.getSVariable(sName, "", "", altatecClass.e_altatec_return_type.rt_string, False, False, "", False))
+        altatecClass.SQLExecute("DELETE FROM s_variablen WHERE Name='" & sName & "';", "", False)
+    End Sub
+
+    <Fact>
+    Public Sub RegistrySetting_WrittenAndRead()
+        Dim sKey = Tag & "_reg"
+        Assert.Equal("fehlt", altatecClass.getREG(sKey, "fehlt"))
+        altatecClass.WriteReg(sKey, "gesetzt")
+        Assert.Equal("gesetzt", altatecClass.getREG(sKey, "fehlt"))
+        DeleteSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", sKey)
+    End Sub
+
+    <Fact>
+    Public Sub CountedInsertThroughSQLManager_IsReadBack()
+        Dim lNr1 = Database.Helpers.ZaehlerID("gruppen")
+        Dim lNr2 = Database.Helpers.ZaehlerID("gruppen")
+        Assert.True(lNr1 > 0)
+        Assert.True(lNr2 > lNr1)
+
+        Dim m As New SQLManager
+        m.AddT(SQLDataType.Number, "Nummer", CStr(lNr2))
+        m.AddT(SQLDataType.Text, "Gruppe", Tag)
+        m.AddT(SQLDataType.Text, "Gruppenname", "O'Brien")
+        m.AddT(SQLDataType.Double, "Gewicht", "2,5")
+        m.AddT(SQLDataType.DateTime, "Datum", "24.12.2026 18:30:00")
+        m.Insert("gruppen")
+
+        Dim sErr As String = ""
+        Dim dt = altatecClass.getDataTable("SELECT Nummer, Gruppenname, Gewicht, Datum FROM gruppen WHERE Gruppe='" & Tag & "';", sErr, "")
+        Assert.Equal("", sErr)
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal(lNr2, CLng(dt(0, "Nummer")))
+        Assert.Equal("O'Brien", dt(0, "Gruppenname"))
+        Assert.Equal(2.5, CDbl(dt(0, "Gewicht")))
+        Assert.Equal(New Date(2026, 12, 24, 18, 30, 0), CDate(dt(0, "Datum")))
+        Assert.True(altatecClass.DatensaetzeExistsJN("SELECT Nummer FROM gruppen WHERE Gruppe='" & Tag & "';"))
+        altatecClass.SQLExecute("DELETE FROM gruppen WHERE Gruppe='" & Tag & "';", "", False)
+    End Sub
+
+    <Fact>
+    Public Sub PasswordEncoding_HasTheStoredFormatAndRoundTrips()
+        Assert.Equal("660", altatecClass.Verschlüsseln("A", 1))
+        Dim s = "Kennwort öäü 1!"
+        Assert.Equal(s, altatecClass.Entschlüsseln(altatecClass.Verschlüsseln(s, 1), 1))
+        Assert.Equal(s, altatecClass.Entschlüsseln(altatecClass.Verschlüsseln(s, 7), 7))
+        Assert.NotEqual(s, altatecClass.Entschlüsseln(altatecClass.Verschlüsseln(s, 1), 2))
+    End Sub
+
+    <Fact>
+    Public Sub FailingStatements_GiveTheErrorText()
+        Dim sTab = Tag & "_fehlt"
+        Assert.Contains(sTab, altatecClass.SQLExecute("DELETE FROM " & sTab & ";", "", False))
+        Dim sErr As String = ""
+        Dim dt = altatecClass.getDataTable("SELECT * FROM " & sTab & ";", sErr, "")
+        Assert.Contains(sTab, sErr)
+        Assert.Equal(0, dt.Rows.Count)
+        Assert.Equal("", altatecClass.SQLExecute("UPDATE gruppen SET Gruppe=Gruppe WHERE 1=0;", "", False))
+    End Sub
+
+    <Fact>
+    Public Sub StartKey_OnlyAFreshKeyFromGetStartKeyPasses()
+        Assert.False(altatecClass.CheckSartKeyOK("", False))
+        Assert.False(altatecClass.CheckSartKeyOK("DRUCK 123456789", False))
+        Dim sKey = altatecClass.GetStartKey(False)
+        Assert.True(altatecClass.CheckSartKeyOK("DRUCK " & sKey, False))
+        Assert.False(altatecClass.CheckSartKeyOK("DRUCK " & sKey.Substring(3), False))
+    End Sub
+
+End Class
