@@ -34,7 +34,7 @@ Partial Public Class altatecClass
         Catch ex As Exception
             Dim sErr As String = ex.Message
             If gConsoleJN Then Console.WriteLine("SQLExecute | " & sErr & vbCrLf & sSQL)
-            If bMeldung Then MsgBox2(sErr & vbNewLine & vbNewLine & sSQL, MessageBoxButton.OK, "SQLExecute", MessageBoxImage.Error, MessageBoxOptions.None)
+            If bMeldung Then Meldung(sErr & vbNewLine & vbNewLine & sSQL, "SQLExecute", True)
             Return sErr
         End Try
     End Function

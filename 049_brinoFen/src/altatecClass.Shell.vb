@@ -39,7 +39,7 @@ Partial Public Class altatecClass
             Next
         End If
         If bMeldung Then
-            MsgBox2("Dieses Programm kann nur aus altatec heraus gestartet werden!", MessageBoxButton.OK, "altatec", MessageBoxImage.Stop, MessageBoxOptions.None)
+            Meldung("Dieses Programm kann nur aus altatec heraus gestartet werden!", "altatec", True)
         End If
         Return False
     End Function
@@ -171,7 +171,7 @@ Partial Public Class altatecClass
                                          Optional ByVal bMaximiert As Boolean = False, Optional ByVal bFehlermeldung As Boolean = True, Optional ByVal sRecht As String = "",
                                          Optional ByVal bEineInstanz As Boolean = False, Optional ByVal bImmerNeueInstanz As Boolean = False) As Integer
         If sRecht <> "" AndAlso Not HatRecht(sRecht) Then
-            MsgBox2("Sie haben keine Berechtigung für '" & If(sTitel <> "", sTitel, sModul) & "'!", MessageBoxButton.OK, "altatec", MessageBoxImage.Stop, MessageBoxOptions.None)
+            Meldung("Sie haben keine Berechtigung für '" & If(sTitel <> "", sTitel, sModul) & "'!", "altatec", True)
             Return 0
         End If
         Dim sName As String = sModul.Trim

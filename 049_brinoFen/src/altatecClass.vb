@@ -359,7 +359,7 @@ Partial Public Class altatecClass
         If gConsoleJN Then Console.WriteLine(sText)
         LogDatei("Fehler " & sText)
         WriteLineToDBLog(sText, "0", "Fehler", sModul, sQuelle)
-        If bMeldung Then MsgBox2(sText, MessageBoxButton.OK, "Fehler", MessageBoxImage.Error, MessageBoxOptions.None)
+        If bMeldung Then Meldung(sText, "Fehler", True)
     End Sub
 
     ''' <summary>Writes a line (Betreff = sArt) to s_mail_log and the log file.</summary>
@@ -418,7 +418,7 @@ Partial Public Class altatecClass
         If bDBLog AndAlso Not (sFarbe.ToLower = "" OrElse sFarbe.ToLower.Contains("gr")) Then
             WriteLineToDBLog(sText, sKorrNummer, If(sBetreff <> "", sBetreff, If(sFarbe.ToLower.Contains("rot"), "Fehler", "Nachricht")), sModul, sApp)
         End If
-        If bMsgBox Then MsgBox2(sText, MessageBoxButton.OK, sModul, MessageBoxImage.Information, MessageBoxOptions.None)
+        If bMsgBox Then Meldung(sText, sModul, False)
     End Sub
 
     Private Shared Function Farbe(ByVal s As String) As ConsoleColor
@@ -439,6 +439,24 @@ Partial Public Class altatecClass
             Case Else : Return ConsoleColor.Gray
         End Select
     End Function
+
+    ''' <summary>
+    ''' A message of altatecClass itself: in console/service mode or without WPF (Mono) on the
+    ''' console, else through MsgBox2. Kept apart from MsgBox2 so that methods that may show a
+    ''' message still run where the WPF assemblies are missing.
+    ''' </summary>
+    Private Shared Sub Meldung(ByVal sText As String, ByVal sTitel As String, ByVal bFehler As Boolean)
+        If gConsoleJN OrElse Not Environment.UserInteractive OrElse
+           Type.GetType("System.Windows.MessageBox, PresentationFramework, Version=4.0.0.0, Culture=neutral, PublicKeyToken=31bf3856ad364e35") Is Nothing Then
+            Console.WriteLine(sTitel & ": " & sText)
+            Return
+        End If
+        MeldungFenster(sText, sTitel, bFehler)
+    End Sub
+
+    Private Shared Sub MeldungFenster(ByVal sText As String, ByVal sTitel As String, ByVal bFehler As Boolean)
+        MsgBox2(sText, MessageBoxButton.OK, sTitel, If(bFehler, MessageBoxImage.Error, MessageBoxImage.Information), MessageBoxOptions.None)
+    End Sub
 
     ''' <summary>
     ''' MessageBox of the altatec programs. In console/service mode the text goes to the console

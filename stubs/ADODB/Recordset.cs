@@ -109,6 +109,7 @@ namespace ADODB
 
         public void AddNew()
         {
+            Updatable();
             Flush();
             var values = Enumerable.Repeat((object)DBNull.Value, Columns.Count).ToArray();
             Rows.Add(new Row { Values = values, Original = (object[])values.Clone(), IsNew = true });
@@ -154,6 +155,7 @@ namespace ADODB
 
         internal void Set(int i, object value)
         {
+            Updatable();
             Row r = Current();
             Type t = Columns[i].Type;
             if (value == null) value = DBNull.Value;
@@ -167,6 +169,13 @@ namespace ADODB
             r.Changed.Add(i);
         }
 
+        private void Updatable()
+        {
+            if (State != ObjectStateEnum.adStateOpen) throw new InvalidOperationException("Operation is not allowed when the object is closed.");
+            if (lockType == LockTypeEnum.adLockReadOnly || lockType == LockTypeEnum.adLockUnspecified)
+                throw new InvalidOperationException("Current Recordset does not support updating. This may be a limitation of the provider, or of the selected locktype.");
+        }
+
         /// <summary>Writes a pending row at once unless the recordset works in batch mode.</summary>
         private void Flush()
         {
@@ -177,8 +186,6 @@ namespace ADODB
         private void Write(Row r)
         {
             if (r.Changed.Count == 0) return;
-            if (lockType == LockTypeEnum.adLockReadOnly || lockType == LockTypeEnum.adLockUnspecified)
-                throw new InvalidOperationException("Current Recordset does not support updating. This may be a limitation of the provider, or of the selected locktype.");
             string table = Columns.Select(c => c.BaseTable).FirstOrDefault(t => !string.IsNullOrEmpty(t));
             if (table == null) throw new InvalidOperationException("Insufficient base table information for updating or refreshing.");
             var values = new List<object>();
@@ -193,8 +200,9 @@ namespace ADODB
             }
             else
             {
-                List<int> keys = Enumerable.Range(0, Columns.Count).Where(i => Columns[i].IsKey).ToList();
-                if (keys.Count == 0) keys = Enumerable.Range(0, Columns.Count).ToList();
+                List<int> mine = Enumerable.Range(0, Columns.Count).Where(i => string.Equals(Columns[i].BaseTable, table, StringComparison.OrdinalIgnoreCase)).ToList();
+                List<int> keys = mine.Where(i => Columns[i].IsKey).ToList();
+                if (keys.Count == 0) keys = mine;
                 sql.Append("UPDATE ").Append(con.Quote(table)).Append(" SET ")
                    .Append(string.Join(", ", changed.Select(i => con.Quote(Columns[i].BaseColumn) + " = ?"))).Append(" WHERE ")
                    .Append(string.Join(" AND ", keys.Select(i => con.Quote(Columns[i].BaseColumn) + (r.Original[i] is DBNull ? " IS NULL" : " = ?"))));

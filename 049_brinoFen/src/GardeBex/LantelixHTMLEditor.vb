@@ -12,11 +12,30 @@ Namespace GardeBex
         ''' </summary>
         Public Event LoadCompleted As LoadCompletedEventHandler
 
+        ''' <summary>
+        ''' Raised when the user may have changed the selection (mouse or key released in the editor).
+        ''' </summary>
+        Public Event SelectionChanged As EventHandler
+
+        ''' <summary>
+        ''' Raised when the user asks for the context menu (right mouse button released).
+        ''' </summary>
+        Public Event OnContextMenu As EventHandler
+
+        ''' <summary>
+        ''' The browser's Navigating, passed on so callers can cancel leaving the document.
+        ''' </summary>
+        Public Event Navigating As NavigatingCancelEventHandler
+
         Public Sub New()
             MyBase.New()
             Selection = New LantelixHTMLEditorControl.Selection(Me)
             Styling = New LantelixHTMLEditorControl.Styling(Selection)
             AddHandler WebBrowser.LoadCompleted, AddressOf Browser_LoadCompleted
+            AddHandler WebBrowser.Navigating, Sub(sender, e) RaiseEvent Navigating(Me, e)
+            AddHandler PreviewMouseLeftButtonUp, Sub() RaiseEvent SelectionChanged(Me, EventArgs.Empty)
+            AddHandler PreviewKeyUp, Sub() RaiseEvent SelectionChanged(Me, EventArgs.Empty)
+            AddHandler PreviewMouseRightButtonUp, Sub() RaiseEvent OnContextMenu(Me, EventArgs.Empty)
         End Sub
 
         Public Shadows Property Selection As LantelixHTMLEditorControl.Selection

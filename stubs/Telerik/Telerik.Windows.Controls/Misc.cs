@@ -79,8 +79,37 @@ namespace Telerik.Windows.Controls
         }
     }
 
-    /// <summary>A layer laid over the content beside it; it holds popups that other code adds to Children.</summary>
-    public class RadLayerContainer : Grid { }
+    /// <summary>A layer laid over the content beside it; it shows what is put into its Content.</summary>
+    public class RadLayerContainer : ContentControl { }
+
+    /// <summary>Lays its children out on an ellipse; the first child stands in front, the others shrink towards the back.</summary>
+    public class RadCarouselPanel : Panel
+    {
+        protected override Size MeasureOverride(Size availableSize)
+        {
+            foreach (UIElement child in InternalChildren) child.Measure(availableSize);
+            return new Size(double.IsInfinity(availableSize.Width) ? 0 : availableSize.Width, double.IsInfinity(availableSize.Height) ? 0 : availableSize.Height);
+        }
+
+        protected override Size ArrangeOverride(Size finalSize)
+        {
+            int count = InternalChildren.Count;
+            double rx = finalSize.Width / 3, ry = finalSize.Height / 6;
+            for (int i = 0; i < count; i++)
+            {
+                var child = InternalChildren[i];
+                double angle = 2 * System.Math.PI * i / System.Math.Max(1, count);
+                double depth = (System.Math.Cos(angle) + 1) / 2;
+                double scale = 0.4 + 0.6 * depth;
+                var size = new Size(child.DesiredSize.Width * scale, child.DesiredSize.Height * scale);
+                double x = finalSize.Width / 2 + rx * System.Math.Sin(angle) - size.Width / 2;
+                double y = finalSize.Height / 2 + ry * System.Math.Cos(angle) - size.Height / 2;
+                child.Arrange(new Rect(new Point(x, y), size));
+                SetZIndex(child, (int)(depth * 1000));
+            }
+            return finalSize;
+        }
+    }
 }
 
 namespace Telerik.Windows.Input.Touch
