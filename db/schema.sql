@@ -15,7 +15,10 @@ INSERT IGNORE INTO zaehlerid (Nummer) VALUES (1);
 CREATE TABLE IF NOT EXISTS gruppen (
   ID BIGINT AUTO_INCREMENT PRIMARY KEY, Nummer BIGINT,
   Gruppe VARCHAR(50), Name1 VARCHAR(255), Gruppennummer VARCHAR(50), Gruppennummer2 VARCHAR(50),
-  Gruppenname VARCHAR(255), Gewicht DOUBLE, Datum DATETIME, Datum2 DATETIME, Beschreibung TEXT
+  Gruppenname VARCHAR(255), Gewicht DOUBLE, Datum DATETIME, Datum2 DATETIME, Beschreibung TEXT,
+  -- 049 altatecClass: mail accounts (Gruppe 'POP3') for Make_SMTP_Eintrag, news (Gruppe 'News') of GetNewsContent
+  TEMP VARCHAR(255), SMTPUsername VARCHAR(255), SMTPKennwort VARCHAR(255), SMTPComputer VARCHAR(255), Emailname VARCHAR(255),
+  Homepage VARCHAR(500)
 );
 
 -- 053_cyveDor: accounting settings (FIBU_*) that eRegistry.GetReg reads from row Nummer=1
@@ -69,11 +72,17 @@ CREATE TABLE IF NOT EXISTS s_user (
   dFeld8 DOUBLE, Recht31 INT, Recht32 INT, Recht33 INT, Recht34 INT, Recht35 INT, Recht36 INT, Recht37 INT,
   Recht38 INT, Recht39 INT, Recht40 INT
 );
+-- (035's wiedervorlage.Getwiedervorlage reads the columns by position too: keep this order)
 CREATE TABLE IF NOT EXISTS wiedervorlage (
-  Nummer INT AUTO_INCREMENT PRIMARY KEY, von_mitarbeiter VARCHAR(50), an_mitarbeiter VARCHAR(50), Ue50 VARCHAR(10),
-  ALTATECNummer BIGINT, Kunden_Name_1 VARCHAR(255), ASP VARCHAR(255), `text` VARCHAR(255), TextM TEXT,
-  errinnern_am DATETIME, Projektnummer VARCHAR(50), Uhrzeit VARCHAR(10), erledigt TINYINT(1) NOT NULL DEFAULT 0,
-  ASPNummer INT, Datum DATETIME, FaelligBis DATETIME
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, von_mitarbeiter VARCHAR(50), an_mitarbeiter VARCHAR(50), Datum DATETIME,
+  Uhrzeit VARCHAR(10), `text` VARCHAR(255), erledigt TINYINT(1) NOT NULL DEFAULT 0, nichtmehr_erinnern INT,
+  ALTATECNummer BIGINT, Kunden_Name_1 VARCHAR(255), errinnern_am DATETIME, WAV VARCHAR(255), AuftragJN INT,
+  Auftragsnummer VARCHAR(50), AuftragsMandantennummer VARCHAR(50), Projektnummer VARCHAR(50), TextM TEXT,
+  ASP VARCHAR(255), Rueckmeldung INT, FaelligBis DATETIME, Ue48 BIGINT, Ue49 BIGINT, Ue50 VARCHAR(10),
+  GeändertAm DATETIME, TempZeit VARCHAR(50), TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP, AID VARCHAR(50),
+  ASPNummer INT, PROJEKTSteuerungNr BIGINT, GrpNr BIGINT, TypWV VARCHAR(50), TypAdr VARCHAR(50), Vermerk TEXT,
+  AktionsDokument VARCHAR(255), Erledigt_Von VARCHAR(50), dat_Gestartet DATETIME, dat_Erledigt_Am DATETIME,
+  iArtikelNr BIGINT, TypErledigt VARCHAR(50), Angebotsnummer BIGINT
 );
 CREATE TABLE IF NOT EXISTS terminplaner (
   Nummer INT AUTO_INCREMENT PRIMARY KEY, Datum DATE, Von VARCHAR(10), Bis VARCHAR(10), Anwender VARCHAR(50),
@@ -93,6 +102,11 @@ INSERT IGNORE INTO firmaemis (Nummer) VALUES (1);
 CREATE TABLE IF NOT EXISTS license (ID INT PRIMARY KEY, value TEXT);
 CREATE TABLE IF NOT EXISTS session (ID INT AUTO_INCREMENT PRIMARY KEY, eID INT, value VARCHAR(255));
 CREATE TABLE IF NOT EXISTS devices (ID INT AUTO_INCREMENT PRIMARY KEY, Name VARCHAR(255));
+-- 052 ClusterDatabase / 002_DatenbankbergreifendeWiedervorla: the cluster's databases (master = registry key Cluster)
+CREATE TABLE IF NOT EXISTS datenbanken (
+  db_configid INT AUTO_INCREMENT PRIMARY KEY, db_dsnname VARCHAR(32), db_emisname VARCHAR(32), db_host VARCHAR(32),
+  db_name VARCHAR(32), db_user VARCHAR(32), db_pass VARCHAR(255), db_port VARCHAR(5)
+);
 CREATE TABLE IF NOT EXISTS config (
   config_id INT AUTO_INCREMENT PRIMARY KEY, config_key VARCHAR(64) UNIQUE, config_value TEXT, config_default_value TEXT,
   config_type VARCHAR(32) NOT NULL DEFAULT 'general', config_comment TEXT
@@ -126,7 +140,7 @@ CREATE TABLE IF NOT EXISTS s_mail_log (
 CREATE TABLE IF NOT EXISTS korrespondenz (
   Nummer BIGINT PRIMARY KEY, ALTATECNummer BIGINT, ASPNr BIGINT, ASP VARCHAR(255), KZ VARCHAR(10), `STATUS` VARCHAR(50),
   ePfad VARCHAR(255), Betreff VARCHAR(255), Bemerkungen TEXT, eText MEDIUMTEXT, eHTMLText MEDIUMTEXT, eFrom VARCHAR(255),
-  eReturnPath VARCHAR(255), eTo TEXT, eCc TEXT, eBCc TEXT, AttachmentFiles TEXT, EMAIL_HTML_JN TINYINT NOT NULL DEFAULT 0,
+  eReturnPath VARCHAR(255), eTo TEXT, eCc TEXT, eBCc TEXT, AttachmentFiles TEXT, AttachDir VARCHAR(500), EMAIL_HTML_JN TINYINT NOT NULL DEFAULT 0,
   EMAIL_SHTML_JN TINYINT NOT NULL DEFAULT 0, Ue49 TINYINT NOT NULL DEFAULT 0, Profilname VARCHAR(255), Importance VARCHAR(10),
   HohePrio INT NOT NULL DEFAULT 0, Anwender VARCHAR(50), SMTP_USER VARCHAR(255), SMTP_PWD VARCHAR(255), SMTP_SERVER VARCHAR(255),
   Computer VARCHAR(255), WordPfad_TelefaxNummer VARCHAR(255), SicherheitsStufe INT, Uhrzeit DATETIME, DATUM_Erstelle DATETIME,

@@ -41,9 +41,9 @@ namespace altatec.scan
         {
             // The value is read but never used afterwards; the read still touches the user
             // settings before Global_TempDir is overwritten below.
-            var mngr = Settings.Default.Global_wmngr;
+            var mngr = Properties.Settings.Default.Global_wmngr;
             //TempDirektory basierend auf dem persönlichen Ordner
-            Settings.Default.Global_TempDir = Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\\altatec\\Temp\\";
+            Properties.Settings.Default.Global_TempDir = Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\\altatec\\Temp\\";
             //Notwendige Directorys erstellen
             if (!File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\\altatec\\Temp\\"))
                 Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.Personal) + "\\altatec\\Temp\\");
@@ -61,7 +61,7 @@ namespace altatec.scan
                 // default empty ID no device matches and Global_ScannerSelected stays null.
                 foreach (DeviceInfo deviceInfo in new DeviceManagerClass().DeviceInfos)
                 {
-                    if (deviceInfo.DeviceID == Settings.Default.Global_DeviceID)
+                    if (deviceInfo.DeviceID == Properties.Settings.Default.Global_DeviceID)
                     {
                         try
                         { StaticProperties.Global_ScannerSelected = deviceInfo.Connect(); }
@@ -114,8 +114,8 @@ namespace altatec.scan
         {
             // The device parameter is ignored; the ID is taken from Global_ScannerSelected, which
             // throws a NullReferenceException when no scanner is connected.
-            Settings.Default.Global_DeviceID = StaticProperties.Global_ScannerSelected.DeviceID;
-            Settings.Default.Save();
+            Properties.Settings.Default.Global_DeviceID = StaticProperties.Global_ScannerSelected.DeviceID;
+            Properties.Settings.Default.Save();
         }
 
         /// <summary>
@@ -195,7 +195,7 @@ namespace altatec.scan
         /// </summary>
         public static void ClearTempDir(string stringcontent)
         {
-            var DirPath = Settings.Default.Global_TempDir;
+            var DirPath = Properties.Settings.Default.Global_TempDir;
             foreach (string s in Directory.GetFiles(DirPath))
                 try
                 {

@@ -155,7 +155,7 @@ Partial Public Class altatecClass
             If s Is Nothing OrElse s.Trim = "" Then Continue For
             Dim t = s.Split(Chr(7))
             If t.Length < 2 Then Continue For
-            lFelder.Add("`" & t(1).Trim & "`")
+            lFelder.Add("`" & t(1).Trim.Trim("`"c) & "`")
             lWerte.Add(SQLWert(t))
         Next
         Return "INSERT INTO `" & sTabelle & "` (" & String.Join(", ", lFelder) & ") VALUES (" & String.Join(", ", lWerte) & ");"
@@ -168,7 +168,7 @@ Partial Public Class altatecClass
             If s Is Nothing OrElse s.Trim = "" Then Continue For
             Dim t = s.Split(Chr(7))
             If t.Length < 2 Then Continue For
-            lSet.Add("`" & t(1).Trim & "`=" & SQLWert(t))
+            lSet.Add("`" & t(1).Trim.Trim("`"c) & "`=" & SQLWert(t))
         Next
         Dim sID As String = If(sIDWert, "")
         If Not IsNumeric(sID) Then sID = "'" & MySqlHelper.EscapeString(sID) & "'"

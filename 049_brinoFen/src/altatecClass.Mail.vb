@@ -81,7 +81,7 @@ Partial Public Class altatecClass
                 "DZ" & C & "Uhrzeit" & C & dZeit.ToString("yyyy-MM-dd HH:mm:ss"),
                 "DZ" & C & "DATUM_Erstelle" & C & Now.AddSeconds(-1).ToString("yyyy-MM-dd HH:mm:ss")), "", False)
             If e <> "" Then
-                WriteLineToDBLog("Make_SMTP_Eintrag | " & e, "0", "Fehler", "Make_SMTP_Eintrag", "")
+                WriteLineToDBLog("Make_SMTP_Eintrag | " & e, "0", "Fehler", "Make_SMTP_Eintrag", sAnwender)
                 Return -1
             End If
             Return lNr

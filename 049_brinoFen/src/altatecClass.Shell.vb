@@ -122,7 +122,8 @@ Partial Public Class altatecClass
             End Using
         Catch ex As Exception
             erg.Error = ex.Message
-            WriteErrLog(ex, "Shell2(" & psi.FileName & ")", "", Not bOhneFehlermeldung AndAlso Not gConsoleJN)
+            WriteErrLog(ex, "Shell2(" & psi.FileName & ")", "")
+            If Not bOhneFehlermeldung Then Meldung(ex.Message, psi.FileName, True)
         End Try
         Return erg
     End Function
@@ -157,7 +158,8 @@ Partial Public Class altatecClass
             If bWarten Then p.WaitForExit()
             Return iID
         Catch ex As Exception
-            WriteErrLog(ex, "Starten(" & psi.FileName & ")", "", bFehlermeldung AndAlso Not gConsoleJN)
+            WriteErrLog(ex, "Starten(" & psi.FileName & ")", "")
+            If bFehlermeldung Then Meldung(ex.Message, psi.FileName, True)
             Return 0
         End Try
     End Function

@@ -140,21 +140,52 @@ Partial Public Class altatecClass
     End Sub
 
     ''' <summary>
-    ''' For services: reads the configuration sDBNummer ("" or "0" = the plain keys, else the keys
-    ''' with the number appended) and loads the globals. False when the database cannot be reached.
+    ''' For services: loads configuration sDBNummer ("" or a number) from altatec.service&lt;sDBNummer&gt;.ini
+    ''' next to the program (WAVPFAD, REPORTPFAD, USERNAME, ANPASSUNGSNUMMER, DB_SERVER, DB_DATENBANK,
+    ''' DB_USER, DB_PWD encrypted, DB_PORT, SAP_DB_*, as the services manager 030 writes it); without
+    ''' that file from the user's settings. Then the user and firm globals. False when the database
+    ''' cannot be reached.
     ''' </summary>
     Public Shared Function StartLoadKonfig(ByVal sDBNummer As String) As Boolean
-        Dim sNr As String = If(sDBNummer Is Nothing OrElse sDBNummer.Trim = "0", "", sDBNummer.Trim)
-        DB_Server = getREG("ODBCSERVER" & sNr, "localhost")
-        DB_Datenbank = getREG("ODBCDBName" & sNr, "ALTATEC")
-        DB_User = getREG("ODBCUser" & sNr, "root")
-        DB_PWD = Entschlüsseln(getREG("ODBCKennwort" & sNr, ""), 1)
-        DB_Port = getREG("ODBCPORT" & sNr, "3306")
-        MakeConnStrings()
-        Username = getREG("USERNAME_momentan", Username)
-        If gWAVPfad = "" Then gWAVPfad = MitBackslash(getREG("Pfad_WAV" & sNr, getREG("Pfad_WAV", "")))
-        If gReportPfad = "" Then gReportPfad = MitBackslash(getREG("Pfad_Report", gWAVPfad))
-        If gScannPfad = "" Then gScannPfad = MitBackslash(getREG("ScannPfad", ""))
+        Dim sNr As String = If(sDBNummer, "").Trim
+        Dim sIni As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "altatec.service" & sNr & ".ini")
+        Computer = Environment.MachineName
+        If File.Exists(sIni) Then
+            For Each sZeile In File.ReadAllLines(sIni)
+                Dim i As Integer = sZeile.IndexOf("="c)
+                If i < 1 Then Continue For
+                Dim sWert As String = sZeile.Substring(i + 1).Trim
+                Select Case sZeile.Substring(0, i).Trim.ToUpper
+                    Case "WAVPFAD" : gWAVPfad = MitBackslash(sWert)
+                    Case "REPORTPFAD" : gReportPfad = MitBackslash(sWert)
+                    Case "USERNAME" : Username = sWert
+                    Case "ANPASSUNGSNUMMER" : gAnpassungsnummer = sWert
+                    Case "DB_SERVER" : DB_Server = sWert
+                    Case "DB_DATENBANK" : DB_Datenbank = sWert
+                    Case "DB_USER" : DB_User = sWert
+                    Case "DB_PWD" : DB_PWD = Entschlüsseln(sWert, 1)
+                    Case "DB_PORT" : DB_Port = sWert
+                    Case "SAP_DB_SERVER" : SAP_DB_Server = sWert
+                    Case "SAP_DB_DATENBANK" : SAP_DB_Datenbank = sWert
+                    Case "SAP_DB_USER" : SAP_DB_User = sWert
+                    Case "SAP_DB_PWD" : SAP_DB_PWD = Entschlüsseln(sWert, 1)
+                    Case "SAP_DB_PORT" : SAP_DB_Port = sWert
+                    Case "SMTP_PORT" : SMTP_Port = sWert
+                End Select
+            Next
+            If DB_Port = "" Then DB_Port = "3306"
+            MakeConnStrings()
+            If SAP_DB_Server <> "" Then
+                SAP_DB_ConnString = String.Format("Data Source={0}{1};Initial Catalog={2};User ID={3};Password={4}", SAP_DB_Server,
+                                                  If(SAP_DB_Port <> "", "," & SAP_DB_Port, ""), SAP_DB_Datenbank, SAP_DB_User, SAP_DB_PWD)
+            End If
+        Else
+            getDBConn()
+            If Username = "" Then Username = getREG("USERNAME_momentan", "")
+            If gWAVPfad = "" Then gWAVPfad = MitBackslash(getREG("Pfad_WAV", ""))
+            If gReportPfad = "" Then gReportPfad = MitBackslash(getREG("Pfad_Report", gWAVPfad))
+        End If
+        If gReportPfad = "" Then gReportPfad = gWAVPfad
         If CheckDBVerbindung() <> "" Then Return False
         DatenLaden()
         Return True
@@ -230,7 +261,7 @@ Partial Public Class altatecClass
                 gFirmaFax = Feld(r, "Telefax")
                 gFirmaEMail = Feld(r, "EMail")
                 gFirmaUrl = Feld(r, "URL")
-                gAnpassungsnummer = Feld(r, "Anpassungsnummer")
+                If Feld(r, "Anpassungsnummer") <> "" Then gAnpassungsnummer = Feld(r, "Anpassungsnummer")
             End If
         Catch ex As Exception
             WriteErrLog(ex, "DatenLaden", "")
@@ -353,27 +384,26 @@ Partial Public Class altatecClass
         End Try
     End Sub
 
-    ''' <summary>Writes an error (console, log file and s_mail_log).</summary>
-    Public Shared Sub WriteErrLog(ByVal ex As Exception, ByVal sQuelle As String, Optional ByVal sModul As String = "", Optional ByVal bMeldung As Boolean = False, Optional ByVal sZusatz As String = "")
-        Dim sText As String = sQuelle & " | " & getErr(ex) & If(sZusatz <> "", vbCrLf & sZusatz, "")
+    ''' <summary>Writes an error of sQuelle (sModul: module or detail) to the console, the log file and s_mail_log.</summary>
+    Public Shared Sub WriteErrLog(ByVal ex As Exception, ByVal sQuelle As String, Optional ByVal sModul As String = "")
+        Dim sText As String = sQuelle & If(String.IsNullOrEmpty(sModul), "", " (" & sModul & ")") & " | " & getErr(ex)
         If gConsoleJN Then Console.WriteLine(sText)
         LogDatei("Fehler " & sText)
-        WriteLineToDBLog(sText, "0", "Fehler", sModul, sQuelle)
-        If bMeldung Then Meldung(sText, "Fehler", True)
+        WriteLineToDBLog(sText, "0", "Fehler", If(String.IsNullOrEmpty(sModul), sQuelle, sModul), Username)
     End Sub
 
     ''' <summary>Writes a line (Betreff = sArt) to s_mail_log and the log file.</summary>
     Public Shared Sub WriteLog(ByVal sArt As String, ByVal sText As String, Optional ByVal sModul As String = "", Optional ByVal bDBLog As Boolean = True)
         If gConsoleJN Then Console.WriteLine(sArt & ": " & sText)
         LogDatei(sArt & " " & sModul & " " & sText)
-        If bDBLog Then WriteLineToDBLog(sText, "0", sArt, sModul, "")
+        If bDBLog Then WriteLineToDBLog(sText, "0", sArt, sModul, Username)
     End Sub
 
     ''' <summary>Stores one row in the log table s_mail_log. Never throws.</summary>
     Public Shared Sub WriteLineToDBLog(ByVal sText As String, Optional ByVal sKorrNummer As String = "0", Optional ByVal sBetreff As String = "Nachricht",
-                                       Optional ByVal sModul As String = "", Optional ByVal sApp As String = "", Optional ByVal bKannGeloeschtWerden As Boolean = True,
-                                       Optional ByVal s7 As String = "", Optional ByVal s8 As String = "", Optional ByVal s9 As String = "", Optional ByVal s10 As String = "",
-                                       Optional ByVal s11 As String = "")
+                                       Optional ByVal sModul As String = "", Optional ByVal sUser As String = "", Optional ByVal bKannGeloeschtWerden As Boolean = True,
+                                       Optional ByVal b7 As Boolean = False, Optional ByVal s8 As String = "", Optional ByVal s9 As String = "", Optional ByVal lNummer As Long = 0,
+                                       Optional ByVal o11 As Object = Nothing)
         If DB_ConnString = "" Then Return
         Try
             Using con As New MySql.Data.MySqlClient.MySqlConnection(DB_ConnString)
@@ -383,8 +413,8 @@ Partial Public Class altatecClass
                     cmd.Parameters.AddWithValue("@b", If(sBetreff, ""))
                     cmd.Parameters.AddWithValue("@m", If(sText, ""))
                     cmd.Parameters.AddWithValue("@c", Computer)
-                    cmd.Parameters.AddWithValue("@u", If(Username, ""))
-                    cmd.Parameters.AddWithValue("@a", If(sApp <> "", sApp, AppDomain.CurrentDomain.FriendlyName))
+                    cmd.Parameters.AddWithValue("@u", If(String.IsNullOrEmpty(sUser), If(Username, ""), sUser))
+                    cmd.Parameters.AddWithValue("@a", AppDomain.CurrentDomain.FriendlyName)
                     cmd.Parameters.AddWithValue("@mo", If(sModul, ""))
                     cmd.Parameters.AddWithValue("@k", CLng(Val(sKorrNummer)))
                     cmd.Parameters.AddWithValue("@kg", If(bKannGeloeschtWerden, -1, 0))
@@ -396,12 +426,12 @@ Partial Public Class altatecClass
     End Sub
 
     ''' <summary>
-    ''' Status line of the services: shown in the console in the named colour (bConsole), and
-    ''' written to s_mail_log when bDBLog.
+    ''' Status line of the services: shown in the console in the named colour (bConsole), written
+    ''' to s_mail_log when bDBLog (red colours as "Fehler") and to the log file when bLogDatei.
     ''' </summary>
     Public Shared Sub altatecWriteLine(ByVal sText As String, Optional ByVal sFarbe As String = "", Optional ByVal iWarteMS As Integer = 0,
-                                       Optional ByVal bConsole As Boolean = True, Optional ByVal sKorrNummer As String = "0", Optional ByVal sBetreff As String = "",
-                                       Optional ByVal sApp As String = "", Optional ByVal sModul As String = "", Optional ByVal bMsgBox As Boolean = False,
+                                       Optional ByVal bConsole As Boolean = True, Optional ByVal sKorrNummer As String = "0", Optional ByVal sID As String = "",
+                                       Optional ByVal sAnwender As String = "", Optional ByVal sModul As String = "", Optional ByVal bMsgBox As Boolean = False,
                                        Optional ByVal bDBLog As Boolean = True, Optional ByVal bLogDatei As Boolean = False, Optional ByVal s12 As String = "",
                                        Optional ByVal s13 As String = "", Optional ByVal lNummer As Long = 0, Optional ByVal o15 As Object = Nothing,
                                        Optional ByVal o16 As Object = Nothing)
@@ -415,9 +445,7 @@ Partial Public Class altatecClass
             End Try
         End If
         If bLogDatei Then LogDatei(sModul & " " & sText)
-        If bDBLog AndAlso Not (sFarbe.ToLower = "" OrElse sFarbe.ToLower.Contains("gr")) Then
-            WriteLineToDBLog(sText, sKorrNummer, If(sBetreff <> "", sBetreff, If(sFarbe.ToLower.Contains("rot"), "Fehler", "Nachricht")), sModul, sApp)
-        End If
+        If bDBLog Then WriteLineToDBLog(sText, sKorrNummer, If(If(sFarbe, "").ToLower.Contains("rot"), "Fehler", "Nachricht"), sModul, sAnwender)
         If bMsgBox Then Meldung(sText, sModul, False)
     End Sub
 

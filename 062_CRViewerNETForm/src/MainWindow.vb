@@ -189,6 +189,11 @@ Public Class MainWindow
         End If
     End Sub
 
+    Private Sub MainWindow_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Mono raises no Invalidated while the form first shows: ask for one once it is visible.
+        Me.Invalidate()
+    End Sub
+
     Private Sub CrystalReportViewer1_ViewZoom(ByVal source As Object, ByVal e As CrystalDecisions.Windows.Forms.ZoomEventArgs) Handles CrystalReportViewer1.ViewZoom
         Try
             ' Every zoom change is stored, so the next start opens at the last zoom used.

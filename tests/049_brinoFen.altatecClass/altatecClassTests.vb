@@ -110,4 +110,62 @@ Public Class AltatecClassTests
         Assert.False(altatecClass.CheckSartKeyOK("DRUCK " & sKey.Substring(3), False))
     End Sub
 
+    <Fact>
+    Public Sub StartLoadKonfig_ReadsTheServiceIniOfItsNumber()
+        Dim sNr = CStr(Process.GetCurrentProcess().Id)
+        Dim sIni = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "altatec.service" & sNr & ".ini")
+        Dim sRun = IO.Path.Combine(IO.Path.GetTempPath(), Tag)
+        IO.File.WriteAllLines(sIni, {"WAVPFAD=" & sRun, "USERNAME=" & Tag, "ANPASSUNGSNUMMER=TESTKUNDE",
+                                     "DB_SERVER=" & altatecClass.getREG("ODBCSERVER", ""), "DB_DATENBANK=" & altatecClass.getREG("ODBCDBName", ""),
+                                     "DB_USER=" & altatecClass.getREG("ODBCUser", ""), "DB_PWD=" & altatecClass.getREG("ODBCKennwort", ""),
+                                     "DB_PORT=" & altatecClass.getREG("ODBCPORT", "")})
+        Try
+            Assert.True(altatecClass.StartLoadKonfig(sNr))
+            Assert.Equal(sRun & "\", altatecClass.gWAVPfad)
+            Assert.Equal(Tag, altatecClass.Username)
+            Assert.Equal("TESTKUNDE", altatecClass.gAnpassungsnummer)
+            IO.File.WriteAllLines(sIni, {"DB_SERVER=127.0.0.1", "DB_DATENBANK=" & Tag & "_gibtsnicht", "DB_USER=" & altatecClass.DB_User, "DB_PORT=" & altatecClass.DB_Port})
+            Assert.False(altatecClass.StartLoadKonfig(sNr))
+        Finally
+            IO.File.Delete(sIni)
+            altatecClass.gAnpassungsnummer = ""
+            altatecClass.InitAltatec(True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MakeSMTPEintrag_QueuesTheMailWithTheUsersAccount()
+        Dim lKonto = altatecClass.getZählerID("gruppen", "")
+        altatecClass.SQLExecute(altatecClass.MakeInsertString("gruppen", "L" & altatecClass.C & "Nummer" & altatecClass.C & lKonto, "T" & altatecClass.C & "Gruppe" & altatecClass.C & "POP3",
+                                "T" & altatecClass.C & "TEMP" & altatecClass.C & Tag, "T" & altatecClass.C & "SMTPUsername" & altatecClass.C & Tag & "@firma.example",
+                                "T" & altatecClass.C & "SMTPKennwort" & altatecClass.C & altatecClass.Verschlüsseln("geheim", 1), "T" & altatecClass.C & "SMTPComputer" & altatecClass.C & "smtp.firma.example"), "", False)
+        Dim lKorr = altatecClass.Make_SMTP_Eintrag(0, 0, "kunde@kunde.example", "", "", "Betreff " & Tag, "Text", "Text", "<p>Text</p>", "", True, False, "", "Standardprofil",
+                                                   "", "2", "N", False, False, False, "", "", 0, "", Now, Tag, False, False, 0, False, 0, "")
+        Try
+            Assert.True(lKorr > 0)
+            Dim sErr As String = ""
+            Dim dt = altatecClass.getDataTable("SELECT KZ, STATUS, eFrom, eTo, SMTP_USER, SMTP_PWD, SMTP_SERVER, Anwender FROM korrespondenz WHERE Nummer=" & lKorr & ";", sErr, "")
+            Assert.Equal("", sErr)
+            Assert.Equal("EA", dt(0, "KZ"))
+            Assert.Equal("Noch nicht gesendet!", dt(0, "STATUS"))
+            Assert.Equal(Tag & "@firma.example", dt(0, "eFrom"))
+            Assert.Equal("geheim", altatecClass.Entschlüsseln(CStr(dt(0, "SMTP_PWD")), 1))
+            Assert.Equal("smtp.firma.example", dt(0, "SMTP_SERVER"))
+        Finally
+            altatecClass.SQLExecute("DELETE FROM korrespondenz WHERE Nummer=" & lKorr & ";", "", False)
+            altatecClass.SQLExecute("DELETE FROM gruppen WHERE Nummer=" & lKonto & ";", "", False)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub WriteErrLog_StoresTheErrorInTheLogTable()
+        altatecClass.WriteErrLog(New InvalidOperationException("kaputt " & Tag), "Quelle " & Tag, "Testmodul")
+        Dim sErr As String = ""
+        Dim dt = altatecClass.getDataTable("SELECT Betreff, Modul, Messages FROM s_mail_log WHERE Messages LIKE '%kaputt " & Tag & "%';", sErr, "")
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal("Fehler", dt(0, "Betreff"))
+        Assert.Contains("Quelle " & Tag, CStr(dt(0, "Messages")))
+        altatecClass.SQLExecute("DELETE FROM s_mail_log WHERE Messages LIKE '%kaputt " & Tag & "%';", "", False)
+    End Sub
+
 End Class

@@ -240,7 +240,7 @@ namespace altatec.Lizenzverwaltung.ViewModel
                 {
                     // Adding stops once UsedCount reaches Count. A second copy of a token is
                     // allowed only when the module's CanEdit is set.
-                    if (this.IsLicenseEdited && module != null && this.CurrentEntitie != null && module.Count != module.UsedCount)
+                    if (this.IsLicenseEdited && module != null && this.CurrentEntitie != null && module.UsedCount < module.Count)
                     {
                         if (!this.CurrentEntitie.Modules.Any(mymod => mymod.Token == module.Token))
                         {
@@ -792,8 +792,8 @@ namespace altatec.Lizenzverwaltung.ViewModel
                 // LicenseEntity.
                 LicenseEntity entity = (LicenseEntity)dropInfo.TargetItem;
                 Module module = (Module)dropInfo.Data;
-                // Drops use UsedCount < Count while the add command uses !=. Both stop at the
-                // limit as long as UsedCount never goes above Count.
+                // Drops use the same seat check as the add command: UsedCount < Count, so seats
+                // already over the limit (more assignments stored than licensed) allow no more.
                 if (module.UsedCount < module.Count)
                 {
                     // The same duplicate rule as the add command applies: one copy per entity

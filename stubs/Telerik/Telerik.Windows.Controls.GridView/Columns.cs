@@ -25,38 +25,46 @@ namespace Telerik.Windows.Controls
 
     /// <summary>A column width; converts to and from the WPF DataGridLength that the column really uses.</summary>
     [TypeConverter(typeof(GridViewLengthConverter))]
+    [Serializable]
     public struct GridViewLength : IEquatable<GridViewLength>
     {
-        private readonly DataGridLength length;
+        private readonly double value, desiredValue, displayValue;
+        private readonly GridViewLengthUnitType unitType;
 
-        public GridViewLength(double pixels) { length = new DataGridLength(pixels); }
-        public GridViewLength(double value, GridViewLengthUnitType type) { length = new DataGridLength(value, (DataGridLengthUnitType)type); }
+        public GridViewLength(double pixels) : this(pixels, GridViewLengthUnitType.Pixel) { }
+        public GridViewLength(double value, GridViewLengthUnitType type)
+            : this(value, type, type == GridViewLengthUnitType.Pixel ? value : double.NaN, type == GridViewLengthUnitType.Pixel ? value : double.NaN) { }
         public GridViewLength(double value, GridViewLengthUnitType type, double desiredValue, double displayValue)
         {
-            length = new DataGridLength(value, (DataGridLengthUnitType)type, desiredValue, displayValue);
+            this.value = value;
+            unitType = type;
+            this.desiredValue = desiredValue;
+            this.displayValue = displayValue;
         }
-        private GridViewLength(DataGridLength length) { this.length = length; }
 
-        public double Value => length.Value;
-        public double DisplayValue => length.DisplayValue;
-        public double DesiredValue => length.DesiredValue;
-        public GridViewLengthUnitType UnitType => (GridViewLengthUnitType)length.UnitType;
-        public bool IsAbsolute => length.IsAbsolute;
-        public bool IsAuto => length.IsAuto;
-        public bool IsStar => length.IsStar;
+        private DataGridLength Length => new DataGridLength(value, (DataGridLengthUnitType)unitType, desiredValue, displayValue);
 
-        public static GridViewLength Auto => new GridViewLength(DataGridLength.Auto);
+        public double Value => value;
+        public double DisplayValue => displayValue;
+        public double DesiredValue => desiredValue;
+        public GridViewLengthUnitType UnitType => unitType;
+        public bool IsAbsolute => unitType == GridViewLengthUnitType.Pixel;
+        public bool IsAuto => unitType == GridViewLengthUnitType.Auto;
+        public bool IsStar => unitType == GridViewLengthUnitType.Star;
 
-        public static implicit operator DataGridLength(GridViewLength value) => value.length;
-        public static implicit operator GridViewLength(DataGridLength value) => new GridViewLength(value);
+        public static GridViewLength Auto => DataGridLength.Auto;
+
+        public static implicit operator DataGridLength(GridViewLength length) => length.Length;
+        public static implicit operator GridViewLength(DataGridLength length) =>
+            new GridViewLength(length.Value, (GridViewLengthUnitType)length.UnitType, length.DesiredValue, length.DisplayValue);
         public static implicit operator GridViewLength(double pixels) => new GridViewLength(pixels);
 
-        public bool Equals(GridViewLength other) => length == other.length;
+        public bool Equals(GridViewLength other) => Length == other.Length;
         public override bool Equals(object obj) => obj is GridViewLength other && Equals(other);
-        public override int GetHashCode() => length.GetHashCode();
+        public override int GetHashCode() => Length.GetHashCode();
         public static bool operator ==(GridViewLength a, GridViewLength b) => a.Equals(b);
         public static bool operator !=(GridViewLength a, GridViewLength b) => !a.Equals(b);
-        public override string ToString() => new DataGridLengthConverter().ConvertToInvariantString(length);
+        public override string ToString() => new DataGridLengthConverter().ConvertToInvariantString(Length);
     }
 
     public class GridViewLengthConverter : TypeConverter

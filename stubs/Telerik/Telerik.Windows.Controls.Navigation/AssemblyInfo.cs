@@ -4,3 +4,5 @@ using System.Windows.Markup;
 [assembly: XmlnsDefinition("http://schemas.telerik.com/2008/xaml/presentation", "Telerik.Windows.Controls")]
 // The same namespaces under the spelling one page uses (XML namespaces are case-sensitive).
 [assembly: XmlnsDefinition("http://schemas.telerik.com/2008/XAML/Presentation", "Telerik.Windows.Controls")]
+[assembly: XmlnsDefinition("http://schemas.telerik.com/2008/xaml/presentation", "Telerik.Windows.Controls.TreeView")]
+[assembly: XmlnsDefinition("http://schemas.telerik.com/2008/XAML/Presentation", "Telerik.Windows.Controls.TreeView")]

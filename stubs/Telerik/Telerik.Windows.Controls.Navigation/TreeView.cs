@@ -8,7 +8,7 @@ using Telerik.Windows;
 
 namespace Telerik.Windows.Controls
 {
-    public partial class RadTreeView : TreeView
+    public partial class RadTreeView : System.Windows.Controls.TreeView
     {
         public static readonly RoutedEvent SelectionChangedEvent = EventManager.RegisterRoutedEvent(
             "SelectionChanged", RoutingStrategy.Bubble, typeof(SelectionChangedEventHandler), typeof(RadTreeView));

@@ -10,3 +10,7 @@ using System.Windows.Markup;
 [assembly: XmlnsDefinition("http://schemas.telerik.com/2008/XAML/Presentation", "Telerik.Windows.Controls")]
 [assembly: XmlnsDefinition("http://schemas.telerik.com/2008/XAML/Presentation", "Telerik.Windows.Controls.Docking")]
 [assembly: XmlnsDefinition("http://schemas.telerik.com/2008/XAML/Presentation", "Telerik.Windows.Input.Touch")]
+[assembly: XmlnsDefinition("http://schemas.telerik.com/2008/xaml/presentation", "Telerik.Windows.DragDrop")]
+[assembly: XmlnsDefinition("http://schemas.telerik.com/2008/xaml/presentation", "Telerik.Windows.Persistence")]
+[assembly: XmlnsDefinition("http://schemas.telerik.com/2008/XAML/Presentation", "Telerik.Windows.DragDrop")]
+[assembly: XmlnsDefinition("http://schemas.telerik.com/2008/XAML/Presentation", "Telerik.Windows.Persistence")]

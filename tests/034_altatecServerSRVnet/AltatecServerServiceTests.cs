@@ -1,0 +1,96 @@
+using System;
+using System.IO;
+using System.Threading;
+using brinoFen;
+using Xunit;
+using altatecServerSRV.net;
+using static altatecServerSRVnet.Tests.TestSupport;
+
+namespace altatecServerSRVnet.Tests
+{
+    /// <summary>
+    /// The service "altatec Server": its 4-second spooler timer and its ADMINCLOSE.INI stop. One class,
+    /// so the tests run one after another (the service's settings live in altatecClass's shared fields).
+    /// </summary>
+    public class AltatecServerServiceTests
+    {
+        [Fact]
+        public void SpoolerTimerExportsTheQueuedReportAndClearsTheJob()
+        {
+            // The same timer runs the KlickTel lookup, which would call its fixed outside host for a queued
+            // request: none may be queued.
+            Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM gruppen WHERE Gruppe = 'KTelSuche'")));
+            string run = NewFolder("srv");
+            string id = Guid.NewGuid().ToString("N").Substring(0, 10);
+            Directory.CreateDirectory(run + "/reports");
+            File.WriteAllText(run + "/reports/t034_" + id + ".rpt", "");
+            string pdf = run + @"\t034_" + id + ".pdf";
+            altatecClass.gWAVPfad = run + @"\";
+            altatecClass.gReportPfad = run + @"\reports\";
+            Exec("INSERT INTO s_druckspooler (RPTDatei, PDFDatei, OhneDB) VALUES (@p0, @p1, 1)", "t034_" + id + ".rpt", pdf);
+            var service = new altatecServerService();
+            try
+            {
+                WithIni(typeof(altatecServerService), "USERNAME=admin\r\n", () =>
+                {
+                    SetField(service, "xMinuten1", Timeout.Infinite);
+                    SetField(service, "xMinuten2", Timeout.Infinite);
+                    SetField(service, "xMinuten3", 200);
+                    Call(service, "OnStart", new object[] { new string[0] });
+                    var until = DateTime.Now.AddSeconds(60);
+                    while (DateTime.Now < until && Convert.ToInt64(Scalar("SELECT COUNT(*) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)) > 0)
+                        Thread.Sleep(200);
+                });
+                Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)));
+                Assert.True(File.Exists(pdf), "the spooler exported " + pdf);
+            }
+            finally
+            {
+                foreach (var t in new[] { "oTimer1", "oTimer2", "oTimer3" })
+                    ((Timer)GetField(service, t))?.Dispose();
+                Exec("DELETE FROM s_druckspooler WHERE PDFDatei = @p0", pdf);
+                Directory.Delete(run, true);
+            }
+        }
+
+        [Fact]
+        public void AdminCloseIniStopsTheServiceUnlessEmptyOrZero()
+        {
+            // CloseAdmin reads the ini only while gWAVPfad is empty, then looks for <WAVPFAD>\ADMINCLOSE.INI.
+            string wav = NewFolder("srvwav");
+            string adminClose = wav + @"\ADMINCLOSE.INI";
+            try
+            {
+                WithIni(typeof(altatecServerService), "USERNAME=admin\r\nWAVPFAD=" + wav + "\r\n", () =>
+                {
+                    altatecClass.gWAVPfad = "";
+                    var service = new altatecServerService();
+                    service.CloseAdmin();                     // no ADMINCLOSE.INI: keeps running
+                    File.WriteAllText(adminClose, "0\r\n");
+                    service.CloseAdmin();                     // "0": keeps running
+                    File.WriteAllText(adminClose, "\r\n");
+                    service.CloseAdmin();                     // empty: keeps running
+
+                    File.WriteAllText(adminClose, "1\r\n");
+                    var ex = Record.Exception(() => service.CloseAdmin());
+                    // The stop goes to the controller of "altatecServerSRV.net"; outside a Windows service
+                    // manager the controller refuses, which shows the stop was asked for. A nameless
+                    // controller would refuse with an ArgumentException before that.
+                    Assert.NotNull(ex);
+                    Assert.Contains("ServiceController.Stop", ex.StackTrace);
+                    Assert.IsNotType<ArgumentException>(ex);
+                    // ... and it is the service itself, under the name 030's service list and 060 use.
+                    var controller = (System.ServiceProcess.ServiceController)service.GetType()
+                        .GetProperty("ServiceController1", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(service);
+                    Assert.Equal("altatecServerSRV.net", service.ServiceName);
+                    Assert.Equal(service.ServiceName, controller.ServiceName);
+                });
+            }
+            finally
+            {
+                altatecClass.gWAVPfad = "";
+                Directory.Delete(wav, true);
+            }
+        }
+    }
+}

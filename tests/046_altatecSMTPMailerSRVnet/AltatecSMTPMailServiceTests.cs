@@ -1,0 +1,128 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Text;
+using System.Threading;
+using brinoFen;
+using Limilabs.Client.POP3;
+using Xunit;
+using altatecSMTPMailerSRV.net;
+using static altatecSMTPMailerSRVnet.Tests.TestSupport;
+
+namespace altatecSMTPMailerSRVnet.Tests
+{
+    /// <summary>
+    /// The service "altatec SMTP-Mailer Serie": its send timer against the local mail server (db/mailserver.sh:
+    /// SMTP on 127.0.0.1:25 with login serie@altatec.test, which also receives the test mails) and its
+    /// ADMINCLOSE.INI stop. One class, so the tests run one after another.
+    /// </summary>
+    public class AltatecSMTPMailServiceTests
+    {
+        private const string Account = "serie@altatec.test";
+
+        /// <summary>Takes the mails whose subject holds the text out of the mailbox and returns them.</summary>
+        private static string[] Fetch(string text)
+        {
+            using (var pop3 = new Pop3())
+            {
+                pop3.Connect("127.0.0.1", 110);
+                pop3.Login(Account, "serie");
+                var found = pop3.GetAll()
+                    .Select(uid => new { uid, mail = Encoding.UTF8.GetString(pop3.GetMessageByUID(uid)) })
+                    .Where(m => m.mail.Contains(text)).ToList();
+                foreach (var m in found) pop3.DeleteMessageByUID(m.uid);
+                pop3.Close();
+                return found.Select(m => m.mail).ToArray();
+            }
+        }
+
+        [Fact]
+        public void TimerSendsTheQueuedSerialMailAndMarksItSent()
+        {
+            string id = Guid.NewGuid().ToString("N").Substring(0, 10);
+            string subject = "T046 Rundschreiben " + id;
+            string user = "t046" + id;
+            long nummer = 46_000_000_000L + new Random().Next(1_000_000_000);
+            string run = NewFolder("smtp");
+            altatecClass.SetSVariable("smtp_dotnet_jn", "true");
+            // The sender's mail account gives the port and the protocol (0: plain connect and login); it is
+            // kept inactive for the POP3 reader.
+            Exec("INSERT INTO gruppen (Gruppe, Name1, TEMP, SMTPUsername, Gruppennummer10, dblSonstigesP04, Emailname, POP3InaktivJN) " +
+                 "VALUES ('POP3', 't046', @p0, @p1, '25', 0, 'Vertrieb', -1)", user, Account);
+            // A serial mail (KZ 'EA', HohePrio 2) waiting to be sent, as the serial-mail dialog queues it.
+            Exec("INSERT INTO korrespondenz (Nummer, KZ, HohePrio, `STATUS`, ePfad, Betreff, eText, eFrom, eReturnPath, eTo, eCc, eBCc, " +
+                 "AttachmentFiles, EMAIL_HTML_JN, EMAIL_SHTML_JN, Ue49, Importance, Anwender, SMTP_USER, SMTP_PWD, SMTP_SERVER, DATUM_Erstelle) " +
+                 "VALUES (@p0, 'EA', 2, 'Noch nicht gesendet!', 'Postausgang', @p1, 'Guten Tag', @p2, @p2, @p3, '', '', '', 0, 0, 0, '1', @p4, @p2, @p5, '127.0.0.1', NOW() - INTERVAL 1 MINUTE)",
+                 nummer, subject, Account, "serie+" + id + "@altatec.test", user, altatecClass.Verschlüsseln("serie", 1));
+            var service = new altatecSMTPMailService();
+            try
+            {
+                WithIni(typeof(altatecSMTPMailService), "WAVPFAD=" + run + "\r\nUSERNAME=admin\r\n", () =>
+                {
+                    altatecClass.gWAVPfad = "";
+                    SetField(service, "xMinuten1", 1500);
+                    SetField(service, "xMinuten2", 100);
+                    Call(service, "OnStart", new object[] { new string[0] });
+                    var until = DateTime.Now.AddSeconds(90);
+                    while (DateTime.Now < until && (string)Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", nummer) != "Gesendet!")
+                        Thread.Sleep(300);
+                });
+                Assert.Equal("Gesendet!", Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", nummer));
+                Assert.Equal("Gesendete Objekte", Scalar("SELECT ePfad FROM korrespondenz WHERE Nummer = @p0", nummer));
+                string[] mails = null;
+                for (int i = 0; i < 50 && (mails = Fetch(id)).Length == 0; i++) Thread.Sleep(200);
+                var mail = Assert.Single(mails);
+                Assert.Contains("Guten Tag", mail);
+            }
+            finally
+            {
+                ((Timer)GetField(service, "oTimer1"))?.Dispose();
+                ((Timer)GetField(service, "oTimer2"))?.Dispose();
+                Exec("DELETE FROM korrespondenz WHERE Nummer = @p0", nummer);
+                Exec("DELETE FROM gruppen WHERE Gruppe = 'POP3' AND TEMP = @p0", user);
+                altatecClass.gWAVPfad = "";
+                Directory.Delete(run, true);
+            }
+        }
+
+        [Fact]
+        public void AdminCloseIniStopsTheServiceUnlessEmptyOrZero()
+        {
+            // CloseAdmin reads the ini only while gWAVPfad is empty, then looks for <WAVPFAD>\ADMINCLOSE.INI.
+            string wav = NewFolder("smtpwav");
+            string adminClose = wav + @"\ADMINCLOSE.INI";
+            try
+            {
+                WithIni(typeof(altatecSMTPMailService), "USERNAME=admin\r\nWAVPFAD=" + wav + "\r\n", () =>
+                {
+                    altatecClass.gWAVPfad = "";
+                    var service = new altatecSMTPMailService();
+                    service.CloseAdmin();                     // no ADMINCLOSE.INI: keeps running
+                    File.WriteAllText(adminClose, "0\r\n");
+                    service.CloseAdmin();                     // "0": keeps running
+                    File.WriteAllText(adminClose, "\r\n");
+                    service.CloseAdmin();                     // empty: keeps running
+
+                    File.WriteAllText(adminClose, "1\r\n");
+                    var ex = Record.Exception(() => service.CloseAdmin());
+                    // The stop goes to the service's own controller; outside a Windows service manager the
+                    // controller refuses, which shows the stop was asked for. A nameless controller would
+                    // refuse with an ArgumentException before that.
+                    Assert.NotNull(ex);
+                    Assert.Contains("ServiceController.Stop", ex.StackTrace);
+                    Assert.IsNotType<ArgumentException>(ex);
+                    // ... and it is the service itself, under the name 030's service list and 060 use.
+                    var controller = (System.ServiceProcess.ServiceController)service.GetType()
+                        .GetProperty("ServiceController1", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(service);
+                    Assert.Equal("altatecSMTPMailServiceSerie", service.ServiceName);
+                    Assert.Equal(service.ServiceName, controller.ServiceName);
+                });
+            }
+            finally
+            {
+                altatecClass.gWAVPfad = "";
+                Directory.Delete(wav, true);
+            }
+        }
+    }
+}

@@ -1,0 +1,118 @@
+using System;
+using System.IO;
+using System.Linq;
+using System.Text;
+using System.Threading;
+using brinoFen;
+using Limilabs.Client.POP3;
+using Xunit;
+using priteVel.net;
+using static priteVelnet.Tests.TestSupport;
+
+namespace priteVelnet.Tests
+{
+    /// <summary>
+    /// The service "altatec POP3-Reader": its mail import timer against the local mail server
+    /// (db/mailserver.sh: POP3 on 127.0.0.1:110, mailbox posteingang@altatec.test) and its ADMINCLOSE.INI stop.
+    /// One class, so the tests run one after another (the settings live in altatecClass's shared fields).
+    /// </summary>
+    public class AltatecPOP3ReaderServiceTests
+    {
+        private const string Mailbox = "posteingang@altatec.test";
+
+        private static void EmptyMailbox()
+        {
+            using (var pop3 = new Pop3())
+            {
+                pop3.Connect("127.0.0.1", 110);
+                pop3.Login(Mailbox, "posteingang");
+                foreach (var uid in pop3.GetAll()) pop3.DeleteMessageByUID(uid);
+                pop3.Close();
+            }
+        }
+
+        [Fact]
+        public void TimerImportsTheMailOfThePop3AccountIntoKorrespondenz()
+        {
+            string id = Guid.NewGuid().ToString("N").Substring(0, 10);
+            string subject = "T065 Anfrage " + id;
+            string user = "t065" + id;
+            string run = NewFolder("pop");
+            EmptyMailbox();
+            using (var smtp = new System.Net.Mail.SmtpClient("127.0.0.1", 25))
+                smtp.Send("kunde@altatec.test", Mailbox, subject, "Bitte um Rückruf.");
+            altatecClass.SetSVariable("pop3_dotnet_jn", "true");
+            // The account as the mail settings keep it: a POP3 row of this computer (host, user, encoded
+            // password, port 110 = without SSL) for the altatec user t065...
+            Exec("INSERT INTO gruppen (Gruppe, Name1, TEMP, Gruppenname, URL, GruppennameE, Gruppennummer9, BStufe, POP3InaktivJN, " +
+                 "Gruppennummer5, dblSonstigesP02, Gruppennummer2, Gruppennummer3, Gruppennummer4, Gruppennummer6, Gruppennummer7, Gruppennummer8) " +
+                 "VALUES ('POP3', @p0, @p1, '127.0.0.1', @p2, @p3, '110', 0, 0, 0, -1, '0', '0', '0', '1', '30', '0')",
+                 Environment.MachineName, user, Mailbox, altatecClass.Verschlüsseln("posteingang", 1));
+            var service = new altatecPOP3ReaderService();
+            try
+            {
+                // The update check (timer 2) reads the ini first and sets WAV folder and computer name, as in a
+                // run; the ini has no read interval, so timer 1 keeps the one set here.
+                WithIni(typeof(altatecPOP3ReaderService), "WAVPFAD=" + run + "\r\nUSERNAME=admin\r\n", () =>
+                {
+                    altatecClass.gWAVPfad = "";
+                    SetField(service, "xMinuten1", 1500);
+                    SetField(service, "xMinuten2", 100);
+                    Call(service, "OnStart", new object[] { new string[0] });
+                    var until = DateTime.Now.AddSeconds(90);
+                    while (DateTime.Now < until && Convert.ToInt64(Scalar("SELECT COUNT(*) FROM korrespondenz WHERE Betreff = @p0", subject)) == 0)
+                        Thread.Sleep(300);
+                });
+                Assert.Equal(1L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM korrespondenz WHERE Betreff = @p0", subject)));
+            }
+            finally
+            {
+                foreach (var t in new[] { "oTimer1", "oTimer2" })
+                    ((Timer)GetField(service, t))?.Dispose();
+                Exec("DELETE FROM korrespondenz WHERE Betreff = @p0", subject);
+                Exec("DELETE FROM gruppen WHERE Gruppe = 'POP3' AND TEMP = @p0", user);
+                altatecClass.gWAVPfad = "";
+                EmptyMailbox();
+                Directory.Delete(run, true);
+            }
+        }
+
+        [Fact]
+        public void AdminCloseIniStopsTheServiceUnlessEmptyOrZero()
+        {
+            // CloseAdmin reads the ini only while gWAVPfad is empty, then looks for <WAVPFAD>\ADMINCLOSE.INI.
+            string wav = NewFolder("popwav");
+            string adminClose = wav + @"\ADMINCLOSE.INI";
+            try
+            {
+                WithIni(typeof(altatecPOP3ReaderService), "USERNAME=admin\r\nWAVPFAD=" + wav + "\r\n", () =>
+                {
+                    altatecClass.gWAVPfad = "";
+                    var service = new altatecPOP3ReaderService();
+                    service.CloseAdmin();                     // no ADMINCLOSE.INI: keeps running
+                    File.WriteAllText(adminClose, "0\r\n");
+                    service.CloseAdmin();                     // "0": keeps running
+                    File.WriteAllText(adminClose, "\r\n");
+                    service.CloseAdmin();                     // empty: keeps running
+
+                    File.WriteAllText(adminClose, "1\r\n");
+                    var ex = Record.Exception(() => service.CloseAdmin());
+                    // The stop goes to the service's own controller; outside a Windows service manager the
+                    // controller refuses, which shows the stop was asked for. A nameless controller would
+                    // refuse with an ArgumentException before that.
+                    Assert.NotNull(ex);
+                    Assert.Contains("ServiceController.Stop", ex.StackTrace);
+                    Assert.IsNotType<ArgumentException>(ex);
+                    var controller = (System.ServiceProcess.ServiceController)service.GetType()
+                        .GetProperty("ServiceController1", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(service);
+                    Assert.Equal(service.ServiceName, controller.ServiceName);
+                });
+            }
+            finally
+            {
+                altatecClass.gWAVPfad = "";
+                Directory.Delete(wav, true);
+            }
+        }
+    }
+}
