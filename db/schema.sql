@@ -5,11 +5,14 @@ USE ALTATEC;
 -- 033_altatecProcessWatcher: counters and the logged TeamViewer minutes
 CREATE TABLE IF NOT EXISTS zaehlerid (
   Nummer INT AUTO_INCREMENT PRIMARY KEY,
-  Gruppen BIGINT NOT NULL DEFAULT 0,
+  Gruppen INT NOT NULL DEFAULT 0,
   -- 049 altatecClass.getZählerID: one counter column per table
   korrespondenz BIGINT NOT NULL DEFAULT 0, dateianhang BIGINT NOT NULL DEFAULT 0, InfoDB BIGINT NOT NULL DEFAULT 0,
   InfoDBDatei BIGINT NOT NULL DEFAULT 0, ArtikelLagerort BIGINT NOT NULL DEFAULT 0, Lagerbewegung BIGINT NOT NULL DEFAULT 0,
-  s_plz BIGINT NOT NULL DEFAULT 1
+  s_plz BIGINT NOT NULL DEFAULT 1,
+  -- 020 DatabaseMySQL.GetPrimaryKey / Auftrag (009 order import): read as 32-bit counters
+  Adressenzaehler INT NOT NULL DEFAULT 0, ansprechpartner INT NOT NULL DEFAULT 0, auftrag0 INT NOT NULL DEFAULT 0,
+  auftragpos0 INT NOT NULL DEFAULT 0, AuftragsZaehler0 INT NOT NULL DEFAULT 0
 );
 INSERT IGNORE INTO zaehlerid (Nummer) VALUES (1);
 CREATE TABLE IF NOT EXISTS gruppen (
@@ -18,7 +21,10 @@ CREATE TABLE IF NOT EXISTS gruppen (
   Gruppenname VARCHAR(255), Gewicht DOUBLE, Datum DATETIME, Datum2 DATETIME, Beschreibung TEXT,
   -- 049 altatecClass: mail accounts (Gruppe 'POP3') for Make_SMTP_Eintrag, news (Gruppe 'News') of GetNewsContent
   TEMP VARCHAR(255), SMTPUsername VARCHAR(255), SMTPKennwort VARCHAR(255), SMTPComputer VARCHAR(255), Emailname VARCHAR(255),
-  Homepage VARCHAR(500)
+  Homepage VARCHAR(500),
+  -- 041 MonthImport: one imported invoice line per row
+  Gruppennummer3 BIGINT, PLZ VARCHAR(20), Ort VARCHAR(255), SonstigesMemo01 TEXT, SonstigesMemo02 TEXT,
+  SonstigesMemo03 TEXT, SonstigesMemo04 TEXT, dblSonstiges01 DOUBLE, dblSonstiges02 DOUBLE, dblSonstiges03 DOUBLE
 );
 
 -- 053_cyveDor: accounting settings (FIBU_*) that eRegistry.GetReg reads from row Nummer=1
@@ -70,7 +76,27 @@ CREATE TABLE IF NOT EXISTS s_user (
   ResturlaubVJ TEXT, UrlaubProJahr TEXT, EPOP3Server TEXT, EPOP3Username TEXT, EPOP3Password TEXT, ALTATECMailJN INT,
   dFeld1 DOUBLE, dFeld2 DOUBLE, dFeld3 DOUBLE, dFeld4 DOUBLE, dFeld5 DOUBLE, dFeld6 DOUBLE, dFeld7 DOUBLE,
   dFeld8 DOUBLE, Recht31 INT, Recht32 INT, Recht33 INT, Recht34 INT, Recht35 INT, Recht36 INT, Recht37 INT,
-  Recht38 INT, Recht39 INT, Recht40 INT
+  Recht38 INT, Recht39 INT, Recht40 INT,
+  -- 010 Berechtigungsmodul: the rights a group hands on to its users
+  Recht41 INT, ASPBildJN INT, ArtNoAendernJN INT, ArtikelstammReadOnly INT, AussendienstJN INT, CrystalExportJN INT,
+  FaxAusgangJN INT, FaxEingangJN INT, KernzeitIgnorierenJN INT, KreditwJN INT, LoeschenMoeglichASP INT,
+  LoeschenMoeglichAdr INT, NewsJN INT, NurVtrAngebotJN INT, NurVtrAuftragJN INT, PersZeitErfAdmin INT,
+  SeriennummernEditJN INT, VerkaufmitarbeiterJN INT, ZVJN INT, cp30JN INT
+);
+-- 010 Berechtigungsmodul: rights kept beside the user row (same Nummer) and the rights of each group
+CREATE TABLE IF NOT EXISTS s_userzusatz (Nummer INT PRIMARY KEY, BestellungenFreigebenJN INT, Mandanten VARCHAR(255));
+CREATE TABLE IF NOT EXISTS s_gruppen_berechtigungen (
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, Gruppenname VARCHAR(100), Mandanten VARCHAR(255), SicherheitsStufe INT,
+  SSicherheitsstufe VARCHAR(50), ASPBildJN INT, AdressenEditieren INT, AnwenderInaktiv INT, ArtNoAendernJN INT,
+  ArtikelstammReadOnly INT, AuftragEditJN INT, AuftragViewJN INT, AussendienstJN INT, BestellungenFreigebenJN INT,
+  CrystalExportJN INT, FaxAusgangJN INT, FaxEingangJN INT, KernzeitIgnorierenJN INT, KreditwJN INT, LoeschenMoeglich INT,
+  LoeschenMoeglichASP INT, LoeschenMoeglichAdr INT, NewsJN INT, NurVtrAdressenJN INT, NurVtrAngebotJN INT,
+  NurVtrAuftragJN INT, PersZeitErfAdmin INT, SeriennummernEditJN INT, UrlaubAdmin INT, VerkaufmitarbeiterJN INT,
+  ZVJN INT, cp30JN INT, Recht1 INT, Recht2 INT, Recht3 INT, Recht4 INT, Recht5 INT, Recht6 INT, Recht7 INT, Recht8 INT,
+  Recht9 INT, Recht10 INT, Recht11 INT, Recht12 INT, Recht13 INT, Recht14 INT, Recht15 INT, Recht16 INT, Recht17 INT,
+  Recht18 INT, Recht19 INT, Recht20 INT, Recht21 INT, Recht22 INT, Recht23 INT, Recht24 INT, Recht25 INT, Recht26 INT,
+  Recht27 INT, Recht28 INT, Recht29 INT, Recht30 INT, Recht31 INT, Recht32 INT, Recht33 INT, Recht34 INT, Recht35 INT,
+  Recht36 INT, Recht37 INT, Recht38 INT, Recht39 INT, Recht40 INT, Recht41 INT
 );
 -- (035's wiedervorlage.Getwiedervorlage reads the columns by position too: keep this order)
 CREATE TABLE IF NOT EXISTS wiedervorlage (
@@ -125,6 +151,13 @@ CREATE TABLE IF NOT EXISTS s_druckspooler (
   SubRep5SelectionFormula TEXT, OhneDB TINYINT(1) NOT NULL DEFAULT 0, QuerFormat TINYINT(1) NOT NULL DEFAULT 0,
   Direktdrucken TINYINT(1) NOT NULL DEFAULT 0
 );
+-- 049_brinoFen: portal logins and their counts per company (ServerClass login statistics)
+CREATE TABLE IF NOT EXISTS emisloginstatistik (
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, Datum DATETIME, ALTATECNummer BIGINT, Firma VARCHAR(255), Anwender VARCHAR(50)
+);
+CREATE TABLE IF NOT EXISTS emisloginstatistikfirmen (
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, Anzahl INT, ALTATECNummer BIGINT, Firma VARCHAR(255), Tage INT
+);
 
 -- 049 altatecClass: settings kept in the database (getSVariable/SetSVariable), the log (WriteLineToDBLog,
 -- altatecWriteLine), the mail queue and documents (Make_SMTP_Eintrag, SaveAdressDokumentInDokument), attachments
@@ -154,3 +187,77 @@ CREATE TABLE IF NOT EXISTS s_vornamen (
   Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Vorname VARCHAR(100), W_M VARCHAR(1),
   TStamp TIMESTAMP NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP
 );
+
+-- 009_altatecEbay (through 020's DBObjects): eBay orders imported into orders and addresses
+CREATE TABLE IF NOT EXISTS adressen (
+  ALTATECNummer INT PRIMARY KEY, FB1 VARCHAR(255), FB2 VARCHAR(255), MatchCode VARCHAR(255), Strasse VARCHAR(255),
+  PLZ VARCHAR(20), Ort VARCHAR(255), Land VARCHAR(50), Bundesland VARCHAR(100), Telefon VARCHAR(100), Telefax VARCHAR(100),
+  `E-Mail` VARCHAR(255), USTID VARCHAR(50), Sonstiges1 VARCHAR(255), BasisNr VARCHAR(50), `Geändert_von` VARCHAR(50),
+  `Angelegt_von` VARCHAR(50), `Geändert_am` DATETIME, `Angelegt_am` DATETIME,
+  -- 041 MonthImport
+  Kundennummer BIGINT, Adressgruppe VARCHAR(255)
+);
+-- (020's Ansprechpartner selects every column it maps)
+CREATE TABLE IF NOT EXISTS ansprechpartner (
+  `Zähler` INT PRIMARY KEY, `ALTATECNummer` INT, `Anrede` VARCHAR(100), `AnsprechpartnerVorname` VARCHAR(100),
+  `AnsprechpartnerVorname_verwenden` SMALLINT, `AnsprechpartnerNachname` VARCHAR(100), `Funktion` VARCHAR(100),
+  `Abteilung` VARCHAR(100), `Anrede_Brief` VARCHAR(100), `Telefon` VARCHAR(100), `Telefax` VARCHAR(100),
+  `Mobiltelefon` VARCHAR(100), `E-Mail` VARCHAR(100), `Serienbrief` SMALLINT, `Bemerkung` TEXT,
+  `Geändert_Von` VARCHAR(100), `Geändert_Am` DATETIME, `Angelegt_Von` VARCHAR(100), `Angelegt_Am` DATETIME,
+  `P_Strasse` VARCHAR(100), `P_Land` VARCHAR(100), `P_PLZ` VARCHAR(100), `P_Ort` VARCHAR(100), `P_Bemerkung` TEXT,
+  `P_Telefon` VARCHAR(100), `P_Telefax` VARCHAR(100), `P_E-Mail` VARCHAR(100), `P_Internet` VARCHAR(100),
+  `P_Mobil` VARCHAR(100), `Bild` VARCHAR(100), `Geburtstag` DATETIME, `TelefonJN` SMALLINT, `MobilJN` SMALLINT,
+  `PTelefonJN` SMALLINT, `PMobilJN` SMALLINT, `Kurzname` VARCHAR(100), `Sonstiges1` VARCHAR(100),
+  `Sonstiges2` VARCHAR(100), `Sonstiges3` VARCHAR(100), `Sonstiges4` VARCHAR(100), `Sonstiges5` VARCHAR(100),
+  `Sonstiges6` VARCHAR(100), `KHKNr1` VARCHAR(100), `KHKNr2` VARCHAR(100), `KHKKZ` SMALLINT,
+  `SonstigesJN01` SMALLINT, `SonstigesJN02` SMALLINT, `SonstigesJN03` SMALLINT, `SonstigesJN04` SMALLINT,
+  `SonstigesJN05` SMALLINT, `SonstigesJN06` SMALLINT, `SonstigesJN07` SMALLINT, `SonstigesJN08` SMALLINT,
+  `SonstigesJN09` SMALLINT, `SonstigesJN10` SMALLINT, `SonstigesText01` VARCHAR(100), `SonstigesText02` VARCHAR(100),
+  `SonstigesText03` VARCHAR(100), `SonstigesText04` VARCHAR(100), `SonstigesText05` VARCHAR(100),
+  `SonstigesText06` VARCHAR(100), `SonstigesText07` VARCHAR(100), `SonstigesText08` VARCHAR(100),
+  `SonstigesText09` VARCHAR(100), `SonstigesText10` VARCHAR(100), `SonstigesMemo01` TEXT, `SonstigesMemo02` TEXT,
+  `SonstigesMemo03` TEXT, `SonstigesMemo04` TEXT, `SonstigesMemo05` TEXT, `SonstigesMemo06` TEXT,
+  `SonstigesMemo07` TEXT, `SonstigesMemo08` TEXT, `SonstigesMemo09` TEXT, `SonstigesMemo10` TEXT, `Ue48` INT,
+  `Ue49` SMALLINT, `Ue50` INT, `Fuzzy` VARCHAR(100), `Titel` VARCHAR(100), `OLID` VARCHAR(100),
+  `Hauspostcode` VARCHAR(100), `Famiilienstand` VARCHAR(100), `Gueterstand` VARCHAR(100), `Geburtsname` VARCHAR(100),
+  `Geburtsort` VARCHAR(100), `Nationalität` VARCHAR(100), `SteuerdatenFinanzamt` VARCHAR(100),
+  `SteuerdatenSteuernummer` VARCHAR(100), `AusweisDukument` VARCHAR(100), `AusweisNummer` VARCHAR(100),
+  `AusweisBehörde` VARCHAR(100), `AusweisAusstellungsort` VARCHAR(100), `AusweisAusstellungsdatum` VARCHAR(100),
+  `AusweisGueltigBis` VARCHAR(100), `Sperre_EMail` SMALLINT, `Sperre_Telefax` SMALLINT, `Sperre_Brief` SMALLINT,
+  `Sperre_Telefon` SMALLINT, `Sperre_SMS` SMALLINT, `Beruf` VARCHAR(100), `Prioritaet` VARCHAR(100),
+  `AdressartASP` VARCHAR(100), `GEBMonat` INT, `SBJN` SMALLINT, `webkundejn` SMALLINT, `webshoppwd` VARCHAR(100)
+);
+CREATE TABLE IF NOT EXISTS auftrag0 (
+  Nummer INT PRIMARY KEY, Auftragsnummer INT, ALTATECNummer INT, BestellDatumKunde DATETIME, Kostenstelle VARCHAR(50),
+  Prio VARCHAR(10), Mahnstufe INT, Adresse TEXT, LiefAdresse TEXT, RechAdresse TEXT, FB1 VARCHAR(255),
+  KundeMatchCode VARCHAR(255), Telefon VARCHAR(100), Telefax VARCHAR(100), SteuerSchluessel SMALLINT,
+  UstIDNr_Kunde VARCHAR(50), LStatus DOUBLE, MwSt VARCHAR(20), MwSt3 DOUBLE, ASPNummer INT, Kundenbestellnummer VARCHAR(100),
+  WEBBestellNr VARCHAR(100), IhrZeichen VARCHAR(100), Auftragstext1 VARCHAR(255), Erzeugnisgruppe VARCHAR(50),
+  Vertreter VARCHAR(50), Bearbeiter VARCHAR(50), Lieferart VARCHAR(100), Bezahlt SMALLINT, Bezahlt_Am DATETIME,
+  Portowert VARCHAR(50), PortowertEuro VARCHAR(50), DruckBetragPorto VARCHAR(50), BezahltBetragDM VARCHAR(50),
+  BezahltBetragEuro VARCHAR(50), BezahltBetragProzent VARCHAR(50), OffenBetragDM VARCHAR(50), OffenBetragEuro VARCHAR(50),
+  dblDruckOffen DOUBLE, dblDruckOffenEuro DOUBLE, Bezahlung VARCHAR(50), Zahlungsbedingungen VARCHAR(255),
+  SonstigesText09 VARCHAR(255), Waehrung VARCHAR(10), Kurs DOUBLE, Sprache VARCHAR(50), Bemerkung TEXT,
+  Nettowert VARCHAR(50), NettowertEuro VARCHAR(50), Bruttowert VARCHAR(50), Eurowert VARCHAR(50), MwStBetragDM VARCHAR(50),
+  MwStBetragEuro VARCHAR(50), DruckBetragNetto VARCHAR(50), DruckBetragBrutto VARCHAR(50), DruckBetragMwSt VARCHAR(50),
+  dblDruckNetto DOUBLE, dblDruckBrutto DOUBLE, dblDruckNettoEuro DOUBLE, dblDruckBruttoEuro DOUBLE, RabattBetrag VARCHAR(50),
+  LK_RabattBetrag DOUBLE, `Geändert_Von` VARCHAR(50), `Angelegt_Von` VARCHAR(50), `Geändert_Am` DATETIME,
+  `Angelegt_Am` DATETIME, `Angelegt_Am2` DATETIME, Berechnet SMALLINT, Geliefert SMALLINT, LieferDruckDatum DATETIME
+);
+CREATE TABLE IF NOT EXISTS auftrag0zusatz (
+  Nummer INT PRIMARY KEY, Vers_Name1 VARCHAR(255), Vers_Name2 VARCHAR(255), Vers_Name3 VARCHAR(255),
+  Vers_Strasse VARCHAR(255), Vers_PLZ VARCHAR(20), Vers_Ort VARCHAR(255), Vers_Land VARCHAR(50), Vers_ASP VARCHAR(255),
+  SonstigesText01 VARCHAR(255), SonstigesMemo01 TEXT, SonstigesMemo02 TEXT
+);
+CREATE TABLE IF NOT EXISTS auftragpos0 (
+  Nummer INT PRIMARY KEY, InterneAuftragsnummer INT, Positionsnummer VARCHAR(10), InterneArtikelnummer VARCHAR(50),
+  ArtikelnummerKunde VARCHAR(100), ArtikelnummerDruck VARCHAR(100), Artikelbezeichnung TEXT, MengenEinheit VARCHAR(50),
+  dblEK DOUBLE, dblGEK DOUBLE, dblEinzelPreisEuro DOUBLE, dblEinzelPreisDM DOUBLE, dblGesamtPreisDM DOUBLE,
+  dblGesamtPreisEuro DOUBLE, dblEmpfVK DOUBLE, LK_EPreis DOUBLE, LK_GPreis DOUBLE, Mandant INT, MwSt VARCHAR(20),
+  Menge VARCHAR(50), MengeLiefern VARCHAR(50), MengeSchonGeliefert VARCHAR(50), MengeNochzuliefern1 VARCHAR(50),
+  MengeNochzuliefern2 VARCHAR(50), MengeLiefernText VARCHAR(50), Status INT, RestMenge DOUBLE, EinzelPreis VARCHAR(50),
+  EinzelPreisEuro VARCHAR(50), DruckBetragEinzel VARCHAR(50), GesamtPreis VARCHAR(50), GesamtPreisEuro VARCHAR(50),
+  DruckBetragGesamt VARCHAR(50)
+);
+CREATE TABLE IF NOT EXISTS ecommerce_bestellungen (ID INT AUTO_INCREMENT PRIMARY KEY, BestellNr VARCHAR(100), Plattform VARCHAR(50));
+CREATE TABLE IF NOT EXISTS artikel (nummer INT AUTO_INCREMENT PRIMARY KEY, ArtikelnummerKunde VARCHAR(100));

@@ -14,6 +14,7 @@ Imports System.Text.RegularExpressions.Regex
 Imports System.Windows.Input
 
 Module StringExtensions
+    <System.Runtime.CompilerServices.Extension()>
     Public Function Contains(source As String, toCheck As String, comp As StringComparison) As Boolean
         Return source.IndexOf(toCheck, comp) >= 0
     End Function

@@ -150,10 +150,15 @@ Partial Public Class altatecClass
         Return sPfad
     End Function
 
-    ''' <summary>True when the recipient of the mailbox sPop3User is marked absent (s_user.AbwesendJN).</summary>
+    ''' <summary>
+    ''' True when the absence reply of mailbox sPop3User may go to sMailFrom: each sender gets one
+    ''' a day. The reply is noted in s_mail_log (Betreff 'Abwesenheitsnotiz').
+    ''' </summary>
     Public Shared Function getAbwesenheit(ByVal sMailFrom As String, ByVal sPop3User As String) As Boolean
-        Dim r = ErsteZeile("SELECT AbwesendJN FROM s_user WHERE UserEMail='" & Esc(sPop3User) & "' OR Username='" & Esc(sPop3User) & "' LIMIT 1;")
-        Return r IsNot Nothing AndAlso DBNullConverterBoolean(r("AbwesendJN"))
+        Dim sNotiz As String = If(sMailFrom, "").Trim.ToLower & " | " & If(sPop3User, "").Trim.ToLower
+        If DatensaetzeExistsJN("SELECT Nummer FROM s_mail_log WHERE Betreff='Abwesenheitsnotiz' AND Messages='" & Esc(sNotiz) & "' AND Uhrzeit > " & getSQLDatumMitUhrzeit(CStr(Now.AddDays(-1))) & " LIMIT 1;") Then Return False
+        WriteLineToDBLog(sNotiz, "0", "Abwesenheitsnotiz", "EmailAntworten", sPop3User)
+        Return True
     End Function
 
 #End Region
@@ -182,9 +187,9 @@ Partial Public Class altatecClass
         Return ""
     End Function
 
-    ''' <summary>ISO code of a country from the table laender, else getLandISOCode.</summary>
+    ''' <summary>ISO code of a country from the table laender (ISO_Long, ISO_3), else getLandISOCode.</summary>
     Public Shared Function getLandISOCodeDB(ByVal sLand As String) As String
-        Dim s = getWertFromDBFeld("SELECT ISOCode FROM laender WHERE Land='" & Esc(sLand) & "' LIMIT 1;")
+        Dim s = getWertFromDBFeld("SELECT ISO_2 FROM laender WHERE ISO_Long='" & Esc(sLand) & "' OR ISO_3='" & Esc(sLand) & "' OR ISO_2='" & Esc(sLand) & "' LIMIT 1;")
         Return If(s <> "", s, getLandISOCode(sLand))
     End Function
 
@@ -222,13 +227,23 @@ Partial Public Class altatecClass
         End Try
     End Sub
 
-    ''' <summary>Tax key and VAT rate of a country (laender.StSchl, laender.MwSt; home country gMwSt).</summary>
+    ''' <summary>
+    ''' Tax key and VAT rate an address in sLand gets: the values of the own firm's country stay
+    ''' (home: key 1, gMwSt); another EU country with a VAT id gets key 2 and 0 %, any other country key 3 and 0 %.
+    ''' </summary>
     Public Shared Sub getStSchl_MwSt(ByVal sLand As String, ByVal sUstID As String, ByRef sStSchl As String, ByRef sMwSt As String)
-        Dim r = ErsteZeile("SELECT StSchl, MwSt FROM laender WHERE Land='" & Esc(sLand) & "' OR ISOCode='" & Esc(sLand) & "' LIMIT 1;")
-        If r IsNot Nothing Then
-            sStSchl = NullConverter3(r("StSchl")) : sMwSt = NullConverter3(r("MwSt"))
+        Dim sISO As String = getLandISOCode(sLand)
+        Dim sHeim As String = getLandISOCode(If(gFirmaLand <> "", gFirmaLand, "DE"))
+        If sISO = "" OrElse sISO = sHeim Then
+            sStSchl = "1" : sMwSt = gMwSt
+        ElseIf {"AT", "BE", "BG", "CY", "CZ", "DE", "DK", "EE", "ES", "FI", "FR", "GR", "HR", "HU", "IE", "IT", "LT", "LU", "LV", "MT", "NL", "PL", "PT", "RO", "SE", "SI", "SK"}.Contains(sISO) Then
+            If If(sUstID, "").Trim <> "" Then
+                sStSchl = "2" : sMwSt = "0"
+            Else
+                sStSchl = "1" : sMwSt = gMwSt
+            End If
         Else
-            sStSchl = "" : sMwSt = gMwSt
+            sStSchl = "3" : sMwSt = "0"
         End If
     End Sub
 
@@ -250,8 +265,9 @@ Partial Public Class altatecClass
         Return s.StartsWith("RE") OrElse s.StartsWith("GS") OrElse s.StartsWith("SR")
     End Function
 
+    ''' <summary>Description of a project (projektgruppen.Projektbeschreibung).</summary>
     Public Shared Function getProjektbezeichnung(ByVal sProjektNr As String) As String
-        Return getWertFromDBFeld("SELECT Gruppenname FROM projektgruppen WHERE Gruppennummer='" & Esc(sProjektNr) & "' LIMIT 1;")
+        Return getWertFromDBFeld("SELECT Projektbeschreibung FROM projektgruppen WHERE Projektnummer='" & Esc(sProjektNr) & "' LIMIT 1;")
     End Function
 
     ''' <summary>Address and contact of the order whose number stands in the text.</summary>
@@ -265,42 +281,43 @@ Partial Public Class altatecClass
         ASPNummer = NullConverter3(r("ASPNummer"))
     End Sub
 
+    ''' <summary>True when the article is kept in stock (artikel.LagerJN).</summary>
     Public Shared Function IsArtikelLagerpflichtigJN(ByVal sArtikelNummer As Object, Optional ByVal sConn As String = "") As Boolean
-        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT LagerpflichtigJN FROM artikel WHERE Nummer='" & Esc(sArtikelNummer) & "';", OdbcZuMySql(sConn)))
+        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT LagerJN FROM artikel WHERE Nummer='" & Esc(sArtikelNummer) & "';", OdbcZuMySql(sConn)))
     End Function
 
+    ''' <summary>True for a set article, the main article of a set (artikel.HauptArtikelJN).</summary>
     Public Shared Function IsArtikelSETArtikelJN(ByVal sArtikelNummer As Object, Optional ByVal sConn As String = "") As Boolean
-        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT SETArtikelJN FROM artikel WHERE Nummer='" & Esc(sArtikelNummer) & "';", OdbcZuMySql(sConn)))
+        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT HauptArtikelJN FROM artikel WHERE Nummer='" & Esc(sArtikelNummer) & "';", OdbcZuMySql(sConn)))
     End Function
 
-    ''' <summary>Creates the storage place sLagerort for the article; its number, -1 on failure.</summary>
-    Public Shared Function ArtikelLagerOrtAdd(ByVal sArtikelNummer As Object, ByVal sLagerort As String, ByVal dBestand As Double, ByVal sBemerkung As String, Optional ByVal sConn As String = "") As Long
+    ''' <summary>Creates the storage place sStellplatz of the article (artikellagerort); its number, -1 on failure.</summary>
+    Public Shared Function ArtikelLagerOrtAdd(ByVal sArtikelNummer As Object, ByVal sStellplatz As String, ByVal dBestand As Double, ByVal sBemerkung As String, Optional ByVal sConn As String = "") As Long
         Dim sMy = OdbcZuMySql(sConn)
-        Dim s = getWertFromDBFeld("SELECT Nummer FROM artikellagerort WHERE ArtikelNummer='" & Esc(sArtikelNummer) & "' AND Lagerort='" & Esc(sLagerort) & "';", sMy)
+        Dim s = getWertFromDBFeld("SELECT Nummer FROM artikellagerort WHERE Artikelnummer='" & Esc(sArtikelNummer) & "' AND Stellplatz='" & Esc(sStellplatz) & "';", sMy)
         If s <> "" Then Return CLng(s)
         Dim lNr = getZählerID("ArtikelLagerort", sMy)
         If lNr < 0 Then Return -1
-        Dim e = SQLExecute(MakeInsertString("artikellagerort", "L" & C & "Nummer" & C & lNr, "T" & C & "ArtikelNummer" & C & CStr(sArtikelNummer),
-                                            "T" & C & "Lagerort" & C & sLagerort, "DO" & C & "Bestand" & C & getSQL_DBL_Convert(dBestand),
-                                            "T" & C & "Bemerkung" & C & sBemerkung), sMy, False)
+        Dim e = SQLExecute(MakeInsertString("artikellagerort", "L" & C & "Nummer" & C & lNr, "T" & C & "Artikelnummer" & C & CStr(sArtikelNummer),
+                                            "T" & C & "Stellplatz" & C & sStellplatz, "DO" & C & "Besand" & C & getSQL_DBL_Convert(dBestand),
+                                            "T" & C & "Bemerkung" & C & sBemerkung, "T" & C & "Angelegt_Von" & C & Username, "DZ" & C & "Angelegt_Am" & C & ""), sMy, False)
         Return If(e = "", lNr, -1)
     End Function
 
-    ''' <summary>Sets the stock of the article at sLagerort; 1 when done, 0 otherwise.</summary>
-    Public Shared Function ArtikelLagerbestandEdit(ByVal sArtikelNummer As Object, ByVal sLagerort As String, ByVal dBestand As Double, Optional ByVal sConn As String = "") As Integer
-        Dim e = SQLExecute("UPDATE artikellagerort SET Bestand=" & getSQL_DBL_Convert(dBestand) & " WHERE ArtikelNummer='" & Esc(sArtikelNummer) & "' AND Lagerort='" & Esc(sLagerort) & "';", OdbcZuMySql(sConn), False)
+    ''' <summary>Sets the stock of the article at sStellplatz; 1 when done, 0 otherwise.</summary>
+    Public Shared Function ArtikelLagerbestandEdit(ByVal sArtikelNummer As Object, ByVal sStellplatz As String, ByVal dBestand As Double, Optional ByVal sConn As String = "") As Integer
+        Dim e = SQLExecute("UPDATE artikellagerort SET Besand=" & getSQL_DBL_Convert(dBestand) & " WHERE Artikelnummer='" & Esc(sArtikelNummer) & "' AND Stellplatz='" & Esc(sStellplatz) & "';", OdbcZuMySql(sConn), False)
         Return If(e = "", 1, 0)
     End Function
 
-    ''' <summary>Books a stock movement (lagerbewegung).</summary>
+    ''' <summary>Books a stock movement (lagerbewegung): storage place, article, order, order of purchase, quantity, kind, user, remark.</summary>
     Public Shared Function AddToLagerbewegung(ByVal lStellplatz As Object, ByVal sArtikelNummer As Object, ByVal sAuftrag As Object, ByVal sAuftragPos As Object,
                                               ByVal sBestellung As Object, ByVal sBestellPos As Object, ByVal dMenge As Double, ByVal sSerienNr As String,
-                                              ByVal sArt As String, ByVal sAnwender As String, ByVal sBemerkung As String, Optional ByVal sConn As String = "") As String
+                                              ByVal sBelegart As String, ByVal sAnwender As String, ByVal sBemerkung As String, Optional ByVal sConn As String = "") As String
         Dim sMy = OdbcZuMySql(sConn)
-        Return SQLExecute(MakeInsertString("lagerbewegung", "L" & C & "Nummer" & C & getZählerID("Lagerbewegung", sMy), "L" & C & "Stellplatz" & C & CStr(lStellplatz),
-                                           "T" & C & "ArtikelNummer" & C & CStr(sArtikelNummer), "T" & C & "Auftrag" & C & CStr(sAuftrag), "T" & C & "AuftragPos" & C & CStr(sAuftragPos),
-                                           "T" & C & "Bestellung" & C & CStr(sBestellung), "T" & C & "BestellPos" & C & CStr(sBestellPos), "DO" & C & "Menge" & C & getSQL_DBL_Convert(dMenge),
-                                           "T" & C & "SerienNr" & C & sSerienNr, "T" & C & "Art" & C & sArt, "T" & C & "Anwender" & C & sAnwender,
+        Return SQLExecute(MakeInsertString("lagerbewegung", "L" & C & "Nummer" & C & getZählerID("Lagerbewegung", sMy), "L" & C & "StellplatzNo" & C & CStr(lStellplatz),
+                                           "T" & C & "Artikelnummer" & C & CStr(sArtikelNummer), "T" & C & "AuftragsNo" & C & CStr(sAuftrag), "T" & C & "BestellNo" & C & CStr(sBestellung),
+                                           "DO" & C & "Bewegung" & C & getSQL_DBL_Convert(dMenge), "T" & C & "Belegart" & C & sBelegart, "T" & C & "User" & C & sAnwender,
                                            "T" & C & "Bemerkung" & C & sBemerkung, "DZ" & C & "Datum" & C & ""), sMy, False)
     End Function
 
@@ -313,12 +330,12 @@ Partial Public Class altatecClass
         Return String.Format("server={0};user id={1}; password={2}; database={3}; port={4}; pooling=false", g("SERVER"), g("UID"), g("PWD"), g("DATABASE"), If(g("PORT") = "", "3306", g("PORT")))
     End Function
 
-    ''' <summary>Printer (and copies in sKopien) the report is assigned to in s_druckerzuordnung.</summary>
+    ''' <summary>Printer the report is assigned to on this computer (druckerzuordnung); sKopien receives AnzahlSeiten.</summary>
     Public Shared Function getDruckerAusDruckerzuordnung(ByVal sRPTDatei As String, ByRef sKopien As String) As String
-        Dim r = ErsteZeile("SELECT Drucker, Kopien FROM s_druckerzuordnung WHERE Report='" & Esc(System.IO.Path.GetFileName(sRPTDatei)) & "' AND (Computer='" & Esc(Computer) & "' OR Computer='') ORDER BY Computer DESC LIMIT 1;")
+        Dim r = ErsteZeile("SELECT DruckerName, AnzahlSeiten FROM druckerzuordnung WHERE ReportName='" & Esc(System.IO.Path.GetFileName(sRPTDatei)) & "' AND (Computername='" & Esc(Computer) & "' OR COALESCE(Computername,'')='') ORDER BY Computername DESC LIMIT 1;")
         If r Is Nothing Then sKopien = "" : Return ""
-        sKopien = NullConverter3(r("Kopien"))
-        Return NullConverter3(r("Drucker"))
+        sKopien = NullConverter3(r("AnzahlSeiten"))
+        Return NullConverter3(r("DruckerName"))
     End Function
 
 #End Region

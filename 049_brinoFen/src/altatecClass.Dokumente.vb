@@ -124,13 +124,15 @@ Partial Public Class altatecClass
 
 #Region "Articles and documents for ZUGFeRD"
 
-    ''' <summary>Article text (Artikelbezeichnung, with bMitText2 the second line) of the article iArtNo.</summary>
-    Public Shared Function getArtikelbezeichnung(ByVal iArtNo As Long, Optional ByVal sSprache As String = "", Optional ByVal bMitText2 As Boolean = False,
-                                                 Optional ByVal bTrim As Boolean = True, Optional ByVal bHTML As Boolean = False) As String
-        Dim r = ErsteZeile("SELECT Artikelbezeichnung, Artikelbezeichnung2 FROM artikel WHERE Nummer=" & iArtNo & ";")
+    ''' <summary>Article text of the article iArtNo: Artikelbezeichnung, with a language other than German ArtikelbezeichnungE.</summary>
+    Public Shared Function getArtikelbezeichnung(ByVal iArtNo As Long, Optional ByVal sSprache As String = "", Optional ByVal bTrim As Boolean = True,
+                                                 Optional ByVal bOhneZeilenumbruch As Boolean = True, Optional ByVal bHTML As Boolean = False) As String
+        Dim r = ErsteZeile("SELECT Artikelbezeichnung, ArtikelbezeichnungE FROM artikel WHERE Nummer=" & iArtNo & ";")
         If r Is Nothing Then Return ""
         Dim s As String = NullConverter3(r("Artikelbezeichnung"))
-        If bMitText2 AndAlso NullConverter3(r("Artikelbezeichnung2")) <> "" Then s &= If(bHTML, "<br>", vbCrLf) & NullConverter3(r("Artikelbezeichnung2"))
+        If sSprache <> "" AndAlso Not sSprache.ToUpper.StartsWith("D") AndAlso NullConverter3(r("ArtikelbezeichnungE")) <> "" Then s = NullConverter3(r("ArtikelbezeichnungE"))
+        If bOhneZeilenumbruch Then s = s.Replace(vbCrLf, " ").Replace(vbLf, " ")
+        If bHTML Then s = Net.WebUtility.HtmlEncode(s)
         Return If(bTrim, s.Trim, s)
     End Function
 
@@ -142,7 +144,7 @@ Partial Public Class altatecClass
     Public Shared Sub getBelegInformationen(ByVal ID As String, ByVal WAS As String, ByRef sBelegart As String, ByRef sALTATECNr As String, ByRef sBelegNummer As String,
                                             ByRef sDatum As String, ByRef sMandant As String, ByRef sWaehrung As String, ByRef sMwSt As String, ByRef sUstIDNrKunde As String,
                                             ByRef sNettowert As String, ByRef sBruttowert As String)
-        Dim r = ErsteZeile("SELECT a.*, d.UStIdNr FROM auftrag0 a LEFT JOIN adressen d ON d.ALTATECNummer = a.ALTATECNummer WHERE a.Nummer='" & Esc(ID) & "';")
+        Dim r = ErsteZeile("SELECT * FROM auftrag0 WHERE Nummer='" & Esc(ID) & "';")
         If r Is Nothing Then sBelegart = "" : Return
         Dim f = Function(n As String) If(r.Table.Columns.Contains(n), NullConverter3(r(n)), "")
         sBelegart = If(WAS <> "", WAS, "RE")
@@ -152,23 +154,23 @@ Partial Public Class altatecClass
         sMandant = f("Mandant")
         sWaehrung = If(f("Waehrung") <> "", f("Waehrung"), "EUR")
         sMwSt = f("MwSt")
-        sUstIDNrKunde = f("UStIdNr")
+        sUstIDNrKunde = f("UstIDNr_Kunde")
         sNettowert = f("NettowertEuro")
         sBruttowert = f("Eurowert")
     End Sub
 
-    ''' <summary>Internal number and delivery address of the order sAuftragsnummer (auftrag0, L* columns).</summary>
-    Public Shared Sub getAuftragZusatz(ByVal sAuftragsnummer As String, ByRef sInterneNummer As String, ByRef sFirma As String, ByRef sVorname As String, ByRef sNachname As String,
+    ''' <summary>Customer (auftrag0.ALTATECNummer) and shipping address (auftrag0zusatz.Vers_*) of the order with the internal number sAuftragsnummer.</summary>
+    Public Shared Sub getAuftragZusatz(ByVal sAuftragsnummer As String, ByRef sALTATECNummer As String, ByRef sFirma As String, ByRef sVorname As String, ByRef sNachname As String,
                                        ByRef sStrasse As String, ByRef sPLZ As String, ByRef sOrt As String, ByRef sLand As String)
-        Dim r = ErsteZeile("SELECT * FROM auftrag0 WHERE Auftragsnummer='" & Esc(sAuftragsnummer) & "' LIMIT 1;")
+        Dim r = ErsteZeile("SELECT a.ALTATECNummer, z.Vers_Name1, z.Vers_Name2, z.Vers_Name3, z.Vers_Strasse, z.Vers_PLZ, z.Vers_Ort, z.Vers_Land FROM auftrag0 a " &
+                           "LEFT JOIN auftrag0zusatz z ON z.Nummer = a.Nummer WHERE a.Nummer='" & Esc(sAuftragsnummer) & "' LIMIT 1;")
         If r Is Nothing Then Return
-        Dim f = Function(n As String) If(r.Table.Columns.Contains(n), NullConverter3(r(n)), "")
-        sInterneNummer = f("Nummer")
-        sFirma = f("LFB1") : sVorname = f("LFB2") : sNachname = f("LFB3")
-        sStrasse = f("LStrasse") : sPLZ = f("LPLZ") : sOrt = f("LOrt") : sLand = f("LLand")
+        sALTATECNummer = NullConverter3(r("ALTATECNummer"))
+        sFirma = NullConverter3(r("Vers_Name1")) : sVorname = NullConverter3(r("Vers_Name2")) : sNachname = NullConverter3(r("Vers_Name3"))
+        sStrasse = NullConverter3(r("Vers_Strasse")) : sPLZ = NullConverter3(r("Vers_PLZ")) : sOrt = NullConverter3(r("Vers_Ort")) : sLand = NullConverter3(r("Vers_Land"))
     End Sub
 
-    ''' <summary>Address and bank data of the firm (mandanten) sMandant.</summary>
+    ''' <summary>Address and bank data of the firm (mandanten) sMandant, else of the own firm (firmaemis).</summary>
     Public Shared Sub getMandantAddress(ByVal sMandant As String, ByRef sFirma As String, ByRef sVorname As String, ByRef sStrasse As String, ByRef sLand As String,
                                         ByRef sPLZ As String, ByRef sOrt As String, ByRef sIBAN As String, ByRef sBIC As String, ByRef sUSTID As String, ByRef sBankName As String)
         Dim r = ErsteZeile("SELECT * FROM mandanten WHERE MandantenNummer='" & Esc(sMandant) & "' LIMIT 1;")
@@ -176,7 +178,7 @@ Partial Public Class altatecClass
         If r Is Nothing Then Return
         Dim f = Function(n As String) If(r.Table.Columns.Contains(n), NullConverter3(r(n)), "")
         sFirma = f("FB1") : sVorname = f("FB2") : sStrasse = f("Strasse") : sLand = f("Land") : sPLZ = f("PLZ") : sOrt = f("Ort")
-        sIBAN = f("IBAN") : sBIC = f("BIC") : sUSTID = f("UStIdNr") : sBankName = f("Bank")
+        sIBAN = f("IBAN") : sBIC = f("BIC") : sUSTID = f("UStIdNo") : sBankName = If(f("Bankname") <> "", f("Bankname"), f("Bank"))
     End Sub
 
     ''' <summary>Address and bank data of the customer sALTATECNr (adressen).</summary>
@@ -187,7 +189,7 @@ Partial Public Class altatecClass
         If r Is Nothing Then Return
         Dim f = Function(n As String) If(r.Table.Columns.Contains(n), NullConverter3(r(n)), "")
         sFirma = f("FB1") : sVorname = f("FB2") : sNachname = f("FB3") : sStrasse = f("Strasse") : sLand = f("Land") : sPLZ = f("PLZ") : sOrt = f("Ort")
-        sIBAN = f("IBAN") : sBIC = f("BIC") : sUSTID = f("UStIdNr") : sBankName = f("Bank")
+        sIBAN = f("IBAN") : sBIC = f("BIC") : sUSTID = f("USTID") : sBankName = f("Bank")
     End Sub
 
 #End Region

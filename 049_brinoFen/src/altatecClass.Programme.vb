@@ -37,11 +37,11 @@ Partial Public Class altatecClass
         Return getWertFromDBFeld("SELECT ALTATECNummer FROM ansprechpartner WHERE `Zähler`=" & CLng(lASPNummer) & ";")
     End Function
 
-    ''' <summary>Closing of a letter to the contact: English for English-speaking contacts, else German.</summary>
+    ''' <summary>Closing of a letter to the contact: English when the contact's correspondence is English (korrespondenz.Sprache), else German.</summary>
     Public Shared Function getASPAnredeGruss(ByVal lASPNummer As Object) As String
         Dim sSprache As String = ""
-        If IsNumeric(lASPNummer) Then sSprache = getWertFromDBFeld("SELECT Sprache FROM ansprechpartner WHERE `Zähler`=" & CLng(lASPNummer) & ";").Trim.ToLower
-        If sSprache.StartsWith("en") Then Return "Kind regards"
+        If IsNumeric(lASPNummer) Then sSprache = getWertFromDBFeld("SELECT Sprache FROM korrespondenz WHERE ASPNr=" & CLng(lASPNummer) & " AND COALESCE(Sprache,'')<>'' ORDER BY Nummer DESC LIMIT 1;").Trim.ToLower
+        If sSprache.StartsWith("en") OrElse sSprache.StartsWith("e") AndAlso sSprache.Length = 1 Then Return "Kind regards"
         Return "Mit freundlichen Grüßen"
     End Function
 
@@ -209,10 +209,10 @@ Partial Public Class altatecClass
         Return gUserUnterschriftD
     End Function
 
-    ''' <summary>Salutation line stored at the contact (ansprechpartner.Briefanrede), "" when none.</summary>
+    ''' <summary>Salutation line stored at the contact (ansprechpartner.Anrede_Brief), "" when none.</summary>
     Public Shared Function getASPAnrede_Anrede(ByVal lASPNummer As Object) As String
         If Not IsNumeric(lASPNummer) Then Return ""
-        Return getWertFromDBFeld("SELECT Briefanrede FROM ansprechpartner WHERE `Zähler`=" & CLng(lASPNummer) & ";")
+        Return getWertFromDBFeld("SELECT Anrede_Brief FROM ansprechpartner WHERE `Zähler`=" & CLng(lASPNummer) & ";")
     End Function
 
     ''' <summary>The user whose badge (s_user.BarCode or BarCode2) is sRFID, "" when none.</summary>
@@ -222,14 +222,12 @@ Partial Public Class altatecClass
         Return getWertFromDBFeld("SELECT Username FROM s_user WHERE BarCode='" & Esc(sRFID) & "' OR BarCode2='" & Esc(sRFID) & "' LIMIT 1;")
     End Function
 
-    ''' <summary>Address of a ticket (ticket.Nummer); sASPNummer receives its contact. "999999999" when none.</summary>
+    ''' <summary>Address and contact of a ticket (ticket.Nummer); "999999999" when none.</summary>
     Public Shared Function getALTATECNummerFromTicket(ByVal sTicketNummer As String, ByRef sASPNummer As String) As String
-        Dim r = ErsteZeile("SELECT ALTATECNummer, ASP FROM ticket WHERE Nummer='" & Esc(sTicketNummer) & "';")
+        Dim r = ErsteZeile("SELECT ALTATECNummer, ASPNummer FROM ticket WHERE Nummer='" & Esc(sTicketNummer) & "';")
         If r Is Nothing Then Return CStr(KEINE_ADRESSE)
-        Dim lALTATEC As Long = CLng(NullConverterZahl3(r("ALTATECNummer")))
-        Dim lASP = getASPNummerByNameAndEMISnr(NullConverter3(r("ASP")), lALTATEC)
-        If lASP > 0 Then sASPNummer = CStr(lASP)
-        Return CStr(lALTATEC)
+        If NullConverterZahl3(r("ASPNummer")) > 0 Then sASPNummer = CStr(CLng(NullConverterZahl3(r("ASPNummer"))))
+        Return CStr(CLng(NullConverterZahl3(r("ALTATECNummer"))))
     End Function
 
     ''' <summary>Address whose remote-support entry (fernwartung.IPAdresse) is the TeamViewer ID; "999999999" when none.</summary>
@@ -260,10 +258,13 @@ Partial Public Class altatecClass
         Return sErr = "" AndAlso dt.Rows.Count > 0
     End Function
 
-    ''' <summary>True when the user's mailbox is locked for the user logged on (s_user.MailboxGesperrtJN).</summary>
+    ''' <summary>
+    ''' True when sUser's mailbox is locked for the user logged on: sUser has a higher security
+    ''' level (s_user.SicherheitsStufe) than the user logged on.
+    ''' </summary>
     Public Shared Function CheckMailboxGesperrt(ByVal sUser As String) As Boolean
         If String.Equals(sUser, Username, StringComparison.OrdinalIgnoreCase) Then Return False
-        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT MailboxGesperrtJN FROM s_user WHERE Username='" & Esc(sUser) & "' LIMIT 1;"))
+        Return Val(getSicherheitsstufe(sUser)) > Val(getSicherheitsstufe(Username))
     End Function
 
     ''' <summary>Fills the combo box with the active users.</summary>
@@ -359,6 +360,28 @@ Partial Public Class altatecClass
         If bMitFortschritt AndAlso onFortschritt IsNot Nothing Then AddHandler dl.GiveProgess, onFortschritt
         dl.Start()
     End Sub
+
+#End Region
+
+#Region "Checks and conversions"
+
+    ''' <summary>True when an address with this ALTATECNummer exists.</summary>
+    Public Shared Function ALTATECNummerCheck(ByVal sALTATECNummer As String) As Boolean
+        If Not IsNumeric(sALTATECNummer) Then Return False
+        Return DatensaetzeExistsJN("SELECT ALTATECNummer FROM adressen WHERE ALTATECNummer=" & CLng(sALTATECNummer) & " LIMIT 1;")
+    End Function
+
+    ''' <summary>Number (projektgruppen.Nummer) of the project with the project number sProjektnummer, "0" when none.</summary>
+    Public Shared Function getIDNummer(ByVal sProjektnummer As String) As String
+        Dim s = getWertFromDBFeld("SELECT Nummer FROM projektgruppen WHERE Projektnummer='" & Esc(sProjektnummer) & "' LIMIT 1;")
+        Return If(s = "", "0", s)
+    End Function
+
+    ''' <summary>Text that was UTF-8 but read as ANSI (Windows-1252) back as the text it was.</summary>
+    Public Shared Function Ansi2UTF8(ByVal sText As String) As String
+        If sText Is Nothing Then Return ""
+        Return Text.Encoding.UTF8.GetString(Text.Encoding.GetEncoding(1252).GetBytes(sText))
+    End Function
 
 #End Region
 

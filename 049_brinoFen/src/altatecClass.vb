@@ -70,11 +70,12 @@ Partial Public Class altatecClass
     Public Shared gSicherheitsStufe As String = "0"
     Public Shared gStandardBStufe As String = "0"
     Public Shared gMFGText As String = ""
-    Public Shared gEMailPrg As Integer = 0
+    ''' <summary>The mail program of this computer (setting EMailPrg: 2 Outlook, 9 altatec SMTP ...).</summary>
+    Public Shared gEMailPrg As String = "0"
     Public Shared gWEBAbfrageUSR As String = ""
     Public Shared gWEBAbfragePWD As String = ""
     Public Shared gVPNConnection As String = ""
-    Public Shared gRDC As String = ""
+    Public Shared gRDC As Boolean = False
     Public Shared gVelveTianEXE As String = ""
     Public Shared gMakeEmailBackup As Boolean = False
 
@@ -84,6 +85,7 @@ Partial Public Class altatecClass
     Public Shared gFirmaStr As String = ""
     Public Shared gFirmaPLZ As String = ""
     Public Shared gFirmaOrt As String = ""
+    Public Shared gFirmaLand As String = ""
     Public Shared gFirmaTel As String = ""
     Public Shared gFirmaFax As String = ""
     Public Shared gFirmaEMail As String = ""
@@ -131,6 +133,8 @@ Partial Public Class altatecClass
             gScannPfad = MitBackslash(getREG("ScannPfad", ""))
             gLocalEXEPfad = MitBackslash(getREG("Pfad_Programm", AppDomain.CurrentDomain.BaseDirectory))
             gLocalUserPath = MitBackslash(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "altatec"))
+            gEMailPrg = getREG("EMailPrg", "0")
+            gVPNConnection = getREG("VPNConnect", "")
             BilderPfad = gLocalUserPath & "Bilder\"
             DirExists(gLocalUserPath, True)
             DatenLaden()
@@ -241,12 +245,6 @@ Partial Public Class altatecClass
                 gUserSMSKennwort = Entschlüsseln(Feld(r, "SMSKennwort"), 1)
                 gSicherheitsStufe = If(Feld(r, "SicherheitsStufe") = "", "0", Feld(r, "SicherheitsStufe"))
                 gStandardBStufe = If(Feld(r, "SSicherheitsstufe") = "", "0", Feld(r, "SSicherheitsstufe"))
-                gMFGText = Feld(r, "MFGText")
-                gEMailPrg = CInt(Val(Feld(r, "EMailPrg")))
-                gWEBAbfrageUSR = Feld(r, "WEBAbfrageUSR")
-                gWEBAbfragePWD = Entschlüsseln(Feld(r, "WEBAbfragePWD"), 1)
-                gVPNConnection = Feld(r, "VPNConnection")
-                gRDC = Feld(r, "RDC")
                 gAuftragViewJN = Val(Feld(r, "AuftragViewJN")) <> 0
             End If
             dt = getDataTable("SELECT * FROM firmaemis WHERE Nummer=1;", sErr, "")
@@ -257,6 +255,7 @@ Partial Public Class altatecClass
                 gFirmaStr = Feld(r, "Strasse")
                 gFirmaPLZ = Feld(r, "PLZ")
                 gFirmaOrt = Feld(r, "Ort")
+                gFirmaLand = Feld(r, "Land")
                 gFirmaTel = Feld(r, "Telefon")
                 gFirmaFax = Feld(r, "Telefax")
                 gFirmaEMail = Feld(r, "EMail")

@@ -11,7 +11,7 @@ Partial Public Class Application
 
 
         ' Runs before the window named in StartupUri is created.
-        GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
+        brinoFen.GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
 
     End Sub
 

@@ -46,7 +46,7 @@ Public Class ListBoxLinkItem
         Get
             ' The cast requires a SolidColorBrush; the constructor takes one, and the black
             ' fallback is one too.
-            Return GardeBex.LantelixThemeManager.ColorToHexString(CType(Brush, SolidColorBrush).Color)
+            Return brinoFen.GardeBex.LantelixThemeManager.ColorToHexString(CType(Brush, SolidColorBrush).Color)
         End Get
     End Property
 

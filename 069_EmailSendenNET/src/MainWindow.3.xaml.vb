@@ -82,8 +82,8 @@ Partial Public Class MainWindow
 
     Private Sub btnAutoText_Click(sender As Object, e As RoutedEventArgs) Handles btnAutoText.Click
         Try
-            If AutoText.GetAutoText = True Then
-                Dim myTextS As String = AutoText.Result
+            If EvmeLio.AutoText.GetAutoText = True Then
+                Dim myTextS As String = EvmeLio.AutoText.Result
                 ' The snippet goes in as HTML, where CRLF would not show as a break, so each one
                 ' becomes <BR>.
                 wpfHtmlEditor1.Content.InsertHtml(myTextS.Replace(vbCrLf, "<BR>"), False)
@@ -95,8 +95,8 @@ Partial Public Class MainWindow
 
     Private Sub btnAutotextB_Click(sender As Object, e As RoutedEventArgs) Handles btnAutotextB.Click
         Try
-            If AutoText.GetAutoText = True Then
-                Dim myTextS As String = AutoText.Result
+            If EvmeLio.AutoText.GetAutoText = True Then
+                Dim myTextS As String = EvmeLio.AutoText.Result
                 ' The subject is a single line, so line breaks become spaces. The text is then
                 ' capped at 250 characters, so a 300-character snippet keeps only its first 250.
                 myTextS = myTextS.Replace(vbCrLf, " ")
@@ -183,7 +183,7 @@ Partial Public Class MainWindow
                 Else
                     If altatecClass.gMakeEmailBackup Then
                         ' The backup level comes from StandardBStufe, with 2 as the default.
-                        MakeBackup(tbxSubject.Text, _ProjectNumber, CInt(altatecClass.getREG("StandardBStufe", "2")), tbxAddresseeTo.Text, tbxAddresseeCC.Text, tbxAddresseeBCC.Text, wpfHtmlEditor1.Content.GetBodyHtml(True), _ASP)
+                        EvmeLio.MakeBackup(tbxSubject.Text, _ProjectNumber, CInt(altatecClass.getREG("StandardBStufe", "2")), tbxAddresseeTo.Text, tbxAddresseeCC.Text, tbxAddresseeBCC.Text, wpfHtmlEditor1.Content.GetBodyHtml(True), _ASP)
                     End If
                 End If
         End Select
@@ -273,9 +273,9 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnFavoritesDirectory_Click(sender As Object, e As RoutedEventArgs)
-        If FavoritesDirectory.GetFiles Then
+        If EvmeLio.FavoritesDirectory.GetFiles Then
             Dim dialog As New Microsoft.Win32.OpenFileDialog()
-            dialog.InitialDirectory = FavoritesDirectory.Result
+            dialog.InitialDirectory = EvmeLio.FavoritesDirectory.Result
             dialog.Filter = "Alle Dateien (*.*)|*.*"
             Dim dlgres = dialog.ShowDialog
             If dlgres = True Then
@@ -285,8 +285,8 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnPrintCopyDirectory_Click(sender As Object, e As RoutedEventArgs)
-        If PrintCopyDirectory.GetFiles Then
-            addAttachment(New ListBoxAttachmentItem(FileAssociation.GetImageFromFile(Application.Current, PrintCopyDirectory.Result, True, False), PrintCopyDirectory.Result))
+        If EvmeLio.PrintCopyDirectory.GetFiles Then
+            addAttachment(New ListBoxAttachmentItem(FileAssociation.GetImageFromFile(Application.Current, EvmeLio.PrintCopyDirectory.Result, True, False), EvmeLio.PrintCopyDirectory.Result))
         End If
     End Sub
 
@@ -306,10 +306,10 @@ Partial Public Class MainWindow
         Dim altatecNummer As String = CStr(altatecClass.GetAltatecNummerByEmail(altatecClass.gUserEMail, Nothing, altatecClass.gALTATECNummer))
         Dim myImage As System.Windows.Media.ImageSource
 
-        If DocumentsManagement.GetFiles(altatecNummer) Then
+        If EvmeLio.DocumentsManagement.GetFiles(altatecNummer) Then
             ' Results are separated by "|". Blank entries are skipped, existing files are
             ' attached, and missing ones are collected for a single message.
-            Dim files() As String = DocumentsManagement.Result.Split(New Char() {"|"c})
+            Dim files() As String = EvmeLio.DocumentsManagement.Result.Split(New Char() {"|"c})
             For Each filename As String In files
                 If filename.Trim <> "" Then
                     If Not altatecClass.FileExists(filename) Then
@@ -338,8 +338,8 @@ Partial Public Class MainWindow
         Dim l As New List(Of String)
         Dim myImage As System.Windows.Media.ImageSource
 
-        If DocumentsManagement.GetFilesProjekt(_ProjectNumber) Then
-            Dim files() As String = DocumentsManagement.ResultProjekt.Split(New Char() {"|"c})
+        If EvmeLio.DocumentsManagement.GetFilesProjekt(_ProjectNumber) Then
+            Dim files() As String = EvmeLio.DocumentsManagement.ResultProjekt.Split(New Char() {"|"c})
             For Each filename As String In files
                 If filename.Trim <> "" Then
                     If Not altatecClass.FileExists(filename) Then
@@ -364,8 +364,8 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnInfoDB_Click(sender As Object, e As RoutedEventArgs)
-        If (InfoDB.GetFiles()) Then
-            Dim files() As String = InfoDB.Result.Split(New Char() {"|"c})
+        If (EvmeLio.InfoDB.GetFiles()) Then
+            Dim files() As String = EvmeLio.InfoDB.Result.Split(New Char() {"|"c})
             For Each filename As String In files
                 Dim myImage = FileAssociation.GetImageFromFile(Application.Current, filename, True, False)
                 addAttachment(New ListBoxAttachmentItem(myImage, filename))
@@ -432,44 +432,44 @@ Partial Public Class MainWindow
 #Region "Addresses"
 
     Private Sub btnAddresseeTo_Click(sender As Object, e As RoutedEventArgs)
-        If Addressees.GetAddressees(Addressee.AddrTO) Then fillAddressees()
+        If EvmeLio.Addressees.GetAddressees(Addressee.AddrTO) Then fillAddressees()
     End Sub
 
     Private Sub btnAddresseeCC_Click(sender As Object, e As RoutedEventArgs)
-        If Addressees.GetAddressees(Addressee.AddrCC) Then fillAddressees()
+        If EvmeLio.Addressees.GetAddressees(Addressee.AddrCC) Then fillAddressees()
     End Sub
 
     Private Sub btnAddresseeBCC_Click(sender As Object, e As RoutedEventArgs)
-        If Addressees.GetAddressees(Addressee.AddrBCC) Then fillAddressees()
+        If EvmeLio.Addressees.GetAddressees(Addressee.AddrBCC) Then fillAddressees()
     End Sub
 
     Private Sub btnGroupsTo_Click(sender As Object, e As RoutedEventArgs)
-        If Groups.GetGroups() Then
-            addAddress(Groups.Result, tbxAddresseeTo)
+        If EvmeLio.Groups.GetGroups() Then
+            addAddress(EvmeLio.Groups.Result, tbxAddresseeTo)
         End If
     End Sub
 
     Private Sub btnGroupsCC_Click(sender As Object, e As RoutedEventArgs)
-        If Groups.GetGroups() Then
-            addAddress(Groups.Result, tbxAddresseeCC)
+        If EvmeLio.Groups.GetGroups() Then
+            addAddress(EvmeLio.Groups.Result, tbxAddresseeCC)
         End If
     End Sub
 
     Private Sub btnGroupsBCC_Click(sender As Object, e As RoutedEventArgs)
-        If Groups.GetGroups() Then
-            addAddress(Groups.Result, tbxAddresseeBCC)
+        If EvmeLio.Groups.GetGroups() Then
+            addAddress(EvmeLio.Groups.Result, tbxAddresseeBCC)
         End If
     End Sub
 
     Private Sub btnFavTo_Click(sender As Object, e As RoutedEventArgs)
-        If Favorits.GetFavorits Then
-            addAddress(Favorits.Result, tbxAddresseeTo)
+        If EvmeLio.Favorits.GetFavorits Then
+            addAddress(EvmeLio.Favorits.Result, tbxAddresseeTo)
         End If
     End Sub
 
     Private Sub btnFavCC_Click(sender As Object, e As RoutedEventArgs)
-        If Favorits.GetFavorits Then
-            addAddress(Favorits.Result, tbxAddresseeCC)
+        If EvmeLio.Favorits.GetFavorits Then
+            addAddress(EvmeLio.Favorits.Result, tbxAddresseeCC)
         End If
     End Sub
 
@@ -478,8 +478,8 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnFavBCC_Click(sender As Object, e As RoutedEventArgs)
-        If Favorits.GetFavorits Then
-            addAddress(Favorits.Result, tbxAddresseeBCC)
+        If EvmeLio.Favorits.GetFavorits Then
+            addAddress(EvmeLio.Favorits.Result, tbxAddresseeBCC)
         End If
     End Sub
 

@@ -169,7 +169,7 @@ Partial Public Class MainWindow
         ShowFooter = ShowFooter
 
         'Init Focus
-        Dim thread As New Threading.Thread(
+        Dim thread As New System.Threading.Thread(
             Sub()
                 ' Invoke from the worker thread blocks until the UI thread is free, so focus and
                 ' window restore run only after this handler has returned.

@@ -358,10 +358,10 @@ Partial Public Class MainWindow
     Private Sub MainWindow_ContentRendered(sender As Object, e As EventArgs) Handles Me.ContentRendered
         ' Runs on a separate thread so the 500 ms wait does not block the UI. Every editor call
         ' goes through the Dispatcher because the controls belong to the UI thread.
-        Dim t As Threading.Thread = New Threading.Thread(
+        Dim t As System.Threading.Thread = New System.Threading.Thread(
             Sub()
                 Me.Dispatcher.Invoke(Sub() wpfHtmlEditor1.Caret.SetCaretByIndex(4))
-                Threading.Thread.Sleep(500)
+                System.Threading.Thread.Sleep(500)
                 Me.Dispatcher.Invoke(Sub()
                                          wpfHtmlEditor1.Focus()
                                          Me.winHelp.FensterWiederherstellen(False, False)

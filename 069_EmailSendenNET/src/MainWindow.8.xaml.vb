@@ -31,9 +31,9 @@ Partial Public Class MainWindow
 
             ' Stored recipients are remembered before sending, so they stay in the list even if
             ' sending fails.
-            Me.EvmeLio.AddEmailAddi(mReceivers)
-            Me.EvmeLio.AddEmailAddi(mCcReceivers)
-            Me.EvmeLio.AddEmailAddi(mBccReceivers)
+            EvmeLio.AddEmailAddi(mReceivers)
+            EvmeLio.AddEmailAddi(mCcReceivers)
+            EvmeLio.AddEmailAddi(mBccReceivers)
 
             mErrString = "02"
             Dim taV = (From item In Me.Attachment Select item.CompleteFilePath).ToList

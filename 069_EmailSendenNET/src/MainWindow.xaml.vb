@@ -36,7 +36,6 @@ Partial Public Class MainWindow
     ''' </summary>
     Dim ExchangeService As ExchangeService
 
-    Private NeueKorrNummer As String    'Wird durchgereicht, wenn DRAFT = False, dass niue!! Korrnummer erzeugt wird
 
     Private _Prio As String
     Private _AttachmentReminder As Boolean    'True wenn einneuer Attachment gekommen ist, dann Reminder bis Text oder Betreff etwas

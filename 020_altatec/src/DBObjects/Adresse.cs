@@ -344,7 +344,7 @@ namespace altatec.DBObjects
         {
 
             var nApp = new Ansprechpartner();
-            nApp.Data["emisnummer"] = ALTATECNummer;
+            nApp.Data["ALTATECNummer"] = ALTATECNummer;
             // An empty salutation falls back to the generic "Damen und Herren" greeting with the
             // "Sehr geehrte" letter opening.
             if (anrede == "")

@@ -194,9 +194,7 @@ namespace Telerik.Windows.Controls.GridView
         /// <summary>Opens the group's expander.</summary>
         public void ExpandGroup(object group) => SetGroupExpanded(group, true);
 
-        public void CollapseGroup(object group) => SetGroupExpanded(group, false);
-
-        /// <summary>Writes the visible columns and rows as CSV/text, HTML or (ExcelML/Xlsx) SpreadsheetML.</summary>
+        /// <summary>Writes the visible columns and rows as CSV/text, HTML, SpreadsheetML (ExcelML) or an Xlsx workbook.</summary>
         public void Export(Stream stream, GridViewExportOptions options)
         {
             options = options ?? new GridViewExportOptions();
@@ -213,8 +211,10 @@ namespace Telerik.Windows.Controls.GridView
                     foreach (var row in rows) writer.Write("<tr>" + string.Concat(row.Select(v => "<td>" + Escape(v) + "</td>")) + "</tr>");
                     writer.Write("</table>");
                     break;
-                case ExportFormat.ExcelML:
                 case ExportFormat.Xlsx:
+                    WriteXlsx(stream, options.ShowColumnHeaders ? new[] { headers }.Concat(rows).ToList() : rows);
+                    return;
+                case ExportFormat.ExcelML:
                     writer.Write("<?xml version=\"1.0\"?><Workbook xmlns=\"urn:schemas-microsoft-com:office:spreadsheet\" xmlns:ss=\"urn:schemas-microsoft-com:office:spreadsheet\"><Worksheet ss:Name=\"Sheet1\"><Table>");
                     if (options.ShowColumnHeaders) writer.Write(XmlRow(headers));
                     foreach (var row in rows) writer.Write(XmlRow(row));
@@ -227,6 +227,29 @@ namespace Telerik.Windows.Controls.GridView
                     break;
             }
             writer.Flush();
+        }
+
+        /// <summary>A minimal Office Open XML workbook: one sheet, every cell an inline string.</summary>
+        private static void WriteXlsx(Stream stream, List<List<string>> rows)
+        {
+            const string main = "http://schemas.openxmlformats.org/spreadsheetml/2006/main";
+            const string rel = "http://schemas.openxmlformats.org/officeDocument/2006/relationships";
+            using (var package = System.IO.Packaging.Package.Open(stream, FileMode.Create))
+            {
+                var workbook = package.CreatePart(new Uri("/xl/workbook.xml", UriKind.Relative), "application/vnd.openxmlformats-officedocument.spreadsheetml.sheet.main+xml");
+                var sheet = package.CreatePart(new Uri("/xl/worksheets/sheet1.xml", UriKind.Relative), "application/vnd.openxmlformats-officedocument.spreadsheetml.worksheet+xml");
+                package.CreateRelationship(workbook.Uri, System.IO.Packaging.TargetMode.Internal, rel + "/officeDocument");
+                var sheetRel = workbook.CreateRelationship(new Uri("worksheets/sheet1.xml", UriKind.Relative), System.IO.Packaging.TargetMode.Internal, rel + "/worksheet");
+                using (var w = new StreamWriter(workbook.GetStream(), new UTF8Encoding(false)))
+                    w.Write("<?xml version=\"1.0\" encoding=\"UTF-8\"?><workbook xmlns=\"" + main + "\" xmlns:r=\"" + rel + "\"><sheets><sheet name=\"Sheet1\" sheetId=\"1\" r:id=\"" + sheetRel.Id + "\"/></sheets></workbook>");
+                using (var w = new StreamWriter(sheet.GetStream(), new UTF8Encoding(false)))
+                {
+                    w.Write("<?xml version=\"1.0\" encoding=\"UTF-8\"?><worksheet xmlns=\"" + main + "\"><sheetData>");
+                    foreach (var row in rows)
+                        w.Write("<row>" + string.Concat(row.Select(v => "<c t=\"inlineStr\"><is><t xml:space=\"preserve\">" + Escape(v) + "</t></is></c>")) + "</row>");
+                    w.Write("</sheetData></worksheet>");
+                }
+            }
         }
 
         private static string XmlRow(IEnumerable<string> values) =>

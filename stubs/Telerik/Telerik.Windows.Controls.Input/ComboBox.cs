@@ -11,12 +11,8 @@ namespace Telerik.Windows.Controls
             "PopupBackground", typeof(Brush), typeof(RadComboBox), new PropertyMetadata(null, OnPopupBackgroundChanged));
         public static readonly DependencyProperty NonEditableTemplateProperty = DependencyProperty.Register(
             "NonEditableTemplate", typeof(ControlTemplate), typeof(RadComboBox), new PropertyMetadata(null, OnTemplateChoiceChanged));
-        public static readonly DependencyProperty EditableTemplateProperty = DependencyProperty.Register(
-            "EditableTemplate", typeof(ControlTemplate), typeof(RadComboBox), new PropertyMetadata(null, OnTemplateChoiceChanged));
         public static readonly DependencyProperty CommitModeProperty = DependencyProperty.Register(
             "CommitMode", typeof(string), typeof(RadComboBox), new PropertyMetadata("Immediate"));
-        public static readonly DependencyProperty EmptyTextProperty = DependencyProperty.Register(
-            "EmptyText", typeof(string), typeof(RadComboBox), new PropertyMetadata(null));
 
         static RadComboBox()
         {
@@ -27,10 +23,7 @@ namespace Telerik.Windows.Controls
         public Brush PopupBackground { get => (Brush)GetValue(PopupBackgroundProperty); set => SetValue(PopupBackgroundProperty, value); }
         /// <summary>Template used while IsEditable is False (the WPF template when not set).</summary>
         public ControlTemplate NonEditableTemplate { get => (ControlTemplate)GetValue(NonEditableTemplateProperty); set => SetValue(NonEditableTemplateProperty, value); }
-        /// <summary>Template used while IsEditable is True (the WPF template when not set).</summary>
-        public ControlTemplate EditableTemplate { get => (ControlTemplate)GetValue(EditableTemplateProperty); set => SetValue(EditableTemplateProperty, value); }
         public string CommitMode { get => (string)GetValue(CommitModeProperty); set => SetValue(CommitModeProperty, value); }
-        public string EmptyText { get => (string)GetValue(EmptyTextProperty); set => SetValue(EmptyTextProperty, value); }
 
         protected override DependencyObject GetContainerForItemOverride() => new RadComboBoxItem();
         protected override bool IsItemItsOwnContainerOverride(object item) => item is ComboBoxItem;
@@ -53,53 +46,14 @@ namespace Telerik.Windows.Controls
         private static void OnTemplateChoiceChanged(DependencyObject d, DependencyPropertyChangedEventArgs e)
         {
             var combo = (RadComboBox)d;
-            var chosen = combo.IsEditable ? combo.EditableTemplate : combo.NonEditableTemplate;
-            if (chosen != null) combo.Template = chosen;
+            if (!combo.IsEditable && combo.NonEditableTemplate != null) combo.Template = combo.NonEditableTemplate;
+            else if (combo.IsEditable) combo.ClearValue(TemplateProperty);
         }
     }
 
     public class RadComboBoxItem : ComboBoxItem { }
 
-    /// <summary>A TextBox that shows WatermarkContent while it is empty and unfocused.</summary>
-    public class RadWatermarkTextBox : TextBox
-    {
-        public static readonly DependencyProperty WatermarkContentProperty = DependencyProperty.Register(
-            "WatermarkContent", typeof(object), typeof(RadWatermarkTextBox), new PropertyMetadata(null, (d, e) => ((RadWatermarkTextBox)d).UpdateWatermark()));
-
-        private bool showingWatermark;
-
-        public object WatermarkContent { get => GetValue(WatermarkContentProperty); set => SetValue(WatermarkContentProperty, value); }
-
-        protected override void OnGotKeyboardFocus(System.Windows.Input.KeyboardFocusChangedEventArgs e)
-        {
-            base.OnGotKeyboardFocus(e);
-            UpdateWatermark();
-        }
-
-        protected override void OnLostKeyboardFocus(System.Windows.Input.KeyboardFocusChangedEventArgs e)
-        {
-            base.OnLostKeyboardFocus(e);
-            UpdateWatermark();
-        }
-
-        protected override void OnTextChanged(TextChangedEventArgs e)
-        {
-            base.OnTextChanged(e);
-            UpdateWatermark();
-        }
-
-        private void UpdateWatermark()
-        {
-            bool show = string.IsNullOrEmpty(Text) && !IsKeyboardFocused && WatermarkContent != null;
-            if (show == showingWatermark) return;
-            showingWatermark = show;
-            if (show)
-                Background = new VisualBrush(new TextBlock { Text = WatermarkContent.ToString(), Foreground = Brushes.Gray, Margin = new Thickness(3, 0, 0, 0) })
-                { AlignmentX = AlignmentX.Left, Stretch = Stretch.None };
-            else
-                ClearValue(BackgroundProperty);
-        }
-    }
+    public class RadWatermarkTextBox : TextBox { }
 
     public class RadSlider : Slider { }
 }

@@ -199,15 +199,5 @@ namespace Telerik.Windows.Controls
         }
     }
 
-    public class RadMaskedTextInput : RadMaskedInputBase
-    {
-        public static readonly DependencyProperty ValueProperty = DependencyProperty.Register(
-            "Value", typeof(string), typeof(RadMaskedTextInput),
-            new FrameworkPropertyMetadata(null, FrameworkPropertyMetadataOptions.BindsTwoWayByDefault, (d, e) => ((RadMaskedTextInput)d).OnValueChangedCore()));
 
-        public string Value { get => (string)GetValue(ValueProperty); set => SetValue(ValueProperty, value); }
-
-        protected override void ShowValue() => SetTextQuietly(Value ?? "");
-        protected override void ReadText() => Value = Text;
-    }
 }

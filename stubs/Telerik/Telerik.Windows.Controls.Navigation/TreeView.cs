@@ -128,7 +128,7 @@ namespace Telerik.Windows.Controls
 
         /// <summary>The data item this container shows (the container itself when it was added directly).</summary>
         public object Item => ParentTreeView?.ItemContainerGenerator.ItemFromContainer(this) is object o && o != DependencyProperty.UnsetValue
-            ? o : (ParentItemsControl?.ItemContainerGenerator.ItemFromContainer(this) is object p && p != DependencyProperty.UnsetValue ? p : this);
+            ? o : (ItemsControlFromItemContainer(this)?.ItemContainerGenerator.ItemFromContainer(this) is object p && p != DependencyProperty.UnsetValue ? p : this);
 
         /// <summary>The headers from the root down to this item, joined with the tree's path separator.</summary>
         public string FullPath
@@ -137,14 +137,12 @@ namespace Telerik.Windows.Controls
             {
                 var path = System.Convert.ToString(Header);
                 for (var parent = ItemsControlFromItemContainer(this) as RadTreeViewItem; parent != null; parent = ItemsControlFromItemContainer(parent) as RadTreeViewItem)
-                    path = System.Convert.ToString(parent.Header) + (ParentTreeView?.PathSeparator ?? "\\") + path;
+                    path = System.Convert.ToString(parent.Header) + "\\" + path;
                 return path;
             }
         }
 
         public RadTreeView ParentTreeView => this.ParentOfType<RadTreeView>();
-
-        public ItemsControl ParentItemsControl => ItemsControlFromItemContainer(this);
 
         protected override DependencyObject GetContainerForItemOverride() => new RadTreeViewItem();
         protected override bool IsItemItsOwnContainerOverride(object item) => item is TreeViewItem;
@@ -166,10 +164,4 @@ namespace Telerik.Windows.Controls
         }
     }
 
-    public partial class RadTreeView
-    {
-        public static readonly DependencyProperty PathSeparatorProperty = DependencyProperty.Register(
-            "PathSeparator", typeof(string), typeof(RadTreeView), new PropertyMetadata("\\"));
-        public string PathSeparator { get => (string)GetValue(PathSeparatorProperty); set => SetValue(PathSeparatorProperty, value); }
-    }
 }

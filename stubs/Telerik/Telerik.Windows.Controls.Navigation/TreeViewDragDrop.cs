@@ -12,8 +12,6 @@ namespace Telerik.Windows.Controls.TreeView
 {
     public enum DropAction { Move, Copy, None }
 
-    public enum DropPosition { Before, Inside, After }
-
     /// <summary>What a tree drag shows next to the cursor.</summary>
     public class TreeViewDragVisual : ContentControl
     {
@@ -29,9 +27,7 @@ namespace Telerik.Windows.Controls.TreeView
         public IEnumerable<object> DraggedItems { get; set; } = new object[0];
         public RadTreeView DragSourceTree { get; set; }
         public RadTreeViewItem DropTargetItem { get; set; }
-        public RadTreeView DropTargetTree { get; set; }
         public DropAction DropAction { get; set; } = DropAction.Move;
-        public DropPosition DropPosition { get; set; } = DropPosition.Inside;
         public object DragVisual { get; set; }
 
         /// <summary>Shows the current drop action on the drag visual.</summary>
@@ -77,7 +73,6 @@ namespace Telerik.Windows.Controls
         private void OnTreeDragOver(object sender, Telerik.Windows.DragDrop.DragEventArgs e)
         {
             if (!(DragDropPayloadManager.GetDataFromObject(e.Data, TreeViewDragDropOptions.Key) is TreeViewDragDropOptions options)) return;
-            options.DropTargetTree = this;
             options.DropTargetItem = (e.OriginalSource as DependencyObject)?.ParentOfType<RadTreeViewItem>();
             if (options.DropAction == DropAction.None) e.Effects = DragDropEffects.None;
         }

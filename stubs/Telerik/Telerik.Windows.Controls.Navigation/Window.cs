@@ -27,13 +27,6 @@ namespace Telerik.Windows.Controls
     {
         public object Header { get => Title; set => Title = Convert.ToString(value); }
 
-        public static void Alert(object content) => Alert(new DialogParameters { Content = content });
-        public static void Alert(object content, EventHandler<WindowClosedEventArgs> closed) => Alert(new DialogParameters { Content = content, Closed = closed });
-        public static void Alert(DialogParameters parameters) => ShowPredefined(parameters, false, false);
-
-        public static void Confirm(object content, EventHandler<WindowClosedEventArgs> closed) => Confirm(new DialogParameters { Content = content, Closed = closed });
-        public static void Confirm(DialogParameters parameters) => ShowPredefined(parameters, true, false);
-
         public static void Prompt(object content, EventHandler<WindowClosedEventArgs> closed) => Prompt(new DialogParameters { Content = content, Closed = closed });
         public static void Prompt(DialogParameters parameters) => ShowPredefined(parameters, true, true);
 

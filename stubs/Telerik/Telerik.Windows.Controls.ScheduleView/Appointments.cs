@@ -234,14 +234,12 @@ namespace Telerik.Windows.Controls.ScheduleView
         public int Interval { get; set; } = 1;
         public int? MonthOfYear { get; set; }
         public int? DayOrdinal { get; set; }
-        public int? MaxOccurrences { get; set; }
-        public DateTime? RepeatUntil { get; set; }
 
         /// <summary>Whether the pattern, starting at start, has an occurrence on the given day.</summary>
         public bool OccursOn(DateTime start, DateTime day)
         {
             day = day.Date;
-            if (day < start.Date || (RepeatUntil.HasValue && day > RepeatUntil.Value)) return false;
+            if (day < start.Date) return false;
             int interval = Math.Max(1, Interval);
             bool dayMatches = DaysOfWeekMask == RecurrenceDays.None || (DaysOfWeekMask & (RecurrenceDays)(1 << (int)day.DayOfWeek)) != 0;
             switch (Frequency)

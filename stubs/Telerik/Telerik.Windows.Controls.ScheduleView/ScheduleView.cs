@@ -224,7 +224,7 @@ namespace Telerik.Windows.Controls
             return true;
         }
 
-        /// <summary>Ends the edit; an appointment not yet in AppointmentsSource is added to it (AppointmentCreated).</summary>
+        /// <summary>Ends the edit; an appointment not yet in AppointmentsSource is added to it (AppointmentCreating, then AppointmentCreated).</summary>
         public bool Commit()
         {
             var appointment = edited;
@@ -233,6 +233,9 @@ namespace Telerik.Windows.Controls
             appointment.EndEdit();
             if (AppointmentsSource is IList source && !source.Contains(appointment))
             {
+                var creating = new AppointmentCreatingEventArgs(AppointmentCreatingEvent, appointment);
+                RaiseEvent(creating);
+                if (creating.Cancel) { Refresh(); return false; }
                 source.Add(appointment);
                 RaiseEvent(new AppointmentCreatedEventArgs(AppointmentCreatedEvent, appointment));
             }
@@ -249,14 +252,6 @@ namespace Telerik.Windows.Controls
             edited?.CancelEdit();
             edited = null;
             Refresh();
-        }
-
-        /// <summary>Creates an appointment in the selected slot (unless AppointmentCreating cancels) and opens it for editing.</summary>
-        public bool BeginInsert(IAppointment appointment)
-        {
-            var creating = new AppointmentCreatingEventArgs(AppointmentCreatingEvent, appointment);
-            RaiseEvent(creating);
-            return !creating.Cancel && BeginEdit(appointment);
         }
 
         /// <summary>Brings the given time of day into view.</summary>

@@ -21,7 +21,6 @@ namespace Telerik.Windows.Controls
         public TimeSpan WorkDayStart { get; set; } = TimeSpan.FromHours(8);
         public TimeSpan WorkDayEnd { get; set; } = TimeSpan.FromHours(17);
         public double MinTimeRulerExtent { get; set; } = double.NaN;
-        public double MaxTimeRulerExtent { get; set; } = double.PositiveInfinity;
         public int VisibleDays { get; set; } = 1;
         public DayOfWeek? FirstDayOfWeek { get; set; }
 
@@ -94,11 +93,6 @@ namespace Telerik.Windows.Controls
             CalendarHelper.GetFirstDayOfWeek(new DateTime(currentDate.Year, currentDate.Month, 1), firstDayOfWeek ?? culture.DateTimeFormat.FirstDayOfWeek);
     }
 
-    public class TimelineViewDefinition : MultidayViewDefinition
-    {
-        public override Orientation GetOrientation() => Orientation.Horizontal;
-    }
-
     public enum TickType { Major, Minor }
 
     public class TickData
@@ -143,7 +137,6 @@ namespace Telerik.Windows.Controls
         public IEnumerable<IAppointment> DraggedAppointments { get; set; } = new IAppointment[0];
         public IEnumerable<Slot> DestinationSlots { get; set; } = new Slot[0];
         public IEnumerable SourceAppointmentsSource { get; set; }
-        public IEnumerable TargetedAppointmentsSource { get; set; }
         public ScheduleViewBase ScheduleView { get; set; }
     }
 
@@ -151,8 +144,6 @@ namespace Telerik.Windows.Controls
     public class ScheduleViewDragDropBehavior
     {
         public virtual bool CanStartDrag(DragDropState state) => state.Appointment != null;
-
-        public virtual bool CanDrop(DragDropState state) => state.DestinationSlots.Any();
 
         public virtual void Drop(DragDropState state)
         {

@@ -57,16 +57,12 @@ namespace Telerik.Windows.Controls
             "IsBusy", typeof(bool), typeof(RadBusyIndicator), new PropertyMetadata(false, OnIsBusyChanged));
         public static readonly DependencyProperty BusyContentProperty = DependencyProperty.Register(
             "BusyContent", typeof(object), typeof(RadBusyIndicator), new PropertyMetadata("Loading..."));
-        public static readonly DependencyProperty BusyContentTemplateProperty = DependencyProperty.Register(
-            "BusyContentTemplate", typeof(DataTemplate), typeof(RadBusyIndicator), new PropertyMetadata(null));
         public static readonly DependencyProperty DisplayAfterProperty = DependencyProperty.Register(
             "DisplayAfter", typeof(TimeSpan), typeof(RadBusyIndicator), new PropertyMetadata(TimeSpan.FromMilliseconds(100)));
         public static readonly DependencyProperty AnimationStyleProperty = DependencyProperty.Register(
             "AnimationStyle", typeof(Style), typeof(RadBusyIndicator), new PropertyMetadata(null));
         public static readonly DependencyProperty IsIndeterminateProperty = DependencyProperty.Register(
             "IsIndeterminate", typeof(bool), typeof(RadBusyIndicator), new PropertyMetadata(true));
-        public static readonly DependencyProperty ProgressValueProperty = DependencyProperty.Register(
-            "ProgressValue", typeof(double), typeof(RadBusyIndicator), new PropertyMetadata(0d));
         private static readonly DependencyPropertyKey IsBusyIndicationVisiblePropertyKey = DependencyProperty.RegisterReadOnly(
             "IsBusyIndicationVisible", typeof(bool), typeof(RadBusyIndicator), new PropertyMetadata(false));
         public static readonly DependencyProperty IsBusyIndicationVisibleProperty = IsBusyIndicationVisiblePropertyKey.DependencyProperty;
@@ -88,13 +84,11 @@ namespace Telerik.Windows.Controls
             busy.SetValue(VerticalAlignmentProperty, VerticalAlignment.Center);
             var busyContent = new FrameworkElementFactory(typeof(ContentPresenter));
             busyContent.SetBinding(ContentPresenter.ContentProperty, new Binding("BusyContent") { RelativeSource = RelativeSource.TemplatedParent });
-            busyContent.SetBinding(ContentPresenter.ContentTemplateProperty, new Binding("BusyContentTemplate") { RelativeSource = RelativeSource.TemplatedParent });
             busy.AppendChild(busyContent);
             var bar = new FrameworkElementFactory(typeof(ProgressBar));
             bar.SetValue(HeightProperty, 6d);
             bar.SetValue(MinWidthProperty, 120d);
             bar.SetBinding(ProgressBar.IsIndeterminateProperty, new Binding("IsIndeterminate") { RelativeSource = RelativeSource.TemplatedParent });
-            bar.SetBinding(RangeBase.ValueProperty, new Binding("ProgressValue") { RelativeSource = RelativeSource.TemplatedParent });
             busy.AppendChild(bar);
             overlay.AppendChild(busy);
             grid.AppendChild(overlay);
@@ -104,11 +98,9 @@ namespace Telerik.Windows.Controls
 
         public bool IsBusy { get => (bool)GetValue(IsBusyProperty); set => SetValue(IsBusyProperty, value); }
         public object BusyContent { get => GetValue(BusyContentProperty); set => SetValue(BusyContentProperty, value); }
-        public DataTemplate BusyContentTemplate { get => (DataTemplate)GetValue(BusyContentTemplateProperty); set => SetValue(BusyContentTemplateProperty, value); }
         public TimeSpan DisplayAfter { get => (TimeSpan)GetValue(DisplayAfterProperty); set => SetValue(DisplayAfterProperty, value); }
         public Style AnimationStyle { get => (Style)GetValue(AnimationStyleProperty); set => SetValue(AnimationStyleProperty, value); }
         public bool IsIndeterminate { get => (bool)GetValue(IsIndeterminateProperty); set => SetValue(IsIndeterminateProperty, value); }
-        public double ProgressValue { get => (double)GetValue(ProgressValueProperty); set => SetValue(ProgressValueProperty, value); }
         public bool IsBusyIndicationVisible => (bool)GetValue(IsBusyIndicationVisibleProperty);
 
         private static void OnIsBusyChanged(DependencyObject d, DependencyPropertyChangedEventArgs e)
@@ -148,8 +140,6 @@ namespace Telerik.Windows.Controls
     public class Label : System.Windows.Controls.Label { }
 
     public class RadListBox : ListBox { }
-
-    public class RadListBoxItem : ListBoxItem { }
 
     public enum TickPlacement { None, TopLeft, BottomRight, Both }
 }

@@ -22,10 +22,6 @@ namespace Telerik.Windows.Controls
             ItemsPanelProperty.OverrideMetadata(typeof(RadDocking), new FrameworkPropertyMetadata(new ItemsPanelTemplate(panel)));
         }
 
-        public static readonly DependencyProperty DocumentHostProperty = DependencyProperty.Register(
-            "DocumentHost", typeof(object), typeof(RadDocking), new PropertyMetadata(null));
-        public object DocumentHost { get => GetValue(DocumentHostProperty); set => SetValue(DocumentHostProperty, value); }
-
         protected override void PrepareContainerForItemOverride(DependencyObject element, object item)
         {
             base.PrepareContainerForItemOverride(element, item);
@@ -56,17 +52,11 @@ namespace Telerik.Windows.Controls
     {
         public static readonly DependencyProperty CanUserPinProperty = DependencyProperty.Register(
             "CanUserPin", typeof(bool), typeof(RadPane), new PropertyMetadata(true));
-        public static readonly DependencyProperty CanUserCloseProperty = DependencyProperty.Register(
-            "CanUserClose", typeof(bool), typeof(RadPane), new PropertyMetadata(true));
         public static readonly DependencyProperty ShowHeaderProperty = DependencyProperty.Register(
             "ShowHeader", typeof(bool), typeof(RadPane), new PropertyMetadata(true, (d, e) => ((RadPane)d).Visibility = (bool)e.NewValue ? Visibility.Visible : Visibility.Collapsed));
-        public static readonly DependencyProperty IsPinnedProperty = DependencyProperty.Register(
-            "IsPinned", typeof(bool), typeof(RadPane), new PropertyMetadata(true));
 
         public bool CanUserPin { get => (bool)GetValue(CanUserPinProperty); set => SetValue(CanUserPinProperty, value); }
-        public bool CanUserClose { get => (bool)GetValue(CanUserCloseProperty); set => SetValue(CanUserCloseProperty, value); }
         public bool ShowHeader { get => (bool)GetValue(ShowHeaderProperty); set => SetValue(ShowHeaderProperty, value); }
-        public bool IsPinned { get => (bool)GetValue(IsPinnedProperty); set => SetValue(IsPinnedProperty, value); }
 
         /// <summary>The pane's view: the same as its Content.</summary>
         public object View { get => Content; set => Content = value; }

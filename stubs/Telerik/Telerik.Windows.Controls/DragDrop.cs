@@ -67,14 +67,7 @@ namespace Telerik.Windows.DragDrop
         public static readonly RoutedEvent GiveFeedbackEvent = Register("GiveFeedback", typeof(GiveFeedbackEventHandler));
         public static readonly RoutedEvent DragDropCompletedEvent = Register("DragDropCompleted", typeof(DragDropCompletedEventHandler));
         public static readonly RoutedEvent DragOverEvent = Register("DragOver", typeof(DragEventHandler));
-        public static readonly RoutedEvent DragEnterEvent = Register("DragEnter", typeof(DragEventHandler));
-        public static readonly RoutedEvent DragLeaveEvent = Register("DragLeave", typeof(DragEventHandler));
         public static readonly RoutedEvent DropEvent = Register("Drop", typeof(DragEventHandler));
-
-        public static readonly DependencyProperty AllowDragProperty = DependencyProperty.RegisterAttached(
-            "AllowDrag", typeof(bool), typeof(DragDropManager), new PropertyMetadata(false, (d, e) => { if ((bool)e.NewValue && d is UIElement ui) HookSource(ui); }));
-        public static readonly DependencyProperty AllowCapturedDragProperty = DependencyProperty.RegisterAttached(
-            "AllowCapturedDrag", typeof(bool), typeof(DragDropManager), new PropertyMetadata(false));
 
         private static readonly HashSet<UIElement> sources = new HashSet<UIElement>();
         private static readonly HashSet<UIElement> targets = new HashSet<UIElement>();
@@ -82,11 +75,6 @@ namespace Telerik.Windows.DragDrop
 
         private static RoutedEvent Register(string name, Type handler) =>
             EventManager.RegisterRoutedEvent(name, RoutingStrategy.Bubble, handler, typeof(DragDropManager));
-
-        public static bool GetAllowDrag(DependencyObject element) => (bool)element.GetValue(AllowDragProperty);
-        public static void SetAllowDrag(DependencyObject element, bool value) => element.SetValue(AllowDragProperty, value);
-        public static bool GetAllowCapturedDrag(DependencyObject element) => (bool)element.GetValue(AllowCapturedDragProperty);
-        public static void SetAllowCapturedDrag(DependencyObject element, bool value) => element.SetValue(AllowCapturedDragProperty, value);
 
         public static void AddDragInitializeHandler(DependencyObject target, DragInitializeEventHandler handler) => AddDragInitializeHandler(target, handler, false);
         public static void AddDragInitializeHandler(DependencyObject target, DragInitializeEventHandler handler, bool handledEventsToo)
@@ -153,9 +141,7 @@ namespace Telerik.Windows.DragDrop
         {
             element.AllowDrop = true;
             if (!targets.Add(element)) return;
-            element.DragEnter += (s, e) => Forward(element, DragEnterEvent, e);
             element.DragOver += (s, e) => Forward(element, DragOverEvent, e);
-            element.DragLeave += (s, e) => Forward(element, DragLeaveEvent, e);
             element.Drop += (s, e) => Forward(element, DropEvent, e);
         }
 
@@ -203,14 +189,6 @@ namespace Telerik.Windows.DragDrop
         public static void SetData(object draggedData, string format, object value) => (draggedData as IDataObject)?.SetData(format, value);
     }
 
-    /// <summary>Where a dragged item would be dropped, for a drop indicator to show.</summary>
-    public class DropIndicationDetails : Telerik.Windows.Controls.ViewModelBase
-    {
-        private object currentDraggedItem, currentDraggedOverItem;
-        private int dropIndex;
-
-        public object CurrentDraggedItem { get => currentDraggedItem; set { currentDraggedItem = value; OnPropertyChanged(nameof(CurrentDraggedItem)); } }
-        public object CurrentDraggedOverItem { get => currentDraggedOverItem; set { currentDraggedOverItem = value; OnPropertyChanged(nameof(CurrentDraggedOverItem)); } }
-        public int DropIndex { get => dropIndex; set { dropIndex = value; OnPropertyChanged(nameof(DropIndex)); } }
-    }
+    /// <summary>Where a dragged item would be dropped (handed along in the drag payload).</summary>
+    public class DropIndicationDetails : Telerik.Windows.Controls.ViewModelBase { }
 }

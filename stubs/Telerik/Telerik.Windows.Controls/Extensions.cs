@@ -20,21 +20,6 @@ namespace Telerik.Windows.Controls
             return null;
         }
 
-        public static T GetVisualParent<T>(this DependencyObject element) where T : DependencyObject => element.ParentOfType<T>();
-
-        public static bool IsAncestorOf(this DependencyObject element, DependencyObject descendant)
-        {
-            for (var current = descendant; current != null; current = GetParent(current))
-                if (current == element) return true;
-            return false;
-        }
-
-        public static IEnumerable<T> GetParents<T>(this DependencyObject element) where T : DependencyObject
-        {
-            for (var current = GetParent(element); current != null; current = GetParent(current))
-                if (current is T found) yield return found;
-        }
-
         internal static DependencyObject GetParent(DependencyObject element)
         {
             if (element == null) return null;
@@ -68,8 +53,6 @@ namespace Telerik.Windows.Controls
             }
             return result;
         }
-
-        public static T FindChildByType<T>(this DependencyObject element) where T : DependencyObject => element.ChildrenOfType<T>().FirstOrDefault();
 
         private static IEnumerable<DependencyObject> GetChildren(DependencyObject element)
         {

@@ -31,10 +31,9 @@ namespace Telerik.Windows.Documents.Fixed.FormatProviders
 {
     public class FormatProviderSettings
     {
-        private FormatProviderSettings(bool readOnDemand) { IsReadOnDemand = readOnDemand; }
-        public bool IsReadOnDemand { get; }
-        public static FormatProviderSettings ReadOnDemand { get; } = new FormatProviderSettings(true);
-        public static FormatProviderSettings ReadAllAtOnce { get; } = new FormatProviderSettings(false);
+        private FormatProviderSettings() { }
+        /// <summary>Read pages when needed (the whole file is kept in memory here either way).</summary>
+        public static FormatProviderSettings ReadOnDemand { get; } = new FormatProviderSettings();
     }
 }
 
@@ -97,11 +96,5 @@ namespace Telerik.Windows.Controls
             }
         }
 
-        public void Print(PrintSettings settings)
-        {
-            var dialog = new PrintDialog();
-            if (settings?.UseDefaultPrinter == false && dialog.ShowDialog() != true) return;
-            Print(dialog, settings);
-        }
     }
 }

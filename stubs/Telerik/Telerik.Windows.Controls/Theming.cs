@@ -18,16 +18,6 @@ namespace Telerik.Windows.Controls
     public class Windows8Theme : Theme { }
     public class Office_BlueTheme : Theme { }
     public class Office_BlackTheme : Theme { }
-    public class Office_SilverTheme : Theme { }
-    public class SummerTheme : Theme { }
-    public class VistaTheme : Theme { }
-    public class Windows7Theme : Theme { }
-    public class ExpressionDarkTheme : Theme { }
-    public class TransparentTheme : Theme { }
-    public class Office2013Theme : Theme { }
-    public class Office2016Theme : Theme { }
-    public class VisualStudio2013Theme : Theme { }
-    public class Windows8TouchTheme : Theme { }
 
     /// <summary>Turns a theme name such as "Windows8" or "Office_Blue" into its theme object.</summary>
     public class ThemeConverter : TypeConverter
@@ -71,11 +61,8 @@ namespace Telerik.Windows.Controls
         public Color MarkerColor { get; set; } = Colors.Black;
         public Color ValidationColor { get; set; } = Colors.Red;
         public double FontSize { get; set; } = 12;
-        public double FontSizeS { get; set; } = 10;
         public double FontSizeL { get; set; } = 14;
-        public double FontSizeXL { get; set; } = 16;
         public FontFamily FontFamily { get; set; } = new FontFamily("Segoe UI");
-        public FontFamily FontFamilyLight { get; set; } = new FontFamily("Segoe UI Light");
         public FontFamily FontFamilyStrong { get; set; } = new FontFamily("Segoe UI Semibold");
     }
 }

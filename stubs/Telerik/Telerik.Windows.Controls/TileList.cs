@@ -19,9 +19,8 @@ namespace Telerik.Windows.Controls
 
         public ObservableCollection<TileGroup> Groups { get; } = new ObservableCollection<TileGroup>();
 
-        public static readonly DependencyProperty TilePlaceHolderSideProperty = DependencyProperty.Register(
-            "TilePlaceHolderSide", typeof(double), typeof(RadTileList), new PropertyMetadata(80d));
-        public double TilePlaceHolderSide { get => (double)GetValue(TilePlaceHolderSideProperty); set => SetValue(TilePlaceHolderSideProperty, value); }
+        /// <summary>Side of a single tile in pixels.</summary>
+        internal const double TileSide = 80;
 
         protected override DependencyObject GetContainerForItemOverride() => new Tile();
         protected override bool IsItemItsOwnContainerOverride(object item) => item is Tile;
@@ -29,14 +28,14 @@ namespace Telerik.Windows.Controls
         protected override void PrepareContainerForItemOverride(DependencyObject element, object item)
         {
             base.PrepareContainerForItemOverride(element, item);
-            ((Tile)element).ApplySize(TilePlaceHolderSide);
+            ((Tile)element).ApplySize(TileSide);
         }
     }
 
     public class Tile : ListBoxItem
     {
         public static readonly DependencyProperty TileTypeProperty = DependencyProperty.Register(
-            "TileType", typeof(TileType), typeof(Tile), new PropertyMetadata(TileType.Single, (d, e) => ((Tile)d).ApplySize(80)));
+            "TileType", typeof(TileType), typeof(Tile), new PropertyMetadata(TileType.Single, (d, e) => ((Tile)d).ApplySize(RadTileList.TileSide)));
         public static readonly DependencyProperty DisplayIndexProperty = DependencyProperty.Register(
             "DisplayIndex", typeof(int), typeof(Tile), new PropertyMetadata(0));
         public static readonly DependencyProperty GroupProperty = DependencyProperty.Register(

@@ -1,6 +1,7 @@
 // Stand-in for WPF's PresentationFramework assembly, for tests under Mono (which has no WPF): the
-// application object the view models end through, the converter interface the entities use, and a list
-// box that keeps the lines a job writes.
+// application object the view models end through, the converter interface the entities use, a list
+// box that keeps the lines a job writes, and a window that a program's main window can be built on
+// (its XAML is not loaded).
 using System.Collections.Generic;
 using System.Reflection;
 
@@ -12,6 +13,11 @@ namespace System.Windows
     {
         public static Application Current { get { return null; } }
         public void Shutdown() { }
+        public static void LoadComponent(object component, Uri resourceLocator) { }
+    }
+
+    public class Window : UIElement
+    {
     }
 }
 
@@ -46,6 +52,14 @@ namespace System.Windows.Controls
     }
 
     public class ListBox : ItemsControl
+    {
+    }
+
+    public class Button : UIElement
+    {
+    }
+
+    public class Label : UIElement
     {
     }
 }

@@ -1,0 +1,75 @@
+Imports brinoFen
+Imports GaldeNix.MonatlicherImport
+
+''' <summary>
+''' The monthly CSV import (MonthImport.Start) on this machine's MariaDB: every record becomes a
+''' gruppen row, a known customer number is joined to its address, an unknown one gets a new
+''' address with a contact. Customer numbers carry the process id, so parallel runs do not meet.
+''' </summary>
+Public Class MonthImportTests
+
+    Private Shared ReadOnly Kd As Long = 41000000L + Process.GetCurrentProcess().Id Mod 100000 * 10
+
+    Public Sub New()
+        If altatecClass.DB_ConnString = "" Then altatecClass.InitAltatec(True)
+    End Sub
+
+    Private Shared Function Tabelle(sql As String) As DataTable
+        Dim sErr As String = ""
+        Dim dt = altatecClass.getDataTable(sql, sErr, "")
+        Assert.Equal("", sErr)
+        Return dt
+    End Function
+
+    <Fact>
+    Public Sub CsvMonth_IsImportedIntoGruppen_AndUnknownCustomerGetsAnAddress()
+        Dim bekannt = Kd + 1, neu = Kd + 2
+        Dim nr As Long = altatecClass.getZählerID("Adressenzaehler") + 1000000
+        altatecClass.SQLExecute("INSERT INTO adressen (ALTATECNummer, Kundennummer, FB1) VALUES (" & nr & "," & bekannt & ",'Bekannt GmbH')", "")
+        Dim csv = Path.Combine(Path.GetTempPath(), "monat" & Kd & ".csv")
+        ' A header line, then one record per line of 11 cells (the trailing ; leaves the 11th empty).
+        File.WriteAllText(csv, String.Join(vbCrLf, {
+            "Kundennummer;Kunde;PLZ Ort;Rechnung;Datum;Artikel;Bezeichnung;Menge;VK;Provision;",
+            bekannt & ";Bekannt GmbH;80331 München;R" & Kd & "a;2026-11-15;A1;Schraube;1,5;10,25;3;",
+            neu & ";Neu & Söhne;Ulm;R" & Kd & "b;2026-11-16;A2;Mutter;2;4;0,5;"}) & vbCrLf, Text.Encoding.Default)
+        Try
+            Dim import As New MonthImport(csv) With {.Adressgruppe = "Import" & Kd}
+            Dim fertig As Boolean = False
+            AddHandler import.FullImportFinished, Sub() fertig = True
+            import.Start()
+
+            Assert.True(fertig)
+            Assert.Empty(import.ErrorObjects)
+            Dim dt = Tabelle("SELECT * FROM gruppen WHERE Gruppe='Betriebsverwaltung Import' AND SonstigesMemo02 LIKE 'R" & Kd & "%' ORDER BY SonstigesMemo02")
+            Assert.Equal(2, dt.Rows.Count)
+            Dim a = dt.Rows(0)
+            Assert.Equal(bekannt.ToString, a("Gruppennummer").ToString)
+            Assert.Equal(nr, CLng(a("Gruppennummer3")))
+            Assert.Equal("Bekannt GmbH", a("Name1"))
+            Assert.Equal("80331", a("PLZ"))
+            Assert.Equal("München", a("Ort"))
+            Assert.Equal(New Date(2026, 11, 15), CDate(a("Datum2")))
+            Assert.Equal("A1", a("SonstigesMemo03"))
+            Assert.Equal("Schraube", a("SonstigesMemo04"))
+            Assert.Equal(1.5, CDbl(a("dblSonstiges01")))
+            Assert.Equal(10.25, CDbl(a("dblSonstiges02")))
+            Assert.Equal(3.0, CDbl(a("dblSonstiges03")))
+
+            ' The unknown customer: a new address (MatchCode upper-cased, the chosen group) and its contact.
+            Dim b = dt.Rows(1)
+            Assert.Equal("", b("PLZ"))
+            Assert.Equal("Ulm", b("Ort"))
+            Dim adr = Tabelle("SELECT * FROM adressen WHERE Kundennummer=" & neu)
+            Assert.Equal(1, adr.Rows.Count)
+            Assert.Equal(CLng(adr.Rows(0)("ALTATECNummer")), CLng(b("Gruppennummer3")))
+            Assert.Equal("NEU & SÖHNE", adr.Rows(0)("MatchCode"))
+            Assert.Equal("Import" & Kd, adr.Rows(0)("Adressgruppe"))
+            Assert.Equal(1, Tabelle("SELECT * FROM ansprechpartner WHERE ALTATECNummer=" & CLng(b("Gruppennummer3"))).Rows.Count)
+        Finally
+            File.Delete(csv)
+            altatecClass.SQLExecute("DELETE FROM gruppen WHERE Gruppennummer IN ('" & bekannt & "','" & neu & "')", "")
+            altatecClass.SQLExecute("DELETE FROM adressen WHERE Kundennummer IN (" & bekannt & "," & neu & ")", "")
+        End Try
+    End Sub
+
+End Class
