@@ -12,7 +12,9 @@ CREATE TABLE IF NOT EXISTS zaehlerid (
   s_plz BIGINT NOT NULL DEFAULT 1,
   -- 020 DatabaseMySQL.GetPrimaryKey / Auftrag (009 order import): read as 32-bit counters
   Adressenzaehler INT NOT NULL DEFAULT 0, ansprechpartner INT NOT NULL DEFAULT 0, auftrag0 INT NOT NULL DEFAULT 0,
-  auftragpos0 INT NOT NULL DEFAULT 0, AuftragsZaehler0 INT NOT NULL DEFAULT 0
+  auftragpos0 INT NOT NULL DEFAULT 0, AuftragsZaehler0 INT NOT NULL DEFAULT 0,
+  -- 049 POP3ReaderClass (service 065): the import log of fetched mails
+  import BIGINT NOT NULL DEFAULT 0
 );
 INSERT IGNORE INTO zaehlerid (Nummer) VALUES (1);
 CREATE TABLE IF NOT EXISTS gruppen (
@@ -24,7 +26,17 @@ CREATE TABLE IF NOT EXISTS gruppen (
   Homepage VARCHAR(500),
   -- 041 MonthImport: one imported invoice line per row
   Gruppennummer3 BIGINT, PLZ VARCHAR(20), Ort VARCHAR(255), SonstigesMemo01 TEXT, SonstigesMemo02 TEXT,
-  SonstigesMemo03 TEXT, SonstigesMemo04 TEXT, dblSonstiges01 DOUBLE, dblSonstiges02 DOUBLE, dblSonstiges03 DOUBLE
+  SonstigesMemo03 TEXT, SonstigesMemo04 TEXT, dblSonstiges01 DOUBLE, dblSonstiges02 DOUBLE, dblSonstiges03 DOUBLE,
+  -- 069 EmailSenden.NET: a POP3 account's country (account name 'Ort | Land') and its "offered" flag
+  Land VARCHAR(100), dblSonstigesP05 DOUBLE NOT NULL DEFAULT 0,
+  -- 049 POP3ReaderClass / SMTPMailerClass (services 065, 046): a POP3 account's host (Gruppenname), user (URL),
+  -- encoded password (GruppennameE), port (Gruppennummer9), SMTP port and protocol (Gruppennummer10, dblSonstigesP04),
+  -- absence notices and forwarding (Name2, Name3, Strasse, HomepageDownload, Gruppennummer2-8)
+  Name2 VARCHAR(255), Name3 VARCHAR(255), Strasse VARCHAR(255), HomepageDownload VARCHAR(500), URL VARCHAR(255),
+  GruppennameE VARCHAR(255), Gruppennummer4 VARCHAR(50), Gruppennummer5 VARCHAR(50), Gruppennummer6 VARCHAR(50),
+  Gruppennummer7 VARCHAR(50), Gruppennummer8 VARCHAR(50), Gruppennummer9 VARCHAR(50), Gruppennummer10 VARCHAR(50),
+  BStufe INT NOT NULL DEFAULT 0, POP3InaktivJN TINYINT NOT NULL DEFAULT 0, dblSonstigesP02 DOUBLE NOT NULL DEFAULT 0,
+  dblSonstigesP04 DOUBLE NOT NULL DEFAULT 0
 );
 
 -- 053_cyveDor: accounting settings (FIBU_*) that eRegistry.GetReg reads from row Nummer=1
@@ -158,6 +170,19 @@ CREATE TABLE IF NOT EXISTS emisloginstatistik (
 CREATE TABLE IF NOT EXISTS emisloginstatistikfirmen (
   Nummer INT AUTO_INCREMENT PRIMARY KEY, Anzahl INT, ALTATECNummer BIGINT, Firma VARCHAR(255), Tage INT
 );
+-- 049_brinoFen: Exchange mailboxes to synchronise (altatecSET_ExchangeSync writes, altatecExchangeSyncStart reads;
+-- a row runs only when FSchluessel decodes to its address)
+CREATE TABLE IF NOT EXISTS s_exchange_sync (
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, Anwender VARCHAR(50), Emailadresse VARCHAR(255), PWD VARCHAR(50), Domain VARCHAR(50),
+  URL VARCHAR(255), Trace INT NOT NULL DEFAULT 0, DefaultCredentials INT NOT NULL DEFAULT 0, Termine INT NOT NULL DEFAULT 0,
+  Wiedervorlagen INT NOT NULL DEFAULT 0, Adressen INT NOT NULL DEFAULT 0, ASPBild INT NOT NULL DEFAULT 0,
+  EmailPosteingang INT NOT NULL DEFAULT 0, DateianhaengePosteingang INT NOT NULL DEFAULT 0, EMLFilePosteingang INT NOT NULL DEFAULT 0,
+  EmailGesendeteElemente INT NOT NULL DEFAULT 0, DateianhaengeGesendeteElemente INT NOT NULL DEFAULT 0,
+  EMLFileGesendeteElemente INT NOT NULL DEFAULT 0, Sort INT NOT NULL DEFAULT 0, ExchangeVersion INT NOT NULL DEFAULT 0,
+  FSchluessel VARCHAR(255), EmailsLoeschen INT NOT NULL DEFAULT 0, TeamMailboxEmailAdress VARCHAR(250), TeamMailboxURL VARCHAR(250),
+  TeamMailboxLifecycleState VARCHAR(50), Mailordner VARCHAR(250), TermineInOL_Loeschen INT NOT NULL DEFAULT 0,
+  TermineInALTATEC_Loeschen INT NOT NULL DEFAULT 0
+);
 
 -- 049 altatecClass: settings kept in the database (getSVariable/SetSVariable), the log (WriteLineToDBLog,
 -- altatecWriteLine), the mail queue and documents (Make_SMTP_Eintrag, SaveAdressDokumentInDokument), attachments
@@ -177,7 +202,23 @@ CREATE TABLE IF NOT EXISTS korrespondenz (
   EMAIL_SHTML_JN TINYINT NOT NULL DEFAULT 0, Ue49 TINYINT NOT NULL DEFAULT 0, Profilname VARCHAR(255), Importance VARCHAR(10),
   HohePrio INT NOT NULL DEFAULT 0, Anwender VARCHAR(50), SMTP_USER VARCHAR(255), SMTP_PWD VARCHAR(255), SMTP_SERVER VARCHAR(255),
   Computer VARCHAR(255), WordPfad_TelefaxNummer VARCHAR(255), SicherheitsStufe INT, Uhrzeit DATETIME, DATUM_Erstelle DATETIME,
-  DATUM_Senden DATETIME, SendeFehler INT NOT NULL DEFAULT 0
+  DATUM_Senden DATETIME, SendeFehler INT NOT NULL DEFAULT 0,
+  -- 069 EmailSenden.NET (EvmeLio.SendMail/SendICSMail, MakeBackup; internal remark)
+  SMTP_EMAIL VARCHAR(255), SMTP_EMAILANTWORT VARCHAR(255), eReplyTo VARCHAR(255), Cc VARCHAR(255), DATUM_Fertig DATETIME,
+  DruckArt VARCHAR(10), Projektnummer VARCHAR(50), Anwender_Telefon VARCHAR(100), Anwender_Telefax VARCHAR(100),
+  InterneBemerkungen TEXT,
+  -- 049 POP3ReaderClass.EmailInKorrSpeichern (service 065): a fetched mail
+  Ue50 TINYINT NOT NULL DEFAULT 0, MSGID VARCHAR(255), UnGelesenJN TINYINT NOT NULL DEFAULT 0,
+  GeantwortetJN TINYINT NOT NULL DEFAULT 0, WeitergeleitetJN TINYINT NOT NULL DEFAULT 0, attachmentjn TINYINT NOT NULL DEFAULT 0,
+  SpamPrio VARCHAR(10), Anwender_Zeichen VARCHAR(50)
+);
+-- 049 POP3ReaderClass (service 065): mails already fetched (Eintrag = mail id | user), and the change log entry it clears
+CREATE TABLE IF NOT EXISTS import (
+  Nummer BIGINT PRIMARY KEY, Eintrag VARCHAR(500), Betreff VARCHAR(255), ALTATECNummer BIGINT, Anwender VARCHAR(50),
+  WAS VARCHAR(10), Computer VARCHAR(255), KEY (Eintrag)
+);
+CREATE TABLE IF NOT EXISTS zzz_changes (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, TabellenID BIGINT, TabellenName VARCHAR(100), Art VARCHAR(10)
 );
 CREATE TABLE IF NOT EXISTS dateianhang (
   Nummer BIGINT PRIMARY KEY, DSNummer BIGINT, Datei VARCHAR(255), DateiPfad VARCHAR(500), Sicherheitsstufe INT,
@@ -195,8 +236,57 @@ CREATE TABLE IF NOT EXISTS adressen (
   `E-Mail` VARCHAR(255), USTID VARCHAR(50), Sonstiges1 VARCHAR(255), BasisNr VARCHAR(50), `Geändert_von` VARCHAR(50),
   `Angelegt_von` VARCHAR(50), `Geändert_am` DATETIME, `Angelegt_am` DATETIME,
   -- 041 MonthImport
-  Kundennummer BIGINT, Adressgruppe VARCHAR(255)
+  Kundennummer BIGINT, Adressgruppe VARCHAR(255),
+  -- 045 Adressenselektion: the security level (SStufe) and the columns the selection lists and its temporary tables read
+  `ABC` TEXT, `ABCKunde` TEXT, `ABEmailAdresse` TEXT, `ABViaEmailJN` INT, `Adressart` TEXT, `AnredeA` TEXT,
+  `AuftragZusatzText` TEXT, `AuftragsMemo` TEXT, `BIC` TEXT, `BLZ` TEXT, `Bank` TEXT, `Beguenstigter1` TEXT,
+  `Beguenstigter2` TEXT, `Bemerkung` TEXT, `BesuchenAlleXTage` TEXT, `Brachne` TEXT, `CCNummer` TEXT, `CCSort` TEXT,
+  `CCStatus` TEXT, `CCTermin` TEXT, `CCUser` TEXT, `Chance` TEXT, `DMOffen` TEXT, `EOL` TEXT, `EigeneKundenNr` TEXT,
+  `EuroOffen` TEXT, `FB3` TEXT, `FIBUKontonummer` TEXT, `Firmengroesse` TEXT, `GeplanteSteigerung` TEXT,
+  `HasChanged` TEXT, `HatLieferadrJN` INT, `Home` TEXT, `IBAN` TEXT, `Internet` TEXT, `IstLieferJN` INT,
+  `IstSollPrognose` TEXT, `Kontakt` TEXT, `KontoNummer` TEXT, `KopienAB` TEXT, `KopienGS` TEXT, `KopienLI` TEXT,
+  `KopienRG` TEXT, `KreditCardCVC` TEXT, `KreditCardJahr` TEXT, `KreditCardMonat` TEXT, `KreditCardNr` TEXT,
+  `KreditCardTyp` TEXT, `KreditEuro` TEXT, `KreditwuerdigJN` INT, `Kundenart` TEXT, `Kundenstatus` TEXT,
+  `LLieferart` TEXT, `LLieferbedingungen` TEXT, `LZahlungsbedingungen` TEXT, `LetzteAktion_AM` TEXT,
+  `LetzteAktion_Von` TEXT, `LetzteGN` TEXT, `LetzterBesuch` TEXT, `LetzterBesuchVon` TEXT,
+  `LieferantenPortoEuro` TEXT, `LieferantenPortoFreiEuro` TEXT, `Lieferantennummer` TEXT, `Lieferantenrabatt` TEXT,
+  `Lieferart` TEXT, `Lieferbedingungen` TEXT, `LogoJN` INT, `Mahndurchschnitt` TEXT, `MandantreferenzArt` TEXT,
+  `MandantreferenzDatum` DATETIME, `Mandantreferenznummer` TEXT, `MindermengenzuschlagJN` INT, `MwSt` TEXT,
+  `NaechsterBesuch` TEXT, `NichtKreditwürdigJN` INT, `Niederlassung` TEXT, `Oeffentlich` TEXT, `Ortszeit` TEXT,
+  `Postfach` TEXT, `Postfach_PLZ` TEXT, `Postfach_verwenden` TEXT, `Preisgruppe` TEXT, `Privat` TEXT,
+  `Rabatt1` DOUBLE, `Rabatt2` DOUBLE, `Rabatt3` DOUBLE, `Rabatt4` DOUBLE, `RabattGruppe` DOUBLE,
+  `RngEmailAdresse` TEXT, `RngViaEmailJN` INT, `SBASPName` TEXT, `SBASPNummer` TEXT, `SBJN` INT, `SBMethode` TEXT,
+  `SBVorlage` TEXT, `SBWNJN` INT, `SStufe` INT NOT NULL DEFAULT 0, `SammelRechnungJN` INT, `SammelRngTage` TEXT,
+  `Serienbrief` TEXT, `SkontoProzent` TEXT, `SkontoZiel` TEXT, `Soll` TEXT, `Sonstiges2` TEXT, `Sonstiges3` TEXT,
+  `SonstigesDBL01` DOUBLE, `SonstigesDBL02` DOUBLE, `SonstigesDBL03` DOUBLE, `SonstigesDBL04` DOUBLE,
+  `SonstigesDate01` DATETIME, `SonstigesDate02` DATETIME, `SonstigesDate03` DATETIME, `SonstigesDate04` DATETIME,
+  `SonstigesDatum01` DATETIME, `SonstigesDatum02` DATETIME, `SonstigesDatum03` DATETIME, `SonstigesDatum04` DATETIME,
+  `SonstigesDatum05` DATETIME, `SonstigesDouble01` DOUBLE, `SonstigesDouble02` DOUBLE, `SonstigesJN01` INT,
+  `SonstigesJN02` INT, `SonstigesJN03` INT, `SonstigesJN04` INT, `SonstigesJN05` INT, `SonstigesJN06` INT,
+  `SonstigesJN07` INT, `SonstigesJN08` INT, `SonstigesJN09` INT, `SonstigesJN10` INT, `SonstigesJN11` INT,
+  `SonstigesJN16` INT, `SonstigesMemo01` TEXT, `SonstigesMemo02` TEXT, `SonstigesMemo03` TEXT,
+  `SonstigesMemo04` TEXT, `SonstigesMemo05` TEXT, `SonstigesMemo06` TEXT, `SonstigesMemo07` TEXT,
+  `SonstigesMemo08` TEXT, `SonstigesMemo09` TEXT, `SonstigesMemo10` TEXT, `SonstigesText01` TEXT,
+  `SonstigesText02` TEXT, `SonstigesText03` TEXT, `SonstigesText04` TEXT, `SonstigesText05` TEXT,
+  `SonstigesText06` TEXT, `SonstigesText07` TEXT, `SonstigesText08` TEXT, `SonstigesText11` TEXT,
+  `SonstigesText12` TEXT, `StammRufNummer` TEXT, `SteuerSchluessel` TEXT, `Steuernummer` TEXT, `Strasse2` TEXT,
+  `TStamp` TIMESTAMP NULL, `TelefaxBuchhaltung` TEXT, `Telefon2` TEXT, `Telefon3` TEXT, `Telefon3Bem` TEXT,
+  `TelefonBem` TEXT, `TempJN` INT, `TourGebiet` TEXT, `TransportversProzenz` TEXT, `UPSKdNr` TEXT,
+  `UPSQVNEmail` TEXT, `USTIDBezeichnung` TEXT, `UnterAdressgruppe` TEXT, `Vertreter` TEXT, `WEBKennwort` TEXT,
+  `WEBLogin` TEXT, `Waehrung` TEXT, `Wahrenumsatzgesamt` TEXT, `Wahrenumsatzlj` TEXT, `Wahrenumsatzvj` TEXT,
+  `ZahlOffen` DOUBLE, `ZahlWahrenumsatzGesamt` DOUBLE, `ZahlWahrenumsatzLJ` DOUBLE, `ZahlWahrenumsatzVJ` DOUBLE,
+  `ZahlWahrenumsatzVVJ` DOUBLE, `ZahlWahrenumsatzVVVJ` DOUBLE, `Zahlungsbedingungen` DOUBLE,
+  `Zahlungsgewohnheiten` DOUBLE, `Zahlungsziel` DOUBLE, `Zollnummer` TEXT, `attraktivitätsfaktor` TEXT,
+  `customers_email` TEXT, `customers_id` TEXT, `dblEKNebenkosten` DOUBLE, `dblEKZoll` DOUBLE,
+  `dblLiefGUmsatz` DOUBLE, `dblLiefNettoTage` DOUBLE, `dblLiefSkontoProzent` DOUBLE, `dblLiefSkontoTage` DOUBLE,
+  `dblMindestBestellWert` DOUBLE, `dblMindestverkaufsWert` DOUBLE
 );
+-- 045 Adressenselektion: saved selections, customer and contact groups, the radius search; 029 altatec.geo.net: coordinates
+CREATE TABLE IF NOT EXISTS sql_selects (Nummer INT PRIMARY KEY, Beschreibung VARCHAR(255), SQL_Code TEXT);
+CREATE TABLE IF NOT EXISTS kdngruppenzuordnung (Nummer INT AUTO_INCREMENT PRIMARY KEY, ALTATECNummer INT, Gruppe VARCHAR(100));
+CREATE TABLE IF NOT EXISTS aspgruppenzuordnung (Nummer INT AUTO_INCREMENT PRIMARY KEY, ASPNummer INT, Gruppe VARCHAR(100));
+CREATE TABLE IF NOT EXISTS s_wgs84 (COUNTRYCODE VARCHAR(10), ZIPCODE VARCHAR(20), LATITUDE DOUBLE, LONGITUDE DOUBLE);
+CREATE TABLE IF NOT EXISTS adressenzusatz (ALTATECNummer INT PRIMARY KEY, Latitude DOUBLE, Longitude DOUBLE);
 -- (020's Ansprechpartner selects every column it maps)
 CREATE TABLE IF NOT EXISTS ansprechpartner (
   `Zähler` INT PRIMARY KEY, `ALTATECNummer` INT, `Anrede` VARCHAR(100), `AnsprechpartnerVorname` VARCHAR(100),

@@ -53,7 +53,7 @@ Partial Public Class CleverReachWindow
                     Dim sAntwort As String = ""
 
                     For Each cAttribute As Attribute In attributes
-                        uri = New Uri("https://rest.cleverreach.com/v1/groups.json/0/attributes?" + sToken)
+                        uri = New Uri(RestURL + "groups.json/0/attributes?" + sToken)
                         byteData = Encoding.UTF8.GetBytes(cAttribute.ToString())
                         SendRequest(uri, byteData, "application/json", "POST", sAntwort)
                         If sAntwort = "100" Then Exit For
@@ -122,7 +122,7 @@ Partial Public Class CleverReachWindow
     End Sub
 
     Private Sub fillThemes()
-        For Each themeItem As Theme In [Enum].GetValues(GetType(Theme))
+        For Each themeItem As brinoFen.GardeBex.Enums.Theme In [Enum].GetValues(GetType(brinoFen.GardeBex.Enums.Theme))
             If themeItem = brinoFen.GardeBex.Enums.Theme.notSet Then Continue For
             cbxThemes.Items.Add(themeItem)
         Next
@@ -146,7 +146,7 @@ Partial Public Class CleverReachWindow
             MsgBox2("Bitte starten Sie das Programm neu.", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
         End If
 
-        brinoFen.GardeBex.LantelixThemeManager.Theme = CType(cbxThemes.SelectedItem, Theme)
+        brinoFen.GardeBex.LantelixThemeManager.Theme = CType(cbxThemes.SelectedItem, brinoFen.GardeBex.Enums.Theme)
         brinoFen.GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
 
         For Each wnd As Window In Application.Current.Windows
@@ -283,7 +283,7 @@ Partial Public Class CleverReachWindow
         Dim data As String = "{""client_id"": """ + txtKundennummer.Text + ""","
         data += """login"": """ + txtBenutzername.Text + ""","
         data += """password"": """ + txtPasswort.Password + """}"
-        Dim uri As New Uri("https://rest.cleverreach.com/v1/login.json?" + sToken)
+        Dim uri As New Uri(RestURL + "login.json?" + sToken)
         Dim byteData As Byte() = Encoding.UTF8.GetBytes(data)
 
         Dim sStatusCode As String = ""
@@ -397,7 +397,7 @@ Partial Public Class CleverReachWindow
         End Try
 
         Try
-            uri = New Uri("https://rest.cleverreach.com/v1/groups.json?" + sToken)
+            uri = New Uri(RestURL + "groups.json?" + sToken)
             Dim client = New WebClient
             Dim returnList As List(Of Gruppe) = JsonConvert.DeserializeObject(Of List(Of Gruppe))(client.DownloadString(uri.ToString()))
 
@@ -445,7 +445,7 @@ Partial Public Class CleverReachWindow
         Try
 
             Try
-                uri = New Uri("https://rest.cleverreach.com/v1/groups.json/" + GruppenID + "/stats?" + sToken)
+                uri = New Uri(RestURL + "groups.json/" + GruppenID + "/stats?" + sToken)
                 Dim client1 = New WebClient
                 Dim response As String() = client1.DownloadString(uri.ToString()). _
                     Replace("{", ""). _
@@ -473,7 +473,7 @@ Partial Public Class CleverReachWindow
             End Try
 
 
-            uri = New Uri("https://rest.cleverreach.com/v1/groups.json/" + GruppenID + "/receivers?pagesize=10000&type=" & sLevelParam & "&" + sToken)
+            uri = New Uri(RestURL + "groups.json/" + GruppenID + "/receivers?pagesize=10000&type=" & sLevelParam & "&" + sToken)
             Dim client = New WebClient
             Dim returnList As List(Of Receivers) = JsonConvert.DeserializeObject(Of List(Of Receivers))(client.DownloadString(uri.ToString()))
 
@@ -509,7 +509,7 @@ Partial Public Class CleverReachWindow
 
             If sEingabe.Trim <> "" Then
                 Dim data As String = "{ ""name"": """ + sEingabe + """}"
-                uri = New Uri("https://rest.cleverreach.com/v1/groups.json?" + sToken)
+                uri = New Uri(RestURL + "groups.json?" + sToken)
                 byteData = Encoding.UTF8.GetBytes(data)
                 response = SendRequest(uri, byteData, "application/json", "POST", sStatusCode)
 
@@ -542,7 +542,7 @@ Partial Public Class CleverReachWindow
                 If MsgBox2("Wollen Sie die Gruppe '" + DirectCast(tblGruppen.SelectedItem, Gruppe).Name + "' wirklich löschen?", MessageBoxButton.YesNo, "Abfrage", MessageBoxImage.Information, MessageBoxOptions.None) = MessageBoxResult.Yes Then
                     sGruppenID = DirectCast(tblGruppen.SelectedItem, Gruppe).ID
 
-                    uri = New Uri("https://rest.cleverreach.com/v1/groups.json/" + sGruppenID + "?" + sToken)
+                    uri = New Uri(RestURL + "groups.json/" + sGruppenID + "?" + sToken)
                     byteData = New Byte(0) {}
                     response = SendRequest(uri, byteData, "application/json", "DELETE", sStatusCode)
 
@@ -635,7 +635,7 @@ Partial Public Class CleverReachWindow
                 sEingabe += """"
                 sEingabe += "}"
 
-                uri = New Uri("https://rest.cleverreach.com/v1/groups.json/" + sGruppenID + "/importcsv?" + sToken)
+                uri = New Uri(RestURL + "groups.json/" + sGruppenID + "/importcsv?" + sToken)
                 byteData = Encoding.UTF8.GetBytes(sEingabe)
                 response = SendRequest(uri, byteData, "application/json", "POST", sStatusCode)
                 System.Windows.Forms.Application.DoEvents()
@@ -688,7 +688,7 @@ Partial Public Class CleverReachWindow
                 If MsgBox2("Wollen Sie den Empfänger '" + DirectCast(tblReceiver.SelectedItem, Receivers).email + "' wirklich löschen?", MessageBoxButton.YesNo, "Abfrage", MessageBoxImage.Information, MessageBoxOptions.None) = MessageBoxResult.Yes Then
                     sReceiverID = DirectCast(tblReceiver.SelectedItem, Receivers).ID
 
-                    uri = New Uri("https://rest.cleverreach.com/v1/receivers.json/" + sReceiverID + "?" + sToken)
+                    uri = New Uri(RestURL + "receivers.json/" + sReceiverID + "?" + sToken)
                     byteData = New Byte(0) {}
                     response = SendRequest(uri, byteData, "application/json", "DELETE", sStatusCode)
                     System.Windows.Forms.Application.DoEvents()
@@ -732,7 +732,7 @@ Partial Public Class CleverReachWindow
                 System.Windows.Forms.Application.DoEvents()
 
                 Try
-                    uri = New Uri("https://rest.cleverreach.com/v1/receivers.json/" + sReceiverID + "?" + sToken)
+                    uri = New Uri(RestURL + "receivers.json/" + sReceiverID + "?" + sToken)
                     Dim client = New WebClient
                     Dim sANRBFirmenbez As String = ""
                     Dim sANRBEMISNummer As String = ""
@@ -816,7 +816,7 @@ Partial Public Class CleverReachWindow
                 If MsgBox2("Wollen Sie wirklich alle Empfänger löschen?", MessageBoxButton.YesNo, "Abfrage", MessageBoxImage.Information, MessageBoxOptions.None) = MessageBoxResult.Yes Then
                     sGruppenID = DirectCast(tblGruppen.SelectedItem, Gruppe).ID
 
-                    uri = New Uri("https://rest.cleverreach.com/v1/groups.json/" + sGruppenID + "/receivers?" + sToken)
+                    uri = New Uri(RestURL + "groups.json/" + sGruppenID + "/receivers?" + sToken)
                     byteData = New Byte(0) {}
                     response = SendRequest(uri, byteData, "application/json", "DELETE", sStatusCode)
                     System.Windows.Forms.Application.DoEvents()
@@ -923,7 +923,7 @@ Partial Public Class CleverReachWindow
     Private Sub BtnReceiverSperren_Click(sender As Object, e As RoutedEventArgs) Handles BtnReceiverSperren.Click
         Dim uri As Uri
 
-        uri = New Uri("https://rest.cleverreach.com/v1/groups.json/" + gGruppe + "/receivers?pagesize=10000&type=inactive&" + sToken)
+        uri = New Uri(RestURL + "groups.json/" + gGruppe + "/receivers?pagesize=10000&type=inactive&" + sToken)
         Dim client = New WebClient
         Dim returnList As List(Of Receivers) = JsonConvert.DeserializeObject(Of List(Of Receivers))(client.DownloadString(uri.ToString()))
 
@@ -990,7 +990,7 @@ Partial Public Class CleverReachWindow
         Dim uri As Uri
         Dim response As String()
 
-        uri = New Uri("https://rest.cleverreach.com/v1/receivers.json/" + sReceiversID + "?" + sToken)
+        uri = New Uri(RestURL + "receivers.json/" + sReceiversID + "?" + sToken)
         Dim client = New WebClient
 
         Dim sASPNummer As String = ""

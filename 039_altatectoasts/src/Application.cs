@@ -5,7 +5,6 @@ using Microsoft.VisualBasic;
 using System.Drawing;
 
 using MySql;
-using MySql.Data.MySqlClient.Memcached;
 using MySql.Data.MySqlClient;
 
 

@@ -226,7 +226,7 @@ Partial Public Class AddressSelectionWindow
                                 Select Case Comboeintrag1
                                     Case Is <> ""
                                         Select Case Comboeintrag1
-                                            Case "Adressgruppe2"
+                                            Case "ArtikelNR"
                                                 GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                                         End Select
                                 End Select
@@ -234,7 +234,7 @@ Partial Public Class AddressSelectionWindow
                                 Select Case Comboeintrag2
                                     Case Is <> ""
                                         Select Case Comboeintrag2
-                                            Case "Adressgruppe2"
+                                            Case "ArtikelNR"
                                                 GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                                         End Select
 
@@ -244,7 +244,7 @@ Partial Public Class AddressSelectionWindow
                                 Select Case Comboeintrag3
                                     Case Is <> ""
                                         Select Case Comboeintrag3
-                                            Case "Adressgruppe2"
+                                            Case "ArtikelNR"
                                                 GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                                         End Select
 
@@ -254,7 +254,7 @@ Partial Public Class AddressSelectionWindow
                                 Select Case Comboeintrag4
                                     Case Is <> ""
                                         Select Case Comboeintrag4
-                                            Case "Adressgruppe2"
+                                            Case "ArtikelNR"
                                                 GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                                         End Select
 
@@ -263,7 +263,7 @@ Partial Public Class AddressSelectionWindow
                                 Select Case Comboeintrag5
                                     Case Is <> ""
                                         Select Case Comboeintrag5
-                                            Case "Adressgruppe2"
+                                            Case "ArtikelNR"
                                                 GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                                         End Select
 
@@ -273,7 +273,7 @@ Partial Public Class AddressSelectionWindow
                                 Select Case Comboeintrag6
                                     Case Is <> ""
                                         Select Case Comboeintrag6
-                                            Case "Adressgruppe2"
+                                            Case "ArtikelNR"
                                                 GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                                         End Select
 
@@ -283,7 +283,7 @@ Partial Public Class AddressSelectionWindow
                                 Select Case Comboeintrag7
                                     Case Is <> ""
                                         Select Case Comboeintrag7
-                                            Case "Adressgruppe2"
+                                            Case "ArtikelNR"
                                                 GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                                         End Select
 
@@ -293,7 +293,7 @@ Partial Public Class AddressSelectionWindow
                                 Select Case Comboeintrag8
                                     Case Is <> ""
                                         Select Case Comboeintrag8
-                                            Case "Adressgruppe2"
+                                            Case "ArtikelNR"
                                                 GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                                         End Select
 
@@ -303,7 +303,7 @@ Partial Public Class AddressSelectionWindow
                                 Select Case Comboeintrag9
                                     Case Is <> ""
                                         Select Case Comboeintrag9
-                                            Case "Adressgruppe2"
+                                            Case "ArtikelNR"
                                                 GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                                         End Select
 
@@ -313,7 +313,7 @@ Partial Public Class AddressSelectionWindow
                                 Select Case Comboeintrag10
                                     Case Is <> ""
                                         Select Case Comboeintrag10
-                                            Case "Adressgruppe2"
+                                            Case "ArtikelNR"
                                                 GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                                         End Select
 

@@ -56,6 +56,8 @@ Partial Public Class AddressSelectionWindow
     ''' WithEvents lets methods declared with Handles attach to these controls. Assigning a new
     ''' instance to a field moves those handlers to the new object.
     ''' </summary>
+    ' These controls are declared by Adressenselektion.xaml (x:Name); this older copy stays out of the build.
+#If False Then
     Friend WithEvents MainWindow As AddressSelectionWindow
     Friend WithEvents group1 As Telerik.Windows.Controls.GroupBox
     Friend WithEvents Criterion9Value As ComboBox
@@ -67,6 +69,7 @@ Partial Public Class AddressSelectionWindow
     Friend WithEvents group4 As Telerik.Windows.Controls.GroupBox
     Friend WithEvents lbSelektliste As System.Windows.Controls.Label
     Friend WithEvents cmdDöffnen As brinoFen.GardeBex.LantelixCommandButtonWithIcon
+#End If
 #End Region
 
 End Class

@@ -140,7 +140,7 @@ Partial Public Class AddressSelectionWindow
     ''' Handles the join after row 1. "und" or "oder" shows row 2. An empty choice hides and empties
     ''' rows 2 to 10.
     ''' </summary>
-    Private Sub ConjunctionCombo1_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub ConjunctionCombo1_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles ConjunctionCombo1.SelectionChanged
 
         ' SelectedItem is compared with plain strings, so this relies on the list items being the
         ' strings "und", "oder" and "". Only one of the three checks can match.
@@ -301,7 +301,7 @@ Partial Public Class AddressSelectionWindow
     ''' choice hides and empties rows 3 to 10: seven rows of six controls plus row 10 with five, 47
     ''' in all.
     ''' </summary>
-    Private Sub ConjunctionCombo2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub ConjunctionCombo2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles ConjunctionCombo2.SelectionChanged
 
         ' Shows row 3 only and records "AND" in Bindeworte2. Row 4 onward waits for
         ' ConjunctionCombo3.
@@ -440,7 +440,7 @@ Partial Public Class AddressSelectionWindow
     ''' Handles the join after row 3. An empty choice hides and empties rows 4 to 10: six rows of
     ''' six controls plus row 10 with five, 41 in all.
     ''' </summary>
-    Private Sub ConjunctionCombo3_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub ConjunctionCombo3_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles ConjunctionCombo3.SelectionChanged
 
         ' Shows row 4 only and records the word in Bindeworte3. Rows from 5 on have no join word
         ' field here.

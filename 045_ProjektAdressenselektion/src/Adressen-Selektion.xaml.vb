@@ -183,61 +183,61 @@ Partial Public Class AddressSelectionWindow
 
                 Select Case Comboeintrag1
                     Case ""
-                    Case "Adressgruppe2"
+                    Case "ArtikelNR"
                         GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                 End Select
 
                 Select Case Comboeintrag2
                     Case ""
-                    Case "Adressgruppe2"
+                    Case "ArtikelNR"
                         GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                 End Select
 
                 Select Case Comboeintrag3
                     Case ""
-                    Case "Adressgruppe2"
+                    Case "ArtikelNR"
                         GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                 End Select
 
                 Select Case Comboeintrag4
                     Case ""
-                    Case "Adressgruppe2"
+                    Case "ArtikelNR"
                         GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                 End Select
 
                 Select Case Comboeintrag5
                     Case ""
-                    Case "Adressgruppe2"
+                    Case "ArtikelNR"
                         GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                 End Select
 
                 Select Case Comboeintrag6
                     Case ""
-                    Case "Adressgruppe2"
+                    Case "ArtikelNR"
                         GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                 End Select
 
                 Select Case Comboeintrag7
                     Case ""
-                    Case "Adressgruppe2"
+                    Case "ArtikelNR"
                         GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                 End Select
 
                 Select Case Comboeintrag8
                     Case ""
-                    Case "Adressgruppe2"
+                    Case "ArtikelNR"
                         GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                 End Select
 
                 Select Case Comboeintrag9
                     Case ""
-                    Case "Adressgruppe2"
+                    Case "ArtikelNR"
                         GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                 End Select
 
                 Select Case Comboeintrag10
                     Case ""
-                    Case "Adressgruppe2"
+                    Case "ArtikelNR"
                         GibSQLString = Regex.Replace(GibSQLString, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                 End Select
                 sSQLvonMain = GibSQLString

@@ -6,6 +6,8 @@ Imports ADODB
 Partial Public Class AddressSelectionWindow
     Inherits Global.System.Windows.Window
 
+    ' These controls are declared by Adressenselektion.xaml (x:Name); this older copy stays out of the build.
+#If False Then
     Friend WithEvents ColumnSelector1 As Global.System.Windows.Controls.ComboBox
     Friend WithEvents ConjunctionCombo1 As Global.System.Windows.Controls.ComboBox
     Friend WithEvents Text1Box1 As Global.System.Windows.Controls.TextBox
@@ -65,6 +67,7 @@ Partial Public Class AddressSelectionWindow
     Friend WithEvents cmdAbbrechen As Global.brinoFen.GardeBex.LantelixCommandButtonWithIcon
     Friend WithEvents cmdLoeschen As Global.brinoFen.GardeBex.LantelixCommandButtonWithIcon
     Friend WithEvents DataGrid As Global.Telerik.Windows.Controls.RadGridView
+#End If
 
     ''' <summary>
     ''' The address columns are loaded, filtered and relabelled, then every combo is filled, and

@@ -365,12 +365,12 @@ Partial Public Class AddressSelectionWindow
             ' The delete button state follows the list: an empty list disables it, so F6 can test
             ' IsEnabled instead of counting again.
             If sListBeschreibung.Count = 0 Then
-                cmdLoeschen.Icon = Enums.Icons.Icon16_Delete_Disabled
+                cmdLoeschen.Icon = Enums.Icons.loeschen2
                 ' With late binding the strings "False" and "True" are converted to Boolean at run
                 ' time.
                 cmdLoeschen.IsEnabled = "False"
             Else
-                cmdLoeschen.Icon = Enums.Icons.Icon16_Delete
+                cmdLoeschen.Icon = Enums.Icons.loeschen
                 cmdLoeschen.IsEnabled = "True"
             End If
 
@@ -392,10 +392,10 @@ Partial Public Class AddressSelectionWindow
             End If
 
             If sListBeschreibung.Count = 0 Then
-                cmdLoeschen.Icon = Enums.Icons.Icon16_Delete_Disabled
+                cmdLoeschen.Icon = Enums.Icons.loeschen2
                 cmdLoeschen.IsEnabled = "False"
             Else
-                cmdLoeschen.Icon = Enums.Icons.Icon16_Delete
+                cmdLoeschen.Icon = Enums.Icons.loeschen
                 cmdLoeschen.IsEnabled = "True"
             End If
 

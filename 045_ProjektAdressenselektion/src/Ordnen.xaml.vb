@@ -183,52 +183,52 @@ Partial Public Class AddressSelectionWindow
         ElseIf (sSQLgesamt.Contains("ArtikelNR") And sSQLgesamt.Contains("Adressgruppe3") = False And sSQLgesamt.Contains("Adressgruppe2") = False) = Schalter Then
             Select Case Comboeintrag1
                 Case "", Nothing
-                Case "Adressgruppe2"
+                Case "ArtikelNR"
                     DatenGibSQL = Regex.Replace(DatenGibSQL, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
             End Select
             Select Case Comboeintrag2
                 Case "", Nothing
-                Case "Adressgruppe2"
+                Case "ArtikelNR"
                     DatenGibSQL = Regex.Replace(DatenGibSQL, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
             End Select
             Select Case Comboeintrag3
                 Case "", Nothing
-                Case "Adressgruppe2"
+                Case "ArtikelNR"
                     DatenGibSQL = Regex.Replace(DatenGibSQL, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
             End Select
             Select Case Comboeintrag4
                 Case "", Nothing
-                Case "Adressgruppe2"
+                Case "ArtikelNR"
                     DatenGibSQL = Regex.Replace(DatenGibSQL, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
             End Select
             Select Case Comboeintrag5
                 Case "", Nothing
-                Case "Adressgruppe2"
+                Case "ArtikelNR"
                     DatenGibSQL = Regex.Replace(DatenGibSQL, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
             End Select
             Select Case Comboeintrag6
                 Case "", Nothing
-                Case "Adressgruppe2"
+                Case "ArtikelNR"
                     DatenGibSQL = Regex.Replace(DatenGibSQL, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
             End Select
             Select Case Comboeintrag7
                 Case "", Nothing
-                Case "Adressgruppe2"
+                Case "ArtikelNR"
                     DatenGibSQL = Regex.Replace(DatenGibSQL, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
             End Select
             Select Case Comboeintrag8
                 Case "", Nothing
-                Case "Adressgruppe2"
+                Case "ArtikelNR"
                     DatenGibSQL = Regex.Replace(DatenGibSQL, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
             End Select
             Select Case Comboeintrag9
                 Case "", Nothing
-                Case "Adressgruppe2"
+                Case "ArtikelNR"
                     DatenGibSQL = Regex.Replace(DatenGibSQL, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
             End Select
             Select Case Comboeintrag10
                 Case "", Nothing
-                Case "Adressgruppe2"
+                Case "ArtikelNR"
                     DatenGibSQL = Regex.Replace(DatenGibSQL, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
             End Select
         End If

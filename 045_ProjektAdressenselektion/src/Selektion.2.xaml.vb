@@ -9,6 +9,8 @@ Partial Public Class AddressSelectionWindow
     ''' is compared with. The handlers clear, fill and lock each Combo3 according to its own Value
     ''' list.
     ''' </summary>
+    ' These controls are declared by Adressenselektion.xaml (x:Name); this older copy stays out of the build.
+#If False Then
     Friend WithEvents Criterion1Value As System.Windows.Controls.ComboBox
     Friend WithEvents Criterion1Combo3 As System.Windows.Controls.ComboBox
     Friend WithEvents Criterion2Value As System.Windows.Controls.ComboBox
@@ -25,9 +27,10 @@ Partial Public Class AddressSelectionWindow
     Friend WithEvents Criterion7Combo3 As System.Windows.Controls.ComboBox
     Friend WithEvents Criterion8Value As System.Windows.Controls.ComboBox
     Friend WithEvents Criterion8Combo3 As System.Windows.Controls.ComboBox
+#End If
 
     'Bearbeitungsbedingung 1
-    Private Sub C1B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub C1B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion1Value.SelectionChanged
         ' SelectedValue is the selected item itself unless SelectedValuePath is set. The cases
         ' below can only match when that value is one of these plain strings. A ComboBoxItem or
         ' any other object falls through every case.
@@ -109,7 +112,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 2
-    Private Sub C2B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub C2B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion2Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion2Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -164,7 +167,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 3
-    Private Sub C3B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub C3B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion3Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion3Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -219,7 +222,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 4
-    Private Sub C4B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub C4B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion4Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion4Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -274,7 +277,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 5
-    Private Sub C5B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub C5B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion5Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion5Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -329,7 +332,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 6
-    Private Sub C6B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub C6B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion6Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion6Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -384,7 +387,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 7
-    Private Sub C7B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub C7B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion7Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion7Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"

@@ -7,7 +7,7 @@ Partial Public Class AddressSelectionWindow
 
     'Neue Pos-Spalten hinzufügen
     '___________________________________________________________________________________________________________________
-    Private Sub ConjunctionCombo4_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub ConjunctionCombo4_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles ConjunctionCombo4.SelectionChanged
         ' "und" is stored as the SQL keyword AND and "oder" as OR. Bindeworte4 holds the keyword
         ' chosen between row 4 and row 5. A conjunction shows only the next row; later rows appear
         ' through their own conjunction boxes.
@@ -122,7 +122,7 @@ Partial Public Class AddressSelectionWindow
     ''' This is the same pattern one row further on. A conjunction shows row 6 and sets Bindeworte5,
     ''' while an empty choice hides and clears rows 6 to 10.
     ''' </summary>
-    Private Sub ConjunctionCombo5_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub ConjunctionCombo5_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles ConjunctionCombo5.SelectionChanged
         If ConjunctionCombo5.SelectedItem = "und" Then
             FieldCombo6.Visibility = Visibility.Visible
             Criterion6Value.Visibility = Visibility.Visible
@@ -212,7 +212,7 @@ Partial Public Class AddressSelectionWindow
     ''' This is the same pattern for row 7. A conjunction sets Bindeworte6, and an empty choice
     ''' hides and clears rows 7 to 10.
     ''' </summary>
-    Private Sub ConjunctionCombo6_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub ConjunctionCombo6_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles ConjunctionCombo6.SelectionChanged
         If ConjunctionCombo6.SelectedItem = "und" Then
             FieldCombo7.Visibility = Visibility.Visible
             Criterion7Value.Visibility = Visibility.Visible
@@ -287,7 +287,7 @@ Partial Public Class AddressSelectionWindow
     ''' This is the same pattern for row 8. A conjunction sets Bindeworte7, and an empty choice
     ''' hides and clears rows 8 to 10.
     ''' </summary>
-    Private Sub ConjunctionCombo7_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
+    Private Sub ConjunctionCombo7_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles ConjunctionCombo7.SelectionChanged
         If ConjunctionCombo7.SelectedItem = "und" Then
             FieldCombo8.Visibility = Visibility.Visible
             Criterion8Value.Visibility = Visibility.Visible
@@ -504,7 +504,7 @@ Partial Public Class AddressSelectionWindow
     'Klammersetzung
     '______________________________________________________________________________________________________________________
     'In Datenbankbefehl
-    Private Sub Text1Box1_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text1Box1_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text1Box1.SelectionChanged
         ' The box keeps only a single "(". Anything else, such as "((" or "(x", empties it and
         ' drops the bracket. If clearing the text raises this event again, that run finds "" and
         ' sets the same values, so it stops there.
@@ -517,7 +517,7 @@ Partial Public Class AddressSelectionWindow
             OrderClause1 = "("
         End If
     End Sub
-    Private Sub Text1Box2_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text1Box2_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text1Box2.SelectionChanged
         ' The closing box follows the same rule with ")". ExpressionPart1 is ")" only for exactly
         ' that text; otherwise it is "".
         If Text1Box2.Text <> ")" Then
@@ -531,7 +531,7 @@ Partial Public Class AddressSelectionWindow
     ''' Row 2 follows the same rule as row 1: only a single "(" is kept in the box and in
     ''' OrderClause2.
     ''' </summary>
-    Private Sub Text2Box1_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text2Box1_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text2Box1.SelectionChanged
         If Text2Box1.Text <> "(" Then
             Text2Box1.Text = ""
             OrderClause2 = ""
@@ -542,7 +542,7 @@ Partial Public Class AddressSelectionWindow
     ''' <summary>
     ''' Only a single ")" is kept in the box and in ExpressionPart2.
     ''' </summary>
-    Private Sub Text2Box2_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text2Box2_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text2Box2.SelectionChanged
         If Text2Box2.Text <> ")" Then
             Text2Box2.Text = ""
             ExpressionPart2 = ""
@@ -553,7 +553,7 @@ Partial Public Class AddressSelectionWindow
     ''' <summary>
     ''' Row 3 follows the same rule: only a single "(" is kept in OrderClause3.
     ''' </summary>
-    Private Sub Text3Box1_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text3Box1_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text3Box1.SelectionChanged
         If Text3Box1.Text <> "(" Then
             Text3Box1.Text = ""
             OrderClause3 = ""
@@ -564,7 +564,7 @@ Partial Public Class AddressSelectionWindow
     ''' <summary>
     ''' Only a single ")" is kept in ExpressionPart3.
     ''' </summary>
-    Private Sub Text3Box2_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text3Box2_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text3Box2.SelectionChanged
         If Text3Box2.Text <> ")" Then
             Text3Box2.Text = ""
             ExpressionPart3 = ""
@@ -575,7 +575,7 @@ Partial Public Class AddressSelectionWindow
     ''' <summary>
     ''' Row 4 follows the same rule: only a single "(" is kept in OrderClause4.
     ''' </summary>
-    Private Sub Text4Box1_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text4Box1_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text4Box1.SelectionChanged
         If Text4Box1.Text <> "(" Then
             Text4Box1.Text = ""
             OrderClause4 = ""
@@ -586,7 +586,7 @@ Partial Public Class AddressSelectionWindow
     ''' <summary>
     ''' Only a single ")" is kept in ExpressionPart4.
     ''' </summary>
-    Private Sub Text4Box2_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text4Box2_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text4Box2.SelectionChanged
         If Text4Box2.Text <> ")" Then
             Text4Box2.Text = ""
             ExpressionPart4 = ""
@@ -598,7 +598,7 @@ Partial Public Class AddressSelectionWindow
     ''' Row 5 follows the same rule. When row 5 is cleared from its conjunction box above, this box
     ''' is emptied, so OrderClause5 becomes "".
     ''' </summary>
-    Private Sub Text5Box1_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text5Box1_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text5Box1.SelectionChanged
         If Text5Box1.Text <> "(" Then
             Text5Box1.Text = ""
             OrderClause5 = ""
@@ -610,7 +610,7 @@ Partial Public Class AddressSelectionWindow
     ''' Row 5's closing box behaves the same way: its text is emptied when the row is cleared, which
     ''' sets ExpressionPart5 to "".
     ''' </summary>
-    Private Sub Text5Box2_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text5Box2_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text5Box2.SelectionChanged
         If Text5Box2.Text <> ")" Then
             Text5Box2.Text = ""
             ExpressionPart5 = ""
@@ -621,7 +621,7 @@ Partial Public Class AddressSelectionWindow
     ''' <summary>
     ''' Row 6 follows the same rule: only a single "(" is kept in OrderClause6.
     ''' </summary>
-    Private Sub Text6Box1_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text6Box1_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text6Box1.SelectionChanged
         If Text6Box1.Text <> "(" Then
             Text6Box1.Text = ""
             OrderClause6 = ""
@@ -632,7 +632,7 @@ Partial Public Class AddressSelectionWindow
     ''' <summary>
     ''' Only a single ")" is kept in ExpressionPart6.
     ''' </summary>
-    Private Sub Text6Box2_SelectionChanged(sender As Object, e As RoutedEventArgs)
+    Private Sub Text6Box2_SelectionChanged(sender As Object, e As RoutedEventArgs) Handles Text6Box2.SelectionChanged
         If Text6Box2.Text <> ")" Then
             Text6Box2.Text = ""
             ExpressionPart6 = ""

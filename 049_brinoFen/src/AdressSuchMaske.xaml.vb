@@ -935,4 +935,10 @@ Partial Public Class AdressSuchMaske
             WriteErrLog(ex, "AdressSuchMaske/NeueAdresseAnlegen", "")
         End Try
     End Sub
+    ''' <summary>
+    ''' Called when the grid has scrolled the selected address into view: that element gets the focus.
+    ''' </summary>
+    Private Sub SelectRow(element As FrameworkElement)
+        If element IsNot Nothing Then element.Focus()
+    End Sub
 End Class

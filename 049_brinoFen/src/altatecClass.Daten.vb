@@ -270,15 +270,15 @@ Partial Public Class altatecClass
         Return getWertFromDBFeld("SELECT Projektbeschreibung FROM projektgruppen WHERE Projektnummer='" & Esc(sProjektNr) & "' LIMIT 1;")
     End Function
 
-    ''' <summary>Address and contact of the order whose number stands in the text.</summary>
-    Public Shared Sub getALTATECNummer_ASPNummer_ASPName_From_Auftrag(ByVal sText As String, ByRef ALTATECNummer As Object, ByRef ASPName As Object, ByRef ASPNummer As Object)
+    ''' <summary>Address, contact number and contact name of the order whose number stands in the text (auftrag0).</summary>
+    Public Shared Sub getALTATECNummer_ASPNummer_ASPName_From_Auftrag(ByVal sText As String, ByRef ALTATECNummer As Object, ByRef ASPNummer As Object, ByRef ASPName As Object)
         Dim m = Text.RegularExpressions.Regex.Match(If(sText, ""), "\d{4,}")
         If Not m.Success Then Return
         Dim r = ErsteZeile("SELECT ALTATECNummer, ASP, ASPNummer FROM auftrag0 WHERE Auftragsnummer='" & Esc(m.Value) & "' LIMIT 1;")
         If r Is Nothing Then Return
-        ALTATECNummer = NullConverter3(r("ALTATECNummer"))
+        ALTATECNummer = CLng(NullConverterZahl3(r("ALTATECNummer")))
+        ASPNummer = CLng(NullConverterZahl3(r("ASPNummer")))
         ASPName = NullConverter3(r("ASP"))
-        ASPNummer = NullConverter3(r("ASPNummer"))
     End Sub
 
     ''' <summary>True when the article is kept in stock (artikel.LagerJN).</summary>

@@ -145,8 +145,8 @@ Public Class TranslationWindow
 
         Dim translation As String = ""
         Dim textToTranslate As String = SourceText
-        Dim requestUri As String = String.Format("https://api.microsofttranslator.com/v2/Http.svc/Translate?text=" & HttpUtility.UrlEncode(textToTranslate) & "&to={0}&fr={1}", TargetCode, SourceCode)
-        Dim translationRequest As WebRequest = WebRequest.Create(requestUri & "en")
+        Dim requestUri As String = String.Format(getREG("TranslationServiceURL", "https://api.microsofttranslator.com/v2/Http.svc/Translate") & "?text=" & HttpUtility.UrlEncode(textToTranslate) & "&to={0}&fr={1}", Sprache.Kuerzel(TargetCode), Sprache.Kuerzel(SourceCode))
+        Dim translationRequest As WebRequest = WebRequest.Create(requestUri)
         ' A token is requested for every translation and sent as "Bearer <token>".
         Dim authToken As String = "Bearer " & tokenProvider.GetAccessToken()
         translationRequest.Headers.Add("Authorization", authToken)
@@ -158,6 +158,7 @@ Public Class TranslationWindow
         ResultXml = New XmlDocument()
         ' The service answers with an XML document whose inner text is the translation.
         ResultXml.LoadXml(translatedStream.ReadToEnd())
+        translation = ResultXml.InnerText
         WriteReg("TranslationZiel", translation)
 
         Me.Dispatcher.Invoke(Sub()

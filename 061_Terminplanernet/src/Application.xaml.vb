@@ -59,7 +59,7 @@ Partial Public Class Application
         ' Sets the default frame rate of all Timeline animations to 20 fps. OverrideMetadata
         ' throws if called a second time for the same type.
         Me.setFrameRate(20)
-        Dim ladeZeit As Diagnostics.Stopwatch = New Diagnostics.Stopwatch()
+        Dim ladeZeit As System.Diagnostics.Stopwatch = New System.Diagnostics.Stopwatch()
         ladeZeit.Start()
         'Theme laden
         TelerikThemeSelection.LadeAltatecFarben(Me.Resources, False)

@@ -13,7 +13,7 @@ Public Class Kundenakte
     Public Property Land As String
 
     Public Sub ladeKundenakte(_termin As Termin, window As Window)
-        Dim WorkingThread As New Threading.Thread(Sub()
+        Dim WorkingThread As New System.Threading.Thread(Sub()
                                                       'Parse the selected Termin into a string
                                                       Dim altatecString As String = ""
                                                       Dim rawString As String = ""

@@ -219,7 +219,7 @@ Public Class KomiSerienControl
                     currentDay = currentDay.AddDays(txtIntervall.Value)
                 Case My.Resources.Serientermine.TextWoche
                     getWeekDays()
-                    For Each tag In Model.Tage
+                    For Each tag As Wochentag In Model.Tage
                         ' DayOfWeek counts from Sunday = 0, and this table turns it into a
                         ' Monday-first index: Sunday gives 6, Monday 0, Saturday 5. Model.Tage
                         ' only matches if Wochentag counts from Montag = 0.
@@ -300,7 +300,7 @@ Public Class KomiSerienControl
         Dim lastDayInMonth As New Date(Date.Now.Year, selectedMonthIndex, 1)
         lastDayInMonth = lastDayInMonth.AddMonths(1)
         lastDayInMonth = lastDayInMonth.AddDays(-1) 'letzten Tag des Monats setzen
-        For month = 1 To lastDayInMonth.Day
+        For month As Integer = 1 To lastDayInMonth.Day
             theDaysIndexList.Add(month)
         Next
 

@@ -38,7 +38,7 @@ Partial Public Class MainWindow
                 End If
             End If
 
-            Velvovan.SelectedDate = scheduleView.CurrentDate
+            Karl.SelectedDate = scheduleView.CurrentDate
         End If
     End Sub
 
@@ -160,16 +160,16 @@ Partial Public Class MainWindow
                                End Sub)
     End Sub
 
-    Private Sub TerminAnlegenClick()
+    Private Sub TerminAnlegenClick() Handles btnNeuerTermin.Click
         If quitUnconnected() Then Exit Sub
         Dim neuerStartZeitpunkt, neuerEndZeitpunkt As Date
         Dim newAltatecTermin As Termin
-        If Velvovan.SelectedDate Is Nothing Then
-            Velvovan.SelectedDate = Now()
+        If Karl.SelectedDate Is Nothing Then
+            Karl.SelectedDate = Now()
         End If
         ' By default the appointment starts at startZeit on the selected date and lasts one hour.
         ' A selected slot replaces both values.
-        neuerStartZeitpunkt = Velvovan.SelectedDate.Value.AddTicks(startZeit.Ticks)
+        neuerStartZeitpunkt = Karl.SelectedDate.Value.AddTicks(startZeit.Ticks)
         neuerEndZeitpunkt = neuerStartZeitpunkt.AddHours(1)
 
         If scheduleView.SelectedSlot IsNot Nothing Then
@@ -374,6 +374,8 @@ Partial Public Class MainWindow
                                                         'Load the pictures in background
                                                         Dim cbinhalt2 = gibNutzerUndGruppen(nutzerUndGruppenListe.ToArray, True)
                                                         Dispatcher.BeginInvoke(Sub()
+                                                                                   userCBItemsDescriptive = cbinhalt2
+                                                                                   userCBItems = cbinhalt2
                                                                                    cboAnwenderUgruppen.ItemsSource = cbinhalt2
                                                                                End Sub, DispatcherPriority.Background)
                                                     End Sub, ThreadStart))
@@ -428,7 +430,7 @@ Partial Public Class MainWindow
             CType(cboAnwenderUgruppen.SelectedValue, UserSelectionItem).Name = Benutzername
             If altatecClass.Username.Equals(selectedUsername) Then
                 ' Follow-ups are only listed when the selected user is the logged-in user.
-                vorlagenModell.WiederVorlagenAuslesen(selectedUsername, Velvovan.SelectedDate.Value, Velvovan.SelectedDate.Value, wv_anderer_Nutzer_anzeigen)
+                vorlagenModell.WiederVorlagenAuslesen(selectedUsername, Karl.SelectedDate.Value, Karl.SelectedDate.Value, wv_anderer_Nutzer_anzeigen)
                 TblWiedervorlagen.ItemsSource = vorlagenModell.vorlagenListe
             Else
                 TblWiedervorlagen.ItemsSource = Nothing

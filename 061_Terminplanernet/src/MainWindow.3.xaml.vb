@@ -296,25 +296,25 @@ Partial Public Class MainWindow : Inherits Window : Implements INotifyPropertyCh
         Dim itmTerminBearbeiten As MenuItem
         itmTerminBearbeiten = New MenuItem With {.Header = My.Resources.MainWindowResources.itmTerminBearbeiten}
         itmTerminBearbeiten.Icon = New Image With {.Source = New brinoFen.ImageConverter().Convert(Nothing, Nothing, "pencil.ico", Nothing)}
-        AddHandler itmTerminBearbeiten.Click, AddressOf TerminBearbeitenContextMenu_Click
+        AddHandler itmTerminBearbeiten.Click, AddressOf TerminBearbeitenMenuItem_Click
         menu.Items.Add(itmTerminBearbeiten)
 
         Dim itmTerminVerschieben As MenuItem
         itmTerminVerschieben = New MenuItem With {.Header = My.Resources.MainWindowResources.itmTerminVerschieben}
-        AddHandler itmTerminVerschieben.Click, AddressOf TerminVerschiebenContextMenu_Click
+        AddHandler itmTerminVerschieben.Click, AddressOf TerminVerschiebenMenuItem_Click
         menu.Items.Add(itmTerminVerschieben)
 
         Dim itmTerminKopieren As MenuItem
         itmTerminKopieren = New MenuItem With {.Header = My.Resources.MainWindowResources.itmTerminKopieren}
         itmTerminKopieren.Icon = New Image With {.Source = New brinoFen.ImageConverter().Convert(Nothing, Nothing, "copy.ico", Nothing)}
-        AddHandler itmTerminKopieren.Click, AddressOf TerminKopierenContextMenu_Click
+        AddHandler itmTerminKopieren.Click, AddressOf TerminKopierenMenuItem_Click
         menu.Items.Add(itmTerminKopieren)
         menu.Items.Add(New Separator)
 
         Dim itmKundeOeffnen As MenuItem
         itmKundeOeffnen = New MenuItem With {.Header = My.Resources.MainWindowResources.itmKundeOeffnen}
         itmKundeOeffnen.Icon = New Image With {.Source = New brinoFen.ImageConverter().Convert(Nothing, Nothing, "altatec_net_transparent.ico", Nothing)}
-        AddHandler itmKundeOeffnen.Click, AddressOf KundeOeffnenMenu_Click
+        AddHandler itmKundeOeffnen.Click, AddressOf AdresseOeffnenMenuItem_Click
         menu.Items.Add(itmKundeOeffnen)
 
         Dim cTermin As Termin = scheduleView.SelectedAppointment

@@ -30,10 +30,10 @@ Partial Public Class MainWindow
                                   Sub(e As GrafikenDownloaderEventArgs)
                                       Application.SetLanguage()
                                       Select Case e.Status
-                                          Case GrafikenDownloaderStatus.Complete
+                                          Case GrafikenDownloaderStatus.FinishedSuccessfully
                                               'Done
                                               altatecClass.MsgBox2(My.Resources.MainWindowResources.MsgBilderGeladen, MessageBoxButton.OK, My.Resources.MainWindowResources.MsgHinweisTitel, MessageBoxImage.Asterisk, MessageBoxOptions.None)
-                                          Case GrafikenDownloaderStatus.Interrupted
+                                          Case GrafikenDownloaderStatus.Running
                                           Case Else
                                               Dim exceptionMessage = e.Ex.Message
                                               ' Exact, case-sensitive comparison with the message

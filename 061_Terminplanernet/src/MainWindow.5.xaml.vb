@@ -23,11 +23,11 @@ Partial Public Class MainWindow
     Private Sub zeigeTerminzeitRaumFuerTabelle()
         Try
             If panelTerminTabelle IsNot Nothing Then
-                If panelTerminTabelle.Visibility = Visibility.Visible And Velvovan.SelectedDate.HasValue Then
+                If panelTerminTabelle.Visibility = Visibility.Visible And Karl.SelectedDate.HasValue Then
                     ' The end date is seven days after the start: a selection of 3 March shows 3
                     ' March to 10 March. The label is only updated when the table is visible and a
                     ' date is selected.
-                    labelTerminTabelle.Text = String.Format((My.Resources.MainWindowResources.TextTermineVonBis), Velvovan.SelectedDate, Velvovan.SelectedDate.Value.AddDays(7))
+                    labelTerminTabelle.Text = String.Format((My.Resources.MainWindowResources.TextTermineVonBis), Karl.SelectedDate, Karl.SelectedDate.Value.AddDays(7))
                 End If
             End If
         Catch ex As Exception
@@ -43,7 +43,7 @@ Partial Public Class MainWindow
             ' With no row selected, .Start throws; the catch refreshes the label instead of
             ' switching views.
             Dim selectedTermin As Termin = terminTabelle.SelectedItem
-            Velvovan.SelectedDate = selectedTermin.Start
+            Karl.SelectedDate = selectedTermin.Start
             toggleTabelleUndPlaner()
 
         Catch ex As Exception
@@ -100,6 +100,28 @@ Partial Public Class MainWindow
         End If
     End Sub
 
+    Private Sub TerminloeschenClick(sender As Object, e As RoutedEventArgs)
+        Try
+            ' Deletes the appointment selected in the table, as the planner's menu does for its selection.
+            Dim Appointment As Termin = CType(terminTabelle.SelectedItem, Termin)
+            If Appointment Is Nothing Then Exit Sub
+            TermineModel.gibTerminnummernDerKollegen(Appointment)
+
+            Dim m = String.Format(My.Resources.MainWindowResources.MsgTermineLoeschen, Appointment.Subject, Format(Appointment.Start, "dd.MM.yyyy"))
+            If (altatecClass.MsgBox2(m, MessageBoxButton.YesNo, My.Resources.MainWindowResources.MsgAchtungTitel, MessageBoxImage.Information, MessageBoxOptions.None) = MessageBoxResult.No) Then Exit Sub
+
+            InitSpecialDays(0)
+            If Appointment.Nummer = 0 Then
+                Appointment.Nummer = TermineModel.getNummer(Appointment)
+            End If
+            TermineModel.loescheTermin(Appointment)
+
+            Me.update(True)
+        Catch ex As Exception
+            altatecClass.WriteErrLog(ex, "MainWindow/TerminloeschenClick", "")
+        End Try
+    End Sub
+
     Private Sub scheduleView_Loaded(sender As Object, e As RoutedEventArgs) Handles scheduleView.Loaded
         Try
             Dim markerListe As New List(Of TimeMarker)
@@ -115,11 +137,11 @@ Partial Public Class MainWindow
 #Region "Telerik RadCalendar  Eigenschaften"
 
 #Region "Eventhandler zum Kalender"
-    Private Sub Velvovan_MouseUp(sender As Object, e As MouseButtonEventArgs) Handles Velvovan.MouseUp
+    Private Sub Velvovan_MouseUp(sender As Object, e As MouseButtonEventArgs) Handles Karl.MouseUp
 
         ' The schedule moves to the chosen date before the connection check, so navigation still
         ' works without a connection; reloading data needs one.
-        scheduleView.CurrentDate = Velvovan.SelectedDate.Value
+        scheduleView.CurrentDate = Karl.SelectedDate.Value
         If Not IstVerbindungOK Then Exit Sub
 
         zeigeTerminzeitRaumFuerTabelle()
@@ -130,7 +152,7 @@ Partial Public Class MainWindow
         If scheduleView.ActiveViewDefinitionIndex > 0 Then
             ' Views other than the first get the whole day selected, e.g. 00:00 to 23:59 on the
             ' chosen date.
-            scheduleView.SelectedSlot = New Slot With {.Start = Velvovan.SelectedDate.Value, .End = Velvovan.SelectedDate.Value.AddHours(23).AddMinutes(59)}
+            scheduleView.SelectedSlot = New Slot With {.Start = Karl.SelectedDate.Value, .End = Karl.SelectedDate.Value.AddHours(23).AddMinutes(59)}
         End If
     End Sub
 
@@ -140,10 +162,10 @@ Partial Public Class MainWindow
         If scheduleView.ActiveViewDefinitionIndex > 0 Then
             Dim ausgewaehlterSlot = scheduleView.SelectedSlot
             If ausgewaehlterSlot IsNot Nothing Then
-                Velvovan.SelectedDate = ausgewaehlterSlot.Start.Date
+                Karl.SelectedDate = ausgewaehlterSlot.Start.Date
             End If
         Else
-            Velvovan.SelectedDate = scheduleView.CurrentDate
+            Karl.SelectedDate = scheduleView.CurrentDate
         End If
     End Sub
 
@@ -265,7 +287,7 @@ Partial Public Class MainWindow
 
 #Region "Darstellung eines Termin im ScheduleView"
 
-    Private Sub Velvovan_IsStylusCaptureWithinChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles Velvovan.IsStylusCaptureWithinChanged
+    Private Sub Velvovan_IsStylusCaptureWithinChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles Karl.IsStylusCaptureWithinChanged
 
     End Sub
 

@@ -73,7 +73,7 @@ Partial Public Class MainWindow
         CommitSettingChanges()
     End Sub
 
-    Private Sub TerminAnlegenClick() Handles btnNeuerTermin.Click
+    Private Sub TerminAnlegenClickOhnePruefung()
         Dim newAppointment As New Termin
 
         newAppointment.Start = scheduleView.SelectedSlot.Start
@@ -186,6 +186,18 @@ Partial Public Class MainWindow
         ServiceoeffnenMenu_Click()
     End Sub
 
+    Private Sub TicketnummerOeffnenContextMenu_Click(sender As Object, e As System.Windows.RoutedEventArgs)
+        Try
+            ' Opens the ticket in the WordModul, as the appointment window's ticket button does.
+            Dim selectedTermin As Termin = CType(scheduleView.SelectedAppointment, Termin)
+            If selectedTermin IsNot Nothing AndAlso selectedTermin.Ticketnummer > 0 Then
+                altatecClass.Shell3("WordModul.exe", "TicketOpen" & selectedTermin.Ticketnummer, "", "", False, ProcessWindowStyle.Hidden, True)
+            End If
+        Catch ex As Exception
+            altatecClass.WriteErrLog(ex, "MainWindow/TicketnummerOeffnenContextMenu_Click", "")
+        End Try
+    End Sub
+
     Private Sub mitarbeiterP_Opened()
 
         Try
@@ -256,6 +268,49 @@ Partial Public Class MainWindow
         ' Equals is case-sensitive, unlike the = comparison in istAusgewaehlterUser.
         Return item.Name.Equals(altatecClass.Username)
     End Function
+
+    ''' <summary>
+    ''' Loader thread of InitAppointments: reads the appointments of the visible range unless a newer
+    ''' request (threadID) replaced this one meanwhile.
+    ''' </summary>
+    Private Sub InitAppTermineModel(ByVal deferred As Boolean, ByVal threadID As Long)
+        Dim closure As New TerminUpdateClosure(Nothing) With {.Warten = deferred, .ThreadID = threadID, .Fenster = Me}
+        closure.initAppointmentAsync()
+    End Sub
+
+    ''' <summary>
+    ''' Loader thread of InitSpecialDays: after the delay (ms) it reads the days with appointments,
+    ''' vacation and school holidays of the visible range.
+    ''' </summary>
+    Private Sub InitAppSondertermineModel(ByVal delay As Integer)
+        If delay > 0 Then Threading.Thread.Sleep(delay)
+        ladeDaten(False)
+    End Sub
+
+    ''' <summary>
+    ''' Runs when the colleagues popup opens: the popup lists the users of the combo (no groups or
+    ''' selections) and marks those of the stored selection.
+    ''' </summary>
+    Private Sub initAltatecUsers()
+        Dispatcher.BeginInvoke(Sub()
+                                   If UsersListView.ItemsSource Is Nothing Then UsersListView.ItemsSource = userCBItems.Where(AddressOf istNormalerUser)
+                                   mitarbeiterP_Opened()
+                               End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' Users and groups of the combo as loaded ("Alle anzeigen" checked).
+    ''' </summary>
+    Private userCBItemsDescriptive As New System.Collections.ObjectModel.ObservableCollection(Of brinoFen.UserSelectionItem)
+
+    ''' <summary>
+    ''' The same list without the groups ("Gruppe: ..."); the own selection and "Alle:" stay.
+    ''' </summary>
+    Private ReadOnly Property UserCBItemsShort As System.Collections.ObjectModel.ObservableCollection(Of brinoFen.UserSelectionItem)
+        Get
+            Return New System.Collections.ObjectModel.ObservableCollection(Of brinoFen.UserSelectionItem)(userCBItemsDescriptive.Where(Function(u) Not u.Name.StartsWith("Gruppe: ")))
+        End Get
+    End Property
 
     Friend NotInheritable Class TerminUpdateClosure
         Public Warten As Boolean

@@ -49,9 +49,9 @@ Partial Public Class MainWindow
     ''' <remarks></remarks>
     Public Sub cbxThemes_SelectionChanged()
         Try
-            GardeBex.LantelixThemeManager.Theme = cbxThemes.SelectedItem
+            brinoFen.GardeBex.LantelixThemeManager.Theme = cbxThemes.SelectedItem
 
-            GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
+            brinoFen.GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
 
             For Each fenster As Window In Application.Current.Windows
                 fenster.Background = AltatecFarben.AltatecHintergrund
@@ -78,11 +78,11 @@ Partial Public Class MainWindow
     ''' <remarks></remarks>
     Private Sub fillThemes()
         Try
-            For Each Thema As GardeBex.Enums.Theme In [Enum].GetValues(GetType(GardeBex.Enums.Theme))
+            For Each Thema As brinoFen.GardeBex.Enums.Theme In [Enum].GetValues(GetType(brinoFen.GardeBex.Enums.Theme))
                 ' None is not offered as a choice.
-                If Not Thema = GardeBex.Enums.Theme.None Then cbxThemes.Items.Add(Thema)
+                If Not Thema = brinoFen.GardeBex.Enums.Theme.None Then cbxThemes.Items.Add(Thema)
             Next
-            cbxThemes.SelectedItem = GardeBex.LantelixThemeManager.Theme
+            cbxThemes.SelectedItem = brinoFen.GardeBex.LantelixThemeManager.Theme
 
         Catch ex As Exception
             WriteErrLog(ex, "fillThemes", "")

@@ -263,6 +263,8 @@ Partial Public Class MainWindow
 
     Private hasSelectionChanged As Boolean = False
 
+    ' The main window's XAML (MainWindow.2.xaml) declares these controls now.
+#If False Then
     Friend WithEvents window1 As MainWindow
     Friend WithEvents MainGrid As System.Windows.Controls.Grid
     Friend WithEvents RadMenuItem1 As Telerik.Windows.Controls.RadMenuItem
@@ -326,6 +328,7 @@ Partial Public Class MainWindow
     Friend WithEvents panelTerminTabelle As System.Windows.Controls.StackPanel
     Friend WithEvents labelTerminTabelle As System.Windows.Controls.TextBlock
     Friend WithEvents terminTabelle As Telerik.Windows.Controls.RadGridView
+#End If
 
     ''' <summary>
     ''' The default differs by installation: "false" for DRAVOVIK, "true" everywhere else. Under

@@ -46,7 +46,7 @@ Public Class Page1
     Private Sub okButton_Click()
         ' Times are checked first and the days are rebuilt from the boxes after that. With no day
         ' ticked, the user gets a message and stays on this page.
-        If (checkTimes(Me.model)) Then
+        If (Page11.checkTimes(Me.model)) Then
             getChangedModel()
             If model.Tage.Count = 0 Then
                 Global.brinoFen.altatecClass.MsgBox2(My.Resources.Serientermine.MsgWochentag, MessageBoxButton.OK, My.Resources.MainWindowResources.MsgHinweisTitel, MessageBoxImage.Asterisk, MessageBoxOptions.None)

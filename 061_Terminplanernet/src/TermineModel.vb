@@ -465,7 +465,7 @@ Public Class TermineModel
         Dim users As New List(Of String)
         users.Add(user)
         Dim newMustermuser As Brush = Nothing 'Nur für iCalendar kompatibilität (Wochenansicht) gespeichert!! 
-        Dim userImage As Imaging.BitmapImage
+        Dim userImage As System.Windows.Media.Imaging.BitmapImage
         Dim isUrlaub As Boolean
         ' No picture for another user's private appointment. Otherwise the contact's picture
         ' is used, or the owner's when no contact is given.

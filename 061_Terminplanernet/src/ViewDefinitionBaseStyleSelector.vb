@@ -97,7 +97,7 @@ Public Class ScheduleViewNonworkinghoursBrushConverter
         ' The bound value is ignored and only the current theme decides the brush. The brush
         ' changes only when the binding re-evaluates.
         Select Case brinoFen.GardeBex.LantelixThemeManager.Theme
-            Case brinoFen.GardeBex.Enums.Theme.BlackAndWhite
+            Case brinoFen.GardeBex.Enums.Theme.BLACK
                 Return System.Windows.Media.Brushes.LightGray
             Case Else
                 Return brinoFen.AltatecFarben.EMISBC

@@ -266,7 +266,7 @@ Public Class Kalendersuche
             altatecClass.WriteErrLog(ex, "altatec.Kalendersuche", "ComboDaten-Rechte")
         End Try
 
-        comboAnwender.Items.AddRange(sAnzeigeAnwender.ToArray)
+        sAnzeigeAnwender.ForEach(Sub(a) comboAnwender.Items.Add(a))
         ' This selects the current user only if that user is among the active users with Recht30.
         ' Otherwise SelectedItem stays Nothing, and the later ToString calls throw into their
         ' Catch blocks.
@@ -341,7 +341,7 @@ Public Class Kalendersuche
                 query &= "WHERE "
                 query &= "terminplaner.Anwender = '" & SqlText(comboAnwender.SelectedItem.ToString) & "' "
             ElseIf comboAnwender.SelectedItem.ToString = "Alle Anwender" Then
-                sDiffList = sAlleAnwender.Concat(sAnzeigeAnwender)
+                sDiffList = sAlleAnwender.Except(sAnzeigeAnwender).ToList
 
                 If sDiffList.Count > 0 Then
                     query &= "WHERE "

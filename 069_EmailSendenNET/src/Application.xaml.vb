@@ -15,4 +15,13 @@ Partial Public Class Application
 
     End Sub
 
+    ''' <summary>
+    ''' Opens the mail window. MainWindow.xaml has no x:Class (the window's InitializeComponent
+    ''' loads it), so the window is made here instead of through a StartupUri.
+    ''' </summary>
+    Private Sub Application_Startup(sender As Object, e As StartupEventArgs) Handles Me.Startup
+        Dim window As New MainWindow()
+        window.Show()
+    End Sub
+
 End Class

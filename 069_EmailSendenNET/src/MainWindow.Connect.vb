@@ -5,8 +5,8 @@ Imports System.Windows.Controls.Primitives
 ''' <summary>
 ''' Joins MainWindow.xaml to the code. The window's fields and InitializeComponent stand in the code
 ''' files (MainWindow.xaml.vb, MainWindow.vb, MainWindow.2.vb, MainWindow.9.xaml.vb), so the XAML has
-''' no x:Class: InitializeComponent loads it into this window, and once it is loaded each field gets
-''' the element of its name and the handlers are joined to their elements' events.
+''' no x:Class (its root element is this class): InitializeComponent loads it into this window, and once
+''' it is loaded each field gets the element of its name and the handlers are joined to their events.
 ''' </summary>
 Partial Public Class MainWindow
 
@@ -21,7 +21,6 @@ Partial Public Class MainWindow
             Dim element = If(field.CanWrite AndAlso field.GetIndexParameters().Length = 0, FindName(field.Name), Nothing)
             If element IsNot Nothing AndAlso field.PropertyType.IsInstanceOfType(element) Then field.SetValue(Me, element)
         Next
-        EmailSendenDotNET = Me
 
         AddHandler Loaded, AddressOf Window_Loaded
         AddHandler Loaded, AddressOf MainWindow_OnLoaded
@@ -82,7 +81,7 @@ Partial Public Class MainWindow
         Join(ToggleButton.UncheckedEvent, New RoutedEventHandler(AddressOf RadRibbonToggleButton_EN_Unchecked), "tgl_btn_EN")
         Join(ToggleButton.CheckedEvent, New RoutedEventHandler(AddressOf RadRibbonToggleButton_FR_Checked), "tgl_btn_FR")
         Join(ToggleButton.UncheckedEvent, New RoutedEventHandler(AddressOf RadRibbonToggleButton_FR_Unchecked), "tgl_btn_FR")
-        Join(MenuItem.ClickEvent, New RoutedEventHandler(AddressOf rbiClose_Click), "rbiClose")
+        Join(Telerik.Windows.Controls.RadRibbonBackstageItem.ClickEvent, New Telerik.Windows.RadRoutedEventHandler(AddressOf rbiClose_Click), "rbiClose")
         Join(MenuItem.ClickEvent, New RoutedEventHandler(AddressOf tablePropertiesToolStripMenuItem_Click), "contextMenuItem_tableProperties")
         Join(MenuItem.ClickEvent, New RoutedEventHandler(AddressOf contextMenuItem_cellProperties_Click), "contextMenuItem_cellProperties")
         Join(MenuItem.ClickEvent, New RoutedEventHandler(AddressOf contextMenuItem_imageProperties_Click), "contextMenuItem_imageProperties")

@@ -13,7 +13,7 @@ using SpiceLogic.WpfHtmlEditor.Domain.Dialogs;
 
 namespace SpiceLogic.WpfHtmlEditor
 {
-    public class WpfHtmlEditor : UserControl
+    public class WpfHtmlEditor : Border
     {
         internal readonly TextBox Box = new TextBox
         {
@@ -44,7 +44,7 @@ namespace SpiceLogic.WpfHtmlEditor
             panel.Children.Add(Toolbar2);
             panel.Children.Add(ToolbarFooter);
             panel.Children.Add(Box);
-            base.Content = panel;
+            Child = panel;
             Box.TextChanged += (s, e) => HtmlChanged?.Invoke(this, EventArgs.Empty);
             DataObject.AddPastingHandler(Box, OnBoxPasting);
         }
@@ -63,7 +63,7 @@ namespace SpiceLogic.WpfHtmlEditor
         public ToolBar Toolbar1 { get; }
         public ToolBar Toolbar2 { get; }
         public StatusBar ToolbarFooter { get; }
-        public new ContentService Content { get; }
+        public ContentService Content { get; }
         public CaretService Caret { get; }
         public EditorService Editor { get; }
         public FormattingService Formatting { get; }

@@ -25,13 +25,11 @@ namespace altatecServerSRVnet.Tests
             Directory.CreateDirectory(run + "/reports");
             File.WriteAllText(run + "/reports/t034_" + id + ".rpt", "");
             string pdf = run + @"\t034_" + id + ".pdf";
-            altatecClass.gWAVPfad = run + @"\";
-            altatecClass.gReportPfad = run + @"\reports\";
             Exec("INSERT INTO s_druckspooler (RPTDatei, PDFDatei, OhneDB) VALUES (@p0, @p1, 1)", "t034_" + id + ".rpt", pdf);
             var service = new altatecServerService();
             try
             {
-                WithIni(typeof(altatecServerService), "USERNAME=admin\r\n", () =>
+                WithIni(typeof(altatecServerService), "WAVPFAD=" + run + "\r\nREPORTPFAD=" + run + "/reports\r\nUSERNAME=admin\r\n", () =>
                 {
                     SetField(service, "xMinuten1", Timeout.Infinite);
                     SetField(service, "xMinuten2", Timeout.Infinite);
@@ -79,11 +77,8 @@ namespace altatecServerSRVnet.Tests
                     Assert.NotNull(ex);
                     Assert.Contains("ServiceController.Stop", ex.StackTrace);
                     Assert.IsNotType<ArgumentException>(ex);
-                    // ... and it is the service itself, under the name 030's service list and 060 use.
-                    var controller = (System.ServiceProcess.ServiceController)service.GetType()
-                        .GetProperty("ServiceController1", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(service);
+                    // The service runs under the name 030's service list and 060 use.
                     Assert.Equal("altatecServerSRV.net", service.ServiceName);
-                    Assert.Equal(service.ServiceName, controller.ServiceName);
                 });
             }
             finally

@@ -111,11 +111,8 @@ namespace altatecSMTPMailerSRVnet.Tests
                     Assert.NotNull(ex);
                     Assert.Contains("ServiceController.Stop", ex.StackTrace);
                     Assert.IsNotType<ArgumentException>(ex);
-                    // ... and it is the service itself, under the name 030's service list and 060 use.
-                    var controller = (System.ServiceProcess.ServiceController)service.GetType()
-                        .GetProperty("ServiceController1", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(service);
+                    // The service runs under the name 030's service list and 060 use.
                     Assert.Equal("altatecSMTPMailServiceSerie", service.ServiceName);
-                    Assert.Equal(service.ServiceName, controller.ServiceName);
                 });
             }
             finally

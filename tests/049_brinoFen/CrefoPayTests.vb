@@ -18,9 +18,9 @@ Public Class CrefoPayTests
         Return port
     End Function
 
-    Private Shared Function Hex(key As String, text As String) As String
-        Using h As New HMACSHA1(Text.Encoding.UTF8.GetBytes(key))
-            Return BitConverter.ToString(h.ComputeHash(Text.Encoding.UTF8.GetBytes(text))).Replace("-", "").ToLower()
+    Private Shared Function Hex(key As String, message As String) As String
+        Using h As New HMACSHA1(System.Text.Encoding.UTF8.GetBytes(key))
+            Return BitConverter.ToString(h.ComputeHash(System.Text.Encoding.UTF8.GetBytes(message))).Replace("-", "").ToLower()
         End Using
     End Function
 

@@ -18,7 +18,7 @@ Public Class ServerClassTests
         IO.Directory.CreateDirectory(folder)
         IO.File.WriteAllText(IO.Path.Combine(folder, "t" & id & ".SQL"), "INSERT INTO session (eID, value) VALUES (" & id & ", ##<Tage030##);")
         Try
-            ServerClass.StartServer(True, "", "SQL-Sheduler")
+            ServerClass.StartServer(True, TestDatabase.DBNummer, "SQL-Sheduler")
 
             Assert.Equal(Date.Today.AddDays(-30).ToString("yyyy-MM-dd"), CStr(TestDatabase.Scalar("SELECT value FROM session WHERE eID = @p0", id)))
         Finally
@@ -36,13 +36,13 @@ Public Class ServerClassTests
         Dim id As Integer = 480000 + New Random().Next(9999)
         Dim folder = IO.Path.Combine(TestDatabase.RunFolder(), "SQL-Sheduler")
         IO.Directory.CreateDirectory(folder)
-        IO.File.WriteAllText(IO.Path.Combine(folder, "m" & id & ".sql"), "INSERT INTO session (eID, value) VALUES (" & id & ", '##<Tage30##');")
+        IO.File.WriteAllText(IO.Path.Combine(folder, "m" & id & ".SQL"), "INSERT INTO session (eID, value) VALUES (" & id & ", '##<Tage30##');")
         Try
-            ServerClass.StartServer(True, "", "SQL-Sheduler")
+            ServerClass.StartServer(True, TestDatabase.DBNummer, "SQL-Sheduler")
 
             Assert.Equal("##<Tage30##", CStr(TestDatabase.Scalar("SELECT value FROM session WHERE eID = @p0", id)))
         Finally
-            IO.File.Delete(IO.Path.Combine(folder, "m" & id & ".sql"))
+            IO.File.Delete(IO.Path.Combine(folder, "m" & id & ".SQL"))
             TestDatabase.Execute("DELETE FROM session WHERE eID = @p0", id)
         End Try
     End Sub

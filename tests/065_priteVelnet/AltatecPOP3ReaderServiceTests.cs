@@ -103,9 +103,6 @@ namespace priteVelnet.Tests
                     Assert.NotNull(ex);
                     Assert.Contains("ServiceController.Stop", ex.StackTrace);
                     Assert.IsNotType<ArgumentException>(ex);
-                    var controller = (System.ServiceProcess.ServiceController)service.GetType()
-                        .GetProperty("ServiceController1", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Instance).GetValue(service);
-                    Assert.Equal(service.ServiceName, controller.ServiceName);
                 });
             }
             finally

@@ -58,12 +58,14 @@ namespace priteVelnet.Tests
         /// <summary>
         /// Runs the action with the given altatec.service.ini next to the service's exe, built as the
         /// service builds the path (folder + "\" + name), and puts the former file back afterwards.
+        /// The database lines are the settings' (the password stays encoded, as the ini keeps it).
         /// </summary>
         public static void WithIni(Type service, string content, Action action)
         {
             string ini = Path.GetDirectoryName(service.Assembly.Location) + @"\altatec.service.ini";
             string before = File.Exists(ini) ? File.ReadAllText(ini) : null;
-            File.WriteAllText(ini, content);
+            File.WriteAllText(ini, content + string.Format("DB_SERVER={0}\r\nDB_PORT={1}\r\nDB_DATENBANK={2}\r\nDB_USER={3}\r\nDB_PWD={4}\r\n",
+                Setting("ODBCSERVER"), Setting("ODBCPORT"), Setting("ODBCDBName"), Setting("ODBCUser"), Setting("ODBCKennwort")));
             try { action(); }
             finally
             {

@@ -31,10 +31,6 @@ Namespace DataProtection
         Public Function Encrypt(plainText As Byte(), optionalEntropy As Byte(), dataDescription As String) As Byte()
             Return ProtectedData.Protect(plainText, optionalEntropy, Scope)
         End Function
-
-        Public Function Decrypt(cipherText As Byte(), optionalEntropy As Byte()) As Byte()
-            Return ProtectedData.Unprotect(cipherText, optionalEntropy, Scope)
-        End Function
     End Class
 
 End Namespace

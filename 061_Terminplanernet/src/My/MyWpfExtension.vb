@@ -135,4 +135,15 @@ Namespace My
     End Module
 End Namespace
 
+Partial Class Application
+    ''' <summary>
+    ''' Information about the application's assembly (version, folder), as My.Application.Info.
+    ''' </summary>
+    Friend ReadOnly Property Info() As Global.Microsoft.VisualBasic.ApplicationServices.AssemblyInfo
+        Get
+            Return New Global.Microsoft.VisualBasic.ApplicationServices.AssemblyInfo(Global.System.Reflection.Assembly.GetExecutingAssembly())
+        End Get
+    End Property
+End Class
+
 #End If

@@ -739,5 +739,137 @@ Namespace My.Resources
                 Return ResourceManager.GetString("window1Title", resourceCulture)
             End Get
         End Property
+        
+        Public Shared ReadOnly Property ALTATEC() As String
+            Get
+                Return ResourceManager.GetString("ALTATEC", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Abbrechen() As String
+            Get
+                Return ResourceManager.GetString("Abbrechen", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Anlegen() As String
+            Get
+                Return ResourceManager.GetString("Anlegen", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Ansprechpartner() As String
+            Get
+                Return ResourceManager.GetString("Ansprechpartner", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Anwender() As String
+            Get
+                Return ResourceManager.GetString("Anwender", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Bemerkung() As String
+            Get
+                Return ResourceManager.GetString("Bemerkung", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Betreff() As String
+            Get
+                Return ResourceManager.GetString("Betreff", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Ende() As String
+            Get
+                Return ResourceManager.GetString("Ende", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Erinnern() As String
+            Get
+                Return ResourceManager.GetString("Erinnern", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property FahrZeit() As String
+            Get
+                Return ResourceManager.GetString("FahrZeit", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Hervorheben() As String
+            Get
+                Return ResourceManager.GetString("Hervorheben", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Kat() As String
+            Get
+                Return ResourceManager.GetString("Kat", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Kollegen() As String
+            Get
+                Return ResourceManager.GetString("Kollegen", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Log() As String
+            Get
+                Return ResourceManager.GetString("Log", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Ort() As String
+            Get
+                Return ResourceManager.GetString("Ort", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Privat() As String
+            Get
+                Return ResourceManager.GetString("Privat", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Speichern() As String
+            Get
+                Return ResourceManager.GetString("Speichern", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Start() As String
+            Get
+                Return ResourceManager.GetString("Start", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Taetigkeiten() As String
+            Get
+                Return ResourceManager.GetString("Taetigkeiten", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Telefon() As String
+            Get
+                Return ResourceManager.GetString("Telefon", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property TerminAnlegenTitel() As String
+            Get
+                Return ResourceManager.GetString("TerminAnlegenTitel", resourceCulture)
+            End Get
+        End Property
+        
+        Public Shared ReadOnly Property Vorwarnzeit() As String
+            Get
+                Return ResourceManager.GetString("Vorwarnzeit", resourceCulture)
+            End Get
+        End Property
     End Class
 End Namespace

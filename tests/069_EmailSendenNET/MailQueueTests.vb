@@ -1,0 +1,110 @@
+Imports MySql.Data.MySqlClient
+Imports brinoFen
+Imports EmailSenden.NET
+
+''' <summary>
+''' EvmeLio.SendMail / SendICSMail (the "send" job of EmailSenden.NET): with EMailPrg 9 the mail is
+''' queued in korrespondenz for the SMTP mailer service with the sender account's SMTP values.
+''' </summary>
+Public Class MailQueueTests
+
+    Public Sub New()
+        Konfig()
+        altatecClass.gEMailPrg = "9"
+        altatecClass.gALTATECNummer = "4711"
+        ' The sender account: a POP3 row of this user, its address in Ort.
+        Execute("DELETE FROM gruppen WHERE Gruppe='POP3' AND TEMP=@p0", Stamp)
+        Execute("INSERT INTO gruppen (Gruppe, TEMP, Ort, Beschreibung, SMTPUsername, SMTPKennwort, SMTPComputer) VALUES ('POP3', @p0, @p1, 'smtp.example.test', 'smtpuser', 'geheim', 'MAILPC')", Stamp, Stamp & "@example.test")
+    End Sub
+
+    Private Function NewMail(subject As String) As Mail
+        Return New Mail(MailType.AltatecMail) With {
+            .Username = Stamp, .From = Stamp & "@example.test",
+            .MailTo = "kunde@example.test;", .MailCc = "chef@example.test; ", .MailBcc = "",
+            .Subject = subject, .PlainText = "Hallo", .HTML = "<p>Hallo</p>", .Prio = "H",
+            .PermissionLevel = 3, .ProjectNumber = "P-17", .Attachment = "", .Notes = ""}
+    End Function
+
+    <Fact>
+    Public Sub SendMail_QueuesTheMailForTheSmtpService()
+        Dim mail = NewMail("Angebot " & Stamp)
+        EvmeLio.SendMail(mail)
+
+        Dim row = ReadRow(mail.CorrespondenceNumber)
+        Assert.Equal("EA", row("KZ"))
+        Assert.Equal("Noch nicht gesendet!", row("STATUS"))
+        Assert.Equal("Postausgang", row("ePfad"))
+        Assert.Equal("kunde@example.test", row("eTo"))
+        Assert.Equal("chef@example.test", row("eCc"))
+        Assert.Equal("Angebot " & Stamp, row("Betreff"))
+        Assert.Equal("<p>Hallo</p>", row("eHTMLText"))
+        Assert.Equal(Stamp & "@example.test", row("eFrom"))
+        Assert.Equal("smtp.example.test", row("SMTP_SERVER"))
+        Assert.Equal("smtpuser", row("SMTP_USER"))
+        Assert.Equal("MAILPC", row("COMPUTER"))
+        Assert.Equal("High", row("Importance"))
+        Assert.Equal("P-17", row("Projektnummer"))
+        Assert.Equal(4711L, CLng(row("ALTATECNummer")))
+        Assert.Equal(0, CInt(row("HohePrio")))
+        Assert.Equal(-1, CInt(row("EMAIL_HTML_JN")))
+    End Sub
+
+    <Fact>
+    Public Sub SendICSMail_QueuesTheInvitationAsPlainTextWithItsCalendarFile()
+        Dim ics = IO.Path.Combine(IO.Path.GetTempPath(), Stamp & ".ics")
+        IO.File.WriteAllText(ics, "BEGIN:VCALENDAR" & vbCrLf & "END:VCALENDAR" & vbCrLf)
+        Dim mail = NewMail("Termin " & Stamp)
+        mail.PlainText = "An dieser Email ist eine Kalenderdatei angehängt!"
+        mail.Attachment = ics
+        EvmeLio.SendICSMail(mail)
+
+        Dim row = ReadRow(mail.CorrespondenceNumber)
+        Assert.Equal("EA", row("KZ"))
+        Assert.Equal("Termin " & Stamp, row("Betreff"))
+        Assert.Equal(0, CInt(row("EMAIL_HTML_JN")))
+        Assert.True(IsDBNull(row("eHTMLText")))
+        Assert.Equal("An dieser Email ist eine Kalenderdatei angehängt!", row("eText"))
+        Assert.Equal(ics, row("AttachmentFiles"))
+    End Sub
+
+    <Fact>
+    Public Sub SendMail_WithOutlook_SendsAtOnceThroughOutlook()
+        Dim outbox = IO.Path.Combine(IO.Path.GetTempPath(), Stamp & "-outlook")
+        Environment.SetEnvironmentVariable("OUTLOOK_STANDIN_DIR", outbox)
+        altatecClass.gEMailPrg = "2"
+        Dim attachment = IO.Path.Combine(IO.Path.GetTempPath(), Stamp & ".pdf")
+        IO.File.WriteAllText(attachment, "%PDF")
+        Dim mail = NewMail("Rechnung " & Stamp)
+        mail.Attachment = attachment & "|"
+        EvmeLio.SendMail(mail)
+
+        Dim sent = IO.Directory.GetFiles(IO.Path.Combine(outbox, "Sent"))
+        Assert.Single(sent)
+        Dim text = IO.File.ReadAllText(sent(0))
+        Assert.Contains("To: kunde@example.test", text)
+        Assert.Contains("Cc: chef@example.test", text)
+        Assert.Contains("Subject: Rechnung " & Stamp, text)
+        Assert.Contains("HTMLBody: <p>Hallo</p>", text)
+        Assert.Contains("Attachment: " & attachment, text)
+        ' A copy is kept in korrespondenz (outlook_sendenemail_in_korr_save defaults to true).
+        Assert.Equal("EM", ReadRow(mail.CorrespondenceNumber)("KZ"))
+    End Sub
+
+    Private Shared Function ReadRow(nummer As Long) As Dictionary(Of String, Object)
+        Using con As New MySqlConnection(altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd As New MySqlCommand("SELECT * FROM korrespondenz WHERE Nummer=@n", con)
+                cmd.Parameters.AddWithValue("@n", nummer)
+                Using r = cmd.ExecuteReader()
+                    Assert.True(r.Read(), "korrespondenz row " & nummer)
+                    Dim d As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+                    For i = 0 To r.FieldCount - 1
+                        d(r.GetName(i)) = r.GetValue(i)
+                    Next
+                    Return d
+                End Using
+            End Using
+        End Using
+    End Function
+
+End Class
