@@ -31,8 +31,9 @@ CREATE TABLE IF NOT EXISTS gruppen (
   Land VARCHAR(100), dblSonstigesP05 DOUBLE NOT NULL DEFAULT 0,
   -- 049 POP3ReaderClass / SMTPMailerClass (services 065, 046): a POP3 account's host (Gruppenname), user (URL),
   -- encoded password (GruppennameE), port (Gruppennummer9), SMTP port and protocol (Gruppennummer10, dblSonstigesP04),
-  -- absence notices and forwarding (Name2, Name3, Strasse, HomepageDownload, Gruppennummer2-8)
-  Name2 VARCHAR(255), Name3 VARCHAR(255), Strasse VARCHAR(255), HomepageDownload VARCHAR(500), URL VARCHAR(255),
+  -- absence notices and forwarding (Name2, Name3, Strasse, HomepageDownload, Gruppennummer2-8); mail rules
+  -- (Gruppe 'Regelassistent': Weiterleiten = forward address)
+  Weiterleiten VARCHAR(255), Name2 VARCHAR(255), Name3 VARCHAR(255), Strasse VARCHAR(255), HomepageDownload VARCHAR(500), URL VARCHAR(255),
   GruppennameE VARCHAR(255), Gruppennummer4 VARCHAR(50), Gruppennummer5 VARCHAR(50), Gruppennummer6 VARCHAR(50),
   Gruppennummer7 VARCHAR(50), Gruppennummer8 VARCHAR(50), Gruppennummer9 VARCHAR(50), Gruppennummer10 VARCHAR(50),
   BStufe INT NOT NULL DEFAULT 0, POP3InaktivJN TINYINT NOT NULL DEFAULT 0, dblSonstigesP02 DOUBLE NOT NULL DEFAULT 0,
