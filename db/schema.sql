@@ -14,7 +14,9 @@ CREATE TABLE IF NOT EXISTS zaehlerid (
   Adressenzaehler INT NOT NULL DEFAULT 0, ansprechpartner INT NOT NULL DEFAULT 0, auftrag0 INT NOT NULL DEFAULT 0,
   auftragpos0 INT NOT NULL DEFAULT 0, AuftragsZaehler0 INT NOT NULL DEFAULT 0,
   -- 049 POP3ReaderClass (service 065): the import log of fetched mails
-  import BIGINT NOT NULL DEFAULT 0
+  import BIGINT NOT NULL DEFAULT 0,
+  -- 061_Terminplanernet: appointments (049 altatecSET_TP), series numbers and the users' selections
+  terminplaner BIGINT NOT NULL DEFAULT 0, s_usergruppen BIGINT NOT NULL DEFAULT 0
 );
 INSERT IGNORE INTO zaehlerid (Nummer) VALUES (1);
 CREATE TABLE IF NOT EXISTS gruppen (
@@ -23,7 +25,7 @@ CREATE TABLE IF NOT EXISTS gruppen (
   Gruppenname VARCHAR(255), Gewicht DOUBLE, Datum DATETIME, Datum2 DATETIME, Beschreibung TEXT,
   -- 049 altatecClass: mail accounts (Gruppe 'POP3') for Make_SMTP_Eintrag, news (Gruppe 'News') of GetNewsContent
   TEMP VARCHAR(255), SMTPUsername VARCHAR(255), SMTPKennwort VARCHAR(255), SMTPComputer VARCHAR(255), Emailname VARCHAR(255),
-  Homepage VARCHAR(500),
+  Homepage VARCHAR(500), TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP,
   -- 041 MonthImport: one imported invoice line per row
   Gruppennummer3 BIGINT, PLZ VARCHAR(20), Ort VARCHAR(255), SonstigesMemo01 TEXT, SonstigesMemo02 TEXT,
   SonstigesMemo03 TEXT, SonstigesMemo04 TEXT, dblSonstiges01 DOUBLE, dblSonstiges02 DOUBLE, dblSonstiges03 DOUBLE,
@@ -127,7 +129,12 @@ CREATE TABLE IF NOT EXISTS terminplaner (
   Nummer INT AUTO_INCREMENT PRIMARY KEY, Datum DATE, Von VARCHAR(10), Bis VARCHAR(10), Anwender VARCHAR(50),
   Betreff VARCHAR(255), Ort VARCHAR(255), ASP VARCHAR(255), Bemerkung TEXT, ALTATECNummer BIGINT, Fahrt VARCHAR(50),
   Ue49 VARCHAR(50), Ue50 VARCHAR(50), Kategorie VARCHAR(10), Telefonnummer VARCHAR(50),
-  Privat TINYINT(1) NOT NULL DEFAULT 0, Errinnern TINYINT(1) NOT NULL DEFAULT 0
+  Privat TINYINT(1) NOT NULL DEFAULT 0, Errinnern TINYINT(1) NOT NULL DEFAULT 0, SchonErinnertJN TINYINT(1) NOT NULL DEFAULT 0,
+  -- 061_Terminplanernet, 068_ProjektKalendersuche, 049 altatecSET_TP: the rest of an appointment
+  emisnummer BIGINT, Taetigkeit TEXT, LOG TEXT, Ue48 BIGINT NOT NULL DEFAULT 0, AngelegtVon VARCHAR(50), AngelegtAm DATETIME,
+  Datumvon VARCHAR(10), Datumbis VARCHAR(10), DatumUhrzeitVon DATETIME, DatumUhrzeitBis DATETIME, SRNummer BIGINT NOT NULL DEFAULT 0,
+  Serviceplan VARCHAR(50), Ticketnummer BIGINT, TicketAbgeschlossenJN TINYINT(1) NOT NULL DEFAULT 0, OLID VARCHAR(255),
+  TID VARCHAR(255), EntryID VARCHAR(255), `GeändertAm` DATETIME
 );
 
 -- 052_altatec / 035_altatecDatenbankTabellen: company row with the licence, licence seats, settings, a table class
@@ -324,7 +331,7 @@ CREATE TABLE IF NOT EXISTS auftrag0 (
   KundeMatchCode VARCHAR(255), Telefon VARCHAR(100), Telefax VARCHAR(100), SteuerSchluessel SMALLINT,
   UstIDNr_Kunde VARCHAR(50), LStatus DOUBLE, MwSt VARCHAR(20), MwSt3 DOUBLE, ASPNummer INT, Kundenbestellnummer VARCHAR(100),
   WEBBestellNr VARCHAR(100), IhrZeichen VARCHAR(100), Auftragstext1 VARCHAR(255), Erzeugnisgruppe VARCHAR(50),
-  Vertreter VARCHAR(50), Bearbeiter VARCHAR(50), Lieferart VARCHAR(100), Bezahlt SMALLINT, Bezahlt_Am DATETIME,
+  Vertreter VARCHAR(50), Bearbeiter VARCHAR(50), Mandant VARCHAR(50), Abgeschlossen SMALLINT NOT NULL DEFAULT 0, Rechnungsnummer INT, Lieferart VARCHAR(100), Bezahlt SMALLINT, Bezahlt_Am DATETIME,
   Portowert VARCHAR(50), PortowertEuro VARCHAR(50), DruckBetragPorto VARCHAR(50), BezahltBetragDM VARCHAR(50),
   BezahltBetragEuro VARCHAR(50), BezahltBetragProzent VARCHAR(50), OffenBetragDM VARCHAR(50), OffenBetragEuro VARCHAR(50),
   dblDruckOffen DOUBLE, dblDruckOffenEuro DOUBLE, Bezahlung VARCHAR(50), Zahlungsbedingungen VARCHAR(255),
@@ -352,3 +359,32 @@ CREATE TABLE IF NOT EXISTS auftragpos0 (
 );
 CREATE TABLE IF NOT EXISTS ecommerce_bestellungen (ID INT AUTO_INCREMENT PRIMARY KEY, BestellNr VARCHAR(100), Plattform VARCHAR(50));
 CREATE TABLE IF NOT EXISTS artikel (nummer INT AUTO_INCREMENT PRIMARY KEY, ArtikelnummerKunde VARCHAR(100));
+-- 006 quabeTro, 058 SelectionMenu: per-user menu entries (Aktiv, favourites, widgets 'Favoriten'), order and tile size
+CREATE TABLE IF NOT EXISTS s_menue (
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, `User` VARCHAR(50), Menue VARCHAR(100), Menuepunkt VARCHAR(255),
+  Aktiv INT NOT NULL DEFAULT 0, Favorit INT NOT NULL DEFAULT 0, Hauptmenue INT NOT NULL DEFAULT 0,
+  Position INT NOT NULL DEFAULT 0, Groesse INT NOT NULL DEFAULT 0, Sort INT NOT NULL DEFAULT 99
+);
+-- 006 quabeTro dashboard widgets, 058 SelectionMenu search
+CREATE TABLE IF NOT EXISTS ticket (Nummer INT AUTO_INCREMENT PRIMARY KEY, FB VARCHAR(255), Betreff VARCHAR(255), Angelegt_Am DATETIME, `STATUS` VARCHAR(50));
+CREATE TABLE IF NOT EXISTS angebotkopf (
+  Nummer INT PRIMARY KEY, FB1 VARCHAR(255), KundeMatchCode VARCHAR(255), AuftragstextIntern VARCHAR(255),
+  `User` VARCHAR(50), Vertreter VARCHAR(50), Abgeschlossen SMALLINT NOT NULL DEFAULT 0
+);
+CREATE TABLE IF NOT EXISTS telefoneinheiten (
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, `User` VARCHAR(50), Datum DATETIME, Zeit VARCHAR(10), Kundenname VARCHAR(255),
+  ASP VARCHAR(255), AL VARCHAR(50), BemerkungNeu TEXT
+);
+CREATE TABLE IF NOT EXISTS tkb (
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, Bearbeiter VARCHAR(50), Betreff VARCHAR(255), FB1 VARCHAR(255),
+  ErstelltVon VARCHAR(50), abgeschlossen SMALLINT NOT NULL DEFAULT 0,
+  -- 061_Terminplanernet: the fixed date of a service case
+  FestGeplantTerminiertDatum DATETIME
+);
+-- 061_Terminplanernet: user groups and each user's selection of colleagues ('Selektion <user>')
+CREATE TABLE IF NOT EXISTS s_gruppen (Nummer INT AUTO_INCREMENT PRIMARY KEY, Gruppe VARCHAR(255));
+CREATE TABLE IF NOT EXISTS s_usergruppen (Nummer BIGINT PRIMARY KEY, Gruppe VARCHAR(255), `User` VARCHAR(50));
+CREATE TABLE IF NOT EXISTS terminplanergruppen (GNummer VARCHAR(10) PRIMARY KEY, Gruppenname VARCHAR(255),
+  -- 061_Terminplanernet / 068_ProjektKalendersuche: the category's number (terminplaner.Kategorie) and name
+  Nummer INT, Kategorie VARCHAR(255));
+CREATE TABLE IF NOT EXISTS bestell (Nummer INT PRIMARY KEY, Lieferant VARCHAR(255), LieferantMatchCode VARCHAR(255));

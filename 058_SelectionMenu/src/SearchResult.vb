@@ -5,6 +5,8 @@ Public Class SearchResult
 #Region "Properties"
     Public Property Name As String
     Public Property ResultType As ResultType
+    ''' <summary>Number of the record behind the result (module name, ALTATEC, order or offer number).</summary>
+    Public Property Nummer As String
 
     ''' <summary>
     ''' Used as the grouping key, so results group by the enum's Description text.
@@ -30,9 +32,10 @@ Public Class SearchResult
 #End Region
 
 #Region "Constructors"
-    Public Sub New(ByVal name As String, ByVal resultType As ResultType)
+    Public Sub New(ByVal name As String, ByVal resultType As ResultType, Optional ByVal nummer As String = "")
         Me.Name = name
         Me.ResultType = resultType
+        Me.Nummer = nummer
     End Sub
 #End Region
 

@@ -653,7 +653,7 @@ Partial Public Class MainWindow
 
         If e.Key = Key.F11 Then
             If LantelixWindowControl.ScreenMode = ScreenMode.Fullscreen Then
-                LantelixWindowControl.ScreenMode = ScreenMode.Normal
+                LantelixWindowControl.ScreenMode = brinoFen.GardeBex.LantelixWindow.ScreenMode.Normal
             Else
                 LantelixWindowControl.ScreenMode = ScreenMode.Fullscreen
             End If
@@ -869,7 +869,7 @@ Partial Public Class MainWindow
 
                             Dim jobDetailsList As New List(Of String) From {companyName, billNum, jobNum}
                             Dim jobInfo As String = String.Join(vbCrLf, jobDetailsList)
-                            listModulesResult.Add(New SearchResult(jobInfo, searchRef))
+                            listModulesResult.Add(New SearchResult(jobInfo, searchRef, jobNum))
                         End If
                     End If
                 End Using
@@ -884,7 +884,7 @@ Partial Public Class MainWindow
                             Dim searchCode As String = dt(0).Item("MatchCode")
                             Dim clientInfo As String = String.Format("{0}{1}MatchCode: {2}", companyName, vbCrLf, searchCode)
 
-                            listModulesResult.Add(New SearchResult(clientInfo, ResultType.altatecNumber))
+                            listModulesResult.Add(New SearchResult(clientInfo, ResultType.altatecNumber, searchInput))
                         End If
                     End If
                 End Using
@@ -902,7 +902,7 @@ Partial Public Class MainWindow
 
                             Dim clientInfo As String = String.Format("Angebotsnummer: {1}{0}Auftrag: {4}{0}{2}{0}MatchCode: {3}", vbCrLf, searchInput, company, matchcode, intern)
 
-                            listModulesResult.Add(New SearchResult(clientInfo, ResultType.OfferNumber))
+                            listModulesResult.Add(New SearchResult(clientInfo, ResultType.OfferNumber, searchInput))
                         End If
                     End If
                 End Using
@@ -919,7 +919,7 @@ Partial Public Class MainWindow
 
                             Dim clientInfo As String = String.Format("Bestellnummer: {1}{0}Lieferant: {2}{0}MatchCode: {3}", vbCrLf, searchInput, supplier, matchcode)
 
-                            listModulesResult.Add(New SearchResult(clientInfo, ResultType.OrderNumber))
+                            listModulesResult.Add(New SearchResult(clientInfo, ResultType.OrderNumber, searchInput))
                         End If
                     End If
                 End Using
@@ -931,13 +931,13 @@ Partial Public Class MainWindow
                                                       ' by case-insensitive prefix. An empty input matches
                                                       ' every module.
                                                       If x.Name.ToLower.StartsWith(searchInput) = True Then
-                                                          listModulesResult.Add(New SearchResult(x.Name, ResultType.altatecModule))
+                                                          listModulesResult.Add(New SearchResult(x.Name, ResultType.altatecModule, x.Name))
                                                       End If
                                                   End Sub)
 
 
                 ' Find match code.
-                strSql = "SELECT `MatchCode`, `FB1` FROM `adressen`"
+                strSql = "SELECT `MatchCode`, `FB1`, `ALTATECNummer` FROM `adressen`"
                 strSql &= String.Format(" WHERE `MatchCode`='{0}'", sqlEscape(searchInput))
                 Using dt As DataTable = getDataTable(strSql, strErrMSG, "")
                     If dt Is Nothing = False Then
@@ -948,7 +948,7 @@ Partial Public Class MainWindow
 
                                 Dim clientInfo As String = String.Format("{0}", company)
 
-                                listModulesResult.Add(New SearchResult(clientInfo, ResultType.MatchCode))
+                                listModulesResult.Add(New SearchResult(clientInfo, ResultType.MatchCode, [dtRow].Item("ALTATECNummer").ToString))
                             Next
                         End If
                     End If
@@ -959,7 +959,7 @@ Partial Public Class MainWindow
 
             ' Find company name.
             ' Input: Part of company name.
-            strSql = String.Format("Select `FB1`, `FB2`, `FB3`, `MatchCode` FROM `adressen` WHERE `Kundennummer` Is Not NULL And `FB1` Like '{0}%' Limit 10", sqlEscape(searchInput))
+            strSql = String.Format("Select `FB1`, `FB2`, `FB3`, `MatchCode`, `ALTATECNummer` FROM `adressen` WHERE `Kundennummer` Is Not NULL And `FB1` Like '{0}%' Limit 10", sqlEscape(searchInput))
             strErrMSG = String.Empty
             Using dt As DataTable = getDataTable(strSql, strErrMSG, "")
                 If dt Is Nothing = False Then
@@ -971,7 +971,7 @@ Partial Public Class MainWindow
 
                             Dim clientInfo As String = String.Format("{0}{1}MatchCode: {2}", company, vbCrLf, searchCode)
 
-                            listModulesResult.Add(New SearchResult(clientInfo, ResultType.CompanyIdentification))
+                            listModulesResult.Add(New SearchResult(clientInfo, ResultType.CompanyIdentification, [dtRow].Item("ALTATECNummer").ToString))
                         Next
                     End If
                 End If
@@ -979,7 +979,7 @@ Partial Public Class MainWindow
 
             ' Find contact.
             ' Input: Part of firstname and/or part of lastname.
-            strSql = "SELECT A.FB1, AP.AnsprechpartnerNachname, AP.AnsprechpartnerVorname"
+            strSql = "SELECT A.FB1, AP.AnsprechpartnerNachname, AP.AnsprechpartnerVorname, A.ALTATECNummer"
             strSql &= " From adressen AS A INNER JOIN ansprechpartner AS AP"
             strSql &= " On A.ALTATECNummer = AP.ALTATECNummer"
 
@@ -1016,7 +1016,7 @@ Partial Public Class MainWindow
                             Else
                                 clientInfo = String.Format("{0} {1} ({2})", firstName, lastName, company)
                             End If
-                            listModulesResult.Add(New SearchResult(clientInfo, ResultType.Contact))
+                            listModulesResult.Add(New SearchResult(clientInfo, ResultType.Contact, [dtRow].Item("ALTATECNummer").ToString))
                         Next
                     End If
                 End If
@@ -1335,6 +1335,8 @@ Partial Public Class MainWindow
             incOrDec = -1
         ElseIf e.Key = Key.Up AndAlso lvSearchResults.SelectedIndex = 0 Then
             tbxSearch.Focus()
+        ElseIf e.Key = Key.Enter Then
+            openSearchResult(TryCast(lvSearchResults.SelectedItem, SearchResult))
         End If
 
         lvSearchResults.SelectedIndex += incOrDec
@@ -1342,7 +1344,42 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub lvSearchResults_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
-        Console.WriteLine("test")
+        ' A click chooses the result; the arrow keys and a new search only move the selection
+        ' (Enter chooses, lvSearchResults_PreviewKeyDown).
+        If Mouse.LeftButton = MouseButtonState.Pressed Then openSearchResult(TryCast(lvSearchResults.SelectedItem, SearchResult))
+    End Sub
+
+    ''' <summary>
+    ''' Opens what a search result names: a module by its tile name, an address in the altatec
+    ''' main program, an order, invoice, offer or purchase order in its module.
+    ''' </summary>
+    Private Sub openSearchResult(result As SearchResult)
+        If result Is Nothing Then Exit Sub
+        closeSearchBar()
+        Select Case result.ResultType
+            Case ResultType.Applications, ResultType.altatecModule
+                openModule(result.Nummer)
+            Case ResultType.altatecNumber, ResultType.MatchCode, ResultType.CompanyIdentification, ResultType.Contact
+                If IsNumeric(result.Nummer) Then AdresseOeffnen(CLng(result.Nummer))
+            Case ResultType.JobNumber, ResultType.InvoiceNumber
+                openModule("Auftragsverwaltung")
+            Case ResultType.OfferNumber
+                openModule("Angebote")
+            Case ResultType.OrderNumber
+                openModule("Bestellungen")
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Starts the module of a tile by its s_menue name through the tile actions of the altatec
+    ''' menu (quabeTro); LiveUpdate is the updater program (001_altatecliveupdate).
+    ''' </summary>
+    Private Shared Sub openModule(name As String)
+        If name = "ALTATEC LiveUpdate" Then
+            OpenSubModule("ALTATEC LiveUpdate", "altatecliveupdate")
+        Else
+            quabeTro.MainWindow.ModulOeffnen(name)
+        End If
     End Sub
 
     Private Sub RadTileListFav_Drop(sender As Object, e As DragEventArgs) Handles RadTileListFav.Drop
@@ -1362,7 +1399,10 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub RadTileListFav_PreviewMouseDoubleClick(sender As Object, e As MouseButtonEventArgs)
-
+        Dim list As ItemsControl = CType(sender, ItemsControl)
+        Dim container As DependencyObject = ItemsControl.ContainerFromElement(list, TryCast(e.OriginalSource, DependencyObject))
+        Dim tile As Tile = If(container Is Nothing, Nothing, TryCast(list.ItemContainerGenerator.ItemFromContainer(container), Tile))
+        If tile IsNot Nothing Then openModule(tile.Name)
     End Sub
 
     Private Sub RadTileListFav_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)

@@ -61,6 +61,7 @@ Public Class SettingsManager
     End Sub
 
     Public Sub ImportSettings(filename As String)
+        Me.deserialize(filename)
     End Sub
 
     ''' <summary>

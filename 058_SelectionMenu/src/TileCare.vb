@@ -35,6 +35,26 @@ Public Class TileCare
         MainWindow.Instance.TileViewModelObject.RemoveFromFavorite(Me.getIndex(tile))
     End Sub
 
+    ''' <summary>
+    ''' Writes a tile's favourite mark to the user's s_menue row (Favorit -1 or 0), so the next start
+    ''' shows the same favourites. A tile without a row gets one (active, single size, at the end).
+    ''' </summary>
+    Public Shared Sub SaveFavorite(ByVal group As String, ByVal name As String, ByVal favorite As Boolean)
+        Using con As New MySql.Data.MySqlClient.MySqlConnection(brinoFen.altatecClass.getDBConn())
+            con.Open()
+            Using cmd As New MySql.Data.MySqlClient.MySqlCommand("UPDATE `s_menue` SET `Favorit`=@f WHERE `User`=@u AND `Menuepunkt`=@m;", con)
+                cmd.Parameters.AddWithValue("@f", If(favorite, -1, 0))
+                cmd.Parameters.AddWithValue("@u", If(brinoFen.altatecClass.Username, ""))
+                cmd.Parameters.AddWithValue("@m", name)
+                cmd.Parameters.AddWithValue("@g", group)
+                If cmd.ExecuteNonQuery() = 0 Then
+                    cmd.CommandText = "INSERT INTO `s_menue` (`User`, `Menue`, `Menuepunkt`, `Aktiv`, `Favorit`, `Groesse`, `Position`, `Hauptmenue`) VALUES (@u, @g, @m, -1, @f, 0, 99, 0);"
+                    cmd.ExecuteNonQuery()
+                End If
+            End Using
+        End Using
+    End Sub
+
     Public Sub AddToFavorite(ByVal tile As Telerik.Windows.Controls.Tile)
         MainWindow.Instance.TileViewModelObject.AddToFavorite(Me.getIndex(tile))
     End Sub

@@ -119,6 +119,7 @@ Public Class TileViewModel
     End Sub
     Sub AddToFavorite(index As Integer)
         AddToFavorite(New List(Of Integer)() From {index})
+        TileCare.SaveFavorite(_Tiles(index).Group, _Tiles(index).Name, True)
     End Sub
 
     Sub AddToFavorite(indices As List(Of Integer))
@@ -146,6 +147,7 @@ Public Class TileViewModel
     End Sub
 
     Sub RemoveFromFavorite(index As Integer)
+        TileCare.SaveFavorite(_TilesFavorite(index).Group, _TilesFavorite(index).Name, False)
 
         ' Both lists lose the same index. An out-of-range index throws here, before the display
         ' changes.

@@ -701,9 +701,11 @@ Public Enum Icons
     zoom_in = 632
     zoom_out = 633
     ''' <summary>
-    ''' zurueck at 634 is the highest value, so the next new icon takes 635.
+    ''' SelectAll at 636 is the highest value, so the next new icon takes 637.
     ''' </summary>
     zurueck = 634
+    Minus = 635
+    SelectAll = 636
 
 End Enum
 End Namespace

@@ -17,5 +17,12 @@ Namespace GardeBex.Enums
         [default]
         BLACK
         Office2013
+        ALTATECLeichtN
+        ALTATECLeicht
+        ALTATECLight
+        ALTATECDark
+        ALTATECBlue
+        ALTATECThemeGreen
+        ALTATECThemeRed
     End Enum
 End Namespace
