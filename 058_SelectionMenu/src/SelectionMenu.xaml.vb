@@ -1175,6 +1175,12 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub useAsBackground(sender As Object, e As RoutedEventArgs)
+        ' The chosen diashow image becomes the fixed background picture (as the image choice does).
+        If lbxImages.SelectedIndex < 0 Then Exit Sub
+        _SettingsManager.MenuSettings.WallpaperSettings.BackgroundImage = _SettingsManager.MenuSettings.WallpaperSettings.DiashowImages(lbxImages.SelectedIndex)
+        wManager.Stop()
+        rdoImage.IsChecked = True
+        switchUseDiashow(sender, e)
     End Sub
 
     ''' <summary>
@@ -1372,11 +1378,11 @@ Partial Public Class MainWindow
 
     ''' <summary>
     ''' Starts the module of a tile by its s_menue name through the tile actions of the altatec
-    ''' menu (quabeTro); LiveUpdate is the updater program (001_altatecliveupdate).
+    ''' menu (quabeTro); LiveUpdate starts the updater (001_altatecliveupdate) for the stable update.
     ''' </summary>
     Private Shared Sub openModule(name As String)
         If name = "ALTATEC LiveUpdate" Then
-            OpenSubModule("ALTATEC LiveUpdate", "altatecliveupdate")
+            OpenSubModule("ALTATEC LiveUpdate", "altatec.liveupdate", "update")
         Else
             quabeTro.MainWindow.ModulOeffnen(name)
         End If

@@ -38,14 +38,14 @@ namespace altatecServerSRVnet.Tests
                     var until = DateTime.Now.AddSeconds(60);
                     while (DateTime.Now < until && Convert.ToInt64(Scalar("SELECT COUNT(*) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)) > 0)
                         Thread.Sleep(200);
+                    StopTimers(service, "oTimer1", "oTimer2", "oTimer3");
                 });
                 Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)));
                 Assert.True(File.Exists(pdf), "the spooler exported " + pdf);
             }
             finally
             {
-                foreach (var t in new[] { "oTimer1", "oTimer2", "oTimer3" })
-                    ((Timer)GetField(service, t))?.Dispose();
+                StopTimers(service, "oTimer1", "oTimer2", "oTimer3");
                 Exec("DELETE FROM s_druckspooler WHERE PDFDatei = @p0", pdf);
                 Directory.Delete(run, true);
             }

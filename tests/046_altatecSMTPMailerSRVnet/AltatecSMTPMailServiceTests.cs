@@ -36,6 +36,16 @@ namespace altatecSMTPMailerSRVnet.Tests
             }
         }
 
+        /// <summary>A serial mail (KZ 'EA', HohePrio 2) waiting to be sent, as the serial-mail dialog queues it.</summary>
+        private static void Queue(long nummer, string subject, string to, string user, string password, int sendeFehler)
+        {
+            Exec("INSERT INTO korrespondenz (Nummer, KZ, HohePrio, `STATUS`, ePfad, Betreff, eText, eFrom, eReturnPath, eTo, eCc, eBCc, " +
+                 "AttachmentFiles, EMAIL_HTML_JN, EMAIL_SHTML_JN, Ue49, Importance, Anwender, SMTP_USER, SMTP_PWD, SMTP_SERVER, DATUM_Erstelle, SendeFehler) " +
+                 "VALUES (@p0, 'EA', 2, 'Noch nicht gesendet!', 'Postausgang', @p1, 'Guten Tag', @p2, @p2, @p3, '', '', '', 0, 0, 0, '1', @p4, @p2, @p5, " +
+                 "'127.0.0.1', NOW() - INTERVAL 1 MINUTE, @p6)",
+                 nummer, subject, Account, to, user, altatecClass.Verschlüsseln(password, 1), sendeFehler);
+        }
+
         [Fact]
         public void TimerSendsTheQueuedSerialMailAndMarksItSent()
         {
@@ -49,11 +59,7 @@ namespace altatecSMTPMailerSRVnet.Tests
             // kept inactive for the POP3 reader.
             Exec("INSERT INTO gruppen (Gruppe, Name1, TEMP, SMTPUsername, Gruppennummer10, dblSonstigesP04, Emailname, POP3InaktivJN) " +
                  "VALUES ('POP3', 't046', @p0, @p1, '25', 0, 'Vertrieb', -1)", user, Account);
-            // A serial mail (KZ 'EA', HohePrio 2) waiting to be sent, as the serial-mail dialog queues it.
-            Exec("INSERT INTO korrespondenz (Nummer, KZ, HohePrio, `STATUS`, ePfad, Betreff, eText, eFrom, eReturnPath, eTo, eCc, eBCc, " +
-                 "AttachmentFiles, EMAIL_HTML_JN, EMAIL_SHTML_JN, Ue49, Importance, Anwender, SMTP_USER, SMTP_PWD, SMTP_SERVER, DATUM_Erstelle) " +
-                 "VALUES (@p0, 'EA', 2, 'Noch nicht gesendet!', 'Postausgang', @p1, 'Guten Tag', @p2, @p2, @p3, '', '', '', 0, 0, 0, '1', @p4, @p2, @p5, '127.0.0.1', NOW() - INTERVAL 1 MINUTE)",
-                 nummer, subject, Account, "serie+" + id + "@altatec.test", user, altatecClass.Verschlüsseln("serie", 1));
+            Queue(nummer, subject, "serie+" + id + "@altatec.test", user, "serie", 0);
             var service = new altatecSMTPMailService();
             try
             {
@@ -66,6 +72,7 @@ namespace altatecSMTPMailerSRVnet.Tests
                     var until = DateTime.Now.AddSeconds(90);
                     while (DateTime.Now < until && (string)Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", nummer) != "Gesendet!")
                         Thread.Sleep(300);
+                    StopTimers(service, "oTimer1", "oTimer2");
                 });
                 Assert.Equal("Gesendet!", Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", nummer));
                 Assert.Equal("Gesendete Objekte", Scalar("SELECT ePfad FROM korrespondenz WHERE Nummer = @p0", nummer));
@@ -76,9 +83,53 @@ namespace altatecSMTPMailerSRVnet.Tests
             }
             finally
             {
-                ((Timer)GetField(service, "oTimer1"))?.Dispose();
-                ((Timer)GetField(service, "oTimer2"))?.Dispose();
+                StopTimers(service, "oTimer1", "oTimer2");
                 Exec("DELETE FROM korrespondenz WHERE Nummer = @p0", nummer);
+                Exec("DELETE FROM gruppen WHERE Gruppe = 'POP3' AND TEMP = @p0", user);
+                altatecClass.gWAVPfad = "";
+                Directory.Delete(run, true);
+            }
+        }
+
+        [Fact]
+        public void AFailedSendIsRetriedAndTheFifthFailureMarksTheMailFailed()
+        {
+            // The server refuses the login (wrong password): the send fails. A mail that failed less than
+            // five times stays queued with its count; the fifth failure moves it to the folder 'Fehler'.
+            string id = Guid.NewGuid().ToString("N").Substring(0, 10);
+            string user = "t046" + id;
+            long first = 46_000_000_000L + new Random().Next(1_000_000_000), fifth = first + 1;
+            string run = NewFolder("smtp");
+            altatecClass.SetSVariable("smtp_dotnet_jn", "true");
+            Exec("INSERT INTO gruppen (Gruppe, Name1, TEMP, SMTPUsername, Gruppennummer10, dblSonstigesP04, Emailname, POP3InaktivJN) " +
+                 "VALUES ('POP3', 't046', @p0, @p1, '25', 0, 'Vertrieb', -1)", user, Account);
+            Queue(first, "T046 erster Fehler " + id, "serie+" + id + "@altatec.test", user, "falsch", 0);
+            Queue(fifth, "T046 fuenfter Fehler " + id, "serie+" + id + "@altatec.test", user, "falsch", 4);
+            var service = new altatecSMTPMailService();
+            try
+            {
+                WithIni(typeof(altatecSMTPMailService), "WAVPFAD=" + run + "\r\nUSERNAME=admin\r\n", () =>
+                {
+                    altatecClass.gWAVPfad = "";
+                    SetField(service, "xMinuten1", 1500);
+                    SetField(service, "xMinuten2", 100);
+                    Call(service, "OnStart", new object[] { new string[0] });
+                    var until = DateTime.Now.AddSeconds(90);
+                    while (DateTime.Now < until && ((string)Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", fifth) != "Fehler!"
+                           || Convert.ToInt32(Scalar("SELECT SendeFehler FROM korrespondenz WHERE Nummer = @p0", first)) == 0))
+                        Thread.Sleep(300);
+                    StopTimers(service, "oTimer1", "oTimer2");
+                });
+                Assert.Equal("Fehler!", Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", fifth));
+                Assert.Equal("Fehler", Scalar("SELECT ePfad FROM korrespondenz WHERE Nummer = @p0", fifth));
+                Assert.Equal(1, Convert.ToInt32(Scalar("SELECT SendeFehler FROM korrespondenz WHERE Nummer = @p0", first)));
+                Assert.Equal("Senden...", Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", first));
+                Assert.Empty(Fetch(id));
+            }
+            finally
+            {
+                StopTimers(service, "oTimer1", "oTimer2");
+                Exec("DELETE FROM korrespondenz WHERE Nummer IN (@p0, @p1)", first, fifth);
                 Exec("DELETE FROM gruppen WHERE Gruppe = 'POP3' AND TEMP = @p0", user);
                 altatecClass.gWAVPfad = "";
                 Directory.Delete(run, true);

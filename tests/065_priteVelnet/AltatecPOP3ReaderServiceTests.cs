@@ -62,13 +62,13 @@ namespace priteVelnet.Tests
                     var until = DateTime.Now.AddSeconds(90);
                     while (DateTime.Now < until && Convert.ToInt64(Scalar("SELECT COUNT(*) FROM korrespondenz WHERE Betreff = @p0", subject)) == 0)
                         Thread.Sleep(300);
+                    StopTimers(service, "oTimer1", "oTimer2");
                 });
                 Assert.Equal(1L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM korrespondenz WHERE Betreff = @p0", subject)));
             }
             finally
             {
-                foreach (var t in new[] { "oTimer1", "oTimer2" })
-                    ((Timer)GetField(service, t))?.Dispose();
+                StopTimers(service, "oTimer1", "oTimer2");
                 Exec("DELETE FROM korrespondenz WHERE Betreff = @p0", subject);
                 Exec("DELETE FROM gruppen WHERE Gruppe = 'POP3' AND TEMP = @p0", user);
                 altatecClass.gWAVPfad = "";

@@ -48,6 +48,18 @@ namespace priteVelnet.Tests
         public static void Call(object o, string method, params object[] args) =>
             o.GetType().GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(o, args);
 
+        /// <summary>Stops the service's timers and waits until a pass still running has ended.</summary>
+        public static void StopTimers(object service, params string[] names)
+        {
+            foreach (var name in names)
+            {
+                var timer = (System.Threading.Timer)GetField(service, name);
+                if (timer == null) continue;
+                using (var done = new System.Threading.ManualResetEvent(false))
+                    if (timer.Dispose(done)) done.WaitOne(120000);
+            }
+        }
+
         public static string NewFolder(string prefix)
         {
             string dir = Path.Combine(Path.GetTempPath(), prefix + Guid.NewGuid().ToString("N").Substring(0, 12));

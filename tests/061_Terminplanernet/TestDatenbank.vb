@@ -1,0 +1,59 @@
+Imports MySql.Data.MySqlClient
+Imports brinoFen
+
+''' <summary>
+''' Loads the connection as the programs do (altatecClass.StartLoadKonfig) from settings of this test's
+''' own number, pointing at the MariaDB of this machine, and runs SQL with parameters for the tests' rows.
+''' </summary>
+Public Module TestDatenbank
+
+    Public Const DBNummer As String = "_T061"
+    Private _geladen As Boolean
+
+    Public Sub Konfig()
+        If _geladen Then Return
+        For Each setting In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
+            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", setting(0) & DBNummer, setting(1))
+        Next
+        altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), "t061-" & Process.GetCurrentProcess().Id) & "/"
+        IO.Directory.CreateDirectory(altatecClass.gWAVPfad)
+        Assert.True(altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
+        ' New appointment numbers come from zaehlerid: start them above the rows other tests inserted.
+        Sql("UPDATE zaehlerid SET terminplaner = GREATEST(terminplaner, (SELECT COALESCE(MAX(Nummer), 0) FROM terminplaner)) WHERE Nummer = 1")
+        _geladen = True
+    End Sub
+
+    Public Function Sql(ByVal text As String, ParamArray werte() As Object) As Integer
+        Using con As New MySqlConnection(altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd As New MySqlCommand(text, con)
+                For i As Integer = 0 To werte.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, werte(i))
+                Next
+                Return cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Function
+
+    Public Function Tabelle(ByVal text As String, ParamArray werte() As Object) As DataTable
+        Using con As New MySqlConnection(altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd As New MySqlCommand(text, con)
+                For i As Integer = 0 To werte.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, werte(i))
+                Next
+                Dim dt As New DataTable
+                Using rd = cmd.ExecuteReader()
+                    dt.Load(rd)
+                End Using
+                Return dt
+            End Using
+        End Using
+    End Function
+
+    ''' <summary>A user name of this run: prefix and 8 random characters.</summary>
+    Public Function Anwender(ByVal prefix As String) As String
+        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 8)
+    End Function
+
+End Module
