@@ -134,7 +134,9 @@ CREATE TABLE IF NOT EXISTS terminplaner (
   emisnummer BIGINT, Taetigkeit TEXT, LOG TEXT, Ue48 BIGINT NOT NULL DEFAULT 0, AngelegtVon VARCHAR(50), AngelegtAm DATETIME,
   Datumvon VARCHAR(10), Datumbis VARCHAR(10), DatumUhrzeitVon DATETIME, DatumUhrzeitBis DATETIME, SRNummer BIGINT NOT NULL DEFAULT 0,
   Serviceplan VARCHAR(50), Ticketnummer BIGINT, TicketAbgeschlossenJN TINYINT(1) NOT NULL DEFAULT 0, OLID VARCHAR(255),
-  TID VARCHAR(255), EntryID VARCHAR(255), `GeändertAm` DATETIME
+  TID VARCHAR(255), EntryID VARCHAR(255), `GeändertAm` DATETIME,
+  -- 025_midano: appointments to export to Exchange again
+  TicketPrioritaetFarbe VARCHAR(10), ExportJN INT NOT NULL DEFAULT 0
 );
 
 -- 052_altatec / 035_altatecDatenbankTabellen: company row with the licence, licence seats, settings, a table class
@@ -388,3 +390,26 @@ CREATE TABLE IF NOT EXISTS terminplanergruppen (GNummer VARCHAR(10) PRIMARY KEY,
   -- 061_Terminplanernet / 068_ProjektKalendersuche: the category's number (terminplaner.Kategorie) and name
   Nummer INT, Kategorie VARCHAR(255));
 CREATE TABLE IF NOT EXISTS bestell (Nummer INT PRIMARY KEY, Lieferant VARCHAR(255), LieferantMatchCode VARCHAR(255));
+-- 049 altatecClass.SaveDokumentInInfoDB (013_dms, 055_ScannerScanner): an entry of the information database and its files
+CREATE TABLE IF NOT EXISTS infodb (
+  Nummer BIGINT PRIMARY KEY, Quelle VARCHAR(255), Kurzbeschreibung VARCHAR(255), Beschreibung TEXT, Datum DATETIME,
+  Kategorie VARCHAR(255), Username VARCHAR(50), Computername VARCHAR(255), TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP
+);
+CREATE TABLE IF NOT EXISTS infodbdatei (
+  Nummer BIGINT PRIMARY KEY, InfoDBNummer BIGINT, Datei VARCHAR(500), IstImWAVVerzeichnis INT, IstImSCANNVerzeichnis INT,
+  TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP
+);
+-- 043_cytevia: customer data of the TeamViewer computers, the session log; 049 getALTATECNummerFromTeamViewer: remote-support entries
+CREATE TABLE IF NOT EXISTS teamviewer (
+  tv_id VARCHAR(20) PRIMARY KEY, emisnummer BIGINT, aspnummer BIGINT, passwort VARCHAR(255), Firma VARCHAR(255), Ansprechpartner VARCHAR(255)
+);
+CREATE TABLE IF NOT EXISTS teamviewer_log (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Datum_Uhrzeit_Von DATETIME, Datum_Uhrzeit_Bis DATETIME, Computer VARCHAR(255),
+  Anwender VARCHAR(50), TeamViewerID VARCHAR(20), Ticketnummer VARCHAR(20), ALTATECNummer BIGINT, ASPNummer BIGINT,
+  Firma VARCHAR(255), Ansprechpartner VARCHAR(255), VideoPfad VARCHAR(500), Bemerkung TEXT
+);
+CREATE TABLE IF NOT EXISTS fernwartung (Nummer INT AUTO_INCREMENT PRIMARY KEY, ALTATECNummer BIGINT, IPAdresse VARCHAR(100));
+-- 025_midano / 049 altatecExchangeSyncStart: changes waiting for the Exchange sync
+CREATE TABLE IF NOT EXISTS s_exchange_sync_spooler (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Modul VARCHAR(10), Aktion VARCHAR(10), Anwender VARCHAR(50), TerminID BIGINT, OutlookID VARCHAR(255)
+);

@@ -951,7 +951,7 @@ Public Class AdminAnsicht
                 Me.clickedCell = Zelle
                 ' Uses the column's x:Name ("Hintergrund"), while the Delete key handler uses
                 ' UniqueName ("hintergrundfarbe").
-                Dim strName As String = TryCast(Zelle.Column, GridViewColumn).Name
+                Dim strName As String = TryCast(Zelle.Column, Telerik.Windows.Controls.GridViewColumn).Name
                 Me.clickedColumn = strName
                 Select Case strName
                     Case "Schriftfarbe", "Hintergrund"

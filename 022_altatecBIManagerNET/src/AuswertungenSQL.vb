@@ -165,7 +165,7 @@ Public Class AuswertungenSQL
         Dim klammerStartIndex = 0
         Dim klammerEndIndex = 0
         Dim currIndex = 0
-        For Each chr In input
+        For Each chr As Char In input
             If chr = "(" Then
                 If klammerCount = 0 Then
                     klammerStartIndex = currIndex

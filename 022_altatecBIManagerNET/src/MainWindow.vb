@@ -115,7 +115,7 @@ Partial Public Class MainWindow
 #Region "Player für Beiträge"
 
 	Private Sub LantelixWindowControl_Loaded(sender As Object, e As RoutedEventArgs)
-		CType(sender, GardeBex.LantelixWindow.LantelixWindowControl).TitleBarColor = AltatecFarben.TitelleistenHintergrund
+		CType(sender, brinoFen.GardeBex.LantelixWindow.LantelixWindowControl).TitleBarColor = AltatecFarben.TitelleistenHintergrund
 	End Sub
 
 	''' <summary>
@@ -274,7 +274,7 @@ Partial Public Class MainWindow
 	''' Fülle die Themes
 	''' </summary>
 	Private Sub fillThemes()
-		For Each tmpTheme As GardeBex.Enums.Theme In System.Enum.GetValues(GetType(GardeBex.Enums.Theme))
+		For Each tmpTheme As brinoFen.GardeBex.Enums.Theme In System.Enum.GetValues(GetType(brinoFen.GardeBex.Enums.Theme))
 			' The enum member with value 0 is not offered in the list.
 			If tmpTheme <> 0 Then
 				Me.cbxThemes.Items.Add(tmpTheme)
@@ -310,8 +310,8 @@ Partial Public Class MainWindow
 	''' <param name="sender">The source of the event.</param>
 	''' <param name="e">The <see cref="System.Windows.Controls.SelectionChangedEventArgs"/> instance containing the event data.</param>
 	Private Sub cbxThemes_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs)
-		LantelixThemeManager.Theme = CType(Me.cbxThemes.SelectedItem, GardeBex.Enums.Theme)
-		GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
+		LantelixThemeManager.Theme = CType(Me.cbxThemes.SelectedItem, brinoFen.GardeBex.Enums.Theme)
+		brinoFen.GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
 
 		' Every open window gets the new background, not only this one.
 		For Each tmpFenster As Window In Application.Current.Windows

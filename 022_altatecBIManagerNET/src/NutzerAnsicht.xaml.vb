@@ -142,8 +142,8 @@ Public Class NutzerAnsicht
 			Dim result As WhereTag_Result = Call_WhereTagFenster(selectedAuswertung)
 			If result IsNot Nothing Then
 				selectedAuswertung.SQL = result.SQL
-				Dim t1 As New Threading.Thread(Sub()
-					Threading.Thread.CurrentThread.CurrentCulture = Application.GetCultureInfo()
+				Dim t1 As New System.Threading.Thread(Sub()
+					System.Threading.Thread.CurrentThread.CurrentCulture = Application.GetCultureInfo()
 					Me.Dispatcher.Invoke(Sub()
 						TelerikBusyIndicator.IsBusy = True
 					End Sub)
@@ -177,7 +177,7 @@ Public Class NutzerAnsicht
 			Dim result As WhereTag_Result = Call_WhereTagFenster(selectedAuswertung)
 			If result IsNot Nothing Then
 				selectedAuswertung.SQL = result.SQL
-				Dim t1 As New Threading.Thread(Sub()
+				Dim t1 As New System.Threading.Thread(Sub()
 					Call Application.SetLanguage()
 					If (selectedAuswertung IsNot Nothing) Then
 						Dim ExcelFunk As New ExcelFunktionen
@@ -208,7 +208,7 @@ Public Class NutzerAnsicht
 			If result IsNot Nothing Then
 				selectedAuswertung.SQL = result.SQL
 
-				Dim t1 As New Threading.Thread(Sub()
+				Dim t1 As New System.Threading.Thread(Sub()
 					If (selectedAuswertung IsNot Nothing) Then
 						Dim ExcelFunk As New ExcelFunktionen
 						ExcelFunk.Print(selectedAuswertung, result)

@@ -60,7 +60,7 @@ Public Class RadColorPickerColumn
     ''' Keeps MainPalette when the grid copies this column. Other column types only get the base
     ''' properties.
     ''' </summary>
-    Public Overrides Sub CopyPropertiesFrom(source As GridViewColumn)
+    Public Overrides Sub CopyPropertiesFrom(source As Telerik.Windows.Controls.GridViewColumn)
         Call MyBase.CopyPropertiesFrom(source)
         Dim src = TryCast(source, RadColorPickerColumn)
         If src IsNot Nothing Then

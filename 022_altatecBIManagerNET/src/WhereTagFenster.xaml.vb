@@ -4,7 +4,7 @@ Imports System.Windows.Input
 ''' <summary>
 ''' Interaction logic for WhereTagFenster.xaml
 ''' </summary>
-Partial Public Class WhereTagFenster
+Partial Public Class WhereClauseControl
 
     Public Property ColumnList As List(Of SQLColumn)
     Public Property IsOk As Boolean = True
@@ -39,7 +39,7 @@ Partial Public Class WhereTagFenster
         If ControlPanel.Children.Count > 0 Then
             Exit Sub
         End If
-        For Each c In ColumnList
+        For Each c As SQLColumn In ColumnList
             ControlPanel.Children.Add(New TableTypeControl(c, Me, False))
         Next
         ' Set only after the controls are added, so initial sizing does not move the window.
@@ -55,7 +55,7 @@ Partial Public Class WhereTagFenster
     End Sub
 
     Private Sub closeWhereTagFenster()
-        For Each c In ColumnList
+        For Each c As SQLColumn In ColumnList
             If String.IsNullOrEmpty(c.Value) Then
                 ' IsOk can be False while Aborted is False; callers need to check both.
                 Me.IsOk = False

@@ -5,7 +5,7 @@ Imports System.Windows.Input
 ''' <summary>
 ''' Interaction logic for WhereTagTitelDialog.xaml
 ''' </summary>
-Partial Public Class WhereTagTitelDialog
+Partial Public Class TagTitleDialog
 
     Public Property Titel As String
 
@@ -78,7 +78,7 @@ Partial Public Class WhereTagTitelDialog
                 .Spaltenname = feld,
                 .EntryCount = AuswertungenSQL.GetDistinctCount(tabelle, feld)
                 }
-            Dim colEntries As ObservableCollection(Of SQL.SQL.FieldValue) = col.ColumnEntries
+            Dim colEntries As List(Of String) = col.ColumnEntries
             myControl = New TableTypeControl(col, Me, True)
             ControlPanel.Children.Add(myControl)
         End If

@@ -36,7 +36,7 @@ Public Class MainWindow
         ' Darstellung des NotifyIcon
         Dim ico As System.IO.Stream = System.Windows.Application.GetResourceStream(New Uri("pack://application:,,,/ScannerScanner;component/Assets/scanner.ico")).Stream
         tray.Text = "altatec.scanner"
-        tray.Icon = New Drawing.Icon(ico)
+        tray.Icon = New System.Drawing.Icon(ico)
         tray.Visible = True
         Me.DataContext = mainWindowViewModel
         StartWatch()

@@ -2,7 +2,9 @@ Imports brinoFen
 
 ''' <summary>
 ''' Kalendereinstellungen im Backstage des Terminplaners: Tagesbeginn, Tagesende, Taktung (Minuten) und
-''' Stundenhöhe ("*" = passend). Gespeichert im Registrywert TPConfig, die Felder durch Chr(7) getrennt.
+''' Stundenhöhe ("*" = passend), gespeichert im Registrywert TPConfig (Felder durch Chr(7) getrennt);
+''' Bundesland und Ferienanzeige; und die Fenster und Aufgaben des Kalenders, die sonst nichts öffnet:
+''' Feiertage eintragen, Kategorien, ICS-Import und -Export, Text der Terminbestätigung.
 ''' </summary>
 Public Class TerminPlanerEinstellungen
     Inherits UserControl
@@ -28,7 +30,32 @@ Public Class TerminPlanerEinstellungen
                                         Next
                                     End Sub
         panel.Children.Add(speichern)
+
+        panel.Children.Add(New TextBlock With {.Text = My.Resources.MainWindowResources.LabelBundesland, .Margin = New Thickness(0, 12, 0, 0)})
+        Dim bundesland As New ComboBox With {.ItemsSource = FeiertagParser.BLConverter.Keys.ToList(), .SelectedItem = altatecClass.getREG("Bundesland", "")}
+        AddHandler bundesland.SelectionChanged, Sub() altatecClass.WriteReg("Bundesland", CStr(bundesland.SelectedItem))
+        panel.Children.Add(bundesland)
+        Dim ferien As New CheckBox With {.Content = My.Resources.MainWindowResources.chkFerienAnzeigen, .IsChecked = altatecClass.getREG("TPFerienJN", "0") = "1"}
+        AddHandler ferien.Click, Sub() altatecClass.WriteReg("TPFerienJN", If(ferien.IsChecked = True, "1", "0"))
+        panel.Children.Add(ferien)
+
+        Knopf(panel, My.Resources.MainWindowResources.btnFeiertageEintragen, Sub() TermineModel.SpeichereFeiertage())
+        Knopf(panel, My.Resources.MainWindowResources.btnAdminEinstellung, Sub() Fenster(New AdminEinstellungen))
+        Knopf(panel, My.Resources.MainWindowResources.btnImportieren, Sub() TermineModel.ImportiereTermineAusICS())
+        Knopf(panel, My.Resources.MainWindowResources.btnExportieren, Sub() Fenster(New StartEndDatumAuswahl))
+        Knopf(panel, My.Resources.MainWindowResources.btnTerminbestaetigungsText, Sub() Fenster(New TerminbestaetigungsTextFenster))
         Content = panel
+    End Sub
+
+    Private Shared Sub Knopf(panel As StackPanel, text As String, aktion As Action)
+        Dim b As New Button With {.Content = text, .Margin = New Thickness(0, 6, 0, 0)}
+        AddHandler b.Click, Sub() aktion()
+        panel.Children.Add(b)
+    End Sub
+
+    Private Sub Fenster(w As Window)
+        w.Owner = Window.GetWindow(Me)
+        w.ShowDialog()
     End Sub
 
     ''' <summary>

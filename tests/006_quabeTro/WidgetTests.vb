@@ -4,8 +4,7 @@ Imports quabeTro
 
 ''' <summary>
 ''' The dashboard widgets of the menu load the signed-in user's rows (the user bound as the "?"
-''' parameter). Rows of another user and closed or read rows stay out. Tickets, orders, appointments
-''' and follow-ups hold WPF brushes and cannot load under Mono.
+''' parameter). Rows of another user and closed, read or later rows stay out.
 ''' </summary>
 Public Class WidgetTests
 
@@ -82,9 +81,64 @@ Public Class WidgetTests
         Dim betreff = "Nachricht " & Benutzer
         Execute("INSERT INTO gruppen (Gruppe, SMTPUsername, Homepage, TStamp) VALUES ('News', @p0, 'http://news.example/1', NOW()), ('News', @p1, 'http://news.example/2', NOW() - INTERVAL 5 DAY);", betreff, betreff & " alt")
 
-        Dim news = Widget.LoadNewsData()
+        Try
+            Dim news = Widget.LoadNewsData()
 
-        Assert.Contains(news, Function(n) n.Betreff = betreff AndAlso n.Homepage = "http://news.example/1")
-        Assert.DoesNotContain(news, Function(n) n.Betreff = betreff & " alt")
+            Assert.Contains(news, Function(n) n.Betreff = betreff AndAlso n.Homepage = "http://news.example/1")
+            Assert.DoesNotContain(news, Function(n) n.Betreff = betreff & " alt")
+        Finally
+            ' The list holds at most 50 news: the rows of this run go again.
+            Execute("DELETE FROM gruppen WHERE Gruppe='News' AND SMTPUsername IN (@p0, @p1);", betreff, betreff & " alt")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AuftraegeOpenAndUndeliveredOfTheRepresentative()
+        Execute("INSERT INTO auftrag0 (Nummer, Auftragstext1, FB1, Vertreter, Bearbeiter, Abgeschlossen, Geliefert) VALUES (@p0, 'offen', 'Kunde A', @p3, 'x', 0, 0), (@p1, 'geliefert', 'Kunde B', @p3, 'x', 0, 1), (@p2, 'zu', 'Kunde C', @p3, 'x', 1, 0);", Basis, Basis + 1, Basis + 2, Benutzer)
+
+        Dim auftraege = Widget.LoadAuftraegeData("Vertreter")
+
+        Assert.Equal({Basis.ToString()}, auftraege.Select(Function(a) a.Nummer).ToArray())
+        Assert.Equal("Kunde A", auftraege(0).FB1)
+        Assert.Empty(Widget.LoadAuftraegeData("Bearbeiter"))
+    End Sub
+
+    <Fact>
+    Public Sub WiedervorlagenDueAndNotDone()
+        Execute("INSERT INTO wiedervorlage (an_mitarbeiter, Kunden_Name_1, `text`, Ue50, erledigt, errinnern_am) VALUES (@p0, 'fällig', 'anrufen', '1', 0, NOW() - INTERVAL 1 HOUR), (@p0, 'später', 'x', '', 0, NOW() + INTERVAL 1 DAY), (@p0, 'erledigt', 'x', '', 1, NOW() - INTERVAL 1 HOUR);", Benutzer)
+
+        Dim wv = Widget.LoadWiedervorlagenData()
+
+        Assert.Equal({"fällig"}, wv.Select(Function(w) w.Firma).ToArray())
+        Assert.Equal("anrufen", wv(0).Text)
+    End Sub
+
+    <Fact>
+    Public Sub TermineOfTodayNotYetReminded()
+        Execute("INSERT IGNORE INTO terminplanergruppen (GNummer, Gruppenname) VALUES ('1', 'Interne Termine');")
+        Execute("INSERT INTO terminplaner (Datum, Von, Bis, Anwender, Betreff, Kategorie, SchonErinnertJN) VALUES (CURDATE(), '09:00', '10:00', @p0, 'heute', '1', 0), (CURDATE() + INTERVAL 1 DAY, '09:00', '10:00', @p0, 'morgen', '1', 0), (CURDATE(), '11:00', '12:00', @p0, 'erinnert', '1', 1);", Benutzer)
+
+        Dim termine = Widget.LoadTermineData()
+
+        Assert.Equal({"heute"}, termine.Select(Function(t) t.Betreff).ToArray())
+        Assert.Equal("09:00 - 10:00", termine(0).VonBis)
+    End Sub
+
+    <Fact>
+    Public Sub TicketsWithAColouredStatusAndNotFinished()
+        Dim status = "Offen " & Benutzer
+        Execute("INSERT INTO gruppen (Gruppe, Gruppenname, GruppennameE) VALUES ('Ticketstatus', @p0, '255');", status)
+        Execute("INSERT INTO ticket (FB, Betreff, Angelegt_Am, `STATUS`) VALUES ('Kunde', @p0, '2000-01-01', @p1), ('Kunde', @p2, '2000-01-01', 'Abgeschlossen');", "Ticket " & Benutzer, status, "Zu " & Benutzer)
+
+        Try
+            Dim tickets = Widget.LoadTicketsData()
+
+            Assert.Contains(tickets, Function(t) t.Betreff = "Ticket " & Benutzer AndAlso t.OLEFarbe = "255")
+            Assert.DoesNotContain(tickets, Function(t) t.Betreff = "Zu " & Benutzer)
+        Finally
+            ' The list holds the 50 oldest open tickets: the rows of this run go again.
+            Execute("DELETE FROM ticket WHERE Betreff IN (@p0, @p1);", "Ticket " & Benutzer, "Zu " & Benutzer)
+            Execute("DELETE FROM gruppen WHERE Gruppenname=@p0;", status)
+        End Try
     End Sub
 End Class

@@ -36,6 +36,17 @@ namespace SAP2xRM.Tests
         }
 
         [Fact]
+        public void AModeFirstChecksBothDatabases()
+        {
+            // With altatec.service.ini beside the exe (MariaDB on this machine, SAP Business One's SQL Server at
+            // 127.0.0.1:1433, which does not run here) the run reports the ALTATEC database reachable and the
+            // SAP database not.
+            string output = Run("ONLYCHANGES");
+            Assert.Contains("Datenbankverbindung zur altatec Datenbank:   OK!", output);
+            Assert.Contains("Datenbankverbindung zur SAP Datenbank:    Nicht OK!", output);
+        }
+
+        [Fact]
         public void AnUnknownModeEndsWithoutOutput()
         {
             // The modes are compared case-sensitively; "complete" is no mode, so nothing runs and nothing is printed.

@@ -1,6 +1,9 @@
 Imports MySql.Data.MySqlClient
 Imports brinoFen
 
+' The tests share altatecSET_TP.Instance and altatecClass.Username, as the program does: one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Loads the connection as the programs do (altatecClass.StartLoadKonfig) from settings of this test's
 ''' own number, pointing at the MariaDB of this machine, and runs SQL with parameters for the tests' rows.

@@ -32,15 +32,18 @@ namespace priteVelnet.Tests
         }
 
         [Fact]
-        public void TimerImportsTheMailOfThePop3AccountIntoKorrespondenz()
+        public void TimerImportsTheMailsOfThePop3AccountIntoTheFoldersOfTheRules()
         {
             string id = Guid.NewGuid().ToString("N").Substring(0, 10);
-            string subject = "T065 Anfrage " + id;
+            string subject = "T065 Anfrage " + id, offer = "T065 Ihr Angebot " + id;
             string user = "t065" + id;
             string run = NewFolder("pop");
             EmptyMailbox();
             using (var smtp = new System.Net.Mail.SmtpClient("127.0.0.1", 25))
+            {
                 smtp.Send("kunde@altatec.test", Mailbox, subject, "Bitte um Rückruf.");
+                smtp.Send("kunde@altatec.test", Mailbox, offer, "Anbei unser Angebot.");
+            }
             altatecClass.SetSVariable("pop3_dotnet_jn", "true");
             // The account as the mail settings keep it: a POP3 row of this computer (host, user, encoded
             // password, port 110 = without SSL) for the altatec user t065...
@@ -48,6 +51,9 @@ namespace priteVelnet.Tests
                  "Gruppennummer5, dblSonstigesP02, Gruppennummer2, Gruppennummer3, Gruppennummer4, Gruppennummer6, Gruppennummer7, Gruppennummer8) " +
                  "VALUES ('POP3', @p0, @p1, '127.0.0.1', @p2, @p3, '110', 0, 0, 0, -1, '0', '0', '0', '1', '30', '0')",
                  Environment.MachineName, user, Mailbox, altatecClass.Verschlüsseln("posteingang", 1));
+            // ... and the user's rule: a subject containing "angebot" goes to the folder "Angebote".
+            Exec("INSERT INTO gruppen (Gruppe, GruppennameE, Gruppennummer, Gruppennummer2, Gruppennummer3, Gruppennummer4, Gruppennummer5, " +
+                 "Name1, Name2, Strasse, URL, Weiterleiten) VALUES ('Regelassistent', @p0, '1', '1', '2', '0', '0', 'angebot', 'Angebote', @p0, '', '')", user);
             var service = new altatecPOP3ReaderService();
             try
             {
@@ -60,17 +66,18 @@ namespace priteVelnet.Tests
                     SetField(service, "xMinuten2", 100);
                     Call(service, "OnStart", new object[] { new string[0] });
                     var until = DateTime.Now.AddSeconds(90);
-                    while (DateTime.Now < until && Convert.ToInt64(Scalar("SELECT COUNT(*) FROM korrespondenz WHERE Betreff = @p0", subject)) == 0)
+                    while (DateTime.Now < until && Convert.ToInt64(Scalar("SELECT COUNT(*) FROM korrespondenz WHERE Betreff IN (@p0, @p1)", subject, offer)) < 2)
                         Thread.Sleep(300);
                     StopTimers(service, "oTimer1", "oTimer2");
                 });
-                Assert.Equal(1L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM korrespondenz WHERE Betreff = @p0", subject)));
+                Assert.Equal("Posteingang", Scalar("SELECT ePfad FROM korrespondenz WHERE Betreff = @p0 AND Anwender = @p1", subject, user));
+                Assert.Equal("Angebote", Scalar("SELECT ePfad FROM korrespondenz WHERE Betreff = @p0 AND Anwender = @p1", offer, user));
             }
             finally
             {
                 StopTimers(service, "oTimer1", "oTimer2");
-                Exec("DELETE FROM korrespondenz WHERE Betreff = @p0", subject);
-                Exec("DELETE FROM gruppen WHERE Gruppe = 'POP3' AND TEMP = @p0", user);
+                Exec("DELETE FROM korrespondenz WHERE Betreff IN (@p0, @p1)", subject, offer);
+                Exec("DELETE FROM gruppen WHERE (Gruppe = 'POP3' AND TEMP = @p0) OR (Gruppe = 'Regelassistent' AND GruppennameE = @p0)", user);
                 altatecClass.gWAVPfad = "";
                 EmptyMailbox();
                 Directory.Delete(run, true);

@@ -151,6 +151,8 @@ Partial Public Class MainWindow
     Private WithEvents Uhr As New System.Windows.Threading.DispatcherTimer With {.Interval = TimeSpan.FromSeconds(1)}
 
     Public Sub New()
+        ' Connection, paths, the signed-in user and the licence globals, as every program loads them first.
+        altatecClass.InitAltatec(True)
         InitializeComponent()
 
         Dim zeilen As List(Of SMenue) = MenueLaden()
@@ -170,7 +172,7 @@ Partial Public Class MainWindow
         Next
 
         For Each kachel As Kachel In Kacheln
-            If ausgeblendet.Contains("'" & kachel.Name & "'") OrElse kachel.Name = "Serviceplaner" Then Continue For
+            If ausgeblendet.Contains("'" & kachel.Name & "'") Then Continue For
             If kachel.Name = "Serviceverwaltung" AndAlso Not altatecClass.gServiceverwaltungJN Then Continue For
             Dim sName As String = kachel.Name
             Dim zeile As SMenue = zeilen.Find(Function(z) z.Menue <> "Favoriten" AndAlso String.Equals(z.Menuepunkt, sName, StringComparison.OrdinalIgnoreCase))

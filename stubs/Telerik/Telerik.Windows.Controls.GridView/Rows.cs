@@ -128,6 +128,14 @@ namespace Telerik.Windows.Controls.GridView
                 var path = (Column as GridViewBoundColumnBase)?.DataMemberBinding?.Path?.Path;
                 return string.IsNullOrEmpty(path) ? DataContext : GridViewComboBoxColumn.ReadPath(DataContext, path);
             }
+            set
+            {
+                // Writes the row item's property named by a simple member path.
+                var path = (Column as GridViewBoundColumnBase)?.DataMemberBinding?.Path?.Path;
+                var prop = string.IsNullOrEmpty(path) || DataContext == null ? null : DataContext.GetType().GetProperty(path);
+                if (prop == null || !prop.CanWrite) return;
+                prop.SetValue(DataContext, value == null || prop.PropertyType.IsInstanceOfType(value) ? value : Convert.ChangeType(value, prop.PropertyType));
+            }
         }
     }
 

@@ -79,7 +79,7 @@ namespace Telerik.Windows.Documents.Fixed.Print
 
 namespace Telerik.Windows.Controls
 {
-    public class RadPdfViewer : Control
+    public partial class RadPdfViewer : Control
     {
         public RadFixedDocument Document { get; set; }
 

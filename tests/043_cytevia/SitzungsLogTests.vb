@@ -1,0 +1,99 @@
+Imports System.Reflection
+Imports System.Runtime.Serialization
+Imports MySql.Data.MySqlClient
+Imports brinoFen
+
+''' <summary>
+''' The teamviewer_log row the main window writes when a remote session it started (CallPC → TeamViewerStart)
+''' has ended (TeamViewerStartWatcher → TeamViewerLogEintragerstellen). The window is not built (Mono has no
+''' WPF): the watcher's state is set as TeamViewerStart leaves it.
+''' </summary>
+Public Class SitzungsLogTests
+
+    Private Const DBNummer As String = "_T043"
+    Private Shared _geladen As Boolean
+
+    Public Sub New()
+        If Not _geladen Then
+            For Each setting In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
+                SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", setting(0) & DBNummer, setting(1))
+            Next
+            Assert.True(altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
+            _geladen = True
+        End If
+        altatecClass.Username = "t043"
+    End Sub
+
+    ''' <summary>Window1 as TeamViewerStart leaves it for a session with the given client ID.</summary>
+    Private Shared Function Sitzung(ByVal tvID As String, ByVal fenster As String, ByVal von As Date) As cytevia.Window1
+        Dim w = CType(FormatterServices.GetUninitializedObject(GetType(cytevia.Window1)), cytevia.Window1)
+        Feld(w, "clients_tvID", tvID)
+        Feld(w, "LOGUhrzeitvon", von.ToString("yyyy-MM-dd HH:mm:ss"))
+        Feld(w, "LOGUhrzeitbis", von.AddMinutes(25).ToString("yyyy-MM-dd HH:mm:ss"))
+        Feld(w, "dVideoZeit", von)
+        Feld(w, "stvlog_Bemerkung", "")
+        Feld(w, "sVideoPfadComputer", "")
+        cytevia.Window1.TVFensterName = fenster
+        Return w
+    End Function
+
+    Private Shared Sub Feld(ByVal w As Object, ByVal name As String, ByVal wert As Object)
+        GetType(cytevia.Window1).GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(w, wert)
+    End Sub
+
+    <Fact>
+    Public Sub Sitzung_wird_mit_der_Kundennummer_vom_Start_protokolliert()
+        Dim nr As Integer = New Random().Next(500000000, 900000000)
+        Dim tvID As String = nr.ToString()
+        Try
+            Sql("INSERT INTO adressen (ALTATECNummer, FB1) VALUES (@p0, 'Musterbau GmbH')", nr)
+            ' The computer has no remote-support entry: the customer number cytevia was started with counts.
+            cytevia.Application.sParam_TicketNummer = ""
+            cytevia.Application.sParam_ALTATECNummer = nr.ToString()
+
+            Sitzung(tvID, "Werkstatt-PC", New Date(2031, 5, 6, 14, 30, 0)).TeamViewerLogEintragerstellen()
+
+            Dim zeile = Tabelle("SELECT * FROM teamviewer_log WHERE TeamViewerID = @p0", tvID).Rows.Cast(Of DataRow).Single()
+            Assert.Equal(New Date(2031, 5, 6, 14, 30, 0), CDate(zeile("Datum_Uhrzeit_Von")))
+            Assert.Equal(New Date(2031, 5, 6, 14, 55, 0), CDate(zeile("Datum_Uhrzeit_Bis")))
+            Assert.Equal("t043", zeile("Anwender"))
+            Assert.Equal(CLng(nr), CLng(zeile("ALTATECNummer")))
+            Assert.Equal(0L, CLng(zeile("ASPNummer")))
+            Assert.Equal("Musterbau GmbH", zeile("Firma"))
+            Assert.Equal("Werkstatt-PC (" & tvID.Insert(3, " ").Insert(7, " ") & ")_2031-05-06 14.30.tvs", zeile("VideoPfad"))
+        Finally
+            cytevia.Application.sParam_ALTATECNummer = ""
+            Sql("DELETE FROM teamviewer_log WHERE TeamViewerID = @p0", tvID)
+            Sql("DELETE FROM adressen WHERE ALTATECNummer = @p0", nr)
+        End Try
+    End Sub
+
+    Private Shared Function Befehl(ByVal con As MySqlConnection, ByVal text As String, ByVal werte() As Object) As MySqlCommand
+        Dim cmd As New MySqlCommand(text, con)
+        For i As Integer = 0 To werte.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, werte(i))
+        Next
+        Return cmd
+    End Function
+
+    Private Shared Sub Sql(ByVal text As String, ParamArray werte() As Object)
+        Using con As New MySqlConnection(altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd = Befehl(con, text, werte)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Function Tabelle(ByVal text As String, ParamArray werte() As Object) As DataTable
+        Using con As New MySqlConnection(altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd = Befehl(con, text, werte), rd = cmd.ExecuteReader()
+                Dim dt As New DataTable
+                dt.Load(rd)
+                Return dt
+            End Using
+        End Using
+    End Function
+
+End Class
