@@ -413,3 +413,15 @@ CREATE TABLE IF NOT EXISTS fernwartung (Nummer INT AUTO_INCREMENT PRIMARY KEY, A
 CREATE TABLE IF NOT EXISTS s_exchange_sync_spooler (
   Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Modul VARCHAR(10), Aktion VARCHAR(10), Anwender VARCHAR(50), TerminID BIGINT, OutlookID VARCHAR(255)
 );
+
+-- 022_altatecBIManagerNET: reports (SQL with filter tags), their Excel column formats; whitelist in gruppen (Gruppe 'BIUSER')
+CREATE TABLE IF NOT EXISTS auswertungen (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Bezeichnung VARCHAR(255), SQLString TEXT, Modul VARCHAR(255),
+  Beschreibung TEXT, Inaktiv TINYINT NOT NULL DEFAULT 0, Skalierung INT NOT NULL DEFAULT 100
+);
+CREATE TABLE IF NOT EXISTS auswertungen_column (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, auswertungen_id BIGINT, column_spaltenname VARCHAR(50), column_breite DOUBLE,
+  column_title VARCHAR(255), column_format VARCHAR(100), column_schrift_color VARCHAR(20), column_schrift_size INT,
+  column_background_color VARCHAR(20), column_type INT, column_ausrichtung INT, SummeJN TINYINT NOT NULL DEFAULT 0,
+  `SQL` TEXT, column_sql VARCHAR(255)
+);

@@ -53,7 +53,7 @@ Public Property [User]() As String Implements brinoFen.Database.IConnectionStrin
     End Set
 End Property
 
-Public Property Database() As String
+Public Property Database() As String Implements brinoFen.Database.IConnectionString.Database
     Get
         Return _name
     End Get

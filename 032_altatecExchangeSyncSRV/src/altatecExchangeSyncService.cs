@@ -483,7 +483,7 @@ namespace altatecExchangeSyncSRV
         [System.Diagnostics.DebuggerStepThrough()]
         private void InitializeComponent()
         {
-            this.ServiceController1 = new System.ServiceProcess.ServiceController();
+            this.ServiceController1 = new System.ServiceProcess.ServiceController("altatecExchangeSyncService");
 
             //
             //altatecExchangeSyncService

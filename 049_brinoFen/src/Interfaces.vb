@@ -72,6 +72,8 @@ End Interface
 Public Interface IProgressable
     ReadOnly Property CurrentProgress() As Integer
 
+    Property Status As String
+
     Sub Start()
 
     Sub Add(work As Action, message As String)

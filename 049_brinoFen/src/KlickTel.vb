@@ -142,20 +142,21 @@ Public Class KlickTel
         Dim tcpClient As System.Net.Sockets.TcpClient
         Dim line As String
         Dim LineOut() As Byte
+        Dim sHost As String = altatecClass.getSVariable("klicktel_server", "KlickTel Server", "203.0.113.10", altatecClass.e_altatec_return_type.rt_string, False, False, "", False)
 
         Try
             tcpClient = New System.Net.Sockets.TcpClient()
             ' If connecting fails, the failure is logged and the method returns before any
             ' read.
-            tcpClient.Connect("203.0.113.10", 5000)
+            tcpClient.Connect(sHost, 5000)
 
             networkStream = tcpClient.GetStream()
 
         Catch ex As SocketException
-            WriteLog("Fehler", "Host '" & "203.0.113.10" & ":" & 5000 & "' nicht gefunden.", "KTSQuery 1", True)
+            WriteLog("Fehler", "Host '" & sHost & ":" & 5000 & "' nicht gefunden.", "KTSQuery 1", True)
             Exit Sub
         Catch ex As Exception
-            WriteLog("Fehler", "Verbindung zum Host '" & "203.0.113.10" & ":" & 5000 & "' nicht möglich.", "KTSQuery 2", True)
+            WriteLog("Fehler", "Verbindung zum Host '" & sHost & ":" & 5000 & "' nicht möglich.", "KTSQuery 2", True)
             Exit Sub
         End Try
 

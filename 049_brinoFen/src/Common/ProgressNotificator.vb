@@ -26,7 +26,7 @@ Namespace Common
         End Property
         Private _started As Boolean
 
-        Public Property Status As String
+        Public Property Status As String Implements IProgressable.Status
             Get
                 Return _status
             End Get

@@ -12,6 +12,7 @@ namespace Microsoft.Win32
         public string InitialDirectory { get; set; }
         public string Filter { get; set; }
         public string FileName { get; set; } = "";
+        public string DefaultExt { get; set; }
     }
 
     public class OpenFileDialog : FileDialog { }

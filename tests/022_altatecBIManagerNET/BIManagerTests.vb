@@ -1,0 +1,184 @@
+Imports brinoFen
+Imports altatec.BIManager.NET
+Imports altatec.BIManager.NET.Auswertungen
+
+''' <summary>
+''' The BI manager's jobs that do not live in its windows, on this machine's MariaDB: a report run through
+''' its filter tags into Excel (the Excel stand-in), the per-user report whitelist, the .bi export and import,
+''' the command-line export and the start rights. The windows (MainWindow, NutzerAnsicht, the filter dialog)
+''' are WPF and cannot load under Mono. All tests run as one user (RechteLeser keeps its answers per process):
+''' Recht24 yes, Recht18 and Recht7 (admin) no. Report names carry that user's name.
+''' </summary>
+Public Class BIManagerTests
+
+    Private Shared ReadOnly Benutzer As String = "T022" & Guid.NewGuid().ToString("N").Substring(0, 8)
+
+    Shared Sub New()
+        For Each s In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
+            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", s(0), s(1))
+        Next
+        altatecClass.getDBConn()
+        altatecClass.Username = Benutzer
+        altatecClass.gWAVPfad = Path.Combine(Path.GetTempPath(), "t022-" & Benutzer) & Path.DirectorySeparatorChar
+        altatecClass.SQLExecute("INSERT INTO s_user (Username, AnwenderInaktiv, Recht7, Recht18, Recht24) VALUES ('" & Benutzer & "', 0, 0, 0, 1)", "")
+    End Sub
+
+    Private Shared Function Tabelle(sql As String) As DataTable
+        Dim sErr As String = ""
+        Dim dt = altatecClass.getDataTable(sql, sErr, "")
+        Assert.Equal("", sErr)
+        Return dt
+    End Function
+
+    ''' <summary>Stores a report as the admin view does (AuswertungenSQL.AuswertungAnlegen).</summary>
+    Private Shared Function Anlegen(name As String, sql As String, Optional inaktiv As Boolean = False) As Auswertung
+        Dim a As New Auswertung With {.Bezeichnung = Benutzer & name, .Modul = "Test" & Benutzer, .SQL = sql, .Beschreibung = "Test " & name, .Inaktiv = inaktiv, .Skalierung = 80}
+        a.Nummer = AuswertungenSQL.AuswertungAnlegen(a)
+        Assert.True(a.Nummer > 0)
+        Return a
+    End Function
+
+    Private Shared Sub Aufraeumen()
+        For Each r As DataRow In Tabelle("SELECT Bezeichnung FROM auswertungen WHERE Bezeichnung LIKE '" & Benutzer & "%'").Rows
+            AuswertungenSQL.DeleteByName(r(0))
+        Next
+        altatecClass.SQLExecute("DELETE FROM gruppen WHERE Gruppe = 'T022' AND Name1 = '" & Benutzer & "'", "")
+    End Sub
+
+    <Fact>
+    Public Sub ReportWithFilterTag_RunsIntoExcel_WithCriteriaHeaderAndSumRow()
+        For Each z In {({"Nord", "2.5"}), ({"Sued", "4"}), ({"Nordost", "8"})}
+            altatecClass.SQLExecute("INSERT INTO gruppen (Gruppe, Name1, Gruppenname, Gewicht) VALUES ('T022', '" & Benutzer & "', '" & Benutzer & z(0) & "', " & z(1) & ")", "")
+        Next
+        Try
+            Dim a = Anlegen("Filter", "SELECT Gruppenname, Gewicht FROM gruppen WHERE Gruppe = 'T022' AND Gruppenname LIKE '%#|#1|Name#\#%' ORDER BY Gruppenname")
+            For Each f In {New SpaltenFormatierung With {.AuswertungsNummer = a.Nummer, .SpaltenName = "A", .Ueberschrift = "Gruppe", .Spaltenbreite = 20},
+                           New SpaltenFormatierung With {.AuswertungsNummer = a.Nummer, .SpaltenName = "B", .Ueberschrift = "Gewicht", .Spaltenbreite = 10, .DatenTyp = ExcelTypen.Bruch, .HatSummenFeld = True}}
+                Assert.True(f.saveFormat(CommitType.Insert) > 0)
+            Next
+
+            ' What NutzerAnsicht.Call_WhereTagFenster does around its dialog: one column per tag, the typed
+            ' value put in place of the tag.
+            Dim sql As String = a.SQL
+            Dim spalten = TagHelper.CreateSQLColumnsByTags(sql, AuswertungenSQL.GetTable(a))
+            Dim spalte = Assert.Single(spalten)
+            Assert.Equal("Name", spalte.Name)
+            Assert.StartsWith("varchar", spalte.Type)
+            spalte.Value = "nord"
+            sql = TagHelper.IgnoreTags(TagHelper.ReplaceTag(spalte, sql))
+            a.SQL = sql
+            Dim wtr As New WhereTag_Result With {.SQL = sql, .Kriterien = New List(Of String()) From {New String() {spalte.Name, "%nord%"}}}
+
+            Dim wb = New ExcelFunktionen().exportTableToExcel(a, wtr, False, False, SpaltenFormatierung.getFormat(a), False)
+
+            Dim ws As Microsoft.Office.Interop.Excel.Worksheet = wb.Worksheets(1)
+            Dim zelle = Function(r As Integer, c As Integer) ws.Cells(r, c).Value
+            Assert.Equal(a.Bezeichnung, zelle(2, 1))
+            Assert.Equal(Benutzer, zelle(5, 2))
+            Assert.Equal("Name: nord", zelle(7, 2))
+            Assert.Equal("Gruppe", zelle(9, 1))
+            Assert.Equal("Gewicht", zelle(9, 2))
+            ' The filter keeps Nord and Nordost; the sum goes below the last data row.
+            Assert.Equal(Benutzer & "Nord", zelle(10, 1))
+            Assert.Equal(Benutzer & "Nordost", zelle(11, 1))
+            Assert.Equal(8.0, CDbl(zelle(11, 2)))
+            Assert.Null(zelle(12, 1))
+            Assert.Equal("=SUM(B10:B11)", ws.Cells(12, 2).Formula)
+        Finally
+            Aufraeumen()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Whitelist_ShowsTheUserHisReportsAndTheUnrestrictedOnes_NotOthersOrInactive()
+        Try
+            Dim eigene = Anlegen("Eigene", "SELECT 1")
+            Dim fremde = Anlegen("Fremde", "SELECT 2")
+            Dim offene = Anlegen("Offene", "SELECT 3")
+            Dim inaktive = Anlegen("Inaktive", "SELECT 4", True)
+            Dim wl As New WhitelistHandler(eigene)
+            wl.AddUser(eigene, Benutzer)
+            wl.AddUser(fremde, "Jemand" & Benutzer)
+
+            Assert.Equal({Benutzer}, New WhitelistHandler(eigene).SavedWhiteList)
+            Assert.Contains(eigene.Nummer, WhitelistHandler.GibZugelasseneAuswertungsNummern(Benutzer))
+            Assert.DoesNotContain(fremde.Nummer, WhitelistHandler.GibZugelasseneAuswertungsNummern(Benutzer))
+
+            ' The user view's list (not admin: Recht7 is 0).
+            Dim sichtbar = New AuswertungsElementSammlung("Test" & Benutzer).Liste.Select(Function(x) x.Bezeichnung).OrderBy(Function(x) x).ToList()
+            Assert.Equal({eigene.Bezeichnung, offene.Bezeichnung}, sichtbar)
+
+            ' Without any whitelist entry a report is open to everybody.
+            wl.ResetUsers(fremde)
+            Assert.Contains(fremde.Bezeichnung, New AuswertungsElementSammlung("Test" & Benutzer).Liste.Select(Function(x) x.Bezeichnung))
+        Finally
+            Aufraeumen()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BiFile_ExportedThenImported_ReplacesTheReportByName_WithItsFormats()
+        Try
+            Dim a = Anlegen("Port", "SELECT Gruppenname FROM gruppen WHERE Gruppe = 'T022'")
+            Dim f As New SpaltenFormatierung With {.AuswertungsNummer = a.Nummer, .SpaltenName = "A", .Ueberschrift = "Gruppe", .Spaltenbreite = 33, .Schriftfarbe = "#FF0000"}
+            f.saveFormat(CommitType.Insert)
+            Dim ordner = Path.Combine(altatecClass.gWAVPfad, "Auswertungen")
+            Directory.CreateDirectory(ordner)
+            Assert.True(ImportExportManager.ExportBySerialization(a, Path.Combine(ordner, "Port.bi")))
+
+            Dim gelesen = ImportExportManager.ImportBySerialization(Path.Combine(ordner, "Port.bi"))
+            Assert.Equal(a.Bezeichnung, gelesen.Auswertung.Bezeichnung)
+            Assert.Equal(a.SQL, gelesen.Auswertung.SQL)
+            Assert.Equal("Gruppe", Assert.Single(gelesen.Formatierungen).Ueberschrift)
+
+            ' The command-line Import: the report is replaced (one row under its name, a new number).
+            altatecClass.SQLExecute("UPDATE auswertungen SET SQLString = 'SELECT 0' WHERE Nummer = " & a.Nummer, "")
+            ImportExportManager.ImportAll()
+            Dim dt = Tabelle("SELECT Nummer, SQLString, Skalierung FROM auswertungen WHERE Bezeichnung = '" & a.Bezeichnung & "'")
+            Assert.Equal(1, dt.Rows.Count)
+            Dim neu As Long = dt.Rows(0)("Nummer")
+            Assert.NotEqual(a.Nummer, neu)
+            Assert.Equal(a.SQL, dt.Rows(0)("SQLString"))
+            Assert.Equal(80, CInt(dt.Rows(0)("Skalierung")))
+            Dim spalten = SpaltenFormatierung.getFormat(New Auswertung With {.Nummer = neu})
+            Dim s = Assert.Single(spalten)
+            Assert.Equal(33.0, CDbl(s.Spaltenbreite))
+            Assert.Equal("#FF0000", s.Schriftfarbe)
+            Assert.Empty(Tabelle("SELECT Nummer FROM auswertungen_column WHERE auswertungen_id = " & a.Nummer).Rows)
+        Finally
+            Aufraeumen()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CommandLineExport_WritesOneBiFilePerVisibleReport_AndClearsTheFolder()
+        Try
+            Dim offen = Anlegen("Export Eins", "SELECT 1")
+            Dim fremd = Anlegen("Export Fremd", "SELECT 2")
+            Call New WhitelistHandler(fremd).AddUser(fremd, "Jemand" & Benutzer)
+            Dim ordner = Path.Combine(altatecClass.gWAVPfad, "Auswertungen")
+            Directory.CreateDirectory(ordner)
+            File.WriteAllText(Path.Combine(ordner, "alt.bi"), "")
+
+            ImportExportManager.ExportAll()
+
+            Dim dateien = Directory.GetFiles(ordner).Select(Function(x) Path.GetFileName(x)).ToList()
+            Assert.DoesNotContain("alt.bi", dateien)
+            Assert.Contains(Benutzer & "ExportEins.bi", dateien)
+            Assert.DoesNotContain(Benutzer & "ExportFremd.bi", dateien)
+            Dim gelesen = ImportExportManager.ImportBySerialization(Path.Combine(ordner, Benutzer & "ExportEins.bi"))
+            Assert.Equal(offen.Bezeichnung, gelesen.Auswertung.Bezeichnung)
+        Finally
+            Aufraeumen()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub StartRights_UserWithoutRecht18_IsRefused()
+        ' MainWindow.New shuts the program down unless both are True.
+        Assert.True(RechteLeser.ExportRecht)
+        Assert.False(RechteLeser.AuftragsStatistikRecht)
+        Assert.False(RechteLeser.AdministratorRecht)
+    End Sub
+
+End Class
