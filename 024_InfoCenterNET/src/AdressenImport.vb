@@ -120,7 +120,7 @@ Public NotInheritable Class AdressenImport
             End With
         Next
 
-        newOrderList.SaveAll()
+        newOrderList.Save()
 
         Dim inserted = newOrderList.ToList()
         ' Points remote-maintenance rows with the same ALTATECNummer at the new folder.

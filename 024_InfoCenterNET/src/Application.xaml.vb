@@ -98,7 +98,7 @@ Class Application
         ThirdPartyApplications.CreateLauncherCommand.Register(key,
             Function(fedi As Fernwartung)
                 Dim vpnConnection As New VPN
-                vpnConnection.EntryName = fedi.Bezeichnung
+                vpnConnection.EntryName = fedi.Name
                 vpnConnection.Address = fedi.IPAdresse
                 vpnConnection.Credential = New NetworkCredential(fedi.Username, fedi.Kennwort)
                 Return vpnConnection.GetAction

@@ -164,7 +164,7 @@ Public Sub New()
 
         With _datenbank
             Me.Server = .Server
-            Me.Database = .Name
+            Me.Database = .Database
             Me.Params = .Params
             Me.Password = .Password
             Me.Port = .Port
@@ -196,7 +196,7 @@ Private Sub Save()
     With _datenbank
 
         .Server = Me.Server
-        .Name = Me.Database
+        .Database = Me.Database
         .Params = Me.Params
         .Password = Me.Password
         .Port = Me.Port

@@ -249,7 +249,7 @@ Public Class DatabaseSearchController
         ' External hits are added at once on the UI thread, while the internal search runs in the
         ' background.
         If ExternalQuery IsNot Nothing Then
-            Dim externalTh As ObservableCollection(Of TreeItemWrapper) = ExternalQuery()
+            Dim externalTh As ObservableCollection(Of TreeItemWrapper) = ExternalQuery.Invoke()
 
             If externalTh IsNot Nothing Then
                 For Each itm In externalTh
@@ -291,7 +291,7 @@ Public Class DatabaseSearchController
                 If isNumeric(searchQuery.Replace(" ", "")) Then
                     Dim foundAdress = EntitySelection(Of Adressen).GetSingleEntity(Convert.ToInt64(searchQuery))
                     If foundAdress IsNot Nothing Then
-                        coll.Add(New TreeItemWrapper(foundAdress))
+                        coll.Add(New TreeItemWrapper(foundAdress, Nothing))
                     End If
                 Else
 
@@ -302,7 +302,7 @@ Public Class DatabaseSearchController
 
                         Dim _adressen = adrFilter.Result.ToList.AsParallel
                         _adressen.ForAll(Sub(itm As Adressen)
-                                             coll.Add(New TreeItemWrapper(itm))
+                                             coll.Add(New TreeItemWrapper(itm, Nothing))
                                          End Sub)
                     End If
 
@@ -313,7 +313,7 @@ Public Class DatabaseSearchController
 
                         Dim _ordner = ordFilter.Result.ToList.AsParallel
                         _ordner.ForAll(Sub(itm As Ordner)
-                                           coll.Add(New TreeItemWrapper(itm))
+                                           coll.Add(New TreeItemWrapper(itm, Nothing))
                                        End Sub)
                     End If
                 End If
@@ -325,7 +325,7 @@ Public Class DatabaseSearchController
 
                     Dim _fernwartung = fwFilter.Result.ToList.AsParallel
                     _fernwartung.ForAll(Sub(itm As Fernwartung)
-                                            coll.Add(New TreeItemWrapper(itm))
+                                            coll.Add(New TreeItemWrapper(itm, Nothing))
                                         End Sub)
                 End If
 
@@ -336,7 +336,7 @@ Public Class DatabaseSearchController
 
                     Dim _infoDbs = infoFilter.Result.ToList.AsParallel
                     _infoDbs.ForAll(Sub(itm As Infodb)
-                                        coll.Add(New TreeItemWrapper(itm))
+                                        coll.Add(New TreeItemWrapper(itm, Nothing))
                                     End Sub)
                 End If
             End Sub)
@@ -407,14 +407,14 @@ Public Class DatabaseSearchController
                 ' Links every remote-maintenance record of this address to the new folder.
                 SQLExecute("UPDATE fernwartung SET OrdnerID = " & Ordner1.ID & " WHERE ALTATECNummer=" & adr.ALTATECNummer, "")
 
-                selected = New TreeItemWrapper(Ordner1)
+                selected = New TreeItemWrapper(Ordner1, Nothing)
 
             Else
                 ' An existing folder is renamed to the address's current text, so it follows
                 ' changes to the address.
                 existOrdner.Item(0).Name = adr.ToString
                 existOrdner.Item(0).Update()
-                selected = New TreeItemWrapper(existOrdner.Item(0))
+                selected = New TreeItemWrapper(existOrdner.Item(0), Nothing)
             End If
 
             TreeItemWrapperHistory.Instance.CurrentLastAddresses.Add(adr)

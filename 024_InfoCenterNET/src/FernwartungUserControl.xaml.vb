@@ -125,7 +125,7 @@ Public Class FernwartungUserControl
                 Dim IPValidationRule As New IPAdresseValidationRule()
                 IPValidationRule.FEWAArt = DirectCast(Me.DataContext, Fernwartung).FEWAArt
                 Dim IPResult As ValidationResult = IPValidationRule.Validate(CType(Me.DataContext, Fernwartung).IPAdresse, Nothing)
-                Dim BezeichnungResult As ValidationResult = New NewItemValidationRule().Validate(CType(Me.DataContext, Fernwartung).Bezeichnung, Nothing)
+                Dim BezeichnungResult As ValidationResult = New NewItemValidationRule().Validate(CType(Me.DataContext, Fernwartung).Name, Nothing)
 
                 ' Plain And evaluates both results, so when both fail both messages are shown in
                 ' turn.
@@ -144,7 +144,7 @@ Public Class FernwartungUserControl
                     ' folder, on another entry number. For example " Server A " and "server a"
                     ' collide. Single quotes are doubled because the name is placed inside a
                     ' quoted literal.
-                    Dim AnzahlEintraege As Integer = EntitySelection(Of Fernwartung).CountEntities("WHERE TRIM(LOWER(Bezeichnung)) = '" & DirectCast(Me.DataContext, Fernwartung).Bezeichnung.ToLower.Trim.Replace("'", "''") & "' AND OrdnerID = " & AktOrdner.ID & " AND Nummer <> " & DirectCast(Me.DataContext, Fernwartung).Nummer, "")
+                    Dim AnzahlEintraege As Integer = EntitySelection(Of Fernwartung).CountEntities("WHERE TRIM(LOWER(Bezeichnung)) = '" & DirectCast(Me.DataContext, Fernwartung).Name.ToLower.Trim.Replace("'", "''") & "' AND OrdnerID = " & AktOrdner.ID & " AND Nummer <> " & DirectCast(Me.DataContext, Fernwartung).ID, "")
 
                     If AnzahlEintraege = 0 Then
 
@@ -152,7 +152,7 @@ Public Class FernwartungUserControl
 
                             ' The offer to rebuild the RDP file comes only for a changed Remote
                             ' Desktop entry with a number above -1 that already has a file.
-                            If DirectCast(Me.DataContext, Fernwartung).FEWAArt = "Remote Desktop" And CType(Me.DataContext, Fernwartung).Changed And DirectCast(Me.DataContext, Fernwartung).Nummer > -1 Then
+                            If DirectCast(Me.DataContext, Fernwartung).FEWAArt = "Remote Desktop" And CType(Me.DataContext, Fernwartung).Changed And DirectCast(Me.DataContext, Fernwartung).ID > -1 Then
 
                                 If Not CType(Me.DataContext, Fernwartung).RemoteDesktopFile.IsEmpty Then
 

@@ -101,7 +101,7 @@ Public NotInheritable Class FernwartungImport
 
         Else
             'update ordner id
-            Items = New EntitySelection(Of Fernwartung)(sqlF + " WHERE fernwartung.Nummer IN (" + String.Join(",", Items.Select(Function(fedi) fedi.Nummer)) + ")")
+            Items = New EntitySelection(Of Fernwartung)(sqlF + " WHERE fernwartung.Nummer IN (" + String.Join(",", Items.Select(Function(fedi) fedi.ID)) + ")")
 
             ' The re-query drops any requested Nummer that has no matching root folder.
             If Items.Count > 0 Then
@@ -266,7 +266,7 @@ Public NotInheritable Class InfoDbImport
                                              ' The link is rewritten for every segment, so the
                                              ' entry ends up in the deepest folder resolved.
                                              If ord IsNot Nothing Then
-                                                 SQLExecute("UPDATE infodb SET OrdnerID = " & ord.ID & " WHERE Nummer = " & info.Nummer)
+                                                 SQLExecute("UPDATE infodb SET OrdnerID = " & ord.ID & " WHERE Nummer = " & info.ID)
                                              End If
 
                                          Next

@@ -91,7 +91,7 @@ Public Class InfodbUserControl
                     ' matches. The entry's own Nummer is excluded, so re-saving it is not a
                     ' duplicate. Quotes are doubled for the SQL literal, e.g. " Don't " becomes
                     ' 'don''t'.
-                    Dim cnt As Integer = brinoFen.Database.EntitySelection(Of Infodb).CountEntities("WHERE TRIM(LOWER(Kurzbeschreibung)) = '" & DirectCast(Me.DataContext, Infodb).Kurzbeschreibung.ToLower.Trim.Replace("'", "''") & "' AND OrdnerID = " & parent.ID & " AND Nummer <> " & DirectCast(Me.DataContext, Infodb).Nummer, "")
+                    Dim cnt As Integer = brinoFen.Database.EntitySelection(Of Infodb).CountEntities("WHERE TRIM(LOWER(Kurzbeschreibung)) = '" & DirectCast(Me.DataContext, Infodb).Kurzbeschreibung.ToLower.Trim.Replace("'", "''") & "' AND OrdnerID = " & parent.ID & " AND Nummer <> " & DirectCast(Me.DataContext, Infodb).ID, "")
                     If cnt = 0 Then
 
                         Try

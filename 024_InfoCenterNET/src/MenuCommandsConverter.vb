@@ -18,13 +18,13 @@ Public Class MenuCommandsConverter
                 If currentItem.Item.GetType() = GetType(brinoFen.Entities.Ordner) Then
                     ' An OrdnerType not listed here falls through to the empty DataTemplate below.
                     Select Case CType(currentItem.Item, brinoFen.Entities.Ordner).GetOrdnerType
-                        Case OrdnerType.Kunden, OrdnerType.Kundengruppe
+                        Case OrdnerType.Hauptordner, OrdnerType.AllgemeineInformationen
                             Return My.Resources.Resources.ResourceManager.GetObject("KundenordnerMenuCommand")
-                        Case OrdnerType.DocOrdner
+                        Case OrdnerType.Dokumente
                             Return My.Resources.Resources.ResourceManager.GetObject("DocOrdnerMenuCommand")
                         Case OrdnerType.Root
                             Return My.Resources.Resources.ResourceManager.GetObject("RootOrdnerMenuCommand")
-                        Case OrdnerType.Orga
+                        Case OrdnerType.Normal
                             Return My.Resources.Resources.ResourceManager.GetObject("OrdnerMenuCommand")
                     End Select
                 ElseIf currentItem.Item.GetType() = GetType(brinoFen.Entities.Dateianhang) Then

@@ -136,7 +136,7 @@ Public Class SettingsController
 
             brinoFen.altatecClass.BilderLaden(_box = MsgBoxResult.Yes, _
                 Sub(e)
-                    If (e.Status = GrafikenDownloaderStatus.Completed) Then
+                    If (e.Status = GrafikenDownloaderStatus.ExceptionOcurred) Then
                         MessageBox.Show("Ein Fehler ist beim Runterladen der Bilder aufgetreten" & vbCrLf & vbCrLf & altatecClass.getErr(e.Ex), "Achtung", MessageBoxButton.OK)
                     Else
                         MessageBox.Show("Bilder wurden geladen", "Information")

@@ -16,6 +16,7 @@ Public Enum DialogType
     Warning
     Query
     [Error]
+    Information
 End Enum
 
 #End Region

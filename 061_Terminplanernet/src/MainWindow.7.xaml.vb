@@ -186,6 +186,39 @@ Partial Public Class MainWindow
         ServiceoeffnenMenu_Click()
     End Sub
 
+    ' The ribbon's view buttons, refresh and the shortcuts to the settings (MainWindow.2.xaml).
+    Private Sub TagButtonClick(sender As Object, e As RoutedEventArgs)
+        scheduleView.ActiveViewDefinitionIndex = 0
+    End Sub
+
+    Private Sub WocheButtonClick(sender As Object, e As RoutedEventArgs)
+        scheduleView.ActiveViewDefinitionIndex = 1
+    End Sub
+
+    Private Sub MonatButtonClick(sender As Object, e As RoutedEventArgs)
+        scheduleView.ActiveViewDefinitionIndex = 2
+    End Sub
+
+    Private Sub btnTermineRefresh_Click(sender As Object, e As RoutedEventArgs)
+        update(True)
+    End Sub
+
+    Private Sub btnFeierteage_Click(sender As Object, e As RoutedEventArgs)
+        TermineModel.SpeichereFeiertage()
+        update(True)
+    End Sub
+
+    Private Sub btnFerienEinstellungen_Click(sender As Object, e As RoutedEventArgs)
+        ' Bundesland and school holidays are set in the backstage's calendar settings.
+        RibbonBackstage.SelectedItem = BackstageKalendereinstellungen
+        TelerikMenu.IsBackstageOpen = True
+    End Sub
+
+    Private Sub btnEinstellungen_Click(sender As Object, e As RoutedEventArgs)
+        RibbonBackstage.SelectedItem = BackstageEinstellungen
+        TelerikMenu.IsBackstageOpen = True
+    End Sub
+
     Private Sub TicketnummerOeffnenContextMenu_Click(sender As Object, e As System.Windows.RoutedEventArgs)
         Try
             ' Opens the ticket in the WordModul, as the appointment window's ticket button does.

@@ -90,6 +90,43 @@ Public Class BIManagerTests
     End Sub
 
     <Fact>
+    Public Sub PdfExport_WritesNumberedFilesIntoTheUserHome()
+        altatecClass.SQLExecute("INSERT INTO gruppen (Gruppe, Name1, Gruppenname) VALUES ('T022', '" & Benutzer & "', '" & Benutzer & "Pdf')", "")
+        Try
+            Dim a = Anlegen("Pdf", "SELECT Gruppenname FROM gruppen WHERE Gruppe = 'T022' AND Name1 = '" & Benutzer & "'")
+            Dim home = altatecClass.getUserHome(Benutzer)
+            Dim wtr As New WhereTag_Result With {.SQL = a.SQL}
+            New ExcelFunktionen().exportAsPDF(a, wtr)
+            New ExcelFunktionen().exportAsPDF(a, wtr)
+
+            ' The first free name wins: a second export does not overwrite the first.
+            Assert.Contains(Benutzer & "Pdf", File.ReadAllText(Path.Combine(home, "altatec.bi_0.pdf")))
+            Assert.True(File.Exists(Path.Combine(home, "altatec.bi_1.pdf")))
+        Finally
+            Aufraeumen()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FilterTags_NewTagTakesTheFirstFreeNumber_AndAnEmptyFilterKeepsEveryRow()
+        ' The admin's SQL editor (SQLTextboxBehavior) inserts the next free tag number.
+        Assert.Equal("#|#2|Ort#\#", TagHelper.FindNextTag("SELECT * FROM t WHERE a = '#|#1|A#\#' AND b = '#|#3#\#'", "Ort"))
+        Assert.Equal("#|#1#\#", TagHelper.FindNextTag("SELECT 1"))
+
+        For Each z In {"Nord", "Sued"}
+            altatecClass.SQLExecute("INSERT INTO gruppen (Gruppe, Name1, Gruppenname) VALUES ('T022', '" & Benutzer & "', '" & Benutzer & z & "')", "")
+        Next
+        Try
+            ' A tag left empty in the filter dialog becomes "true": no restriction.
+            Dim sql = TagHelper.IgnoreTags("SELECT Gruppenname FROM gruppen WHERE Gruppe = 'T022' AND Name1 = '" & Benutzer & "' AND Gruppenname LIKE '%#|#1|Name#\#%'")
+            Assert.DoesNotContain("#", sql)
+            Assert.Equal(2, Tabelle(sql).Rows.Count)
+        Finally
+            Aufraeumen()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Whitelist_ShowsTheUserHisReportsAndTheUnrestrictedOnes_NotOthersOrInactive()
         Try
             Dim eigene = Anlegen("Eigene", "SELECT 1")

@@ -68,6 +68,26 @@ Public Class SitzungsLogTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Kundendaten_eines_Computers_fuer_die_Liste()
+        Dim tvID As String = New Random().Next(500000000, 900000000).ToString()
+        Try
+            Sql("INSERT INTO teamviewer (tv_id, emisnummer, aspnummer, passwort, Firma, Ansprechpartner) VALUES (@p0, 4711, 12, @p1, 'Musterbau GmbH', 'Erika Muster')",
+                tvID, altatecClass.Verschlüsseln("geheim", 1))
+            Dim w = CType(FormatterServices.GetUninitializedObject(GetType(cytevia.Window1)), cytevia.Window1)
+            Dim nr As String = "", asp As String = "", pw As String = "", firma As String = "", name As String = ""
+
+            w.GetAdrInfos(tvID, nr, asp, pw, firma, name)
+            Assert.Equal({"4711", "12", "Musterbau GmbH", "Erika Muster"}, {nr, asp, firma, name})
+            Assert.Equal("geheim", altatecClass.Entschlüsseln(pw, 1))
+
+            w.GetAdrInfos("1" & tvID, nr, asp, pw, firma, name)
+            Assert.Equal({"", "", "", "", ""}, {nr, asp, pw, firma, name})
+        Finally
+            Sql("DELETE FROM teamviewer WHERE tv_id = @p0", tvID)
+        End Try
+    End Sub
+
     Private Shared Function Befehl(ByVal con As MySqlConnection, ByVal text As String, ByVal werte() As Object) As MySqlCommand
         Dim cmd As New MySqlCommand(text, con)
         For i As Integer = 0 To werte.Length - 1

@@ -17,6 +17,7 @@ Public Class SerienUndFerienTests
         Try
             ' As the series wizard saves a weekly series: the series number is the next counter value, and
             ' every date of the series goes through altatecSET_TP with that number.
+            ZaehlerNachziehen()
             Dim serie As Long = CLng(Tabelle("SELECT terminplaner FROM zaehlerid WHERE Nummer = 1").Rows(0)(0)) + 1
             For woche As Integer = 0 To 2
                 Dim tag = ersterMontag.AddDays(7 * woche)

@@ -59,6 +59,7 @@ Public Class TermineModelTests
             ' Saved as the appointment window does for a new appointment.
             Dim neu As New Termin With {.Start = Montag.AddHours(8), .End = Montag.AddHours(9), .Subject = "Wartung", .User = a,
                                         .Ort = "Werk 2", .Bemerkung = "Filter tauschen", .Category = MainWindow.KategorieSammlung(0)}
+            ZaehlerNachziehen()
             Dim nummer As Long = CLng(TermineModel.erstelleTermin(neu, True))
             Assert.True(nummer > 0)
             Dim gelesen = Lesen(a, New List(Of String) From {a}).Single()
@@ -79,6 +80,7 @@ Public Class TermineModelTests
             Dim verschoben = Lesen(a, New List(Of String) From {a}).Single()
             Dim kopie = Termin.copyAppointment(verschoben)
             kopie.FromServer = False
+            ZaehlerNachziehen()
             Dim kopieNummer As Long = CLng(TermineModel.erstelleTermin(kopie, True))
             Assert.NotEqual(nummer, kopieNummer)
             Dim beide = Lesen(a, New List(Of String) From {a})

@@ -21,9 +21,15 @@ Public Module TestDatenbank
         altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), "t061-" & Process.GetCurrentProcess().Id) & "/"
         IO.Directory.CreateDirectory(altatecClass.gWAVPfad)
         Assert.True(altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
-        ' New appointment numbers come from zaehlerid: start them above the rows other tests inserted.
-        Sql("UPDATE zaehlerid SET terminplaner = GREATEST(terminplaner, (SELECT COALESCE(MAX(Nummer), 0) FROM terminplaner)) WHERE Nummer = 1")
         _geladen = True
+    End Sub
+
+    ''' <summary>
+    ''' New appointment numbers come from zaehlerid; other tests add rows to terminplaner by AUTO_INCREMENT,
+    ''' so the counter is brought above them right before a save.
+    ''' </summary>
+    Public Sub ZaehlerNachziehen()
+        Sql("UPDATE zaehlerid SET terminplaner = GREATEST(terminplaner, (SELECT COALESCE(MAX(Nummer), 0) FROM terminplaner)) WHERE Nummer = 1")
     End Sub
 
     Public Function Sql(ByVal text As String, ParamArray werte() As Object) As Integer

@@ -133,7 +133,7 @@ Public NotInheritable Class TreeItemWrapper
             Case GetType(Adressen)
                 Try
                     Return "ALTATECNummer:" & DirectCast(Me.Item, Adressen).ALTATECNummer & vbNewLine &
-                           "Adresse: " & DirectCast(Me.Item, Adressen).Land & " " & DirectCast(Me.Item, Adressen).PLZ & " " & DirectCast(Me.Item, Adressen).Ort & vbNewLine &
+                           "Adresse: " & DirectCast(Me.Item, Adressen).Country & " " & DirectCast(Me.Item, Adressen).PostalCode & " " & DirectCast(Me.Item, Adressen).Location & vbNewLine &
                            DirectCast(Me.Item, Adressen).Kundenstatus
                 Catch : End Try
 
@@ -152,7 +152,7 @@ Public NotInheritable Class TreeItemWrapper
 
             Case GetType(Infodb)
                 Try
-                    Return DirectCast(Me.Item, Infodb).Beschreibung
+                    Return DirectCast(Me.Item, Infodb).Content
                 Catch ex As Exception
                 End Try
 
@@ -170,7 +170,7 @@ Public NotInheritable Class TreeItemWrapper
             Case GetType(Adressen)
                 Try
                     Return "Adresse:" & DirectCast(Me.Item, Adressen).ALTATECNummer & vbNewLine &
-                    DirectCast(Me.Item, Adressen).Land & " " & DirectCast(Me.Item, Adressen).PLZ & " " & DirectCast(Me.Item, Adressen).Ort & vbNewLine &
+                    DirectCast(Me.Item, Adressen).Country & " " & DirectCast(Me.Item, Adressen).PostalCode & " " & DirectCast(Me.Item, Adressen).Location & vbNewLine &
                     DirectCast(Me.Item, Adressen).Kundenstatus
                 Catch : End Try
 
@@ -196,7 +196,7 @@ Public NotInheritable Class TreeItemWrapper
             Case GetType(Infodb)
                 Try
                     Return ret & EntitySelection(Of Ordner).GetSingleEntity(DirectCast(Me.Item, Infodb).OrdnerID).Path & vbNewLine &
-                           DirectCast(Me.Item, Infodb).Beschreibung
+                           DirectCast(Me.Item, Infodb).Content
                 Catch ex As Exception
                 End Try
 
@@ -351,10 +351,10 @@ Public NotInheritable Class TreeItemWrapper
                 Dim ret As New ObservableCollection(Of ContextAction)
                 If Me.Item.GetType = GetType(Ordner) Then
                     Select Case DirectCast(Me.Item, Ordner).GetOrdnerType
-                        Case OrdnerType.KUNDENORDNER, OrdnerType.PROJEKTORDNER
+                        Case OrdnerType.Hauptordner, OrdnerType.AllgemeineInformationen
                             ret.Add(New ContextAction("hinzufügen.ico") With {.Name = "Ordner anlegen",
                                                                           .Action = Me.ShowAddOrdnerDialogCommand})
-                        Case OrdnerType.DATEIORDNER
+                        Case OrdnerType.Dokumente
                             ret.Add(New ContextAction("document.png") With {.Name = "Dokument hinzufügen",
                                                                           .Action = Me.ShowAddDateianhangCommand})
                             Return ret
@@ -362,7 +362,7 @@ Public NotInheritable Class TreeItemWrapper
                             ret.Add(New ContextAction("aktualisieren.ico") With {.Name = "Aktualisieren",
                                                                          .Action = Me.RefreshCommand})
                             Return ret
-                        Case OrdnerType.CUSTOM_ROOT
+                        Case OrdnerType.Normal
                             ret.Add(New ContextAction("hinzufügen.ico") With {.Name = "Ordner anlegen",
                                                                          .Action = Me.ShowAddOrdnerDialogCommand})
                             ret.Add(New ContextAction("abort22.ico") With {.Name = "Ordner löschen",
@@ -435,9 +435,9 @@ Public NotInheritable Class TreeItemWrapper
         If Me.Navigator.SelectedItem.Item.GetType IsNot GetType(Ordner) Then Exit Sub
 
         Select Case DirectCast(selectedOrdner.Item, Ordner).GetOrdnerType
-            Case OrdnerType.KUNDENORDNER, OrdnerType.PROJEKTORDNER
+            Case OrdnerType.Hauptordner, OrdnerType.AllgemeineInformationen
 
-            Case OrdnerType.DATEIORDNER
+            Case OrdnerType.Dokumente
 
             Case OrdnerType.ROOT
                 Exit Sub
@@ -446,7 +446,7 @@ Public NotInheritable Class TreeItemWrapper
 
         Dim nItem As New Fernwartung With {.FEWAArt = fewaArt,
                                            .ALTATECNummer = DirectCast(Me.Navigator.SelectedItem.Item, Ordner).ALTATECNummer,
-                                           .Bezeichnung = description,
+                                           .Name = description,
                                            .OrdnerID = DirectCast(Me.Navigator.SelectedItem.Item, Ordner).ID,
                                            .Sicherheitsstufe = DirectCast(Me.Navigator.SelectedItem.Item, Ordner).SicherheitsStufe,
                                            .Username = altatecClass.Username}
@@ -470,9 +470,9 @@ Public NotInheritable Class TreeItemWrapper
         If selectedOrdner.Item.GetType IsNot GetType(Ordner) Then Exit Sub
 
         Select Case DirectCast(selectedOrdner.Item, Ordner).GetOrdnerType
-            Case OrdnerType.KUNDENORDNER, OrdnerType.PROJEKTORDNER
+            Case OrdnerType.Hauptordner, OrdnerType.AllgemeineInformationen
 
-            Case OrdnerType.DATEIORDNER
+            Case OrdnerType.Dokumente
 
             Case OrdnerType.ROOT
                 Exit Sub
@@ -643,7 +643,7 @@ Public NotInheritable Class TreeItemWrapper
         Get
             If Me.Item Is Nothing Then Return False
             If Me.Item.GetType Is GetType(Ordner) Then
-                If DirectCast(Me.Item, Ordner).GetOrdnerType <> OrdnerType.CUSTOM_ROOT Then Return False
+                If DirectCast(Me.Item, Ordner).GetOrdnerType <> OrdnerType.Normal Then Return False
             End If
             Return True
         End Get
@@ -658,7 +658,7 @@ Public NotInheritable Class TreeItemWrapper
         If dropInfo.Data IsNot Nothing Then
             If dropInfo.Data.GetType Is GetType(TreeItemWrapper) AndAlso DirectCast(dropInfo.Data, TreeItemWrapper).Item IsNot Nothing Then
                 If DirectCast(dropInfo.Data, TreeItemWrapper).Item.GetType Is GetType(Ordner) AndAlso
-                    DirectCast(DirectCast(dropInfo.Data, TreeItemWrapper).Item, Ordner).GetOrdnerType <> OrdnerType.CUSTOM_ROOT Then
+                    DirectCast(DirectCast(dropInfo.Data, TreeItemWrapper).Item, Ordner).GetOrdnerType <> OrdnerType.Normal Then
 
                     Return
 
@@ -921,7 +921,7 @@ Public NotInheritable Class TreeItemWrapper
              Sub(target As TreeItemWrapper)
                  If Me.Item Is Nothing Then Exit Sub
                  If Me.Item.GetType IsNot GetType(Ordner) Then Exit Sub
-                 If DirectCast(Me.Item, Ordner).GetOrdnerType <> OrdnerType.DATEIORDNER Then Exit Sub
+                 If DirectCast(Me.Item, Ordner).GetOrdnerType <> OrdnerType.Dokumente Then Exit Sub
 
                  Dim adresse As Adressen = EntitySelection(Of Adressen).GetSingleEntity(DirectCast(Me.Item, Ordner).ALTATECNummer)
                  If adresse Is Nothing Then

@@ -78,7 +78,7 @@ Namespace Entities
         End Property
 
         <Column("Betreff")>
-        Public Property Name() As String
+        Public Property Name() As String Implements IOrdnerReferenceable.Name
             Get
                 Return GetValue(Of String)("Betreff")
             End Get

@@ -132,7 +132,7 @@ Namespace Entities
         End Property
 
         <Column("Bezeichnung", False)>
-        Public Property Name As String
+        Public Property Name As String Implements IOrdnerReferenceable.Name
             Get
                 Return GetValue(Of String)("Bezeichnung")
             End Get

@@ -119,7 +119,7 @@ Public Class Infodb
     ''' ToString and Path are built from this value, so ObjectChanged is raised here to let folder
     ''' views redraw the entry.
     ''' </summary>
-    Public Shadows Property Kurzbeschreibung As String
+    Public Shadows Property Kurzbeschreibung As String Implements IOrdnerReferenceable.Name
         Get
             Return GetValue(Of String)("Kurzbeschreibung")
         End Get

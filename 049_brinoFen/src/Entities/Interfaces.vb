@@ -13,6 +13,8 @@ End Interface
 Public Interface IOrdnerReferenceable
     ReadOnly Property Path As String
 
+    Property Name As String
+
     Sub ChangeParent(ordnerObj As Ordner)
 
     Function Parent() As Ordner

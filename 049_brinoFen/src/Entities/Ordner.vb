@@ -37,7 +37,7 @@ Namespace Entities
             End Set
         End Property
 
-        Public Property Name As String
+        Public Property Name As String Implements IOrdnerReferenceable.Name
             Get
                 Return GetValue(Of String)("Name")
             End Get

@@ -363,6 +363,14 @@ namespace Telerik.Windows.Controls
 
     public class RadRibbonApplicationMenuSeparator : Separator { }
 
+    /// <summary>The application menu's panel (set as RadRibbonView.ApplicationMenu): shows its content, e.g. a backstage.</summary>
+    public class ApplicationMenu : ContentControl
+    {
+        public static readonly DependencyProperty ShowFooterProperty = DependencyProperty.Register(
+            "ShowFooter", typeof(bool), typeof(ApplicationMenu), new PropertyMetadata(false));
+        public bool ShowFooter { get => (bool)GetValue(ShowFooterProperty); set => SetValue(ShowFooterProperty, value); }
+    }
+
     /// <summary>Attached: the style of the screen tips (tooltips) of an element.</summary>
     public static class ScreenTip
     {

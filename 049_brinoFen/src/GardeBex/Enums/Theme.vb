@@ -24,5 +24,9 @@ Namespace GardeBex.Enums
         ALTATECBlue
         ALTATECThemeGreen
         ALTATECThemeRed
+        ' Named by EmailSenden.NET (069); 016 leaves notSet out of its theme list.
+        Red
+        White
+        notSet
     End Enum
 End Namespace
