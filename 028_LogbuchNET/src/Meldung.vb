@@ -2,7 +2,7 @@ Imports brinoFen
 Imports System.ComponentModel
 Imports System.Text.RegularExpressions
 
-Public Class Meldung
+Partial Public Class Meldung
     Implements System.ComponentModel.INotifyPropertyChanged
 
     ''' <summary>

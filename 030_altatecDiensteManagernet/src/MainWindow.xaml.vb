@@ -1006,7 +1006,7 @@ Partial Public Class MainWindow
                 ' Every selected message is deleted first, and the list is reloaded once
                 ' afterwards.
                 For Each eintrag As Meldung In Me.gridviewMeldungen.SelectedItems
-                    eintrag.Delete()
+                    eintrag.DeleteLog()
                 Next
 
                 Dim s As Service = Me.listServices.SelectedItem

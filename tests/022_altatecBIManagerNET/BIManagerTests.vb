@@ -96,8 +96,8 @@ Public Class BIManagerTests
             Dim a = Anlegen("Pdf", "SELECT Gruppenname FROM gruppen WHERE Gruppe = 'T022' AND Name1 = '" & Benutzer & "'")
             Dim home = altatecClass.getUserHome(Benutzer)
             Dim wtr As New WhereTag_Result With {.SQL = a.SQL}
-            New ExcelFunktionen().exportAsPDF(a, wtr)
-            New ExcelFunktionen().exportAsPDF(a, wtr)
+            Call New ExcelFunktionen().exportAsPDF(a, wtr)
+            Call New ExcelFunktionen().exportAsPDF(a, wtr)
 
             ' The first free name wins: a second export does not overwrite the first.
             Assert.Contains(Benutzer & "Pdf", File.ReadAllText(Path.Combine(home, "altatec.bi_0.pdf")))
