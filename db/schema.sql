@@ -16,7 +16,9 @@ CREATE TABLE IF NOT EXISTS zaehlerid (
   -- 049 POP3ReaderClass (service 065): the import log of fetched mails
   import BIGINT NOT NULL DEFAULT 0,
   -- 061_Terminplanernet: appointments (049 altatecSET_TP), series numbers and the users' selections
-  terminplaner BIGINT NOT NULL DEFAULT 0, s_usergruppen BIGINT NOT NULL DEFAULT 0
+  terminplaner BIGINT NOT NULL DEFAULT 0, s_usergruppen BIGINT NOT NULL DEFAULT 0,
+  -- 024_InfoCenterNET: the folders of the info centre (049 Ordner)
+  ordner BIGINT NOT NULL DEFAULT 0
 );
 INSERT IGNORE INTO zaehlerid (Nummer) VALUES (1);
 CREATE TABLE IF NOT EXISTS gruppen (
@@ -182,6 +184,27 @@ CREATE TABLE IF NOT EXISTS emisloginstatistikfirmen (
 );
 -- 049_brinoFen: Exchange mailboxes to synchronise (altatecSET_ExchangeSync writes, altatecExchangeSyncStart reads;
 -- a row runs only when FSchluessel decodes to its address)
+-- 030 Dienstemanager / 049 altatecSET_DB_DruckSheduler, ServerClass: timed report jobs
+CREATE TABLE IF NOT EXISTS s_drucksheduler (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Bezeichnung VARCHAR(50), RPTDatei VARCHAR(255), PDFPfad VARCHAR(255),
+  PDFDatei VARCHAR(255), SelectionFormula VARCHAR(255), ReportFormula VARCHAR(255), SortField VARCHAR(255),
+  SubRepAllSelectionFormula VARCHAR(255), SubRep1Name VARCHAR(50), SubRep2Name VARCHAR(50), SubRep3Name VARCHAR(50),
+  SubRep4Name VARCHAR(50), SubRep5Name VARCHAR(50), SubRep1SelectionFormula VARCHAR(255), SubRep2SelectionFormula VARCHAR(255),
+  SubRep3SelectionFormula VARCHAR(255), SubRep4SelectionFormula VARCHAR(255), SubRep5SelectionFormula VARCHAR(255),
+  OhneDB INT NOT NULL DEFAULT 0, QuerFormat INT NOT NULL DEFAULT 0, Montag INT NOT NULL DEFAULT 0, Dienstag INT NOT NULL DEFAULT 0,
+  Mittwoch INT NOT NULL DEFAULT 0, Donnerstag INT NOT NULL DEFAULT 0, Freitag INT NOT NULL DEFAULT 0, Samstag INT NOT NULL DEFAULT 0,
+  Sonntag INT NOT NULL DEFAULT 0, Uhrzeit TIME, EmailAdresse VARCHAR(255), EmailBetreff VARCHAR(255),
+  EmailALTATECNummer VARCHAR(255), EmailBody VARCHAR(255)
+);
+-- 030 Dienstemanager / 049 altatecSET_DB_SicherungsSpooler, mySQL_Backup_Restore: database backup jobs
+CREATE TABLE IF NOT EXISTS s_db_sicherung_spooler (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Bezeichnung VARCHAR(50), DB_Name VARCHAR(50), DB_Server VARCHAR(50), DB_Port INT,
+  DB_User VARCHAR(50), DB_PWD VARCHAR(255), Zieldatei VARCHAR(255), Email_fuer_Benachrichtigung VARCHAR(255),
+  Anwender_fuer_WVBenachrichtigung VARCHAR(50), Nur_Fehler_melden INT NOT NULL DEFAULT 0, Montag INT NOT NULL DEFAULT 0,
+  Dienstag INT NOT NULL DEFAULT 0, Mittwoch INT NOT NULL DEFAULT 0, Donnerstag INT NOT NULL DEFAULT 0, Freitag INT NOT NULL DEFAULT 0,
+  Samstag INT NOT NULL DEFAULT 0, Sonntag INT NOT NULL DEFAULT 0, Uhrzeit TIME, Inaktiv INT NOT NULL DEFAULT 0,
+  Computer VARCHAR(50), Email_fuer_Benachrichtigung_cc VARCHAR(255)
+);
 CREATE TABLE IF NOT EXISTS s_exchange_sync (
   Nummer INT AUTO_INCREMENT PRIMARY KEY, Anwender VARCHAR(50), Emailadresse VARCHAR(255), PWD VARCHAR(50), Domain VARCHAR(50),
   URL VARCHAR(255), Trace INT NOT NULL DEFAULT 0, DefaultCredentials INT NOT NULL DEFAULT 0, Termine INT NOT NULL DEFAULT 0,
@@ -216,7 +239,7 @@ CREATE TABLE IF NOT EXISTS korrespondenz (
   -- 069 EmailSenden.NET (EvmeLio.SendMail/SendICSMail, MakeBackup; internal remark)
   SMTP_EMAIL VARCHAR(255), SMTP_EMAILANTWORT VARCHAR(255), eReplyTo VARCHAR(255), Cc VARCHAR(255), DATUM_Fertig DATETIME,
   DruckArt VARCHAR(10), Projektnummer VARCHAR(50), Anwender_Telefon VARCHAR(100), Anwender_Telefax VARCHAR(100),
-  InterneBemerkungen TEXT,
+  InterneBemerkungen TEXT, eDate DATETIME,
   -- 049 POP3ReaderClass.EmailInKorrSpeichern (service 065): a fetched mail
   Ue50 TINYINT NOT NULL DEFAULT 0, MSGID VARCHAR(255), UnGelesenJN TINYINT NOT NULL DEFAULT 0,
   GeantwortetJN TINYINT NOT NULL DEFAULT 0, WeitergeleitetJN TINYINT NOT NULL DEFAULT 0, attachmentjn TINYINT NOT NULL DEFAULT 0,
@@ -393,7 +416,9 @@ CREATE TABLE IF NOT EXISTS bestell (Nummer INT PRIMARY KEY, Lieferant VARCHAR(25
 -- 049 altatecClass.SaveDokumentInInfoDB (013_dms, 055_ScannerScanner): an entry of the information database and its files
 CREATE TABLE IF NOT EXISTS infodb (
   Nummer BIGINT PRIMARY KEY, Quelle VARCHAR(255), Kurzbeschreibung VARCHAR(255), Beschreibung TEXT, Datum DATETIME,
-  Kategorie VARCHAR(255), Username VARCHAR(50), Computername VARCHAR(255), TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP
+  Kategorie VARCHAR(255), Username VARCHAR(50), Computername VARCHAR(255), TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP,
+  -- 024_InfoCenterNET: the folder of the entry
+  OrdnerID BIGINT NOT NULL DEFAULT 0, Sicherheitsstufe INT NOT NULL DEFAULT 0
 );
 CREATE TABLE IF NOT EXISTS infodbdatei (
   Nummer BIGINT PRIMARY KEY, InfoDBNummer BIGINT, Datei VARCHAR(500), IstImWAVVerzeichnis INT, IstImSCANNVerzeichnis INT,
@@ -408,7 +433,17 @@ CREATE TABLE IF NOT EXISTS teamviewer_log (
   Anwender VARCHAR(50), TeamViewerID VARCHAR(20), Ticketnummer VARCHAR(20), ALTATECNummer BIGINT, ASPNummer BIGINT,
   Firma VARCHAR(255), Ansprechpartner VARCHAR(255), VideoPfad VARCHAR(500), Bemerkung TEXT
 );
-CREATE TABLE IF NOT EXISTS fernwartung (Nummer INT AUTO_INCREMENT PRIMARY KEY, ALTATECNummer BIGINT, IPAdresse VARCHAR(100));
+CREATE TABLE IF NOT EXISTS fernwartung (Nummer INT AUTO_INCREMENT PRIMARY KEY, ALTATECNummer BIGINT, IPAdresse VARCHAR(100),
+  -- 024_InfoCenterNET: the remote-maintenance entries of the info centre (049 Fernwartung)
+  FEWAArt VARCHAR(50), Sort INT NOT NULL DEFAULT 0, TSTAMP TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP, Bemerkung TEXT,
+  Bezeichnung VARCHAR(255), Kennwort VARCHAR(255), Username VARCHAR(50), ConsoleJN INT NOT NULL DEFAULT 0, OrdnerID BIGINT NOT NULL DEFAULT 0,
+  Sicherheitsstufe INT NOT NULL DEFAULT 0);
+-- 024_InfoCenterNET: the folder tree of the info centre per customer (049 Ordner) and the pictures of its entries (049 Grafiken)
+CREATE TABLE IF NOT EXISTS ordner (
+  ID BIGINT PRIMARY KEY, Name VARCHAR(255), ParentID BIGINT NOT NULL DEFAULT 0, ALTATECNummer BIGINT NOT NULL DEFAULT 0,
+  GrafikenID BIGINT NOT NULL DEFAULT 0, SicherheitsStufe INT NOT NULL DEFAULT 0, KEY (ALTATECNummer), KEY (ParentID)
+);
+CREATE TABLE IF NOT EXISTS grafiken (ID BIGINT PRIMARY KEY, Modulnummer BIGINT, Modul VARCHAR(50), Datei VARCHAR(500));
 -- 025_midano / 049 altatecExchangeSyncStart: changes waiting for the Exchange sync
 CREATE TABLE IF NOT EXISTS s_exchange_sync_spooler (
   Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Modul VARCHAR(10), Aktion VARCHAR(10), Anwender VARCHAR(50), TerminID BIGINT, OutlookID VARCHAR(255)

@@ -38,7 +38,7 @@ Public Class MainWindow
 		Dim meldung2 As List(Of Meldung)
 		' Logs load on a background thread so the window stays responsive. The result is handed
 		' back through the Dispatcher because only the UI thread may set the grid's ItemsSource.
-		Dim load As New Threading.Thread(Sub()
+		Dim load As New Thread(Sub()
 											meldung2 = Me.Meldungen.LadeMeldungen(FehlerLadenJN)
 											Dispatcher.Invoke(Sub()
 																  ' Clearing ItemsSource first makes the grid drop its
@@ -66,16 +66,16 @@ Public Class MainWindow
 	''' Fills the Combobox with the available Themes.
 	''' </summary>
 	Private Sub fillThemes()
-		Dim themeTypes = [Enum].GetValues(GetType(GardeBex.Enums.Theme))
+		Dim themeTypes = [Enum].GetValues(GetType(brinoFen.GardeBex.Enums.Theme))
 
-		For Each ThemeType As GardeBex.Enums.Theme In themeTypes
+		For Each ThemeType As brinoFen.GardeBex.Enums.Theme In themeTypes
 			' The System theme is left out, so users can't pick it here.
-			If Not ThemeType = GardeBex.Enums.Theme.System Then
+			If Not ThemeType = brinoFen.GardeBex.Enums.Theme.System Then
 				cbxThemes.Items.Add(ThemeType)
 			End If
 		Next
 
-		cbxThemes.SelectedItem = GardeBex.LantelixThemeManager.Theme
+		cbxThemes.SelectedItem = brinoFen.GardeBex.LantelixThemeManager.Theme
 	End Sub
 
 	''' <summary>
@@ -99,8 +99,8 @@ Public Class MainWindow
 	''' </summary>
 	Dim userChangedTheme As Boolean = False
 	Private Sub cbxThemes_SelectionChanged(sender As Object, e As Windows.Controls.SelectionChangedEventArgs)
-		GardeBex.LantelixThemeManager.Theme = cbxThemes.SelectedItem
-		GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
+		brinoFen.GardeBex.LantelixThemeManager.Theme = cbxThemes.SelectedItem
+		brinoFen.GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
 		For Each item In Windows.Application.Current.Windows
 			DirectCast(item, Window).Background = AltatecFarben.AltatecHintergrund
 		Next
@@ -158,9 +158,9 @@ Public Class MainWindow
 			pwbPasswordUser.PasswortFeld.Password = ""
 			MsgBox2("Anwenderpasswort ist falsch!", MessageBoxButton.OK, "Achtung!", MessageBoxImage.Hand, MessageBoxOptions.None)
 		Else
-			WriteReg("USERNAME_momentan", tbxUser.Name)
+			WriteReg("USERNAME_momentan", cbxUsernameUser.Name)
 			WriteReg("StartPWD", Verschlüsseln(pwbPasswordUser.PasswortFeld.Password, 1))
-			Username = tbxUser.Name
+			Username = cbxUsernameUser.Name
 			Call getDBConn()
 			MsgBox2("Ihre Einstellungen wurden erfolgreich gespeichert." & vbNewLine & "Diese werden beim Neustart aktiv!", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
 		End If

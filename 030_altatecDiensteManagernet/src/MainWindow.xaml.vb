@@ -251,9 +251,9 @@ Partial Public Class MainWindow
             MsgBox2("Anwenderpasswort ist falsch!", MessageBoxButton.OK, "Achtung!", MessageBoxImage.Error, MessageBoxOptions.None)
             Exit Sub
         End If
-        WriteReg("USERNAME_momentan", Me.tbxUser.Name)
+        WriteReg("USERNAME_momentan", Me.cbxUsernameUser.Name)
         WriteReg("StartPWD", Verschlüsseln(Me.pwbPasswordUser.PasswortFeld.Password, 1))
-        Username = Me.tbxUser.Name
+        Username = Me.cbxUsernameUser.Name
         getDBConn()
         MsgBox2("Ihre Einstellungen wurden erfolgreich gespeichert." & vbCrLf & "Diese werden beim Neustart aktiv!", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
 
@@ -613,9 +613,9 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub cbStarttyp_Loaded(sender As Object, e As RoutedEventArgs) Handles cbStarttyp.Loaded
-        ' SelectedItem binds to StartType of the selected service, so these strings are what that
-        ' property receives and is compared with.
-        Dim startTypeNames() As String = {"Automatisch", "Manuell", "Deaktiviert"}
+        ' SelectedItem binds to StartType of the selected service, so these values (shown by their
+        ' names) are what that property receives and is compared with.
+        Dim startTypeNames() As Starttypen = {Starttypen.Automatisch, Starttypen.Manuell, Starttypen.Deaktiviert}
 
         Me.cbStarttyp.ItemsSource = startTypeNames
     End Sub
@@ -803,6 +803,7 @@ Partial Public Class MainWindow
 
     Public Sub tabelleDBSicherung_Loaded()
         setEnabledBindings()
+        UpdateDbSicherungTabelle()
     End Sub
 
     Public Sub btnNeuDBSicherung_Click()
@@ -1072,7 +1073,7 @@ Partial Public Class MainWindow
     End Sub
 
     Public Sub TabelleZeitgesteuerteReports_Loaded()
-
+        UpdateZeitFensterTabelle()
     End Sub
 
     Public Sub TabelleZeitgesteuerteReports_DoubleClick(sender As Object, e As Input.MouseButtonEventArgs)

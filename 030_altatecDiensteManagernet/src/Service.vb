@@ -26,7 +26,7 @@ Public Class Service
             ' their defaults.
             If ServiceControl.IsInstalled(name) Then
                 Beschreibung = ServiceControl.GetDescription(name)
-                displayname = ServiceControl.GetDisplayName(name)
+                DisplayName = ServiceControl.GetDisplayName(name)
                 Beschreibung = ServiceControl.GetDescription(name)
                 StartType = ServiceControl.GetStartyType(name)
             End If
@@ -119,7 +119,7 @@ Public Class Service
     Private _isInstalled As Boolean?
     Public Property IsInstalled() As Boolean
         Get
-            If Not IsInstalled Then
+            If Not _isInstalled.HasValue Then
                 _isInstalled = ServiceControl.IsInstalled(Name)
             End If
             Return _isInstalled

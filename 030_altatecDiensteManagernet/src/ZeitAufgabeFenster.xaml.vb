@@ -8,8 +8,8 @@ Imports brinoFen.AdressSuchMaske
 Imports brinoFen.altatecClass
 
 ''' <summary>
-''' Dialog for one ZeitAufgabe, which is bound as DataContext (PDFDatei, PDFPfad,
-''' EmailALTATECNummer). Aborted is True only after cancelling via the button or F3.
+''' Dialog for one ZeitAufgabe, which is bound as DataContext (its texts, weekdays and
+''' e-mail fields). Aborted is True only after cancelling via the button or F3.
 ''' </summary>
 Public Class ZeitAufgabeFenster
 

@@ -147,7 +147,7 @@ Partial Public Class altatecClass
     ''' For services: loads configuration sDBNummer ("" or a number) from altatec.service&lt;sDBNummer&gt;.ini
     ''' next to the program (WAVPFAD, REPORTPFAD, USERNAME, ANPASSUNGSNUMMER, DB_SERVER, DB_DATENBANK,
     ''' DB_USER, DB_PWD encrypted, DB_PORT, SAP_DB_*, as the services manager 030 writes it); without
-    ''' that file from the user's settings. Then the user and firm globals. False when the database
+    ''' that file from the user's settings ODBC*&lt;sDBNummer&gt;. Then the user and firm globals. False when the database
     ''' cannot be reached.
     ''' </summary>
     Public Shared Function StartLoadKonfig(ByVal sDBNummer As String) As Boolean
@@ -184,10 +184,17 @@ Partial Public Class altatecClass
                                                   If(SAP_DB_Port <> "", "," & SAP_DB_Port, ""), SAP_DB_Datenbank, SAP_DB_User, SAP_DB_PWD)
             End If
         Else
-            getDBConn()
+            ' Without the file: the user's settings of this configuration (key name plus number),
+            ' each falling back to the plain key.
+            DB_Server = getREG("ODBCSERVER" & sNr, getREG("ODBCSERVER", "localhost"))
+            DB_Datenbank = getREG("ODBCDBName" & sNr, getREG("ODBCDBName", "ALTATEC"))
+            DB_User = getREG("ODBCUser" & sNr, getREG("ODBCUser", "root"))
+            DB_PWD = Entschlüsseln(getREG("ODBCKennwort" & sNr, getREG("ODBCKennwort", "")), 1)
+            DB_Port = getREG("ODBCPORT" & sNr, getREG("ODBCPORT", "3306"))
+            MakeConnStrings()
             If Username = "" Then Username = getREG("USERNAME_momentan", "")
-            If gWAVPfad = "" Then gWAVPfad = MitBackslash(getREG("Pfad_WAV", ""))
-            If gReportPfad = "" Then gReportPfad = MitBackslash(getREG("Pfad_Report", gWAVPfad))
+            If gWAVPfad = "" Then gWAVPfad = MitBackslash(getREG("Pfad_WAV" & sNr, getREG("Pfad_WAV", "")))
+            If gReportPfad = "" Then gReportPfad = MitBackslash(getREG("Pfad_Report" & sNr, getREG("Pfad_Report", gWAVPfad)))
         End If
         If gReportPfad = "" Then gReportPfad = gWAVPfad
         If CheckDBVerbindung() <> "" Then Return False

@@ -254,7 +254,7 @@ Partial Public Class altatecFunktionen
             ' The ribbon callback blocks, polling every 200 ms, until the external text-module
             ' program exits. Its result is read from the registry only afterwards.
             Do While Not pro.HasExited
-                Threading.Thread.Sleep(200)
+                System.Threading.Thread.Sleep(200)
             Loop
 
         Catch ex As Exception
@@ -339,7 +339,7 @@ Partial Public Class altatecFunktionen
 
                 Select Case UCase(altatecClass.getREG("FirmaLand"))
                     Case "CH"
-                        doc.MailMerge.Fields.Add(doc.Selection.Range, "ASPAnrede")
+                        doc.MailMerge.Fields.Add(app.Selection.Range, "ASPAnrede")
                         app.Selection.TypeParagraph()
                         doc.MailMerge.Fields.Add(app.Selection.Range, "ASPAnspracheADR")
 

@@ -576,6 +576,11 @@ Public Class EvmeLio
 						dr("Anwender") = altatecClass.Username
 						iErrlinecount = "108"
 						dt.Rows.Add(dr)
+						' The new backup row is stored at once; the update below fills it.
+						Using con As New MySql.Data.MySqlClient.MySqlConnection(altatecClass.DB_ConnString), cmd As New MySql.Data.MySqlClient.MySqlCommand("INSERT INTO korrespondenz (Nummer, ALTATECNummer, Anwender) VALUES (@n, -99999999, @u);", con)
+							cmd.Parameters.AddWithValue("@n", dr("Nummer")) : cmd.Parameters.AddWithValue("@u", altatecClass.Username)
+							con.Open() : cmd.ExecuteNonQuery()
+						End Using
 						iErrlinecount = "109"
 					Else
 						iErrlinecount = "110"
@@ -610,7 +615,7 @@ Public Class EvmeLio
 
 				iErrlinecount = "114"
 
-				Dim strNumber As String = dt(0)("Nummer")
+				Dim strNumber As String = dr("Nummer")
 				iErrlinecount = "115"
 				Dim err As String = altatecClass.SQLExecute(altatecClass.MakeUpdateString("korrespondenz", values, "Nummer", strNumber), "", False)
 				If err.Trim <> "" Then

@@ -66,11 +66,22 @@ Public Class ExchangeSyncTests
     <InlineData("Adressen", "'Adressen' wurde gestartet")>
     <InlineData("Termine", "'Termine' wurde gestartet")>
     <InlineData("Wiedervorlagen", "'Wiedervorlagen' wurde gestartet")>
+    <InlineData("T=t023", "'AlteTermine' wurde gestartet")>
     Public Sub KeywordRunsItsSyncOncePerConfiguration(keyword As String, started As String)
         Configs("", "3")
         Dim output = Run(keyword)
         Assert.Equal(2, Count(output, started))
         Assert.DoesNotContain("Parameter", output)
+    End Sub
+
+    ''' <summary>025's export of its mails into the Exchange folders runs once, from the program's own settings.</summary>
+    <Theory>
+    <InlineData("midano_PE", "Von 'altatec Posteingang\' --> 'Outlook Posteingang\'")>
+    <InlineData("midano_GE", "Von 'altatec Gesendete Objekte' --> 'Outlook Gesendete Objekte'")>
+    Public Sub MidanoKeywordRunsTheExportOnce(keyword As String, started As String)
+        Configs("", "3")
+        Dim output = Run(keyword)
+        Assert.Equal(1, Count(output, started))
     End Sub
 
     <Fact>

@@ -20,7 +20,8 @@ namespace SAP2xRM.Tests
             };
             using (var p = Process.Start(psi))
             {
-                p.StandardInput.WriteLine();            // the help waits for Enter
+                try { p.StandardInput.WriteLine(); }    // the help waits for Enter
+                catch (IOException) { }                 // a run that has already ended reads no input
                 string output = p.StandardOutput.ReadToEnd();
                 Assert.True(p.WaitForExit(60000));
                 return output;

@@ -20,6 +20,7 @@ Namespace Entities
         ''' <summary>
         ''' Die eindeutige Identifikation des Datensatzes.
         ''' </summary>
+        <Column("ALTATECNummer", True)>
         Shadows Property ALTATECNummer As Long Implements IAddressable.ALTATECNummer
             Get
                 Return GetValue(Of Long)("ALTATECNummer")

@@ -119,6 +119,7 @@ Public Class Infodb
     ''' ToString and Path are built from this value, so ObjectChanged is raised here to let folder
     ''' views redraw the entry.
     ''' </summary>
+    <Column("Kurzbeschreibung", False)>
     Public Shadows Property Kurzbeschreibung As String Implements IOrdnerReferenceable.Name
         Get
             Return GetValue(Of String)("Kurzbeschreibung")
@@ -174,6 +175,7 @@ Public Class Infodb
         End Set
     End Property
 
+    <Column("Sicherheitsstufe", False)>
     Public Shadows Property Sicherheitsstufe As Integer
         Get
             Return GetValue(Of Integer)("Sicherheitsstufe")

@@ -27,6 +27,7 @@ Namespace Entities
         Public Event ObjectChanged As IOrdnerReferenceable.ObjectChangedEventHandler Implements IOrdnerReferenceable.ObjectChanged
 
 
+        <Column("ID", True)>
         Public Property ID As Long
             Get
                 Return GetValue(Of Long)("ID")
@@ -37,6 +38,7 @@ Namespace Entities
             End Set
         End Property
 
+        <Column("Name", False)>
         Public Property Name As String Implements IOrdnerReferenceable.Name
             Get
                 Return GetValue(Of String)("Name")
@@ -71,6 +73,7 @@ Namespace Entities
             End Get
         End Property
 
+        <Column("ALTATECNummer", False)>
         Public Property ALTATECNummer As Long Implements IAddressable.ALTATECNummer
             Get
                 Return GetValue(Of Long)("ALTATECNummer")

@@ -28,5 +28,7 @@ Namespace GardeBex.Enums
         Red
         White
         notSet
+        ' Named by Logbuch.NET (028), which leaves it out of its theme list.
+        [System]
     End Enum
 End Namespace

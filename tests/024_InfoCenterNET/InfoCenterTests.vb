@@ -1,0 +1,87 @@
+Imports MySql.Data.MySqlClient
+Imports brinoFen
+Imports brinoFen.Entities
+Imports brinoFen.Database
+Imports InfoCenter.NET
+Imports InfoCenter.NET.Search.Database
+
+''' <summary>
+''' The info centre on MariaDB: the import of addresses into customer folders, the folder tree of a customer and
+''' the search for info entries. Each test works on its own customer number.
+''' </summary>
+Public Class InfoCenterTests
+    Implements IDisposable
+
+    Private Const App As String = "Lantelix EDV - Dienstleistungen"
+    Private ReadOnly nr As Long = 870000000 + New Random().Next(9999999)
+    Private ReadOnly firma As String = "T024 Firma " & Guid.NewGuid().ToString("N").Substring(0, 8)
+
+    Public Sub New()
+        altatecClass.getDBConn()
+        altatecClass.gSicherheitsStufe = "9"
+        Exec("INSERT INTO adressen (ALTATECNummer, FB1, SStufe) VALUES (@p0, @p1, 0)", nr, firma)
+    End Sub
+
+    Private Shared Function Exec(sql As String, ParamArray values As Object()) As Object
+        Using c As New MySqlConnection(altatecClass.DB_ConnString)
+            c.Open()
+            Using cmd As New MySqlCommand(sql, c)
+                For i = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
+    Private Function Adresse() As IList(Of Adressen)
+        Return New EntitySelection(Of Adressen)("WHERE ALTATECNummer = " & nr, True, "").ToList()
+    End Function
+
+    <Fact>
+    Public Sub ImportPacketMakesOneMainFolderPerCustomer()
+        Exec("INSERT INTO fernwartung (ALTATECNummer, Bezeichnung, FEWAArt) VALUES (@p0, 'T024 Server', 'Remote Desktop')", nr)
+
+        Dim created As List(Of Ordner) = New AdressenImport(Adresse()).Start()
+
+        Dim ordnerId = Exec("SELECT ID FROM ordner WHERE ALTATECNummer = @p0 AND ParentID = 0 AND Name = @p1", nr, firma)
+        Assert.NotNull(ordnerId)
+        Assert.Equal(CLng(ordnerId), created.Single().ID)
+        ' The customer's remote-maintenance entries move into the new folder.
+        Assert.Equal(CLng(ordnerId), CLng(Exec("SELECT OrdnerID FROM fernwartung WHERE ALTATECNummer = @p0", nr)))
+
+        ' A second packet with the same address adds no second folder.
+        Call New AdressenImport(Adresse()).Start()
+        Assert.Equal(1L, CLng(Exec("SELECT COUNT(*) FROM ordner WHERE ALTATECNummer = @p0", nr)))
+    End Sub
+
+    <Fact>
+    Public Sub InfoEntrySavedInTheCustomerFolderIsFoundBySearch()
+        Dim hauptordner = New AdressenImport(Adresse()).Start().Single()
+        Dim kurz = "T024 Notiz " & nr
+        Dim info As New Infodb With {.Kurzbeschreibung = kurz, .Quelle = "Telefonat", .Content = "Kennwort im Tresor",
+                                     .OrdnerID = hauptordner.ID, .Datum = Date.Now, .Username = "t024"}
+        Assert.True(info.ToDatabase())
+
+        ' The folder tree of the customer holds the entry.
+        Assert.Contains(kurz, hauptordner.GetInfoDbObjects().Select(Function(i) i.Kurzbeschreibung))
+
+        ' The search ignores case and the spaces of the short description.
+        Dim filter As New InfoDbFilter(("t024notiz " & nr).ToUpper())
+        filter.Execute()
+        Assert.True(filter.ExecutedSuccessfully)
+        Assert.Equal(info.ID, filter.Result.Single(Function(i) i.Kurzbeschreibung = kurz).ID)
+
+        Dim nothingFound As New InfoDbFilter("T024 O'Brien " & nr)
+        nothingFound.Execute()
+        Assert.True(nothingFound.ExecutedSuccessfully)
+        Assert.Empty(nothingFound.Result)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Exec("DELETE FROM infodb WHERE OrdnerID IN (SELECT ID FROM ordner WHERE ALTATECNummer = @p0)", nr)
+        Exec("DELETE FROM ordner WHERE ALTATECNummer = @p0", nr)
+        Exec("DELETE FROM fernwartung WHERE ALTATECNummer = @p0", nr)
+        Exec("DELETE FROM adressen WHERE ALTATECNummer = @p0", nr)
+    End Sub
+End Class

@@ -1,0 +1,119 @@
+Imports MySql.Data.MySqlClient
+Imports Microsoft.Office.Interop.Word
+Imports brinoFen
+
+' Word holds one add-in per process (Globals.ThisAddIn is set once), and the tests share the ALTATEC settings.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The add-in as Word runs it: Word (stand-in) loads ThisAddIn, shows its ribbon and clicks its
+''' buttons on a document of its own, against the MariaDB of this machine.
+''' </summary>
+Public Class WordAddInTests
+
+    Private Shared ReadOnly Word As New Application()
+    Private Shared ReadOnly Ribbon As AddInRibbon = Laden()
+    Private Shared ReadOnly Stamp As Long = 906400000L + (Process.GetCurrentProcess().Id Mod 10000) * 10
+    Private Shared ReadOnly RunDir As String = IO.Path.Combine(IO.Path.GetTempPath(), "evnovik-tests-" & Process.GetCurrentProcess().Id)
+    Private Shared ReadOnly PrintDir As String = IO.Path.Combine(RunDir, "print")
+
+    Private Shared Function Laden() As AddInRibbon
+        For Each s In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
+            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", s(0), s(1))
+        Next
+        altatecClass.gConsoleJN = True
+        Return Word.LoadAddIn(GetType(ThisAddIn))
+    End Function
+
+    Private Shared Sub Execute(sql As String, ParamArray values() As Object)
+        Using con As New MySqlConnection(altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd As New MySqlCommand(sql, con)
+                For i = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Function Zeile(sql As String, ParamArray values() As Object) As Data.DataRow
+        Dim dt As New Data.DataTable
+        Using con As New MySqlConnection(altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd As New MySqlCommand(sql, con)
+                For i = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                dt.Load(cmd.ExecuteReader())
+            End Using
+        End Using
+        Return dt.Rows(0)
+    End Function
+
+    ''' <summary>A letter as altatec hands it to Word: saved, with its address and correspondence entry.</summary>
+    Private Shared Function Brief(name As String, korrNummer As Long) As Document
+        IO.Directory.CreateDirectory(RunDir)
+        Dim doc = Word.Documents.Add()
+        Word.Selection.TypeText("Sehr geehrte Damen und Herren, " & name)
+        doc.SaveAs2(IO.Path.Combine(RunDir, name & ".doc"))
+        doc.Variables.Add("ALTATECNummer", "9064")
+        doc.Variables.Add("KorrNummer", CStr(korrNummer))
+        Execute("DELETE FROM korrespondenz WHERE Nummer=@p0;", korrNummer)
+        Execute("INSERT INTO korrespondenz (Nummer, ALTATECNummer, Betreff, KZ) VALUES (@p0, 9064, @p1, 'WA');", korrNummer, name)
+        Return doc
+    End Function
+
+    Private Shared Function Gedruckt() As String()
+        Return If(IO.Directory.Exists(PrintDir), IO.Directory.GetFiles(PrintDir), New String() {})
+    End Function
+
+    <Fact>
+    Public Sub Drucken_speichert_traegt_ein_und_druckt()
+        Environment.SetEnvironmentVariable("WORD_PRINT_DIR", PrintDir)
+        SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "Drucker_Matrix", "Matrixdrucker 064;;winspool;;Ne01:")
+        Dim doc = Brief("Brief-Druck", Stamp + 1)
+        Word.Selection.TypeText(" (ergänzt)")
+
+        Ribbon.Click("btnDrucken2")
+
+        Dim r = Zeile("SELECT DruckArt, WordPfad_TelefaxNummer FROM korrespondenz WHERE Nummer=@p0;", Stamp + 1)
+        Assert.Equal("D", r("DruckArt"))
+        Assert.Equal(doc.FullName, r("WordPfad_TelefaxNummer"))
+        Assert.EndsWith("(ergänzt)", IO.File.ReadAllText(doc.FullName))
+        Assert.Single(Gedruckt().Where(Function(f) f.Contains("Brief-Druck")))
+        Assert.EndsWith("(ergänzt)", IO.File.ReadAllText(Gedruckt().Single(Function(f) f.Contains("Brief-Druck"))))
+        doc.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A document whose correspondence entry is gone is neither recorded nor printed. (A document
+    ''' not opened from altatec gets a message box, which needs WPF: not run here.)
+    ''' </summary>
+    <Fact>
+    Public Sub Drucken_ohne_Korrespondenzeintrag_druckt_nicht()
+        Environment.SetEnvironmentVariable("WORD_PRINT_DIR", PrintDir)
+        Dim weg = Brief("Brief-Weg", Stamp + 2)
+        Execute("DELETE FROM korrespondenz WHERE Nummer=@p0;", Stamp + 2)
+
+        Ribbon.Click("btnDrucken")
+        weg.Close()
+
+        Assert.DoesNotContain(Gedruckt(), Function(f) f.Contains("Brief-Weg"))
+    End Sub
+
+    <Fact>
+    Public Sub Druckerknoepfe_zeigen_die_Drucker_der_Einstellungen()
+        SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "Drucker_Standard", "Laser Büro 064;;winspool;;Ne00:")
+        SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "Drucker_Winword5", "Etiketten 064")
+        Try
+            DeleteSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "Drucker_Winword4")
+        Catch ex As ArgumentException
+        End Try
+
+        Assert.Equal("Laser Büro 064", Ribbon.GetLabel("btnDrucken1"))
+        Assert.Equal("Etiketten 064", Ribbon.GetLabel("btnDrucken5"))
+        Assert.Equal("<kein Drucker>", Ribbon.GetLabel("btnDrucken4"))
+    End Sub
+
+End Class
