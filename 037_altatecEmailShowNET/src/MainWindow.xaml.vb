@@ -19,7 +19,7 @@ Partial Public Class MainWindow
   Private winHelp As WindowHelper = New WindowHelper(Me, "emailshow_Window")
   Private _email As EmailItem
   Private icsAttachments As New List(Of Anhangdatei)
-  Private tmpPath As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "ALTATEC", "tempMail0000.html")
+  Private tmpPath As String = IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "ALTATEC", "tempMail0000.html")
 
 #Region "Ownes Functions"
 
@@ -52,7 +52,7 @@ Partial Public Class MainWindow
     End Try
   End Sub
 
-  Public Function IsApplicationActive() As Boolean
+  Public Function IsApplicationActive() As Boolean Implements IMainWindow.IsApplicationActive
     Try
       For Each hWnd As Window In Application.Current.Windows.OfType(Of Window)()
         If isWindowActive(hWnd) Then
@@ -235,15 +235,15 @@ Partial Public Class MainWindow
 
   Private Sub fillThemes()
     Try
-      For Each th As GardeBex.Enums.Theme In [Enum].GetValues(GetType(GardeBex.Enums.Theme))
+      For Each th As brinoFen.GardeBex.Enums.Theme In [Enum].GetValues(GetType(brinoFen.GardeBex.Enums.Theme))
         Select Case th
-          Case GardeBex.Enums.Theme.Undefined
+          Case brinoFen.GardeBex.Enums.Theme.Undefined
           Case Else
             cbxThemes.Items.Add(th)
         End Select
       Next
 
-      cbxThemes.SelectedItem = GardeBex.LantelixThemeManager.Theme
+      cbxThemes.SelectedItem = brinoFen.GardeBex.LantelixThemeManager.Theme
     Catch ex As Exception
       altatecClass.WriteErrLog(ex, "fillThemes", "")
     End Try
@@ -267,9 +267,9 @@ Partial Public Class MainWindow
   Private Sub cbxThemes_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
     Try
 
-      Dim theme As GardeBex.Enums.Theme = CType(cbxThemes.SelectedItem, GardeBex.Enums.Theme)
-      GardeBex.LantelixThemeManager.Theme = theme
-      GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
+      Dim theme As brinoFen.GardeBex.Enums.Theme = CType(cbxThemes.SelectedItem, brinoFen.GardeBex.Enums.Theme)
+      brinoFen.GardeBex.LantelixThemeManager.Theme = theme
+      brinoFen.GardeBex.LantelixWindow.LantelixWindowControl.Init(True, False, True)
 
       For Each win As Window In Application.Current.Windows
         win.Background = AltatecFarben.AltatecHintergrund
@@ -342,7 +342,7 @@ Partial Public Class MainWindow
   Private Sub btnVersion_Click(sender As Object, e As RoutedEventArgs)
     Try
       Dim assembly = System.Reflection.Assembly.GetExecutingAssembly()
-      Dim entryAssemblyName As String = Path.GetFileName(System.Reflection.Assembly.GetEntryAssembly().Location)
+      Dim entryAssemblyName As String = IO.Path.GetFileName(System.Reflection.Assembly.GetEntryAssembly().Location)
       Dim myVersion As Version = System.Reflection.AssemblyName.GetAssemblyName(entryAssemblyName).Version
 
       altatecClass.MsgBox2(myVersion.ToString, MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
@@ -725,7 +725,7 @@ Partial Public Class MainWindow
 
             If Not EMAIL_ATT(item.Filename, True) Then
               If FileExists(item.Fullname) Then
-                System.IO.File.Copy(item.Fullname, Path.Combine(fbd.SelectedPath, item.Filename))
+                System.IO.File.Copy(item.Fullname, IO.Path.Combine(fbd.SelectedPath, item.Filename))
               Else
                 If Not FileExists(item.Fullname) Then
                   MsgBox2($"Konnte Datei '{item.Fullname}' nicht finden!", MessageBoxButton.OK, "Achtung!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
@@ -751,7 +751,7 @@ Partial Public Class MainWindow
         For Each x As Anhangdatei In listviewAttachments.Items
           If Not EMAIL_ATT(x.Filename, True) Then
             If FileExists(x.Fullname) Then
-              System.IO.File.Copy(x.Fullname, Path.Combine(fbd.SelectedPath, x.Filename))
+              System.IO.File.Copy(x.Fullname, IO.Path.Combine(fbd.SelectedPath, x.Filename))
             Else
               If Not FileExists(x.Fullname) Then MsgBox2($"Konnte Datei '{x.Fullname}' nicht finden!", MessageBoxButton.OK, "Achtung!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
             End If
@@ -984,7 +984,7 @@ Partial Public Class MainWindow
   Private Sub btnInBrowserOeffnen_Click(sender As Object, e As RoutedEventArgs) Handles btnInBrowserOeffnen.Click
     Try
 
-      If DirExists(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "ALTATEC"), False) Then
+      If DirExists(IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "ALTATEC"), False) Then
         My.Computer.FileSystem.WriteAllText(tmpPath, ComcenterSQL.GibHTMLText(Email.Nummer), False)
         Process.Start(tmpPath)
       End If
@@ -1372,7 +1372,7 @@ Partial Public Class MainWindow
 
 
   'Den Browser zwingen sich neu zu zeichnen
-  Public Sub ForceBrowserDraw()
+  Public Sub ForceBrowserDraw() Implements IMainWindow.ForceBrowserDraw
     Dim t = New System.Threading.Thread(
       Sub()
         'Browser resizen damit er sich neu zeichnet
@@ -1467,7 +1467,7 @@ Partial Public Class MainWindow
 
 #Region "Admin Close Algorithmus"
 
-  Public Property AdminClose As AdminCloseWatcher Implements IMainWindow.AdminClose
+  Public Property AdminClose As AdminCloseWatcher
 
 
   Private Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded

@@ -684,14 +684,14 @@ Public Class ComcenterSQL
     End Sub
 
     ''' <summary>
-    ''' Only the listed statuses add a filter, and any other value adds nothing. The trailing % also
-    ''' matches stored values that continue after the description text.
+    ''' Every status but alle adds a filter. The trailing % also matches stored values that continue
+    ''' after the description text.
     ''' </summary>
     Private Shared Function insertState(setting As FilterSetting) As String
         Dim statusArt = ""
         Try
             Select Case setting.Status
-                Case Status.Nichts, Status.Antwort, Status.Weiterleitung, Status.Liegt, Status.läuft, Status.Meldung, Status.Archiviert, Status.Info, Status.Termin, Status.Abit
+                Case Is <> Status.alle
                     statusArt &= $"AND Status LIKE '{setting.Status.GetDescription()}%' "
             End Select
         Catch ex As Exception
@@ -2002,12 +2002,3 @@ Public Class ComcenterSQL
 #End Region
 
 End Class
-
-''' <summary>
-''' Mirrors Ue49: NichtAbgefragt for 1, Abgefragt for -1, Keine for anything else.
-''' </summary>
-Public Enum LeseBestaetigungsStatus
-    Keine
-    NichtAbgefragt
-    Abgefragt
-End Enum

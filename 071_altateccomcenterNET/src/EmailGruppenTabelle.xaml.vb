@@ -600,7 +600,7 @@ Public Class EmailGruppenTabelle
             ' their old positions.
             If Not ComcenterSQL.LoescheEmail(emailList, MainWindow.SelectedUsername) Then
                 For Each em In emailList
-                    gridViewEmails.ItemsSource.Add(em)
+                    Me.ItemsSource.Add(em)
                 Next
             End If
 

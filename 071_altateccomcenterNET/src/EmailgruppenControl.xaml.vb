@@ -55,12 +55,12 @@ Public Class EmailgruppenControl
     ''' </summary>
     Public ReadOnly Property SelectedBorderBrush As SolidColorBrush
         Get
-            Select Case GardeBex.LantelixThemeManager.Theme
-                Case GardeBex.Enums.Theme.Classic
+            Select Case brinoFen.GardeBex.LantelixThemeManager.Theme
+                Case brinoFen.GardeBex.Enums.Theme.Classic
                     Return Brushes.Orange
-                Case GardeBex.Enums.Theme.Dark
+                Case brinoFen.GardeBex.Enums.Theme.Dark
                     Return Brushes.Orange
-                Case GardeBex.Enums.Theme.White
+                Case brinoFen.GardeBex.Enums.Theme.White
                     Return Brushes.Orange
                 Case Else
                     Return Brushes.Orange

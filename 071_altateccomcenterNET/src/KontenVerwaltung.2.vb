@@ -374,8 +374,8 @@ Public Class StyleFarben
             Try
                 ' The Light theme uses LightGray, every other theme uses EMISBC. If reading the
                 ' theme throws, the result falls back to LightGray.
-                Select Case GardeBex.LantelixThemeManager.Theme
-                    Case GardeBex.Enums.Theme.Light
+                Select Case brinoFen.GardeBex.LantelixThemeManager.Theme
+                    Case brinoFen.GardeBex.Enums.Theme.Light
                         Return Windows.Media.Brushes.LightGray
                     Case Else
                         Return AltatecFarben.EMISBC

@@ -297,8 +297,8 @@ Partial Public Class MainWindow
                         Sub(e As GrafikenDownloaderEventArgs)
                             ' An aborted download stays silent. A thread-abort message means a
                             ' load is already running.
-                            If e.Status <> GrafikenDownloaderStatus.Aborted Then
-                                If e.Status <> GrafikenDownloaderStatus.Success Then
+                            If e.Status <> GrafikenDownloaderStatus.Running Then
+                                If e.Status <> GrafikenDownloaderStatus.FinishedSuccessfully Then
 
                                     Dim message As String = e.Ex.Message
                                     If "Der Thread wurde abgebrochen.".Equals(message) Then
@@ -322,7 +322,7 @@ Partial Public Class MainWindow
                                            ' The progress header is updated synchronously on the
                                            ' UI thread for each picture.
                                            Dispatcher.Invoke(Sub()
-                                                                 TMI.rbiGrafikenAktualisieren.Header = String.Format("Grafiken {0}" & vbNewLine & "aktualisieren", "(Lädt " & e.Altatec_Nr & " - " & e.Nummer_Winversion & ")")
+                                                                 btnBilderLaden.Text = String.Format("Grafiken {0}" & vbNewLine & "aktualisieren", "(Lädt " & e.Counter & ")")
                                                              End Sub)
                                        End Sub)
         End If
@@ -413,7 +413,7 @@ Partial Public Class MainWindow
                                 brinoFen.altatecClass.AdresseOeffnen(listEmails.SelectedItem.ALTATECNummer)
                                 ' The thread only queues the cursor reset. The cursor returns to
                                 ' the arrow when the dispatcher works through that call.
-                                Dim myThread As New Threading.Thread(Sub()
+                                Dim myThread As New System.Threading.Thread(Sub()
                                                                          Me.Dispatcher.BeginInvoke(Sub()
                                                                                                        Me.Cursor = Cursors.Arrow
                                                                                                    End Sub)

@@ -449,7 +449,7 @@ Partial Public Class MainWindow
 
                 Me.Cursor = Cursors.Wait
                 Me.ShowBusyIndicator()
-                Dim t As New Threading.Thread(Sub()
+                Dim t As New System.Threading.Thread(Sub()
 
                                                   Me.listEmails.Dispatcher.Invoke(New Action(Of IList(Of EmailItem))(
                                                                                   Sub(mailList As IList(Of EmailItem))

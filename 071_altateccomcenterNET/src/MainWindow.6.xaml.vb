@@ -505,7 +505,7 @@ Partial Public Class MainWindow
 
                 End With
 
-                Dim objThread As New Threading.Thread(AddressOf restoreSavedKeys, 4)
+                Dim objThread As New System.Threading.Thread(AddressOf restoreSavedKeys, 4)
                 objThread.Start()
 
             End Using

@@ -8,7 +8,7 @@ Public Class ProjektDateianhang
     ''' Returns True once the user agrees, even if files were missing; False on refusal or any
     ''' exception.
     ''' </summary>
-    Public Shared Function ba(mail As EmailItem) As Boolean
+    Public Shared Function MapEmailAnhangToProject(mail As EmailItem) As Boolean
         Try
             If MsgBox2("Wollen Sie die Dateianhänge dieser E-Mail zur Dokumentenverwaltung des Projekts '" & mail.Projektnummer & "' kopieren?",
                        MessageBoxButton.YesNo, "Information!", MessageBoxImage.Information, MessageBoxOptions.None) = MessageBoxResult.Yes Then

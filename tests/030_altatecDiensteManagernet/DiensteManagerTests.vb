@@ -184,4 +184,64 @@ Public Class DiensteManagerTests
         Assert.Equal("priteVel.net.exe", IO.Path.GetFileName(pop3.File))
         Assert.Equal("altatec POP3-Reader", pop3.DisplayName)
     End Sub
+
+    <Fact>
+    Public Sub CopyServices_CopiesTheServiceExe_TheIniAndTheLibraries_ButNotTelerikOrCrystal()
+        ' What btnKopiereDienste does for a chosen folder: each service, then the DLLs once.
+        Dim wav = IO.Path.Combine(IO.Path.GetTempPath(), Tag & "-wav")
+        Dim ziel = IO.Path.Combine(IO.Path.GetTempPath(), Tag & "-ziel")
+        IO.Directory.CreateDirectory(wav)
+        IO.Directory.CreateDirectory(ziel)
+        For Each datei In {"altatec.service.ini", "brinoFen.dll", "priteVel.net.exe", "normeRel.net.exe", "MySql.Data.dll", "Telerik.Windows.Controls.dll", "CrystalDecisions.Shared.dll"}
+            IO.File.WriteAllText(IO.Path.Combine(wav, datei), datei)
+        Next
+        Dim alterPfad = altatecClass.gWAVPfad
+        altatecClass.gWAVPfad = wav
+        Try
+            Dim pop3 = New ServiceCollection(wav).GetServices().Single(Function(s) s.Name = "altatecPOP3ReaderService")
+            Assert.Equal(IO.Path.Combine(ziel, "Dienste", "priteVel.net.exe"), ServiceControl.CreateLocalPathCopy(ziel, pop3))
+            ServiceControl.CopyDLLFiles(ziel)
+
+            Dim kopiert = IO.Directory.GetFiles(IO.Path.Combine(ziel, "Dienste")).Select(Function(f) IO.Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray()
+            Assert.Equal({"MySql.Data.dll", "altatec.service.ini", "brinoFen.dll", "priteVel.net.exe"}, kopiert)
+        Finally
+            altatecClass.gWAVPfad = alterPfad
+            IO.Directory.Delete(wav, True)
+            IO.Directory.Delete(ziel, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ServiceIni_IsWrittenToTheWavFolder_AndReadBack()
+        ' The backstage "ALTATEC.ini": the folder gets a trailing backslash (on this machine part of
+        ' the folder's name), the passwords are stored encoded.
+        Dim wav = IO.Path.Combine(IO.Path.GetTempPath(), Tag & "-ini")
+        IO.Directory.CreateDirectory(wav & "\")
+        Dim alterPfad = altatecClass.gWAVPfad
+        Dim alterEintrag = altatecClass.getREG("Pfad_WAV", "")
+        altatecClass.gWAVPfad = wav
+        Try
+            Dim einstellungen As New Diensteinstellungen With {.Installationspfad = "D:\Dienste", .Report_Pfad = "D:\Reports", .Username = "T030",
+                                                               .DB_Server = "dbhost", .DB_Datenbank = "ALTATEC", .DB_User = "altatec", .DB_PWD = "geheim",
+                                                               .DB_Port = "3307", .SAP_DB_PWD = "sap"}
+            Assert.True(einstellungen.Speichere_Einstellungen())
+            Dim inhalt = IO.File.ReadAllText(IO.Path.Combine(wav & "\", Diensteinstellungen.ALTATEC_INI_FILE))
+            Assert.Contains("WAVPFAD=D:\Dienste\" & vbNewLine, inhalt)
+            Assert.Contains("DB_PORT=3307" & vbNewLine, inhalt)
+            Assert.DoesNotContain("geheim", inhalt)
+
+            Dim geladen As New Diensteinstellungen
+            Assert.Equal("D:\Dienste\", geladen.Installationspfad)
+            Assert.Equal("D:\Reports\", geladen.Report_Pfad)
+            Assert.Equal("T030", geladen.Username)
+            Assert.Equal("dbhost", geladen.DB_Server)
+            Assert.Equal("geheim", geladen.DB_PWD)
+            Assert.Equal("3307", geladen.DB_Port)
+            Assert.Equal("sap", geladen.SAP_DB_PWD)
+        Finally
+            altatecClass.gWAVPfad = alterPfad
+            altatecClass.WriteReg("Pfad_WAV", alterEintrag)
+            IO.Directory.Delete(wav & "\", True)
+        End Try
+    End Sub
 End Class

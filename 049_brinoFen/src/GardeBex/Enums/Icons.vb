@@ -701,11 +701,14 @@ Public Enum Icons
     zoom_in = 632
     zoom_out = 633
     ''' <summary>
-    ''' SelectAll at 636 is the highest value, so the next new icon takes 637.
+    ''' Text_160 at 638 is the highest value, so the next new icon takes 639.
     ''' </summary>
     zurueck = 634
     Minus = 635
     SelectAll = 636
+    ' Named by the e-mail viewer (037) for its HTML/Text toggle.
+    Html_StrictDocument_160 = 637
+    Text_160 = 638
 
 End Enum
 End Namespace

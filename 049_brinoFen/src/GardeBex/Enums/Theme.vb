@@ -30,5 +30,11 @@ Namespace GardeBex.Enums
         notSet
         ' Named by Logbuch.NET (028), which leaves it out of its theme list.
         [System]
+        ' Named by the comcenter (071: EmailgruppenControl, PersonenauswahlFenster).
+        Classic
+        Dunkel
+        Hell
+        Gruen
+        Blau
     End Enum
 End Namespace

@@ -1,0 +1,21 @@
+Namespace My
+    ''' <summary>
+    ''' The My.Application and My.Computer of this WPF program (MyType Custom).
+    ''' </summary>
+    <Global.Microsoft.VisualBasic.HideModuleName()>
+    Module MyWpfExtension
+        Private ReadOnly s_Computer As New Global.Microsoft.VisualBasic.Devices.Computer
+
+        Friend ReadOnly Property Application() As Global.altatec.comcenter.NET.Application
+            Get
+                Return CType(Global.System.Windows.Application.Current, Global.altatec.comcenter.NET.Application)
+            End Get
+        End Property
+
+        Friend ReadOnly Property Computer() As Global.Microsoft.VisualBasic.Devices.Computer
+            Get
+                Return s_Computer
+            End Get
+        End Property
+    End Module
+End Namespace

@@ -1,0 +1,101 @@
+Imports brinoFen
+Imports MySql.Data.MySqlClient
+Imports Logbuch.NET
+
+''' <summary>
+''' The log book's jobs on this machine's MariaDB (the window is WPF and does not load under Mono): the
+''' rows of s_mail_log through the filters the window binds (subject, computer, user, module, application,
+''' time span), the values offered in the filter boxes and the Delete key. Rows carry this run's tag as
+''' their computer name.
+''' </summary>
+Public Class LogbuchTests
+
+    Private Shared ReadOnly Tag As String = "t028" & Guid.NewGuid().ToString("N").Substring(0, 10)
+
+    Shared Sub New()
+        For Each s In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
+            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", s(0), s(1))
+        Next
+        altatecClass.getDBConn()
+    End Sub
+
+    Private Shared Sub Execute(sql As String, ParamArray values() As Object)
+        Using con As New MySqlConnection(altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd As New MySqlCommand(sql, con)
+                For i = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("@p" & i, values(i))
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Sub Log(betreff As String, text As String, user As String, app As String, modul As String, Optional uhrzeit As Date? = Nothing)
+        Execute("INSERT INTO s_mail_log (Betreff, Messages, Computer, Uhrzeit, `User`, App, Modul) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
+                betreff, text, Tag, If(uhrzeit, Now), user, app, modul)
+    End Sub
+
+    Private Shared Function Texte(m As Meldung, ladeFehler As Boolean) As String()
+        Return m.LadeMeldungen(ladeFehler).Select(Function(z) z.Bemerkung).OrderBy(Function(t) t).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub Filters_SelectTheRows_AndErrorsShowOnlyAfterUnlocking()
+        Log("Nachricht", "a", "Anna", "priteVel.net", "POP3")
+        Log("Nachricht", "b", "O'Brien", "priteVel.net", "POP3")
+        Log("Nachricht", "c", "Anna", "normeRel.net", "Start")
+        Log("Fehler", "d", "Anna", "priteVel.net", "POP3")
+        Log("Nachricht", "e", "Anna", "priteVel.net", "POP3", Now.AddDays(-3))
+        Try
+            ' As the window starts: every box at "-Alle-", today, computer chosen.
+            Dim m As New Meldung With {.Filter_Computer = Tag}
+            Assert.Equal({"a", "b", "c"}, Texte(m, False))
+            Assert.Equal(3L, m.Count)
+
+            m.Filter_Anwendung = "priteVel.net"
+            Assert.Equal({"a", "b"}, Texte(m, False))
+            m.Filter_Anwender = "O'Brien"
+            Assert.Equal({"b"}, Texte(m, False))
+            m.Filter_Anwender = Meldung.COMBO_DEFAULT
+            m.Filter_Anwendung = Meldung.COMBO_DEFAULT
+            m.Filter_Modul = "Start"
+            Assert.Equal({"c"}, Texte(m, False))
+            m.Filter_Modul = Meldung.COMBO_DEFAULT
+
+            ' Errors come only with the unlocked subject list (FehlerLadenJN).
+            Dim entsperrt As New Meldung With {.Filter_Computer = Tag}
+            Assert.Equal({"a", "b", "c", "d"}, Texte(entsperrt, True))
+            entsperrt.Filter_Betreff = "Fehler"
+            Assert.Equal({"d"}, Texte(entsperrt, True))
+
+            ' The time span.
+            m.Filter_von = Now.Date.AddDays(-4)
+            Assert.Equal({"a", "b", "c", "e"}, Texte(m, False))
+        Finally
+            Execute("DELETE FROM s_mail_log WHERE Computer = @p0", Tag)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FilterBoxes_OfferAllAndTheStoredValues_AndDeleteRemovesTheSelectedRow()
+        Log("Nachricht", "x", "T028", "Logbuch.NET", "Test")
+        Log("Nachricht", "y", "T028", "Logbuch.NET", "Test")
+        Try
+            Dim computer = Meldung.GibFeldInhalte("Computer")
+            Assert.Equal(Meldung.COMBO_DEFAULT, computer(0))
+            Assert.Contains(Tag, computer)
+
+            Dim m As New Meldung With {.Filter_Computer = Tag}
+            Dim zeilen = m.LadeMeldungen(False)
+            zeilen.Single(Function(z) z.Bemerkung = "x").DeleteLog()
+            Assert.Equal({"y"}, Texte(m, False))
+
+            ' A row that was never loaded deletes nothing.
+            Call New Meldung().DeleteLog()
+            Assert.Equal({"y"}, Texte(m, False))
+        Finally
+            Execute("DELETE FROM s_mail_log WHERE Computer = @p0", Tag)
+        End Try
+    End Sub
+End Class
