@@ -6,7 +6,11 @@ Partial Public Class Application
     ''' </summary>
     Public Shared Property KorrespondenzNummer As Long
 
+    ''' <summary>
+    ''' Runs before StartupUri opens MainWindow: connection, user and paths, then the mail number.
+    ''' </summary>
     Private Sub Application_Startup(ByVal sender As Object, ByVal e As StartupEventArgs)
+        brinoFen.altatecClass.InitAltatec(True)
         If e.Args.Length > 0 Then KorrespondenzNummer = CLng(Val(e.Args(0)))
     End Sub
 

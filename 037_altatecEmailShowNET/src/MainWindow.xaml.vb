@@ -326,9 +326,9 @@ Partial Public Class MainWindow
         Exit Sub
       End If
 
-      WriteREG("USERNAME_momentan", tbxUser.Name)
+      WriteREG("USERNAME_momentan", cbxUsernameUser.Name)
       WriteREG("USERPWD_momentan", altatecClass.Verschlüsseln(pwbPasswordUser.PasswortFeld.Password, 1))
-      altatecClass.Username = tbxUser.Name
+      altatecClass.Username = cbxUsernameUser.Name
 
       'Verbindung neu aufbauen
       getDBConn()
@@ -1087,7 +1087,7 @@ Partial Public Class MainWindow
             Email.Projektnummer = altatecClass.AddProjektCalnedex(Email.ALTATECNummer, Email.AnsprechpartnerNummer)
 
             If Email.HasAttachment And Email.Projektnummer <> "" Then
-              Dim anhangUebertragen As Boolean = ProjektDateianhang.ProjektDateianhang(Email)
+              Dim anhangUebertragen As Boolean = ProjektDateianhang.MapEmailAnhangToProject(Email)
               If anhangUebertragen Then
                 Console.WriteLine("Anhang den Projekten zugeordnet")
               Else
@@ -1220,6 +1220,7 @@ Partial Public Class MainWindow
         tempAuswahl = Trim(tempAuswahl)
         sText = tempAuswahl
 
+        WriteReg("SpeechText", sText)
         Shell3("lansaNo.exe", "", "", "", False, ProcessWindowStyle.Normal, True)
       Else
         HilfeOeffnenWIKI("Text-to-Speech", "", False)

@@ -684,6 +684,35 @@ Public Class ComcenterSQL
     End Sub
 
     ''' <summary>
+    ''' The list MainWindow.Lade_EMails shows: the extended search over all folders, the faxes of a fax
+    ''' folder (loadAll), the SMS of an SMS folder or the mails of one folder, each filtered by the list
+    ''' filter (modus), the search text and the filter setting. nummer is the mail to select again.
+    ''' </summary>
+    Public Shared Function GetMainListX(modus As String, subFolder As String, loadAll As Boolean, inPersonenOrdner As String, suchText As String, nummer As Long,
+                                        setting As FilterSetting, ordner As TreeViewModel.Basis, archivPage As Integer, erweiterteSuche As Boolean) As IList(Of EmailItem)
+        Dim liste As New ObservableCollection(Of EmailItem)
+        Try
+            If setting Is Nothing Then setting = New FilterSetting
+            If suchText Is Nothing Then suchText = ""
+            Dim anwender As String = If(String.IsNullOrEmpty(setting.Anwender), inPersonenOrdner, setting.Anwender)
+            Dim pfad As String = If(String.IsNullOrEmpty(subFolder), ordner.SQL_Ordnerpfad, subFolder)
+            If erweiterteSuche Then
+                GibMailsAusAllenOrdnern(liste, anwender, setting, pfad, suchText, modus, archivPage)
+            ElseIf loadAll Then
+                Dim zentral As Boolean = TypeOf ordner Is TreeViewModel.Anwender OrElse inPersonenOrdner = "Faxeingang" OrElse inPersonenOrdner = "Faxausgang"
+                GibFaxMails(liste, pfad, ordner.IstArchiv, setting, suchText, modus, anwender, zentral, archivPage)
+            ElseIf pfad.StartsWith("SMS") Then
+                GibSMS(liste, anwender, setting, suchText, modus, ordner, archivPage)
+            Else
+                GibMails(liste, anwender, setting, suchText, modus, ordner, archivPage)
+            End If
+        Catch ex As Exception
+            WriteErrLog(ex, "GetMainListX", "")
+        End Try
+        Return liste
+    End Function
+
+    ''' <summary>
     ''' Every status but alle adds a filter. The trailing % also matches stored values that continue
     ''' after the description text.
     ''' </summary>

@@ -457,10 +457,10 @@ Partial Public Class MainWindow
 
 
                                                                                           For Each e As EmailItem In mailList
-                                                                                              If e.Folder = "Archiv\\Archiv" Then
-                                                                                                  e.Folder = "Archiv"
+                                                                                              If e.ePfad = "Archiv\\Archiv" Then
+                                                                                                  e.ePfad = "Archiv"
                                                                                               Else
-                                                                                                  e.Folder = e.Folder.Replace("\\Archiv", "\Archiv")
+                                                                                                  e.ePfad = e.ePfad.Replace("\\Archiv", "\Archiv")
                                                                                               End If
                                                                                           Next
 
@@ -483,7 +483,7 @@ Partial Public Class MainWindow
                                                                                           End If
 
                                                                                       End If
-                                                                                  End Sub), ComcenterSQL.GetMainListX(emailFilter, subFolder, loadAll, inPersonenOrdner, suchTxt, nummer))
+                                                                                  End Sub), ComcenterSQL.GetMainListX(emailFilter, subFolder, loadAll, inPersonenOrdner, suchTxt, nummer, Me.setting, itm, Me.ArchivPage, Me.isExtendedSearch))
 
 
                                                   Me.isLoading = False

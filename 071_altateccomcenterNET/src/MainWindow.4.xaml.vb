@@ -572,7 +572,7 @@ Partial Public Class MainWindow
             ' The selection is read on the UI thread after a 100 ms pause. It therefore reflects
             ' the state after that pause, not the state at the moment of the click.
             Dim t As New System.Threading.Thread(Sub()
-                                              Threading.Thread.Sleep(100)
+                                              System.Threading.Thread.Sleep(100)
                                               Dispatcher.Invoke(Sub()
                                                                     Dim itm As EmailItem = listEmails.SelectedItem
                                                                     If itm IsNot Nothing Then

@@ -446,6 +446,7 @@ Partial Public Class MainWindow
                 ' alten Footer und Header abspeichern
                 strFooter = CStr(If(Key.GetValue("footer") IsNot Nothing, Key.GetValue("footer"), ""))
                 strHeader = CStr(If(Key.GetValue("header") IsNot Nothing, Key.GetValue("header"), ""))
+                _gespeicherterFooter = strFooter : _gespeicherterHeader = strHeader
 
                 Key.SetValue("footer", "")
                 Key.SetValue("header", "")

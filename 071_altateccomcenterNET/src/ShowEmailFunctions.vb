@@ -81,4 +81,18 @@ Public Class ShowEmailFunctions
             WriteErrLog(ex, "ShowEmail", "")
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Starts the mail viewer (037) with the mail number and waits until it is closed, so the caller
+    ''' can reload the list afterwards.
+    ''' </summary>
+    Private Shared Sub Open_Email_Show(exePfad As String, nummer As Long)
+        Try
+            Using p As Process = Process.Start(New ProcessStartInfo(exePfad, CStr(nummer)) With {.UseShellExecute = False})
+                p.WaitForExit()
+            End Using
+        Catch ex As Exception
+            WriteErrLog(ex, "Open_Email_Show", "")
+        End Try
+    End Sub
 End Class
