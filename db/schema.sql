@@ -245,6 +245,10 @@ CREATE TABLE IF NOT EXISTS korrespondenz (
   GeantwortetJN TINYINT NOT NULL DEFAULT 0, WeitergeleitetJN TINYINT NOT NULL DEFAULT 0, attachmentjn TINYINT NOT NULL DEFAULT 0,
   SpamPrio VARCHAR(10), Anwender_Zeichen VARCHAR(50)
 );
+-- 071 comcenter (ComcenterSQL.SaveEmailAdr/SaveFaxAdr): a mail address or fax number filed to a customer and contact
+CREATE TABLE IF NOT EXISTS emailzuordnung (
+  Nummer BIGINT PRIMARY KEY, ALTATECNummer BIGINT, `E-Mail` VARCHAR(255), KZ VARCHAR(10), ASP VARCHAR(255), ASPNummer BIGINT
+);
 -- 049 POP3ReaderClass (service 065): mails already fetched (Eintrag = mail id | user), and the change log entry it clears
 CREATE TABLE IF NOT EXISTS import (
   Nummer BIGINT PRIMARY KEY, Eintrag VARCHAR(500), Betreff VARCHAR(255), ALTATECNummer BIGINT, Anwender VARCHAR(50),
@@ -390,8 +394,8 @@ CREATE TABLE IF NOT EXISTS s_menue (
   Aktiv INT NOT NULL DEFAULT 0, Favorit INT NOT NULL DEFAULT 0, Hauptmenue INT NOT NULL DEFAULT 0,
   Position INT NOT NULL DEFAULT 0, Groesse INT NOT NULL DEFAULT 0, Sort INT NOT NULL DEFAULT 99
 );
--- 006 quabeTro dashboard widgets, 058 SelectionMenu search
-CREATE TABLE IF NOT EXISTS ticket (Nummer INT AUTO_INCREMENT PRIMARY KEY, FB VARCHAR(255), Betreff VARCHAR(255), Angelegt_Am DATETIME, `STATUS` VARCHAR(50));
+-- 006 quabeTro dashboard widgets, 058 SelectionMenu search, 049 getALTATECNummerFromTicket (043)
+CREATE TABLE IF NOT EXISTS ticket (Nummer INT AUTO_INCREMENT PRIMARY KEY, FB VARCHAR(255), Betreff VARCHAR(255), Angelegt_Am DATETIME, `STATUS` VARCHAR(50), ALTATECNummer INT, ASPNummer INT);
 CREATE TABLE IF NOT EXISTS angebotkopf (
   Nummer INT PRIMARY KEY, FB1 VARCHAR(255), KundeMatchCode VARCHAR(255), AuftragstextIntern VARCHAR(255),
   `User` VARCHAR(50), Vertreter VARCHAR(50), Abgeschlossen SMALLINT NOT NULL DEFAULT 0

@@ -72,6 +72,63 @@ Partial Public Class altatecClass
         Return ds
     End Function
 
+    ''' <summary>
+    ''' A command on con whose values go in as the parameters @p0, @p1 ... in the order given
+    ''' (Nothing as ""): the SQL that altatecClass builds itself.
+    ''' </summary>
+    Private Shared Function BefehlP(ByVal sSQL As String, ByVal con As MySqlConnection, ByVal oWerte() As Object) As MySqlCommand
+        Dim cmd As New MySqlCommand(sSQL, con) With {.CommandTimeout = 0}
+        For i As Integer = 0 To oWerte.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, If(oWerte(i), ""))
+        Next
+        Return cmd
+    End Function
+
+    ''' <summary>getDataTable for a query with parameters @p0, @p1 ...</summary>
+    Private Shared Function TabelleP(ByVal sSQL As String, ByVal sDB_ConnString As String, ByRef sErr As String, ByVal ParamArray oWerte() As Object) As SafeDataTable
+        Dim dt As New SafeDataTable
+        sErr = ""
+        Try
+            Using con As New MySqlConnection(Verbindung(sDB_ConnString))
+                con.Open()
+                Using da As New MySqlDataAdapter(BefehlP(sSQL, con, oWerte))
+                    da.Fill(dt)
+                End Using
+            End Using
+        Catch ex As Exception
+            sErr = ex.Message
+        End Try
+        Return dt
+    End Function
+
+    ''' <summary>getWertFromDBFeld for a query with parameters @p0, @p1 ...</summary>
+    Private Shared Function WertP(ByVal sSQL As String, ByVal sDB_ConnString As String, ByVal ParamArray oWerte() As Object) As String
+        Dim dt = TabelleP(sSQL, sDB_ConnString, "", oWerte)
+        If dt.Rows.Count = 0 OrElse IsDBNull(dt.Rows(0)(0)) Then Return ""
+        Return CStr(dt.Rows(0)(0))
+    End Function
+
+    ''' <summary>DatensaetzeExistsJN for a query with parameters @p0, @p1 ...</summary>
+    Private Shared Function ExistsP(ByVal sSQL As String, ByVal ParamArray oWerte() As Object) As Boolean
+        Dim sErr As String = ""
+        Dim dt = TabelleP(sSQL, "", sErr, oWerte)
+        Return sErr = "" AndAlso dt.Rows.Count > 0
+    End Function
+
+    ''' <summary>SQLExecute for a statement with parameters @p0, @p1 ...: "" or the error text.</summary>
+    Private Shared Function ExecuteP(ByVal sSQL As String, ByVal sDB_ConnString As String, ByVal ParamArray oWerte() As Object) As String
+        Try
+            Using con As New MySqlConnection(Verbindung(sDB_ConnString))
+                con.Open()
+                BefehlP(sSQL, con, oWerte).ExecuteNonQuery()
+            End Using
+            Return ""
+        Catch ex As Exception
+            If gConsoleJN Then Console.WriteLine("SQLExecute | " & ex.Message & vbCrLf & sSQL)
+            Return ex.Message
+        End Try
+    End Function
+
     ''' <summary>True when the query returns at least one row.</summary>
     Public Shared Function DatensaetzeExistsJN(ByVal sSQL As String, Optional ByVal sDB_ConnString As String = "") As Boolean
         Dim sErr As String = ""
@@ -81,7 +138,9 @@ Partial Public Class altatecClass
 
     ''' <summary>True when sTabelle holds a row whose sFeld equals lWert.</summary>
     Public Shared Function DatensaetzeVorhandenJN(ByVal lWert As Long, ByVal sTabelle As String, ByVal sFeld As String, ByVal sSelectFeld As String, Optional ByVal sDB_ConnString As String = "") As Boolean
-        Return DatensaetzeExistsJN("SELECT `" & sSelectFeld & "` FROM `" & sTabelle & "` WHERE `" & sFeld & "`=" & lWert & " LIMIT 1;", sDB_ConnString)
+        Dim sErr As String = ""
+        Dim dt = TabelleP("SELECT `" & sSelectFeld & "` FROM `" & sTabelle & "` WHERE `" & sFeld & "`=@p0 LIMIT 1;", sDB_ConnString, sErr, lWert)
+        Return sErr = "" AndAlso dt.Rows.Count > 0
     End Function
 
     ''' <summary>Runs the query on the open connection; dr is left on the first row when there is one.</summary>
@@ -173,6 +232,51 @@ Partial Public Class altatecClass
         Dim sID As String = If(sIDWert, "")
         If Not IsNumeric(sID) Then sID = "'" & MySqlHelper.EscapeString(sID) & "'"
         Return "UPDATE `" & sTabelle & "` SET " & String.Join(", ", lSet) & " WHERE `" & sIDFeld & "`=" & sID & ";"
+    End Function
+
+    ''' <summary>
+    ''' Runs INSERT INTO table from the entries MakeInsertString takes, the values going in as
+    ''' parameters (ParamWert). "" or the error text.
+    ''' </summary>
+    Private Shared Function InsertP(ByVal sTabelle As String, ByVal sDB_ConnString As String, ByVal ParamArray sFelder() As String) As String
+        Dim lFelder As New List(Of String)
+        Dim lWerte As New List(Of Object)
+        For Each s In sFelder
+            If s Is Nothing OrElse s.Trim = "" Then Continue For
+            Dim t = s.Split(Chr(7))
+            If t.Length < 2 Then Continue For
+            lFelder.Add("`" & t(1).Trim.Trim("`"c) & "`")
+            lWerte.Add(ParamWert(t))
+        Next
+        Return ExecuteP("INSERT INTO `" & sTabelle & "` (" & String.Join(", ", lFelder) & ") VALUES (" &
+                        String.Join(", ", lFelder.Select(Function(f, i) "@p" & i)) & ");", sDB_ConnString, lWerte.ToArray)
+    End Function
+
+    ''' <summary>The value of one entry as parameter value, by its type code, as SQLWert reads it.</summary>
+    Private Shared Function ParamWert(ByVal t() As String) As Object
+        Dim sTyp As String = t(0).Trim.ToUpper
+        Dim sWert As String = If(t.Length > 2, t(2), "")
+        Dim iMax As Integer = If(t.Length > 3 AndAlso IsNumeric(t(3)), CInt(t(3)), 0)
+        Dim d As Date
+        Select Case sTyp
+            Case "L", "DO"
+                Return Double.Parse(getSQL_DBL_Convert(sWert), CultureInfo.InvariantCulture)
+            Case "J"
+                Select Case sWert.Trim.ToLower
+                    Case "true", "-1", "1", "j", "ja", "yes" : Return -1
+                    Case Else : Return 0
+                End Select
+            Case "D", "DZ", "DN"
+                If sWert.Trim = "" Then Return If(sTyp = "DN", DBNull.Value, CObj(Now.ToString("yyyy-MM-dd HH:mm:ss")))
+                If Not DatumLesen(sWert, d) Then Return DBNull.Value
+                Return If(sTyp = "DZ", d.ToString("yyyy-MM-dd HH:mm:ss"), d.ToString("yyyy-MM-dd"))
+            Case "Z"
+                If sWert.Trim = "" OrElse Not DatumLesen(sWert, d) Then Return DBNull.Value
+                Return d.ToString("HH:mm:ss")
+            Case Else ' T, M and the rest are text
+                If iMax > 0 AndAlso sWert.Length > iMax Then sWert = sWert.Substring(0, iMax)
+                Return sWert
+        End Select
     End Function
 
     ''' <summary>The value of one entry as SQL literal, by its type code (SQLDataType).</summary>
@@ -312,7 +416,7 @@ Partial Public Class altatecClass
                     cmd.Parameters.AddWithValue("@c", sComputer)
                     iAnz = cmd.ExecuteNonQuery()
                 End Using
-                If iAnz = 0 AndAlso getWertFromDBFeld("SELECT COUNT(*) FROM s_variablen WHERE Name='" & MySqlHelper.EscapeString(sName) & "' AND ComputerKonf=" & iKonf & " AND Computername='" & MySqlHelper.EscapeString(sComputer) & "';") = "0" Then
+                If iAnz = 0 AndAlso WertP("SELECT COUNT(*) FROM s_variablen WHERE Name=@p0 AND ComputerKonf=@p1 AND Computername=@p2;", "", sName, iKonf, sComputer) = "0" Then
                     Using cmd As New MySqlCommand("INSERT INTO s_variablen (Name, Wert, WertM, StandardWert, Beschreibung, ComputerKonf, Computername) VALUES (@n, @w, @wm, @s, @b, @k, @c);", con)
                         cmd.Parameters.AddWithValue("@n", sName)
                         cmd.Parameters.AddWithValue("@w", If(bMemo, "", If(sWert, "")))

@@ -9,13 +9,15 @@ Partial Public Class altatecClass
     ''' <summary>ALTATECNummer used for "no address".</summary>
     Private Const KEINE_ADRESSE As Long = 999999999
 
-    Private Shared Function Esc(ByVal s As Object) As String
-        Return MySqlHelper.EscapeString(If(s Is Nothing, "", CStr(s)))
+    ''' <summary>An object's text for a text parameter (Nothing as "").</summary>
+    Private Shared Function Txt(ByVal o As Object) As String
+        Return If(o Is Nothing, "", CStr(o))
     End Function
 
-    Private Shared Function ErsteZeile(ByVal sSQL As String, Optional ByVal sConn As String = "") As DataRow
+    ''' <summary>The first row of a query with parameters @p0, @p1 ...; Nothing when none.</summary>
+    Private Shared Function ErsteZeile(ByVal sSQL As String, ByVal ParamArray oWerte() As Object) As DataRow
         Dim sErr As String = ""
-        Dim dt = getDataTable(sSQL, sErr, sConn)
+        Dim dt = TabelleP(sSQL, "", sErr, oWerte)
         If dt.Rows.Count = 0 Then Return Nothing
         Return dt.Rows(0)
     End Function
@@ -24,7 +26,7 @@ Partial Public Class altatecClass
 
     ''' <summary>"Vorname Nachname" of contact lASPNummer; lALTATECNummer receives its address.</summary>
     Public Shared Function getASPName(ByVal lASPNummer As Long, Optional ByRef lALTATECNummer As Long = 0, Optional ByVal sZusatz As String = "") As String
-        Dim r = ErsteZeile("SELECT ALTATECNummer, AnsprechpartnerVorname, AnsprechpartnerNachname FROM ansprechpartner WHERE `Zähler`=" & lASPNummer & ";")
+        Dim r = ErsteZeile("SELECT ALTATECNummer, AnsprechpartnerVorname, AnsprechpartnerNachname FROM ansprechpartner WHERE `Zähler`=@p0;", lASPNummer)
         If r Is Nothing Then Return ""
         lALTATECNummer = CLng(NullConverterZahl3(r("ALTATECNummer")))
         Return (NullConverter3(r("AnsprechpartnerVorname")) & " " & NullConverter3(r("AnsprechpartnerNachname"))).Trim
@@ -32,7 +34,7 @@ Partial Public Class altatecClass
 
     ''' <summary>FB1 (and FB2) of the address; without one "Vorname Nachname".</summary>
     Public Shared Function getFirmaName(ByVal lALTATECNummer As Long, Optional ByVal sNachname As String = "", Optional ByVal sVorname As String = "") As String
-        Dim r = ErsteZeile("SELECT FB1, FB2 FROM adressen WHERE ALTATECNummer=" & lALTATECNummer & ";")
+        Dim r = ErsteZeile("SELECT FB1, FB2 FROM adressen WHERE ALTATECNummer=@p0;", lALTATECNummer)
         If r Is Nothing Then Return (sVorname & " " & sNachname).Trim
         Return (NullConverter3(r("FB1")) & " " & NullConverter3(r("FB2"))).Trim
     End Function
@@ -53,14 +55,14 @@ Partial Public Class altatecClass
         lASPNummer = 0 : sASPName = ""
         If sWert = "" Then Return KEINE_ADRESSE
         Dim sFeld As String = If(sArt.ToUpper = "F", "Telefax", "`E-Mail`")
-        Dim r = ErsteZeile("SELECT `Zähler`, ALTATECNummer, AnsprechpartnerVorname, AnsprechpartnerNachname FROM ansprechpartner WHERE " & sFeld & "='" & Esc(sWert) & "' LIMIT 1;")
+        Dim r = ErsteZeile("SELECT `Zähler`, ALTATECNummer, AnsprechpartnerVorname, AnsprechpartnerNachname FROM ansprechpartner WHERE " & sFeld & "=@p0 LIMIT 1;", sWert)
         If r IsNot Nothing Then
             lASPNummer = CLng(NullConverterZahl3(r("Zähler")))
             sASPName = (NullConverter3(r("AnsprechpartnerVorname")) & " " & NullConverter3(r("AnsprechpartnerNachname"))).Trim
             Return CLng(NullConverterZahl3(r("ALTATECNummer")))
         End If
         If bAuchAdressen Then
-            r = ErsteZeile("SELECT ALTATECNummer FROM adressen WHERE " & sFeld & "='" & Esc(sWert) & "' LIMIT 1;")
+            r = ErsteZeile("SELECT ALTATECNummer FROM adressen WHERE " & sFeld & "=@p0 LIMIT 1;", sWert)
             If r IsNot Nothing Then Return CLng(NullConverterZahl3(r("ALTATECNummer")))
         End If
         Return KEINE_ADRESSE
@@ -75,19 +77,19 @@ Partial Public Class altatecClass
 
     ''' <summary>Zähler of the contact "Vorname Nachname" (or "Nachname") at the address, -1 when none.</summary>
     Public Shared Function getASPNummerByNameAndEMISnr(ByVal sName As String, ByVal lALTATECNummer As Long) As Long
-        Dim r = ErsteZeile("SELECT `Zähler` FROM ansprechpartner WHERE ALTATECNummer=" & lALTATECNummer & " AND (TRIM(CONCAT(COALESCE(AnsprechpartnerVorname,''),' ',COALESCE(AnsprechpartnerNachname,'')))='" & Esc(If(sName, "").Trim) & "' OR AnsprechpartnerNachname='" & Esc(If(sName, "").Trim) & "') LIMIT 1;")
+        Dim r = ErsteZeile("SELECT `Zähler` FROM ansprechpartner WHERE ALTATECNummer=@p0 AND (TRIM(CONCAT(COALESCE(AnsprechpartnerVorname,''),' ',COALESCE(AnsprechpartnerNachname,'')))=@p1 OR AnsprechpartnerNachname=@p1) LIMIT 1;", lALTATECNummer, If(sName, "").Trim)
         If r Is Nothing Then Return -1
         Return CLng(NullConverterZahl3(r("Zähler")))
     End Function
 
     Public Shared Function getEmailByASPNummer(ByVal lASPNummer As Object) As String
         If Not IsNumeric(lASPNummer) Then Return ""
-        Return getWertFromDBFeld("SELECT `E-Mail` FROM ansprechpartner WHERE `Zähler`=" & CLng(lASPNummer) & ";")
+        Return WertP("SELECT `E-Mail` FROM ansprechpartner WHERE `Zähler`=@p0;", "", CLng(lASPNummer))
     End Function
 
     ''' <summary>Letter salutation of the contact ("Sehr geehrte Frau X," / "Sehr geehrter Herr X,").</summary>
     Public Shared Function Anrede_Zusammenbasteln(ByVal lASPNummer As Long, Optional ByVal sALTATECNummer As String = "-1") As String
-        Dim r = ErsteZeile("SELECT Anrede, Titel, AnsprechpartnerNachname FROM ansprechpartner WHERE `Zähler`=" & lASPNummer & ";")
+        Dim r = ErsteZeile("SELECT Anrede, Titel, AnsprechpartnerNachname FROM ansprechpartner WHERE `Zähler`=@p0;", lASPNummer)
         If r Is Nothing Then Return "Sehr geehrte Damen und Herren,"
         Dim sAnrede = NullConverter3(r("Anrede")).Trim
         Dim sName = (NullConverter3(r("Titel")) & " " & NullConverter3(r("AnsprechpartnerNachname"))).Trim
@@ -100,17 +102,17 @@ Partial Public Class altatecClass
 
     ''' <summary>Puts the contact into the address group sGruppe (gruppen, Gruppe 'ASPGruppe') once.</summary>
     Public Shared Sub setAdressgruppe3(ByVal sZähler As String, ByVal sGruppe As String)
-        If DatensaetzeExistsJN("SELECT Nummer FROM gruppen WHERE Gruppe='ASPGruppe' AND Gruppennummer='" & Esc(sZähler) & "' AND Gruppenname='" & Esc(sGruppe) & "';") Then Return
+        If ExistsP("SELECT Nummer FROM gruppen WHERE Gruppe='ASPGruppe' AND Gruppennummer=@p0 AND Gruppenname=@p1;", sZähler, sGruppe) Then Return
         Dim lNr = getZählerID("gruppen", "")
-        SQLExecute(MakeInsertString("gruppen", "L" & C & "Nummer" & C & lNr, "T" & C & "Gruppe" & C & "ASPGruppe", "T" & C & "Gruppennummer" & C & sZähler,
-                                    "T" & C & "Gruppenname" & C & sGruppe), "", False)
+        InsertP("gruppen", "", "L" & C & "Nummer" & C & lNr, "T" & C & "Gruppe" & C & "ASPGruppe", "T" & C & "Gruppennummer" & C & sZähler,
+                "T" & C & "Gruppenname" & C & sGruppe)
     End Sub
 
     ''' <summary>"M", "W" or "" for a first name, from s_vornamen.</summary>
     Public Shared Function Vorname_M_W(ByVal sVorname As String) As String
         sVorname = If(sVorname, "").Trim.Split(" "c, "-"c)(0)
         If sVorname = "" Then Return ""
-        Return getWertFromDBFeld("SELECT W_M FROM s_vornamen WHERE Vorname='" & Esc(sVorname) & "' LIMIT 1;").Trim.ToUpper
+        Return WertP("SELECT W_M FROM s_vornamen WHERE Vorname=@p0 LIMIT 1;", "", sVorname).Trim.ToUpper
     End Function
 
     ''' <summary>"Herr", "Frau" or "" for a first name.</summary>
@@ -139,7 +141,7 @@ Partial Public Class altatecClass
 
     ''' <summary>Security level (SicherheitsStufe) of a user, "0" when unknown.</summary>
     Public Shared Function getSicherheitsstufe(ByVal sAnwender As String) As String
-        Dim s = getWertFromDBFeld("SELECT SicherheitsStufe FROM s_user WHERE Username='" & Esc(sAnwender) & "';")
+        Dim s = WertP("SELECT SicherheitsStufe FROM s_user WHERE Username=@p0;", "", sAnwender)
         Return If(s = "", "0", s)
     End Function
 
@@ -156,7 +158,7 @@ Partial Public Class altatecClass
     ''' </summary>
     Public Shared Function getAbwesenheit(ByVal sMailFrom As String, ByVal sPop3User As String) As Boolean
         Dim sNotiz As String = If(sMailFrom, "").Trim.ToLower & " | " & If(sPop3User, "").Trim.ToLower
-        If DatensaetzeExistsJN("SELECT Nummer FROM s_mail_log WHERE Betreff='Abwesenheitsnotiz' AND Messages='" & Esc(sNotiz) & "' AND Uhrzeit > " & getSQLDatumMitUhrzeit(CStr(Now.AddDays(-1))) & " LIMIT 1;") Then Return False
+        If ExistsP("SELECT Nummer FROM s_mail_log WHERE Betreff='Abwesenheitsnotiz' AND Messages=@p0 AND Uhrzeit > @p1 LIMIT 1;", sNotiz, Now.AddDays(-1)) Then Return False
         WriteLineToDBLog(sNotiz, "0", "Abwesenheitsnotiz", "EmailAntworten", sPop3User)
         Return True
     End Function
@@ -189,7 +191,7 @@ Partial Public Class altatecClass
 
     ''' <summary>ISO code of a country from the table laender (ISO_Long, ISO_3), else getLandISOCode.</summary>
     Public Shared Function getLandISOCodeDB(ByVal sLand As String) As String
-        Dim s = getWertFromDBFeld("SELECT ISO_2 FROM laender WHERE ISO_Long='" & Esc(sLand) & "' OR ISO_3='" & Esc(sLand) & "' OR ISO_2='" & Esc(sLand) & "' LIMIT 1;")
+        Dim s = WertP("SELECT ISO_2 FROM laender WHERE ISO_Long=@p0 OR ISO_3=@p0 OR ISO_2=@p0 LIMIT 1;", "", sLand)
         Return If(s <> "", s, getLandISOCode(sLand))
     End Function
 
@@ -198,7 +200,7 @@ Partial Public Class altatecClass
         sPLZ = If(sPLZ, "").Replace(" ", "")
         If sPLZ = "" Then Return ""
         Dim sISO As String = getLandISOCode(sLand)
-        Return getWertFromDBFeld("SELECT STATE FROM s_wgs84 WHERE ZIPCODE='" & Esc(sPLZ) & "'" & If(sISO <> "", " AND COUNTRYCODE='" & Esc(sISO) & "'", "") & " LIMIT 1;")
+        Return WertP("SELECT STATE FROM s_wgs84 WHERE ZIPCODE=@p0" & If(sISO <> "", " AND COUNTRYCODE=@p1", "") & " LIMIT 1;", "", sPLZ, sISO)
     End Function
 
     Public Shared Function ErmittleBundesland(ByVal sPLZ As String, Optional ByVal sLand As String = "") As String
@@ -252,11 +254,11 @@ Partial Public Class altatecClass
 #Region "Orders and articles"
 
     Public Shared Function getAuftragsNummer(ByVal sInterneNummer As String) As String
-        Return getWertFromDBFeld("SELECT Auftragsnummer FROM auftrag0 WHERE Nummer='" & Esc(sInterneNummer) & "';")
+        Return WertP("SELECT Auftragsnummer FROM auftrag0 WHERE Nummer=@p0;", "", sInterneNummer)
     End Function
 
     Public Shared Function getALTATECNummerFromBestell(ByVal sBestellnummer As String) As Long
-        Return CLng(Val(getWertFromDBFeld("SELECT Lieferantennummer FROM bestell WHERE Nummer='" & Esc(sBestellnummer) & "';")))
+        Return CLng(Val(WertP("SELECT Lieferantennummer FROM bestell WHERE Nummer=@p0;", "", sBestellnummer)))
     End Function
 
     ''' <summary>True for invoices (RE), credit notes (GS) and service reports (SR).</summary>
@@ -267,14 +269,14 @@ Partial Public Class altatecClass
 
     ''' <summary>Description of a project (projektgruppen.Projektbeschreibung).</summary>
     Public Shared Function getProjektbezeichnung(ByVal sProjektNr As String) As String
-        Return getWertFromDBFeld("SELECT Projektbeschreibung FROM projektgruppen WHERE Projektnummer='" & Esc(sProjektNr) & "' LIMIT 1;")
+        Return WertP("SELECT Projektbeschreibung FROM projektgruppen WHERE Projektnummer=@p0 LIMIT 1;", "", sProjektNr)
     End Function
 
     ''' <summary>Address, contact number and contact name of the order whose number stands in the text (auftrag0).</summary>
     Public Shared Sub getALTATECNummer_ASPNummer_ASPName_From_Auftrag(ByVal sText As String, ByRef ALTATECNummer As Object, ByRef ASPNummer As Object, ByRef ASPName As Object)
         Dim m = Text.RegularExpressions.Regex.Match(If(sText, ""), "\d{4,}")
         If Not m.Success Then Return
-        Dim r = ErsteZeile("SELECT ALTATECNummer, ASP, ASPNummer FROM auftrag0 WHERE Auftragsnummer='" & Esc(m.Value) & "' LIMIT 1;")
+        Dim r = ErsteZeile("SELECT ALTATECNummer, ASP, ASPNummer FROM auftrag0 WHERE Auftragsnummer=@p0 LIMIT 1;", m.Value)
         If r Is Nothing Then Return
         ALTATECNummer = CLng(NullConverterZahl3(r("ALTATECNummer")))
         ASPNummer = CLng(NullConverterZahl3(r("ASPNummer")))
@@ -283,30 +285,30 @@ Partial Public Class altatecClass
 
     ''' <summary>True when the article is kept in stock (artikel.LagerJN).</summary>
     Public Shared Function IsArtikelLagerpflichtigJN(ByVal sArtikelNummer As Object, Optional ByVal sConn As String = "") As Boolean
-        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT LagerJN FROM artikel WHERE Nummer='" & Esc(sArtikelNummer) & "';", OdbcZuMySql(sConn)))
+        Return DBNullConverterBoolean(WertP("SELECT LagerJN FROM artikel WHERE Nummer=@p0;", OdbcZuMySql(sConn), Txt(sArtikelNummer)))
     End Function
 
     ''' <summary>True for a set article, the main article of a set (artikel.HauptArtikelJN).</summary>
     Public Shared Function IsArtikelSETArtikelJN(ByVal sArtikelNummer As Object, Optional ByVal sConn As String = "") As Boolean
-        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT HauptArtikelJN FROM artikel WHERE Nummer='" & Esc(sArtikelNummer) & "';", OdbcZuMySql(sConn)))
+        Return DBNullConverterBoolean(WertP("SELECT HauptArtikelJN FROM artikel WHERE Nummer=@p0;", OdbcZuMySql(sConn), Txt(sArtikelNummer)))
     End Function
 
     ''' <summary>Creates the storage place sStellplatz of the article (artikellagerort); its number, -1 on failure.</summary>
     Public Shared Function ArtikelLagerOrtAdd(ByVal sArtikelNummer As Object, ByVal sStellplatz As String, ByVal dBestand As Double, ByVal sBemerkung As String, Optional ByVal sConn As String = "") As Long
         Dim sMy = OdbcZuMySql(sConn)
-        Dim s = getWertFromDBFeld("SELECT Nummer FROM artikellagerort WHERE Artikelnummer='" & Esc(sArtikelNummer) & "' AND Stellplatz='" & Esc(sStellplatz) & "';", sMy)
+        Dim s = WertP("SELECT Nummer FROM artikellagerort WHERE Artikelnummer=@p0 AND Stellplatz=@p1;", sMy, Txt(sArtikelNummer), sStellplatz)
         If s <> "" Then Return CLng(s)
         Dim lNr = getZählerID("ArtikelLagerort", sMy)
         If lNr < 0 Then Return -1
-        Dim e = SQLExecute(MakeInsertString("artikellagerort", "L" & C & "Nummer" & C & lNr, "T" & C & "Artikelnummer" & C & CStr(sArtikelNummer),
-                                            "T" & C & "Stellplatz" & C & sStellplatz, "DO" & C & "Besand" & C & getSQL_DBL_Convert(dBestand),
-                                            "T" & C & "Bemerkung" & C & sBemerkung, "T" & C & "Angelegt_Von" & C & Username, "DZ" & C & "Angelegt_Am" & C & ""), sMy, False)
+        Dim e = InsertP("artikellagerort", sMy, "L" & C & "Nummer" & C & lNr, "T" & C & "Artikelnummer" & C & CStr(sArtikelNummer),
+                        "T" & C & "Stellplatz" & C & sStellplatz, "DO" & C & "Besand" & C & CStr(dBestand),
+                        "T" & C & "Bemerkung" & C & sBemerkung, "T" & C & "Angelegt_Von" & C & Username, "DZ" & C & "Angelegt_Am" & C & "")
         Return If(e = "", lNr, -1)
     End Function
 
     ''' <summary>Sets the stock of the article at sStellplatz; 1 when done, 0 otherwise.</summary>
     Public Shared Function ArtikelLagerbestandEdit(ByVal sArtikelNummer As Object, ByVal sStellplatz As String, ByVal dBestand As Double, Optional ByVal sConn As String = "") As Integer
-        Dim e = SQLExecute("UPDATE artikellagerort SET Besand=" & getSQL_DBL_Convert(dBestand) & " WHERE Artikelnummer='" & Esc(sArtikelNummer) & "' AND Stellplatz='" & Esc(sStellplatz) & "';", OdbcZuMySql(sConn), False)
+        Dim e = ExecuteP("UPDATE artikellagerort SET Besand=@p0 WHERE Artikelnummer=@p1 AND Stellplatz=@p2;", OdbcZuMySql(sConn), dBestand, Txt(sArtikelNummer), sStellplatz)
         Return If(e = "", 1, 0)
     End Function
 
@@ -315,10 +317,10 @@ Partial Public Class altatecClass
                                               ByVal sBestellung As Object, ByVal sBestellPos As Object, ByVal dMenge As Double, ByVal sSerienNr As String,
                                               ByVal sBelegart As String, ByVal sAnwender As String, ByVal sBemerkung As String, Optional ByVal sConn As String = "") As String
         Dim sMy = OdbcZuMySql(sConn)
-        Return SQLExecute(MakeInsertString("lagerbewegung", "L" & C & "Nummer" & C & getZählerID("Lagerbewegung", sMy), "L" & C & "StellplatzNo" & C & CStr(lStellplatz),
-                                           "T" & C & "Artikelnummer" & C & CStr(sArtikelNummer), "T" & C & "AuftragsNo" & C & CStr(sAuftrag), "T" & C & "BestellNo" & C & CStr(sBestellung),
-                                           "DO" & C & "Bewegung" & C & getSQL_DBL_Convert(dMenge), "T" & C & "Belegart" & C & sBelegart, "T" & C & "User" & C & sAnwender,
-                                           "T" & C & "Bemerkung" & C & sBemerkung, "DZ" & C & "Datum" & C & ""), sMy, False)
+        Return InsertP("lagerbewegung", sMy, "L" & C & "Nummer" & C & getZählerID("Lagerbewegung", sMy), "L" & C & "StellplatzNo" & C & CStr(lStellplatz),
+                       "T" & C & "Artikelnummer" & C & CStr(sArtikelNummer), "T" & C & "AuftragsNo" & C & CStr(sAuftrag), "T" & C & "BestellNo" & C & CStr(sBestellung),
+                       "DO" & C & "Bewegung" & C & CStr(dMenge), "T" & C & "Belegart" & C & sBelegart, "T" & C & "User" & C & sAnwender,
+                       "T" & C & "Bemerkung" & C & sBemerkung, "DZ" & C & "Datum" & C & "")
     End Function
 
     ''' <summary>An ODBC-style string (mySQL_ConnString) as MySql.Data string; others pass through.</summary>
@@ -332,7 +334,7 @@ Partial Public Class altatecClass
 
     ''' <summary>Printer the report is assigned to on this computer (druckerzuordnung); sKopien receives AnzahlSeiten.</summary>
     Public Shared Function getDruckerAusDruckerzuordnung(ByVal sRPTDatei As String, ByRef sKopien As String) As String
-        Dim r = ErsteZeile("SELECT DruckerName, AnzahlSeiten FROM druckerzuordnung WHERE ReportName='" & Esc(System.IO.Path.GetFileName(sRPTDatei)) & "' AND (Computername='" & Esc(Computer) & "' OR COALESCE(Computername,'')='') ORDER BY Computername DESC LIMIT 1;")
+        Dim r = ErsteZeile("SELECT DruckerName, AnzahlSeiten FROM druckerzuordnung WHERE ReportName=@p0 AND (Computername=@p1 OR COALESCE(Computername,'')='') ORDER BY Computername DESC LIMIT 1;", System.IO.Path.GetFileName(sRPTDatei), Computer)
         If r Is Nothing Then sKopien = "" : Return ""
         sKopien = NullConverter3(r("AnzahlSeiten"))
         Return NullConverter3(r("DruckerName"))
@@ -346,10 +348,10 @@ Partial Public Class altatecClass
     Public Shared Sub KorrAttachments(ByVal sKorrNummer As String, ByVal sAttachments As String, ByVal sPfad As String, ByVal sZusatz As String)
         For Each sDatei In If(sAttachments, "").Split({"|"c, ";"c}, StringSplitOptions.RemoveEmptyEntries)
             Dim lNr = getZählerID("dateianhang", "")
-            SQLExecute(MakeInsertString("dateianhang", "L" & C & "Nummer" & C & lNr, "L" & C & "DSNummer" & C & sKorrNummer,
-                                        "T" & C & "Datei" & C & System.IO.Path.GetFileName(sDatei.Trim),
-                                        "T" & C & "DateiPfad" & C & System.IO.Path.Combine(If(sPfad, ""), System.IO.Path.GetFileName(sDatei.Trim)),
-                                        "T" & C & "Anwender" & C & Username, "T" & C & "WAS" & C & "Korrespondenz"), "", False)
+            InsertP("dateianhang", "", "L" & C & "Nummer" & C & lNr, "L" & C & "DSNummer" & C & sKorrNummer,
+                    "T" & C & "Datei" & C & System.IO.Path.GetFileName(sDatei.Trim),
+                    "T" & C & "DateiPfad" & C & System.IO.Path.Combine(If(sPfad, ""), System.IO.Path.GetFileName(sDatei.Trim)),
+                    "T" & C & "Anwender" & C & Username, "T" & C & "WAS" & C & "Korrespondenz")
         Next
     End Sub
 
@@ -363,7 +365,7 @@ Partial Public Class altatecClass
 
     ''' <summary>Deletes mails moved to spam or deleted items more than 30 days ago.</summary>
     Public Shared Sub DeleteSpamAndDeletedEmails()
-        Dim e = SQLExecute("DELETE FROM korrespondenz WHERE ePfad IN ('Spam','Gelöschte Objekte') AND Uhrzeit < " & getSQLDatumMitUhrzeit(CStr(Now.AddDays(-30))) & ";", "", False)
+        Dim e = ExecuteP("DELETE FROM korrespondenz WHERE ePfad IN ('Spam','Gelöschte Objekte') AND Uhrzeit < @p0;", "", Now.AddDays(-30))
         If e <> "" Then altatecWriteLine("DeleteSpamAndDeletedEmails | " & e, "rot", 0, True, "0", "", "", "DeleteSpamAndDeletedEmails", False, True, False, "", "", 0L)
     End Sub
 

@@ -54,11 +54,11 @@ Partial Public Class altatecClass
         Try
             For Each s In DateiListe(sDatei, sDateien)
                 Dim sNeu As String = DateiAblegen(s, DokumentPfad(sModul))
-                Dim sErr = SQLExecute(MakeInsertString("dateianhang", "L" & C & "Nummer" & C & getZählerID("dateianhang", ""),
-                                                       "L" & C & "DSNummer" & C & If(sModul = "Adresse", CStr(Val(gALTATECNummer)), "0"),
-                                                       "T" & C & "Datei" & C & System.IO.Path.GetFileName(sNeu), "T" & C & "DateiPfad" & C & sNeu,
-                                                       "L" & C & "Sicherheitsstufe" & C & gStandardBStufe, "T" & C & "Betreff" & C & If(sBetreff = "betreff", System.IO.Path.GetFileNameWithoutExtension(s), sBetreff),
-                                                       "T" & C & "Anwender" & C & Username, "T" & C & "WAS" & C & sModul), "", False)
+                Dim sErr = InsertP("dateianhang", "", "L" & C & "Nummer" & C & getZählerID("dateianhang", ""),
+                                   "L" & C & "DSNummer" & C & If(sModul = "Adresse", CStr(Val(gALTATECNummer)), "0"),
+                                   "T" & C & "Datei" & C & System.IO.Path.GetFileName(sNeu), "T" & C & "DateiPfad" & C & sNeu,
+                                   "L" & C & "Sicherheitsstufe" & C & gStandardBStufe, "T" & C & "Betreff" & C & If(sBetreff = "betreff", System.IO.Path.GetFileNameWithoutExtension(s), sBetreff),
+                                   "T" & C & "Anwender" & C & Username, "T" & C & "WAS" & C & sModul)
                 If sErr <> "" Then Return sErr
             Next
             Return ""
@@ -74,14 +74,14 @@ Partial Public Class altatecClass
             Dim l = DateiListe(sDatei, sDateien)
             If l.Count = 0 Then Return ""
             Dim lNr = getZählerID("InfoDB", "")
-            Dim sErr = SQLExecute(MakeInsertString("infodb", "L" & C & "Nummer" & C & lNr, "T" & C & "Quelle" & C & System.IO.Path.GetFileName(l(0)),
-                                                   "DZ" & C & "Datum" & C & "", "M" & C & "Beschreibung" & C & String.Join(vbCrLf, l.Select(Function(s) System.IO.Path.GetFileName(s))),
-                                                   "T" & C & "Kategorie" & C & sKategorie, "T" & C & "Username" & C & Username, "T" & C & "Computername" & C & Computer), "", False)
+            Dim sErr = InsertP("infodb", "", "L" & C & "Nummer" & C & lNr, "T" & C & "Quelle" & C & System.IO.Path.GetFileName(l(0)),
+                               "DZ" & C & "Datum" & C & "", "M" & C & "Beschreibung" & C & String.Join(vbCrLf, l.Select(Function(s) System.IO.Path.GetFileName(s))),
+                               "T" & C & "Kategorie" & C & sKategorie, "T" & C & "Username" & C & Username, "T" & C & "Computername" & C & Computer)
             If sErr <> "" Then Return sErr
             For Each s In l
                 Dim sNeu As String = DateiAblegen(s, DokumentPfad("InfoDB"))
-                sErr = SQLExecute(MakeInsertString("infodbdatei", "L" & C & "Nummer" & C & getZählerID("InfoDBDatei", ""), "L" & C & "InfoDBNummer" & C & lNr,
-                                                   "T" & C & "Datei" & C & sNeu, "J" & C & "IstImWAVVerzeichnis" & C & "True", "J" & C & "IstImSCANNVerzeichnis" & C & "False"), "", False)
+                sErr = InsertP("infodbdatei", "", "L" & C & "Nummer" & C & getZählerID("InfoDBDatei", ""), "L" & C & "InfoDBNummer" & C & lNr,
+                               "T" & C & "Datei" & C & sNeu, "J" & C & "IstImWAVVerzeichnis" & C & "True", "J" & C & "IstImSCANNVerzeichnis" & C & "False")
                 If sErr <> "" Then Return sErr
             Next
             Return ""
@@ -100,11 +100,11 @@ Partial Public Class altatecClass
         Try
             Dim sNeu As String = DateiAblegen(sDatei, DokumentPfad(System.IO.Path.Combine("Adressen", CStr(Val(sALTATECNummer)))))
             Dim lNr = getZählerID("korrespondenz", "")
-            Dim sErr = SQLExecute(MakeInsertString("korrespondenz", "L" & C & "Nummer" & C & lNr, "L" & C & "ALTATECNummer" & C & CStr(Val(sALTATECNummer)),
-                                                   "L" & C & "ASPNr" & C & CStr(Val(sASPNummer)), "T" & C & "ASP" & C & sASPName, "T" & C & "KZ" & C & "DO",
-                                                   "T" & C & "Betreff" & C & sBetreff, "M" & C & "Bemerkungen" & C & sBemerkung,
-                                                   "T" & C & "WordPfad_TelefaxNummer" & C & sNeu, "T" & C & "Anwender" & C & Username,
-                                                   "L" & C & "SicherheitsStufe" & C & gStandardBStufe, "DZ" & C & "Uhrzeit" & C & ""), "", False)
+            Dim sErr = InsertP("korrespondenz", "", "L" & C & "Nummer" & C & lNr, "L" & C & "ALTATECNummer" & C & CStr(Val(sALTATECNummer)),
+                               "L" & C & "ASPNr" & C & CStr(Val(sASPNummer)), "T" & C & "ASP" & C & sASPName, "T" & C & "KZ" & C & "DO",
+                               "T" & C & "Betreff" & C & sBetreff, "M" & C & "Bemerkungen" & C & sBemerkung,
+                               "T" & C & "WordPfad_TelefaxNummer" & C & sNeu, "T" & C & "Anwender" & C & Username,
+                               "L" & C & "SicherheitsStufe" & C & gStandardBStufe, "DZ" & C & "Uhrzeit" & C & "")
             Return If(sErr = "", lNr, -1)
         Catch ex As Exception
             WriteErrLog(ex, "SaveAdressDokumentInDokument", "")
@@ -116,10 +116,10 @@ Partial Public Class altatecClass
 
     ''' <summary>A message to an altatec user, delivered as a due follow-up (wiedervorlage).</summary>
     Public Shared Function MessagesSenden(ByVal sAnwender As String, ByVal sNachricht As String) As String
-        Return SQLExecute(MakeInsertString("wiedervorlage", "T" & C & "von_mitarbeiter" & C & If(Username <> "", Username, "altatec"),
-                                           "T" & C & "an_mitarbeiter" & C & sAnwender, "T" & C & "text" & C & sNachricht, "M" & C & "TextM" & C & sNachricht,
-                                           "DZ" & C & "errinnern_am" & C & "", "DZ" & C & "Datum" & C & "", "T" & C & "Uhrzeit" & C & Now.ToString("HH:mm"),
-                                           "L" & C & "ALTATECNummer" & C & CStr(KEINE_ADRESSE)), "", False)
+        Return InsertP("wiedervorlage", "", "T" & C & "von_mitarbeiter" & C & If(Username <> "", Username, "altatec"),
+                       "T" & C & "an_mitarbeiter" & C & sAnwender, "T" & C & "text" & C & sNachricht, "M" & C & "TextM" & C & sNachricht,
+                       "DZ" & C & "errinnern_am" & C & "", "DZ" & C & "Datum" & C & "", "T" & C & "Uhrzeit" & C & Now.ToString("HH:mm"),
+                       "L" & C & "ALTATECNummer" & C & CStr(KEINE_ADRESSE))
     End Function
 
 #Region "Articles and documents for ZUGFeRD"
@@ -127,7 +127,7 @@ Partial Public Class altatecClass
     ''' <summary>Article text of the article iArtNo: Artikelbezeichnung, with a language other than German ArtikelbezeichnungE.</summary>
     Public Shared Function getArtikelbezeichnung(ByVal iArtNo As Long, Optional ByVal sSprache As String = "", Optional ByVal bTrim As Boolean = True,
                                                  Optional ByVal bOhneZeilenumbruch As Boolean = True, Optional ByVal bHTML As Boolean = False) As String
-        Dim r = ErsteZeile("SELECT Artikelbezeichnung, ArtikelbezeichnungE FROM artikel WHERE Nummer=" & iArtNo & ";")
+        Dim r = ErsteZeile("SELECT Artikelbezeichnung, ArtikelbezeichnungE FROM artikel WHERE Nummer=@p0;", iArtNo)
         If r Is Nothing Then Return ""
         Dim s As String = NullConverter3(r("Artikelbezeichnung"))
         If sSprache <> "" AndAlso Not sSprache.ToUpper.StartsWith("D") AndAlso NullConverter3(r("ArtikelbezeichnungE")) <> "" Then s = NullConverter3(r("ArtikelbezeichnungE"))
@@ -137,14 +137,14 @@ Partial Public Class altatecClass
     End Function
 
     Public Shared Function getArtikelNummerKunde(ByVal iArtNo As Long) As String
-        Return getWertFromDBFeld("SELECT ArtikelnummerKunde FROM artikel WHERE Nummer=" & iArtNo & ";")
+        Return WertP("SELECT ArtikelnummerKunde FROM artikel WHERE Nummer=@p0;", "", iArtNo)
     End Function
 
     ''' <summary>Head data of the document ID (auftrag0); sBelegart stays "" when there is none.</summary>
     Public Shared Sub getBelegInformationen(ByVal ID As String, ByVal WAS As String, ByRef sBelegart As String, ByRef sALTATECNr As String, ByRef sBelegNummer As String,
                                             ByRef sDatum As String, ByRef sMandant As String, ByRef sWaehrung As String, ByRef sMwSt As String, ByRef sUstIDNrKunde As String,
                                             ByRef sNettowert As String, ByRef sBruttowert As String)
-        Dim r = ErsteZeile("SELECT * FROM auftrag0 WHERE Nummer='" & Esc(ID) & "';")
+        Dim r = ErsteZeile("SELECT * FROM auftrag0 WHERE Nummer=@p0;", ID)
         If r Is Nothing Then sBelegart = "" : Return
         Dim f = Function(n As String) If(r.Table.Columns.Contains(n), NullConverter3(r(n)), "")
         sBelegart = If(WAS <> "", WAS, "RE")
@@ -163,7 +163,7 @@ Partial Public Class altatecClass
     Public Shared Sub getAuftragZusatz(ByVal sAuftragsnummer As String, ByRef sALTATECNummer As String, ByRef sFirma As String, ByRef sVorname As String, ByRef sNachname As String,
                                        ByRef sStrasse As String, ByRef sPLZ As String, ByRef sOrt As String, ByRef sLand As String)
         Dim r = ErsteZeile("SELECT a.ALTATECNummer, z.Vers_Name1, z.Vers_Name2, z.Vers_Name3, z.Vers_Strasse, z.Vers_PLZ, z.Vers_Ort, z.Vers_Land FROM auftrag0 a " &
-                           "LEFT JOIN auftrag0zusatz z ON z.Nummer = a.Nummer WHERE a.Nummer='" & Esc(sAuftragsnummer) & "' LIMIT 1;")
+                           "LEFT JOIN auftrag0zusatz z ON z.Nummer = a.Nummer WHERE a.Nummer=@p0 LIMIT 1;", sAuftragsnummer)
         If r Is Nothing Then Return
         sALTATECNummer = NullConverter3(r("ALTATECNummer"))
         sFirma = NullConverter3(r("Vers_Name1")) : sVorname = NullConverter3(r("Vers_Name2")) : sNachname = NullConverter3(r("Vers_Name3"))
@@ -173,7 +173,7 @@ Partial Public Class altatecClass
     ''' <summary>Address and bank data of the firm (mandanten) sMandant, else of the own firm (firmaemis).</summary>
     Public Shared Sub getMandantAddress(ByVal sMandant As String, ByRef sFirma As String, ByRef sVorname As String, ByRef sStrasse As String, ByRef sLand As String,
                                         ByRef sPLZ As String, ByRef sOrt As String, ByRef sIBAN As String, ByRef sBIC As String, ByRef sUSTID As String, ByRef sBankName As String)
-        Dim r = ErsteZeile("SELECT * FROM mandanten WHERE MandantenNummer='" & Esc(sMandant) & "' LIMIT 1;")
+        Dim r = ErsteZeile("SELECT * FROM mandanten WHERE MandantenNummer=@p0 LIMIT 1;", sMandant)
         If r Is Nothing Then r = ErsteZeile("SELECT * FROM firmaemis WHERE Nummer=1;")
         If r Is Nothing Then Return
         Dim f = Function(n As String) If(r.Table.Columns.Contains(n), NullConverter3(r(n)), "")
@@ -185,7 +185,7 @@ Partial Public Class altatecClass
     Public Shared Sub getKundeAddress(ByVal sALTATECNr As String, ByRef sFirma As String, ByRef sVorname As String, ByRef sNachname As String, ByRef sStrasse As String,
                                       ByRef sLand As String, ByRef sPLZ As String, ByRef sOrt As String, ByRef sIBAN As String, ByRef sBIC As String, ByRef sUSTID As String,
                                       ByRef sBankName As String)
-        Dim r = ErsteZeile("SELECT * FROM adressen WHERE ALTATECNummer='" & Esc(sALTATECNr) & "';")
+        Dim r = ErsteZeile("SELECT * FROM adressen WHERE ALTATECNummer=@p0;", sALTATECNr)
         If r Is Nothing Then Return
         Dim f = Function(n As String) If(r.Table.Columns.Contains(n), NullConverter3(r(n)), "")
         sFirma = f("FB1") : sVorname = f("FB2") : sNachname = f("FB3") : sStrasse = f("Strasse") : sLand = f("Land") : sPLZ = f("PLZ") : sOrt = f("Ort")

@@ -34,8 +34,8 @@ Partial Public Class altatecClass
     Public Shared Sub CheckPWDmussGeaedertWerden()
         Dim iTage As Integer = CInt(Val(getSVariable("altatec_pwd_gueltig_tage", "Nach wie vielen Tagen ein Kennwort geändert werden muss (0 = nie)", "0", e_altatec_return_type.rt_string, False, False, "", False)))
         If iTage <= 0 Then Return
-        JobFehler("CheckPWDmussGeaedertWerden", SQLExecute("UPDATE s_user SET PWDmussGeaendertJN = -1 WHERE AnwenderInaktiv = 0 AND " &
-                                                           "(PasswortGeaendertAm IS NULL OR PasswortGeaendertAm < " & getSQLDatumMitUhrzeit(CStr(Now.AddDays(-iTage))) & ");", "", False))
+        JobFehler("CheckPWDmussGeaedertWerden", ExecuteP("UPDATE s_user SET PWDmussGeaendertJN = -1 WHERE AnwenderInaktiv = 0 AND " &
+                                                           "(PasswortGeaendertAm IS NULL OR PasswortGeaendertAm < @p0);", "", Now.AddDays(-iTage)))
     End Sub
 
     ''' <summary>
@@ -55,9 +55,9 @@ Partial Public Class altatecClass
             If items.Count = 0 Then Return
             JobFehler("GetNewsContent", SQLExecute("DELETE FROM gruppen WHERE Gruppe='News';", "", False))
             For Each it In items
-                SQLExecute(MakeInsertString("gruppen", "L" & C & "Nummer" & C & getZählerID("gruppen", ""), "T" & C & "Gruppe" & C & "News",
-                                            "T" & C & "SMTPUsername" & C & CStr(it.Element("title")), "T" & C & "Homepage" & C & CStr(it.Element("link")),
-                                            "M" & C & "Beschreibung" & C & CStr(it.Element("description")), "DZ" & C & "Datum" & C & ""), "", False)
+                InsertP("gruppen", "", "L" & C & "Nummer" & C & getZählerID("gruppen", ""), "T" & C & "Gruppe" & C & "News",
+                        "T" & C & "SMTPUsername" & C & CStr(it.Element("title")), "T" & C & "Homepage" & C & CStr(it.Element("link")),
+                        "M" & C & "Beschreibung" & C & CStr(it.Element("description")), "DZ" & C & "Datum" & C & "")
             Next
         Catch ex As Exception
             WriteErrLog(ex, "GetNewsContent", "")

@@ -34,10 +34,10 @@ Partial Public Class altatecClass
                                              Optional ByVal o30 As Object = Nothing, Optional ByVal o31 As Object = Nothing, Optional ByVal o32 As Object = Nothing) As Long
         Try
             If sAnwender Is Nothing OrElse sAnwender = "" Then sAnwender = Username
-            Dim sSQL As String = "SELECT SMTPUsername, SMTPKennwort, SMTPComputer, Emailname FROM gruppen WHERE Gruppe='POP3' AND TEMP='" & MySqlHelper.EscapeString(sAnwender) & "'" &
-                                 If(sProfilname <> "", " ORDER BY (Name1='" & MySqlHelper.EscapeString(sProfilname) & "') DESC", "") & " LIMIT 1;"
+            Dim sSQL As String = "SELECT SMTPUsername, SMTPKennwort, SMTPComputer, Emailname FROM gruppen WHERE Gruppe='POP3' AND TEMP=@p0" &
+                                 If(sProfilname <> "", " ORDER BY (Name1=@p1) DESC", "") & " LIMIT 1;"
             Dim sErr As String = ""
-            Dim dt = getDataTable(sSQL, sErr, "")
+            Dim dt = TabelleP(sSQL, "", sErr, sAnwender, sProfilname)
             Dim sUser As String = "", sPWD As String = "", sServer As String = "", sFrom As String = ""
             If dt.Rows.Count > 0 Then
                 sUser = NullConverter3(dt.Rows(0)("SMTPUsername"))
@@ -50,7 +50,7 @@ Partial Public Class altatecClass
 
             Dim lNr As Long = getZählerID("korrespondenz", "")
             If lNr < 0 Then Return -1
-            Dim e = SQLExecute(MakeInsertString("korrespondenz",
+            Dim e = InsertP("korrespondenz", "",
                 "L" & C & "Nummer" & C & lNr,
                 "L" & C & "ALTATECNummer" & C & lALTATECNummer,
                 "L" & C & "ASPNr" & C & lASPNummer,
@@ -79,7 +79,7 @@ Partial Public Class altatecClass
                 "T" & C & "SMTP_SERVER" & C & sServer,
                 "T" & C & "Computer" & C & Computer,
                 "DZ" & C & "Uhrzeit" & C & dZeit.ToString("yyyy-MM-dd HH:mm:ss"),
-                "DZ" & C & "DATUM_Erstelle" & C & Now.AddSeconds(-1).ToString("yyyy-MM-dd HH:mm:ss")), "", False)
+                "DZ" & C & "DATUM_Erstelle" & C & Now.AddSeconds(-1).ToString("yyyy-MM-dd HH:mm:ss"))
             If e <> "" Then
                 WriteLineToDBLog("Make_SMTP_Eintrag | " & e, "0", "Fehler", "Make_SMTP_Eintrag", sAnwender)
                 Return -1

@@ -10,7 +10,7 @@ Partial Public Class altatecClass
 
     ''' <summary>The (decrypted) password of the user in s_user.</summary>
     Public Shared Function getUserPWD(ByVal sUser As String) As String
-        Return Entschlüsseln(getWertFromDBFeld("SELECT Passwort FROM s_user WHERE Username='" & Esc(sUser) & "' LIMIT 1;"), 1)
+        Return Entschlüsseln(WertP("SELECT Passwort FROM s_user WHERE Username=@p0 LIMIT 1;", "", sUser), 1)
     End Function
 
     ''' <summary>
@@ -22,7 +22,7 @@ Partial Public Class altatecClass
         If sPWDVerschluesselt Is Nothing OrElse sPWDVerschluesselt = "" Then sPWDVerschluesselt = getREG("USERPWD_momentan", "")
         If sUser = "" Then Return False
         Dim sErr As String = ""
-        Dim dt = getDataTable("SELECT Passwort, AnwenderInaktiv FROM s_user WHERE Username='" & Esc(sUser) & "' LIMIT 1;", sErr, "")
+        Dim dt = TabelleP("SELECT Passwort, AnwenderInaktiv FROM s_user WHERE Username=@p0 LIMIT 1;", "", sErr, sUser)
         If sErr <> "" OrElse dt.Rows.Count = 0 Then Return False
         If DBNullConverterBoolean(dt.Rows(0)("AnwenderInaktiv")) Then Return False
         Return Entschlüsseln(NullConverter3(dt.Rows(0)("Passwort")), 1) = Entschlüsseln(sPWDVerschluesselt, 1)
@@ -34,13 +34,13 @@ Partial Public Class altatecClass
 
     Public Shared Function getALTATECNummerFromASP(ByVal lASPNummer As Object) As String
         If Not IsNumeric(lASPNummer) Then Return ""
-        Return getWertFromDBFeld("SELECT ALTATECNummer FROM ansprechpartner WHERE `Zähler`=" & CLng(lASPNummer) & ";")
+        Return WertP("SELECT ALTATECNummer FROM ansprechpartner WHERE `Zähler`=@p0;", "", CLng(lASPNummer))
     End Function
 
     ''' <summary>Closing of a letter to the contact: English when the contact's correspondence is English (korrespondenz.Sprache), else German.</summary>
     Public Shared Function getASPAnredeGruss(ByVal lASPNummer As Object) As String
         Dim sSprache As String = ""
-        If IsNumeric(lASPNummer) Then sSprache = getWertFromDBFeld("SELECT Sprache FROM korrespondenz WHERE ASPNr=" & CLng(lASPNummer) & " AND COALESCE(Sprache,'')<>'' ORDER BY Nummer DESC LIMIT 1;").Trim.ToLower
+        If IsNumeric(lASPNummer) Then sSprache = WertP("SELECT Sprache FROM korrespondenz WHERE ASPNr=@p0 AND COALESCE(Sprache,'')<>'' ORDER BY Nummer DESC LIMIT 1;", "", CLng(lASPNummer)).Trim.ToLower
         If sSprache.StartsWith("en") OrElse sSprache.StartsWith("e") AndAlso sSprache.Length = 1 Then Return "Kind regards"
         Return "Mit freundlichen Grüßen"
     End Function
@@ -72,7 +72,7 @@ Partial Public Class altatecClass
     Public Shared Function getEmailAttachments(ByVal lKorrNummer As Object, Optional ByVal bAlle As Boolean = False) As List(Of String)
         Dim l As New List(Of String)
         If Not IsNumeric(lKorrNummer) Then Return l
-        Dim r = ErsteZeile("SELECT AttachDir, AttachmentFiles FROM korrespondenz WHERE Nummer=" & CLng(lKorrNummer) & ";")
+        Dim r = ErsteZeile("SELECT AttachDir, AttachmentFiles FROM korrespondenz WHERE Nummer=@p0;", CLng(lKorrNummer))
         If r Is Nothing Then Return l
         Dim sDir As String = NullConverter3(r("AttachDir"))
         For Each s In NullConverter3(r("AttachmentFiles")).Split({"|"c}, StringSplitOptions.RemoveEmptyEntries)
@@ -212,29 +212,31 @@ Partial Public Class altatecClass
     ''' <summary>Salutation line stored at the contact (ansprechpartner.Anrede_Brief), "" when none.</summary>
     Public Shared Function getASPAnrede_Anrede(ByVal lASPNummer As Object) As String
         If Not IsNumeric(lASPNummer) Then Return ""
-        Return getWertFromDBFeld("SELECT Anrede_Brief FROM ansprechpartner WHERE `Zähler`=" & CLng(lASPNummer) & ";")
+        Return WertP("SELECT Anrede_Brief FROM ansprechpartner WHERE `Zähler`=@p0;", "", CLng(lASPNummer))
     End Function
 
     ''' <summary>The user whose badge (s_user.BarCode or BarCode2) is sRFID, "" when none.</summary>
     Public Shared Function getAnwenderFromRFID(ByVal sRFID As String) As String
         sRFID = If(sRFID, "").Trim
         If sRFID = "" Then Return ""
-        Return getWertFromDBFeld("SELECT Username FROM s_user WHERE BarCode='" & Esc(sRFID) & "' OR BarCode2='" & Esc(sRFID) & "' LIMIT 1;")
+        Return WertP("SELECT Username FROM s_user WHERE BarCode=@p0 OR BarCode2=@p0 LIMIT 1;", "", sRFID)
     End Function
 
-    ''' <summary>Address and contact of a ticket (ticket.Nummer); "999999999" when none.</summary>
+    ''' <summary>Address and contact of a ticket (ticket.Nummer); "999999999" when none, sASPNummer "0" without a contact.</summary>
     Public Shared Function getALTATECNummerFromTicket(ByVal sTicketNummer As String, ByRef sASPNummer As String) As String
-        Dim r = ErsteZeile("SELECT ALTATECNummer, ASPNummer FROM ticket WHERE Nummer='" & Esc(sTicketNummer) & "';")
+        sASPNummer = "0"
+        Dim r = ErsteZeile("SELECT ALTATECNummer, ASPNummer FROM ticket WHERE Nummer=@p0;", sTicketNummer)
         If r Is Nothing Then Return CStr(KEINE_ADRESSE)
         If NullConverterZahl3(r("ASPNummer")) > 0 Then sASPNummer = CStr(CLng(NullConverterZahl3(r("ASPNummer"))))
         Return CStr(CLng(NullConverterZahl3(r("ALTATECNummer"))))
     End Function
 
-    ''' <summary>Address whose remote-support entry (fernwartung.IPAdresse) is the TeamViewer ID; "999999999" when none.</summary>
+    ''' <summary>Address whose remote-support entry (fernwartung.IPAdresse) is the TeamViewer ID; "999999999" when none. sASPNummer is "0" (no contact).</summary>
     Public Shared Function getALTATECNummerFromTeamViewer(ByVal sTeamViewerID As String, ByRef sASPNummer As String) As String
         Dim sID As String = If(sTeamViewerID, "").Replace(" ", "")
+        sASPNummer = "0"
         If sID = "" Then Return CStr(KEINE_ADRESSE)
-        Dim s = getWertFromDBFeld("SELECT ALTATECNummer FROM fernwartung WHERE REPLACE(IPAdresse,' ','')='" & Esc(sID) & "' LIMIT 1;")
+        Dim s = WertP("SELECT ALTATECNummer FROM fernwartung WHERE REPLACE(IPAdresse,' ','')=@p0 LIMIT 1;", "", sID)
         Return If(s = "", CStr(KEINE_ADRESSE), s)
     End Function
 
@@ -253,7 +255,7 @@ Partial Public Class altatecClass
 
     Public Shared Function UserExists(ByVal sUser As String, Optional ByRef sInfo As String = "") As Boolean
         Dim sErr As String = ""
-        Dim dt = getDataTable("SELECT Nummer FROM s_user WHERE Username='" & Esc(sUser) & "' LIMIT 1;", sErr, "")
+        Dim dt = TabelleP("SELECT Nummer FROM s_user WHERE Username=@p0 LIMIT 1;", "", sErr, sUser)
         sInfo = sErr
         Return sErr = "" AndAlso dt.Rows.Count > 0
     End Function
@@ -275,12 +277,12 @@ Partial Public Class altatecClass
     ''' <summary>Security level of a correspondence row (korrespondenz.SicherheitsStufe).</summary>
     Public Shared Function GetSicherheitsstufeKorr(ByVal lKorrNummer As Object) As Integer
         If Not IsNumeric(lKorrNummer) Then Return 0
-        Return CInt(Val(getWertFromDBFeld("SELECT SicherheitsStufe FROM korrespondenz WHERE Nummer=" & CLng(lKorrNummer) & ";")))
+        Return CInt(Val(WertP("SELECT SicherheitsStufe FROM korrespondenz WHERE Nummer=@p0;", "", CLng(lKorrNummer))))
     End Function
 
     ''' <summary>Column Recht&lt;id&gt; of the user logged on; no row gives False.</summary>
     Public Shared Function GetRight(ByVal id As Integer) As Boolean
-        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT Recht" & id & " FROM s_user WHERE Username='" & Esc(Username) & "';"))
+        Return DBNullConverterBoolean(WertP("SELECT Recht" & id & " FROM s_user WHERE Username=@p0;", "", Username))
     End Function
 
     ''' <summary>Stores a public holiday of the user as a time-recording entry (altatecSET_ZE).</summary>
@@ -311,7 +313,7 @@ Partial Public Class altatecClass
     ''' <summary>
     ''' Replaces an auto-text code ("##kurz ") in the text by its text (wordautotexte, see
     ''' AutoTextBehavior). Returns the inserted text ("" when nothing was replaced); the new text
-    ''' is in RückgabeWert, the caret position in CursorPos.
+    ''' is in RückgabeWert, the caret position in CursorPos, the inserted text's length in AutotextLaenge.
     ''' </summary>
     Public Shared Function Autotext(ByVal sText As String, Optional ByRef sTextBoxName As String = "", Optional ByRef sZusatz As String = "") As String
         Dim sCode As String = ""
@@ -319,6 +321,7 @@ Partial Public Class altatecClass
         If sAuto = "" Then Return ""
         RückgabeWert = sText.Replace(sCode, sAuto & sZusatz)
         CursorPos = RückgabeWert.IndexOf(sAuto) + sAuto.Length
+        AutotextLaenge = sAuto.Length
         Return sAuto
     End Function
 
@@ -368,12 +371,12 @@ Partial Public Class altatecClass
     ''' <summary>True when an address with this ALTATECNummer exists.</summary>
     Public Shared Function ALTATECNummerCheck(ByVal sALTATECNummer As String) As Boolean
         If Not IsNumeric(sALTATECNummer) Then Return False
-        Return DatensaetzeExistsJN("SELECT ALTATECNummer FROM adressen WHERE ALTATECNummer=" & CLng(sALTATECNummer) & " LIMIT 1;")
+        Return ExistsP("SELECT ALTATECNummer FROM adressen WHERE ALTATECNummer=@p0 LIMIT 1;", CLng(sALTATECNummer))
     End Function
 
     ''' <summary>Number (projektgruppen.Nummer) of the project with the project number sProjektnummer, "0" when none.</summary>
     Public Shared Function getIDNummer(ByVal sProjektnummer As String) As String
-        Dim s = getWertFromDBFeld("SELECT Nummer FROM projektgruppen WHERE Projektnummer='" & Esc(sProjektnummer) & "' LIMIT 1;")
+        Dim s = WertP("SELECT Nummer FROM projektgruppen WHERE Projektnummer=@p0 LIMIT 1;", "", sProjektnummer)
         Return If(s = "", "0", s)
     End Function
 

@@ -188,7 +188,7 @@ Partial Public Class altatecClass
     ''' <summary>True when the user now logged on holds s_user.Recht&lt;sRecht&gt;.</summary>
     Private Shared Function HatRecht(ByVal sRecht As String) As Boolean
         If Not IsNumeric(sRecht) Then Return False
-        Return DBNullConverterBoolean(getWertFromDBFeld("SELECT Recht" & CInt(sRecht) & " FROM s_user WHERE Username='" & MySql.Data.MySqlClient.MySqlHelper.EscapeString(Username) & "';"))
+        Return DBNullConverterBoolean(WertP("SELECT Recht" & CInt(sRecht) & " FROM s_user WHERE Username=@p0;", "", Username))
     End Function
 
     ''' <summary>Runs a command line through the command interpreter and returns its output.</summary>

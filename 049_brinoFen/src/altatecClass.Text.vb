@@ -106,8 +106,11 @@ Partial Public Class altatecClass
         Return s IsNot Nothing AndAlso Not IsDBNull(s) AndAlso CStr(s).Trim <> ""
     End Function
 
+    ''' <summary>
+    ''' True when a result came back (044/069 ask it of the values other modules hand back), as IsValueSet.
+    ''' </summary>
     Public Shared Function IsValueEmpty(ByVal s As Object) As Boolean
-        Return Not IsValueSet(s)
+        Return IsValueSet(s)
     End Function
 
     ''' <summary>Plain text of HTML: tags removed, line breaks kept, entities decoded.</summary>

@@ -144,7 +144,7 @@ Partial Public Class altatecClass
     End Sub
 
     ''' <summary>
-    ''' For services: loads configuration sDBNummer ("" or a number) from altatec.service&lt;sDBNummer&gt;.ini
+    ''' For services: loads configuration sDBNummer ("" or "0" for the base one, or a number) from altatec.service&lt;sDBNummer&gt;.ini
     ''' next to the program (WAVPFAD, REPORTPFAD, USERNAME, ANPASSUNGSNUMMER, DB_SERVER, DB_DATENBANK,
     ''' DB_USER, DB_PWD encrypted, DB_PORT, SAP_DB_*, as the services manager 030 writes it); without
     ''' that file from the user's settings ODBC*&lt;sDBNummer&gt;. Then the user and firm globals. False when the database
@@ -152,6 +152,7 @@ Partial Public Class altatecClass
     ''' </summary>
     Public Shared Function StartLoadKonfig(ByVal sDBNummer As String) As Boolean
         Dim sNr As String = If(sDBNummer, "").Trim
+        If sNr = "0" Then sNr = ""
         Dim sIni As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "altatec.service" & sNr & ".ini")
         Computer = Environment.MachineName
         If File.Exists(sIni) Then
@@ -234,7 +235,7 @@ Partial Public Class altatecClass
     Public Shared Sub DatenLaden()
         Dim sErr As String = ""
         Try
-            Dim dt = getDataTable("SELECT * FROM s_user WHERE Username='" & getSQLConvert(Username) & "' LIMIT 1;", sErr, "")
+            Dim dt = TabelleP("SELECT * FROM s_user WHERE Username=@p0 LIMIT 1;", "", sErr, Username)
             If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
                 Dim r = dt.Rows(0)
                 gAnrede = Feld(r, "Anrede")
@@ -420,7 +421,7 @@ Partial Public Class altatecClass
                     cmd.Parameters.AddWithValue("@m", If(sText, ""))
                     cmd.Parameters.AddWithValue("@c", Computer)
                     cmd.Parameters.AddWithValue("@u", If(String.IsNullOrEmpty(sUser), If(Username, ""), sUser))
-                    cmd.Parameters.AddWithValue("@a", AppDomain.CurrentDomain.FriendlyName)
+                    cmd.Parameters.AddWithValue("@a", AppName())
                     cmd.Parameters.AddWithValue("@mo", If(sModul, ""))
                     cmd.Parameters.AddWithValue("@k", CLng(Val(sKorrNummer)))
                     cmd.Parameters.AddWithValue("@kg", If(bKannGeloeschtWerden, -1, 0))
@@ -430,6 +431,13 @@ Partial Public Class altatecClass
         Catch
         End Try
     End Sub
+
+    ''' <summary>The program's name as the service logs (030, 028) match it: without ".exe".</summary>
+    Private Shared Function AppName() As String
+        Dim s As String = AppDomain.CurrentDomain.FriendlyName
+        If s.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then s = s.Substring(0, s.Length - 4)
+        Return s
+    End Function
 
     ''' <summary>
     ''' Status line of the services: shown in the console in the named colour (bConsole), written

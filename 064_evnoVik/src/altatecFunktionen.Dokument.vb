@@ -72,8 +72,7 @@ Partial Public Class altatecFunktionen
         End If
         Try
             Dim doc As Document = Globals.ThisAddIn.Application.ActiveDocument
-            Dim sErr As String = ""
-            Dim dt = altatecClass.getDataTable("SELECT k.ALTATECNummer, k.ASPNr, k.ASP, k.Projektnummer, k.Betreff, k.SicherheitsStufe, a.Telefax FROM korrespondenz k LEFT JOIN adressen a ON a.ALTATECNummer=k.ALTATECNummer WHERE k.Nummer=" & CLng(Val(DokumentVariable(VAR_KORRNUMMER))) & ";", sErr, "")
+            Dim dt = LeseKorrespondenz("SELECT k.ALTATECNummer, k.ASPNr, k.ASP, k.Projektnummer, k.Betreff, k.SicherheitsStufe, a.Telefax FROM korrespondenz k LEFT JOIN adressen a ON a.ALTATECNummer=k.ALTATECNummer WHERE k.Nummer=@nr;", CLng(Val(DokumentVariable(VAR_KORRNUMMER))))
             Dim r = dt.Rows(0)
             Dim sFaxNr As String = altatecClass.DBNullConverterString(r("Telefax"))
             If Not ofpe.MakeOnlineFax(sFaxNr, ExportToPDF(doc), altatecClass.DBNullConverterString(r("Betreff")), altatecClass.DBNullConverterString(r("ALTATECNummer")),
@@ -93,8 +92,7 @@ Partial Public Class altatecFunktionen
     Private Sub OeffneEmailFenster()
         Dim doc As Document = Globals.ThisAddIn.Application.ActiveDocument
         Dim sKorrNummer As String = CStr(CLng(Val(DokumentVariable(VAR_KORRNUMMER))))
-        Dim sErr As String = ""
-        Dim dt = altatecClass.getDataTable("SELECT ALTATECNummer, ASPNr, ASP, Projektnummer, Betreff, SicherheitsStufe FROM korrespondenz WHERE Nummer=" & sKorrNummer & ";", sErr, "")
+        Dim dt = LeseKorrespondenz("SELECT ALTATECNummer, ASPNr, ASP, Projektnummer, Betreff, SicherheitsStufe FROM korrespondenz WHERE Nummer=@nr;", CLng(sKorrNummer))
         If dt Is Nothing OrElse dt.Rows.Count = 0 Then Exit Sub
         Dim r = dt.Rows(0)
         Dim sASPNummer As String = altatecClass.DBNullConverterString(r("ASPNr"))
@@ -103,6 +101,21 @@ Partial Public Class altatecFunktionen
                                     altatecClass.DBNullConverterString(r("Betreff")), sAnhang:=doc.FullName, sKorrnummer:=sKorrNummer,
                                     sSicherheitsstufe:=altatecClass.DBNullConverterString(r("SicherheitsStufe")))
     End Sub
+
+    ''' <summary>The rows of sSQL with the korrespondenz number lNummer as its parameter @nr (none when it fails).</summary>
+    Private Shared Function LeseKorrespondenz(ByVal sSQL As String, ByVal lNummer As Long) As DataTable
+        Dim dt As New DataTable
+        Try
+            If altatecClass.DB_ConnString = "" Then altatecClass.getDBConn()
+            Using con As New MySqlConnection(altatecClass.DB_ConnString), da As New MySqlDataAdapter(sSQL, con)
+                da.SelectCommand.Parameters.AddWithValue("@nr", lNummer)
+                da.Fill(dt)
+            End Using
+        Catch ex As Exception
+            altatecClass.WriteErrLog(ex, "LeseKorrespondenz", "")
+        End Try
+        Return dt
+    End Function
 
     ''' <summary>
     ''' Inserts the signature of the user logged on at the bookmark "Unterschrift", else behind the

@@ -33,6 +33,16 @@ Public Class EmailItem
 
 #End Region 'Fields
 
+    ''' <summary>
+    ''' "Drucken" of the list's context menus: the main window's list forwards it (EmailgruppenPanel.PrintEvent).
+    ''' </summary>
+    Public Sub New()
+        PrintCommand = New RelayCommand(Sub()
+                                            Dim win As MainWindow = TryCast(Application.Current.MainWindow, MainWindow)
+                                            If win IsNot Nothing Then win.listEmails.ForwardPrint()
+                                        End Sub, Function() MainWindow.IsPrintable)
+    End Sub
+
 #Region "Properties"
 
     ''' <summary>

@@ -16,6 +16,11 @@ Partial Public Class MainWindow
 
     Public Sub New()
         InitializeComponent()
+        AddHandler listEmails.PrintEvent, Sub() btnDrucken_Click(Me, Nothing)
+        ' "Save-as" (Speichern der Mailbox) writes the listed mails to the desktop; "Bedingung" opens the rule wizard.
+        CommandBindings.Add(New CommandBinding(ApplicationCommands.Save, Sub() EmailListSerializer.SerializeEmailList(listEmails.ItemsSource),
+                                               Sub(s, e) e.CanExecute = listEmails.ItemsSource IsNot Nothing))
+        CommandBindings.Add(New CommandBinding(ApplicationCommands.Properties, Sub() OeffneRegelassistent()))
         ' Typing pause after which the search runs (MainWindow_PreviewKeyDown restarts it).
         timer = New DispatcherTimer With {.Interval = TimeSpan.FromMilliseconds(800)}
         AddHandler timer.Tick, AddressOf Timer_Tick

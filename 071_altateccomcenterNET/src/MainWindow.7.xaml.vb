@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.Windows.Threading
 Imports brinoFen
 Imports brinoFen.altatecResources
-Imports EmailSenden2.NET
+Imports EmailSenden.NET
 Imports brinoFen.AltatecFenster
 Imports Telerik.Windows.Controls
 

@@ -11,7 +11,7 @@ Imports System.Windows.Media.Animation
 Imports System.Security.Cryptography
 Imports Telerik.Windows
 Imports Telerik.Windows.Data
-Imports EmailSenden2
+Imports EmailSenden.NET
 
 Partial Public Class MainWindow
     Inherits Window

@@ -1,7 +1,7 @@
 Imports brinoFen
 Imports brinoFen.altatecClass
 Imports System.Windows
-Imports EmailSenden2.NET.EmailSenden
+Imports EmailSenden.NET
 
 Public Class ProjektDateianhang
     ''' <summary>

@@ -9,7 +9,7 @@ Imports brinoFen.altatecClass
 Imports Telerik.Windows.Controls
 Imports Telerik.Windows.Controls.GridView
 Imports Telerik.Windows.Controls.Input
-Imports EmailSenden2.NET
+Imports EmailSenden.NET
 
 Public Class SuchoptionenFenster
     Property Abgebrochen As Boolean

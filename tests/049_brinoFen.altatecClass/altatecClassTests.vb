@@ -115,6 +115,7 @@ Public Class AltatecClassTests
         Dim sNr = CStr(Process.GetCurrentProcess().Id)
         Dim sIni = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "altatec.service" & sNr & ".ini")
         Dim sRun = IO.Path.Combine(IO.Path.GetTempPath(), Tag)
+        Dim sBasisIni = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "altatec.service.ini")
         IO.File.WriteAllLines(sIni, {"WAVPFAD=" & sRun, "USERNAME=" & Tag, "ANPASSUNGSNUMMER=TESTKUNDE",
                                      "DB_SERVER=" & altatecClass.getREG("ODBCSERVER", ""), "DB_DATENBANK=" & altatecClass.getREG("ODBCDBName", ""),
                                      "DB_USER=" & altatecClass.getREG("ODBCUser", ""), "DB_PWD=" & altatecClass.getREG("ODBCKennwort", ""),
@@ -124,10 +125,16 @@ Public Class AltatecClassTests
             Assert.Equal(sRun & "\", altatecClass.gWAVPfad)
             Assert.Equal(Tag, altatecClass.Username)
             Assert.Equal("TESTKUNDE", altatecClass.gAnpassungsnummer)
+            ' "0" is the base configuration (032 passes it, 023/034 pass ""): altatec.service.ini.
+            IO.File.Move(sIni, sBasisIni)
+            altatecClass.Username = ""
+            Assert.True(altatecClass.StartLoadKonfig("0"))
+            Assert.Equal(Tag, altatecClass.Username)
             IO.File.WriteAllLines(sIni, {"DB_SERVER=127.0.0.1", "DB_DATENBANK=" & Tag & "_gibtsnicht", "DB_USER=" & altatecClass.DB_User, "DB_PORT=" & altatecClass.DB_Port})
             Assert.False(altatecClass.StartLoadKonfig(sNr))
         Finally
             IO.File.Delete(sIni)
+            IO.File.Delete(sBasisIni)
             altatecClass.gAnpassungsnummer = ""
             altatecClass.InitAltatec(True)
         End Try
@@ -154,6 +161,26 @@ Public Class AltatecClassTests
         Finally
             altatecClass.SQLExecute("DELETE FROM korrespondenz WHERE Nummer=" & lKorr & ";", "", False)
             altatecClass.SQLExecute("DELETE FROM gruppen WHERE Nummer=" & lKonto & ";", "", False)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RemoteSessionLookups_GiveTheAddressAndContactZeroWithoutContact()
+        ' 043_cytevia writes its session log with CLng of the contact number these hand back.
+        Dim lAdr = 900000000L + Process.GetCurrentProcess().Id
+        altatecClass.SQLExecute("INSERT INTO ticket (Betreff, ALTATECNummer) VALUES ('" & Tag & "', " & lAdr & ");", "", False)
+        altatecClass.SQLExecute("INSERT INTO fernwartung (ALTATECNummer, IPAdresse) VALUES (" & lAdr & ", '" & Tag & " 42');", "", False)
+        Try
+            Dim sTicket = altatecClass.getWertFromDBFeld("SELECT Nummer FROM ticket WHERE Betreff='" & Tag & "';")
+            Dim sASP As String = ""
+            Assert.Equal(CStr(lAdr), altatecClass.getALTATECNummerFromTicket(sTicket, sASP))
+            Assert.Equal("0", sASP)
+            sASP = ""
+            Assert.Equal(CStr(lAdr), altatecClass.getALTATECNummerFromTeamViewer(Tag & "42", sASP))
+            Assert.Equal("0", sASP)
+        Finally
+            altatecClass.SQLExecute("DELETE FROM ticket WHERE Betreff='" & Tag & "';", "", False)
+            altatecClass.SQLExecute("DELETE FROM fernwartung WHERE ALTATECNummer=" & lAdr & ";", "", False)
         End Try
     End Sub
 

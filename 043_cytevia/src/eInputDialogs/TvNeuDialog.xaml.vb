@@ -28,8 +28,17 @@ Namespace eInputDialogs
             End If
             Try
                 Funktionen.AddDevice(sTVID, txtAlias.Text.Trim, gruppe.GruppenID, txtTVPW.Password)
-                Dim rc As String = altatecClass.SQLExecute("INSERT INTO teamviewer (tv_id, passwort) VALUES ('" & altatecClass.getSQLConvert(sTVID) & "', '" & altatecClass.getSQLConvert(altatecClass.Verschlüsseln(txtTVPW.Password, 1)) & "');", "", False)
-                If rc.Trim <> "" Then altatecClass.WriteLog("Fehler", rc, "cytevia", True)
+                Try
+                    Using con As New MySql.Data.MySqlClient.MySqlConnection(If(altatecClass.DB_ConnString = "", altatecClass.getDBConn(), altatecClass.DB_ConnString)),
+                          cmd As New MySql.Data.MySqlClient.MySqlCommand("INSERT INTO teamviewer (tv_id, passwort) VALUES (@id, @pw);", con)
+                        cmd.Parameters.AddWithValue("@id", sTVID)
+                        cmd.Parameters.AddWithValue("@pw", altatecClass.Verschlüsseln(txtTVPW.Password, 1))
+                        con.Open()
+                        cmd.ExecuteNonQuery()
+                    End Using
+                Catch exDB As Exception
+                    altatecClass.WriteLog("Fehler", exDB.Message, "cytevia", True)
+                End Try
                 Me.Close()
             Catch ex As Exception
                 altatecClass.MsgBox2("Das Gerät konnte nicht angelegt werden.", MessageBoxButton.OK, "Fehler!", MessageBoxImage.Error)

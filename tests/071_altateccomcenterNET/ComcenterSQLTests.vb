@@ -1,0 +1,117 @@
+Imports System.IO
+
+''' <summary>
+''' The mail centre's jobs behind the window (ComcenterSQL, 071) on this machine's MariaDB: move, done,
+''' read/unread, delete, the attachments of a mail and the security level. Rows of korrespondenz carry
+''' numbers and a user name of their own (with the process id), so parallel runs do not meet.
+''' </summary>
+Public Class ComcenterSQLTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Anwender As String = "t071_" & Process.GetCurrentProcess().Id
+    Private Shared ReadOnly Kollege As String = "t071k_" & Process.GetCurrentProcess().Id
+    Private Shared ReadOnly Basis As Long = 710000000L + (Process.GetCurrentProcess().Id Mod 100000) * 100
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        altatecClass.gConsoleJN = True
+        If altatecClass.DB_ConnString = "" Then altatecClass.InitAltatec(True)
+        altatecClass.Username = Anwender
+        Aufraeumen()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Aufraeumen()
+    End Sub
+
+    Private Shared Sub Aufraeumen()
+        altatecClass.SQLExecute($"DELETE FROM korrespondenz WHERE Nummer BETWEEN {Basis} AND {Basis + 99};", "", False)
+    End Sub
+
+    Private Shared Sub Mail(nr As Integer, pfad As String, Optional kz As String = "EE", Optional ungelesen As Boolean = False,
+                            Optional anhang As Boolean = False, Optional stufe As Integer = 0, Optional text As String = "Text")
+        Dim err = altatecClass.SQLExecute($"INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, Betreff, eText, eFrom, eTo, Uhrzeit, UnGelesenJN, attachmentjn, SicherheitsStufe, STATUS) " &
+                                $"VALUES ({Basis + nr}, '{Anwender}', '{pfad.Replace("\", "\\")}', '{kz}', 'Betreff {nr}', '{text}', 'a@b.de', 'c@d.de', NOW() - INTERVAL 1 DAY, " &
+                                $"{If(ungelesen, -1, 0)}, {If(anhang, -1, 0)}, {stufe}, '{If(kz = "EA", "Gesendet", "Empfangen")}');", "", False)
+        Assert.Equal("", err)
+    End Sub
+
+    Private Shared Function Feld(nr As Integer, spalte As String) As String
+        Return altatecClass.NullConverter3(ComcenterSQL.getField(Basis + nr, spalte))
+    End Function
+
+    Private Shared Function Email(nr As Integer) As EmailItem
+        Return ComcenterSQL.GibMail(Basis + nr)
+    End Function
+
+    <Fact>
+    Public Sub Move_ToColleagueWithLowerSecurityLevel_LowersTheMailsLevel()
+        Mail(1, "Posteingang", stufe:=5)
+        Mail(2, "Posteingang", stufe:=5)
+        altatecClass.SQLExecute($"INSERT INTO s_user (Username, SicherheitsStufe) VALUES ('{Kollege}', 2), ('{Kollege}x', 7);", "", False)
+        Try
+            ' The user is asked (Yes in a run without a desktop) and the level goes down to the colleague's.
+            ComcenterSQL.VerschiebeInOrdner(Email(1), "Posteingang", Kollege)
+            Assert.Equal("2", Feld(1, "SicherheitsStufe"))
+            ComcenterSQL.VerschiebeInOrdner(Email(2), "Posteingang", Kollege & "x")
+            Assert.Equal("5", Feld(2, "SicherheitsStufe"))
+            Assert.Equal(Kollege & "x", Feld(2, "Anwender"))
+        Finally
+            altatecClass.SQLExecute($"DELETE FROM s_user WHERE Username IN ('{Kollege}', '{Kollege}x');", "", False)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Move_ToOwnFolderKeepsReadState_ToColleagueArrivesUnread_SmsIsRefused()
+        Mail(1, "Posteingang")
+        Mail(2, "Posteingang")
+        ComcenterSQL.VerschiebeInOrdner(Email(1), "Posteingang\Rechnungen", Anwender)
+        Assert.Equal("Posteingang\Rechnungen", Feld(1, "ePfad"))
+        Assert.Equal("0", Feld(1, "UnGelesenJN"))
+        ComcenterSQL.VerschiebeInOrdner(Email(2), "Posteingang", Kollege)
+        Assert.Equal(Kollege, Feld(2, "Anwender"))
+        Assert.Equal("-1", Feld(2, "UnGelesenJN"))
+        ComcenterSQL.VerschiebeInOrdner(Email(1), "SMS", Anwender)
+        Assert.Equal("Posteingang\Rechnungen", Feld(1, "ePfad"))
+    End Sub
+
+    <Fact>
+    Public Sub Done_MovesToErledigtAsRead_AndReadUnreadIsStored()
+        Mail(1, "Posteingang", ungelesen:=True)
+        ComcenterSQL.SetzeUnGelesen(Basis + 1, False)
+        Assert.Equal("0", Feld(1, "UnGelesenJN"))
+        ComcenterSQL.SetzeUnGelesen(Basis + 1, True)
+        Assert.Equal("-1", Feld(1, "UnGelesenJN"))
+        ComcenterSQL.SetzeErledigt(Basis + 1)
+        Assert.Equal("Posteingang\Erledigt", Feld(1, "ePfad"))
+        Assert.Equal("0", Feld(1, "UnGelesenJN"))
+    End Sub
+
+    <Fact>
+    Public Sub Delete_MovesToDeletedItems_ThenDeletesForGood()
+        Mail(1, "Posteingang")
+        Assert.True(ComcenterSQL.LoescheEmail({Email(1)}, Anwender))
+        Assert.Equal("Gelöschte Objekte", Feld(1, "ePfad"))
+        Assert.True(ComcenterSQL.LoescheEmail({Email(1)}, Anwender))
+        Assert.Null(Email(1))
+        Assert.False(ComcenterSQL.LoescheEmail(New EmailItem() {}, Anwender))
+    End Sub
+
+    <Fact>
+    Public Sub Attachments_AreRebasedOntoTheWavPathAndMissingFilesDropped()
+        Dim alt As String = altatecClass.gWAVPfad
+        Dim ordner As String = Path.Combine(Path.GetTempPath(), "t071_" & Process.GetCurrentProcess().Id) & "\wav\Email"
+        Dim datei As String = Path.Combine(ordner, "a.pdf")
+        Try
+            ' A stored path of another drive is found below this machine's gWAVPfad at its \wav\ segment.
+            altatecClass.gWAVPfad = ordner.Substring(0, ordner.Length - "Email".Length)
+            Directory.CreateDirectory(ordner)
+            File.WriteAllText(datei, "x")
+            altatecClass.SQLExecute($"INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, AttachDir, AttachmentFiles) VALUES ({Basis + 1}, '{Anwender}', 'Posteingang', 'EE', 'X:\\srv\\wav\\Email', 'a.pdf|fehlt.pdf|');", "", False)
+            Assert.Equal({datei}, ComcenterSQL.getAttachments(Basis + 1))
+        Finally
+            altatecClass.gWAVPfad = alt
+            If Directory.Exists(ordner) Then Directory.Delete(ordner, True)
+        End Try
+    End Sub
+End Class
