@@ -32,7 +32,7 @@ namespace System.Windows.Controls
     public class Canvas : Panel { }
     public class CheckBox : System.Windows.Controls.Primitives.ToggleButton { }
     public class ColumnDefinition : DefinitionBase { }
-    public class ComboBox : System.Windows.Controls.Primitives.Selector { }
+    public partial class ComboBox : System.Windows.Controls.Primitives.Selector { }
     public class ContentControl : Control { }
     public class Control : System.Windows.FrameworkElement { }
     public class DataGrid : System.Windows.Controls.Primitives.MultiSelector { }
@@ -61,7 +61,7 @@ namespace System.Windows.Controls.Primitives
     public class Popup : System.Windows.FrameworkElement { }
     public class Selector : System.Windows.Controls.ItemsControl { }
     public class TextBoxBase : System.Windows.Controls.Control { }
-    public class ToggleButton : ButtonBase { }
+    public partial class ToggleButton : ButtonBase { }
 }
 
 namespace System.Windows

@@ -1,0 +1,31 @@
+''' <summary>
+''' ShowEmailFunctions.ShowEmail (071) for a draft: it goes back to the editor (EmailSenden) with the
+''' mail's number and subject handed over in the settings, and the draft counts as read.
+''' </summary>
+Public Class ShowEmailFunctionsTests
+    Implements IDisposable
+
+    Private Shared ReadOnly Nummer As Long = 720000000L + Process.GetCurrentProcess().Id Mod 100000
+
+    Public Sub New()
+        altatecClass.gConsoleJN = True
+        If altatecClass.DB_ConnString = "" Then altatecClass.InitAltatec(True)
+        Dispose()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        altatecClass.SQLExecute($"DELETE FROM korrespondenz WHERE Nummer = {Nummer};", "", False)
+    End Sub
+
+    <Fact>
+    Public Sub ShowEmail_DraftGoesBackToTheEditorAndIsRead()
+        altatecClass.SQLExecute($"INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, Betreff, eTo, UnGelesenJN) VALUES ({Nummer}, 't071', 'Entwurf', 'EA', 'Entwurf {Nummer}', 'x@y.de', -1);", "", False)
+        Dim mail As EmailItem = ComcenterSQL.GibMail(Nummer)
+        ShowEmailFunctions.ShowEmail(mail, Nothing)
+        Assert.Equal("0", altatecClass.NullConverter3(ComcenterSQL.getField(Nummer, "UnGelesenJN")))
+        Assert.Equal("0", altatecClass.getREG("SendEmail_EmailAktionArt", ""))
+        Assert.Equal(CStr(Nummer), altatecClass.getREG("SendEmail_Korrnummer", ""))
+        Assert.Equal("Entwurf " & Nummer, altatecClass.getREG("SendEmail_Betreff", ""))
+        Assert.Equal("x@y.de", altatecClass.getREG("SendEmail_To", ""))
+    End Sub
+End Class
