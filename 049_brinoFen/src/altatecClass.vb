@@ -146,8 +146,8 @@ Partial Public Class altatecClass
     ''' <summary>
     ''' For services: loads configuration sDBNummer ("" or "0" for the base one, or a number) from altatec.service&lt;sDBNummer&gt;.ini
     ''' next to the program (WAVPFAD, REPORTPFAD, USERNAME, ANPASSUNGSNUMMER, DB_SERVER, DB_DATENBANK,
-    ''' DB_USER, DB_PWD encrypted, DB_PORT, SAP_DB_*, as the services manager 030 writes it); without
-    ''' that file from the user's settings ODBC*&lt;sDBNummer&gt;. Then the user and firm globals. False when the database
+    ''' DB_USER, DB_PWD encrypted, DB_PORT, SAP_DB_*, as the services manager 030 writes it); what
+    ''' that file does not name comes from the user's settings ODBC*&lt;sDBNummer&gt;. Then the user and firm globals. False when the database
     ''' cannot be reached.
     ''' </summary>
     Public Shared Function StartLoadKonfig(ByVal sDBNummer As String) As Boolean
@@ -155,6 +155,13 @@ Partial Public Class altatecClass
         If sNr = "0" Then sNr = ""
         Dim sIni As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "altatec.service" & sNr & ".ini")
         Computer = Environment.MachineName
+        ' The user's settings of this configuration (key name plus number), each falling back to
+        ' the plain key; the file overrides the values it names.
+        DB_Server = getREG("ODBCSERVER" & sNr, getREG("ODBCSERVER", "localhost"))
+        DB_Datenbank = getREG("ODBCDBName" & sNr, getREG("ODBCDBName", "ALTATEC"))
+        DB_User = getREG("ODBCUser" & sNr, getREG("ODBCUser", "root"))
+        DB_PWD = Entschlüsseln(getREG("ODBCKennwort" & sNr, getREG("ODBCKennwort", "")), 1)
+        DB_Port = getREG("ODBCPORT" & sNr, getREG("ODBCPORT", "3306"))
         If File.Exists(sIni) Then
             For Each sZeile In File.ReadAllLines(sIni)
                 Dim i As Integer = sZeile.IndexOf("="c)
@@ -185,13 +192,6 @@ Partial Public Class altatecClass
                                                   If(SAP_DB_Port <> "", "," & SAP_DB_Port, ""), SAP_DB_Datenbank, SAP_DB_User, SAP_DB_PWD)
             End If
         Else
-            ' Without the file: the user's settings of this configuration (key name plus number),
-            ' each falling back to the plain key.
-            DB_Server = getREG("ODBCSERVER" & sNr, getREG("ODBCSERVER", "localhost"))
-            DB_Datenbank = getREG("ODBCDBName" & sNr, getREG("ODBCDBName", "ALTATEC"))
-            DB_User = getREG("ODBCUser" & sNr, getREG("ODBCUser", "root"))
-            DB_PWD = Entschlüsseln(getREG("ODBCKennwort" & sNr, getREG("ODBCKennwort", "")), 1)
-            DB_Port = getREG("ODBCPORT" & sNr, getREG("ODBCPORT", "3306"))
             MakeConnStrings()
             If Username = "" Then Username = getREG("USERNAME_momentan", "")
             If gWAVPfad = "" Then gWAVPfad = MitBackslash(getREG("Pfad_WAV" & sNr, getREG("Pfad_WAV", "")))

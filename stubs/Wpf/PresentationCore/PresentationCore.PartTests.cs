@@ -4,4 +4,16 @@
 namespace System.Windows
 {
     public class RoutedEventArgs : EventArgs { }
+
+    public partial class UIElement
+    {
+        public Visibility Visibility { get; set; }
+        public bool IsEnabled { get; set; } = true;
+    }
+}
+
+namespace System.Windows.Media
+{
+    public abstract class TileBrush : Brush { }
+    public sealed class ImageBrush : TileBrush { }
 }

@@ -11,7 +11,7 @@ namespace System.Windows
     [Flags]
     public enum DragDropEffects { None = 0, Copy = 1, Move = 2, Link = 4, Scroll = -2147483648, All = -2147483645 }
 
-    public class UIElement
+    public partial class UIElement
     {
         public void UpdateLayout() { }
     }

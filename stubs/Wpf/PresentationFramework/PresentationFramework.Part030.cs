@@ -3,7 +3,7 @@
 // session) MsgBox2 writes to the console and never calls Show; here Show only returns the default answer.
 namespace System.Windows
 {
-    public static class MessageBox
+    public static partial class MessageBox
     {
         public static MessageBoxResult Show(string messageBoxText, string caption, MessageBoxButton button, MessageBoxImage icon,
                                             MessageBoxResult defaultResult, MessageBoxOptions options)

@@ -50,7 +50,7 @@ namespace System.Windows.Controls
     public class TabControl : System.Windows.Controls.Primitives.Selector { }
     public class TabItem : HeaderedContentControl { }
     public class TextBlock : System.Windows.FrameworkElement { }
-    public class TextBox : System.Windows.Controls.Primitives.TextBoxBase { }
+    public partial class TextBox : System.Windows.Controls.Primitives.TextBoxBase { }
     public class UserControl : ContentControl { }
 }
 
@@ -59,7 +59,7 @@ namespace System.Windows.Controls.Primitives
     public class ButtonBase : System.Windows.Controls.ContentControl { }
     public class MultiSelector : Selector { }
     public class Popup : System.Windows.FrameworkElement { }
-    public class Selector : System.Windows.Controls.ItemsControl { }
+    public partial class Selector : System.Windows.Controls.ItemsControl { }
     public class TextBoxBase : System.Windows.Controls.Control { }
     public partial class ToggleButton : ButtonBase { }
 }

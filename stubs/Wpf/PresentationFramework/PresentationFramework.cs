@@ -16,7 +16,7 @@ namespace System.Windows
         public static void LoadComponent(object component, Uri resourceLocator) { }
     }
 
-    public class Window : UIElement
+    public partial class Window : UIElement
     {
     }
 }
@@ -29,7 +29,7 @@ namespace System.Windows.Data
         object ConvertBack(object value, Type targetType, object parameter, System.Globalization.CultureInfo culture);
     }
 
-    public class CollectionView
+    public partial class CollectionView
     {
         protected readonly List<object> items = new List<object>();
         public int Count { get { return items.Count; } }
@@ -45,13 +45,13 @@ namespace System.Windows.Controls
         public object this[int index] { get { return items[index]; } set { items[index] = value; } }
     }
 
-    public class ItemsControl : UIElement
+    public partial class ItemsControl : Control
     {
         private readonly ItemCollection items = new ItemCollection();
         public ItemCollection Items { get { return items; } }
     }
 
-    public class ListBox : ItemsControl
+    public partial class ListBox : ItemsControl
     {
     }
 

@@ -1,0 +1,162 @@
+Imports System.Reflection
+Imports System.Runtime.Serialization
+Imports System.Windows
+Imports System.Windows.Controls
+Imports MySql.Data.MySqlClient
+Imports brinoFen
+Imports Projekt_Adressenselektion
+
+''' <summary>
+''' The query the address selection builds (DatenGibSQL with Ordnen: criteria, AND/OR, sort order, the
+''' security level SStufe &lt;= gSicherheitsStufe), run on MariaDB. The window is not built (Mono has no WPF):
+''' its fields and controls are set as the user's choices leave them.
+''' </summary>
+Public Class SelektionTests
+
+    Private Const DBNummer As String = "_T045"
+    Private Shared _geladen As Boolean
+    Private Const Alle As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
+
+    Public Sub New()
+        If Not _geladen Then
+            For Each setting In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
+                SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", setting(0) & DBNummer, setting(1))
+            Next
+            Assert.True(altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
+            altatecClass.gConsoleJN = True
+            _geladen = True
+        End If
+    End Sub
+
+    ''' <summary>The window as it stands after construction: its strings empty, its boxes unchosen, row 1 shown.</summary>
+    Private Shared Function Fenster() As AddressSelectionWindow
+        Dim w = CType(FormatterServices.GetUninitializedObject(GetType(AddressSelectionWindow)), AddressSelectionWindow)
+        For Each f In GetType(AddressSelectionWindow).GetFields(Alle).Where(Function(x) x.FieldType Is GetType(String))
+            f.SetValue(w, "")
+        Next
+        For Each name In {"ColumnSelector1", "Sortieren1", "Sortieren2", "Sortieren3", "Richtung1", "Richtung2", "Richtung3"}.
+                Concat(Enumerable.Range(2, 9).Select(Function(i) "FieldCombo" & i)).
+                Concat(Enumerable.Range(1, 10).SelectMany(Function(i) {"Criterion" & i & "Value", "Criterion" & i & "Combo3"}))
+            Feld(w, "_" & name, New ComboBox With {.Visibility = If(name.StartsWith("FieldCombo"), Visibility.Collapsed, Visibility.Visible)})
+        Next
+        For i As Integer = 1 To 10
+            GetType(AddressSelectionWindow).GetField("Comboeintrag" & i).SetValue(Nothing, "")
+        Next
+        AddressSelectionWindow.Umkreis = ""
+        Return w
+    End Function
+
+    ''' <summary>Criterion row i (1-based): field, operator and pattern chosen, value typed, joined by "AND"/"OR".</summary>
+    Private Shared Sub Kriterium(ByVal w As AddressSelectionWindow, ByVal i As Integer, ByVal spalte As String, ByVal symbol As String,
+                                 ByVal muster As String, ByVal wert As String, Optional ByVal bindewort As String = "")
+        GetType(AddressSelectionWindow).GetField("Comboeintrag" & i).SetValue(Nothing, spalte)
+        Feld(w, If(i = 1, "Symbol", "Symbol" & i), symbol)
+        Combo(w, "Criterion" & i & "Value").SelectedValue = muster
+        Combo(w, "Criterion" & i & "Combo3").Text = wert
+        If i > 1 Then
+            Feld(w, "Bindeworte" & (i - 1), bindewort)
+            Combo(w, "FieldCombo" & i).Visibility = Visibility.Visible
+        Else
+            Combo(w, "ColumnSelector1").SelectedValue = spalte
+        End If
+    End Sub
+
+    Private Shared Function Combo(ByVal w As Object, ByVal name As String) As ComboBox
+        Return CType(GetType(AddressSelectionWindow).GetField("_" & name, Alle).GetValue(w), ComboBox)
+    End Function
+
+    Private Shared Sub Feld(ByVal w As Object, ByVal name As String, ByVal wert As Object)
+        GetType(AddressSelectionWindow).GetField(name, Alle).SetValue(w, wert)
+    End Sub
+
+    <Fact>
+    Public Sub Kriterien_Sortierung_und_Sicherheitsstufe()
+        Dim nr As Integer = New Random().Next(500000000, 900000000)
+        Dim tag As String = "T045-" & nr
+        Try
+            ' FB1 begins with the tag, or FB2 is the tag; levels 1, 2, 5 (above the user's 3), 1, 4.
+            For Each a In {({0, tag & " Alpha", "", "Bonn", 1}), ({1, tag & " Beta", "", "Aachen", 2}), ({2, tag & " Gamma", "", "Köln", 5}),
+                           ({3, "Muster", tag, "Celle", 1}), ({4, "Muster", tag, "Dessau", 4}), ({5, "Muster", "x" & tag, "Essen", 1})}
+                Sql("INSERT INTO adressen (ALTATECNummer, FB1, FB2, Ort, SStufe) VALUES (@p0, @p1, @p2, @p3, @p4)", nr + CInt(a(0)), a(1), a(2), a(3), a(4))
+            Next
+            altatecClass.gSicherheitsStufe = 3
+
+            Dim w = Fenster()
+            Kriterium(w, 1, "FB1", "Like", "beginnt mit", tag)
+            Kriterium(w, 2, "FB2", "=", "ist gleich", tag, "OR")
+            Combo(w, "Sortieren1").SelectedValue = "Ort"
+            Combo(w, "Sortieren1").Text = "Ort"
+            Combo(w, "Richtung1").SelectedValue = "absteigend"
+            Assert.Equal({nr + 3, nr, nr + 1}, Nummern(w.DatenGibSQL()))
+
+            ' Without a criterion and a sort order only the level limits the rows.
+            Dim alle = Fenster().DatenGibSQL()
+            Assert.Equal({nr, nr + 1, nr + 3, nr + 5}, Nummern(alle).Where(Function(x) x >= nr AndAlso x <= nr + 5).OrderBy(Function(x) x).ToArray())
+        Finally
+            Sql("DELETE FROM adressen WHERE ALTATECNummer BETWEEN @p0 AND @p1", nr, nr + 9)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Kundengruppe_wird_verknuepft()
+        Dim w = Fenster()
+        Kriterium(w, 1, "Adressgruppe2", "Like", "enthält", "Messe")
+        Dim sSQL As String = w.DatenGibSQL()
+        Assert.Contains("JOIN KdnGruppenzuordnung", sSQL)
+        ' The window's own check (with its column rewrite) finds the query accepted by the database.
+        Assert.True(w.SQLCheck(sSQL), sSQL)
+    End Sub
+
+    <Fact>
+    Public Sub Gespeicherte_Selektion_wird_zurueckgegeben()
+        ' A selection as Speichern stores it (Speichern itself ends in refreshing the Telerik grid, which
+        ' cannot run under Mono); choosing it hands its SQL back to the caller.
+        Dim nr As Integer = New Random().Next(500000000, 900000000)
+        Dim name As String = "T045 Kunden Bonn " & nr
+        Dim sSQL As String = "SELECT * FROM adressen WHERE ((Ort = 'Bonn')) AND (SStufe <=3)"
+        Try
+            Sql("INSERT INTO sql_selects (Nummer, Beschreibung, SQL_Code) VALUES (@p0, @p1, @p2), (@p0 + 1, @p3, 'SELECT 1')", nr, name, sSQL, name & "x")
+            altatecClass.WriteReg("SelectReturnString", "alt")
+            AddressSelectionWindow.sListBeschreibung.Add(New BeschreibungClass With {.Beschreibung = name})
+            AddressSelectionWindow.UeRow = name
+
+            GetType(AddressSelectionWindow).GetMethod("cmdselection2_Click", Alle).Invoke(Fenster(), {Nothing, Nothing})
+            Assert.Equal(sSQL, GetSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "SelectReturnString"))
+        Finally
+            Sql("DELETE FROM sql_selects WHERE Nummer IN (@p0, @p0 + 1)", nr)
+        End Try
+    End Sub
+
+    Private Shared Function Nummern(ByVal sSQL As String) As Integer()
+        Return Tabelle(sSQL).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ALTATECNummer"))).ToArray()
+    End Function
+
+    Private Shared Function Befehl(ByVal con As MySqlConnection, ByVal text As String, ByVal werte() As Object) As MySqlCommand
+        Dim cmd As New MySqlCommand(text, con)
+        For i As Integer = 0 To werte.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, werte(i))
+        Next
+        Return cmd
+    End Function
+
+    Private Shared Sub Sql(ByVal text As String, ParamArray werte() As Object)
+        Using con As New MySqlConnection(altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd = Befehl(con, text, werte)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Function Tabelle(ByVal text As String, ParamArray werte() As Object) As DataTable
+        Using con As New MySqlConnection(altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd = Befehl(con, text, werte), rd = cmd.ExecuteReader()
+                Dim dt As New DataTable
+                dt.Load(rd)
+                Return dt
+            End Using
+        End Using
+    End Function
+
+End Class
