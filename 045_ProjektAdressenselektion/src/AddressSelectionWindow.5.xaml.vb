@@ -25,7 +25,7 @@ Partial Public Class AddressSelectionWindow
             Dim myConn As ADODB.Connection = New ADODB.Connection
             Dim mySelect As String = ""
             Dim mySQLCode As String = ""
-            mySelect = "Select SQL_Code FROM sql_selects WHERE Beschreibung LIKE CONCAT(?, '%') ORDER BY Nummer DESC"
+            mySelect = "Select SQL_Code FROM sql_selects WHERE Beschreibung=? "
             myConn.Open(altatecClass.mySQL_ConnString)
             Dim myCmd As ADODB.Command = New ADODB.Command
             myCmd.ActiveConnection = myConn

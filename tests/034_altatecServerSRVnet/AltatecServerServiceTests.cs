@@ -4,7 +4,7 @@ using System.Threading;
 using brinoFen;
 using Xunit;
 using altatecServerSRV.net;
-using static altatecServerSRVnet.Tests.TestSupport;
+using static altatec.ServiceTests.TestSupport;
 
 namespace altatecServerSRVnet.Tests
 {

@@ -7,7 +7,7 @@ using brinoFen;
 using Limilabs.Client.POP3;
 using Xunit;
 using altatecSMTPMailerSRV.net;
-using static altatecSMTPMailerSRVnet.Tests.TestSupport;
+using static altatec.ServiceTests.TestSupport;
 
 namespace altatecSMTPMailerSRVnet.Tests
 {

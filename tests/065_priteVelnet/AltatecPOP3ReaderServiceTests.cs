@@ -7,7 +7,7 @@ using brinoFen;
 using Limilabs.Client.POP3;
 using Xunit;
 using priteVel.net;
-using static priteVelnet.Tests.TestSupport;
+using static altatec.ServiceTests.TestSupport;
 
 namespace priteVelnet.Tests
 {

@@ -4,7 +4,7 @@ using System.Reflection;
 using Microsoft.VisualBasic;
 using MySql.Data.MySqlClient;
 
-namespace altatecSMTPMailerSRVnet.Tests
+namespace altatec.ServiceTests
 {
     /// <summary>
     /// Rows through the connection that db/settings.sh seeds, the service's private members, and its
