@@ -81,32 +81,4 @@ Public Class RuecksetzenTests
         Return Tabelle("SELECT Ue49 FROM korrespondenz WHERE Nummer BETWEEN @p0 AND @p1 ORDER BY Nummer", nr, nr + 9).Rows.Cast(Of DataRow).Select(Function(r) CLng(r(0))).ToArray()
     End Function
 
-    Private Shared Function Befehl(ByVal con As MySqlConnection, ByVal text As String, ByVal werte() As Object) As MySqlCommand
-        Dim cmd As New MySqlCommand(text, con)
-        For i As Integer = 0 To werte.Length - 1
-            cmd.Parameters.AddWithValue("@p" & i, werte(i))
-        Next
-        Return cmd
-    End Function
-
-    Private Shared Sub Sql(ByVal text As String, ParamArray werte() As Object)
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd = Befehl(con, text, werte)
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Private Shared Function Tabelle(ByVal text As String, ParamArray werte() As Object) As DataTable
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd = Befehl(con, text, werte), rd = cmd.ExecuteReader()
-                Dim dt As New DataTable
-                dt.Load(rd)
-                Return dt
-            End Using
-        End Using
-    End Function
-
 End Class

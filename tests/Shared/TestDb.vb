@@ -1,0 +1,37 @@
+Imports MySql.Data.MySqlClient
+
+''' <summary>
+''' Rows for the tests through the connection that altatecClass reads from the settings (db/settings.sh):
+''' the values go in as the parameters @p0, @p1, … of the SQL text.
+''' </summary>
+Friend Module TestDb
+
+    Private Function Befehl(ByVal con As MySqlConnection, ByVal text As String, ByVal werte() As Object) As MySqlCommand
+        Dim cmd As New MySqlCommand(text, con)
+        For i As Integer = 0 To werte.Length - 1
+            cmd.Parameters.AddWithValue("@p" & i, werte(i))
+        Next
+        Return cmd
+    End Function
+
+    Friend Sub Sql(ByVal text As String, ParamArray werte() As Object)
+        Using con As New MySqlConnection(brinoFen.altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd = Befehl(con, text, werte)
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    Friend Function Tabelle(ByVal text As String, ParamArray werte() As Object) As DataTable
+        Using con As New MySqlConnection(brinoFen.altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd = Befehl(con, text, werte), rd = cmd.ExecuteReader()
+                Dim dt As New DataTable
+                dt.Load(rd)
+                Return dt
+            End Using
+        End Using
+    End Function
+
+End Module
