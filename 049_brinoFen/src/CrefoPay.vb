@@ -33,6 +33,7 @@ Public Class CrefoPay
             MerchantID = altatecClass.getSVariable("crefopay_merchant_id", "CrefoPay Merchant ID", "", altatecClass.e_altatec_return_type.rt_string, False, False, "", False)
             StoreID = altatecClass.getSVariable("crefopay_store_id", "CrefoPay Store ID", "", altatecClass.e_altatec_return_type.rt_string, False, False, "", False)
             PrivateKey = altatecClass.getSVariable("crefopay_private_key", "CrefoPay Private Key", "", altatecClass.e_altatec_return_type.rt_string, False, False, "", False)
+            InitCrefopayURI()
         Catch
 
         End Try
@@ -47,9 +48,23 @@ Public Class CrefoPay
             MerchantID = altatecClass.getSVariable("crefopay_merchant_idboni", "CrefoPay Merchant ID Bonität", "", altatecClass.e_altatec_return_type.rt_string, False, False, "", False)
             StoreID = altatecClass.getSVariable("crefopay_store_idboni", "CrefoPay Store ID Bonität", "", altatecClass.e_altatec_return_type.rt_string, False, False, "", False)
             PrivateKey = altatecClass.getSVariable("crefopay_private_keyboni", "CrefoPay Private Key Bonität", "", altatecClass.e_altatec_return_type.rt_string, False, False, "", False)
+            InitCrefopayURI()
         Catch
 
         End Try
+    End Sub
+    ''' <summary>
+    ''' The service's address comes from the system variable crefopay_api_url (CrefoPay's API 2.0 when unset).
+    ''' </summary>
+    Private Shared Sub InitCrefopayURI()
+        Dim sBasis As String = altatecClass.getSVariable("crefopay_api_url", "CrefoPay API-Adresse", "https://api.crefopay.de/2.0/", altatecClass.e_altatec_return_type.rt_string, False, False, "", False)
+        If Not sBasis.EndsWith("/") Then sBasis &= "/"
+        getTransactionStatusURI = sBasis & "getTransactionStatus"
+        getCaptureStatusURI = sBasis & "getCaptureStatus"
+        createTransactionURI = sBasis & "createTransaction"
+        cancelTransactionURI = sBasis & "cancel"
+        finishTransactionURI = sBasis & "finish"
+        refundTransactionURI = sBasis & "refund"
     End Sub
     Public Shared Function GetTransactionStatus(orderID As String, ByRef sMessages As String, ByRef paymentReference As String) As String
         ' Credentials are loaded lazily, only when MerchantID is empty. Any non-empty value,

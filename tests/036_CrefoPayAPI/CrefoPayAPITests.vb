@@ -52,11 +52,10 @@ Public Class CrefoPayAPITests
     End Function
 
     ''' <summary>
-    ''' Points the program's CrefoPay address at the receiver. 049's CrefoPay still takes its address from
-    ''' fixed fields (refundTransactionURI, createTransactionURI, ...) that no setting fills, so a started
-    ''' program can't be pointed here yet; once a setting names the address, it is written here.
+    ''' Points the program's CrefoPay address (the system variable crefopay_api_url) at the receiver.
     ''' </summary>
     Private Shared Sub PointAtReceiver(home As String, url As String)
+        altatecClass.SetSVariable("crefopay_api_url", url)
     End Sub
 
     Private Shared Function Mac(key As String, data As String) As String
@@ -76,7 +75,7 @@ Public Class CrefoPayAPITests
         altatecClass.SetSVariable("crefopay_private_keyboni", "KB036")
     End Sub
 
-    <Fact(Skip:="CrefoPay's address is no setting yet (049_brinoFen CrefoPay.vb): the request would go to api.crefopay.de")>
+    <Fact>
     Public Sub RefundTransactionSendsTheSignedRequestAndWritesTheResult()
         Credentials()
         Dim order = "T036-" & Guid.NewGuid().ToString("N").Substring(0, 8)
@@ -99,7 +98,7 @@ Public Class CrefoPayAPITests
         End Using
     End Sub
 
-    <Fact(Skip:="CrefoPay's address is no setting yet (049_brinoFen CrefoPay.vb): the request would go to api.crefopay.de")>
+    <Fact>
     Public Sub WithoutCommandAPrivateCreditCheckIsRunAndItsResultWritten()
         Credentials()
         Using receiver As New CrefoPayReceiver() With {.Answer = "{""resultCode"":0,""allowedPaymentMethods"":[""BILL"",""DD""]}"}
