@@ -3,6 +3,7 @@ Imports brinoFen
 Imports brinoFen.Entities
 Imports brinoFen.Database
 Imports InfoCenter.NET
+Imports InfoCenter.NET.Entities
 Imports InfoCenter.NET.Search.Database
 
 ''' <summary>
@@ -34,8 +35,8 @@ Public Class InfoCenterTests
         End Using
     End Function
 
-    Private Function Adresse() As IList(Of Adressen)
-        Return New EntitySelection(Of Adressen)("WHERE ALTATECNummer = " & nr, True, "").ToList()
+    Private Function Adresse(Optional n As Long = 0) As IList(Of Adressen)
+        Return New EntitySelection(Of Adressen)("WHERE ALTATECNummer = " & If(n = 0, nr, n), True, "").ToList()
     End Function
 
     <Fact>
@@ -78,10 +79,33 @@ Public Class InfoCenterTests
         Assert.Empty(nothingFound.Result)
     End Sub
 
+    <Fact>
+    Public Sub FolderTreeShowsTheCustomersOwnFoldersAndEntriesOnly()
+        Exec("INSERT INTO adressen (ALTATECNummer, FB1, SStufe) VALUES (@p0, 'T024 Andere Firma', 0)", nr + 1)
+        Dim hauptordner = New AdressenImport(Adresse()).Start().Single()
+        Dim fremd = New AdressenImport(Adresse(nr + 1)).Start().Single()
+        hauptordner.Add("T024 Vertraege")
+        Exec("INSERT INTO fernwartung (ALTATECNummer, Bezeichnung, FEWAArt, OrdnerID) VALUES (@p0, 'T024 Server', 'Remote Desktop', @p1)", nr, hauptordner.ID)
+        Assert.True(New Infodb With {.Kurzbeschreibung = "T024 Eigene", .OrdnerID = hauptordner.ID, .Datum = Date.Now}.ToDatabase())
+        Assert.True(New Infodb With {.Kurzbeschreibung = "T024 Fremde", .OrdnerID = fremd.ID, .Datum = Date.Now}.ToDatabase())
+
+        ' The tree loads in the background and announces "Nodes" when done.
+        Dim tree As New TreeItemWrapper(hauptordner, Nothing)
+        Dim loaded As New Threading.ManualResetEventSlim()
+        AddHandler tree.PropertyChanged, Sub(s, e) If e.PropertyName = "Nodes" Then loaded.Set()
+        tree.ReloadNodes()
+        Assert.True(loaded.Wait(30000))
+
+        Dim shown = tree.Nodes.Select(Function(n) n.ToString()).OrderBy(Function(n) n).ToList()
+        Assert.Equal({"T024 Eigene", "T024 Server", "T024 Vertraege"}, shown)
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
-        Exec("DELETE FROM infodb WHERE OrdnerID IN (SELECT ID FROM ordner WHERE ALTATECNummer = @p0)", nr)
-        Exec("DELETE FROM ordner WHERE ALTATECNummer = @p0", nr)
-        Exec("DELETE FROM fernwartung WHERE ALTATECNummer = @p0", nr)
-        Exec("DELETE FROM adressen WHERE ALTATECNummer = @p0", nr)
+        For Each n In {nr, nr + 1}
+            Exec("DELETE FROM infodb WHERE OrdnerID IN (SELECT ID FROM ordner WHERE ALTATECNummer = @p0)", n)
+            Exec("DELETE FROM ordner WHERE ALTATECNummer = @p0", n)
+            Exec("DELETE FROM fernwartung WHERE ALTATECNummer = @p0", n)
+            Exec("DELETE FROM adressen WHERE ALTATECNummer = @p0", n)
+        Next
     End Sub
 End Class
