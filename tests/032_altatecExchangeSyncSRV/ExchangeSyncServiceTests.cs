@@ -19,11 +19,16 @@ namespace altatecExchangeSyncSRV.Tests
         private const string App = "Lantelix EDV - Dienstleistungen";
         private const string Schedule = "altatec_exchangesync_zeitplan_posteingang";
 
+        private static string connection;
+
         private static MySqlConnection Open()
         {
+            // Read once, before the service's timers run on other threads of this process.
             Func<string, string> r = k => Interaction.GetSetting(App, "ALTATEC", k, "");
-            var c = new MySqlConnection(string.Format("server={0};port={1};database={2};user id={3};password={4};pooling=false",
-                r("ODBCSERVER"), r("ODBCPORT"), r("ODBCDBName"), r("ODBCUser"), altatecClass.Entschlüsseln(r("ODBCKennwort"))));
+            if (connection == null)
+                connection = string.Format("server={0};port={1};database={2};user id={3};password={4};pooling=false",
+                    r("ODBCSERVER"), r("ODBCPORT"), r("ODBCDBName"), r("ODBCUser"), altatecClass.Entschlüsseln(r("ODBCKennwort")));
+            var c = new MySqlConnection(connection);
             c.Open();
             return c;
         }
