@@ -54,38 +54,9 @@ namespace altatecServerSRVnet.Tests
         [Fact]
         public void AdminCloseIniStopsTheServiceUnlessEmptyOrZero()
         {
-            // CloseAdmin reads the ini only while gWAVPfad is empty, then looks for <WAVPFAD>\ADMINCLOSE.INI.
-            string wav = NewFolder("srvwav");
-            string adminClose = wav + @"\ADMINCLOSE.INI";
-            try
-            {
-                WithIni(typeof(altatecServerService), "USERNAME=admin\r\nWAVPFAD=" + wav + "\r\n", () =>
-                {
-                    altatecClass.gWAVPfad = "";
-                    var service = new altatecServerService();
-                    service.CloseAdmin();                     // no ADMINCLOSE.INI: keeps running
-                    File.WriteAllText(adminClose, "0\r\n");
-                    service.CloseAdmin();                     // "0": keeps running
-                    File.WriteAllText(adminClose, "\r\n");
-                    service.CloseAdmin();                     // empty: keeps running
-
-                    File.WriteAllText(adminClose, "1\r\n");
-                    var ex = Record.Exception(() => service.CloseAdmin());
-                    // The stop goes to the controller of "altatecServerSRV.net"; outside a Windows service
-                    // manager the controller refuses, which shows the stop was asked for. A nameless
-                    // controller would refuse with an ArgumentException before that.
-                    Assert.NotNull(ex);
-                    Assert.Contains("ServiceController.Stop", ex.StackTrace);
-                    Assert.IsNotType<ArgumentException>(ex);
-                    // The service runs under the name 030's service list and 060 use.
-                    Assert.Equal("altatecServerSRV.net", service.ServiceName);
-                });
-            }
-            finally
-            {
-                altatecClass.gWAVPfad = "";
-                Directory.Delete(wav, true);
-            }
+            var service = AssertAdminCloseStops(() => new altatecServerService(), s => s.CloseAdmin());
+            // The service runs under the name 030's service list and 060 use.
+            Assert.Equal("altatecServerSRV.net", service.ServiceName);
         }
     }
 }

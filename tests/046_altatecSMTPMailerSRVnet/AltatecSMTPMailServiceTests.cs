@@ -139,38 +139,9 @@ namespace altatecSMTPMailerSRVnet.Tests
         [Fact]
         public void AdminCloseIniStopsTheServiceUnlessEmptyOrZero()
         {
-            // CloseAdmin reads the ini only while gWAVPfad is empty, then looks for <WAVPFAD>\ADMINCLOSE.INI.
-            string wav = NewFolder("smtpwav");
-            string adminClose = wav + @"\ADMINCLOSE.INI";
-            try
-            {
-                WithIni(typeof(altatecSMTPMailService), "USERNAME=admin\r\nWAVPFAD=" + wav + "\r\n", () =>
-                {
-                    altatecClass.gWAVPfad = "";
-                    var service = new altatecSMTPMailService();
-                    service.CloseAdmin();                     // no ADMINCLOSE.INI: keeps running
-                    File.WriteAllText(adminClose, "0\r\n");
-                    service.CloseAdmin();                     // "0": keeps running
-                    File.WriteAllText(adminClose, "\r\n");
-                    service.CloseAdmin();                     // empty: keeps running
-
-                    File.WriteAllText(adminClose, "1\r\n");
-                    var ex = Record.Exception(() => service.CloseAdmin());
-                    // The stop goes to the service's own controller; outside a Windows service manager the
-                    // controller refuses, which shows the stop was asked for. A nameless controller would
-                    // refuse with an ArgumentException before that.
-                    Assert.NotNull(ex);
-                    Assert.Contains("ServiceController.Stop", ex.StackTrace);
-                    Assert.IsNotType<ArgumentException>(ex);
-                    // The service runs under the name 030's service list and 060 use.
-                    Assert.Equal("altatecSMTPMailServiceSerie", service.ServiceName);
-                });
-            }
-            finally
-            {
-                altatecClass.gWAVPfad = "";
-                Directory.Delete(wav, true);
-            }
+            var service = AssertAdminCloseStops(() => new altatecSMTPMailService(), s => s.CloseAdmin());
+            // The service runs under the name 030's service list and 060 use.
+            Assert.Equal("altatecSMTPMailServiceSerie", service.ServiceName);
         }
     }
 }

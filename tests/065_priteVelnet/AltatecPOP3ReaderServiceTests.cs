@@ -87,36 +87,7 @@ namespace priteVelnet.Tests
         [Fact]
         public void AdminCloseIniStopsTheServiceUnlessEmptyOrZero()
         {
-            // CloseAdmin reads the ini only while gWAVPfad is empty, then looks for <WAVPFAD>\ADMINCLOSE.INI.
-            string wav = NewFolder("popwav");
-            string adminClose = wav + @"\ADMINCLOSE.INI";
-            try
-            {
-                WithIni(typeof(altatecPOP3ReaderService), "USERNAME=admin\r\nWAVPFAD=" + wav + "\r\n", () =>
-                {
-                    altatecClass.gWAVPfad = "";
-                    var service = new altatecPOP3ReaderService();
-                    service.CloseAdmin();                     // no ADMINCLOSE.INI: keeps running
-                    File.WriteAllText(adminClose, "0\r\n");
-                    service.CloseAdmin();                     // "0": keeps running
-                    File.WriteAllText(adminClose, "\r\n");
-                    service.CloseAdmin();                     // empty: keeps running
-
-                    File.WriteAllText(adminClose, "1\r\n");
-                    var ex = Record.Exception(() => service.CloseAdmin());
-                    // The stop goes to the service's own controller; outside a Windows service manager the
-                    // controller refuses, which shows the stop was asked for. A nameless controller would
-                    // refuse with an ArgumentException before that.
-                    Assert.NotNull(ex);
-                    Assert.Contains("ServiceController.Stop", ex.StackTrace);
-                    Assert.IsNotType<ArgumentException>(ex);
-                });
-            }
-            finally
-            {
-                altatecClass.gWAVPfad = "";
-                Directory.Delete(wav, true);
-            }
+            AssertAdminCloseStops(() => new altatecPOP3ReaderService(), s => s.CloseAdmin());
         }
     }
 }

@@ -84,5 +84,43 @@ namespace altatec.ServiceTests
                 if (before == null) File.Delete(ini); else File.WriteAllText(ini, before);
             }
         }
+        /// <summary>
+        /// The ADMINCLOSE.INI stop of a service. CloseAdmin reads the ini only while gWAVPfad is empty, then
+        /// looks for &lt;WAVPFAD&gt;\ADMINCLOSE.INI: missing, "0" or empty keep the service running; "1" asks the
+        /// service's own controller to stop. Outside a Windows service manager the controller refuses, which
+        /// shows the stop was asked for; a nameless controller would refuse with an ArgumentException before
+        /// that. Returns the service.
+        /// </summary>
+        public static T AssertAdminCloseStops<T>(Func<T> create, Action<T> closeAdmin)
+        {
+            string wav = NewFolder("adminclose");
+            string adminClose = wav + @"\ADMINCLOSE.INI";
+            T service = default(T);
+            try
+            {
+                WithIni(typeof(T), "USERNAME=admin\r\nWAVPFAD=" + wav + "\r\n", () =>
+                {
+                    brinoFen.altatecClass.gWAVPfad = "";
+                    service = create();
+                    closeAdmin(service);                      // no ADMINCLOSE.INI: keeps running
+                    File.WriteAllText(adminClose, "0\r\n");
+                    closeAdmin(service);                      // "0": keeps running
+                    File.WriteAllText(adminClose, "\r\n");
+                    closeAdmin(service);                      // empty: keeps running
+
+                    File.WriteAllText(adminClose, "1\r\n");
+                    var ex = Xunit.Record.Exception(() => closeAdmin(service));
+                    Xunit.Assert.NotNull(ex);
+                    Xunit.Assert.Contains("ServiceController.Stop", ex.StackTrace);
+                    Xunit.Assert.IsNotType<ArgumentException>(ex);
+                });
+            }
+            finally
+            {
+                brinoFen.altatecClass.gWAVPfad = "";
+                Directory.Delete(wav, true);
+            }
+            return service;
+        }
     }
 }
