@@ -47,7 +47,7 @@ namespace altatecServerSRVnet.Tests
             {
                 StopTimers(service, "oTimer1", "oTimer2", "oTimer3");
                 Exec("DELETE FROM s_druckspooler WHERE PDFDatei = @p0", pdf);
-                Directory.Delete(run, true);
+                DeleteFolder(run);
             }
         }
 

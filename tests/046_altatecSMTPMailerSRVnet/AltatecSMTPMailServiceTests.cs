@@ -87,7 +87,7 @@ namespace altatecSMTPMailerSRVnet.Tests
                 Exec("DELETE FROM korrespondenz WHERE Nummer = @p0", nummer);
                 Exec("DELETE FROM gruppen WHERE Gruppe = 'POP3' AND TEMP = @p0", user);
                 altatecClass.gWAVPfad = "";
-                Directory.Delete(run, true);
+                DeleteFolder(run);
             }
         }
 
@@ -132,7 +132,7 @@ namespace altatecSMTPMailerSRVnet.Tests
                 Exec("DELETE FROM korrespondenz WHERE Nummer IN (@p0, @p1)", first, fifth);
                 Exec("DELETE FROM gruppen WHERE Gruppe = 'POP3' AND TEMP = @p0", user);
                 altatecClass.gWAVPfad = "";
-                Directory.Delete(run, true);
+                DeleteFolder(run);
             }
         }
 

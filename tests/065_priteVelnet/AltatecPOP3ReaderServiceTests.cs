@@ -80,7 +80,7 @@ namespace priteVelnet.Tests
                 Exec("DELETE FROM gruppen WHERE (Gruppe = 'POP3' AND TEMP = @p0) OR (Gruppe = 'Regelassistent' AND GruppennameE = @p0)", user);
                 altatecClass.gWAVPfad = "";
                 EmptyMailbox();
-                Directory.Delete(run, true);
+                DeleteFolder(run);
             }
         }
 

@@ -48,7 +48,7 @@ namespace altatec.ServiceTests
         public static void Call(object o, string method, params object[] args) =>
             o.GetType().GetMethod(method, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(o, args);
 
-        /// <summary>Stops the service's timers and waits until a pass still running has ended.</summary>
+        /// <summary>Stops the service's timers; .NET waits until a pass still running has ended, Mono does not.</summary>
         public static void StopTimers(object service, params string[] names)
         {
             foreach (var name in names)
@@ -58,6 +58,17 @@ namespace altatec.ServiceTests
                 using (var done = new System.Threading.ManualResetEvent(false))
                     if (timer.Dispose(done)) done.WaitOne(120000);
             }
+        }
+
+        /// <summary>
+        /// Deletes a test folder. Mono signals Timer.Dispose(WaitHandle) at once, so a timer callback that was
+        /// already running may still write there for a moment: it tries again for up to 30 seconds.
+        /// </summary>
+        public static void DeleteFolder(string dir)
+        {
+            for (int i = 0; ; i++)
+                try { if (Directory.Exists(dir)) Directory.Delete(dir, true); return; }
+                catch (IOException) when (i < 100) { System.Threading.Thread.Sleep(300); }
         }
 
         public static string NewFolder(string prefix)
@@ -118,7 +129,7 @@ namespace altatec.ServiceTests
             finally
             {
                 brinoFen.altatecClass.gWAVPfad = "";
-                Directory.Delete(wav, true);
+                DeleteFolder(wav);
             }
             return service;
         }
