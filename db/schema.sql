@@ -9,7 +9,7 @@ CREATE TABLE IF NOT EXISTS zaehlerid (
   -- 049 altatecClass.getZählerID: one counter column per table
   korrespondenz BIGINT NOT NULL DEFAULT 0, dateianhang BIGINT NOT NULL DEFAULT 0, InfoDB BIGINT NOT NULL DEFAULT 0,
   InfoDBDatei BIGINT NOT NULL DEFAULT 0, ArtikelLagerort BIGINT NOT NULL DEFAULT 0, Lagerbewegung BIGINT NOT NULL DEFAULT 0,
-  s_plz BIGINT NOT NULL DEFAULT 1,
+  s_plz BIGINT NOT NULL DEFAULT 1, KlickTelTemp BIGINT NOT NULL DEFAULT 0,
   -- 020 DatabaseMySQL.GetPrimaryKey / Auftrag (009 order import): read as 32-bit counters
   Adressenzaehler INT NOT NULL DEFAULT 0, ansprechpartner INT NOT NULL DEFAULT 0, auftrag0 INT NOT NULL DEFAULT 0,
   auftragpos0 INT NOT NULL DEFAULT 0, AuftragsZaehler0 INT NOT NULL DEFAULT 0,
@@ -18,7 +18,12 @@ CREATE TABLE IF NOT EXISTS zaehlerid (
   -- 061_Terminplanernet: appointments (049 altatecSET_TP), series numbers and the users' selections
   terminplaner BIGINT NOT NULL DEFAULT 0, s_usergruppen BIGINT NOT NULL DEFAULT 0,
   -- 024_InfoCenterNET: the folders of the info centre (049 Ordner)
-  ordner BIGINT NOT NULL DEFAULT 0
+  ordner BIGINT NOT NULL DEFAULT 0,
+  -- 049 altatecSET_WV/GN/BB/ZE (follow-ups, call notes, visit reports, time entries), classText (tickets), FENVAVEL (new
+  -- users), POP3ReaderClass (contact groups), Database.Helpers (grafiken), 071 ComcenterSQL (filed mail addresses)
+  wiedervorlage BIGINT NOT NULL DEFAULT 0, g_notizen BIGINT NOT NULL DEFAULT 0, besuchsbericht BIGINT NOT NULL DEFAULT 0,
+  Zeiterfassung BIGINT NOT NULL DEFAULT 0, Ticket BIGINT NOT NULL DEFAULT 0, s_user BIGINT NOT NULL DEFAULT 0,
+  ASPGruppenzuordnung BIGINT NOT NULL DEFAULT 0, TEMPTelefonbuch BIGINT NOT NULL DEFAULT 0, emailzuordnung BIGINT NOT NULL DEFAULT 0
 );
 INSERT IGNORE INTO zaehlerid (Nummer) VALUES (1);
 CREATE TABLE IF NOT EXISTS gruppen (
@@ -140,6 +145,32 @@ CREATE TABLE IF NOT EXISTS terminplaner (
   -- 025_midano: appointments to export to Exchange again
   TicketPrioritaetFarbe VARCHAR(10), ExportJN INT NOT NULL DEFAULT 0
 );
+-- 049 altatecSET_ZE (061's holidays through altatecSET_ZeiterfassungFeiertage), 061 Terminplaner (vacation, joined to urlaub)
+CREATE TABLE IF NOT EXISTS zeiterfassung (
+  Nummer BIGINT PRIMARY KEY, Anwender VARCHAR(50), Kommen VARCHAR(10), Gehen VARCHAR(10), Datum DATE, AnzahlMinuten DOUBLE,
+  Kategorie VARCHAR(20), Betreff VARCHAR(255), pers_nr BIGINT, Urlaubsnummer BIGINT, HalberTag INT, VorNachmittag VARCHAR(50),
+  SelectKey VARCHAR(255), EditJN INT, TKBNummer BIGINT, Art INT
+);
+-- 061 Terminplaner: the vacation requests the vacation days of zeiterfassung point to (035 urlaub)
+CREATE TABLE IF NOT EXISTS urlaub (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Genemigt INT NOT NULL DEFAULT 0, Status VARCHAR(255)
+);
+-- 049 altatecSET_GN / altatecSET_BB: call notes and visit reports (FENVAVEL: recent entries of an address; POP3ReaderClass: demo user)
+CREATE TABLE IF NOT EXISTS g_notizen (
+  Nummer BIGINT PRIMARY KEY, ALTATECNummer BIGINT, ASPNummer BIGINT, ASP VARCHAR(255), Anwender VARCHAR(50), Betreff VARCHAR(255),
+  Bemerkungen TEXT, ArtDesAnrufs TEXT, SicherheitsStufe INT, Uhrzeit DATETIME, Projektnummer VARCHAR(100),
+  TStamp TIMESTAMP NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP
+);
+CREATE TABLE IF NOT EXISTS besuchsbericht (
+  Nummer BIGINT PRIMARY KEY, ALTATECNummer BIGINT, ASPNummer BIGINT, ASP VARCHAR(255), Anwender VARCHAR(50), Betreff VARCHAR(255),
+  Bemerkungen TEXT, Besucht_Am DATETIME, Uhrzeit DATETIME, SicherheitsStufe INT, Projektnummer VARCHAR(100),
+  TStamp TIMESTAMP NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP
+);
+-- 049 ProjektAuswahlFenster, altatecClass.getProjektbezeichnung/getIDNummer, 052 ProjektNummerToPropjektbeschreibungConverter: projects
+CREATE TABLE IF NOT EXISTS projektgruppen (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Projektnummer VARCHAR(100), Projektbeschreibung VARCHAR(255), Leiter VARCHAR(50),
+  ProjektKunde BIGINT, ProjektFirmenbezeichnung VARCHAR(255), AbgeschlossenJN INT
+);
 
 -- 052_altatec / 035_altatecDatenbankTabellen: company row with the licence, licence seats, settings, a table class
 CREATE TABLE IF NOT EXISTS firmaemis (
@@ -149,6 +180,13 @@ CREATE TABLE IF NOT EXISTS firmaemis (
   Telefon VARCHAR(50), Telefax VARCHAR(50), EMail VARCHAR(255), URL VARCHAR(255), Anpassungsnummer VARCHAR(50)
 );
 INSERT IGNORE INTO firmaemis (Nummer) VALUES (1);
+-- 049 altatecClass.getMandantAddress, ServerClass (service reports: the first shown firm), POP3ReaderClass (demo user): the firms
+CREATE TABLE IF NOT EXISTS mandanten (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, MandantenNummer VARCHAR(50), Mandanten VARCHAR(255), AusblendenJN INT NOT NULL DEFAULT 0,
+  FB1 VARCHAR(255), FB2 VARCHAR(255), Strasse VARCHAR(255), PLZ VARCHAR(20), Ort VARCHAR(255), Land VARCHAR(50), Telefon VARCHAR(50),
+  Telefax VARCHAR(50), EMail VARCHAR(255), Homepage VARCHAR(255), IBAN VARCHAR(50), BIC VARCHAR(20), Bankname VARCHAR(255),
+  UStIdNo VARCHAR(50)
+);
 CREATE TABLE IF NOT EXISTS license (ID INT PRIMARY KEY, value TEXT);
 CREATE TABLE IF NOT EXISTS session (ID INT AUTO_INCREMENT PRIMARY KEY, eID INT, value VARCHAR(255));
 CREATE TABLE IF NOT EXISTS devices (ID INT AUTO_INCREMENT PRIMARY KEY, Name VARCHAR(255));
@@ -165,6 +203,8 @@ CREATE TABLE IF NOT EXISTS s_plz (
   Nummer BIGINT PRIMARY KEY, NeuePLZ VARCHAR(10), Stadt VARCHAR(255), Stadtteil VARCHAR(255), Land VARCHAR(50),
   TStamp TIMESTAMP NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP
 );
+-- 049 altatecClass.getLandISOCodeDB, 052 Country: countries by their ISO codes
+CREATE TABLE IF NOT EXISTS laender (id BIGINT AUTO_INCREMENT PRIMARY KEY, ISO_Num VARCHAR(10), ISO_Long VARCHAR(100), ISO_2 VARCHAR(10), ISO_3 VARCHAR(10));
 
 -- 049_brinoFen: print queue (Crystal_Report.AddToDruckspooler writes, DruckSpooler reads and deletes)
 CREATE TABLE IF NOT EXISTS s_druckspooler (
@@ -174,6 +214,11 @@ CREATE TABLE IF NOT EXISTS s_druckspooler (
   SubRep1SelectionFormula TEXT, SubRep2SelectionFormula TEXT, SubRep3SelectionFormula TEXT, SubRep4SelectionFormula TEXT,
   SubRep5SelectionFormula TEXT, OhneDB TINYINT(1) NOT NULL DEFAULT 0, QuerFormat TINYINT(1) NOT NULL DEFAULT 0,
   Direktdrucken TINYINT(1) NOT NULL DEFAULT 0
+);
+-- 049 Crystal_Report.getQuerformatJN, altatecClass.getDruckerAusDruckerzuordnung (print spooler of 034): a report's printer per computer
+CREATE TABLE IF NOT EXISTS druckerzuordnung (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, ReportName VARCHAR(255), DruckerName VARCHAR(255), Computername VARCHAR(255),
+  AnzahlSeiten BIGINT, Querformat TINYINT(1) NOT NULL DEFAULT 0, LST INT NOT NULL DEFAULT 0
 );
 -- 049_brinoFen: portal logins and their counts per company (ServerClass login statistics)
 CREATE TABLE IF NOT EXISTS emisloginstatistik (
@@ -228,6 +273,12 @@ CREATE TABLE IF NOT EXISTS s_mail_log (
   Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Betreff VARCHAR(255), Messages TEXT, Computer VARCHAR(255), Uhrzeit DATETIME,
   `User` VARCHAR(50), App VARCHAR(255), Modul VARCHAR(255), KorrNummer BIGINT, KannDurchReOrgGeloeschtJN TINYINT NOT NULL DEFAULT 0
 );
+-- 069 EvmeLio (the attachments of a sent mail), 049 POP3ReaderClass (a mail's attachments when it is forwarded) (035 attachments)
+CREATE TABLE IF NOT EXISTS attachments (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, KorrNummer BIGINT, Dateiname VARCHAR(255), Dateityp VARCHAR(20), Pfad VARCHAR(500),
+  Dateigroesse BIGINT, embeddedjn INT NOT NULL DEFAULT 0, Position BIGINT,
+  TStamp TIMESTAMP NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP
+);
 CREATE TABLE IF NOT EXISTS korrespondenz (
   Nummer BIGINT PRIMARY KEY, ALTATECNummer BIGINT, ASPNr BIGINT, ASP VARCHAR(255), KZ VARCHAR(10), `STATUS` VARCHAR(50),
   ePfad VARCHAR(255), Betreff VARCHAR(255), Bemerkungen TEXT, eText MEDIUMTEXT, eHTMLText MEDIUMTEXT, eFrom VARCHAR(255),
@@ -259,7 +310,15 @@ CREATE TABLE IF NOT EXISTS zzz_changes (
 );
 CREATE TABLE IF NOT EXISTS dateianhang (
   Nummer BIGINT PRIMARY KEY, DSNummer BIGINT, Datei VARCHAR(255), DateiPfad VARCHAR(500), Sicherheitsstufe INT,
-  Betreff VARCHAR(255), Anwender VARCHAR(50), WAS VARCHAR(50)
+  Betreff VARCHAR(255), Anwender VARCHAR(50), WAS VARCHAR(50), Datum DATETIME, Sort BIGINT
+);
+-- 049 KlickTel (service 034): the hits of a queued KTelSuche request, per workstation (035 klickteltemp)
+CREATE TABLE IF NOT EXISTS klickteltemp (
+  Nummer BIGINT PRIMARY KEY, Titel VARCHAR(50), Adel VARCHAR(50), NameVorsatz VARCHAR(50), NameZusatz VARCHAR(50),
+  Anrede VARCHAR(50), Vorname VARCHAR(50), Name VARCHAR(121), Ortsteil VARCHAR(50), Strasse VARCHAR(50),
+  Hausnummer VARCHAR(50), PLZ VARCHAR(10), Ort VARCHAR(71), Vorwahl VARCHAR(50), TelZusatz VARCHAR(50),
+  Telefon VARCHAR(50), TelLong VARCHAR(50), Branchen VARCHAR(101), Zusatz VARCHAR(121), Computername VARCHAR(50),
+  TStamp TIMESTAMP NOT NULL DEFAULT CURRENT_TIMESTAMP ON UPDATE CURRENT_TIMESTAMP
 );
 CREATE TABLE IF NOT EXISTS s_vornamen (
   Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Vorname VARCHAR(100), W_M VARCHAR(1),
@@ -388,6 +447,15 @@ CREATE TABLE IF NOT EXISTS auftragpos0 (
 );
 CREATE TABLE IF NOT EXISTS ecommerce_bestellungen (ID INT AUTO_INCREMENT PRIMARY KEY, BestellNr VARCHAR(100), Plattform VARCHAR(50));
 CREATE TABLE IF NOT EXISTS artikel (nummer INT AUTO_INCREMENT PRIMARY KEY, ArtikelnummerKunde VARCHAR(100));
+-- 049 altatecClass.ArtikelLagerOrtAdd/ArtikelLagerbestandEdit/AddToLagerbewegung (Gilde), SAP2xRM: stock per storage place, stock movements
+CREATE TABLE IF NOT EXISTS artikellagerort (
+  Nummer BIGINT PRIMARY KEY, Artikelnummer BIGINT, Stellplatz VARCHAR(255), Besand DOUBLE NOT NULL DEFAULT 0, Bemerkung TEXT,
+  Angelegt_Von VARCHAR(50), Angelegt_Am DATETIME
+);
+CREATE TABLE IF NOT EXISTS lagerbewegung (
+  Nummer BIGINT PRIMARY KEY, StellplatzNo BIGINT, Artikelnummer BIGINT, AuftragsNo BIGINT, BestellNo BIGINT, Bewegung DOUBLE,
+  Belegart VARCHAR(50), `User` VARCHAR(50), Bemerkung TEXT, Datum DATETIME
+);
 -- 006 quabeTro, 058 SelectionMenu: per-user menu entries (Aktiv, favourites, widgets 'Favoriten'), order and tile size
 CREATE TABLE IF NOT EXISTS s_menue (
   Nummer INT AUTO_INCREMENT PRIMARY KEY, `User` VARCHAR(50), Menue VARCHAR(100), Menuepunkt VARCHAR(255),

@@ -26,7 +26,7 @@ Public Class Service
             ' their defaults.
             If ServiceControl.IsInstalled(name) Then
                 Beschreibung = ServiceControl.GetDescription(name)
-                DisplayName = ServiceControl.GetDisplayName(name)
+                Me.DisplayName = ServiceControl.GetDisplayName(name)
                 Beschreibung = ServiceControl.GetDescription(name)
                 StartType = ServiceControl.GetStartyType(name)
             End If

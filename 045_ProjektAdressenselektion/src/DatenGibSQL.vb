@@ -12,9 +12,12 @@ Partial Public Class AddressSelectionWindow
     ''' their AND/OR. The criteria are bracketed as a whole, so the radius filter and the security
     ''' level of Ordnen apply to every row. The whole statement is also kept in sSQLgesamt. The joins:
     ''' Adressgruppe2 (customer groups), Adressgruppe3 (contact groups) and ArtikelNR (articles
-    ''' ordered) each join their tables; two or three of them read the temporary tables A2, A3 and
-    ''' Artikelnummer that SqlChecksave and the list build. Ordnen() (the level and the sort order)
-    ''' stands unchanged at the end, so the checks can cut it off again.
+    ''' ordered) each join a derived table named as the rewrite of the callers reads it
+    ''' (KdnGruppenzuordnung.Gruppe, aspgruppenzuordnung.Gruppe, artikel.ArtikelNummerKunde) that
+    ''' holds only that column and the address key, so the address columns of criteria and sort stay
+    ''' unambiguous; DISTINCT keeps one row per address. Two or three of them read the temporary
+    ''' tables A2, A3 and Artikelnummer that SqlChecksave and the list build. Ordnen() (the level
+    ''' and the sort order) stands unchanged at the end, so the checks can cut it off again.
     ''' </summary>
     Public Function DatenGibSQL() As String
         Dim felder() As String = {Comboeintrag1, Comboeintrag2, Comboeintrag3, Comboeintrag4, Comboeintrag5,
@@ -73,11 +76,11 @@ Partial Public Class AddressSelectionWindow
             Case a2 And art
                 sFrom = "SELECT DISTINCT * FROM Artikelnummer, A2"
             Case a2
-                sFrom = "SELECT DISTINCT adressen.* FROM adressen JOIN KdnGruppenzuordnung ON adressen.ALTATECNummer = KdnGruppenzuordnung.ALTATECNummer"
+                sFrom = "SELECT DISTINCT adressen.* FROM adressen JOIN (SELECT ALTATECNummer AS KdnAdresse, Gruppe FROM kdngruppenzuordnung) AS KdnGruppenzuordnung ON adressen.ALTATECNummer = KdnGruppenzuordnung.KdnAdresse"
             Case a3
-                sFrom = "SELECT DISTINCT adressen.* FROM adressen JOIN ansprechpartner ON adressen.ALTATECNummer = ansprechpartner.ALTATECNummer JOIN aspgruppenzuordnung ON ansprechpartner.Zähler = aspgruppenzuordnung.ASPNummer"
+                sFrom = "SELECT DISTINCT adressen.* FROM adressen JOIN (SELECT ansprechpartner.ALTATECNummer AS AspAdresse, aspgruppenzuordnung.Gruppe FROM ansprechpartner JOIN aspgruppenzuordnung ON ansprechpartner.Zähler = aspgruppenzuordnung.ASPNummer) AS aspgruppenzuordnung ON adressen.ALTATECNummer = aspgruppenzuordnung.AspAdresse"
             Case art
-                sFrom = "SELECT DISTINCT adressen.* FROM adressen JOIN auftrag0 ON adressen.ALTATECNummer = auftrag0.ALTATECNummer JOIN auftragpos0 ON auftrag0.Nummer = auftragpos0.Nummer JOIN artikel ON auftragpos0.Nummer = artikel.Nummer"
+                sFrom = "SELECT DISTINCT adressen.* FROM adressen JOIN (SELECT auftrag0.ALTATECNummer AS ArtAdresse, artikel.ArtikelNummerKunde FROM auftrag0 JOIN auftragpos0 ON auftrag0.Nummer = auftragpos0.Nummer JOIN artikel ON auftragpos0.Nummer = artikel.Nummer) AS artikel ON adressen.ALTATECNummer = artikel.ArtAdresse"
             Case Else
                 sFrom = "SELECT * FROM adressen"
         End Select

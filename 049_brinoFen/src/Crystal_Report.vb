@@ -1717,7 +1717,7 @@ GS_OK:
     End Sub
 
     ''' <summary>
-    ''' Passes one command line to CRViewer.NET.exe with Vorschau=J. Each value is wrapped in double
+    ''' Passes one command line to CRViewer.NET.Form.exe with Vorschau=J. Each value is wrapped in double
     ''' quotes, so values must not contain double quotes themselves. Errors from starting the viewer
     ''' are discarded.
     ''' </summary>
@@ -1797,7 +1797,7 @@ GS_OK:
         sCommand &= "Vorschau=""J"""
 
         Try
-            Call Shell3("CRViewer.NET.exe", sCommand.Trim, "", "ThunderRT6FormDC", True, ProcessWindowStyle.Normal, True)
+            Call Shell3("CRViewer.NET.Form.exe", sCommand.Trim, "", "ThunderRT6FormDC", True, ProcessWindowStyle.Normal, True)
 
         Catch ex As Exception
             Dim e As String = ex.Message

@@ -234,6 +234,17 @@ Partial Public Class altatecClass
     ''' </summary>
     Public Shared Sub DatenLaden()
         Dim sErr As String = ""
+        ' Programs that start with DatenLaden alone (030, 071, 024, …) get the user, the paths and the mail
+        ' program from the user's settings, as InitAltatec reads them; values already set stay.
+        If Username = "" Then Username = getREG("USERNAME_momentan", "")
+        If gWAVPfad = "" Then
+            gWAVPfad = MitBackslash(getREG("Pfad_WAV", ""))
+            gEMailPrg = getREG("EMailPrg", gEMailPrg)
+        End If
+        If gReportPfad = "" Then gReportPfad = MitBackslash(getREG("Pfad_Report", gWAVPfad))
+        If gScannPfad = "" Then gScannPfad = MitBackslash(getREG("ScannPfad", ""))
+        If gLocalEXEPfad = "" Then gLocalEXEPfad = MitBackslash(getREG("Pfad_Programm", AppDomain.CurrentDomain.BaseDirectory))
+        If gLocalUserPath = "" Then gLocalUserPath = MitBackslash(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "altatec"))
         Try
             Dim dt = TabelleP("SELECT * FROM s_user WHERE Username=@p0 LIMIT 1;", "", sErr, Username)
             If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then

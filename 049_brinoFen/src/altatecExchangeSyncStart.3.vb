@@ -302,7 +302,7 @@ Partial Public Class altatecExchangeSyncStart
     '----------------------------------------------------  Emails in altatec DB löschen
     Public Shared Sub EmailsInAltatecDEL(ByVal sOLID As String, ByVal sIdChangeKey As String)
 
-        Dim bOK As Boolean
+        Dim bOK As String
 
         Try
             ' Two deletes run, one matching MSGID to the UniqueId and one matching MessageID

@@ -334,7 +334,7 @@ Module mySQL_Backup_Restore
         sBody = sBody & "Im Anhang finden Sie ein ausführliches Protokoll." & vbNewLine & vbNewLine
         sBody = sBody & "Ihr altatec-Team"
 
-        If sEmail_fuer_Benachrichtigung.Contains("@") Then SMTPMailerClass.SendEmail("info@vendor.example", Entschlüsseln("SMTP_PASSWORD_PLACEHOLDER", 1), "203.0.113.10", "info@vendor.example",
+        If sEmail_fuer_Benachrichtigung.Contains("@") Then SMTPMailerClass.SendEmail("info@vendor.example", Entschlüsseln("SMTP_PASSWORD_PLACEHOLDER", 1), altatecClass.getSVariable("datensicherung_smtp_server", "SMTP-Server der Datensicherungs-Benachrichtigung", "203.0.113.10", altatecClass.e_altatec_return_type.rt_string, False, False, "", False), "info@vendor.example",
                      "info@vendor.example", "465",
                      "altatec-Support",
                      sBetreff,

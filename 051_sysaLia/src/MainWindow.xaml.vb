@@ -30,9 +30,10 @@ Public Class TranslationWindow
         tokenProvider = New AzureAuthToken(keys(whichKey))
 
         ' The caller passes the text in TranslationQuelle. Translation starts here in the
-        ' constructor, before Loaded fills the combo boxes.
+        ' constructor, so the combo boxes it reads the languages from are filled first.
         Dim quelle As String = getREG("TranslationQuelle", String.Empty)
         txtFrom.Text = quelle
+        initComboboxes()
         Translate()
     End Sub
 

@@ -15,7 +15,7 @@ Public Class Einstellungen
         brinoFen.altatecClass.WriteReg("ScannerScannerReagiertAuf", cbReagiertAuf.Text)
         ' MainWindow appends the file name directly to this folder.
         Dim sDatev As String = txtDatevOnlinePfad.Text.Trim
-        If sDatev <> "" AndAlso Not sDatev.EndsWith("") Then sDatev &= ""
+        If sDatev <> "" AndAlso Not sDatev.EndsWith("\") Then sDatev &= "\"
         brinoFen.altatecClass.WriteReg("ScannerScannerDatevOnlinePfad", sDatev)
         Me.DialogResult = True
     End Sub

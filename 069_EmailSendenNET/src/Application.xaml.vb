@@ -20,6 +20,7 @@ Partial Public Class Application
     ''' loads it), so the window is made here instead of through a StartupUri.
     ''' </summary>
     Private Sub Application_Startup(sender As Object, e As StartupEventArgs) Handles Me.Startup
+        brinoFen.altatecClass.InitAltatec(True)
         Dim window As New MainWindow()
         window.Show()
     End Sub

@@ -30,6 +30,7 @@ Partial Public Class MainWindow
 
         Join(ButtonBase.ClickEvent, New RoutedEventHandler(AddressOf btnSend_Click), "btnSend", "btnSend2")
         Join(ButtonBase.ClickEvent, New RoutedEventHandler(AddressOf btnAbort_Click), "btnAbort")
+        Join(ButtonBase.ClickEvent, New RoutedEventHandler(Sub(o, a) btnFensterPos_Click()), "btnFensterPos")
         Join(ButtonBase.ClickEvent, New RoutedEventHandler(AddressOf btnAddresseeTo_Click), "btnAddresseeTo")
         Join(ButtonBase.ClickEvent, New RoutedEventHandler(AddressOf btnAddresseeCC_Click), "btnAddresseeCC")
         Join(ButtonBase.ClickEvent, New RoutedEventHandler(AddressOf btnAddresseeBCC_Click), "btnAddresseeBCC")

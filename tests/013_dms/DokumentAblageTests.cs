@@ -115,6 +115,38 @@ public class DokumentAblageTests
         }
     }
 
+    [Fact]
+    public void Zur_Adresse_ueber_altatecSET_Dokument()
+    {
+        var nr = new Random().Next(500000000, 900000000);
+        string name = "Vertrag-" + nr + ".pdf";
+        string datei = Scan(name);
+        altatecClass.gScannPfad = Path.Combine(ordner, "Scan") + "/";
+        try
+        {
+            // As DokumentenverwAuswahl does for each file, with the address the search returned (a Windows path).
+            altatecSET_Dokument.Instance.sDSNummer = nr.ToString();
+            altatecSET_Dokument.Instance.sBetreff = "Vertrag " + nr;
+            altatecSET_Dokument.Instance.sQuellDatei = ordner + "\\" + name;
+            altatecSET_Dokument.Instance.sWAS = "ADRESSE";
+            string anhang = altatecSET_Dokument.Instance.RunSaveDokument();
+
+            var zeile = Tabelle("SELECT DSNummer, Betreff, WAS, Datei, Anwender, Sort FROM dateianhang WHERE Nummer = @p0", anhang).Rows[0];
+            Assert.Equal((long)nr, Convert.ToInt64(zeile["DSNummer"]));
+            Assert.Equal("Vertrag " + nr, zeile["Betreff"]);
+            Assert.Equal("ADRESSE", zeile["WAS"]);
+            Assert.Equal("DA" + anhang + "\\" + name, zeile["Datei"]);
+            Assert.Equal("t013", zeile["Anwender"]);
+            Assert.Equal(99L, Convert.ToInt64(zeile["Sort"]));
+            Assert.Equal(File.ReadAllText(datei), File.ReadAllText(Path.Combine(altatecClass.gScannPfad, "DA" + anhang, name)));
+        }
+        finally
+        {
+            Sql("DELETE FROM dateianhang WHERE DSNummer = @p0 AND WAS = 'ADRESSE'", nr);
+            Directory.Delete(ordner, true);
+        }
+    }
+
     private static MySqlCommand Befehl(MySqlConnection con, string text, object[] werte)
     {
         var cmd = new MySqlCommand(text, con);

@@ -20,15 +20,8 @@ Public Class BIManagerTests
         altatecClass.getDBConn()
         altatecClass.Username = Benutzer
         altatecClass.gWAVPfad = Path.Combine(Path.GetTempPath(), "t022-" & Benutzer) & Path.DirectorySeparatorChar
-        altatecClass.SQLExecute("INSERT INTO s_user (Username, AnwenderInaktiv, Recht7, Recht18, Recht24) VALUES ('" & Benutzer & "', 0, 0, 0, 1)", "")
+        Sql("INSERT INTO s_user (Username, AnwenderInaktiv, Recht7, Recht18, Recht24) VALUES (@p0, 0, 0, 0, 1)", Benutzer)
     End Sub
-
-    Private Shared Function Tabelle(sql As String) As DataTable
-        Dim sErr As String = ""
-        Dim dt = altatecClass.getDataTable(sql, sErr, "")
-        Assert.Equal("", sErr)
-        Return dt
-    End Function
 
     ''' <summary>Stores a report as the admin view does (AuswertungenSQL.AuswertungAnlegen).</summary>
     Private Shared Function Anlegen(name As String, sql As String, Optional inaktiv As Boolean = False) As Auswertung
@@ -39,16 +32,16 @@ Public Class BIManagerTests
     End Function
 
     Private Shared Sub Aufraeumen()
-        For Each r As DataRow In Tabelle("SELECT Bezeichnung FROM auswertungen WHERE Bezeichnung LIKE '" & Benutzer & "%'").Rows
+        For Each r As DataRow In Tabelle("SELECT Bezeichnung FROM auswertungen WHERE Bezeichnung LIKE @p0", Benutzer & "%").Rows
             AuswertungenSQL.DeleteByName(r(0))
         Next
-        altatecClass.SQLExecute("DELETE FROM gruppen WHERE Gruppe = 'T022' AND Name1 = '" & Benutzer & "'", "")
+        Sql("DELETE FROM gruppen WHERE Gruppe = 'T022' AND Name1 = @p0", Benutzer)
     End Sub
 
     <Fact>
     Public Sub ReportWithFilterTag_RunsIntoExcel_WithCriteriaHeaderAndSumRow()
         For Each z In {({"Nord", "2.5"}), ({"Sued", "4"}), ({"Nordost", "8"})}
-            altatecClass.SQLExecute("INSERT INTO gruppen (Gruppe, Name1, Gruppenname, Gewicht) VALUES ('T022', '" & Benutzer & "', '" & Benutzer & z(0) & "', " & z(1) & ")", "")
+            Sql("INSERT INTO gruppen (Gruppe, Name1, Gruppenname, Gewicht) VALUES ('T022', @p0, @p1, @p2)", Benutzer, Benutzer & z(0), Val(z(1)))
         Next
         Try
             Dim a = Anlegen("Filter", "SELECT Gruppenname, Gewicht FROM gruppen WHERE Gruppe = 'T022' AND Gruppenname LIKE '%#|#1|Name#\#%' ORDER BY Gruppenname")
@@ -91,7 +84,7 @@ Public Class BIManagerTests
 
     <Fact>
     Public Sub PdfExport_WritesNumberedFilesIntoTheUserHome()
-        altatecClass.SQLExecute("INSERT INTO gruppen (Gruppe, Name1, Gruppenname) VALUES ('T022', '" & Benutzer & "', '" & Benutzer & "Pdf')", "")
+        Sql("INSERT INTO gruppen (Gruppe, Name1, Gruppenname) VALUES ('T022', @p0, @p1)", Benutzer, Benutzer & "Pdf")
         Try
             Dim a = Anlegen("Pdf", "SELECT Gruppenname FROM gruppen WHERE Gruppe = 'T022' AND Name1 = '" & Benutzer & "'")
             Dim home = altatecClass.getUserHome(Benutzer)
@@ -114,7 +107,7 @@ Public Class BIManagerTests
         Assert.Equal("#|#1#\#", TagHelper.FindNextTag("SELECT 1"))
 
         For Each z In {"Nord", "Sued"}
-            altatecClass.SQLExecute("INSERT INTO gruppen (Gruppe, Name1, Gruppenname) VALUES ('T022', '" & Benutzer & "', '" & Benutzer & z & "')", "")
+            Sql("INSERT INTO gruppen (Gruppe, Name1, Gruppenname) VALUES ('T022', @p0, @p1)", Benutzer, Benutzer & z)
         Next
         Try
             ' A tag left empty in the filter dialog becomes "true": no restriction.
@@ -169,9 +162,9 @@ Public Class BIManagerTests
             Assert.Equal("Gruppe", Assert.Single(gelesen.Formatierungen).Ueberschrift)
 
             ' The command-line Import: the report is replaced (one row under its name, a new number).
-            altatecClass.SQLExecute("UPDATE auswertungen SET SQLString = 'SELECT 0' WHERE Nummer = " & a.Nummer, "")
+            Sql("UPDATE auswertungen SET SQLString = 'SELECT 0' WHERE Nummer = @p0", a.Nummer)
             ImportExportManager.ImportAll()
-            Dim dt = Tabelle("SELECT Nummer, SQLString, Skalierung FROM auswertungen WHERE Bezeichnung = '" & a.Bezeichnung & "'")
+            Dim dt = Tabelle("SELECT Nummer, SQLString, Skalierung FROM auswertungen WHERE Bezeichnung = @p0", a.Bezeichnung)
             Assert.Equal(1, dt.Rows.Count)
             Dim neu As Long = dt.Rows(0)("Nummer")
             Assert.NotEqual(a.Nummer, neu)
@@ -181,7 +174,7 @@ Public Class BIManagerTests
             Dim s = Assert.Single(spalten)
             Assert.Equal(33.0, CDbl(s.Spaltenbreite))
             Assert.Equal("#FF0000", s.Schriftfarbe)
-            Assert.Empty(Tabelle("SELECT Nummer FROM auswertungen_column WHERE auswertungen_id = " & a.Nummer).Rows)
+            Assert.Empty(Tabelle("SELECT Nummer FROM auswertungen_column WHERE auswertungen_id = @p0", a.Nummer).Rows)
         Finally
             Aufraeumen()
         End Try

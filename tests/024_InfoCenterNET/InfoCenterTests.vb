@@ -100,7 +100,34 @@ Public Class InfoCenterTests
         Assert.Equal({"T024 Eigene", "T024 Server", "T024 Vertraege"}, shown)
     End Sub
 
+    <Fact>
+    Public Sub PickingACustomerInTheSearchOpensItsFolder()
+        Dim user = "t024 " & nr
+        Exec("INSERT INTO s_user (Username) VALUES (@p0)", user)
+        Exec("INSERT INTO fernwartung (ALTATECNummer, Bezeichnung, FEWAArt) VALUES (@p0, 'T024 Server', 'Remote Desktop')", nr)
+        altatecClass.Username = user
+        If TreeItemWrapperHistory.Instance IsNot Nothing Then altatecClass.FireDatenGeladen()
+
+        ' Return on a hit of the search list hands it to the controller (DatabaseSearchUserControl).
+        Dim search As New DatabaseSearchController
+        search.SelectedItemChangedCommand.Execute(New TreeItemWrapper(Adresse().Single(), Nothing))
+
+        Dim ordnerId = CLng(Exec("SELECT ID FROM ordner WHERE ALTATECNummer = @p0 AND ParentID = 0 AND Name = @p1", nr, firma))
+        Assert.Equal(ordnerId, DirectCast(TreeItemWrapperHistory.Instance.SelectedItem.Item, Ordner).ID)
+        Assert.Equal("Dokumente", Exec("SELECT Name FROM ordner WHERE ParentID = @p0", ordnerId))
+        Assert.Equal(ordnerId, CLng(Exec("SELECT OrdnerID FROM fernwartung WHERE ALTATECNummer = @p0", nr)))
+        Assert.Equal(1L, CLng(Exec("SELECT COUNT(*) FROM gruppen WHERE Gruppenname = @p0 AND Gruppennummer = @p1", user, nr)))
+
+        ' Picked again after a rename, the same folder opens under the new name.
+        Exec("UPDATE adressen SET FB1 = @p0 WHERE ALTATECNummer = @p1", firma & " neu", nr)
+        search.SelectedItemChangedCommand.Execute(New TreeItemWrapper(Adresse().Single(), Nothing))
+        Assert.Equal(firma & " neu", Exec("SELECT Name FROM ordner WHERE ID = @p0", ordnerId))
+        Assert.Equal(1L, CLng(Exec("SELECT COUNT(*) FROM ordner WHERE ALTATECNummer = @p0 AND ParentID = 0", nr)))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
+        Exec("DELETE FROM gruppen WHERE Gruppenname = @p0", "t024 " & nr)
+        Exec("DELETE FROM s_user WHERE Username = @p0", "t024 " & nr)
         For Each n In {nr, nr + 1}
             Exec("DELETE FROM infodb WHERE OrdnerID IN (SELECT ID FROM ordner WHERE ALTATECNummer = @p0)", n)
             Exec("DELETE FROM ordner WHERE ALTATECNummer = @p0", n)

@@ -14,18 +14,11 @@ Public Class MonthImportTests
         If altatecClass.DB_ConnString = "" Then altatecClass.InitAltatec(True)
     End Sub
 
-    Private Shared Function Tabelle(sql As String) As DataTable
-        Dim sErr As String = ""
-        Dim dt = altatecClass.getDataTable(sql, sErr, "")
-        Assert.Equal("", sErr)
-        Return dt
-    End Function
-
     <Fact>
     Public Sub CsvMonth_IsImportedIntoGruppen_AndUnknownCustomerGetsAnAddress()
         Dim bekannt = Kd + 1, neu = Kd + 2
         Dim nr As Long = altatecClass.getZählerID("Adressenzaehler") + 1000000
-        altatecClass.SQLExecute("INSERT INTO adressen (ALTATECNummer, Kundennummer, FB1) VALUES (" & nr & "," & bekannt & ",'Bekannt GmbH')", "")
+        Sql("INSERT INTO adressen (ALTATECNummer, Kundennummer, FB1) VALUES (@p0, @p1, 'Bekannt GmbH')", nr, bekannt)
         Dim csv = Path.Combine(Path.GetTempPath(), "monat" & Kd & ".csv")
         ' A header line, then one record per line of 11 cells (the trailing ; leaves the 11th empty).
         File.WriteAllText(csv, String.Join(vbCrLf, {
@@ -40,7 +33,7 @@ Public Class MonthImportTests
 
             Assert.True(fertig)
             Assert.Empty(import.ErrorObjects)
-            Dim dt = Tabelle("SELECT * FROM gruppen WHERE Gruppe='Betriebsverwaltung Import' AND SonstigesMemo02 LIKE 'R" & Kd & "%' ORDER BY SonstigesMemo02")
+            Dim dt = Tabelle("SELECT * FROM gruppen WHERE Gruppe='Betriebsverwaltung Import' AND SonstigesMemo02 LIKE @p0 ORDER BY SonstigesMemo02", "R" & Kd & "%")
             Assert.Equal(2, dt.Rows.Count)
             Dim a = dt.Rows(0)
             Assert.Equal(bekannt.ToString, a("Gruppennummer").ToString)
@@ -59,16 +52,16 @@ Public Class MonthImportTests
             Dim b = dt.Rows(1)
             Assert.Equal("", b("PLZ"))
             Assert.Equal("Ulm", b("Ort"))
-            Dim adr = Tabelle("SELECT * FROM adressen WHERE Kundennummer=" & neu)
+            Dim adr = Tabelle("SELECT * FROM adressen WHERE Kundennummer=@p0", neu)
             Assert.Equal(1, adr.Rows.Count)
             Assert.Equal(CLng(adr.Rows(0)("ALTATECNummer")), CLng(b("Gruppennummer3")))
             Assert.Equal("NEU & SÖHNE", adr.Rows(0)("MatchCode"))
             Assert.Equal("Import" & Kd, adr.Rows(0)("Adressgruppe"))
-            Assert.Equal(1, Tabelle("SELECT * FROM ansprechpartner WHERE ALTATECNummer=" & CLng(b("Gruppennummer3"))).Rows.Count)
+            Assert.Equal(1, Tabelle("SELECT * FROM ansprechpartner WHERE ALTATECNummer=@p0", CLng(b("Gruppennummer3"))).Rows.Count)
         Finally
             File.Delete(csv)
-            altatecClass.SQLExecute("DELETE FROM gruppen WHERE Gruppennummer IN ('" & bekannt & "','" & neu & "')", "")
-            altatecClass.SQLExecute("DELETE FROM adressen WHERE Kundennummer IN (" & bekannt & "," & neu & ")", "")
+            Sql("DELETE FROM gruppen WHERE Gruppennummer IN (@p0, @p1)", CStr(bekannt), CStr(neu))
+            Sql("DELETE FROM adressen WHERE Kundennummer IN (@p0, @p1)", bekannt, neu)
         End Try
     End Sub
 

@@ -35,15 +35,20 @@ public class SharedComponentsTests
     [Fact]
     public void ReadsThePainVersionFromTheFileHead()
     {
-        // The reader keys on the marker "iap.003.3", then on the message name within 20 bytes and
-        // a tag start within 200 bytes after it.
+        // Heads of a credit transfer and a direct debit file as the DK format writes them: the
+        // version stands three times in the Document tag, the message element follows it.
+        string head = "<?xml version=\"1.0\" encoding=\"UTF-8\"?>\n"
+            + "<Document xmlns=\"urn:iso:std:iso:20022:tech:xsd:{0}\" xmlns:xsi=\"http://www.w3.org/2001/XMLSchema-instance\""
+            + " xsi:schemaLocation=\"urn:iso:std:iso:20022:tech:xsd:{0} {0}.xsd\">\n"
+            + "  <{1}>\n    <GrpHdr>\n      <MsgId>MSG-4711</MsgId>\n      <CreDtTm>2013-11-04T09:30:47</CreDtTm>\n"
+            + "      <NbOfTxs>1</NbOfTxs>\n      <CtrlSum>12.50</CtrlSum>\n";
         string path = Path.Combine(Path.GetTempPath(), "pain-" + Guid.NewGuid().ToString("N") + ".xml");
         try
         {
-            File.WriteAllText(path, "<x>iap.003.3\"><CstmrCdtTrfInitn><GrpHdr>" + new string(' ', 200));
+            File.WriteAllText(path, string.Format(head, "pain.001.003.03", "CstmrCdtTrfInitn"));
             Assert.Equal(CSEPAEnums.ePainVersion.pain_001_003_03, CPainVersionSupport.ExtractPainVersion(path));
-            File.WriteAllText(path, "<x>iap.003.3\">CstmrDrctDbtInitn" + new string(' ', 200));
-            Assert.Equal(CSEPAEnums.ePainVersion.container_nnn_003_02, CPainVersionSupport.ExtractPainVersion(path));
+            File.WriteAllText(path, string.Format(head, "pain.008.003.02", "CstmrDrctDbtInitn"));
+            Assert.Equal(CSEPAEnums.ePainVersion.pain_008_003_02, CPainVersionSupport.ExtractPainVersion(path));
         }
         finally
         {

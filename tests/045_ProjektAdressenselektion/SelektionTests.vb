@@ -99,12 +99,33 @@ Public Class SelektionTests
 
     <Fact>
     Public Sub Kundengruppe_wird_verknuepft()
-        Dim w = Fenster()
-        Kriterium(w, 1, "Adressgruppe2", "Like", "enthält", "Messe")
-        Dim sSQL As String = w.DatenGibSQL()
-        Assert.Contains("JOIN KdnGruppenzuordnung", sSQL)
-        ' The window's own check (with its column rewrite) finds the query accepted by the database.
-        Assert.True(w.SQLCheck(sSQL), sSQL)
+        ' Customer group plus a criterion on ALTATECNummer, a column kdngruppenzuordnung has as well, sorted by Ort.
+        Dim nr As Integer = New Random().Next(500000000, 900000000)
+        Dim tag As String = "T045-" & nr
+        Try
+            For Each a In {({0, "Köln"}), ({1, "Bonn"}), ({2, "Aachen"}), ({3, "Aachen"})}
+                Sql("INSERT INTO adressen (ALTATECNummer, Ort, SStufe) VALUES (@p0, @p1, 1)", nr + CInt(a(0)), a(1))
+            Next
+            ' nr is in two matching groups, nr + 2 is cut off by the number, nr + 3 is in no group.
+            Sql("INSERT INTO kdngruppenzuordnung (ALTATECNummer, Gruppe) VALUES (@p0, @p1), (@p0, @p2), (@p0 + 1, @p1), (@p0 + 2, @p1)",
+                nr, "Messe " & tag, "Messe " & tag & " Nord")
+            altatecClass.gSicherheitsStufe = 3
+
+            Dim w = Fenster()
+            Kriterium(w, 1, "Adressgruppe2", "Like", "enthält", "Messe " & tag)
+            Kriterium(w, 2, "ALTATECNummer", "<=", "ist gleich oder kleiner als", CStr(nr + 1), "AND")
+            Combo(w, "Sortieren1").SelectedValue = "Ort"
+            Combo(w, "Sortieren1").Text = "Ort"
+            Combo(w, "Richtung1").SelectedValue = "aufsteigend"
+            Dim sSQL As String = w.DatenGibSQL()
+            ' The save's check, then the list's rewrite of the group name (Mainaenderung) and its query.
+            Assert.True(w.SQLCheck(sSQL), sSQL)
+            w.Mainaenderung()
+            Assert.Equal({nr + 1, nr}, Nummern(AddressSelectionWindow.sSQLvonMain))
+        Finally
+            Sql("DELETE FROM kdngruppenzuordnung WHERE ALTATECNummer BETWEEN @p0 AND @p1", nr, nr + 9)
+            Sql("DELETE FROM adressen WHERE ALTATECNummer BETWEEN @p0 AND @p1", nr, nr + 9)
+        End Try
     End Sub
 
     <Fact>

@@ -30,11 +30,9 @@ Public Class AltatecClassTests
     Public Sub SVariable_MissingSettingIsCreatedWithDefault_ThenWrittenAndRead()
         Dim sName = Tag & "_setting"
         Assert.Equal("vorgabe", altatecClass.getSVariable(sName, "Testeinstellung", "vorgabe", altatecClass.e_altatec_return_type.rt_string, False, False, "", False))
-        Dim sErr As String = ""
-        Dim dt = altatecClass.getDataTable("SELECT Wert, StandardWert, Beschreibung FROM s_variablen WHERE Name='" & sName & "';", sErr, "")
-        Assert.Equal("", sErr)
+        Dim dt = Tabelle("SELECT Wert, StandardWert, Beschreibung FROM s_variablen WHERE Name=@p0;", sName)
         Assert.Equal(1, dt.Rows.Count)
-        Assert.Equal("Testeinstellung", dt(0, "Beschreibung"))
+        Assert.Equal("Testeinstellung", dt.Rows(0)("Beschreibung"))
 
         Assert.Equal("", altatecClass.SetSVariable(sName, "neu", "", "", False, "", False))
         Assert.Equal("neu", altatecClass.getSVariable(sName, "Testeinstellung", "vorgabe", altatecClass.e_altatec_return_type.rt_string, False, False, "", False))
@@ -42,7 +40,7 @@ Public Class AltatecClassTests
         altatecClass.SetSVariable(sName, "nur fuer mich", "", "", True, "tester", False)
         Assert.Equal("nur fuer mich", altatecClass.getSVariable(sName, "", "", altatecClass.e_altatec_return_type.rt_string, False, True, "tester", False))
         Assert.Equal("neu", altatecClass.getSVariable(sName, "", "", altatecClass.e_altatec_return_type.rt_string, False, False, "", False))
-        altatecClass.SQLExecute("DELETE FROM s_variablen WHERE Name='" & sName & "';", "", False)
+        Sql("DELETE FROM s_variablen WHERE Name=@p0;", sName)
     End Sub
 
     <Fact>
@@ -69,16 +67,14 @@ Public Class AltatecClassTests
         m.AddT(SQLDataType.DateTime, "Datum", "24.12.2026 18:30:00")
         m.Insert("gruppen")
 
-        Dim sErr As String = ""
-        Dim dt = altatecClass.getDataTable("SELECT Nummer, Gruppenname, Gewicht, Datum FROM gruppen WHERE Gruppe='" & Tag & "';", sErr, "")
-        Assert.Equal("", sErr)
+        Dim dt = Tabelle("SELECT Nummer, Gruppenname, Gewicht, Datum FROM gruppen WHERE Gruppe=@p0;", Tag)
         Assert.Equal(1, dt.Rows.Count)
-        Assert.Equal(lNr2, CLng(dt(0, "Nummer")))
-        Assert.Equal("O'Brien", dt(0, "Gruppenname"))
-        Assert.Equal(2.5, CDbl(dt(0, "Gewicht")))
-        Assert.Equal(New Date(2026, 12, 24, 18, 30, 0), CDate(dt(0, "Datum")))
+        Assert.Equal(lNr2, CLng(dt.Rows(0)("Nummer")))
+        Assert.Equal("O'Brien", dt.Rows(0)("Gruppenname"))
+        Assert.Equal(2.5, CDbl(dt.Rows(0)("Gewicht")))
+        Assert.Equal(New Date(2026, 12, 24, 18, 30, 0), CDate(dt.Rows(0)("Datum")))
         Assert.True(altatecClass.DatensaetzeExistsJN("SELECT Nummer FROM gruppen WHERE Gruppe='" & Tag & "';"))
-        altatecClass.SQLExecute("DELETE FROM gruppen WHERE Gruppe='" & Tag & "';", "", False)
+        Sql("DELETE FROM gruppen WHERE Gruppe=@p0;", Tag)
     End Sub
 
     <Fact>
@@ -150,17 +146,15 @@ Public Class AltatecClassTests
                                                    "", "2", "N", False, False, False, "", "", 0, "", Now, Tag, False, False, 0, False, 0, "")
         Try
             Assert.True(lKorr > 0)
-            Dim sErr As String = ""
-            Dim dt = altatecClass.getDataTable("SELECT KZ, STATUS, eFrom, eTo, SMTP_USER, SMTP_PWD, SMTP_SERVER, Anwender FROM korrespondenz WHERE Nummer=" & lKorr & ";", sErr, "")
-            Assert.Equal("", sErr)
-            Assert.Equal("EA", dt(0, "KZ"))
-            Assert.Equal("Noch nicht gesendet!", dt(0, "STATUS"))
-            Assert.Equal(Tag & "@firma.example", dt(0, "eFrom"))
-            Assert.Equal("geheim", altatecClass.Entschlüsseln(CStr(dt(0, "SMTP_PWD")), 1))
-            Assert.Equal("smtp.firma.example", dt(0, "SMTP_SERVER"))
+            Dim dt = Tabelle("SELECT KZ, STATUS, eFrom, eTo, SMTP_USER, SMTP_PWD, SMTP_SERVER, Anwender FROM korrespondenz WHERE Nummer=@p0;", lKorr)
+            Assert.Equal("EA", dt.Rows(0)("KZ"))
+            Assert.Equal("Noch nicht gesendet!", dt.Rows(0)("STATUS"))
+            Assert.Equal(Tag & "@firma.example", dt.Rows(0)("eFrom"))
+            Assert.Equal("geheim", altatecClass.Entschlüsseln(CStr(dt.Rows(0)("SMTP_PWD")), 1))
+            Assert.Equal("smtp.firma.example", dt.Rows(0)("SMTP_SERVER"))
         Finally
-            altatecClass.SQLExecute("DELETE FROM korrespondenz WHERE Nummer=" & lKorr & ";", "", False)
-            altatecClass.SQLExecute("DELETE FROM gruppen WHERE Nummer=" & lKonto & ";", "", False)
+            Sql("DELETE FROM korrespondenz WHERE Nummer=@p0;", lKorr)
+            Sql("DELETE FROM gruppen WHERE Nummer=@p0;", lKonto)
         End Try
     End Sub
 
@@ -168,10 +162,10 @@ Public Class AltatecClassTests
     Public Sub RemoteSessionLookups_GiveTheAddressAndContactZeroWithoutContact()
         ' 043_cytevia writes its session log with CLng of the contact number these hand back.
         Dim lAdr = 900000000L + Process.GetCurrentProcess().Id
-        altatecClass.SQLExecute("INSERT INTO ticket (Betreff, ALTATECNummer) VALUES ('" & Tag & "', " & lAdr & ");", "", False)
-        altatecClass.SQLExecute("INSERT INTO fernwartung (ALTATECNummer, IPAdresse) VALUES (" & lAdr & ", '" & Tag & " 42');", "", False)
+        Sql("INSERT INTO ticket (Betreff, ALTATECNummer) VALUES (@p0, @p1);", Tag, lAdr)
+        Sql("INSERT INTO fernwartung (ALTATECNummer, IPAdresse) VALUES (@p0, @p1);", lAdr, Tag & " 42")
         Try
-            Dim sTicket = altatecClass.getWertFromDBFeld("SELECT Nummer FROM ticket WHERE Betreff='" & Tag & "';")
+            Dim sTicket = CStr(Tabelle("SELECT Nummer FROM ticket WHERE Betreff=@p0;", Tag).Rows(0)(0))
             Dim sASP As String = ""
             Assert.Equal(CStr(lAdr), altatecClass.getALTATECNummerFromTicket(sTicket, sASP))
             Assert.Equal("0", sASP)
@@ -179,20 +173,19 @@ Public Class AltatecClassTests
             Assert.Equal(CStr(lAdr), altatecClass.getALTATECNummerFromTeamViewer(Tag & "42", sASP))
             Assert.Equal("0", sASP)
         Finally
-            altatecClass.SQLExecute("DELETE FROM ticket WHERE Betreff='" & Tag & "';", "", False)
-            altatecClass.SQLExecute("DELETE FROM fernwartung WHERE ALTATECNummer=" & lAdr & ";", "", False)
+            Sql("DELETE FROM ticket WHERE Betreff=@p0;", Tag)
+            Sql("DELETE FROM fernwartung WHERE ALTATECNummer=@p0;", lAdr)
         End Try
     End Sub
 
     <Fact>
     Public Sub WriteErrLog_StoresTheErrorInTheLogTable()
         altatecClass.WriteErrLog(New InvalidOperationException("kaputt " & Tag), "Quelle " & Tag, "Testmodul")
-        Dim sErr As String = ""
-        Dim dt = altatecClass.getDataTable("SELECT Betreff, Modul, Messages FROM s_mail_log WHERE Messages LIKE '%kaputt " & Tag & "%';", sErr, "")
+        Dim dt = Tabelle("SELECT Betreff, Modul, Messages FROM s_mail_log WHERE Messages LIKE @p0;", "%kaputt " & Tag & "%")
         Assert.Equal(1, dt.Rows.Count)
-        Assert.Equal("Fehler", dt(0, "Betreff"))
-        Assert.Contains("Quelle " & Tag, CStr(dt(0, "Messages")))
-        altatecClass.SQLExecute("DELETE FROM s_mail_log WHERE Messages LIKE '%kaputt " & Tag & "%';", "", False)
+        Assert.Equal("Fehler", dt.Rows(0)("Betreff"))
+        Assert.Contains("Quelle " & Tag, CStr(dt.Rows(0)("Messages")))
+        Sql("DELETE FROM s_mail_log WHERE Messages LIKE @p0;", "%kaputt " & Tag & "%")
     End Sub
 
 End Class

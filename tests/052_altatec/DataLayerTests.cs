@@ -1,5 +1,6 @@
 using System;
 using altatec;
+using MySql.Data.MySqlClient;
 using Db = altatec.Database.MySql;
 using altatec.Helpers;
 using Xunit;
@@ -13,6 +14,18 @@ namespace altatec.Tests
             Settings.Init();
         }
 
+        private static void Exec(string sql, params object[] values)
+        {
+            using (var conn = new MySqlConnection(((Database.Database)altatecClient.CurrentDatabase).ConnectionString))
+            using (var cmd = new MySqlCommand(sql, conn))
+            {
+                for (int i = 0; i < values.Length; i++)
+                    cmd.Parameters.AddWithValue("@p" + i, values[i]);
+                conn.Open();
+                cmd.ExecuteNonQuery();
+            }
+        }
+
         [Fact]
         public void ZaehlerIdHandsOutNewNumbersThatExistsRecordFinds()
         {
@@ -22,7 +35,7 @@ namespace altatec.Tests
             Assert.True(second > first);
 
             Assert.False(Db.existsRecord("s_plz", "Nummer", second));
-            Db.ExecuteNonQuery(string.Format("INSERT INTO s_plz (Nummer, Stadt) VALUES ({0}, 'T7-Zaehler')", second));
+            Exec("INSERT INTO s_plz (Nummer, Stadt) VALUES (@p0, 'T7-Zaehler')", second);
             try
             {
                 Assert.True(Db.existsRecord("s_plz", "Nummer", second));
@@ -30,7 +43,7 @@ namespace altatec.Tests
             }
             finally
             {
-                Db.ExecuteNonQuery("DELETE FROM s_plz WHERE Nummer = " + second);
+                Exec("DELETE FROM s_plz WHERE Nummer = @p0", second);
             }
             Assert.False(Db.existsRecord("s_plz", "Nummer", second));
         }
@@ -48,14 +61,14 @@ namespace altatec.Tests
         public void SettingIsReadFromTheDatabaseOrFallsBackToItsDefault()
         {
             string key = "t7_" + Guid.NewGuid().ToString("N").Substring(0, 8);
-            Db.ExecuteNonQuery(string.Format("INSERT INTO config (config_key, config_value) VALUES ('{0}', 'wert')", key));
+            Exec("INSERT INTO config (config_key, config_value) VALUES (@p0, 'wert')", key);
             try
             {
                 Assert.Equal("wert", altatec.Settings.Config.FromDatabase(key, "vorgabe"));
             }
             finally
             {
-                Db.ExecuteNonQuery(string.Format("DELETE FROM config WHERE config_key = '{0}'", key));
+                Exec("DELETE FROM config WHERE config_key = @p0", key);
             }
             Assert.Equal("vorgabe", altatec.Settings.Config.FromDatabase(key, "vorgabe"));
         }

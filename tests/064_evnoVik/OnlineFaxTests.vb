@@ -25,8 +25,7 @@ Public Class OnlineFaxTests
     Private Shared Function MitEinstellungen(Of T)(werte As Dictionary(Of String, String), job As Func(Of T)) As T
         Dim alt As New Dictionary(Of String, Data.DataTable)
         For Each w In werte
-            Dim sErr As String = ""
-            alt(w.Key) = altatecClass.getDataTable("SELECT Nummer, Wert FROM s_variablen WHERE Name='" & w.Key & "';", sErr, "")
+            alt(w.Key) = Tabelle("SELECT Nummer, Wert FROM s_variablen WHERE Name=@p0;", w.Key)
             Execute("UPDATE s_variablen SET Wert=@p1 WHERE Name=@p0;", w.Key, w.Value)
             If alt(w.Key).Rows.Count = 0 Then Execute("INSERT INTO s_variablen (Name, Wert) VALUES (@p0, @p1);", w.Key, w.Value)
         Next

@@ -1,9 +1,12 @@
+Imports System.Reflection
+Imports System.Runtime.Serialization
+Imports System.Windows.Controls
 Imports MySql.Data.MySqlClient
 Imports brinoFen
 Imports EmailSenden.NET
 
 ''' <summary>
-''' EvmeLio.SendMail / SendICSMail (the "send" job of EmailSenden.NET): with EMailPrg 9 the mail is
+''' EvmeLio.SendMail / the window's SendICSTerminMail (the "send" job of EmailSenden.NET): with EMailPrg 9 the mail is
 ''' queued in korrespondenz for the SMTP mailer service with the sender account's SMTP values.
 ''' </summary>
 Public Class MailQueueTests
@@ -50,21 +53,61 @@ Public Class MailQueueTests
     End Sub
 
     <Fact>
-    Public Sub SendICSMail_QueuesTheInvitationAsPlainTextWithItsCalendarFile()
+    Public Sub SendICSTerminMail_QueuesTheInvitationFromTheSendEmailSettings_AndMarksTheAnsweredMail()
+        ' The mail it answers; the caller (e.g. the calendar) hands the invitation over in the SendEmail_* settings.
+        Dim beantwortet = altatecClass.getZählerID("korrespondenz", "")
+        Execute("INSERT INTO korrespondenz (Nummer, Betreff) VALUES (@p0, @p1)", beantwortet, "Anfrage " & Stamp)
+        Dim werte As New Dictionary(Of String, String) From {
+            {"SendEmail_To", "kunde@example.test"}, {"SendEmail_Cc", "chef@example.test"}, {"SendEmail_Bcc", "archiv@example.test"},
+            {"SendEmail_Betreff", "Termin " & Stamp}, {"SendEmail_Korrnummer", CStr(beantwortet)}, {"SendEmail_EmailAktionArt", "1"}}
+        Dim alt = werte.Keys.ToDictionary(Function(k) k, Function(k) altatecClass.getREG(k, vbNullChar))
         Dim ics = IO.Path.Combine(IO.Path.GetTempPath(), Stamp & ".ics")
         IO.File.WriteAllText(ics, "BEGIN:VCALENDAR" & vbCrLf & "END:VCALENDAR" & vbCrLf)
-        Dim mail = NewMail("Termin " & Stamp)
-        mail.PlainText = "An dieser Email ist eine Kalenderdatei angehängt!"
-        mail.Attachment = ics
-        EvmeLio.SendICSMail(mail)
+        altatecClass.Username = Stamp
+        altatecClass.gConsoleJN = True
+        ' The window is not built (Mono has no WPF): its account, attachment list and controls as the user leaves them
+        ' (no send date picker: the mail takes the current time).
+        Dim w = CType(FormatterServices.GetUninitializedObject(GetType(MainWindow)), MainWindow)
+        Dim felder = GetType(MainWindow)
+        felder.GetField("_MailAccount", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(w, Stamp & "@example.test")
+        felder.GetField("_cbxPermissionLevel", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(w, New ComboBox())
+        For Each name In {"_tbxSendTime", "_tbxAddresseeTo", "_tbxAddresseeCC", "_tbxAddresseeBCC"}
+            felder.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(w, New TextBox())
+        Next
+        w.Attachment = New Collections.ObjectModel.ObservableCollection(Of ListBoxAttachmentItem) From {New ListBoxAttachmentItem(Nothing, ics)}
+        Try
+            For Each wert In werte
+                altatecClass.WriteReg(wert.Key, wert.Value)
+            Next
+            ' It ends by shutting the application down: there is no Application here, so that last call finds none.
+            Assert.Throws(Of NullReferenceException)(Sub() w.SendICSTerminMail())
 
-        Dim row = ReadRow(mail.CorrespondenceNumber)
-        Assert.Equal("EA", row("KZ"))
-        Assert.Equal("Termin " & Stamp, row("Betreff"))
-        Assert.Equal(0, CInt(row("EMAIL_HTML_JN")))
-        Assert.True(IsDBNull(row("eHTMLText")))
-        Assert.Equal("An dieser Email ist eine Kalenderdatei angehängt!", row("eText"))
-        Assert.Equal(ics, row("AttachmentFiles"))
+            Dim row = ReadRow(CLng(w.NeueKorrNummer))
+            Assert.Equal("EA", row("KZ"))
+            Assert.Equal("Noch nicht gesendet!", row("STATUS"))
+            Assert.Equal("kunde@example.test", row("eTo"))
+            Assert.Equal("chef@example.test", row("eCc"))
+            Assert.Equal("archiv@example.test", row("eBcc"))
+            Assert.Equal("Termin " & Stamp, row("Betreff"))
+            Assert.Equal(Stamp & "@example.test", row("eFrom"))
+            Assert.Equal(0, CInt(row("EMAIL_HTML_JN")))
+            Assert.True(IsDBNull(row("eHTMLText")))
+            Assert.Equal("An dieser Email ist eine Kalenderdatei angehängt!", row("eText"))
+            ' The calendar file is sent from its copy in the user's outbox folder of this mail.
+            Dim kopie = IO.Path.Combine(altatecClass.getUserHome(Stamp), "Email", "OUT", Now.ToString("yyyy_MM"), w.NeueKorrNummer, Stamp & ".ics")
+            Assert.Equal(kopie & "|", row("AttachmentFiles"))
+            Assert.True(IO.File.Exists(kopie))
+            Assert.Equal(-1, CInt(row("attachmentjn")))
+            Assert.Equal(-1, CInt(ReadRow(beantwortet)("GeantwortetJN")))
+        Finally
+            For Each a In alt
+                If a.Value = vbNullChar Then DeleteSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", a.Key) Else altatecClass.WriteReg(a.Key, a.Value)
+            Next
+            Execute("DELETE FROM korrespondenz WHERE Nummer IN (@p0, @p1)", beantwortet, If(w.NeueKorrNummer, "0"))
+            Execute("DELETE FROM gruppen WHERE Gruppe='EmailAddi' AND GruppennameE=@p0", Stamp)
+            IO.File.Delete(ics)
+            IO.Directory.Delete(altatecClass.getUserHome(Stamp), True)
+        End Try
     End Sub
 
     <Fact>

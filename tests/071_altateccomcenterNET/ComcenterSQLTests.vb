@@ -25,15 +25,14 @@ Public Class ComcenterSQLTests
     End Sub
 
     Private Shared Sub Aufraeumen()
-        altatecClass.SQLExecute($"DELETE FROM korrespondenz WHERE Nummer BETWEEN {Basis} AND {Basis + 99};", "", False)
+        Sql("DELETE FROM korrespondenz WHERE Nummer BETWEEN @p0 AND @p1;", Basis, Basis + 99)
     End Sub
 
     Private Shared Sub Mail(nr As Integer, pfad As String, Optional kz As String = "EE", Optional ungelesen As Boolean = False,
                             Optional anhang As Boolean = False, Optional stufe As Integer = 0, Optional text As String = "Text")
-        Dim err = altatecClass.SQLExecute($"INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, Betreff, eText, eFrom, eTo, Uhrzeit, UnGelesenJN, attachmentjn, SicherheitsStufe, STATUS) " &
-                                $"VALUES ({Basis + nr}, '{Anwender}', '{pfad.Replace("\", "\\")}', '{kz}', 'Betreff {nr}', '{text}', 'a@b.de', 'c@d.de', NOW() - INTERVAL 1 DAY, " &
-                                $"{If(ungelesen, -1, 0)}, {If(anhang, -1, 0)}, {stufe}, '{If(kz = "EA", "Gesendet", "Empfangen")}');", "", False)
-        Assert.Equal("", err)
+        Sql("INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, Betreff, eText, eFrom, eTo, Uhrzeit, UnGelesenJN, attachmentjn, SicherheitsStufe, STATUS) " &
+            "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 'a@b.de', 'c@d.de', NOW() - INTERVAL 1 DAY, @p6, @p7, @p8, @p9);",
+            Basis + nr, Anwender, pfad, kz, "Betreff " & nr, text, If(ungelesen, -1, 0), If(anhang, -1, 0), stufe, If(kz = "EA", "Gesendet", "Empfangen"))
     End Sub
 
     Private Shared Function Feld(nr As Integer, spalte As String) As String
@@ -48,7 +47,7 @@ Public Class ComcenterSQLTests
     Public Sub Move_ToColleagueWithLowerSecurityLevel_LowersTheMailsLevel()
         Mail(1, "Posteingang", stufe:=5)
         Mail(2, "Posteingang", stufe:=5)
-        altatecClass.SQLExecute($"INSERT INTO s_user (Username, SicherheitsStufe) VALUES ('{Kollege}', 2), ('{Kollege}x', 7);", "", False)
+        Sql("INSERT INTO s_user (Username, SicherheitsStufe) VALUES (@p0, 2), (@p1, 7);", Kollege, Kollege & "x")
         Try
             ' The user is asked (Yes in a run without a desktop) and the level goes down to the colleague's.
             ComcenterSQL.VerschiebeInOrdner(Email(1), "Posteingang", Kollege)
@@ -57,7 +56,7 @@ Public Class ComcenterSQLTests
             Assert.Equal("5", Feld(2, "SicherheitsStufe"))
             Assert.Equal(Kollege & "x", Feld(2, "Anwender"))
         Finally
-            altatecClass.SQLExecute($"DELETE FROM s_user WHERE Username IN ('{Kollege}', '{Kollege}x');", "", False)
+            Sql("DELETE FROM s_user WHERE Username IN (@p0, @p1);", Kollege, Kollege & "x")
         End Try
     End Sub
 
@@ -107,7 +106,7 @@ Public Class ComcenterSQLTests
             altatecClass.gWAVPfad = ordner.Substring(0, ordner.Length - "Email".Length)
             Directory.CreateDirectory(ordner)
             File.WriteAllText(datei, "x")
-            altatecClass.SQLExecute($"INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, AttachDir, AttachmentFiles) VALUES ({Basis + 1}, '{Anwender}', 'Posteingang', 'EE', 'X:\\srv\\wav\\Email', 'a.pdf|fehlt.pdf|');", "", False)
+            Sql("INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, AttachDir, AttachmentFiles) VALUES (@p0, @p1, 'Posteingang', 'EE', @p2, 'a.pdf|fehlt.pdf|');", Basis + 1, Anwender, "X:\srv\wav\Email")
             Assert.Equal({datei}, ComcenterSQL.getAttachments(Basis + 1))
         Finally
             altatecClass.gWAVPfad = alt

@@ -14,12 +14,12 @@ Public Class ShowEmailFunctionsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        altatecClass.SQLExecute($"DELETE FROM korrespondenz WHERE Nummer = {Nummer};", "", False)
+        Sql("DELETE FROM korrespondenz WHERE Nummer = @p0;", Nummer)
     End Sub
 
     <Fact>
     Public Sub ShowEmail_DraftGoesBackToTheEditorAndIsRead()
-        altatecClass.SQLExecute($"INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, Betreff, eTo, UnGelesenJN) VALUES ({Nummer}, 't071', 'Entwurf', 'EA', 'Entwurf {Nummer}', 'x@y.de', -1);", "", False)
+        Sql("INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, Betreff, eTo, UnGelesenJN) VALUES (@p0, 't071', 'Entwurf', 'EA', @p1, 'x@y.de', -1);", Nummer, "Entwurf " & Nummer)
         Dim mail As EmailItem = ComcenterSQL.GibMail(Nummer)
         ShowEmailFunctions.ShowEmail(mail, Nothing)
         Assert.Equal("0", altatecClass.NullConverter3(ComcenterSQL.getField(Nummer, "UnGelesenJN")))

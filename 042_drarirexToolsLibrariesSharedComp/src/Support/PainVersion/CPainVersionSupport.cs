@@ -92,12 +92,11 @@ namespace drarirex.Tools.Libraries.SharedComponents.Support.PainVersion
                     {
                         curChar = adwBuf[curBufferPos];
 
-                        // Matches the bytes "pai", "p", ".", "1", "0", "2", "." and "0" that end
-                        // with the current byte, i.e. the text "ai" + "p.102.0" read backwards in
-                        // prevChar order, meaning the last eight bytes before a version suffix.
+                        // Matches the text "001.002.0" or "008.002.0" that ends with the current
+                        // byte (prevChar8 is the oldest), the last bytes before a version suffix.
                         if (((curChar == '0') && (prevChar1 == '.')) && ((prevChar2 == '2') && (prevChar3 == '0') &&
-                            (prevChar4 == '1') && (prevChar5 == '.') && (prevChar6 == 'p') && (prevChar7 == 'a') &&
-                            (prevChar8 == 'i')))
+                            (prevChar4 == '0') && (prevChar5 == '.') && ((prevChar6 == '1') || (prevChar6 == '8')) && (prevChar7 == '0') &&
+                            (prevChar8 == '0')))
                         {
 
                             // Position in the file
@@ -258,14 +257,16 @@ namespace drarirex.Tools.Libraries.SharedComponents.Support.PainVersion
 
                             }
                             #endregion  // Check for <GrpHdr> String
+                            // back to the chunk end, where the next match and Read expect the stream
+                            m_iInputFileHandle.Seek(filePointerBeforeMatch - (curBufferPos + 1) + dwBuffer, SeekOrigin.Begin);
                         }
 
                         #region pain.001.003.03 and higher
-                        // Same byte pattern as above for the 003 family, ending in "3" after
-                        // "pain.003." read through prevChar.
-                        if (((curChar == '3') && (prevChar1 == '.')) && ((prevChar2 == '3') && (prevChar3 == '0') &&
-                            (prevChar4 == '0') && (prevChar5 == '.') && (prevChar6 == 'p') && (prevChar7 == 'a') &&
-                            (prevChar8 == 'i')))
+                        // Matches the text "n.001.003" or "n.008.003" (end of "pain.") that ends
+                        // with the current byte, the "003" family number.
+                        if (((curChar == '3') && (prevChar1 == '0')) && ((prevChar2 == '0') && (prevChar3 == '.') &&
+                            ((prevChar4 == '1') || (prevChar4 == '8')) && (prevChar5 == '0') && (prevChar6 == '0') && (prevChar7 == '.') &&
+                            (prevChar8 == 'n')))
                         {
                             // Local to this block, so the result of the 002 check above does not
                             // carry over.
@@ -409,6 +410,8 @@ namespace drarirex.Tools.Libraries.SharedComponents.Support.PainVersion
                                 }
 
                             }
+                            // back to the chunk end, as in the 002 branch
+                            m_iInputFileHandle.Seek(filePointerBeforeMatch - (curBufferPos + 3) + dwBuffer, SeekOrigin.Begin);
                         }
                         #endregion
 
