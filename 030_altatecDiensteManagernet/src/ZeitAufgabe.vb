@@ -246,6 +246,12 @@ Public Class ZeitAufgabe
             RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("Sonntag"))
         End Set
     End Property
+    ''' <summary>The list's "Aktiv" column: a job runs only on the weekdays ticked, so one with none never runs.</summary>
+    Public ReadOnly Property IstAktiv() As Boolean
+        Get
+            Return Montag OrElse Dienstag OrElse Mittwoch OrElse Donnerstag OrElse Freitag OrElse Samstag OrElse Sonntag
+        End Get
+    End Property
     ''' <summary>
     ''' Time of day for the job. Only hours and minutes survive a save; see InsertAufgabe.
     ''' </summary>

@@ -100,7 +100,8 @@ Public Class OnlineFaxTests
     End Function
 
     Private Shared Function Pdf() As String
-        Dim f = IO.Path.Combine(IO.Path.GetTempPath(), "evnovik-fax-" & Nr & ".pdf")
+        ' A folder of its own per call: the mail sent before may still hold its attachment open.
+        Dim f = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"))).FullName, "evnovik-fax-" & Nr & ".pdf")
         IO.File.WriteAllText(f, "%PDF-1.4 Brief")
         Return f
     End Function

@@ -29,10 +29,11 @@ Public Class ComcenterSQLTests
     End Sub
 
     Private Shared Sub Mail(nr As Integer, pfad As String, Optional kz As String = "EE", Optional ungelesen As Boolean = False,
-                            Optional anhang As Boolean = False, Optional stufe As Integer = 0, Optional text As String = "Text")
-        Sql("INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, Betreff, eText, eFrom, eTo, Uhrzeit, UnGelesenJN, attachmentjn, SicherheitsStufe, STATUS) " &
-            "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 'a@b.de', 'c@d.de', NOW() - INTERVAL 1 DAY, @p6, @p7, @p8, @p9);",
-            Basis + nr, Anwender, pfad, kz, "Betreff " & nr, text, If(ungelesen, -1, 0), If(anhang, -1, 0), stufe, If(kz = "EA", "Gesendet", "Empfangen"))
+                            Optional anhang As Boolean = False, Optional stufe As Integer = 0, Optional text As String = "Text",
+                            Optional prio As String = "Normal")
+        Sql("INSERT INTO korrespondenz (Nummer, Anwender, ePfad, KZ, Betreff, eText, eFrom, eTo, Uhrzeit, UnGelesenJN, attachmentjn, SicherheitsStufe, STATUS, Importance) " &
+            "VALUES (@p0, @p1, @p2, @p3, @p4, @p5, 'a@b.de', 'c@d.de', NOW() - INTERVAL 1 DAY, @p6, @p7, @p8, @p9, @p10);",
+            Basis + nr, Anwender, pfad, kz, "Betreff " & nr, text, If(ungelesen, -1, 0), If(anhang, -1, 0), stufe, If(kz = "EA", "Gesendet", "Empfangen"), prio)
     End Sub
 
     Private Shared Function Feld(nr As Integer, spalte As String) As String
@@ -42,6 +43,28 @@ Public Class ComcenterSQLTests
     Private Shared Function Email(nr As Integer) As EmailItem
         Return ComcenterSQL.GibMail(Basis + nr)
     End Function
+
+    <Fact>
+    Public Sub FolderList_EachFilterShowsItsMails_NoneAboveTheSecurityLevelOrOfOtherFoldersOrKinds()
+        Mail(1, "Posteingang")
+        Mail(2, "Posteingang", ungelesen:=True, anhang:=True, stufe:=3, prio:="High")
+        Mail(3, "Posteingang", anhang:=True, prio:="Low")
+        Mail(4, "Posteingang", ungelesen:=True, prio:="Niedrig")
+        Mail(5, "Posteingang", ungelesen:=True, anhang:=True, stufe:=4, prio:="High")
+        Mail(6, "Posteingang\Rechnungen")
+        Mail(7, "Posteingang", kz:="SM")
+        MainWindow.Sicherheitsstufe = 3
+        Dim ordner As New TreeViewModel.Ordner("Posteingang", Anwender)
+        ' The filter texts are those of the list's filter box (FilterOptionen), as MainWindow passes them.
+        Dim erwartet As New Dictionary(Of FilterOptionen, Integer()) From {
+            {FilterOptionen.alle, {1, 2, 3, 4}}, {FilterOptionen.gelesenen, {1, 3}}, {FilterOptionen.ungelesenen, {2, 4}},
+            {FilterOptionen.mit_Anhang, {2, 3}}, {FilterOptionen.ohne_Anhang, {1, 4}}, {FilterOptionen.prio_hoch, {2}},
+            {FilterOptionen.prio_normal, {1}}, {FilterOptionen.prio_niedrig, {3, 4}}}
+        For Each f In erwartet
+            Dim liste = ComcenterSQL.GetMainListX(f.Key.GetDescription(), ordner.SQL_Ordnerpfad, False, Anwender, "", 0, New FilterSetting, ordner, -1, False)
+            Assert.Equal(f.Value.Select(Function(n) Basis + n), liste.Select(Function(m) m.Nummer).OrderBy(Function(n) n))
+        Next
+    End Sub
 
     <Fact>
     Public Sub Move_ToColleagueWithLowerSecurityLevel_LowersTheMailsLevel()

@@ -62,5 +62,9 @@ namespace System.Windows.Media
 
 namespace System.Windows.Media.Imaging
 {
-    public class BitmapImage : BitmapSource { }
+    public class BitmapImage : BitmapSource
+    {
+        public BitmapImage() { }
+        public BitmapImage(Uri uriSource) { }
+    }
 }
