@@ -130,21 +130,29 @@ Public Class SelektionTests
 
     <Fact>
     Public Sub Gespeicherte_Selektion_wird_zurueckgegeben()
-        ' A selection as Speichern stores it (Speichern itself ends in refreshing the Telerik grid, which
-        ' cannot run under Mono); choosing it hands its SQL back to the caller.
+        ' Speichern stores the criteria under the name Wert; choosing that name hands its SQL back to the caller.
         Dim nr As Integer = New Random().Next(500000000, 900000000)
         Dim name As String = "T045 Kunden Bonn " & nr
-        Dim sSQL As String = "SELECT * FROM adressen WHERE ((Ort = 'Bonn')) AND (SStufe <=3)"
         Try
-            Sql("INSERT INTO sql_selects (Nummer, Beschreibung, SQL_Code) VALUES (@p0, @p1, @p2), (@p0 + 1, @p3, 'SELECT 1')", nr, name, sSQL, name & "x")
+            Sql("INSERT INTO sql_selects (Nummer, Beschreibung, SQL_Code) VALUES (@p0, @p1, 'SELECT 1')", nr, name & "x")
+            altatecClass.gSicherheitsStufe = 3
+            Dim w = Fenster()
+            Kriterium(w, 1, "Ort", "=", "ist gleich", "Bonn")
+            AddressSelectionWindow.Wert = name
+            Try
+                w.Speichern()
+            Catch ex As MissingMethodException
+                ' Its last step, the grid refresh aktuallisieren, needs MessageBox.Show(String), which the WPF stand-in lacks.
+            End Try
+            Assert.Equal(1, Tabelle("SELECT Nummer FROM sql_selects WHERE Beschreibung = @p0", name).Rows.Count)
+
             altatecClass.WriteReg("SelectReturnString", "alt")
             AddressSelectionWindow.sListBeschreibung.Add(New BeschreibungClass With {.Beschreibung = name})
             AddressSelectionWindow.UeRow = name
-
             GetType(AddressSelectionWindow).GetMethod("cmdselection2_Click", Alle).Invoke(Fenster(), {Nothing, Nothing})
-            Assert.Equal(sSQL, GetSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "SelectReturnString"))
+            Assert.Equal("SELECT * FROM adressen WHERE ((Ort = 'Bonn')) AND (SStufe <=3)", GetSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "SelectReturnString"))
         Finally
-            Sql("DELETE FROM sql_selects WHERE Nummer IN (@p0, @p0 + 1)", nr)
+            Sql("DELETE FROM sql_selects WHERE Nummer = @p0 OR Beschreibung = @p1", nr, name)
         End Try
     End Sub
 
