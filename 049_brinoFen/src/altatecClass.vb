@@ -127,13 +127,9 @@ Partial Public Class altatecClass
         Try
             Computer = Environment.MachineName
             getDBConn()
-            Username = getREG("USERNAME_momentan", "")
-            gWAVPfad = MitBackslash(getREG("Pfad_WAV", ""))
-            gReportPfad = MitBackslash(getREG("Pfad_Report", gWAVPfad))
-            gScannPfad = MitBackslash(getREG("ScannPfad", ""))
-            gLocalEXEPfad = MitBackslash(getREG("Pfad_Programm", AppDomain.CurrentDomain.BaseDirectory))
-            gLocalUserPath = MitBackslash(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "altatec"))
-            gEMailPrg = getREG("EMailPrg", "0")
+            ' All read anew: EinstellungenErgaenzen fills what is empty.
+            Username = "" : gWAVPfad = "" : gReportPfad = "" : gScannPfad = "" : gLocalEXEPfad = "" : gLocalUserPath = "" : gEMailPrg = "0"
+            EinstellungenErgaenzen()
             gVPNConnection = getREG("VPNConnect", "")
             BilderPfad = gLocalUserPath & "Bilder\"
             DirExists(gLocalUserPath, True)
@@ -229,13 +225,10 @@ Partial Public Class altatecClass
     End Sub
 
     ''' <summary>
-    ''' Loads the globals of the user now logged on (s_user) and of the own firm (firmaemis),
-    ''' then raises DatenGeladen.
+    ''' The user, the paths and the mail program from the user's settings where still empty (values already set,
+    ''' e.g. from a service's ini, stay); so programs that start with DatenLaden alone (030, 071, 024, …) get them.
     ''' </summary>
-    Public Shared Sub DatenLaden()
-        Dim sErr As String = ""
-        ' Programs that start with DatenLaden alone (030, 071, 024, …) get the user, the paths and the mail
-        ' program from the user's settings, as InitAltatec reads them; values already set stay.
+    Private Shared Sub EinstellungenErgaenzen()
         If Username = "" Then Username = getREG("USERNAME_momentan", "")
         If gWAVPfad = "" Then
             gWAVPfad = MitBackslash(getREG("Pfad_WAV", ""))
@@ -245,6 +238,15 @@ Partial Public Class altatecClass
         If gScannPfad = "" Then gScannPfad = MitBackslash(getREG("ScannPfad", ""))
         If gLocalEXEPfad = "" Then gLocalEXEPfad = MitBackslash(getREG("Pfad_Programm", AppDomain.CurrentDomain.BaseDirectory))
         If gLocalUserPath = "" Then gLocalUserPath = MitBackslash(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "altatec"))
+    End Sub
+
+    ''' <summary>
+    ''' Loads the globals of the user now logged on (s_user) and of the own firm (firmaemis),
+    ''' then raises DatenGeladen.
+    ''' </summary>
+    Public Shared Sub DatenLaden()
+        Dim sErr As String = ""
+        EinstellungenErgaenzen()
         Try
             Dim dt = TabelleP("SELECT * FROM s_user WHERE Username=@p0 LIMIT 1;", "", sErr, Username)
             If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then

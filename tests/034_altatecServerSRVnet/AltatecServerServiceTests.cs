@@ -19,6 +19,25 @@ namespace altatecServerSRVnet.Tests
     /// </summary>
     public class AltatecServerServiceTests
     {
+        /// <summary>
+        /// Starts the service with its 4-second timer alone (every 200 ms here) and the run folder in its ini, until
+        /// done() holds or 60 s have passed, then stops its timers.
+        /// </summary>
+        private static void RunSpoolerTimerUntil(altatecServerService service, string run, Func<bool> done)
+        {
+            WithIni(typeof(altatecServerService), "WAVPFAD=" + run + "\r\nREPORTPFAD=" + run + "/reports\r\nUSERNAME=admin\r\n", () =>
+            {
+                SetField(service, "xMinuten1", Timeout.Infinite);
+                SetField(service, "xMinuten2", Timeout.Infinite);
+                SetField(service, "xMinuten3", 200);
+                Call(service, "OnStart", new object[] { new string[0] });
+                var until = DateTime.Now.AddSeconds(60);
+                while (DateTime.Now < until && !done())
+                    Thread.Sleep(200);
+                StopTimers(service, "oTimer1", "oTimer2", "oTimer3");
+            });
+        }
+
         [Fact]
         public void SpoolerTimerExportsTheQueuedReportAndClearsTheJob()
         {
@@ -34,17 +53,7 @@ namespace altatecServerSRVnet.Tests
             var service = new altatecServerService();
             try
             {
-                WithIni(typeof(altatecServerService), "WAVPFAD=" + run + "\r\nREPORTPFAD=" + run + "/reports\r\nUSERNAME=admin\r\n", () =>
-                {
-                    SetField(service, "xMinuten1", Timeout.Infinite);
-                    SetField(service, "xMinuten2", Timeout.Infinite);
-                    SetField(service, "xMinuten3", 200);
-                    Call(service, "OnStart", new object[] { new string[0] });
-                    var until = DateTime.Now.AddSeconds(60);
-                    while (DateTime.Now < until && Convert.ToInt64(Scalar("SELECT COUNT(*) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)) > 0)
-                        Thread.Sleep(200);
-                    StopTimers(service, "oTimer1", "oTimer2", "oTimer3");
-                });
+                RunSpoolerTimerUntil(service, run, () => Convert.ToInt64(Scalar("SELECT COUNT(*) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)) == 0);
                 Assert.Equal(0L, Convert.ToInt64(Scalar("SELECT COUNT(*) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)));
                 Assert.True(File.Exists(pdf), "the spooler exported " + pdf);
             }
@@ -91,17 +100,7 @@ namespace altatecServerSRVnet.Tests
                 if (oldHost == null) Exec("INSERT INTO s_variablen (Name, Wert, ComputerKonf, Computername) VALUES ('klicktel_server', @p0, 0, '')", "127.0.0.1");
                 else Exec("UPDATE s_variablen SET Wert = @p0 WHERE " + where, "127.0.0.1");
                 Exec("INSERT INTO gruppen (Gruppe, Name1, Name2, Name3, PLZ, Ort, Strasse, Gruppenname) VALUES ('KTelSuche', 'Hans', 'Muster', @p0, '12345', 'Musterstadt', 'Hauptstr.', '')", comp);
-                WithIni(typeof(altatecServerService), "WAVPFAD=" + run + "\r\nREPORTPFAD=" + run + "\r\nUSERNAME=admin\r\n", () =>
-                {
-                    SetField(service, "xMinuten1", Timeout.Infinite);
-                    SetField(service, "xMinuten2", Timeout.Infinite);
-                    SetField(service, "xMinuten3", 200);
-                    Call(service, "OnStart", new object[] { new string[0] });
-                    var until = DateTime.Now.AddSeconds(60);
-                    while (DateTime.Now < until && Convert.ToInt64(Scalar("SELECT COUNT(*) FROM gruppen WHERE Gruppe = 'KTelSuche' AND Name3 = @p0", comp)) > 0)
-                        Thread.Sleep(200);
-                    StopTimers(service, "oTimer1", "oTimer2", "oTimer3");
-                });
+                RunSpoolerTimerUntil(service, run, () => Convert.ToInt64(Scalar("SELECT COUNT(*) FROM gruppen WHERE Gruppe = 'KTelSuche' AND Name3 = @p0", comp)) == 0);
                 Assert.True(conversation.Wait(30000), "the lookup talked to the KlickTel service");
                 // The ZIP code is sent, so the city is not.
                 Assert.Equal(new[] { "Select Addresses", "FIELD_FIRST_NAME=Hans", "FIELD_LAST_NAME=Muster", "FIELD_ZIP_CODE=12345", "FIELD_STREET=Hauptstr.", "" }, query);
