@@ -10,9 +10,9 @@ Public Class MenuCommandsConverter
 
     Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As Globalization.CultureInfo) As Object Implements IValueConverter.Convert
         If value IsNot Nothing Then
-            ' The bound value is a TreeItemWrapper whose Item is another TreeItemWrapper, and that
-            ' inner Item is the entity. Any other shape throws InvalidCastException.
-            Dim currentItem = CType(CType(value, Entities.TreeItemWrapper).Item, Entities.TreeItemWrapper)
+            ' The bound value is the row's TreeItemWrapper, whose Item is the entity. Any other
+            ' shape throws InvalidCastException.
+            Dim currentItem = CType(value, Entities.TreeItemWrapper)
             If currentItem IsNot Nothing Then
                 ' The type must match exactly, so a subclass of Ordner takes the last branch.
                 If currentItem.Item.GetType() = GetType(brinoFen.Entities.Ordner) Then

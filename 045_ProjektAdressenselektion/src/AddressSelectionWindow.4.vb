@@ -10,9 +10,9 @@ Partial Public Class AddressSelectionWindow
     Inherits System.Windows.Window
 
     Sub Mainaenderung()
-        altatecClass.SQLExecute("DROP TEMPORARY TABLE A2;", "", True)
-        altatecClass.SQLExecute("DROP TEMPORARY TABLE A3;", "", True)
-        altatecClass.SQLExecute("DROP TEMPORARY TABLE Artikelnummer;", "", True)
+        altatecClass.SQLExecute("DROP TEMPORARY TABLE A2;", "", False)
+        altatecClass.SQLExecute("DROP TEMPORARY TABLE A3;", "", False)
+        altatecClass.SQLExecute("DROP TEMPORARY TABLE Artikelnummer;", "", False)
         AddressField2 = "CREATE TEMPORARY TABLE IF Not EXISTS A2 AS (Select DISTINCT KdnGruppenzuordnung.Gruppe As Adressengruppe2, " & Zusatz & "From adressen JOIN KdnGruppenzuordnung On Adressen.ALTATECNummer =kdnGruppenzuordnung.ALTATECNummer); "
         AddressField2.Trim()
         Artikel = "CREATE TEMPORARY TABLE IF Not EXISTS Artikelnummer AS (SELECT DISTINCT artikel.ArtikelNummerKunde AS ArtikelNR, " & Zusatz & "FROM adressen Join auftrag0 ON adressen.ALTATECNummer = auftrag0.ALTATECNummer Join auftragpos0 ON auftrag0.Nummer = auftragpos0.Nummer Join artikel ON auftragpos0.Nummer = artikel.Nummer); "

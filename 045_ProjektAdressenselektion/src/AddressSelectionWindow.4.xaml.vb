@@ -420,8 +420,8 @@ Partial Public Class AddressSelectionWindow
         GibSQLString = DatenGibSQL()
         gedrückt = "1"
         Try
-            ' With row two in use, only the four marker combinations in the Cases lead to a
-            ' hand-over. If none matches, nothing is written and the window stays open.
+            ' With row two in use, the four marker combinations check the selection on the helper
+            ' tables; any other selection is checked as a single-row one is.
             If FieldCombo2.Visibility = Visibility.Visible Then
                 Select Case True
                     Case sSQLgesamt.Contains("A2") = True And sSQLgesamt.Contains("A3") = True And sSQLgesamt.Contains("Artikelnummer") = False
@@ -464,6 +464,15 @@ Partial Public Class AddressSelectionWindow
                             WriteReg("SelectReturnString", sSQLvonMain)
                             Me.Close()
                         End If
+                    Case Else
+                        If SQLCheck(DatenGibSQL()) = False Then
+                            MessageBox.Show("Übergabe Fehlgeschlagen!", "Übergabe Fehlgeschlagen!", MessageBoxButton.OK, MessageBoxImage.Asterisk)
+                            Exit Sub
+                        Else
+                            Mainaenderung()
+                            WriteReg("SelectReturnString", sSQLvonMain)
+                            Me.Close()
+                        End If
                 End Select
             Else
                 If SQLCheck(DatenGibSQL()) = False Then
@@ -475,7 +484,7 @@ Partial Public Class AddressSelectionWindow
                     Me.Close()
                 End If
             End If
-            ' Aufheben also runs after the window has been closed, and when no Case matched.
+            ' Aufheben also runs after the window has been closed.
             Aufheben()
         Catch
         End Try

@@ -37,8 +37,7 @@ Public Class Liste
     Dim A3 As String = ""
     Dim code As String = ""
     ''' <summary>
-    ''' Holds the text that Weiter writes under Reihenfolge "1". Only the helper-table cases in
-    ''' RadGrid_Loaded set it.
+    ''' Holds the text that Weiter writes under Reihenfolge "1", set by RadGrid_Loaded.
     ''' </summary>
     Dim Reg As String = ""
     Dim Artikel As String = ""
@@ -219,9 +218,9 @@ Public Class Liste
 
         ' Clears the three helper table names before the branches below create them again with
         ' CREATE TEMPORARY TABLE IF NOT EXISTS.
-        altatecClass.SQLExecute("DROP TEMPORARY TABLE A2;", "", True)
-        altatecClass.SQLExecute("DROP TEMPORARY TABLE A3;", "", True)
-        altatecClass.SQLExecute("DROP TEMPORARY TABLE Artikelnummer;", "", True)
+        altatecClass.SQLExecute("DROP TEMPORARY TABLE A2;", "", False)
+        altatecClass.SQLExecute("DROP TEMPORARY TABLE A3;", "", False)
+        altatecClass.SQLExecute("DROP TEMPORARY TABLE Artikelnummer;", "", False)
 
 
         ' All helper tables and the selection run on this one connection. MySQL temporary tables
@@ -687,7 +686,7 @@ Public Class Liste
                             rs_user.MoveNext()
                         Next
                         RadGrid.ItemsSource = sList
-                        ' This path does not set Reg.
+                        Reg = sSQLString
                         Exit Sub
 
 

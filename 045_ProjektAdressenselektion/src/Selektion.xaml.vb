@@ -12,9 +12,9 @@ Partial Public Class AddressSelectionWindow
         Dim Connection5 As New Connection
 
 
-        brinoFen.altatecClass.SQLExecute("DROP TEMPORARY TABLE A2;", "", True)
-        brinoFen.altatecClass.SQLExecute("DROP TEMPORARY TABLE A3;", "", True)
-        brinoFen.altatecClass.SQLExecute("DROP TEMPORARY TABLE Artikelnummer;", "", True)
+        brinoFen.altatecClass.SQLExecute("DROP TEMPORARY TABLE A2;", "", False)
+        brinoFen.altatecClass.SQLExecute("DROP TEMPORARY TABLE A3;", "", False)
+        brinoFen.altatecClass.SQLExecute("DROP TEMPORARY TABLE Artikelnummer;", "", False)
 
         If DatenGibSQL = "" Then
             Return False

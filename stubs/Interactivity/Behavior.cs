@@ -2,8 +2,9 @@
 // Interaction.Behaviors. A behavior is attached to one element (AssociatedObject), OnAttached runs on Attach and
 // OnDetaching on Detach; adding it to Interaction.GetBehaviors(element) attaches it.
 using System;
-using System.Collections.ObjectModel;
+using System.Collections.Generic;
 using System.Collections.Specialized;
+using System.Linq;
 using System.Windows.Media.Animation;
 
 namespace System.Windows.Interactivity
@@ -50,23 +51,29 @@ namespace System.Windows.Interactivity
         protected T AssociatedObject => (T)AssociatedObjectBase;
     }
 
-    /// <summary>The behaviors of one element; a behavior added is attached to it, one removed is detached.</summary>
-    public sealed class BehaviorCollection : ObservableCollection<Behavior>
+    /// <summary>
+    /// The behaviors of one element, a freezable collection as Blend's: as a value of the element it takes the element
+    /// as its inheritance context and hands it on to its behaviors, so their bindings see the element's DataContext.
+    /// A behavior added is attached to the element, one removed is detached.
+    /// </summary>
+    public sealed class BehaviorCollection : FreezableCollection<Behavior>
     {
         internal DependencyObject Owner;
+        private readonly List<Behavior> attached = new List<Behavior>();
 
-        protected override void OnCollectionChanged(NotifyCollectionChangedEventArgs e)
+        public BehaviorCollection()
         {
-            if (e.OldItems != null) foreach (Behavior b in e.OldItems) b.Detach();
-            if (e.NewItems != null && Owner != null) foreach (Behavior b in e.NewItems) b.Attach(Owner);
-            base.OnCollectionChanged(e);
+            ((INotifyCollectionChanged)this).CollectionChanged += OnCollectionChanged;
         }
 
-        protected override void ClearItems()
+        // Compared with the behaviors attached so far, as a Clear reports no old items.
+        private void OnCollectionChanged(object sender, NotifyCollectionChangedEventArgs e)
         {
-            foreach (Behavior b in this) b.Detach();
-            base.ClearItems();
+            foreach (Behavior b in attached.Except(this).ToList()) { b.Detach(); attached.Remove(b); }
+            if (Owner != null) foreach (Behavior b in this.Except(attached).ToList()) { b.Attach(Owner); attached.Add(b); }
         }
+
+        protected override Freezable CreateInstanceCore() => new BehaviorCollection();
     }
 
     public static class Interaction
