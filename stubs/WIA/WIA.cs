@@ -1,7 +1,7 @@
 // Stand-in for the Windows Image Acquisition library (WIA COM interop, Interop.WIA) as 017_altatecscan
-// calls it. A scanner is a device, which this machine has not: the device manager lists no devices and
-// the selection dialogs find none (they throw, as WIA does without a device). Image files hold the bytes
-// of a picture and save or load them.
+// calls it. The device manager lists one scanner, a flatbed whose page is A4 at 100 dpi (its item's
+// extent properties); a transfer from it returns a blank (white) page of that size as a BMP image file.
+// Image files hold the bytes of a picture and save or load them.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -26,7 +26,9 @@ namespace WIA
 
     public class Item
     {
+        public Item() { Properties = new Properties(); }
         public string ItemID { get; set; }
+        public Properties Properties { get; set; }
     }
 
     /// <summary>The items of a device; 1-based, as in WIA.</summary>
@@ -50,9 +52,21 @@ namespace WIA
     public class DeviceInfo
     {
         public string DeviceID { get; set; }
+        public WiaDeviceType Type { get; set; }
+
+        /// <summary>The flatbed scanner: document handling select (3088) flatbed, one page item with resolution
+        /// (6147, 6148) and extent in pixels (6151, 6152).</summary>
         public Device Connect()
         {
-            throw new InvalidOperationException("WIA: Das Gerät " + DeviceID + " ist nicht erreichbar.");
+            var device = new Device { DeviceID = DeviceID };
+            device.Properties.Add(new Property(3088, "Document Handling Select", 2));
+            var page = new Item { ItemID = DeviceID + "\\Root\\Flatbed" };
+            page.Properties.Add(new Property(6147, "Horizontal Resolution", 100));
+            page.Properties.Add(new Property(6148, "Vertical Resolution", 100));
+            page.Properties.Add(new Property(6151, "Horizontal Extent", 827));
+            page.Properties.Add(new Property(6152, "Vertical Extent", 1169));
+            device.Items.Add(page);
+            return device;
         }
     }
 
@@ -60,14 +74,17 @@ namespace WIA
 
     public class DeviceManagerClass
     {
-        private readonly DeviceInfos deviceInfos = new DeviceInfos();
-        /// <summary>The installed WIA devices: none on this machine.</summary>
+        private readonly DeviceInfos deviceInfos = new DeviceInfos { new DeviceInfo { DeviceID = "{6BDD1FC6-810F-11D0-BEC7-08002BE2092F}\\0000", Type = WiaDeviceType.ScannerDeviceType } };
+        /// <summary>The installed WIA devices: the one scanner.</summary>
         public DeviceInfos DeviceInfos { get { return deviceInfos; } }
     }
 
     public class ImageFile
     {
         private byte[] data;
+
+        public ImageFile() { }
+        internal ImageFile(byte[] data) { this.data = data; }
 
         public int Width { get { return Picture(p => p.Width); } }
         public int Height { get { return Picture(p => p.Height); } }
@@ -94,8 +111,12 @@ namespace WIA
     {
         private const string NoDevice = "WIA: Es ist kein WIA-Gerät vorhanden.";
 
+        /// <summary>The first device of the type asked for (any type for UnspecifiedDeviceType), connected.</summary>
         public Device ShowSelectDevice(WiaDeviceType deviceType, bool alwaysSelectDevice, bool cancelError)
         {
+            foreach (DeviceInfo info in new DeviceManagerClass().DeviceInfos)
+                if (deviceType == WiaDeviceType.UnspecifiedDeviceType || info.Type == deviceType)
+                    return info.Connect();
             throw new InvalidOperationException(NoDevice);
         }
 
@@ -106,9 +127,21 @@ namespace WIA
             return device.Items;
         }
 
+        /// <summary>A blank page of the item's extent and resolution, as BMP (the device's format, whatever format is asked).</summary>
         public ImageFile ShowTransfer(Item item, string formatID, bool cancelError)
         {
-            throw new InvalidOperationException(NoDevice);
+            if (item == null)
+                throw new InvalidOperationException(NoDevice);
+            Func<int, int> wert = id => Convert.ToInt32(item.Properties.Find(p => p.PropertyID == id).get_Value());
+            using (var page = new System.Drawing.Bitmap(wert(6151), wert(6152)))
+            using (var stream = new MemoryStream())
+            {
+                page.SetResolution(wert(6147), wert(6148));
+                using (var g = System.Drawing.Graphics.FromImage(page))
+                    g.Clear(System.Drawing.Color.White);
+                page.Save(stream, System.Drawing.Imaging.ImageFormat.Bmp);
+                return new ImageFile(stream.ToArray());
+            }
         }
     }
 }

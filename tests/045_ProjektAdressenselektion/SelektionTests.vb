@@ -156,6 +156,20 @@ Public Class SelektionTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Einfache_Selektion_wird_weitergegeben()
+        ' Two criteria, no group or article join: the hand-over (cmdselection) writes the selection's SQL.
+        ' The list's Weiter (ArtikelListe) holds a Telerik grid, which the WPF stand-ins cannot load.
+        altatecClass.gSicherheitsStufe = 3
+        Dim w = Fenster()
+        Kriterium(w, 1, "Ort", "=", "ist gleich", "Bonn")
+        Kriterium(w, 2, "PLZ", "=", "ist gleich", "53111", "AND")
+        Dim erwartet As String = w.DatenGibSQL()
+        altatecClass.WriteReg("SelectReturnString", "alt")
+        GetType(AddressSelectionWindow).GetMethod("cmdselection_Click", Alle).Invoke(w, {Nothing, Nothing})
+        Assert.Equal(erwartet, GetSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "SelectReturnString"))
+    End Sub
+
     Private Shared Function Nummern(ByVal sSQL As String) As Integer()
         Return Tabelle(sSQL).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ALTATECNummer"))).ToArray()
     End Function
