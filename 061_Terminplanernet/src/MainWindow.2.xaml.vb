@@ -213,6 +213,26 @@ Partial Public Class MainWindow
         Beenden_Click()
     End Sub
 
+    Private Sub AddAppointment_Click(sender As Object, e As RoutedEventArgs)
+        TerminAnlegenClick()
+    End Sub
+
+    Private Sub btnNeustart_Click(sender As Object, e As RoutedEventArgs)
+        ' A new instance is launched with a fresh start key, and this one shuts down.
+        Process.Start(System.Windows.Application.ResourceAssembly.Location, altatecClass.GetStartKey(True))
+        System.Windows.Application.Current.Shutdown()
+    End Sub
+
+    Private Sub OpenHilfe(sender As Object, e As RoutedEventArgs)
+        altatecClass.HilfeOeffnenWIKI("Terminplaner", "", False)
+    End Sub
+
+    Private Sub btnAnzeigeOptionen_Click(sender As Object, e As RoutedEventArgs)
+        ' The display options (times, ticks, hour extent) are the backstage's calendar settings.
+        RibbonBackstage.SelectedItem = BackstageKalendereinstellungen
+        TelerikMenu.IsBackstageOpen = True
+    End Sub
+
     Private Sub TerminTelefonRTB_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs)
         Dim tb As RadWatermarkTextBox = CType(sender, RadWatermarkTextBox)
         Dim txt As String = tb.Text.ToString

@@ -1101,7 +1101,7 @@ ErrorHandler:
         Dim bw As String = ""
         Try
             bw = getREG("Bundesland", "")
-            anwender = getREG("Anwender_FT", "")
+            anwender = getREG("Anwender_FT", brinoFen.altatecClass.Username)
         Catch ex As Exception
             WriteErrLog(ex, "SpeichereFeiertage", "")
         End Try

@@ -141,7 +141,14 @@ Public Class Kalendersuche
             rs.Open(squery, cn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockReadOnly)
 
             Using adap = New OleDbDataAdapter()
-                adap.Fill(dt, rs)
+                ' OleDbDataAdapter.Fill takes only a COM ADO recordset, so the rows are copied here.
+                For Each f As ADODB.Field In rs.Fields
+                    dt.Columns.Add(f.Name, GetType(Object))
+                Next
+                Do Until rs.EOF
+                    dt.Rows.Add(rs.Fields.Cast(Of ADODB.Field).Select(Function(f) f.Value).ToArray())
+                    rs.MoveNext()
+                Loop
                 ' The combo items are plain strings, so assigning the stored name selects the
                 ' matching entry again.
                 comboAnwender.SelectedItem = sname
@@ -491,7 +498,14 @@ Public Class Kalendersuche
             i = i + 1
 
             Using adap = New OleDbDataAdapter()
-                adap.Fill(dt, rs)
+                ' OleDbDataAdapter.Fill takes only a COM ADO recordset, so the rows are copied here.
+                For Each f As ADODB.Field In rs.Fields
+                    dt.Columns.Add(f.Name, GetType(Object))
+                Next
+                Do Until rs.EOF
+                    dt.Rows.Add(rs.Fields.Cast(Of ADODB.Field).Select(Function(f) f.Value).ToArray())
+                    rs.MoveNext()
+                Loop
                 DataGrid.ItemsSource = dt.DefaultView
                 lbCount.Content = dt.Rows.Count
             End Using

@@ -69,4 +69,57 @@ Public Class SerienUndFerienTests
         Assert.Equal(New Date(2031, 9, 12, 17, 0, 0), termine(1).Ende)
     End Sub
 
+    <Fact>
+    Public Sub Feiertage_landen_beim_angemeldeten_Anwender()
+        Dim a As String = Anwender("t061f")
+        Dim vorher As String = altatecClass.Username
+        Dim land As String = altatecClass.getREG("Bundesland", "")
+        Net.WebRequest.RegisterPrefix(FeiertagParser.URL, New FeiertagsDienst)
+        altatecClass.Username = a
+        altatecClass.WriteReg("Bundesland", "Bayern")
+        Try
+            ZaehlerNachziehen()
+            ' As btnFeierteage_Click does (nothing sets Anwender_FT), twice: the second run replaces the first's holidays.
+            TermineModel.SpeichereFeiertage()
+            TermineModel.SpeichereFeiertage()
+            Assert.Equal(6, Tabelle("SELECT Nummer FROM terminplaner WHERE Anwender = @p0 AND Kategorie = '51'", a).Rows.Count)
+        Finally
+            altatecClass.Username = vorher
+            altatecClass.WriteReg("Bundesland", land)
+            Sql("DELETE FROM terminplaner WHERE Anwender = @p0", a)
+            Sql("DELETE FROM zeiterfassung WHERE Anwender = @p0", a)
+        End Try
+    End Sub
+
+    ''' <summary>The holiday service (FeiertagParser.URL) answered in this process: one holiday in each year asked for.</summary>
+    Private Class FeiertagsDienst
+        Inherits Net.WebRequest
+        Implements Net.IWebRequestCreate
+
+        Private _uri As Uri
+
+        Public Function Anfrage(ByVal uri As Uri) As Net.WebRequest Implements Net.IWebRequestCreate.Create
+            Return New FeiertagsDienst With {._uri = uri}
+        End Function
+
+        Public Overrides Function GetResponse() As Net.WebResponse
+            Dim jahr As String = Text.RegularExpressions.Regex.Match(_uri.Query, "jahr=(\d+)").Groups(1).Value
+            Return New Antwort("{""Tag der Deutschen Einheit"":{""datum"":""" & jahr & "-10-03"",""hinweis"":""""}}")
+        End Function
+    End Class
+
+    Private Class Antwort
+        Inherits Net.WebResponse
+
+        Private ReadOnly _json As String
+
+        Public Sub New(ByVal json As String)
+            _json = json
+        End Sub
+
+        Public Overrides Function GetResponseStream() As IO.Stream
+            Return New IO.MemoryStream(Text.Encoding.UTF8.GetBytes(_json))
+        End Function
+    End Class
+
 End Class

@@ -106,7 +106,7 @@ namespace Telerik.Windows.Controls
             "TextAlignment", typeof(TextAlignment), typeof(GridViewColumn), new PropertyMetadata(TextAlignment.Left, (d, e) => ((GridViewColumn)d).RefreshCells()));
 
         public string Name { get; set; }
-        /// <summary>The column's key in RadGridView.Columns["name"]; a bound column falls back to its member path.</summary>
+        /// <summary>The column's key in RadGridView.Columns["name"]; a bound column defaults to its member path, as Telerik does.</summary>
         public string UniqueName { get => (string)GetValue(UniqueNameProperty) ?? DefaultUniqueName; set => SetValue(UniqueNameProperty, value); }
         public DataTemplate CellTemplate { get => (DataTemplate)GetValue(CellTemplateProperty); set => SetValue(CellTemplateProperty, value); }
         public DataTemplate CellEditTemplate { get => (DataTemplate)GetValue(CellEditTemplateProperty); set => SetValue(CellEditTemplateProperty, value); }
@@ -266,7 +266,7 @@ namespace Telerik.Windows.Controls
         public bool AutoSelectOnEdit { get => (bool)GetValue(AutoSelectOnEditProperty); set => SetValue(AutoSelectOnEditProperty, value); }
         public Type DataType { get; set; }
 
-        protected override string DefaultUniqueName => Name ?? DataMemberBinding?.Path?.Path;
+        protected override string DefaultUniqueName => DataMemberBinding?.Path?.Path ?? Name;
 
         /// <summary>A copy of DataMemberBinding with the given mode and trigger (and the column's format).</summary>
         protected Binding CopyBinding(BindingMode mode, UpdateSourceTrigger trigger)
