@@ -401,13 +401,13 @@ Partial Public Class MainWindow
 			Exit Sub
 		End If
 
-		Call WriteReg("USERNAME_momentan", Me.tbxUser.Name)
+		Call WriteReg("USERNAME_momentan", Me.cbxUsernameUser.Name)
 		' The password is stored with key 1, the same key fillConnectionSettings uses to read
 		' it.
 		Call WriteReg("StartPWD", Verschlüsseln(Me.pwbPasswordUser.PasswortFeld.Password, 1))
 
 
-		Username = Me.tbxUser.Name
+		Username = Me.cbxUsernameUser.Name
 		' getDBConn runs only after Username and the registry have been updated.
 		Call getDBConn()
 

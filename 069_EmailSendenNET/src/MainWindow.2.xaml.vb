@@ -389,9 +389,9 @@ Partial Public Class MainWindow
             pwbPasswordUser.PasswortFeld.Password = ""
             altatecClass.MsgBox2("Anwenderpasswort ist falsch!", MessageBoxButton.OK, "Achtung!", MessageBoxImage.Error)
         Else
-            altatecClass.WriteReg("USERNAME_momentan", tbxUser.Name)
+            altatecClass.WriteReg("USERNAME_momentan", cbxUsernameUser.Name)
             altatecClass.WriteReg("USERPWD_momentan", altatecClass.Verschlüsseln(pwbPasswordUser.PasswortFeld.Password, 1))
-            altatecClass.Username = tbxUser.Name
+            altatecClass.Username = cbxUsernameUser.Name
             altatecClass.getDBConn()
             altatecClass.MsgBox2("Ihre Einstellungen wurden erfolgreich gespeichert." & vbCrLf & "Diese werden beim Neustart aktiv!", MessageBoxButton.OK, , MessageBoxImage.Information)
         End If

@@ -133,6 +133,8 @@ Partial Public Class MainWindow
 
     Friend WithEvents tbxUser As Global.brinoFen.altatecTextbox
 
+    Friend WithEvents cbxUsernameUser As Global.brinoFen.altatecAnwenderComboBox
+
     Friend WithEvents pwbPasswordDatabase As Global.brinoFen.altatecPasswordBox
 
     Friend WithEvents tbxPort As Global.brinoFen.altatecTextbox

@@ -807,6 +807,7 @@ Public Class EmailItem
     End Property
 
     Private _printCommand As ICommand
+    <System.Xml.Serialization.XmlIgnore>
     Public Property PrintCommand As ICommand
         Get
             Return _printCommand

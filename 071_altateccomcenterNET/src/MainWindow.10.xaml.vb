@@ -17,8 +17,14 @@ Partial Public Class MainWindow
     Public Sub New()
         InitializeComponent()
         AddHandler listEmails.PrintEvent, Sub() btnDrucken_Click(Me, Nothing)
-        ' "Save-as" (Speichern der Mailbox) writes the listed mails to the desktop; "Bedingung" opens the rule wizard.
-        CommandBindings.Add(New CommandBinding(ApplicationCommands.Save, Sub() EmailListSerializer.SerializeEmailList(listEmails.ItemsSource),
+        ' "Anwendung der Filterregeln" applies the user's filter rules to the listed mails; "Save-as" (Speichern der
+        ' Mailbox) writes the listed mails to the desktop; "Bedingung" opens the rule wizard.
+        CommandBindings.Add(New CommandBinding(ApplicationCommands.Save, Sub()
+                                                                             FilterregelnAnwenden(listEmails.ItemsSource, SelectedUsername)
+                                                                             UpdateMails(-1)
+                                                                         End Sub,
+                                               Sub(s, e) e.CanExecute = listEmails.ItemsSource IsNot Nothing))
+        CommandBindings.Add(New CommandBinding(ApplicationCommands.SaveAs, Sub() EmailListSerializer.SerializeEmailList(listEmails.ItemsSource),
                                                Sub(s, e) e.CanExecute = listEmails.ItemsSource IsNot Nothing))
         CommandBindings.Add(New CommandBinding(ApplicationCommands.Properties, Sub() OeffneRegelassistent()))
         ' Typing pause after which the search runs (MainWindow_PreviewKeyDown restarts it).
@@ -29,6 +35,7 @@ Partial Public Class MainWindow
         AddHandler gridTimer.Tick, AddressOf GridTimer_Tick
         ordnerPfad = String.Empty
         SelectedUsername = altatecClass.Username
+        winHelp = New brinoFen.WindowHelper(Me, "comcenter_Window")
         initTemplate()
     End Sub
 
@@ -39,6 +46,9 @@ Partial Public Class MainWindow
             ChkEMailsAutomatischAlsGelesenMarkieren.IsChecked = AngezeigteEmailAlsGelesenMarkieren
             cboZeigeFax.IsChecked = ZeigeFax
             sliderEmailMaximum.Value = MaxEmailCount
+            winHelp.FensterWiederherstellen(False, False)
+            ' The stored display (table or tiles) before the first list is built.
+            comboEmailDarstellung_Loaded(comboEmailDarstellung, e)
             If Not rrvMain.IsBackstageOpen Then
                 LadeOrdner()
                 Zeige_AbwesenheitsRegel_Aktiv()
@@ -58,6 +68,8 @@ Partial Public Class MainWindow
             Dim anwender As List(Of Anwender) = OrdnerLader.gibOrdner(altatecClass.Username)
             TreeOrdner.ItemsSource = anwender
             firstLadeOrdnerCall = True
+            ' Builds the nodes' containers (the own mailbox is expanded), so its Posteingang can be selected.
+            TreeOrdner.UpdateLayout()
             Dim eigener As Anwender = anwender.FirstOrDefault(Function(a) a.Name = altatecClass.Username)
             If eigener IsNot Nothing AndAlso eigener.Unterordner.Count > 0 Then TreeOrdner.SelectedItem = eigener.Unterordner(0)
         Catch ex As Exception
@@ -70,6 +82,31 @@ Partial Public Class MainWindow
         ' Only typing in the search box searches; other keys just restart the pause.
         If txtSuche.IsKeyboardFocusWithin Then executeSearch(False)
     End Sub
+
+    ''' <summary>
+    ''' Applies the user's filter rules (the Regelassistent rows, as 049's POP3ReaderClass applies them at import) to
+    ''' the given mails: a mail goes to the folder and user of the first rule it matches. The import's default (the
+    ''' user's Posteingang, where no rule matched) moves nothing. Returns the number of mails moved.
+    ''' </summary>
+    Public Shared Function FilterregelnAnwenden(mails As IEnumerable(Of EmailItem), anwender As String) As Integer
+        Dim verschoben As Integer = 0
+        Try
+            POP3ReaderClass.LoadMailRules(anwender)
+            For Each mail As EmailItem In mails.ToList()
+                Dim ziel As New POP3ReaderClass.t_altatec_mail_movetofolder
+                POP3ReaderClass.CheckMailWithRules(ziel, mail.Betreff, mail.eFrom, mail.eTo, mail.eText, ComcenterSQL.GibHTMLText(mail.Nummer),
+                                                   mail.Nummer, Nothing, If(mail.CC, ""), anwender, "", "")
+                Dim zielAnwender As String = If(String.IsNullOrEmpty(ziel.TargetUser), anwender, ziel.TargetUser)
+                If String.IsNullOrEmpty(ziel.MailFolder) OrElse (ziel.MailFolder = "Posteingang" AndAlso zielAnwender = anwender) Then Continue For
+                If ziel.MailFolder = mail.ePfad AndAlso zielAnwender = mail.Anwender Then Continue For
+                ComcenterSQL.VerschiebeInOrdner(mail, ziel.MailFolder, zielAnwender)
+                verschoben += 1
+            Next
+        Catch ex As Exception
+            WriteErrLog(ex, "FilterregelnAnwenden", "")
+        End Try
+        Return verschoben
+    End Function
 
     Private Sub GridTimer_Tick(sender As Object, e As EventArgs)
         gridTimer.Stop()
@@ -468,6 +505,7 @@ Partial Public Class MainWindow
 
     Private Sub btnSavePosition_Click(sender As Object, e As RoutedEventArgs) Handles btnSavePosition.Click
         WriteReg(SPLITTER_SIZE_REGSTR, CStr(CInt(splitColumn0.ActualWidth)))
+        winHelp.SpeichereFensterParameter()
     End Sub
 
     Private Sub btnClose2_Click(sender As Object, e As RoutedEventArgs) Handles btnClose2.Click

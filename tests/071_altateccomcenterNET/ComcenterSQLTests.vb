@@ -2,8 +2,9 @@ Imports System.IO
 
 ''' <summary>
 ''' The mail centre's jobs behind the window (ComcenterSQL, 071) on this machine's MariaDB: move, done,
-''' read/unread, delete, the attachments of a mail and the security level. Rows of korrespondenz carry
-''' numbers and a user name of their own (with the process id), so parallel runs do not meet.
+''' read/unread, delete, the attachments of a mail, the security level, the folder tree and the filter rules.
+''' Rows of korrespondenz and gruppen carry numbers and a user name of their own (with the process id), so
+''' parallel runs do not meet.
 ''' </summary>
 Public Class ComcenterSQLTests
     Implements IDisposable
@@ -26,6 +27,7 @@ Public Class ComcenterSQLTests
 
     Private Shared Sub Aufraeumen()
         Sql("DELETE FROM korrespondenz WHERE Nummer BETWEEN @p0 AND @p1;", Basis, Basis + 99)
+        Sql("DELETE FROM gruppen WHERE GruppennameE = @p0 AND Gruppe IN ('Emailordner', 'Regelassistent');", Anwender)
     End Sub
 
     Private Shared Sub Mail(nr As Integer, pfad As String, Optional kz As String = "EE", Optional ungelesen As Boolean = False,
@@ -64,6 +66,39 @@ Public Class ComcenterSQLTests
             Dim liste = ComcenterSQL.GetMainListX(f.Key.GetDescription(), ordner.SQL_Ordnerpfad, False, Anwender, "", 0, New FilterSetting, ordner, -1, False)
             Assert.Equal(f.Value.Select(Function(n) Basis + n), liste.Select(Function(m) m.Nummer).OrderBy(Function(n) n))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub FolderTree_OwnMailboxWithSelectedPosteingang_ItsStoredSubfoldersAndTheirArchive()
+        Sql("INSERT INTO gruppen (Nummer, Gruppe, Gruppenname, GruppennameE) VALUES (@p0, 'Emailordner', @p1, @p3), (@p0 + 1, 'Emailordner', @p2, @p3);",
+            Basis, "Posteingang\Erledigt", "Posteingang\Rechnungen", Anwender)
+        ' The own mailbox alone (as the move dialog loads it), with the archives of the main window's tree.
+        Dim baum = OrdnerLader.gibOrdner(Anwender, False, True, True, False)
+        Dim eigener = Assert.Single(baum)
+        Assert.Equal(Anwender, eigener.Name)
+        Assert.True(eigener.Expanded)
+        Dim posteingang = eigener.Unterordner(0)
+        Assert.Equal("Posteingang", posteingang.Name)
+        Assert.True(posteingang.Selected AndAlso posteingang.Expanded)
+        Assert.Equal({"Erledigt", "Rechnungen"}, posteingang.Archiv.Select(Function(a) a.Name))
+        Assert.Equal("Posteingang\\Erledigt\\Archiv", Assert.Single(posteingang.Archiv(0).Archiv2).SQL_Ordnerpfad)
+    End Sub
+
+    <Fact>
+    Public Sub FilterRules_MoveAListedMailToTheFolderOrUserOfItsRule_OthersStay()
+        Mail(1, "Posteingang", text:="Ihre Rechnung 4711")
+        Mail(2, "Posteingang")
+        Mail(3, "Posteingang", text:="Weiter an Kollege")
+        ' Rows of the rule wizard: field 4 (text), match 2 (part of it) or 4 (exact); Name2 the folder, Strasse the user.
+        Sql("INSERT INTO gruppen (Gruppe, GruppennameE, Gruppennummer, Gruppennummer2, Gruppennummer3, Name1, Name2, Strasse) VALUES " &
+            "('Regelassistent', @p0, '1', '4', 2, 'rechnung', @p1, NULL), ('Regelassistent', @p0, '2', '4', 4, 'weiter an kollege', 'Posteingang', @p2);",
+            Anwender, "Posteingang\Rechnungen", Kollege)
+        Dim liste = ComcenterSQL.GetMainListX(FilterOptionen.alle.GetDescription(), "Posteingang", False, Anwender, "", 0, New FilterSetting, New TreeViewModel.Ordner("Posteingang", Anwender), -1, False)
+        Assert.Equal(2, MainWindow.FilterregelnAnwenden(liste, Anwender))
+        Assert.Equal("Posteingang\Rechnungen", Feld(1, "ePfad"))
+        Assert.Equal("Posteingang", Feld(2, "ePfad"))
+        Assert.Equal(Anwender, Feld(2, "Anwender"))
+        Assert.Equal(Kollege, Feld(3, "Anwender"))
     End Sub
 
     <Fact>
