@@ -12,7 +12,7 @@ CREATE TABLE IF NOT EXISTS zaehlerid (
   s_plz BIGINT NOT NULL DEFAULT 1, KlickTelTemp BIGINT NOT NULL DEFAULT 0,
   -- 020 DatabaseMySQL.GetPrimaryKey / Auftrag (009 order import): read as 32-bit counters
   Adressenzaehler INT NOT NULL DEFAULT 0, ansprechpartner INT NOT NULL DEFAULT 0, auftrag0 INT NOT NULL DEFAULT 0,
-  auftragpos0 INT NOT NULL DEFAULT 0, AuftragsZaehler0 INT NOT NULL DEFAULT 0,
+  auftragpos0 INT NOT NULL DEFAULT 0, AuftragsZaehler0 INT NOT NULL DEFAULT 0, ecommerce_warengruppen INT NOT NULL DEFAULT 0,
   -- 049 POP3ReaderClass (service 065): the import log of fetched mails
   import BIGINT NOT NULL DEFAULT 0,
   -- 061_Terminplanernet: appointments (049 altatecSET_TP), series numbers and the users' selections
@@ -67,27 +67,26 @@ CREATE TABLE IF NOT EXISTS settings2 (
 INSERT IGNORE INTO settings2 (Nummer) VALUES (1);
 
 -- 019_valmeVanLibrary (push of open tasks, 018/031): users, follow-ups, appointments
+-- (053_cyveDor reads the whole user record; 035's s_user.Gets_user (002's user list) reads it by position: keep this order)
 CREATE TABLE IF NOT EXISTS s_user (
-  Nummer INT AUTO_INCREMENT PRIMARY KEY, Username VARCHAR(50), Unterschrift VARCHAR(255), Anrede VARCHAR(50),
-  Passwort VARCHAR(255), Telefon VARCHAR(50), Telefax VARCHAR(50), Mobil VARCHAR(50), UserEMail VARCHAR(255),
-  AnwenderInaktiv TINYINT(1) NOT NULL DEFAULT 0, SMSAntwort VARCHAR(255), SMSUsername VARCHAR(50), SMSKennwort VARCHAR(255),
-  SicherheitsStufe INT, SSicherheitsstufe VARCHAR(50), NurVtrAdressenJN TINYINT(1) DEFAULT 0, Recht18 TINYINT(1) DEFAULT 0,
-  -- 053_cyveDor: the rest of the user record (UserManager)
-  Titel TEXT, StandardSprache TEXT, HomePfad TEXT, Admin INT, Aussendienst INT, Durchwahl TEXT, Serienbrief INT,
-  LoeschenMoeglich INT, DemoUser INT, AdressenEditieren INT, GespraechsnotizenEditieren INT, P_Strasse TEXT,
-  P_Land TEXT, P_PLZ TEXT, P_Ort TEXT, P_Bemerkung TEXT, P_Telefon TEXT, P_Telefax TEXT, `P_E-Mail` TEXT,
-  P_Internet TEXT, P_Mobil TEXT, Bild TEXT, PAdresse INT, Geburtstag DATE, AuftragEditJN INT, AuftragViewJN INT,
-  PinBoard TEXT, IPAdresse TEXT, PortNummer TEXT, GebText TEXT, Farbe TEXT, UrlaubAdmin INT, Recht1 INT, Recht2 INT,
-  Recht3 INT, Recht4 INT, Recht5 INT, Recht6 INT, Recht7 INT, Recht8 INT, Recht9 INT, Recht10 INT, Recht11 INT,
-  Recht12 INT, Recht13 INT, Recht14 INT, Recht15 INT, Recht16 INT, Recht17 INT, Recht19 INT, Recht20 INT,
-  Recht21 INT, Recht22 INT, Recht23 INT, Recht24 INT, Recht25 INT, Recht26 INT, Recht27 INT, Recht28 INT,
-  Recht29 INT, Recht30 INT, BarCode TEXT, BarCode2 TEXT, MandantArtikel TEXT, Zeichen TEXT, IPAdressen TEXT,
-  PinboardSecJN TEXT, PinboardSecPWD TEXT, WG01 DOUBLE, WG02 DOUBLE, WG03 DOUBLE, WG04 DOUBLE, WG05 DOUBLE,
-  WG06 DOUBLE, WG07 DOUBLE, WG08 DOUBLE, WG09 DOUBLE, WG10 DOUBLE, WG11 DOUBLE, WG12 DOUBLE, WG13 DOUBLE,
-  WG14 DOUBLE, WG15 DOUBLE, WG16 DOUBLE, WG17 DOUBLE, WG18 DOUBLE, WG19 DOUBLE, WG20 DOUBLE, EmailAdr1 TEXT,
-  EmailAdr2 TEXT, EmailAdr3 TEXT, EmailAdr4 TEXT, EmailAdr5 TEXT, FB1 TEXT, FB2 TEXT, Strasse TEXT, Land TEXT,
-  PLZ TEXT, Ort TEXT, Sort INT, HTMLEmailText TEXT, POP3Server TEXT, POP3MailFrom TEXT, POP3Username TEXT,
-  POP3UsernameAntwort TEXT, POP3Password TEXT, Abteilung TEXT, ControlingWV INT, ControlingGN INT, ControlingBB INT,
+  Nummer INT AUTO_INCREMENT PRIMARY KEY, Username VARCHAR(50), Titel TEXT, Passwort VARCHAR(255), StandardSprache TEXT,
+  HomePfad TEXT, Telefon VARCHAR(50), Telefax VARCHAR(50), Mobil VARCHAR(50), UserEMail VARCHAR(255), Admin INT,
+  Aussendienst INT, Durchwahl TEXT, Serienbrief INT, LoeschenMoeglich INT, DemoUser INT, AdressenEditieren INT,
+  GespraechsnotizenEditieren INT, P_Strasse TEXT, P_Land TEXT, P_PLZ TEXT, P_Ort TEXT, P_Bemerkung TEXT,
+  P_Telefon TEXT, P_Telefax TEXT, `P_E-Mail` TEXT, P_Internet TEXT, P_Mobil TEXT, Bild TEXT, PAdresse INT,
+  Geburtstag DATE, AuftragEditJN INT, AuftragViewJN INT, PinBoard TEXT, IPAdresse TEXT, PortNummer TEXT, GebText TEXT,
+  Farbe TEXT, UrlaubAdmin INT, Recht1 INT, Recht2 INT, Recht3 INT, Recht4 INT, Recht5 INT, Recht6 INT, Recht7 INT,
+  Recht8 INT, Recht9 INT, Recht10 INT, Recht11 INT, Recht12 INT, Recht13 INT, Recht14 INT, Recht15 INT, Recht16 INT,
+  Recht17 INT, Recht18 TINYINT(1) DEFAULT 0, Recht19 INT, Recht20 INT, Recht21 INT, Recht22 INT, Recht23 INT,
+  Recht24 INT, Recht25 INT, Recht26 INT, Recht27 INT, Recht28 INT, Recht29 INT, Recht30 INT, SicherheitsStufe INT,
+  Unterschrift VARCHAR(255), BarCode TEXT, BarCode2 TEXT, MandantArtikel TEXT, Zeichen TEXT,
+  SSicherheitsstufe VARCHAR(50), SMSAntwort VARCHAR(255), IPAdressen TEXT, PinboardSecJN TEXT, PinboardSecPWD TEXT,
+  Anrede VARCHAR(50), WG01 DOUBLE, WG02 DOUBLE, WG03 DOUBLE, WG04 DOUBLE, WG05 DOUBLE, WG06 DOUBLE, WG07 DOUBLE,
+  WG08 DOUBLE, WG09 DOUBLE, WG10 DOUBLE, WG11 DOUBLE, WG12 DOUBLE, WG13 DOUBLE, WG14 DOUBLE, WG15 DOUBLE, WG16 DOUBLE,
+  WG17 DOUBLE, WG18 DOUBLE, WG19 DOUBLE, WG20 DOUBLE, EmailAdr1 TEXT, EmailAdr2 TEXT, EmailAdr3 TEXT, EmailAdr4 TEXT,
+  EmailAdr5 TEXT, FB1 TEXT, FB2 TEXT, Strasse TEXT, Land TEXT, PLZ TEXT, Ort TEXT, Sort INT, HTMLEmailText TEXT,
+  POP3Server TEXT, POP3MailFrom TEXT, POP3Username TEXT, POP3UsernameAntwort TEXT, POP3Password TEXT, Abteilung TEXT,
+  SMSUsername VARCHAR(50), SMSKennwort VARCHAR(255), ControlingWV INT, ControlingGN INT, ControlingBB INT,
   ControlingKorr INT, ControlingTelAn INT, ControlingTelAb INT, ControlingAuftrag INT, ControlingAngebot INT,
   ControlingBestell INT, ControlingJN INT, ControlingAuftragNetto DOUBLE, ControlingAuftragMarge DOUBLE,
   ControlingAngebotNetto DOUBLE, ControlingAngebotMarge DOUBLE, ControlingAngebotWertung DOUBLE, Stundensatz TEXT,
@@ -97,13 +96,24 @@ CREATE TABLE IF NOT EXISTS s_user (
   Urlaubgenommen TEXT, Staatsangehoerigkeit TEXT, Foto TEXT, UnterschriftEnglisch TEXT, BeanspruchterUrlaub TEXT,
   ResturlaubVJ TEXT, UrlaubProJahr TEXT, EPOP3Server TEXT, EPOP3Username TEXT, EPOP3Password TEXT, ALTATECMailJN INT,
   dFeld1 DOUBLE, dFeld2 DOUBLE, dFeld3 DOUBLE, dFeld4 DOUBLE, dFeld5 DOUBLE, dFeld6 DOUBLE, dFeld7 DOUBLE,
-  dFeld8 DOUBLE, Recht31 INT, Recht32 INT, Recht33 INT, Recht34 INT, Recht35 INT, Recht36 INT, Recht37 INT,
-  Recht38 INT, Recht39 INT, Recht40 INT,
-  -- 010 Berechtigungsmodul: the rights a group hands on to its users
-  Recht41 INT, ASPBildJN INT, ArtNoAendernJN INT, ArtikelstammReadOnly INT, AussendienstJN INT, CrystalExportJN INT,
-  FaxAusgangJN INT, FaxEingangJN INT, KernzeitIgnorierenJN INT, KreditwJN INT, LoeschenMoeglichASP INT,
-  LoeschenMoeglichAdr INT, NewsJN INT, NurVtrAngebotJN INT, NurVtrAuftragJN INT, PersZeitErfAdmin INT,
-  SeriennummernEditJN INT, VerkaufmitarbeiterJN INT, ZVJN INT, cp30JN INT
+  dFeld8 DOUBLE, TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP, Recht31 INT, Recht32 INT, Recht33 INT, Recht34 INT,
+  Recht35 INT, Recht36 INT, Recht37 INT, Recht38 INT, Recht39 INT, Recht40 INT, NurVtrAdressenJN TINYINT(1) DEFAULT 0,
+  NurVtrAuftragJN INT, LoeschenMoeglichASP INT, LoeschenMoeglichAdr INT, ArtikelstammReadOnly INT, NurVtrAngebotJN INT,
+  UrlaubsAnsprEintrJahr TEXT, UrlaubsAnsprAustrJahr TEXT, UrlaubsAnsprEinstieg TEXT, UrlaubsAnsprEinstiegJahr TEXT,
+  AnwenderInaktiv TINYINT(1) NOT NULL DEFAULT 0, Provision DOUBLE, ProvisionZ TEXT, KreditwJN INT, ASPBildJN INT,
+  ArtNoAendernJN INT, NewsJN INT, VerkaufmitarbeiterJN INT, CrystalExportJN INT, ZVJN INT, MaxWVProTag TEXT,
+  ArbeitstagMontag INT, ArbeitszeitMontag DOUBLE, ArbeitstagDienstag INT, ArbeitszeitDienstag DOUBLE,
+  ArbeitstagMittwoch INT, ArbeitszeitMittwoch DOUBLE, ArbeitstagDonnerstag INT, ArbeitszeitDonnerstag DOUBLE,
+  ArbeitstagFreitag INT, ArbeitszeitFreitag DOUBLE, ArbeitstagSamstag INT, ArbeitszeitSamstag DOUBLE,
+  ArbeitstagSonntag INT, ArbeitszeitSonntag DOUBLE, UnentgeldlicheUeberstunden DOUBLE, Ubertragsstunden DOUBLE,
+  MontagVon TEXT, MontagBis TEXT, DienstagVon TEXT, DienstagBis TEXT, MittwochVon TEXT, MittwochBis TEXT,
+  DonnerstagVon TEXT, DonnerstagBis TEXT, FreitagVon TEXT, FreitagBis TEXT, SamstagVon TEXT, SamstagBis TEXT,
+  SonntagVon TEXT, SonntagBis TEXT, PauseMontag DOUBLE, PauseDienstag DOUBLE, PauseMittwoch DOUBLE,
+  PauseDonnerstag DOUBLE, PauseFreitag DOUBLE, PauseSamstag DOUBLE, PauseSonntag DOUBLE, Recht41 INT,
+  DienstortPrivatJN INT, AussendienstJN INT, Soll DOUBLE, KernzeitIgnorierenJN INT, Hash TEXT,
+  -- 010 Berechtigungsmodul: the rights a group hands on to its users; 049 job CheckPWDmussGeaedertWerden: passwords
+  FaxAusgangJN INT, FaxEingangJN INT, PersZeitErfAdmin INT, SeriennummernEditJN INT, cp30JN INT,
+  PWDmussGeaendertJN INT NOT NULL DEFAULT 0, PasswortGeaendertAm DATETIME
 );
 -- 010 Berechtigungsmodul: rights kept beside the user row (same Nummer) and the rights of each group
 CREATE TABLE IF NOT EXISTS s_userzusatz (Nummer INT PRIMARY KEY, BestellungenFreigebenJN INT, Mandanten VARCHAR(255));
@@ -294,7 +304,9 @@ CREATE TABLE IF NOT EXISTS korrespondenz (
   -- 049 POP3ReaderClass.EmailInKorrSpeichern (service 065): a fetched mail
   Ue50 TINYINT NOT NULL DEFAULT 0, MSGID VARCHAR(255), UnGelesenJN TINYINT NOT NULL DEFAULT 0,
   GeantwortetJN TINYINT NOT NULL DEFAULT 0, WeitergeleitetJN TINYINT NOT NULL DEFAULT 0, attachmentjn TINYINT NOT NULL DEFAULT 0,
-  SpamPrio VARCHAR(10), Anwender_Zeichen VARCHAR(50)
+  SpamPrio VARCHAR(10), Anwender_Zeichen VARCHAR(50),
+  -- 049 getASPAnredeGruss, ServerClass: the language of the mail
+  Sprache VARCHAR(50)
 );
 -- 071 comcenter (ComcenterSQL.SaveEmailAdr/SaveFaxAdr): a mail address or fax number filed to a customer and contact
 CREATE TABLE IF NOT EXISTS emailzuordnung (
@@ -375,7 +387,9 @@ CREATE TABLE IF NOT EXISTS adressen (
   `Zahlungsgewohnheiten` DOUBLE, `Zahlungsziel` DOUBLE, `Zollnummer` TEXT, `attraktivitätsfaktor` TEXT,
   `customers_email` TEXT, `customers_id` TEXT, `dblEKNebenkosten` DOUBLE, `dblEKZoll` DOUBLE,
   `dblLiefGUmsatz` DOUBLE, `dblLiefNettoTage` DOUBLE, `dblLiefSkontoProzent` DOUBLE, `dblLiefSkontoTage` DOUBLE,
-  `dblMindestBestellWert` DOUBLE, `dblMindestverkaufsWert` DOUBLE
+  `dblMindestBestellWert` DOUBLE, `dblMindestverkaufsWert` DOUBLE,
+  -- 049 AdressSuchMaske, AnsprechpartnerAuswahlFenster: the address number under its older name
+  emisnummer INT AS (ALTATECNummer) VIRTUAL
 );
 -- 045 Adressenselektion: saved selections, customer and contact groups, the radius search; 029 altatec.geo.net: coordinates
 CREATE TABLE IF NOT EXISTS sql_selects (Nummer INT PRIMARY KEY, Beschreibung VARCHAR(255), SQL_Code TEXT);
@@ -411,7 +425,9 @@ CREATE TABLE IF NOT EXISTS ansprechpartner (
   `AusweisBehörde` VARCHAR(100), `AusweisAusstellungsort` VARCHAR(100), `AusweisAusstellungsdatum` VARCHAR(100),
   `AusweisGueltigBis` VARCHAR(100), `Sperre_EMail` SMALLINT, `Sperre_Telefax` SMALLINT, `Sperre_Brief` SMALLINT,
   `Sperre_Telefon` SMALLINT, `Sperre_SMS` SMALLINT, `Beruf` VARCHAR(100), `Prioritaet` VARCHAR(100),
-  `AdressartASP` VARCHAR(100), `GEBMonat` INT, `SBJN` SMALLINT, `webkundejn` SMALLINT, `webshoppwd` VARCHAR(100)
+  `AdressartASP` VARCHAR(100), `GEBMonat` INT, `SBJN` SMALLINT, `webkundejn` SMALLINT, `webshoppwd` VARCHAR(100),
+  -- 016 CleverReach: receivers blocked there; 049 AdressSuchMaske, AnsprechpartnerAuswahlFenster: the address number
+  CleverreachGesperrtJN SMALLINT NOT NULL DEFAULT 0, emisnummer INT AS (ALTATECNummer) VIRTUAL
 );
 CREATE TABLE IF NOT EXISTS auftrag0 (
   Nummer INT PRIMARY KEY, Auftragsnummer INT, ALTATECNummer INT, BestellDatumKunde DATETIME, Kostenstelle VARCHAR(50),
@@ -446,7 +462,38 @@ CREATE TABLE IF NOT EXISTS auftragpos0 (
   DruckBetragGesamt VARCHAR(50)
 );
 CREATE TABLE IF NOT EXISTS ecommerce_bestellungen (ID INT AUTO_INCREMENT PRIMARY KEY, BestellNr VARCHAR(100), Plattform VARCHAR(50));
-CREATE TABLE IF NOT EXISTS artikel (nummer INT AUTO_INCREMENT PRIMARY KEY, ArtikelnummerKunde VARCHAR(100));
+-- 009 (020's Artikel): the columns its listings, variants and order lines read, in 035's order
+CREATE TABLE IF NOT EXISTS artikel (nummer INT AUTO_INCREMENT PRIMARY KEY, ArtikelnummerKunde VARCHAR(100),
+  Artikelbezeichnung TEXT, Mengeneinheit VARCHAR(50), Warengruppe VARCHAR(255), ArtikelbezeichnungE TEXT,
+  Artikelbeschreibung TEXT, ArtikelbeschreibungE TEXT, Variantennummer VARCHAR(50), Stammvariante TINYINT(1),
+  Variantenname1 VARCHAR(255), dblEKEuro DOUBLE, dblPreisEUR DOUBLE, EANCode VARCHAR(50), Herstellernummer VARCHAR(100),
+  Warengruppe2 VARCHAR(255), Hersteller VARCHAR(255), Warengruppe3 VARCHAR(255), Warengruppe4 VARCHAR(255),
+  Warengruppe5 VARCHAR(255), PfadBilder VARCHAR(500), PfadBilder2 VARCHAR(500), PfadBilder3 VARCHAR(500),
+  PfadBilder4 VARCHAR(500), PfadBilder5 VARCHAR(500));
+-- 009 EbayManager: eBay categories (-c, 020's EcommerceWarengruppe adds ParentID, Updated), listed items (-e,
+-- --getlisted, --update: 020's EcommerceArtikel reads them as EcommerceArtikel), orders reported shipped with their
+-- parcel numbers (--shipped)
+CREATE TABLE IF NOT EXISTS ecommerce_warengruppen (
+  Nummer INT PRIMARY KEY, InterneArtikelNummer INT, AltatecWarengruppeID INT, AltatecWarengruppeName VARCHAR(255),
+  ExternerProvider VARCHAR(50), ExterneID VARCHAR(50), ExternerName VARCHAR(255), TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP,
+  ParentID INT, Updated SMALLINT NOT NULL DEFAULT 0
+);
+CREATE TABLE IF NOT EXISTS ecommerce_artikel (
+  Nummer INT PRIMARY KEY, InterneArtikelNummer INT, TradoriaID VARCHAR(50), AmazonID VARCHAR(50), EbayID VARCHAR(50),
+  YategoID VARCHAR(50), TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP
+);
+CREATE OR REPLACE VIEW EcommerceArtikel AS SELECT * FROM ecommerce_artikel;
+CREATE TABLE IF NOT EXISTS ebay_angebote (
+  ID BIGINT AUTO_INCREMENT PRIMARY KEY, angebotsnummer VARCHAR(50), artikelnummer BIGINT, provision DOUBLE, datum DATETIME,
+  TSTAMP TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP
+);
+CREATE TABLE IF NOT EXISTS ecommerce_auftrag (Nummer INT PRIMARY KEY, TrackingNrExportiertJN INT NOT NULL DEFAULT 0);
+CREATE TABLE IF NOT EXISTS dpdpaketnummern (
+  Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Auftragsnummer BIGINT, Paketnummer VARCHAR(50),
+  TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP, URL VARCHAR(500), art VARCHAR(50), BestaetigungsMailJN INT, Preis VARCHAR(50),
+  UPSLinkAuftragsNr1 BIGINT, UPSLinkAuftragsNr2 BIGINT, UPSLinkAuftragsNr3 BIGINT, UPSLinkAuftragsNr4 BIGINT,
+  UPSLinkAuftragsNr5 BIGINT, UPSLinkAuftragsNr6 BIGINT
+);
 -- 049 altatecClass.ArtikelLagerOrtAdd/ArtikelLagerbestandEdit/AddToLagerbewegung (Gilde), SAP2xRM: stock per storage place, stock movements
 CREATE TABLE IF NOT EXISTS artikellagerort (
   Nummer BIGINT PRIMARY KEY, Artikelnummer BIGINT, Stellplatz VARCHAR(255), Besand DOUBLE NOT NULL DEFAULT 0, Bemerkung TEXT,
@@ -480,7 +527,9 @@ CREATE TABLE IF NOT EXISTS tkb (
 );
 -- 061_Terminplanernet: user groups and each user's selection of colleagues ('Selektion <user>')
 CREATE TABLE IF NOT EXISTS s_gruppen (Nummer INT AUTO_INCREMENT PRIMARY KEY, Gruppe VARCHAR(255));
-CREATE TABLE IF NOT EXISTS s_usergruppen (Nummer BIGINT PRIMARY KEY, Gruppe VARCHAR(255), `User` VARCHAR(50));
+CREATE TABLE IF NOT EXISTS s_usergruppen (Nummer BIGINT PRIMARY KEY, Gruppe VARCHAR(255), `User` VARCHAR(50),
+  -- (035's s_usergruppen.Gets_usergruppen, 002's groups, reads by position)
+  TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP);
 CREATE TABLE IF NOT EXISTS terminplanergruppen (GNummer VARCHAR(10) PRIMARY KEY, Gruppenname VARCHAR(255),
   -- 061_Terminplanernet / 068_ProjektKalendersuche: the category's number (terminplaner.Kategorie) and name
   Nummer INT, Kategorie VARCHAR(255));
@@ -515,7 +564,7 @@ CREATE TABLE IF NOT EXISTS ordner (
   ID BIGINT PRIMARY KEY, Name VARCHAR(255), ParentID BIGINT NOT NULL DEFAULT 0, ALTATECNummer BIGINT NOT NULL DEFAULT 0,
   GrafikenID BIGINT NOT NULL DEFAULT 0, SicherheitsStufe INT NOT NULL DEFAULT 0, KEY (ALTATECNummer), KEY (ParentID)
 );
-CREATE TABLE IF NOT EXISTS grafiken (ID BIGINT PRIMARY KEY, Modulnummer BIGINT, Modul VARCHAR(50), Datei VARCHAR(500));
+CREATE TABLE IF NOT EXISTS grafiken (ID BIGINT PRIMARY KEY, Modulnummer BIGINT, Modul VARCHAR(50), Datei MEDIUMBLOB);
 -- 025_midano / 049 altatecExchangeSyncStart: changes waiting for the Exchange sync
 CREATE TABLE IF NOT EXISTS s_exchange_sync_spooler (
   Nummer BIGINT AUTO_INCREMENT PRIMARY KEY, Modul VARCHAR(10), Aktion VARCHAR(10), Anwender VARCHAR(50), TerminID BIGINT, OutlookID VARCHAR(255)

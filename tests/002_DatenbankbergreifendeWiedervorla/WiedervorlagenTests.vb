@@ -55,4 +55,19 @@ Public Class WiedervorlagenTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub BenutzerlisteLiestDieBenutzerzeilen()
+        ' The user list of MainWindowViewModel: 035's Gets_user reads each row by column position.
+        Dim benutzer As String = "t18l" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Try
+            Sql("ALTATEC", "INSERT INTO s_user (Username, UserEMail, AnwenderInaktiv, Recht30, Sort, Soll, Hash) VALUES (@p0, 'l@example.org', 0, -1, 0, 7.5, 'h')", benutzer)
+
+            Dim gelesen = New altatec.Datenbank.Tabellen.s_user().Gets_user("*", "AnwenderInaktiv=0 And (Recht30=-1 or Recht30=1) Order By Sort, Username;", Nothing).Single(Function(u) u.Username = benutzer)
+
+            Assert.Equal({"l@example.org", "7.5", "h"}, {gelesen.UserEMail, gelesen.Soll.ToString(Globalization.CultureInfo.InvariantCulture), gelesen.Hash})
+        Finally
+            Sql("ALTATEC", "DELETE FROM s_user WHERE Username = @p0", benutzer)
+        End Try
+    End Sub
+
 End Class
