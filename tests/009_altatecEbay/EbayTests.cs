@@ -110,6 +110,37 @@ namespace altatec.Ebay.Tests
             }
         }
 
+        [Fact]
+        public void CategoriesAreStoredOnceWithTheirParent()
+        {
+            EnsureUser();
+            Core.Init();
+            altatecClient.Init();
+            EbayCore.Init();
+
+            string oben = new Random().Next(7000000, 7999999).ToString(), unten = "8" + oben.Substring(1);
+            ApiServer server = ApiServer.At(EbayCore.ApiServerUrl);
+            server.Categories.Add(new CategoryType { CategoryID = oben, CategoryName = "T18 Werkzeug", CategoryLevel = 1 });
+            server.Categories.Add(new CategoryType { CategoryID = unten, CategoryName = "T18 Zangen", CategoryLevel = 2, CategoryParentID = new StringCollection(new[] { oben }) });
+            try
+            {
+                using (var dialogs = new ErrorDialogs())
+                {
+                    new EbayManager().GetEbayCategories(new ListBox());
+                    new EbayManager().GetEbayCategories(new ListBox());
+                    Assert.Empty(dialogs.Texts);
+                }
+
+                Assert.Equal(1, Convert.ToInt32(Scalar("SELECT COUNT(*) FROM ecommerce_warengruppen WHERE ExternerProvider = 'ebay' AND ExterneID = @p0 AND ParentID = 0", oben)));
+                Assert.Equal("T18 Zangen", Scalar("SELECT ExternerName FROM ecommerce_warengruppen WHERE ExterneID = @p0 AND ParentID = @p1", unten, oben));
+            }
+            finally
+            {
+                server.Categories.Clear();
+                Scalar("DELETE FROM ecommerce_warengruppen WHERE ExterneID IN (@p0, @p1)", oben, unten);
+            }
+        }
+
         private static string Start(string args)
         {
             string dir = AppDomain.CurrentDomain.BaseDirectory;
