@@ -140,7 +140,9 @@ CREATE TABLE IF NOT EXISTS wiedervorlage (
   GeändertAm DATETIME, TempZeit VARCHAR(50), TStamp TIMESTAMP NULL DEFAULT CURRENT_TIMESTAMP, AID VARCHAR(50),
   ASPNummer INT, PROJEKTSteuerungNr BIGINT, GrpNr BIGINT, TypWV VARCHAR(50), TypAdr VARCHAR(50), Vermerk TEXT,
   AktionsDokument VARCHAR(255), Erledigt_Von VARCHAR(50), dat_Gestartet DATETIME, dat_Erledigt_Am DATETIME,
-  iArtikelNr BIGINT, TypErledigt VARCHAR(50), Angebotsnummer BIGINT
+  iArtikelNr BIGINT, TypErledigt VARCHAR(50), Angebotsnummer BIGINT,
+  -- 049 altatecExchangeSyncStart (service 032): the Outlook task of a follow-up
+  OLID VARCHAR(255), EntryID VARCHAR(255)
 );
 CREATE TABLE IF NOT EXISTS terminplaner (
   Nummer INT AUTO_INCREMENT PRIMARY KEY, Datum DATE, Von VARCHAR(10), Bis VARCHAR(10), Anwender VARCHAR(50),
@@ -322,7 +324,9 @@ CREATE TABLE IF NOT EXISTS zzz_changes (
 );
 CREATE TABLE IF NOT EXISTS dateianhang (
   Nummer BIGINT PRIMARY KEY, DSNummer BIGINT, Datei VARCHAR(255), DateiPfad VARCHAR(500), Sicherheitsstufe INT,
-  Betreff VARCHAR(255), Anwender VARCHAR(50), WAS VARCHAR(50), Datum DATETIME, Sort BIGINT
+  Betreff VARCHAR(255), Anwender VARCHAR(50), WAS VARCHAR(50), Datum DATETIME, Sort BIGINT,
+  -- 049 altatec.service: attachments not yet filed (dokubit=0)
+  Status VARCHAR(50), dokubit INT NOT NULL DEFAULT 0
 );
 -- 049 KlickTel (service 034): the hits of a queued KTelSuche request, per workstation (035 klickteltemp)
 CREATE TABLE IF NOT EXISTS klickteltemp (
@@ -510,7 +514,9 @@ CREATE TABLE IF NOT EXISTS s_menue (
   Position INT NOT NULL DEFAULT 0, Groesse INT NOT NULL DEFAULT 0, Sort INT NOT NULL DEFAULT 99
 );
 -- 006 quabeTro dashboard widgets, 058 SelectionMenu search, 049 getALTATECNummerFromTicket (043)
-CREATE TABLE IF NOT EXISTS ticket (Nummer INT AUTO_INCREMENT PRIMARY KEY, FB VARCHAR(255), Betreff VARCHAR(255), Angelegt_Am DATETIME, `STATUS` VARCHAR(50), ALTATECNummer INT, ASPNummer INT);
+CREATE TABLE IF NOT EXISTS ticket (Nummer INT AUTO_INCREMENT PRIMARY KEY, FB VARCHAR(255), Betreff VARCHAR(255), Angelegt_Am DATETIME, `STATUS` VARCHAR(50), ALTATECNummer INT, ASPNummer INT,
+  -- 069 EvmeLio (a ticket's mail sent), 061 TerminAnlegenFenster (a ticket's notes)
+  UpdateJN INT NOT NULL DEFAULT 0, InterneBem TEXT, MassnahmenAufgaben TEXT);
 CREATE TABLE IF NOT EXISTS angebotkopf (
   Nummer INT PRIMARY KEY, FB1 VARCHAR(255), KundeMatchCode VARCHAR(255), AuftragstextIntern VARCHAR(255),
   `User` VARCHAR(50), Vertreter VARCHAR(50), Abgeschlossen SMALLINT NOT NULL DEFAULT 0
