@@ -381,6 +381,8 @@ CREATE TABLE IF NOT EXISTS adressen (
 CREATE TABLE IF NOT EXISTS sql_selects (Nummer INT PRIMARY KEY, Beschreibung VARCHAR(255), SQL_Code TEXT);
 CREATE TABLE IF NOT EXISTS kdngruppenzuordnung (Nummer INT AUTO_INCREMENT PRIMARY KEY, ALTATECNummer INT, Gruppe VARCHAR(100));
 CREATE TABLE IF NOT EXISTS aspgruppenzuordnung (Nummer INT AUTO_INCREMENT PRIMARY KEY, ASPNummer INT, Gruppe VARCHAR(100));
+-- 049_brinoFen: per contact salutation and closing (035 anredeasp; altatecClass.getASPAnredeGruss reads Gruss)
+CREATE TABLE IF NOT EXISTS anredeasp (Nummer INT AUTO_INCREMENT PRIMARY KEY, ASPNummer INT, `User` VARCHAR(50), Anrede VARCHAR(255), Gruss VARCHAR(255), TStamp DATETIME);
 CREATE TABLE IF NOT EXISTS s_wgs84 (COUNTRYCODE VARCHAR(10), ZIPCODE VARCHAR(20), LATITUDE DOUBLE, LONGITUDE DOUBLE);
 CREATE TABLE IF NOT EXISTS adressenzusatz (ALTATECNummer INT PRIMARY KEY, Latitude DOUBLE, Longitude DOUBLE);
 -- (020's Ansprechpartner selects every column it maps)

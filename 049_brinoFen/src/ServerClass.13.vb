@@ -46,10 +46,13 @@ Partial Public Class ServerClass
     End Sub
 
     ''' <summary>
-    ''' Clears the per-company counts before altatecLoginStatistikFirmen builds them anew.
+    ''' Clears the logins that have been counted for good: those older than the longest span (365 days)
+    ''' that altatecLoginStatistikFirmen counts. The stored per-company counts stay.
     ''' </summary>
     Public Shared Sub ClearemisLoginStatistik()
-        altatecClass.SQLExecute("DELETE FROM emisloginstatistikfirmen;", "", False)
+        Dim sErr As String = ""
+        MitDatum("DELETE FROM emisloginstatistik WHERE Datum < @d;", Date.Today.AddDays(-365), sErr)
+        If sErr <> "" Then altatecClass.altatecWriteLine("ClearemisLoginStatistik | " & sErr, "drot", 0, True, CStr(0), "", "", "altatecLoginStatistik", False, True, False, "", "", 0L)
     End Sub
 
     ''' <summary>

@@ -217,8 +217,8 @@ Partial Public Class ServerClass
                         FENVAVEL.FENVAVEL_KundenDatenExport()
                     End If
 
-                ' For LANTELIX, the minute "33" block below runs altatecLoginStatistik after this in the
-                ' same call, so the statistics are cleared first and rebuilt afterwards.
+                ' For LANTELIX, the logins counted for good (older than a year) are cleared, then the counts
+                ' per company stored; the minute "33" block below shows the totals after this in the same call.
                 Case "23:33"
                     altatecClass.ReOrgASPNameInKorrespondenz()
                     If gAnpassungsnummer = "LANTELIX" Then

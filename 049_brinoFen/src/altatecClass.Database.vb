@@ -39,7 +39,7 @@ Partial Public Class altatecClass
         End Try
     End Function
 
-    ''' <summary>Reads a query into a SafeDataTable; on failure sErr holds the error text.</summary>
+    ''' <summary>Reads a query into a SafeDataTable; on failure Nothing, and sErr holds the error text.</summary>
     Public Shared Function getDataTable(ByVal sSQL As String, Optional ByRef sErr As String = "", Optional ByVal sDB_ConnString As String = "") As SafeDataTable
         Dim dt As New SafeDataTable
         sErr = ""
@@ -53,6 +53,7 @@ Partial Public Class altatecClass
             End Using
         Catch ex As Exception
             sErr = ex.Message
+            Return Nothing
         End Try
         Return dt
     End Function
@@ -163,7 +164,7 @@ Partial Public Class altatecClass
     Public Shared Function getWertFromDBFeld(ByVal sSQL As String, Optional ByVal sDB_ConnString As String = "") As String
         Dim sErr As String = ""
         Dim dt = getDataTable(sSQL, sErr, sDB_ConnString)
-        If dt.Rows.Count = 0 OrElse IsDBNull(dt.Rows(0)(0)) Then Return ""
+        If dt Is Nothing OrElse dt.Rows.Count = 0 OrElse IsDBNull(dt.Rows(0)(0)) Then Return ""
         Return CStr(dt.Rows(0)(0))
     End Function
 
@@ -188,6 +189,7 @@ Partial Public Class altatecClass
     Public Shared Sub mySQLDBReOrg()
         Dim sErr As String = ""
         Dim dt = getDataTable("SHOW TABLE STATUS WHERE Comment <> 'VIEW';", sErr, "")
+        If dt Is Nothing Then Return
         For Each r As DataRow In dt.Rows
             Dim sTab As String = CStr(r("Name")).Replace("`", "")
             For Each sCmd In {"CHECK TABLE", "ANALYZE TABLE", "OPTIMIZE TABLE"}

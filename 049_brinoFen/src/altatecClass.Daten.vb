@@ -24,11 +24,12 @@ Partial Public Class altatecClass
 
 #Region "Addresses and contacts"
 
-    ''' <summary>"Vorname Nachname" of contact lASPNummer; lALTATECNummer receives its address.</summary>
-    Public Shared Function getASPName(ByVal lASPNummer As Long, Optional ByRef lALTATECNummer As Long = 0, Optional ByVal sZusatz As String = "") As String
-        Dim r = ErsteZeile("SELECT ALTATECNummer, AnsprechpartnerVorname, AnsprechpartnerNachname FROM ansprechpartner WHERE `Zähler`=@p0;", lASPNummer)
+    ''' <summary>"Vorname Nachname" of contact lASPNummer; lALTATECNummer receives its address, sEmail its e-mail address.</summary>
+    Public Shared Function getASPName(ByVal lASPNummer As Long, Optional ByRef lALTATECNummer As Long = 0, Optional ByRef sEmail As String = "") As String
+        Dim r = ErsteZeile("SELECT ALTATECNummer, AnsprechpartnerVorname, AnsprechpartnerNachname, `E-Mail` FROM ansprechpartner WHERE `Zähler`=@p0;", lASPNummer)
         If r Is Nothing Then Return ""
         lALTATECNummer = CLng(NullConverterZahl3(r("ALTATECNummer")))
+        sEmail = NullConverter3(r("E-Mail"))
         Return (NullConverter3(r("AnsprechpartnerVorname")) & " " & NullConverter3(r("AnsprechpartnerNachname"))).Trim
     End Function
 
@@ -130,6 +131,7 @@ Partial Public Class altatecClass
         Dim dt = getDataTable(sSQL, sErr, "")
         Combo.Items.Clear()
         If bLeerEintrag Then Combo.Items.Add("")
+        If dt Is Nothing Then Return
         For Each r As DataRow In dt.Rows
             Combo.Items.Add(NullConverter3(r("ComboFeld")))
         Next
@@ -145,9 +147,9 @@ Partial Public Class altatecClass
         Return If(s = "", "0", s)
     End Function
 
-    ''' <summary>The user's folder below gWAVPfad (created when missing), with trailing "\".</summary>
+    ''' <summary>The user's folder gWAVPfad\UserHome\&lt;user&gt;\ (created when missing), where the SMTP service finds "USERHOME\" files.</summary>
     Public Shared Function getUserHome(ByVal sUser As String) As String
-        Dim sPfad As String = MitBackslash(System.IO.Path.Combine(If(gWAVPfad <> "", gWAVPfad, gLocalUserPath), "User", If(sUser, "")))
+        Dim sPfad As String = MitBackslash(If(gWAVPfad <> "", gWAVPfad, gLocalUserPath) & "UserHome\" & If(sUser, ""))
         DirExists(sPfad, True)
         Return sPfad
     End Function

@@ -46,26 +46,44 @@ Partial Public Class altatecClass
     End Function
 
     ''' <summary>
-    ''' Files documents into the store of sModul (Adresse, Angebot, Auftrag, Artikel, Bestell):
-    ''' the file is copied into the module's folder and listed in dateianhang (WAS = sModul; for
-    ''' addresses DSNummer is the current address gALTATECNummer). "" or the error text.
+    ''' Files documents to a record of sModul (Adresse, Angebot, Auftrag, Artikel, Bestell, Projekt) through
+    ''' altatecSET_Dokument.RunSaveDokument, as DokumentenverwAuswahl's Btn7 does: copied to gScannPfad\DA&lt;n&gt;\
+    ''' and listed in dateianhang (DSNummer the record, WAS = sModul). The record is the caller's address
+    ''' (gALTATECNummer) when it has one, else the one the user chooses. "" or the error text.
     ''' </summary>
     Public Shared Function SaveDokumentInDokument(ByVal sModul As String, ByVal sDatei As String, ByVal sDateien As IEnumerable(Of String), ByVal sBetreff As String) As String
         Try
+            Dim sNr As String = If(sModul = "Adresse" AndAlso Val(gALTATECNummer) > 0, gALTATECNummer, DatensatzWaehlen(sModul))
+            If Val(sNr) <= 0 Then Return "Kein Datensatz gewählt"
             For Each s In DateiListe(sDatei, sDateien)
-                Dim sNeu As String = DateiAblegen(s, DokumentPfad(sModul))
-                Dim sErr = InsertP("dateianhang", "", "L" & C & "Nummer" & C & getZählerID("dateianhang", ""),
-                                   "L" & C & "DSNummer" & C & If(sModul = "Adresse", CStr(Val(gALTATECNummer)), "0"),
-                                   "T" & C & "Datei" & C & System.IO.Path.GetFileName(sNeu), "T" & C & "DateiPfad" & C & sNeu,
-                                   "L" & C & "Sicherheitsstufe" & C & gStandardBStufe, "T" & C & "Betreff" & C & If(sBetreff = "betreff", System.IO.Path.GetFileNameWithoutExtension(s), sBetreff),
-                                   "T" & C & "Anwender" & C & Username, "T" & C & "WAS" & C & sModul)
-                If sErr <> "" Then Return sErr
+                altatecSET_Dokument.Instance.sDSNummer = CStr(Val(sNr))
+                altatecSET_Dokument.Instance.sBetreff = If(sBetreff = "betreff", System.IO.Path.GetFileNameWithoutExtension(s.Substring(s.LastIndexOf("\"c) + 1)), sBetreff)
+                altatecSET_Dokument.Instance.sQuellDatei = s
+                altatecSET_Dokument.Instance.sWAS = sModul
+                altatecSET_Dokument.Instance.RunSaveDokument()
             Next
             Return ""
         Catch ex As Exception
             WriteErrLog(ex, "SaveDokumentInDokument", "")
             Return ex.Message
         End Try
+    End Function
+
+    ''' <summary>The record the user chooses for sModul: an address (as Btn7), a project, else its number; "" when cancelled.</summary>
+    Private Shared Function DatensatzWaehlen(ByVal sModul As String) As String
+        Select Case sModul
+            Case "Adresse"
+                AdressSuchMaske.mASPAuswahlJN = False
+                Dim dlg As New AdressSuchMaske(0, "", "", "", "")
+                dlg.ShowDialog()
+                Return If(dlg.Abgebrochen, "", CStr(dlg.ALTATECNummer))
+            Case "Projekt"
+                Dim w As New ProjektAuswahlFenster
+                w.ShowDialog()
+                Return CStr(w.Nummer)
+            Case Else
+                Return InputBox("Bitte geben Sie die Nummer ein!", sModul, "")
+        End Select
     End Function
 
     ''' <summary>Files documents into the information database: one infodb entry with its files (infodbdatei).</summary>

@@ -37,18 +37,16 @@ Partial Public Class altatecClass
         Return WertP("SELECT ALTATECNummer FROM ansprechpartner WHERE `Zähler`=@p0;", "", CLng(lASPNummer))
     End Function
 
-    ''' <summary>Closing of a letter to the contact: English when the contact's correspondence is English (korrespondenz.Sprache), else German.</summary>
+    ''' <summary>The contact's own closing (anredeasp.Gruss, the user's own entry first), "" when none.</summary>
     Public Shared Function getASPAnredeGruss(ByVal lASPNummer As Object) As String
-        Dim sSprache As String = ""
-        If IsNumeric(lASPNummer) Then sSprache = WertP("SELECT Sprache FROM korrespondenz WHERE ASPNr=@p0 AND COALESCE(Sprache,'')<>'' ORDER BY Nummer DESC LIMIT 1;", "", CLng(lASPNummer)).Trim.ToLower
-        If sSprache.StartsWith("en") OrElse sSprache.StartsWith("e") AndAlso sSprache.Length = 1 Then Return "Kind regards"
-        Return "Mit freundlichen Grüßen"
+        If Not IsNumeric(lASPNummer) Then Return ""
+        Return WertP("SELECT Gruss FROM anredeasp WHERE ASPNummer=@p0 AND COALESCE(Gruss,'')<>'' ORDER BY `User`=@p1 DESC, TStamp DESC LIMIT 1;", "", CLng(lASPNummer), Username)
     End Function
 
-    ''' <summary>The user's closing text (gMFGText), else the closing for the contact.</summary>
+    ''' <summary>The user's closing text (gMFGText, else the setting MFGText).</summary>
     Public Shared Function getMFGText(ByVal lALTATECNummer As Object, ByVal lASPNummer As Object) As String
         If gMFGText.Trim <> "" Then Return gMFGText
-        Return getASPAnredeGruss(lASPNummer)
+        Return getREG("MFGText", "Mit freundlichen Grüßen")
     End Function
 
 #End Region
@@ -160,7 +158,8 @@ Partial Public Class altatecClass
 
     ''' <summary>
     ''' Opens the mail window (EmailSenden.exe) with a prepared mail. The values are handed over in
-    ''' the SendEmail_* settings the mail window reads.
+    ''' the SendEmail_* settings the mail window reads (sMailtext5, the HTML text 061 passes, as SendEmail_Mailtext5;
+    ''' sCcZusatz joins the copy receivers). bWarten waits until the mail window is closed.
     ''' </summary>
     Public Shared Sub EmailVersenden(ByVal sALTATECNummer As Object, ByVal sASPNummer As Object, ByVal sProjektnummer As String, ByVal sASPName As String,
                                      ByVal sTo As String, ByVal sCc As String, ByVal sBcc As String, ByVal sBetreff As String,
@@ -170,22 +169,23 @@ Partial Public Class altatecClass
                                      Optional ByVal bBetreffGesperrt As Boolean = False, Optional ByVal bMailtextGesperrt As Boolean = False, Optional ByVal bGleichSenden As Boolean = False,
                                      Optional ByVal bEntwurf As Boolean = False, Optional ByVal b21 As Boolean = False, Optional ByVal b22 As Boolean = False,
                                      Optional ByVal sKorrnummer As Object = "0", Optional ByVal sSicherheitsstufe As Object = "", Optional ByVal sProfilname As String = "",
-                                     Optional ByVal b26 As Boolean = False, Optional ByVal s27 As String = "", Optional ByVal s28 As String = "",
-                                     Optional ByVal b29 As Boolean = False, Optional ByVal b30 As Boolean = False, Optional ByVal b31 As Boolean = False,
-                                     Optional ByVal b32 As Boolean = False)
+                                     Optional ByVal b26 As Boolean = False, Optional ByVal sMailtext5 As String = "", Optional ByVal sCcZusatz As String = "",
+                                     Optional ByVal bHTML As Boolean = False, Optional ByVal bAusMailcenter As Boolean = False, Optional ByVal b31 As Boolean = False,
+                                     Optional ByVal bWarten As Boolean = False)
         Dim jn = Function(b As Boolean) If(b, "1", "0")
         WriteReg("SendEmail_ALTATECNummer", CStr(sALTATECNummer))
         WriteReg("SendEmail_ASPNummer", CStr(sASPNummer))
         WriteReg("SendEmail_Projektnummer", If(sProjektnummer, ""))
         WriteReg("SendEmail_ASPName", If(sASPName, ""))
         WriteReg("SendEmail_To", If(sTo, ""))
-        WriteReg("SendEmail_Cc", If(sCc, ""))
+        WriteReg("SendEmail_Cc", String.Join(";", {sCc, sCcZusatz}.Where(Function(s) Not String.IsNullOrEmpty(s))))
         WriteReg("SendEmail_Bcc", If(sBcc, ""))
         WriteReg("SendEmail_Betreff", If(sBetreff, ""))
         WriteReg("SendEmail_EMailArt", If(sEMailArt, ""))
         WriteReg("SendEmail_Uhrzeit", If(sUhrzeit, ""))
         WriteReg("SendEmail_Kontoname", If(sKontoname, ""))
         WriteReg("SendEmail_Mailtext", If(sMailtext, ""))
+        WriteReg("SendEmail_Mailtext5", If(sMailtext5, ""))
         WriteReg("SendEmail_Anhang", If(sAnhang, ""))
         WriteReg("SendEmail_ToEnabledFalse", jn(bToGesperrt))
         WriteReg("SendEmail_CcEnabledFalse", jn(bCcGesperrt))
@@ -197,7 +197,7 @@ Partial Public Class altatecClass
         WriteReg("SendEmail_Korrnummer", CStr(If(sKorrnummer, "0")))
         WriteReg("SendEmail_Sicherheitsstufe", CStr(If(sSicherheitsstufe, "")))
         WriteReg("SendEmail_Profilname", If(sProfilname, ""))
-        Shell3("EmailSenden.exe", "", "", "", False, ProcessWindowStyle.Normal, True)
+        Shell3("EmailSenden.exe", "", "", "", bWarten, ProcessWindowStyle.Normal, True)
     End Sub
 
 #End Region

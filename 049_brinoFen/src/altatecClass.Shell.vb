@@ -128,12 +128,14 @@ Partial Public Class altatecClass
         Return erg
     End Function
 
-    ''' <summary>Starts an altatec program of gWAVPfad; the process id, 0 when it failed.</summary>
-    Public Shared Function Shell3(ByVal sExe As String, Optional ByVal sArgumente As String = "", Optional ByVal sArbeitsverzeichnis As String = "",
+    ''' <summary>
+    ''' Starts an altatec program of gWAVPfad; the process id, 0 when it failed. sFenstertitel and
+    ''' sFensterklasse name the program's window (title, VB6 window class); they don't change the start.
+    ''' </summary>
+    Public Shared Function Shell3(ByVal sExe As String, Optional ByVal sArgumente As String = "", Optional ByVal sFenstertitel As String = "",
                                   Optional ByVal sFensterklasse As String = "", Optional ByVal bWarten As Boolean = False,
                                   Optional ByVal WindowStyle As ProcessWindowStyle = ProcessWindowStyle.Normal, Optional ByVal bFehlermeldung As Boolean = True) As Integer
         Dim psi As New ProcessStartInfo(ProgrammPfad(sExe), If(sArgumente, "")) With {.WindowStyle = WindowStyle}
-        If sArbeitsverzeichnis <> "" Then psi.WorkingDirectory = sArbeitsverzeichnis
         Return Starten(psi, bWarten, bFehlermeldung)
     End Function
 

@@ -120,6 +120,18 @@ Partial Public Class altatecClass
 #Region "Start"
 
     ''' <summary>
+    ''' On first use the connection, the user and the paths come from the user's settings, so a program that
+    ''' reads them before InitAltatec/DatenLaden (AdminCloseWatcher, mySQL_ConnString) has them.
+    ''' </summary>
+    Shared Sub New()
+        Try
+            getDBConn()
+            EinstellungenErgaenzen()
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>
     ''' Reads the connection and the paths from the registry settings and loads the user and
     ''' firm globals. Called first by every program.
     ''' </summary>
@@ -190,8 +202,8 @@ Partial Public Class altatecClass
         Else
             MakeConnStrings()
             If Username = "" Then Username = getREG("USERNAME_momentan", "")
-            If gWAVPfad = "" Then gWAVPfad = MitBackslash(getREG("Pfad_WAV" & sNr, getREG("Pfad_WAV", "")))
-            If gReportPfad = "" Then gReportPfad = MitBackslash(getREG("Pfad_Report" & sNr, getREG("Pfad_Report", gWAVPfad)))
+            gWAVPfad = MitBackslash(getREG("Pfad_WAV" & sNr, If(gWAVPfad <> "", gWAVPfad, getREG("Pfad_WAV", ""))))
+            gReportPfad = MitBackslash(getREG("Pfad_Report" & sNr, If(gReportPfad <> "", gReportPfad, getREG("Pfad_Report", gWAVPfad))))
         End If
         If gReportPfad = "" Then gReportPfad = gWAVPfad
         If CheckDBVerbindung() <> "" Then Return False
@@ -225,7 +237,7 @@ Partial Public Class altatecClass
     End Sub
 
     ''' <summary>
-    ''' The user, the paths and the mail program from the user's settings where still empty (values already set,
+    ''' The user, the paths, the mail program and the scanner program (017's altatec.scan.exe) from the user's settings where still empty (values already set,
     ''' e.g. from a service's ini, stay); so programs that start with DatenLaden alone (030, 071, 024, …) get them.
     ''' </summary>
     Private Shared Sub EinstellungenErgaenzen()
@@ -237,6 +249,7 @@ Partial Public Class altatecClass
         If gReportPfad = "" Then gReportPfad = MitBackslash(getREG("Pfad_Report", gWAVPfad))
         If gScannPfad = "" Then gScannPfad = MitBackslash(getREG("ScannPfad", ""))
         If gLocalEXEPfad = "" Then gLocalEXEPfad = MitBackslash(getREG("Pfad_Programm", AppDomain.CurrentDomain.BaseDirectory))
+        If gVelveTianEXE = "" Then gVelveTianEXE = "altatec.scan.exe"
         If gLocalUserPath = "" Then gLocalUserPath = MitBackslash(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "altatec"))
     End Sub
 

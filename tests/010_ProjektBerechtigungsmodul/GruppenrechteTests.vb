@@ -13,14 +13,10 @@ Imports Projekt_Berechtigungsmodul
 ''' </summary>
 Public Class GruppenrechteTests
 
-    Private Const DBNummer As String = "_T010"
     Private Const Alle As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
+    ' As the program starts: nothing calls InitAltatec, the connection comes from the user's settings (db/settings.sh).
     Shared Sub New()
-        For Each setting In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", setting(0) & DBNummer, setting(1))
-        Next
-        Assert.True(altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
         altatecClass.gConsoleJN = True
     End Sub
 

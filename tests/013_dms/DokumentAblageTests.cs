@@ -58,7 +58,7 @@ public class DokumentAblageTests
             // As MainWindow does with the contact number the address search returned (ReturnASPSuche).
             long lngASPNummer = 999999999;
             string sBetreff = "Lieferschein " + nr;
-            string sASPName = altatecClass.getASPName(nr, ref lngASPNummer, sBetreff);
+            string sASPName = altatecClass.getASPName(nr, ref lngASPNummer, ref sBetreff);
             long korr = altatecClass.SaveAdressDokumentInDokument(sASPName, nr.ToString(), sBetreff, lngASPNummer.ToString(), "", datei, "");
 
             Assert.True(korr > 0);
@@ -83,18 +83,23 @@ public class DokumentAblageTests
     }
 
     [Fact]
-    public void Zum_Angebot_und_zur_Infodatenbank()
+    public void Zur_Adresse_in_die_Dokumentenverwaltung_und_zur_Infodatenbank()
     {
-        string name = "Angebot-" + Guid.NewGuid().ToString("N").Substring(0, 8);
+        var nr = new Random().Next(500000000, 900000000);
+        string name = "Angebot-" + nr;
         string datei = Scan(name + ".pdf");
+        altatecClass.gScannPfad = Path.Combine(ordner, "Scan") + "/";
+        altatecClass.gALTATECNummer = nr.ToString();
         try
         {
-            Assert.Equal("", altatecClass.SaveDokumentInDokument("Angebot", datei, null, "betreff"));
-            var anhang = Tabelle("SELECT DSNummer, Datei, DateiPfad, Betreff, WAS FROM dateianhang WHERE Betreff = @p0", name);
+            // As the menu entry "Zur Adresse", for the address the caller has; the reader finds it as gScannPfad + Datei.
+            Assert.Equal("", altatecClass.SaveDokumentInDokument("Adresse", ordner + "\\" + name + ".pdf", null, "betreff"));
+            var anhang = Tabelle("SELECT Nummer, DSNummer, Datei, Betreff, WAS FROM dateianhang WHERE DSNummer = @p0", nr);
             Assert.Equal(1, anhang.Rows.Count);
-            Assert.Equal("Angebot", anhang.Rows[0]["WAS"]);
-            Assert.Equal(0L, Convert.ToInt64(anhang.Rows[0]["DSNummer"]));
-            Assert.True(File.Exists((string)anhang.Rows[0]["DateiPfad"]));
+            Assert.Equal("Adresse", anhang.Rows[0]["WAS"]);
+            Assert.Equal(name, anhang.Rows[0]["Betreff"]);
+            Assert.Equal("DA" + anhang.Rows[0]["Nummer"] + "\\" + name + ".pdf", anhang.Rows[0]["Datei"]);
+            Assert.Equal(File.ReadAllText(datei), File.ReadAllText(altatecClass.gScannPfad + anhang.Rows[0]["Datei"]));
 
             Assert.Equal("", altatecClass.SaveDokumentInInfoDB("InfoDB", datei, null));
             var info = Tabelle("SELECT i.Kategorie, i.Username, d.Datei, d.IstImWAVVerzeichnis FROM infodb i JOIN infodbdatei d ON d.InfoDBNummer = i.Nummer WHERE i.Quelle = @p0", name + ".pdf");
@@ -108,7 +113,8 @@ public class DokumentAblageTests
         }
         finally
         {
-            Sql("DELETE FROM dateianhang WHERE Betreff = @p0", name);
+            altatecClass.gALTATECNummer = "";
+            Sql("DELETE FROM dateianhang WHERE DSNummer = @p0", nr);
             Sql("DELETE d FROM infodbdatei d JOIN infodb i ON d.InfoDBNummer = i.Nummer WHERE i.Quelle = @p0", name + ".pdf");
             Sql("DELETE FROM infodb WHERE Quelle = @p0", name + ".pdf");
             Directory.Delete(ordner, true);

@@ -93,7 +93,9 @@ Public Class AltatecClassTests
         Dim sErr As String = ""
         Dim dt = altatecClass.getDataTable("SELECT * FROM " & sTab & ";", sErr, "")
         Assert.Contains(sTab, sErr)
-        Assert.Equal(0, dt.Rows.Count)
+        Assert.Null(dt)
+        ' The connection test of 030/028/016/061: Nothing means "no connection".
+        Assert.Null(altatecClass.getDataTable("SELECT 1;", sErr, "server=127.0.0.1;user id=altatec; password=; database=" & Tag & "_fehlt; port=3306; pooling=false; Connect Timeout=1000;"))
         Assert.Equal("", altatecClass.SQLExecute("UPDATE gruppen SET Gruppe=Gruppe WHERE 1=0;", "", False))
     End Sub
 
@@ -186,6 +188,106 @@ Public Class AltatecClassTests
         Assert.Equal("Fehler", dt.Rows(0)("Betreff"))
         Assert.Contains("Quelle " & Tag, CStr(dt.Rows(0)("Messages")))
         Sql("DELETE FROM s_mail_log WHERE Messages LIKE @p0;", "%kaputt " & Tag & "%")
+    End Sub
+
+    <Fact>
+    Public Sub ContactLookups_GiveTheContactsMailAndOwnClosing()
+        Dim lASP = 910000000L + Process.GetCurrentProcess().Id
+        Sql("INSERT INTO ansprechpartner (`Zähler`, ALTATECNummer, AnsprechpartnerVorname, AnsprechpartnerNachname, `E-Mail`) VALUES (@p0, @p1, 'Eva', 'Muster', @p2);", lASP, lASP + 1, Tag & "@kunde.example")
+        Try
+            ' As 055's "E-Mail": the third argument becomes the To of EmailVersenden.
+            Dim IDASP As Long = 999999999
+            Dim aspInfo As String = ""
+            Assert.Equal("Eva Muster", altatecClass.getASPName(CStr(lASP), IDASP, aspInfo))
+            Assert.Equal(lASP + 1, IDASP)
+            Assert.Equal(Tag & "@kunde.example", aspInfo)
+            ' As 069: "" lets the user's MFGText setting in; the contact's own closing wins.
+            Assert.Equal("", altatecClass.getASPAnredeGruss(CStr(lASP)))
+            Sql("INSERT INTO anredeasp (ASPNummer, `User`, Gruss, TStamp) VALUES (@p0, @p1, 'Herzliche Grüße', NOW());", lASP, altatecClass.Username)
+            Assert.Equal("Herzliche Grüße", altatecClass.getASPAnredeGruss(CStr(lASP)))
+        Finally
+            Sql("DELETE FROM ansprechpartner WHERE `Zähler`=@p0;", lASP)
+            Sql("DELETE FROM anredeasp WHERE ASPNummer=@p0;", lASP)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UserHome_IsTheUserHomeFolderTheSMTPServiceMaps()
+        Dim sAlt = altatecClass.gWAVPfad
+        altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), Tag & "_home") & "/"
+        Try
+            Dim sHome = altatecClass.getUserHome(Tag)
+            Assert.Equal(altatecClass.gWAVPfad & "UserHome\" & Tag & "\", sHome)
+            Assert.True(IO.Directory.Exists(IO.Path.Combine(altatecClass.gWAVPfad, "UserHome", Tag)))
+        Finally
+            IO.Directory.Delete(altatecClass.gWAVPfad, True)
+            altatecClass.gWAVPfad = sAlt
+        End Try
+    End Sub
+
+    ''' <summary>An altatec program in gWAVPfad as a script: it waits a second, then notes its arguments.</summary>
+    Private Shared Function Programm(ByVal sOrdner As String, ByVal sExe As String) As String
+        IO.Directory.CreateDirectory(sOrdner)
+        Dim sDatei = IO.Path.Combine(sOrdner, sExe)
+        IO.File.WriteAllText(sDatei, "#!/bin/sh" & vbLf & "sleep 1; echo ""$@"" > """ & sDatei & ".lauf""" & vbLf)
+        Process.Start("chmod", "+x """ & sDatei & """").WaitForExit()
+        Return sDatei & ".lauf"
+    End Function
+
+    <Fact>
+    Public Sub Shell3_StartsWithTheWindowTitleAsThirdArgument()
+        Dim sAlt = altatecClass.gWAVPfad
+        altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), Tag & "_shell") & "/"
+        Try
+            ' As 025's BtnStart.
+            Dim sLauf = Programm(altatecClass.gWAVPfad, "altatecExchangeSync.net.exe")
+            Assert.NotEqual(0, altatecClass.Shell3("altatecExchangeSync.net.exe", "midano_PE", "altatecExchangeSync.net", "ThunderRT6FormDC", True, ProcessWindowStyle.Normal, False))
+            Assert.Equal("midano_PE", IO.File.ReadAllText(sLauf).Trim)
+        Finally
+            IO.Directory.Delete(altatecClass.gWAVPfad, True)
+            altatecClass.gWAVPfad = sAlt
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EmailVersenden_HandsOverTextAndCopyAndWaitsWhenAsked()
+        Dim sAlt = altatecClass.gWAVPfad
+        altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), Tag & "_mail") & "/"
+        Try
+            ' As 061's appointment confirmation, which deletes the attachment right after the call.
+            Dim sLauf = Programm(altatecClass.gWAVPfad, "EmailSenden.exe")
+            altatecClass.EmailVersenden(999999999, 0, "", "Eva Muster", "eva@kunde.example", "", "", "Terminbestätigung: " & Tag, "", "", "", "", "", False, False, False, False, False, False, False, False, False,
+                                        0, "2", "normal", False, "Sehr geehrte Frau Muster,<br>" & Tag, "chef@firma.example", True, False, False, True)
+            Assert.True(IO.File.Exists(sLauf))
+            Assert.Equal("Sehr geehrte Frau Muster,<br>" & Tag, altatecClass.getREG("SendEmail_Mailtext5", ""))
+            Assert.Equal("chef@firma.example", altatecClass.getREG("SendEmail_Cc", ""))
+        Finally
+            IO.Directory.Delete(altatecClass.gWAVPfad, True)
+            altatecClass.gWAVPfad = sAlt
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ScannerProgram_IsAltatecScan()
+        ' As 006's scanner tile names the module.
+        Assert.Equal("altatec.scan", Replace(altatecClass.gVelveTianEXE, ".exe", "", , , CompareMethod.Text))
+    End Sub
+
+    <Fact>
+    Public Sub LoginStatistics_KeepTheCountsAndClearOnlyLoginsCountedForGood()
+        Dim sFirma = "Firma " & Tag
+        Sql("INSERT INTO emisloginstatistik (Datum, ALTATECNummer, Firma) VALUES (NOW(), 4711, @p0), (@p1, 4711, @p0);", sFirma, Now.AddDays(-400))
+        Try
+            ' As StartServer's command "altatecLoginStatistik".
+            ServerClass.altatecLoginStatistik()
+            ServerClass.altatecLoginStatistikFirmen()
+            ServerClass.ClearemisLoginStatistik()
+            Assert.Equal({"1:1", "365:1"}, Tabelle("SELECT CONCAT(Tage, ':', Anzahl) FROM emisloginstatistikfirmen WHERE Firma=@p0 AND Tage IN (1, 365) ORDER BY Tage;", sFirma).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray)
+            Assert.Equal(1, Tabelle("SELECT Nummer FROM emisloginstatistik WHERE Firma=@p0;", sFirma).Rows.Count)
+        Finally
+            Sql("DELETE FROM emisloginstatistik WHERE Firma=@p0;", sFirma)
+            Sql("DELETE FROM emisloginstatistikfirmen WHERE Firma=@p0;", sFirma)
+        End Try
     End Sub
 
 End Class

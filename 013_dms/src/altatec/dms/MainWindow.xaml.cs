@@ -189,14 +189,14 @@ namespace altatec.dms
                                     {
                                         long lngASPNummer;
                                         // 999999999 is only the starting value; getASPName
-                                        // receives it by reference and sets it to the address number;
-                                        // the subject is passed on as it is.
+                                        // receives it by reference and may overwrite it together
+                                        // with the subject.
                                         lngASPNummer = 999999999;
                                         string sASPName;
                                         // A non-numeric return value throws here, so nothing is
                                         // filed and the window stays open.
                                         long AID = Conversions.ToLong(sReturn);
-                                        sASPName = brinoFen.altatecClass.getASPName(AID, ref lngASPNummer, sBetreff);
+                                        sASPName = brinoFen.altatecClass.getASPName(AID, ref lngASPNummer, ref  sBetreff);
 
                                         brinoFen.altatecClass.SaveAdressDokumentInDokument(sASPName, sReturn, sBetreff, Conversions.ToString(lngASPNummer), "", sPDFDatei, "");
                                     }
