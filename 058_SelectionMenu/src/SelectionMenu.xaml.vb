@@ -593,9 +593,9 @@ Partial Public Class MainWindow
                 If dt Is Nothing = False Then
                     If dt.Rows.Count = 1 Then
                         StaticDataContext.ComCenter.UnreadMessages = dt(0).Item("COUNT")
-                        StaticDataContext.ComCenter.Subject = dt(0).Item("Betreff")
-                        StaticDataContext.ComCenter.From = dt(0).Item("eFrom")
-                        StaticDataContext.ComCenter.Message = dt(0).Item("eText")
+                        StaticDataContext.ComCenter.Subject = DBNullConverterString(dt(0).Item("Betreff"))
+                        StaticDataContext.ComCenter.From = DBNullConverterString(dt(0).Item("eFrom"))
+                        StaticDataContext.ComCenter.Message = DBNullConverterString(dt(0).Item("eText"))
                     End If
                 End If
             End Using
@@ -611,7 +611,7 @@ Partial Public Class MainWindow
                             StaticDataContext.Resubmission.Count = dt.Rows.Count
                             ' Make sure we don't add duplicate resubmissions.
                             If New List(Of Resubmission)(StaticDataContext.Resubmission.Resubmissions).Exists(Function(x) x.Nummer = [dtRow].Item("nummer")) = False Then
-                                StaticDataContext.Resubmission.Resubmissions.Add(New Resubmission() With {.Nummer = [dtRow].Item("nummer"), .Subject = [dtRow].Item("text"), .From = [dtRow].Item("von_mitarbeiter"), .Message = [dtRow].Item("TextM")})
+                                StaticDataContext.Resubmission.Resubmissions.Add(New Resubmission() With {.Nummer = [dtRow].Item("nummer"), .Subject = DBNullConverterString([dtRow].Item("text")), .From = DBNullConverterString([dtRow].Item("von_mitarbeiter")), .Message = DBNullConverterString([dtRow].Item("TextM"))})
                             End If
                         Next
                     End If
@@ -1272,7 +1272,8 @@ Partial Public Class MainWindow
     Private Sub btnResetSettings_Click(sender As Object, e As RoutedEventArgs)
         ' Only the stored settings are replaced. Controls and the wallpaper manager keep their
         ' current state.
-        _SettingsManager = New SettingsManager()
+        _SettingsManager.MenuSettings = New MenuSettings()
+        _SettingsManager.MenuSettings.UseStandardSettings()
 
         _SettingsManager.SaveSettings()
     End Sub

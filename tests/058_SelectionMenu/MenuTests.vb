@@ -1,12 +1,16 @@
+Imports System.Reflection
+Imports System.Runtime.Serialization
 Imports MySql.Data.MySqlClient
 Imports brinoFen
 Imports SelectionMenu
 
 ''' <summary>
 ''' The dashboard keeps its favourites in s_menue and its profile settings in MenuSettings.xml of
-''' the user's home. The search and the tile lists live in the window and cannot load under Mono.
+''' the user's home. The window is not built (Mono has no WPF): its tile lists are set as its XAML makes them.
 ''' </summary>
 Public Class MenuTests
+
+    Private Const Alle As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
     Private Shared ReadOnly Benutzer As String = "T058" & Guid.NewGuid().ToString("N").Substring(0, 8)
 
@@ -46,6 +50,52 @@ Public Class MenuTests
 
         TileCare.SaveFavorite("ALTATEC-CRM", "Terminplaner", True)
         Assert.Equal({New Object() {"ALTATEC-CRM", -1, -1, 0}}, Zeilen("Terminplaner"))
+    End Sub
+
+    <Fact>
+    Public Sub TileAddedToFavouritesComesUpInTheFavouritesList()
+        Dim w = CType(FormatterServices.GetUninitializedObject(GetType(MainWindow)), MainWindow)
+        MainWindow.Instance = w
+        w.TileCare = New TileCare()
+        w.TileViewModelObject = New TileViewModel()
+        GetType(MainWindow).GetMethod("initAllModuleTiles", Alle).Invoke(w, Nothing)
+        Dim alleModule As New Telerik.Windows.Controls.RadTileList With {.ItemsSource = w.TileViewModelObject.Tiles}
+        Dim favoriten As New Telerik.Windows.Controls.RadTileList
+        GetType(MainWindow).GetField("_RadTileList", Alle).SetValue(w, alleModule)
+        GetType(MainWindow).GetField("_RadTileListFav", Alle).SetValue(w, favoriten)
+        w.TileViewModelObject.PresentView()
+        MainWindow.GroupInstance = alleModule.Groups
+
+        ' "Zu Favoriten hinzufügen" on the fourth tile of the second group (ALTATEC-Auftrag).
+        w.TileCare.AddToFavorite(CType(alleModule.Groups(1).Items(3), Telerik.Windows.Controls.Tile))
+
+        Assert.Equal({"Bestellungen"}, w.TileViewModelObject.TilesFavorite.Select(Function(t) t.Name).ToArray())
+        Dim kachel = CType(favoriten.Groups.Single().Items.Single(), Telerik.Windows.Controls.Tile)
+        Assert.Same(TileContextMenu.InstanceFavorite, kachel.ContextMenu)
+        Assert.Equal({New Object() {"ALTATEC-Auftrag", -1, -1, 0}}, Zeilen("Bestellungen"))
+    End Sub
+
+    <Fact>
+    Public Sub LiveTileOfAUserWithoutUnreadMailLoadsTheFollowUps()
+        Dim nr As Integer = New Random().Next(500000000, 900000000)
+        Using con As New MySqlConnection(altatecClass.getDBConn())
+            con.Open()
+            Using cmd As New MySqlCommand("INSERT INTO wiedervorlage (Nummer, von_mitarbeiter, an_mitarbeiter, `text`, erledigt) VALUES (@n, 'Chef', @u, 'Rückruf', 0);", con)
+                cmd.Parameters.AddWithValue("@n", nr)
+                cmd.Parameters.AddWithValue("@u", Benutzer)
+                cmd.ExecuteNonQuery()
+                Try
+                    Dim w = CType(FormatterServices.GetUninitializedObject(GetType(MainWindow)), MainWindow)
+                    GetType(MainWindow).GetMethod("refreshLiveTileContent", Alle).Invoke(w, Nothing)
+
+                    Assert.Equal(0, StaticDataContext.ComCenter.UnreadMessages)
+                    Assert.Contains(StaticDataContext.Resubmission.Resubmissions, Function(r) r.Nummer = nr.ToString() AndAlso r.Subject = "Rückruf" AndAlso r.Message = "")
+                Finally
+                    cmd.CommandText = "DELETE FROM wiedervorlage WHERE Nummer=@n;"
+                    cmd.ExecuteNonQuery()
+                End Try
+            End Using
+        End Using
     End Sub
 
     <Fact>

@@ -40,10 +40,10 @@ namespace System.Windows.Controls
     public class DockPanel : Panel { }
     public class Grid : Panel { }
     public class HeaderedContentControl : ContentControl { }
-    public class HeaderedItemsControl : ItemsControl { }
+    public partial class HeaderedItemsControl : ItemsControl { }
     public class Image : System.Windows.FrameworkElement { }
     public class ListView : ListBox { }
-    public class MenuItem : HeaderedItemsControl { }
+    public partial class MenuItem : HeaderedItemsControl { }
     public class Panel : System.Windows.FrameworkElement { }
     public class PasswordBox : Control { }
     public class StackPanel : Panel { }
@@ -67,5 +67,5 @@ namespace System.Windows.Controls.Primitives
 namespace System.Windows
 {
     public class FrameworkContentElement : ContentElement { }
-    public class FrameworkElement : UIElement { }
+    public partial class FrameworkElement : UIElement { }
 }

@@ -108,7 +108,8 @@ namespace System.Windows.Data
         public System.Globalization.CultureInfo Culture { get; set; }
         public bool IsEmpty { get { return items.Count == 0; } }
         public bool Contains(object item) { return items.Contains(item); }
-        public System.Collections.IEnumerator GetEnumerator() { return items.GetEnumerator(); }
+        /// <summary>Unfiltered, the list as it is now (as WPF's view over a list without sorting or filter).</summary>
+        public System.Collections.IEnumerator GetEnumerator() { return (filter == null ? list : items).GetEnumerator(); }
 
         public override void Refresh()
         {
