@@ -141,14 +141,7 @@ Public Class Kalendersuche
             rs.Open(squery, cn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockReadOnly)
 
             Using adap = New OleDbDataAdapter()
-                ' OleDbDataAdapter.Fill takes only a COM ADO recordset, so the rows are copied here.
-                For Each f As ADODB.Field In rs.Fields
-                    dt.Columns.Add(f.Name, GetType(Object))
-                Next
-                Do Until rs.EOF
-                    dt.Rows.Add(rs.Fields.Cast(Of ADODB.Field).Select(Function(f) f.Value).ToArray())
-                    rs.MoveNext()
-                Loop
+                RecordsetInTabelle(rs, dt)
                 ' The combo items are plain strings, so assigning the stored name selects the
                 ' matching entry again.
                 comboAnwender.SelectedItem = sname
@@ -498,14 +491,7 @@ Public Class Kalendersuche
             i = i + 1
 
             Using adap = New OleDbDataAdapter()
-                ' OleDbDataAdapter.Fill takes only a COM ADO recordset, so the rows are copied here.
-                For Each f As ADODB.Field In rs.Fields
-                    dt.Columns.Add(f.Name, GetType(Object))
-                Next
-                Do Until rs.EOF
-                    dt.Rows.Add(rs.Fields.Cast(Of ADODB.Field).Select(Function(f) f.Value).ToArray())
-                    rs.MoveNext()
-                Loop
+                RecordsetInTabelle(rs, dt)
                 DataGrid.ItemsSource = dt.DefaultView
                 lbCount.Content = dt.Rows.Count
             End Using
@@ -629,5 +615,16 @@ Public Class Kalendersuche
         If value Is Nothing Then Return ""
         Return value.Replace("\", "\\").Replace("'", "''")
     End Function
+
+    ''' <summary>Copies the recordset's columns and rows into dt: OleDbDataAdapter.Fill takes only a COM ADO recordset.</summary>
+    Private Shared Sub RecordsetInTabelle(ByVal rs As ADODB.Recordset, ByVal dt As DataTable)
+        For Each f As ADODB.Field In rs.Fields
+            dt.Columns.Add(f.Name, GetType(Object))
+        Next
+        Do Until rs.EOF
+            dt.Rows.Add(rs.Fields.Cast(Of ADODB.Field).Select(Function(f) f.Value).ToArray())
+            rs.MoveNext()
+        Loop
+    End Sub
 
 End Class
