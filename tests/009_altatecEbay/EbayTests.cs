@@ -141,6 +141,34 @@ namespace altatec.Ebay.Tests
             }
         }
 
+        [Fact]
+        public void UpdateSendsTheEanOfEachListedArticle()
+        {
+            EnsureUser();
+            Core.Init();
+            altatecClient.Init();
+            EbayCore.Init();
+
+            string ean = "40" + new Random().Next(10000000, 99999999);
+            int nummer = Convert.ToInt32(Scalar("INSERT INTO artikel (ArtikelnummerKunde, EANCode, Hersteller, Herstellernummer) VALUES (@p0, @p0, 'T18', 'T18-1'); SELECT LAST_INSERT_ID();", ean));
+            ApiServer server = ApiServer.At(EbayCore.ApiServerUrl);
+            var listed = new ItemType { ItemID = "9" + ean };
+            server.Items.Add(listed);
+            try
+            {
+                Scalar("INSERT INTO ecommerce_artikel (Nummer, EbayID) VALUES (@p0, @p1)", nummer, listed.ItemID);
+                new EbayManager().updateItems(new ListBox());
+
+                Assert.Equal(ean, listed.ProductListingDetails?.EAN);
+            }
+            finally
+            {
+                server.Items.Remove(listed);
+                Scalar("DELETE FROM ecommerce_artikel WHERE Nummer = @p0", nummer);
+                Scalar("DELETE FROM artikel WHERE nummer = @p0", nummer);
+            }
+        }
+
         private static string Start(string args)
         {
             string dir = AppDomain.CurrentDomain.BaseDirectory;

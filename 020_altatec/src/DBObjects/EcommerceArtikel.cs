@@ -29,7 +29,7 @@ namespace altatec.DBObjects
         #endregion
 
         #region Properties
-        public string EbayID { get; set; }
+        public string EbayID { get { return Data["EbayID"] + ""; } }
         #endregion
         #region Attribute
         /// <summary>
