@@ -13,8 +13,7 @@ Partial Public Class ServerClass
     ''' (s_mail_log.KannDurchReOrgGeloeschtJN = -1) and older than 14 days, as the POP3 reader does.
     ''' </summary>
     Public Shared Sub ReOrgDEL()
-        Dim sErr As String = ""
-        MitDatum("DELETE FROM `s_mail_log` WHERE `Uhrzeit` < @d AND `KannDurchReOrgGeloeschtJN`=-1;", DateAdd("d", -14, Date.Now), sErr)
+        Dim sErr As String = altatecClass.ExecuteP("DELETE FROM `s_mail_log` WHERE `Uhrzeit` < @p0 AND `KannDurchReOrgGeloeschtJN`=-1;", "", DateAdd("d", -14, Date.Now))
         If sErr <> "" Then altatecClass.altatecWriteLine("ReOrgDEL | " & sErr, "drot", 0, True, CStr(0), "", "", "ReOrgDEL", False, True, False, "", "", 0L)
     End Sub
 
@@ -22,8 +21,8 @@ Partial Public Class ServerClass
     ''' Shows how many portal logins there were today and in the last 7 days.
     ''' </summary>
     Public Shared Sub altatecLoginStatistik()
-        Dim sHeute As String = ErsterWert(MitDatum("SELECT COUNT(*) FROM emisloginstatistik WHERE Datum >= @d;", Date.Today, ""))
-        Dim sWoche As String = ErsterWert(MitDatum("SELECT COUNT(*) FROM emisloginstatistik WHERE Datum >= @d;", Date.Today.AddDays(-7), ""))
+        Dim sHeute As String = altatecClass.WertP("SELECT COUNT(*) FROM emisloginstatistik WHERE Datum >= @p0;", "", Date.Today)
+        Dim sWoche As String = altatecClass.WertP("SELECT COUNT(*) FROM emisloginstatistik WHERE Datum >= @p0;", "", Date.Today.AddDays(-7))
         altatecClass.altatecWriteLine("Logins heute: " & sHeute & " | letzte 7 Tage: " & sWoche, "cyan", 0, True, CStr(0), "", "", "altatecLoginStatistik", False, True, False, "", "", 0L)
     End Sub
 
@@ -33,8 +32,8 @@ Partial Public Class ServerClass
     Public Shared Sub altatecLoginStatistikFirmen()
         For Each iTage As Integer In {1, 7, 30, 365}
             Dim sErr As String = ""
-            Dim dt = MitDatum("SELECT COUNT(*) AS Anzahl, ALTATECNummer, Firma FROM emisloginstatistik WHERE Datum >= @d GROUP BY ALTATECNummer, Firma;",
-                              Date.Today.AddDays(-iTage), sErr)
+            Dim dt = altatecClass.TabelleP("SELECT COUNT(*) AS Anzahl, ALTATECNummer, Firma FROM emisloginstatistik WHERE Datum >= @p0 GROUP BY ALTATECNummer, Firma;",
+                                           "", sErr, Date.Today.AddDays(-iTage))
             If sErr <> "" Then
                 altatecClass.altatecWriteLine("altatecLoginStatistikFirmen | " & sErr, "drot", 0, True, CStr(0), "", "", "altatecLoginStatistik", False, True, False, "", "", 0L)
                 Exit Sub
@@ -50,33 +49,8 @@ Partial Public Class ServerClass
     ''' that altatecLoginStatistikFirmen counts. The stored per-company counts stay.
     ''' </summary>
     Public Shared Sub ClearemisLoginStatistik()
-        Dim sErr As String = ""
-        MitDatum("DELETE FROM emisloginstatistik WHERE Datum < @d;", Date.Today.AddDays(-365), sErr)
+        Dim sErr As String = altatecClass.ExecuteP("DELETE FROM emisloginstatistik WHERE Datum < @p0;", "", Date.Today.AddDays(-365))
         If sErr <> "" Then altatecClass.altatecWriteLine("ClearemisLoginStatistik | " & sErr, "drot", 0, True, CStr(0), "", "", "altatecLoginStatistik", False, True, False, "", "", 0L)
     End Sub
 
-    ''' <summary>
-    ''' Runs sSQL with the date dDatum as its parameter @d and returns the rows it reads; on failure
-    ''' sErr holds the error text.
-    ''' </summary>
-    Private Shared Function MitDatum(ByVal sSQL As String, ByVal dDatum As Date, ByRef sErr As String) As DataTable
-        Dim dt As New DataTable
-        sErr = ""
-        Try
-            Using con As New MySql.Data.MySqlClient.MySqlConnection(If(altatecClass.DB_ConnString = "", altatecClass.getDBConn(), altatecClass.DB_ConnString)),
-                  da As New MySql.Data.MySqlClient.MySqlDataAdapter(sSQL, con)
-                da.SelectCommand.Parameters.AddWithValue("@d", dDatum)
-                da.Fill(dt)
-            End Using
-        Catch ex As Exception
-            sErr = ex.Message
-        End Try
-        Return dt
-    End Function
-
-    ''' <summary>The first value of the first row as text ("" when none).</summary>
-    Private Shared Function ErsterWert(ByVal dt As DataTable) As String
-        If dt.Rows.Count = 0 OrElse IsDBNull(dt.Rows(0)(0)) Then Return ""
-        Return CStr(dt.Rows(0)(0))
-    End Function
 End Class

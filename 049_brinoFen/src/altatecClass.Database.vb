@@ -86,7 +86,7 @@ Partial Public Class altatecClass
     End Function
 
     ''' <summary>getDataTable for a query with parameters @p0, @p1 ...</summary>
-    Private Shared Function TabelleP(ByVal sSQL As String, ByVal sDB_ConnString As String, ByRef sErr As String, ByVal ParamArray oWerte() As Object) As SafeDataTable
+    Friend Shared Function TabelleP(ByVal sSQL As String, ByVal sDB_ConnString As String, ByRef sErr As String, ByVal ParamArray oWerte() As Object) As SafeDataTable
         Dim dt As New SafeDataTable
         sErr = ""
         Try
@@ -103,7 +103,7 @@ Partial Public Class altatecClass
     End Function
 
     ''' <summary>getWertFromDBFeld for a query with parameters @p0, @p1 ...</summary>
-    Private Shared Function WertP(ByVal sSQL As String, ByVal sDB_ConnString As String, ByVal ParamArray oWerte() As Object) As String
+    Friend Shared Function WertP(ByVal sSQL As String, ByVal sDB_ConnString As String, ByVal ParamArray oWerte() As Object) As String
         Dim dt = TabelleP(sSQL, sDB_ConnString, "", oWerte)
         If dt.Rows.Count = 0 OrElse IsDBNull(dt.Rows(0)(0)) Then Return ""
         Return CStr(dt.Rows(0)(0))
@@ -117,7 +117,7 @@ Partial Public Class altatecClass
     End Function
 
     ''' <summary>SQLExecute for a statement with parameters @p0, @p1 ...: "" or the error text.</summary>
-    Private Shared Function ExecuteP(ByVal sSQL As String, ByVal sDB_ConnString As String, ByVal ParamArray oWerte() As Object) As String
+    Friend Shared Function ExecuteP(ByVal sSQL As String, ByVal sDB_ConnString As String, ByVal ParamArray oWerte() As Object) As String
         Try
             Using con As New MySqlConnection(Verbindung(sDB_ConnString))
                 con.Open()
