@@ -8,6 +8,7 @@ Imports brinoFen
 ''' The address search's query (AdressSuchMaske.composeSQLQuery, as Select_Click builds it from the boxes), run on
 ''' MariaDB. The window is not shown (Mono has no WPF): its field initialisers run, its boxes hold what was typed.
 ''' </summary>
+<Collection("brinoFen")>
 Public Class AdressSucheTests
 
     Private Const Alle As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
