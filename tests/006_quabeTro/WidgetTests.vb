@@ -1,4 +1,3 @@
-Imports MySql.Data.MySqlClient
 Imports brinoFen
 Imports quabeTro
 
@@ -19,21 +18,9 @@ Public Class WidgetTests
         altatecClass.Username = Benutzer
     End Sub
 
-    Private Shared Sub Execute(sql As String, ParamArray values() As Object)
-        Using con As New MySqlConnection(altatecClass.getDBConn())
-            con.Open()
-            Using cmd As New MySqlCommand(sql, con)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
     <Fact>
     Public Sub AngeboteOfTheUserStillOpen()
-        Execute("INSERT INTO angebotkopf (Nummer, FB1, AuftragstextIntern, `User`, Vertreter, Abgeschlossen) VALUES (@p0, 'Firma A', 'offen', @p1, '', 0), (@p2, 'Firma B', 'zu', @p1, '', 1), (@p3, 'Firma C', 'fremd', 'anderer', @p1, 0);", Basis, Benutzer, Basis + 1, Basis + 2)
+        Sql("INSERT INTO angebotkopf (Nummer, FB1, AuftragstextIntern, `User`, Vertreter, Abgeschlossen) VALUES (@p0, 'Firma A', 'offen', @p1, '', 0), (@p2, 'Firma B', 'zu', @p1, '', 1), (@p3, 'Firma C', 'fremd', 'anderer', @p1, 0);", Basis, Benutzer, Basis + 1, Basis + 2)
 
         Dim bearbeiter = Widget.LoadAngeboteData("Bearbeiter")
         Dim vertreter = Widget.LoadAngeboteData("Vertreter")
@@ -46,7 +33,7 @@ Public Class WidgetTests
 
     <Fact>
     Public Sub AnrufeShowTheTimeInPlaceOfMidnight()
-        Execute("INSERT INTO telefoneinheiten (`User`, Datum, Zeit, Kundenname, ASP, AL, BemerkungNeu) VALUES (@p0, '2026-03-04 00:00:00', '09:15:00', 'Anrufer GmbH', 'Frau X', 'AL1', 'Rückruf');", Benutzer)
+        Sql("INSERT INTO telefoneinheiten (`User`, Datum, Zeit, Kundenname, ASP, AL, BemerkungNeu) VALUES (@p0, '2026-03-04 00:00:00', '09:15:00', 'Anrufer GmbH', 'Frau X', 'AL1', 'Rückruf');", Benutzer)
 
         Dim anrufe = Widget.LoadAnrufeData()
 
@@ -58,7 +45,7 @@ Public Class WidgetTests
 
     <Fact>
     Public Sub ServicereportsCreatedByTheUserAndOpen()
-        Execute("INSERT INTO tkb (Bearbeiter, Betreff, FB1, ErstelltVon, abgeschlossen) VALUES ('B', @p1, 'F', @p0, 0), ('B', 'erledigt', 'F', @p0, 1);", Benutzer, "Wartung " & Benutzer)
+        Sql("INSERT INTO tkb (Bearbeiter, Betreff, FB1, ErstelltVon, abgeschlossen) VALUES ('B', @p1, 'F', @p0, 0), ('B', 'erledigt', 'F', @p0, 1);", Benutzer, "Wartung " & Benutzer)
 
         Dim reports = Widget.LoadServiceReportData()
 
@@ -67,8 +54,8 @@ Public Class WidgetTests
 
     <Fact>
     Public Sub EmailsUnreadInTheInboxWithTheCompany()
-        Execute("INSERT INTO adressen (ALTATECNummer, FB1) VALUES (@p0, 'Mailfirma');", Basis)
-        Execute("INSERT INTO korrespondenz (Nummer, ALTATECNummer, Betreff, Uhrzeit, KZ, Anwender, ePfad, UnGelesenJN) VALUES (@p0, @p1, 'neu', '2026-03-04 10:11:12', 'EE', @p2, 'Posteingang', -1), (@p3, @p1, 'gelesen', '2026-03-04 10:11:12', 'EE', @p2, 'Posteingang', 0);", Basis, Basis, Benutzer, Basis + 1)
+        Sql("INSERT INTO adressen (ALTATECNummer, FB1) VALUES (@p0, 'Mailfirma');", Basis)
+        Sql("INSERT INTO korrespondenz (Nummer, ALTATECNummer, Betreff, Uhrzeit, KZ, Anwender, ePfad, UnGelesenJN) VALUES (@p0, @p1, 'neu', '2026-03-04 10:11:12', 'EE', @p2, 'Posteingang', -1), (@p3, @p1, 'gelesen', '2026-03-04 10:11:12', 'EE', @p2, 'Posteingang', 0);", Basis, Basis, Benutzer, Basis + 1)
 
         Dim mails = Widget.LoadEmailsData()
 
@@ -79,7 +66,7 @@ Public Class WidgetTests
     <Fact>
     Public Sub NewsOfYesterdayAndToday()
         Dim betreff = "Nachricht " & Benutzer
-        Execute("INSERT INTO gruppen (Gruppe, SMTPUsername, Homepage, TStamp) VALUES ('News', @p0, 'http://news.example/1', NOW()), ('News', @p1, 'http://news.example/2', NOW() - INTERVAL 5 DAY);", betreff, betreff & " alt")
+        Sql("INSERT INTO gruppen (Gruppe, SMTPUsername, Homepage, TStamp) VALUES ('News', @p0, 'http://news.example/1', NOW()), ('News', @p1, 'http://news.example/2', NOW() - INTERVAL 5 DAY);", betreff, betreff & " alt")
 
         Try
             Dim news = Widget.LoadNewsData()
@@ -88,13 +75,13 @@ Public Class WidgetTests
             Assert.DoesNotContain(news, Function(n) n.Betreff = betreff & " alt")
         Finally
             ' The list holds at most 50 news: the rows of this run go again.
-            Execute("DELETE FROM gruppen WHERE Gruppe='News' AND SMTPUsername IN (@p0, @p1);", betreff, betreff & " alt")
+            Sql("DELETE FROM gruppen WHERE Gruppe='News' AND SMTPUsername IN (@p0, @p1);", betreff, betreff & " alt")
         End Try
     End Sub
 
     <Fact>
     Public Sub AuftraegeOpenAndUndeliveredOfTheRepresentative()
-        Execute("INSERT INTO auftrag0 (Nummer, Auftragstext1, FB1, Vertreter, Bearbeiter, Abgeschlossen, Geliefert) VALUES (@p0, 'offen', 'Kunde A', @p3, 'x', 0, 0), (@p1, 'geliefert', 'Kunde B', @p3, 'x', 0, 1), (@p2, 'zu', 'Kunde C', @p3, 'x', 1, 0);", Basis, Basis + 1, Basis + 2, Benutzer)
+        Sql("INSERT INTO auftrag0 (Nummer, Auftragstext1, FB1, Vertreter, Bearbeiter, Abgeschlossen, Geliefert) VALUES (@p0, 'offen', 'Kunde A', @p3, 'x', 0, 0), (@p1, 'geliefert', 'Kunde B', @p3, 'x', 0, 1), (@p2, 'zu', 'Kunde C', @p3, 'x', 1, 0);", Basis, Basis + 1, Basis + 2, Benutzer)
 
         Dim auftraege = Widget.LoadAuftraegeData("Vertreter")
 
@@ -105,7 +92,7 @@ Public Class WidgetTests
 
     <Fact>
     Public Sub WiedervorlagenDueAndNotDone()
-        Execute("INSERT INTO wiedervorlage (an_mitarbeiter, Kunden_Name_1, `text`, Ue50, erledigt, errinnern_am) VALUES (@p0, 'fällig', 'anrufen', '1', 0, NOW() - INTERVAL 1 HOUR), (@p0, 'später', 'x', '', 0, NOW() + INTERVAL 1 DAY), (@p0, 'erledigt', 'x', '', 1, NOW() - INTERVAL 1 HOUR);", Benutzer)
+        Sql("INSERT INTO wiedervorlage (an_mitarbeiter, Kunden_Name_1, `text`, Ue50, erledigt, errinnern_am) VALUES (@p0, 'fällig', 'anrufen', '1', 0, NOW() - INTERVAL 1 HOUR), (@p0, 'später', 'x', '', 0, NOW() + INTERVAL 1 DAY), (@p0, 'erledigt', 'x', '', 1, NOW() - INTERVAL 1 HOUR);", Benutzer)
 
         Dim wv = Widget.LoadWiedervorlagenData()
 
@@ -115,8 +102,8 @@ Public Class WidgetTests
 
     <Fact>
     Public Sub TermineOfTodayNotYetReminded()
-        Execute("INSERT IGNORE INTO terminplanergruppen (GNummer, Gruppenname) VALUES ('1', 'Interne Termine');")
-        Execute("INSERT INTO terminplaner (Datum, Von, Bis, Anwender, Betreff, Kategorie, SchonErinnertJN) VALUES (CURDATE(), '09:00', '10:00', @p0, 'heute', '1', 0), (CURDATE() + INTERVAL 1 DAY, '09:00', '10:00', @p0, 'morgen', '1', 0), (CURDATE(), '11:00', '12:00', @p0, 'erinnert', '1', 1);", Benutzer)
+        Sql("INSERT IGNORE INTO terminplanergruppen (GNummer, Gruppenname) VALUES ('1', 'Interne Termine');")
+        Sql("INSERT INTO terminplaner (Datum, Von, Bis, Anwender, Betreff, Kategorie, SchonErinnertJN) VALUES (CURDATE(), '09:00', '10:00', @p0, 'heute', '1', 0), (CURDATE() + INTERVAL 1 DAY, '09:00', '10:00', @p0, 'morgen', '1', 0), (CURDATE(), '11:00', '12:00', @p0, 'erinnert', '1', 1);", Benutzer)
 
         Dim termine = Widget.LoadTermineData()
 
@@ -127,8 +114,8 @@ Public Class WidgetTests
     <Fact>
     Public Sub TicketsWithAColouredStatusAndNotFinished()
         Dim status = "Offen " & Benutzer
-        Execute("INSERT INTO gruppen (Gruppe, Gruppenname, GruppennameE) VALUES ('Ticketstatus', @p0, '255');", status)
-        Execute("INSERT INTO ticket (FB, Betreff, Angelegt_Am, `STATUS`) VALUES ('Kunde', @p0, '2000-01-01', @p1), ('Kunde', @p2, '2000-01-01', 'Abgeschlossen');", "Ticket " & Benutzer, status, "Zu " & Benutzer)
+        Sql("INSERT INTO gruppen (Gruppe, Gruppenname, GruppennameE) VALUES ('Ticketstatus', @p0, '255');", status)
+        Sql("INSERT INTO ticket (FB, Betreff, Angelegt_Am, `STATUS`) VALUES ('Kunde', @p0, '2000-01-01', @p1), ('Kunde', @p2, '2000-01-01', 'Abgeschlossen');", "Ticket " & Benutzer, status, "Zu " & Benutzer)
 
         Try
             Dim tickets = Widget.LoadTicketsData()
@@ -137,8 +124,8 @@ Public Class WidgetTests
             Assert.DoesNotContain(tickets, Function(t) t.Betreff = "Zu " & Benutzer)
         Finally
             ' The list holds the 50 oldest open tickets: the rows of this run go again.
-            Execute("DELETE FROM ticket WHERE Betreff IN (@p0, @p1);", "Ticket " & Benutzer, "Zu " & Benutzer)
-            Execute("DELETE FROM gruppen WHERE Gruppenname=@p0;", status)
+            Sql("DELETE FROM ticket WHERE Betreff IN (@p0, @p1);", "Ticket " & Benutzer, "Zu " & Benutzer)
+            Sql("DELETE FROM gruppen WHERE Gruppenname=@p0;", status)
         End Try
     End Sub
 End Class

@@ -1,4 +1,3 @@
-Imports MySql.Data.MySqlClient
 Imports brinoFen
 Imports brinoFen.Entities
 Imports brinoFen.Database
@@ -20,20 +19,8 @@ Public Class InfoCenterTests
     Public Sub New()
         altatecClass.getDBConn()
         altatecClass.gSicherheitsStufe = "9"
-        Exec("INSERT INTO adressen (ALTATECNummer, FB1, SStufe) VALUES (@p0, @p1, 0)", nr, firma)
+        Sql("INSERT INTO adressen (ALTATECNummer, FB1, SStufe) VALUES (@p0, @p1, 0)", nr, firma)
     End Sub
-
-    Private Shared Function Exec(sql As String, ParamArray values As Object()) As Object
-        Using c As New MySqlConnection(altatecClass.DB_ConnString)
-            c.Open()
-            Using cmd As New MySqlCommand(sql, c)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
 
     Private Function Adresse(Optional n As Long = 0) As IList(Of Adressen)
         Return New EntitySelection(Of Adressen)("WHERE ALTATECNummer = " & If(n = 0, nr, n), True, "").ToList()
@@ -41,19 +28,19 @@ Public Class InfoCenterTests
 
     <Fact>
     Public Sub ImportPacketMakesOneMainFolderPerCustomer()
-        Exec("INSERT INTO fernwartung (ALTATECNummer, Bezeichnung, FEWAArt) VALUES (@p0, 'T024 Server', 'Remote Desktop')", nr)
+        Sql("INSERT INTO fernwartung (ALTATECNummer, Bezeichnung, FEWAArt) VALUES (@p0, 'T024 Server', 'Remote Desktop')", nr)
 
         Dim created As List(Of Ordner) = New AdressenImport(Adresse()).Start()
 
-        Dim ordnerId = Exec("SELECT ID FROM ordner WHERE ALTATECNummer = @p0 AND ParentID = 0 AND Name = @p1", nr, firma)
+        Dim ordnerId = ErsterWert("SELECT ID FROM ordner WHERE ALTATECNummer = @p0 AND ParentID = 0 AND Name = @p1", nr, firma)
         Assert.NotNull(ordnerId)
         Assert.Equal(CLng(ordnerId), created.Single().ID)
         ' The customer's remote-maintenance entries move into the new folder.
-        Assert.Equal(CLng(ordnerId), CLng(Exec("SELECT OrdnerID FROM fernwartung WHERE ALTATECNummer = @p0", nr)))
+        Assert.Equal(CLng(ordnerId), CLng(ErsterWert("SELECT OrdnerID FROM fernwartung WHERE ALTATECNummer = @p0", nr)))
 
         ' A second packet with the same address adds no second folder.
         Call New AdressenImport(Adresse()).Start()
-        Assert.Equal(1L, CLng(Exec("SELECT COUNT(*) FROM ordner WHERE ALTATECNummer = @p0", nr)))
+        Assert.Equal(1L, CLng(ErsterWert("SELECT COUNT(*) FROM ordner WHERE ALTATECNummer = @p0", nr)))
     End Sub
 
     <Fact>
@@ -81,11 +68,11 @@ Public Class InfoCenterTests
 
     <Fact>
     Public Sub FolderTreeShowsTheCustomersOwnFoldersAndEntriesOnly()
-        Exec("INSERT INTO adressen (ALTATECNummer, FB1, SStufe) VALUES (@p0, 'T024 Andere Firma', 0)", nr + 1)
+        Sql("INSERT INTO adressen (ALTATECNummer, FB1, SStufe) VALUES (@p0, 'T024 Andere Firma', 0)", nr + 1)
         Dim hauptordner = New AdressenImport(Adresse()).Start().Single()
         Dim fremd = New AdressenImport(Adresse(nr + 1)).Start().Single()
         hauptordner.Add("T024 Vertraege")
-        Exec("INSERT INTO fernwartung (ALTATECNummer, Bezeichnung, FEWAArt, OrdnerID) VALUES (@p0, 'T024 Server', 'Remote Desktop', @p1)", nr, hauptordner.ID)
+        Sql("INSERT INTO fernwartung (ALTATECNummer, Bezeichnung, FEWAArt, OrdnerID) VALUES (@p0, 'T024 Server', 'Remote Desktop', @p1)", nr, hauptordner.ID)
         Assert.True(New Infodb With {.Kurzbeschreibung = "T024 Eigene", .OrdnerID = hauptordner.ID, .Datum = Date.Now}.ToDatabase())
         Assert.True(New Infodb With {.Kurzbeschreibung = "T024 Fremde", .OrdnerID = fremd.ID, .Datum = Date.Now}.ToDatabase())
 
@@ -103,8 +90,8 @@ Public Class InfoCenterTests
     <Fact>
     Public Sub PickingACustomerInTheSearchOpensItsFolder()
         Dim user = "t024 " & nr
-        Exec("INSERT INTO s_user (Username) VALUES (@p0)", user)
-        Exec("INSERT INTO fernwartung (ALTATECNummer, Bezeichnung, FEWAArt) VALUES (@p0, 'T024 Server', 'Remote Desktop')", nr)
+        Sql("INSERT INTO s_user (Username) VALUES (@p0)", user)
+        Sql("INSERT INTO fernwartung (ALTATECNummer, Bezeichnung, FEWAArt) VALUES (@p0, 'T024 Server', 'Remote Desktop')", nr)
         altatecClass.Username = user
         If TreeItemWrapperHistory.Instance IsNot Nothing Then altatecClass.FireDatenGeladen()
 
@@ -112,27 +99,27 @@ Public Class InfoCenterTests
         Dim search As New DatabaseSearchController
         search.SelectedItemChangedCommand.Execute(New TreeItemWrapper(Adresse().Single(), Nothing))
 
-        Dim ordnerId = CLng(Exec("SELECT ID FROM ordner WHERE ALTATECNummer = @p0 AND ParentID = 0 AND Name = @p1", nr, firma))
+        Dim ordnerId = CLng(ErsterWert("SELECT ID FROM ordner WHERE ALTATECNummer = @p0 AND ParentID = 0 AND Name = @p1", nr, firma))
         Assert.Equal(ordnerId, DirectCast(TreeItemWrapperHistory.Instance.SelectedItem.Item, Ordner).ID)
-        Assert.Equal("Dokumente", Exec("SELECT Name FROM ordner WHERE ParentID = @p0", ordnerId))
-        Assert.Equal(ordnerId, CLng(Exec("SELECT OrdnerID FROM fernwartung WHERE ALTATECNummer = @p0", nr)))
-        Assert.Equal(1L, CLng(Exec("SELECT COUNT(*) FROM gruppen WHERE Gruppenname = @p0 AND Gruppennummer = @p1", user, nr)))
+        Assert.Equal("Dokumente", ErsterWert("SELECT Name FROM ordner WHERE ParentID = @p0", ordnerId))
+        Assert.Equal(ordnerId, CLng(ErsterWert("SELECT OrdnerID FROM fernwartung WHERE ALTATECNummer = @p0", nr)))
+        Assert.Equal(1L, CLng(ErsterWert("SELECT COUNT(*) FROM gruppen WHERE Gruppenname = @p0 AND Gruppennummer = @p1", user, nr)))
 
         ' Picked again after a rename, the same folder opens under the new name.
-        Exec("UPDATE adressen SET FB1 = @p0 WHERE ALTATECNummer = @p1", firma & " neu", nr)
+        Sql("UPDATE adressen SET FB1 = @p0 WHERE ALTATECNummer = @p1", firma & " neu", nr)
         search.SelectedItemChangedCommand.Execute(New TreeItemWrapper(Adresse().Single(), Nothing))
-        Assert.Equal(firma & " neu", Exec("SELECT Name FROM ordner WHERE ID = @p0", ordnerId))
-        Assert.Equal(1L, CLng(Exec("SELECT COUNT(*) FROM ordner WHERE ALTATECNummer = @p0 AND ParentID = 0", nr)))
+        Assert.Equal(firma & " neu", ErsterWert("SELECT Name FROM ordner WHERE ID = @p0", ordnerId))
+        Assert.Equal(1L, CLng(ErsterWert("SELECT COUNT(*) FROM ordner WHERE ALTATECNummer = @p0 AND ParentID = 0", nr)))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Exec("DELETE FROM gruppen WHERE Gruppenname = @p0", "t024 " & nr)
-        Exec("DELETE FROM s_user WHERE Username = @p0", "t024 " & nr)
+        Sql("DELETE FROM gruppen WHERE Gruppenname = @p0", "t024 " & nr)
+        Sql("DELETE FROM s_user WHERE Username = @p0", "t024 " & nr)
         For Each n In {nr, nr + 1}
-            Exec("DELETE FROM infodb WHERE OrdnerID IN (SELECT ID FROM ordner WHERE ALTATECNummer = @p0)", n)
-            Exec("DELETE FROM ordner WHERE ALTATECNummer = @p0", n)
-            Exec("DELETE FROM fernwartung WHERE ALTATECNummer = @p0", n)
-            Exec("DELETE FROM adressen WHERE ALTATECNummer = @p0", n)
+            Sql("DELETE FROM infodb WHERE OrdnerID IN (SELECT ID FROM ordner WHERE ALTATECNummer = @p0)", n)
+            Sql("DELETE FROM ordner WHERE ALTATECNummer = @p0", n)
+            Sql("DELETE FROM fernwartung WHERE ALTATECNummer = @p0", n)
+            Sql("DELETE FROM adressen WHERE ALTATECNummer = @p0", n)
         Next
     End Sub
 End Class

@@ -1,5 +1,4 @@
 Imports brinoFen
-Imports MySql.Data.MySqlClient
 Imports Logbuch.NET
 
 ''' <summary>
@@ -19,20 +18,8 @@ Public Class LogbuchTests
         altatecClass.getDBConn()
     End Sub
 
-    Private Shared Sub Execute(sql As String, ParamArray values() As Object)
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd As New MySqlCommand(sql, con)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
     Private Shared Sub Log(betreff As String, text As String, user As String, app As String, modul As String, Optional uhrzeit As Date? = Nothing)
-        Execute("INSERT INTO s_mail_log (Betreff, Messages, Computer, Uhrzeit, `User`, App, Modul) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
+        Sql("INSERT INTO s_mail_log (Betreff, Messages, Computer, Uhrzeit, `User`, App, Modul) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6)",
                 betreff, text, Tag, If(uhrzeit, Now), user, app, modul)
     End Sub
 
@@ -73,7 +60,7 @@ Public Class LogbuchTests
             m.Filter_von = Now.Date.AddDays(-4)
             Assert.Equal({"a", "b", "c", "e"}, Texte(m, False))
         Finally
-            Execute("DELETE FROM s_mail_log WHERE Computer = @p0", Tag)
+            Sql("DELETE FROM s_mail_log WHERE Computer = @p0", Tag)
         End Try
     End Sub
 
@@ -95,7 +82,7 @@ Public Class LogbuchTests
             Call New Meldung().DeleteLog()
             Assert.Equal({"y"}, Texte(m, False))
         Finally
-            Execute("DELETE FROM s_mail_log WHERE Computer = @p0", Tag)
+            Sql("DELETE FROM s_mail_log WHERE Computer = @p0", Tag)
         End Try
     End Sub
 End Class

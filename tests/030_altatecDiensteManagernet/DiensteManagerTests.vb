@@ -21,20 +21,8 @@ Public Class DiensteManagerTests
         altatecClass.getDBConn()
     End Sub
 
-    Private Shared Function Execute(sql As String, ParamArray values() As Object) As Object
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd As New MySqlCommand(sql, con)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
     Private Shared Sub Log(app As String, text As String)
-        Execute("INSERT INTO s_mail_log (Betreff, Messages, Computer, Uhrzeit, `User`, App, Modul) VALUES ('Nachricht', @p0, 'PC', NOW(), 'T030', @p1, 'Dienst')", text, app)
+        Sql("INSERT INTO s_mail_log (Betreff, Messages, Computer, Uhrzeit, `User`, App, Modul) VALUES ('Nachricht', @p0, 'PC', NOW(), 'T030', @p1, 'Dienst')", text, app)
     End Sub
 
     <Fact>
@@ -59,7 +47,7 @@ Public Class DiensteManagerTests
             Assert.Equal(Tag & " pop3", Assert.Single(pop3).Bemerkung)
             Assert.Empty(meldungen.LadeMeldungen("unbekannterDienst", "priteVel.net"))
         Finally
-            Execute("DELETE FROM s_mail_log WHERE Messages LIKE @p0", Tag & "%")
+            Sql("DELETE FROM s_mail_log WHERE Messages LIKE @p0", Tag & "%")
         End Try
     End Sub
 
@@ -91,7 +79,7 @@ Public Class DiensteManagerTests
             neu.DeleteAufgabe()
             Assert.DoesNotContain(New ZeitAufgabe().Einstellungen, Function(a) a.Bezeichnung = Tag)
         Finally
-            Execute("DELETE FROM s_drucksheduler WHERE Bezeichnung = @p0", Tag)
+            Sql("DELETE FROM s_drucksheduler WHERE Bezeichnung = @p0", Tag)
         End Try
     End Sub
 
@@ -103,7 +91,7 @@ Public Class DiensteManagerTests
                                                .Mittwoch = True, .Uhrzeit = New TimeSpan(2, 10, 0)}
         Try
             sicherung.insertSicherung()
-            Dim gespeichert = CStr(Execute("SELECT DB_PWD FROM s_db_sicherung_spooler WHERE Nummer = @p0", sicherung.Nummer))
+            Dim gespeichert = CStr(ErsterWert("SELECT DB_PWD FROM s_db_sicherung_spooler WHERE Nummer = @p0", sicherung.Nummer))
             Assert.NotEqual("geheim", gespeichert)
 
             Dim geladen = New DBSicherung().Einstellungen.Single(Function(s) s.Bezeichnung = Tag)
@@ -125,7 +113,7 @@ Public Class DiensteManagerTests
             neu.Delete_Sicherung()
             Assert.DoesNotContain(New DBSicherung().Einstellungen, Function(s) s.Bezeichnung = Tag)
         Finally
-            Execute("DELETE FROM s_db_sicherung_spooler WHERE Bezeichnung = @p0", Tag)
+            Sql("DELETE FROM s_db_sicherung_spooler WHERE Bezeichnung = @p0", Tag)
         End Try
     End Sub
 
@@ -147,7 +135,7 @@ Public Class DiensteManagerTests
             Assert.False(geladen.Adressen)
             Assert.Equal(4L, geladen.ExchangeVersion)
             Assert.Equal("", geladen.FSchluessel)
-            Assert.NotEqual("pw", CStr(Execute("SELECT PWD FROM s_exchange_sync WHERE Nummer = @p0", geladen.Nummer)))
+            Assert.NotEqual("pw", CStr(ErsterWert("SELECT PWD FROM s_exchange_sync WHERE Nummer = @p0", geladen.Nummer)))
 
             ' "Bearbeiten" passes the key on.
             geladen.FSchluessel = "schluessel"
@@ -164,7 +152,7 @@ Public Class DiensteManagerTests
             beide(0).Delete()
             Assert.Single(ExchangeSyncEntity.getExchangeSyncEntities(), Function(k) k.Emailadresse = adresse)
         Finally
-            Execute("DELETE FROM s_exchange_sync WHERE Emailadresse = @p0", adresse)
+            Sql("DELETE FROM s_exchange_sync WHERE Emailadresse = @p0", adresse)
         End Try
     End Sub
 

@@ -41,12 +41,12 @@ Public Class AdressSucheTests
         Dim nr As Integer = New Random().Next(500000000, 900000000)
         Dim name As String = "T049Suche" & nr
         Try
-            TestDatabase.Execute("INSERT INTO adressen (ALTATECNummer, FB1, Ort) VALUES (@p0, @p1, 'Bonn')", nr, name & " GmbH")
+            Sql("INSERT INTO adressen (ALTATECNummer, FB1, Ort) VALUES (@p0, @p1, 'Bonn')", nr, name & " GmbH")
 
             Assert.Equal({CLng(nr)}, Suche("DIFFfirm1TB", name).Rows.Cast(Of DataRow).Select(Function(r) CLng(r(0))).ToArray())
             Assert.Equal({name & " GmbH"}, Suche("DSAltatecNrTB", nr.ToString()).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(1))).ToArray())
         Finally
-            TestDatabase.Execute("DELETE FROM adressen WHERE ALTATECNummer = @p0", nr)
+            Sql("DELETE FROM adressen WHERE ALTATECNummer = @p0", nr)
         End Try
     End Sub
 

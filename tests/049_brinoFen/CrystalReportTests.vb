@@ -14,9 +14,9 @@ Public Class CrystalReportTests
             Crystal_Report.AddToDruckspooler("Rechnung.rpt", pdf, "{auftrag0.Nummer}=4711", QuerFormat:=True)
 
             Assert.Equal("Rechnung.rpt|{auftrag0.Nummer}~4711|1",
-                         CStr(TestDatabase.Scalar("SELECT CONCAT(RPTDatei, '|', SelectionFormula, '|', QuerFormat) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)))
+                         CStr(ErsterWert("SELECT CONCAT(RPTDatei, '|', SelectionFormula, '|', QuerFormat) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)))
         Finally
-            TestDatabase.Execute("DELETE FROM s_druckspooler WHERE PDFDatei = @p0", pdf)
+            Sql("DELETE FROM s_druckspooler WHERE PDFDatei = @p0", pdf)
         End Try
     End Sub
 
@@ -32,9 +32,9 @@ Public Class CrystalReportTests
             Crystal_Report.AddToDruckspooler("A.rpt", pdf, "", AufDublikatePruefen:=True)
             Crystal_Report.AddToDruckspooler("A.rpt", pdf, "")
 
-            Assert.Equal(2L, CLng(TestDatabase.Scalar("SELECT COUNT(*) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)))
+            Assert.Equal(2L, CLng(ErsterWert("SELECT COUNT(*) FROM s_druckspooler WHERE PDFDatei = @p0", pdf)))
         Finally
-            TestDatabase.Execute("DELETE FROM s_druckspooler WHERE PDFDatei = @p0", pdf)
+            Sql("DELETE FROM s_druckspooler WHERE PDFDatei = @p0", pdf)
         End Try
     End Sub
 End Class

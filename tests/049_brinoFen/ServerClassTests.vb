@@ -20,10 +20,10 @@ Public Class ServerClassTests
         Try
             ServerClass.StartServer(True, TestDatabase.DBNummer, "SQL-Sheduler")
 
-            Assert.Equal(Date.Today.AddDays(-30).ToString("yyyy-MM-dd"), CStr(TestDatabase.Scalar("SELECT value FROM session WHERE eID = @p0", id)))
+            Assert.Equal(Date.Today.AddDays(-30).ToString("yyyy-MM-dd"), CStr(ErsterWert("SELECT value FROM session WHERE eID = @p0", id)))
         Finally
             IO.File.Delete(IO.Path.Combine(folder, "t" & id & ".SQL"))
-            TestDatabase.Execute("DELETE FROM session WHERE eID = @p0", id)
+            Sql("DELETE FROM session WHERE eID = @p0", id)
         End Try
     End Sub
 
@@ -40,10 +40,10 @@ Public Class ServerClassTests
         Try
             ServerClass.StartServer(True, TestDatabase.DBNummer, "SQL-Sheduler")
 
-            Assert.Equal("##<Tage30##", CStr(TestDatabase.Scalar("SELECT value FROM session WHERE eID = @p0", id)))
+            Assert.Equal("##<Tage30##", CStr(ErsterWert("SELECT value FROM session WHERE eID = @p0", id)))
         Finally
             IO.File.Delete(IO.Path.Combine(folder, "m" & id & ".SQL"))
-            TestDatabase.Execute("DELETE FROM session WHERE eID = @p0", id)
+            Sql("DELETE FROM session WHERE eID = @p0", id)
         End Try
     End Sub
 End Class

@@ -1,4 +1,3 @@
-Imports MySql.Data.MySqlClient
 Imports brinoFen
 
 ''' <summary>
@@ -28,27 +27,4 @@ Public Module TestDatabase
         Return dir
     End Function
 
-    Public Function Scalar(sql As String, ParamArray values() As Object) As Object
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd As New MySqlCommand(sql, con)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                Return cmd.ExecuteScalar()
-            End Using
-        End Using
-    End Function
-
-    Public Sub Execute(sql As String, ParamArray values() As Object)
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd As New MySqlCommand(sql, con)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
 End Module

@@ -1,7 +1,6 @@
 Imports System.Reflection
 Imports System.Runtime.Serialization
 Imports System.Windows.Controls
-Imports MySql.Data.MySqlClient
 Imports brinoFen
 Imports SelectionMenu
 
@@ -67,18 +66,6 @@ Public Class SucheTests
             Sql("DELETE FROM bestell WHERE Nummer = @p0", nr)
             Sql("DELETE FROM ansprechpartner WHERE Zähler = @p0", nr)
         End Try
-    End Sub
-
-    Private Shared Sub Sql(ByVal text As String, ParamArray werte() As Object)
-        Using con As New MySqlConnection(altatecClass.getDBConn())
-            con.Open()
-            Using cmd As New MySqlCommand(text, con)
-                For i As Integer = 0 To werte.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, werte(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
     End Sub
 
 End Class

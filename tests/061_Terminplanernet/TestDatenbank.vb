@@ -1,4 +1,3 @@
-Imports MySql.Data.MySqlClient
 Imports brinoFen
 
 ' The tests share altatecSET_TP.Instance and altatecClass.Username, as the program does: one at a time.
@@ -31,34 +30,6 @@ Public Module TestDatenbank
     Public Sub ZaehlerNachziehen()
         Sql("UPDATE zaehlerid SET terminplaner = GREATEST(terminplaner, (SELECT COALESCE(MAX(Nummer), 0) FROM terminplaner)) WHERE Nummer = 1")
     End Sub
-
-    Public Function Sql(ByVal text As String, ParamArray werte() As Object) As Integer
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd As New MySqlCommand(text, con)
-                For i As Integer = 0 To werte.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, werte(i))
-                Next
-                Return cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Function
-
-    Public Function Tabelle(ByVal text As String, ParamArray werte() As Object) As DataTable
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd As New MySqlCommand(text, con)
-                For i As Integer = 0 To werte.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, werte(i))
-                Next
-                Dim dt As New DataTable
-                Using rd = cmd.ExecuteReader()
-                    dt.Load(rd)
-                End Using
-                Return dt
-            End Using
-        End Using
-    End Function
 
     ''' <summary>A user name of this run: prefix and 8 random characters.</summary>
     Public Function Anwender(ByVal prefix As String) As String

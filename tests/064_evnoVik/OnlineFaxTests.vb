@@ -1,4 +1,3 @@
-Imports MySql.Data.MySqlClient
 Imports brinoFen
 
 ''' <summary>
@@ -9,33 +8,21 @@ Public Class OnlineFaxTests
 
     Private Shared ReadOnly Nr As Long = 906490000L + (Process.GetCurrentProcess().Id Mod 10000)
 
-    Private Shared Sub Execute(sql As String, ParamArray values() As Object)
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd As New MySqlCommand(sql, con)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
     ''' <summary>Sets the settings, runs the job, and puts the previous values back.</summary>
     Private Shared Function MitEinstellungen(Of T)(werte As Dictionary(Of String, String), job As Func(Of T)) As T
         Dim alt As New Dictionary(Of String, Data.DataTable)
         For Each w In werte
             alt(w.Key) = Tabelle("SELECT Nummer, Wert FROM s_variablen WHERE Name=@p0;", w.Key)
-            Execute("UPDATE s_variablen SET Wert=@p1 WHERE Name=@p0;", w.Key, w.Value)
-            If alt(w.Key).Rows.Count = 0 Then Execute("INSERT INTO s_variablen (Name, Wert) VALUES (@p0, @p1);", w.Key, w.Value)
+            Sql("UPDATE s_variablen SET Wert=@p1 WHERE Name=@p0;", w.Key, w.Value)
+            If alt(w.Key).Rows.Count = 0 Then Sql("INSERT INTO s_variablen (Name, Wert) VALUES (@p0, @p1);", w.Key, w.Value)
         Next
         Try
             Return job()
         Finally
             For Each a In alt
-                If a.Value.Rows.Count = 0 Then Execute("DELETE FROM s_variablen WHERE Name=@p0;", a.Key)
+                If a.Value.Rows.Count = 0 Then Sql("DELETE FROM s_variablen WHERE Name=@p0;", a.Key)
                 For Each r As Data.DataRow In a.Value.Rows
-                    Execute("UPDATE s_variablen SET Wert=@p1 WHERE Nummer=@p0;", r("Nummer"), r("Wert"))
+                    Sql("UPDATE s_variablen SET Wert=@p1 WHERE Nummer=@p0;", r("Nummer"), r("Wert"))
                 Next
             Next
         End Try
@@ -112,8 +99,8 @@ Public Class OnlineFaxTests
         Dim faxNummer = "0" & Nr
         SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "FirmaFB1", "Lantelix 064")
         SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "FirmaFB2", "GmbH")
-        Execute("DELETE FROM adressen WHERE ALTATECNummer=@p0;", Nr)
-        Execute("INSERT INTO adressen (ALTATECNummer, FB1, FB2) VALUES (@p0, 'Empfaenger 064', 'AG');", Nr)
+        Sql("DELETE FROM adressen WHERE ALTATECNummer=@p0;", Nr)
+        Sql("INSERT INTO adressen (ALTATECNummer, FB1, FB2) VALUES (@p0, 'Empfaenger 064', 'AG');", Nr)
 
         Dim ok As Boolean
         Dim mails = Empfangen(Function() MitEinstellungen(Einstellungen("Wahr"), Function() fax.MakeOnlineFax(faxNummer, Pdf(), "", CStr(Nr), "Frau Muster", "1", "", "0")), ok)
@@ -129,7 +116,7 @@ Public Class OnlineFaxTests
         Assert.Contains("evnovik-fax-" & Nr & ".pdf", text)
         Assert.Contains("Telefax von: Lantelix 064 GmbH", text)
         Assert.Contains("An: Empfaenger 064 AG / Frau Muster", text)
-        Execute("DELETE FROM adressen WHERE ALTATECNummer=@p0;", Nr)
+        Sql("DELETE FROM adressen WHERE ALTATECNummer=@p0;", Nr)
     End Sub
 
     <Fact>

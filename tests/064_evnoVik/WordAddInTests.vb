@@ -1,4 +1,3 @@
-Imports MySql.Data.MySqlClient
 Imports Microsoft.Office.Interop.Word
 Imports brinoFen
 
@@ -25,32 +24,6 @@ Public Class WordAddInTests
         Return Word.LoadAddIn(GetType(ThisAddIn))
     End Function
 
-    Private Shared Sub Execute(sql As String, ParamArray values() As Object)
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd As New MySqlCommand(sql, con)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
-    End Sub
-
-    Private Shared Function Zeile(sql As String, ParamArray values() As Object) As Data.DataRow
-        Dim dt As New Data.DataTable
-        Using con As New MySqlConnection(altatecClass.DB_ConnString)
-            con.Open()
-            Using cmd As New MySqlCommand(sql, con)
-                For i = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i, values(i))
-                Next
-                dt.Load(cmd.ExecuteReader())
-            End Using
-        End Using
-        Return dt.Rows(0)
-    End Function
-
     ''' <summary>A letter as altatec hands it to Word: saved, with its address and correspondence entry.</summary>
     Private Shared Function Brief(name As String, korrNummer As Long) As Document
         IO.Directory.CreateDirectory(RunDir)
@@ -59,8 +32,8 @@ Public Class WordAddInTests
         doc.SaveAs2(IO.Path.Combine(RunDir, name & ".doc"))
         doc.Variables.Add("ALTATECNummer", "9064")
         doc.Variables.Add("KorrNummer", CStr(korrNummer))
-        Execute("DELETE FROM korrespondenz WHERE Nummer=@p0;", korrNummer)
-        Execute("INSERT INTO korrespondenz (Nummer, ALTATECNummer, Betreff, KZ) VALUES (@p0, 9064, @p1, 'WA');", korrNummer, name)
+        Sql("DELETE FROM korrespondenz WHERE Nummer=@p0;", korrNummer)
+        Sql("INSERT INTO korrespondenz (Nummer, ALTATECNummer, Betreff, KZ) VALUES (@p0, 9064, @p1, 'WA');", korrNummer, name)
         Return doc
     End Function
 
@@ -77,7 +50,7 @@ Public Class WordAddInTests
 
         Ribbon.Click("btnDrucken2")
 
-        Dim r = Zeile("SELECT DruckArt, WordPfad_TelefaxNummer FROM korrespondenz WHERE Nummer=@p0;", Stamp + 1)
+        Dim r = Tabelle("SELECT DruckArt, WordPfad_TelefaxNummer FROM korrespondenz WHERE Nummer=@p0;", Stamp + 1).Rows(0)
         Assert.Equal("D", r("DruckArt"))
         Assert.Equal(doc.FullName, r("WordPfad_TelefaxNummer"))
         Assert.EndsWith("(ergänzt)", IO.File.ReadAllText(doc.FullName))
@@ -94,7 +67,7 @@ Public Class WordAddInTests
     Public Sub Drucken_ohne_Korrespondenzeintrag_druckt_nicht()
         Environment.SetEnvironmentVariable("WORD_PRINT_DIR", PrintDir)
         Dim weg = Brief("Brief-Weg", Stamp + 2)
-        Execute("DELETE FROM korrespondenz WHERE Nummer=@p0;", Stamp + 2)
+        Sql("DELETE FROM korrespondenz WHERE Nummer=@p0;", Stamp + 2)
 
         Ribbon.Click("btnDrucken")
         weg.Close()

@@ -16,8 +16,8 @@ Public Class MailQueueTests
         altatecClass.gEMailPrg = "9"
         altatecClass.gALTATECNummer = "4711"
         ' The sender account: a POP3 row of this user, its address in Ort.
-        Execute("DELETE FROM gruppen WHERE Gruppe='POP3' AND TEMP=@p0", Stamp)
-        Execute("INSERT INTO gruppen (Gruppe, TEMP, Ort, Beschreibung, SMTPUsername, SMTPKennwort, SMTPComputer) VALUES ('POP3', @p0, @p1, 'smtp.example.test', 'smtpuser', 'geheim', 'MAILPC')", Stamp, Stamp & "@example.test")
+        Sql("DELETE FROM gruppen WHERE Gruppe='POP3' AND TEMP=@p0", Stamp)
+        Sql("INSERT INTO gruppen (Gruppe, TEMP, Ort, Beschreibung, SMTPUsername, SMTPKennwort, SMTPComputer) VALUES ('POP3', @p0, @p1, 'smtp.example.test', 'smtpuser', 'geheim', 'MAILPC')", Stamp, Stamp & "@example.test")
     End Sub
 
     Private Function NewMail(subject As String) As Mail
@@ -56,7 +56,7 @@ Public Class MailQueueTests
     Public Sub SendICSTerminMail_QueuesTheInvitationFromTheSendEmailSettings_AndMarksTheAnsweredMail()
         ' The mail it answers; the caller (e.g. the calendar) hands the invitation over in the SendEmail_* settings.
         Dim beantwortet = altatecClass.getZählerID("korrespondenz", "")
-        Execute("INSERT INTO korrespondenz (Nummer, Betreff) VALUES (@p0, @p1)", beantwortet, "Anfrage " & Stamp)
+        Sql("INSERT INTO korrespondenz (Nummer, Betreff) VALUES (@p0, @p1)", beantwortet, "Anfrage " & Stamp)
         Dim werte As New Dictionary(Of String, String) From {
             {"SendEmail_To", "kunde@example.test"}, {"SendEmail_Cc", "chef@example.test"}, {"SendEmail_Bcc", "archiv@example.test"},
             {"SendEmail_Betreff", "Termin " & Stamp}, {"SendEmail_Korrnummer", CStr(beantwortet)}, {"SendEmail_EmailAktionArt", "1"}}
@@ -103,8 +103,8 @@ Public Class MailQueueTests
             For Each a In alt
                 If a.Value = vbNullChar Then DeleteSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", a.Key) Else altatecClass.WriteReg(a.Key, a.Value)
             Next
-            Execute("DELETE FROM korrespondenz WHERE Nummer IN (@p0, @p1)", beantwortet, If(w.NeueKorrNummer, "0"))
-            Execute("DELETE FROM gruppen WHERE Gruppe='EmailAddi' AND GruppennameE=@p0", Stamp)
+            Sql("DELETE FROM korrespondenz WHERE Nummer IN (@p0, @p1)", beantwortet, If(w.NeueKorrNummer, "0"))
+            Sql("DELETE FROM gruppen WHERE Gruppe='EmailAddi' AND GruppennameE=@p0", Stamp)
             IO.File.Delete(ics)
             IO.Directory.Delete(altatecClass.getUserHome(Stamp), True)
         End Try

@@ -12,11 +12,11 @@ Public Class SenderAccountTests
     Public Sub New()
         Konfig()
         altatecClass.Username = _user
-        Execute("DELETE FROM gruppen WHERE Gruppe='POP3' AND TEMP=@p0", _user)
+        Sql("DELETE FROM gruppen WHERE Gruppe='POP3' AND TEMP=@p0", _user)
     End Sub
 
     Private Sub AddAccount(ort As String, land As String, offered As Integer, Optional memo1 As String = "", Optional memo2 As String = "", Optional memo3 As String = "", Optional memo4 As String = "")
-        Execute("INSERT INTO gruppen (Gruppe, TEMP, Ort, Land, dblSonstigesP05, Gruppennummer, SonstigesMemo01, SonstigesMemo02, SonstigesMemo03, SonstigesMemo04) VALUES ('POP3', @p0, @p1, @p2, @p3, @p1, @p4, @p5, @p6, @p7)",
+        Sql("INSERT INTO gruppen (Gruppe, TEMP, Ort, Land, dblSonstigesP05, Gruppennummer, SonstigesMemo01, SonstigesMemo02, SonstigesMemo03, SonstigesMemo04) VALUES ('POP3', @p0, @p1, @p2, @p3, @p1, @p4, @p5, @p6, @p7)",
                 _user, ort, land, offered, memo1, memo2, memo3, memo4)
     End Sub
 
@@ -45,7 +45,7 @@ Public Class SenderAccountTests
         AddAccount(account, "", 1, "<div>@#@Text@#@</div><hr>@#@MFG@#@", "Erika Beispiel, Vertrieb", "<div lang=en>@#@Text@#@</div>@#@MFG@#@", "Erika Beispiel, Sales")
         Dim german = 960000000 + Process.GetCurrentProcess().Id Mod 1000000
         Dim english = german + 1000000
-        Execute("REPLACE INTO adressen (ALTATECNummer, BasisNr) VALUES (@p0, ''), (@p1, 'Englisch')", german, english)
+        Sql("REPLACE INTO adressen (ALTATECNummer, BasisNr) VALUES (@p0, ''), (@p1, 'Englisch')", german, english)
 
         Dim deText = EvmeLio.E_View2("Sehr geehrte Frau K., <BR><BR> Text", account, CStr(german), 1)
         Dim enText = EvmeLio.E_View2("Dear Mrs K., <BR><BR> Text", account, CStr(english), 1)

@@ -23,6 +23,15 @@ Friend Module TestDb
         End Using
     End Sub
 
+    Friend Function ErsterWert(ByVal text As String, ParamArray werte() As Object) As Object
+        Using con As New MySqlConnection(brinoFen.altatecClass.DB_ConnString)
+            con.Open()
+            Using cmd = Befehl(con, text, werte)
+                Return cmd.ExecuteScalar()
+            End Using
+        End Using
+    End Function
+
     Friend Function Tabelle(ByVal text As String, ParamArray werte() As Object) As DataTable
         Using con As New MySqlConnection(brinoFen.altatecClass.DB_ConnString)
             con.Open()
