@@ -422,7 +422,8 @@ Partial Public Class AddressSelectionWindow
         Try
             ' With row two in use, the four marker combinations check the selection on the helper
             ' tables; any other selection is checked as a single-row one is.
-            If FieldCombo2.Visibility = Visibility.Visible Then
+            Dim einfach As Boolean = FieldCombo2.Visibility <> Visibility.Visible
+            If Not einfach Then
                 Select Case True
                     Case sSQLgesamt.Contains("A2") = True And sSQLgesamt.Contains("A3") = True And sSQLgesamt.Contains("Artikelnummer") = False
                         If SqlChecksave(DatenGibSQL()) = False Then
@@ -465,16 +466,10 @@ Partial Public Class AddressSelectionWindow
                             Me.Close()
                         End If
                     Case Else
-                        If SQLCheck(DatenGibSQL()) = False Then
-                            MessageBox.Show("Übergabe Fehlgeschlagen!", "Übergabe Fehlgeschlagen!", MessageBoxButton.OK, MessageBoxImage.Asterisk)
-                            Exit Sub
-                        Else
-                            Mainaenderung()
-                            WriteReg("SelectReturnString", sSQLvonMain)
-                            Me.Close()
-                        End If
+                        einfach = True
                 End Select
-            Else
+            End If
+            If einfach Then
                 If SQLCheck(DatenGibSQL()) = False Then
                     MessageBox.Show("Übergabe Fehlgeschlagen!", "Übergabe Fehlgeschlagen!", MessageBoxButton.OK, MessageBoxImage.Asterisk)
                     Exit Sub
