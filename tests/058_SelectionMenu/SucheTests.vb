@@ -4,6 +4,9 @@ Imports System.Windows.Controls
 Imports brinoFen
 Imports SelectionMenu
 
+' Both classes write the ALTATEC settings in their shared constructors; Mono's registry is not safe for parallel writers.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' The dashboard's search (MainWindow.search): a number finds orders/invoices, addresses, offers and purchase
 ''' orders; a text finds modules, match codes, companies and contacts. The window is not built (Mono has no WPF):
