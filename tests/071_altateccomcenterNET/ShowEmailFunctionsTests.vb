@@ -1,3 +1,6 @@
+' ShowEmail writes the ALTATEC settings while the other class reads them; Mono's registry is not safe for parallel writers.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' ShowEmailFunctions.ShowEmail (071) for a draft: it goes back to the editor (EmailSenden) with the
 ''' mail's number and subject handed over in the settings, and the draft counts as read.
