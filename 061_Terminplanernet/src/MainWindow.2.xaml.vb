@@ -228,9 +228,8 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnAnzeigeOptionen_Click(sender As Object, e As RoutedEventArgs)
-        ' The display options (times, ticks, hour extent) are the backstage's calendar settings.
-        RibbonBackstage.SelectedItem = BackstageKalendereinstellungen
-        TelerikMenu.IsBackstageOpen = True
+        ' The display options (times, ticks, hour extent) stand in the backstage's calendar settings, beside the holidays.
+        btnFerienEinstellungen_Click(sender, e)
     End Sub
 
     Private Sub TerminTelefonRTB_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Input.KeyEventArgs)
