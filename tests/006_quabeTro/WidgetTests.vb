@@ -11,9 +11,7 @@ Public Class WidgetTests
     Private Shared ReadOnly Basis As Integer = 600000000 + New Random().Next(0, 9000000) * 10
 
     Shared Sub New()
-        For Each s In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", s(0), s(1))
-        Next
+        Einstellungen()
         altatecClass.getDBConn()
         altatecClass.Username = Benutzer
     End Sub

@@ -14,9 +14,7 @@ Public Class BIManagerTests
     Private Shared ReadOnly Benutzer As String = "T022" & Guid.NewGuid().ToString("N").Substring(0, 8)
 
     Shared Sub New()
-        For Each s In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", s(0), s(1))
-        Next
+        Einstellungen()
         altatecClass.getDBConn()
         altatecClass.Username = Benutzer
         altatecClass.gWAVPfad = Path.Combine(Path.GetTempPath(), "t022-" & Benutzer) & Path.DirectorySeparatorChar

@@ -12,17 +12,10 @@ Imports brinoFen
 Public Class RuecksetzenTests
 
     Private Const DBNummer As String = "_T025"
-    Private Shared _geladen As Boolean
 
     Public Sub New()
-        If Not _geladen Then
-            For Each setting In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-                SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", setting(0) & DBNummer, setting(1))
-            Next
-            Assert.True(altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
-            altatecClass.gConsoleJN = True
-            _geladen = True
-        End If
+        StartKonfig(DBNummer)
+        altatecClass.gConsoleJN = True
     End Sub
 
     ''' <summary>MainWindow with the user, the folder and the option (1 Posteingang, 2 Gesendete, 3 Termine) chosen.</summary>

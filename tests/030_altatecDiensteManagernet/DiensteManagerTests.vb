@@ -14,9 +14,7 @@ Public Class DiensteManagerTests
     Private Shared ReadOnly Tag As String = "t030" & Guid.NewGuid().ToString("N").Substring(0, 10)
 
     Shared Sub New()
-        For Each s In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", s(0), s(1))
-        Next
+        Einstellungen()
         altatecClass.gConsoleJN = True
         altatecClass.getDBConn()
     End Sub

@@ -11,16 +11,9 @@ Imports brinoFen
 Public Class SitzungsLogTests
 
     Private Const DBNummer As String = "_T043"
-    Private Shared _geladen As Boolean
 
     Public Sub New()
-        If Not _geladen Then
-            For Each setting In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-                SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", setting(0) & DBNummer, setting(1))
-            Next
-            Assert.True(altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
-            _geladen = True
-        End If
+        StartKonfig(DBNummer)
         altatecClass.Username = "t043"
     End Sub
 

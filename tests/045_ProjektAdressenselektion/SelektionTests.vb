@@ -14,18 +14,11 @@ Imports Projekt_Adressenselektion
 Public Class SelektionTests
 
     Private Const DBNummer As String = "_T045"
-    Private Shared _geladen As Boolean
     Private Const Alle As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public
 
     Public Sub New()
-        If Not _geladen Then
-            For Each setting In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-                SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", setting(0) & DBNummer, setting(1))
-            Next
-            Assert.True(altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
-            altatecClass.gConsoleJN = True
-            _geladen = True
-        End If
+        StartKonfig(DBNummer)
+        altatecClass.gConsoleJN = True
     End Sub
 
     ''' <summary>The window as it stands after construction: its strings empty, its boxes unchosen, row 1 shown.</summary>

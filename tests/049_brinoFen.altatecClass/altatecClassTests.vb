@@ -211,18 +211,25 @@ Public Class AltatecClassTests
         End Try
     End Sub
 
-    <Fact>
-    Public Sub UserHome_IsTheUserHomeFolderTheSMTPServiceMaps()
+    ''' <summary>Runs the test with gWAVPfad on a folder of its own, deleted afterwards.</summary>
+    Private Shared Sub MitWavOrdner(ByVal sName As String, ByVal test As Action)
         Dim sAlt = altatecClass.gWAVPfad
-        altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), Tag & "_home") & "/"
+        altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), Tag & sName) & "/"
         Try
-            Dim sHome = altatecClass.getUserHome(Tag)
-            Assert.Equal(altatecClass.gWAVPfad & "UserHome\" & Tag & "\", sHome)
-            Assert.True(IO.Directory.Exists(IO.Path.Combine(altatecClass.gWAVPfad, "UserHome", Tag)))
+            test()
         Finally
             IO.Directory.Delete(altatecClass.gWAVPfad, True)
             altatecClass.gWAVPfad = sAlt
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub UserHome_IsTheUserHomeFolderTheSMTPServiceMaps()
+        MitWavOrdner("_home", Sub()
+            Dim sHome = altatecClass.getUserHome(Tag)
+            Assert.Equal(altatecClass.gWAVPfad & "UserHome\" & Tag & "\", sHome)
+            Assert.True(IO.Directory.Exists(IO.Path.Combine(altatecClass.gWAVPfad, "UserHome", Tag)))
+        End Sub)
     End Sub
 
     ''' <summary>An altatec program in gWAVPfad as a script: it waits a second, then notes its arguments.</summary>
@@ -236,24 +243,17 @@ Public Class AltatecClassTests
 
     <Fact>
     Public Sub Shell3_StartsWithTheWindowTitleAsThirdArgument()
-        Dim sAlt = altatecClass.gWAVPfad
-        altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), Tag & "_shell") & "/"
-        Try
+        MitWavOrdner("_shell", Sub()
             ' As 025's BtnStart.
             Dim sLauf = Programm(altatecClass.gWAVPfad, "altatecExchangeSync.net.exe")
             Assert.NotEqual(0, altatecClass.Shell3("altatecExchangeSync.net.exe", "midano_PE", "altatecExchangeSync.net", "ThunderRT6FormDC", True, ProcessWindowStyle.Normal, False))
             Assert.Equal("midano_PE", IO.File.ReadAllText(sLauf).Trim)
-        Finally
-            IO.Directory.Delete(altatecClass.gWAVPfad, True)
-            altatecClass.gWAVPfad = sAlt
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub EmailVersenden_HandsOverTextAndCopyAndWaitsWhenAsked()
-        Dim sAlt = altatecClass.gWAVPfad
-        altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), Tag & "_mail") & "/"
-        Try
+        MitWavOrdner("_mail", Sub()
             ' As 061's appointment confirmation, which deletes the attachment right after the call.
             Dim sLauf = Programm(altatecClass.gWAVPfad, "EmailSenden.exe")
             altatecClass.EmailVersenden(999999999, 0, "", "Eva Muster", "eva@kunde.example", "", "", "Terminbestätigung: " & Tag, "", "", "", "", "", False, False, False, False, False, False, False, False, False,
@@ -261,10 +261,7 @@ Public Class AltatecClassTests
             Assert.True(IO.File.Exists(sLauf))
             Assert.Equal("Sehr geehrte Frau Muster,<br>" & Tag, altatecClass.getREG("SendEmail_Mailtext5", ""))
             Assert.Equal("chef@firma.example", altatecClass.getREG("SendEmail_Cc", ""))
-        Finally
-            IO.Directory.Delete(altatecClass.gWAVPfad, True)
-            altatecClass.gWAVPfad = sAlt
-        End Try
+        End Sub)
     End Sub
 
     <Fact>

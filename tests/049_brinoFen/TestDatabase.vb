@@ -13,11 +13,8 @@ Public Module TestDatabase
 
     Public Sub Konfig()
         If _loaded Then Return
-        For Each setting In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", setting(0) & DBNummer, setting(1))
-        Next
         altatecClass.gWAVPfad = RunFolder() & "/"
-        Assert.True(altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
+        StartKonfig(DBNummer)
         _loaded = True
     End Sub
 

@@ -15,9 +15,7 @@ Public Class MenuTests
     Private Shared ReadOnly Benutzer As String = "T058" & Guid.NewGuid().ToString("N").Substring(0, 8)
 
     Shared Sub New()
-        For Each s In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", s(0), s(1))
-        Next
+        Einstellungen()
         altatecClass.getDBConn()
         altatecClass.Username = Benutzer
         altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), "t058-" & Benutzer) & "/"

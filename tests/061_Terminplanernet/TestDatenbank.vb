@@ -14,12 +14,9 @@ Public Module TestDatenbank
 
     Public Sub Konfig()
         If _geladen Then Return
-        For Each setting In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", setting(0) & DBNummer, setting(1))
-        Next
         altatecClass.gWAVPfad = IO.Path.Combine(IO.Path.GetTempPath(), "t061-" & Process.GetCurrentProcess().Id) & "/"
         IO.Directory.CreateDirectory(altatecClass.gWAVPfad)
-        Assert.True(altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
+        StartKonfig(DBNummer)
         _geladen = True
     End Sub
 

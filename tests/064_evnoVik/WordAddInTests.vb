@@ -17,9 +17,7 @@ Public Class WordAddInTests
     Private Shared ReadOnly PrintDir As String = IO.Path.Combine(RunDir, "print")
 
     Private Shared Function Laden() As AddInRibbon
-        For Each s In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
-            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", s(0), s(1))
-        Next
+        Einstellungen()
         altatecClass.gConsoleJN = True
         Return Word.LoadAddIn(GetType(ThisAddIn))
     End Function

@@ -6,6 +6,23 @@ Imports MySql.Data.MySqlClient
 ''' </summary>
 Friend Module TestDb
 
+    ''' <summary>This machine's database in the ALTATEC settings, under the ini's number (e.g. "_T025") where one is given.</summary>
+    Friend Sub Einstellungen(Optional ByVal DBNummer As String = "")
+        For Each setting In {({"ODBCSERVER", "127.0.0.1"}), ({"ODBCPORT", "3306"}), ({"ODBCDBName", "ALTATEC"}), ({"ODBCUser", "altatec"}), ({"ODBCKennwort", ""})}
+            SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", setting(0) & DBNummer, setting(1))
+        Next
+    End Sub
+
+    Private _geladen As Boolean
+
+    ''' <summary>Loads the configuration as the programs do (StartLoadKonfig with the ini's number) from those settings, once a run.</summary>
+    Friend Sub StartKonfig(ByVal DBNummer As String)
+        If _geladen Then Return
+        Einstellungen(DBNummer)
+        Assert.True(brinoFen.altatecClass.StartLoadKonfig(DBNummer), "StartLoadKonfig")
+        _geladen = True
+    End Sub
+
     Private Function Befehl(ByVal con As MySqlConnection, ByVal text As String, ByVal werte() As Object) As MySqlCommand
         Dim cmd As New MySqlCommand(text, con)
         For i As Integer = 0 To werte.Length - 1
