@@ -120,13 +120,14 @@ Partial Public Class altatecClass
 #Region "Start"
 
     ''' <summary>
-    ''' On first use the connection, the user and the paths come from the user's settings, so a program that
-    ''' reads them before InitAltatec/DatenLaden (AdminCloseWatcher, mySQL_ConnString) has them.
+    ''' On first use the connection, the user and the paths come from the user's settings and the user's and firm's
+    ''' globals are loaded, so a program that reads them before InitAltatec/DatenLaden (AdminCloseWatcher,
+    ''' mySQL_ConnString, 055's filing) has them.
     ''' </summary>
     Shared Sub New()
         Try
             getDBConn()
-            EinstellungenErgaenzen()
+            DatenLaden()
         Catch
         End Try
     End Sub

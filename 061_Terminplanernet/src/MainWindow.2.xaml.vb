@@ -566,8 +566,9 @@ Partial Public Class MainWindow
         End If
 
         ' As a background thread, it does not keep the process alive on exit.
+        ' The chosen user, group or selection sets the members; groups and the reload run on the window's thread.
         Dim gruppenthread = New Thread(CType(Sub()
-                                                 initGruppen()
+                                                 updateUserUndGruppenCB(_name)
                                              End Sub, ThreadStart)) With {
             .IsBackground = True
         }

@@ -287,4 +287,34 @@ Public Class AltatecClassTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub FirstUse_LoadsTheUserOfTheSettings_SoAScanFiledAtAnAddressTakesHisLevel()
+        ' As 055 files a scan at an address: no InitAltatec, no StartLoadKonfig. altatecClass's first use is in a domain of its own.
+        Dim sUser = Tag & "_bs"
+        Dim sVorher = altatecClass.getREG("USERNAME_momentan", "")
+        Dim sScan = IO.Path.Combine(IO.Path.GetTempPath(), sUser & ".pdf")
+        IO.File.WriteAllText(sScan, "%PDF-1.4")
+        Sql("INSERT INTO s_user (Username, SSicherheitsstufe) VALUES (@p0, '3');", sUser)
+        altatecClass.WriteReg("USERNAME_momentan", sUser)
+        Dim domain = AppDomain.CreateDomain(sUser, Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            domain.SetData("scan", sScan)
+            domain.DoCallBack(AddressOf ScanZurAdresse)
+            Dim r = Tabelle("SELECT SicherheitsStufe, Anwender, WordPfad_TelefaxNummer FROM korrespondenz WHERE Nummer=@p0;", domain.GetData("korr")).Rows(0)
+            IO.File.Delete(CStr(r("WordPfad_TelefaxNummer")))
+            Assert.Equal({"3", sUser}, {CStr(r("SicherheitsStufe")), CStr(r("Anwender"))})
+        Finally
+            AppDomain.Unload(domain)
+            altatecClass.WriteReg("USERNAME_momentan", sVorher)
+            Sql("DELETE FROM korrespondenz WHERE Anwender=@p0;", sUser)
+            Sql("DELETE FROM s_user WHERE Username=@p0;", sUser)
+            IO.File.Delete(sScan)
+        End Try
+    End Sub
+
+    Private Shared Sub ScanZurAdresse()
+        Dim d = AppDomain.CurrentDomain
+        d.SetData("korr", altatecClass.SaveAdressDokumentInDokument("Erika Muster", "0", "Scan", "4711", "", CStr(d.GetData("scan")), ""))
+    End Sub
+
 End Class
