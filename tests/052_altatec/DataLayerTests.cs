@@ -1,6 +1,5 @@
 using System;
 using altatec;
-using MySql.Data.MySqlClient;
 using Db = altatec.Database.MySql;
 using altatec.Helpers;
 using Xunit;
@@ -14,18 +13,6 @@ namespace altatec.Tests
             Settings.Init();
         }
 
-        private static void Exec(string sql, params object[] values)
-        {
-            using (var conn = new MySqlConnection(((Database.Database)altatecClient.CurrentDatabase).ConnectionString))
-            using (var cmd = new MySqlCommand(sql, conn))
-            {
-                for (int i = 0; i < values.Length; i++)
-                    cmd.Parameters.AddWithValue("@p" + i, values[i]);
-                conn.Open();
-                cmd.ExecuteNonQuery();
-            }
-        }
-
         [Fact]
         public void ZaehlerIdHandsOutNewNumbersThatExistsRecordFinds()
         {
@@ -35,7 +22,7 @@ namespace altatec.Tests
             Assert.True(second > first);
 
             Assert.False(Db.existsRecord("s_plz", "Nummer", second));
-            Exec("INSERT INTO s_plz (Nummer, Stadt) VALUES (@p0, 'T7-Zaehler')", second);
+            Settings.Scalar("INSERT INTO s_plz (Nummer, Stadt) VALUES (@p0, 'T7-Zaehler')", second);
             try
             {
                 Assert.True(Db.existsRecord("s_plz", "Nummer", second));
@@ -43,7 +30,7 @@ namespace altatec.Tests
             }
             finally
             {
-                Exec("DELETE FROM s_plz WHERE Nummer = @p0", second);
+                Settings.Scalar("DELETE FROM s_plz WHERE Nummer = @p0", second);
             }
             Assert.False(Db.existsRecord("s_plz", "Nummer", second));
         }
@@ -61,14 +48,14 @@ namespace altatec.Tests
         public void SettingIsReadFromTheDatabaseOrFallsBackToItsDefault()
         {
             string key = "t7_" + Guid.NewGuid().ToString("N").Substring(0, 8);
-            Exec("INSERT INTO config (config_key, config_value) VALUES (@p0, 'wert')", key);
+            Settings.Scalar("INSERT INTO config (config_key, config_value) VALUES (@p0, 'wert')", key);
             try
             {
                 Assert.Equal("wert", altatec.Settings.Config.FromDatabase(key, "vorgabe"));
             }
             finally
             {
-                Exec("DELETE FROM config WHERE config_key = @p0", key);
+                Settings.Scalar("DELETE FROM config WHERE config_key = @p0", key);
             }
             Assert.Equal("vorgabe", altatec.Settings.Config.FromDatabase(key, "vorgabe"));
         }

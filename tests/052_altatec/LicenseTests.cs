@@ -2,7 +2,6 @@ using System;
 using System.IO;
 using System.Linq;
 using altatec.Entities.Lizenzverwaltung;
-using MySql.Data.MySqlClient;
 using Xunit;
 
 namespace altatec.Tests
@@ -16,42 +15,30 @@ namespace altatec.Tests
             altatecClient.Paths.WavPfad = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar) + Path.DirectorySeparatorChar;
         }
 
-        private static object Scalar(string sql, params object[] values)
-        {
-            using (var conn = new MySqlConnection(((Database.Database)altatecClient.CurrentDatabase).ConnectionString))
-            using (var cmd = new MySqlCommand(sql, conn))
-            {
-                for (int i = 0; i < values.Length; i++)
-                    cmd.Parameters.AddWithValue("@p" + i, values[i]);
-                conn.Open();
-                return cmd.ExecuteScalar();
-            }
-        }
-
         [Fact]
         public void KeyRefusedByTheValidatorIsNotTaken()
         {
-            string before = Convert.ToString(Scalar("SELECT Lizenz FROM firmaemis LIMIT 1"));
+            string before = Convert.ToString(Settings.Scalar("SELECT Lizenz FROM firmaemis LIMIT 1"));
             string key = "T7" + new string('K', 120);
 
             var ex = Assert.Throws<FileFormatException>(() => new License().loadFromString(key));
 
             Assert.StartsWith("-", ex.Message);
-            Assert.Equal(before, Convert.ToString(Scalar("SELECT Lizenz FROM firmaemis LIMIT 1")));
+            Assert.Equal(before, Convert.ToString(Settings.Scalar("SELECT Lizenz FROM firmaemis LIMIT 1")));
         }
 
         [Fact]
         public void ModuleIsRefusedOnceItsSeatsAreTaken()
         {
             string name = "t7seat" + Guid.NewGuid().ToString("N").Substring(0, 8);
-            int user = Convert.ToInt32(Scalar("INSERT INTO s_user (Username, Anrede) VALUES (@p0, 'Herr'); SELECT LAST_INSERT_ID();", name));
+            int user = Convert.ToInt32(Settings.Scalar("INSERT INTO s_user (Username, Anrede) VALUES (@p0, 'Herr'); SELECT LAST_INSERT_ID();", name));
             try
             {
                 // The seat of module T7S goes to the user, and the user signs in.
                 var entity = new LicenseEntity { LicenseEntityID = user };
                 entity.Modules.Add(new Module { Token = "T7S" });
                 entity.Update(true);
-                Scalar("INSERT INTO session (eID, value) VALUES (@p0, @p1)", user, DateTime.Now.ToString());
+                Settings.Scalar("INSERT INTO session (eID, value) VALUES (@p0, @p1)", user, DateTime.Now.ToString());
 
                 var license = new License();
                 Assert.Contains(license.AllAltatecUsers, u => u.Name == name && u.Modules.Any(m => m.Token == "T7S"));
@@ -65,9 +52,9 @@ namespace altatec.Tests
             }
             finally
             {
-                Scalar("DELETE FROM session WHERE eID = @p0", user);
-                Scalar("DELETE FROM license WHERE ID = @p0", user);
-                Scalar("DELETE FROM s_user WHERE Nummer = @p0", user);
+                Settings.Scalar("DELETE FROM session WHERE eID = @p0", user);
+                Settings.Scalar("DELETE FROM license WHERE ID = @p0", user);
+                Settings.Scalar("DELETE FROM s_user WHERE Nummer = @p0", user);
             }
         }
     }

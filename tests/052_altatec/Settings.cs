@@ -1,4 +1,5 @@
 using Microsoft.Win32;
+using MySql.Data.MySqlClient;
 using altatec.Settings;
 using Xunit;
 
@@ -21,6 +22,19 @@ namespace altatec.Tests
                 using (RegistryKey key = Registry.CurrentUser.OpenSubKey(Key, true))
                     key.SetValue("Pfad_Report", Config.FromRegistry("Pfad_Programm"));
             altatecClient.Init();
+        }
+
+        /// <summary>Runs one statement on altatecClient's database, the values as @p0, @p1, …; its first value.</summary>
+        internal static object Scalar(string sql, params object[] values)
+        {
+            using (var conn = new MySqlConnection(((Database.Database)altatecClient.CurrentDatabase).ConnectionString))
+            using (var cmd = new MySqlCommand(sql, conn))
+            {
+                for (int i = 0; i < values.Length; i++)
+                    cmd.Parameters.AddWithValue("@p" + i, values[i]);
+                conn.Open();
+                return cmd.ExecuteScalar();
+            }
         }
     }
 }
