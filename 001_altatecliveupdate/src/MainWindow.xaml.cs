@@ -95,6 +95,11 @@ namespace altatec.liveupdate
                 }
 
             }
+            else
+            {
+                if (File.Exists(localFilePath + localFileName)) File.Delete(localFilePath + localFileName);
+                MessageBox.Show("Download fehlgeschlagen!\n" + e.Error.Message, "Fehler", MessageBoxButton.OK, MessageBoxImage.Error);
+            }
 
             this.Close();
         }

@@ -69,11 +69,17 @@ namespace RFID_Scanner.Tests
             return Interaction.GetSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", key, "<none>");
         }
 
+        /// <summary>The reader sends the badge; the window's timer reads every 100 ms until the line has come in.</summary>
         private char? Badge(string id)
         {
             reader.Scan(id);
-            window.Read();
-            return reader.ReadAnswer();
+            char? answer = null;
+            for (int tick = 0; answer == null && tick < 20; tick++)
+            {
+                window.Read();
+                answer = reader.ReadAnswer(100);
+            }
+            return answer;
         }
 
         [Fact]
