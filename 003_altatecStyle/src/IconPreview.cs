@@ -14,6 +14,7 @@ namespace altatec.Style
     using System.Resources;
     using System.Threading;
     using System.Reflection;
+    using System.Runtime.InteropServices;
     using System.Windows.Threading;
 
     class MyTileView : ViewBase
@@ -156,14 +157,33 @@ namespace altatec.Style
                         height = ((System.Drawing.Bitmap)tempString.Value).Height;
                         // Int32Rect.Empty converts the whole bitmap; GetHbitmap creates a new GDI
                         // handle on each call.
-                        image = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap((tempIcon as System.Drawing.Bitmap).GetHbitmap(), IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions());
+                        IntPtr hBitmap = (tempIcon as System.Drawing.Bitmap).GetHbitmap();
+                        try
+                        {
+                            image = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions());
+                        }
+                        finally
+                        {
+                            DeleteObject(hBitmap);
+                        }
                         break;
                     case "System.Drawing.Icon":
                         width = ((System.Drawing.Icon)tempString.Value).Width;
                         height = ((System.Drawing.Icon)tempString.Value).Height;
                         // An Icon is first turned into a Bitmap so it can pass through the same
                         // HBITMAP conversion as the case above.
-                        image = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap((tempIcon as System.Drawing.Icon).ToBitmap().GetHbitmap(), IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions());
+                        using (System.Drawing.Bitmap iconBitmap = (tempIcon as System.Drawing.Icon).ToBitmap())
+                        {
+                            IntPtr hIconBitmap = iconBitmap.GetHbitmap();
+                            try
+                            {
+                                image = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hIconBitmap, IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions());
+                            }
+                            finally
+                            {
+                                DeleteObject(hIconBitmap);
+                            }
+                        }
                         break;
                 }
                 iconList.Add(new IconClass { filename = key, width = width, height = height, image = image });
@@ -173,6 +193,9 @@ namespace altatec.Style
             _customerView = CollectionViewSource.GetDefaultView(iconList);
             _customerView.Filter = CustomerFilter;
         }
+
+        [DllImport("gdi32.dll")]
+        private static extern bool DeleteObject(IntPtr hObject);
 
         #region filtering
         private ICollectionView _customerView;
