@@ -63,9 +63,16 @@ namespace velveTia.Model
         if (Device != null)
         {
           scannerselected = Device;
-          // Saving the choice makes it available to AcquireImage and to later runs of the program.
+          // Storing the choice makes it available to AcquireImage for this run of the program.
           My.MySettingsProperty.Settings.api_Device = Device;
-          My.MySettingsProperty.Settings.Save();
+          try
+          {
+            My.MySettingsProperty.Settings.Save();
+          }
+          catch (Exception)
+          {
+            // A live device object cannot be written to the settings file; the choice stays in memory.
+          }
           return Device;
         }
       }
