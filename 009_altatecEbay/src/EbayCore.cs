@@ -62,11 +62,11 @@ namespace altatec.Ebay {
 
             apiContext.Site = eBay.Service.Core.Soap.SiteCodeType.Germany;
             apiContext.ApiLogManager = new ApiLogManager();
-            // The SDK writes its log to ebaySDKlog.txt under the working directory.
+            // In debug mode the SDK writes its log to ebaySDKlog.txt under the working directory.
             apiContext.ApiLogManager.ApiLoggerList.Add(
                 new eBay.Service.Util.FileLogger("ebaySDKlog.txt", true, true, true)
             );
-            apiContext.ApiLogManager.EnableLogging = true;
+            apiContext.ApiLogManager.EnableLogging = EbayCore.DebugMode;
 
             return apiContext;
         }
