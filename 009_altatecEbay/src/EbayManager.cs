@@ -634,10 +634,11 @@ namespace altatec.Ebay
             {
                 altatec.GUI.Forms.ExceptionForm ef = new altatec.GUI.Forms.ExceptionForm(ex);
                 ef.ShowDialog();
+                return;
             }
             
-            // This runs even after an aborted sync, so rows not reached before the error are
-            // deleted too.
+            // This runs only after a complete sync, so rows not reached again by this run are
+            // deleted.
             Core.DB.ExecuteScalar("DELETE FROM ecommerce_warengruppen WHERE Updated=0");
             EbayHelper eh = new EbayHelper();
             eh.deleteCategoryRefs();
@@ -872,7 +873,7 @@ namespace altatec.Ebay
             adr.Data["PLZ"] = order.ShippingAddress.PostalCode;
             adr.Data["Ort"] = replaceSpecialChars(order.ShippingAddress.CityName);
             adr.Data["Land"] = replaceSpecialChars(order.ShippingAddress.Country.ToString());
-            adr.Data["Bundesland"] = replaceSpecialChars(order.ShippingAddress.StateOrProvince);
+            adr.Data["Bundesland"] = replaceSpecialChars(order.ShippingAddress.StateOrProvince + "");
             // The API can return "Invalid Request" as the phone number; that is stored as an empty
             // phone number.
             adr.Data["Telefon"] = order.ShippingAddress.Phone.ToLower() == "invalid request" ? "" : order.ShippingAddress.Phone;
@@ -935,7 +936,7 @@ namespace altatec.Ebay
 
             adr.Data["Ort"] = replaceSpecialChars(order.ShippingAddress.CityName);
             adr.Data["Land"] = replaceSpecialChars(order.ShippingAddress.Country.ToString());
-            adr.Data["Bundesland"] = replaceSpecialChars(order.ShippingAddress.StateOrProvince);
+            adr.Data["Bundesland"] = replaceSpecialChars(order.ShippingAddress.StateOrProvince + "");
             adr.Data["Telefon"] = order.ShippingAddress.Phone.ToLower() == "invalid request" ? "" : order.ShippingAddress.Phone;
             adr.Data["E-Mail"] = order.TransactionArray[0].Buyer.Email;
             adr.Data["USTID"] = order.TransactionArray[0].Buyer.VATID + "";
@@ -1561,6 +1562,10 @@ namespace altatec.Ebay
             catch (Exception ex)
             {
                 System.Windows.MessageBox.Show(ex.Message);
+            }
+            finally
+            {
+                dr.Close();
             }
         }
     }

@@ -43,7 +43,7 @@ namespace altatec.Ebay.Tests
                 CreatedTime = DateTime.Now.AddDays(-1),
                 BuyerUserID = "t18buyer" + tag,
                 BuyerCheckoutMessage = "Bitte mit DHL",
-                ShippingAddress = new AddressType { Name = "Anna Berg", Street1 = "Hauptstr. 1", PostalCode = "12345", CityName = "Musterstadt", Country = CountryCodeType.DE, StateOrProvince = "", Phone = "0123 4567" },
+                ShippingAddress = new AddressType { Name = "Anna Berg", Street1 = "Hauptstr. 1", PostalCode = "12345", CityName = "Musterstadt", Country = CountryCodeType.DE, Phone = "0123 4567" },
                 ShippingDetails = new ShippingDetailsType { SellingManagerSalesRecordNumber = record, SellingManagerSalesRecordNumberSpecified = true },
                 ShippingServiceSelected = new ShippingServiceOptionsType { ShippingServiceCost = new AmountType { Value = 4.8, currencyID = CurrencyCodeType.EUR } },
                 TransactionArray = new TransactionTypeCollection
