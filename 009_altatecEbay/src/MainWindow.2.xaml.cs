@@ -170,12 +170,16 @@ namespace altatec.Ebay
                 // shown.
                 foreach (string s in EbayCore.Products.Split(','))
                 {
-                    // A non-numeric id throws FormatException, which this catch does not handle.
+                    // A non-numeric id throws FormatException, which is caught and shown.
                     Artikel artikel = new Artikel(Int32.Parse(s));
                     ebayManager.AddProduct(artikel, EbayCore.Durance, EbayCore.Quantity, listBox1);
                 }
             }
             catch (NullReferenceException e)
+            {
+                Core.ShowExceptionForm(e);
+            }
+            catch (FormatException e)
             {
                 Core.ShowExceptionForm(e);
             }
@@ -249,7 +253,18 @@ namespace altatec.Ebay
             {
                 listBox1.Items.Add("ebay Artikelexport-Schnittstelle geladen.");
 
-                writeProductInfo();
+                try
+                {
+                    writeProductInfo();
+                }
+                catch (NullReferenceException ex)
+                {
+                    Core.ShowExceptionForm(ex);
+                }
+                catch (FormatException ex)
+                {
+                    Core.ShowExceptionForm(ex);
+                }
 
                 listBox1.Items.Add("'Export starten' klicken, um den Export zu beginnen...");
                 button1.Content = "Export starten";
@@ -277,6 +292,12 @@ namespace altatec.Ebay
                 listBox1.Items.Add("ebay Trackingnummern geladen.");
                 listBox1.Items.Add("'Export starten' klicken, Trackingnummern zu senden...");
                 button1.Content = "Export starten";
+            }
+            else if (EbayCore.Mode == EbayInterfaceMode.info || EbayCore.Mode == EbayInterfaceMode.itemInfo)
+            {
+                listBox1.Items.Add("ebay Info-Schnittstelle geladen.");
+                listBox1.Items.Add("'Info laden' klicken, um die Informationen zu laden...");
+                button1.Content = "Info laden";
             }
             else       // Import
             {
