@@ -37,16 +37,16 @@ namespace altatec.dms
             {
                 try
                 {
-                    // new Uri throws on a relative or malformed path. The catch reports it as a
-                    // missing file and closes the window.
-                    mainWindowViewModel.DocumentUri = new Uri(sPDFDatei);
+                    // A relative path is resolved first; a malformed path throws. The catch reports
+                    // it as a missing file and closes the window once it has loaded.
+                    mainWindowViewModel.DocumentUri = new Uri(System.IO.Path.GetFullPath(sPDFDatei));
                 }
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
                     var argEx = ex;
                     brinoFen.altatecClass.MsgBox2("Konnte Datei '" + sPDFDatei + "' nicht finden! Programm wird beendet.", MessageBoxButton.OK, "Information!", MessageBoxImage.Hand, MessageBoxOptions.None);
-                    this.Close();
+                    this.Loaded += (s, a) => this.Close();
                     ProjectData.ClearProjectError();
                 }
             }
