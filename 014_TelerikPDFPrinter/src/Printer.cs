@@ -18,9 +18,9 @@ namespace TelerikPDFPrinter
         {
             foreach (PrintQueue pq in new PrintServer().GetPrintQueues(new EnumeratedPrintQueueTypes[] { EnumeratedPrintQueueTypes.Local, EnumeratedPrintQueueTypes.Connections }))
             {
-                // Compares names exactly and case-sensitively, and returns the first match found
-                // across local queues and connections.
-                if (pq.Name == name)
+                // Compares the short name or the full name exactly and case-sensitively, and
+                // returns the first match found across local queues and connections.
+                if (pq.Name == name || pq.FullName == name)
                     return pq;
             }
 
