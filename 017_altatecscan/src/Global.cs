@@ -154,7 +154,7 @@ namespace altatec.scan
             // ActualWidth and ActualHeight are zero before the canvas has been laid out, and a
             // zero size makes RenderTargetBitmap throw. At 128 DPI instead of 96 the pixel grid is
             // scaled by 4/3, e.g. 600×800 DIPs become 800×1066 pixels.
-            var target = new RenderTargetBitmap((int)control.ActualWidth, (int)control.ActualHeight, 128, 128, System.Windows.Media.PixelFormats.Pbgra32);
+            var target = new RenderTargetBitmap((int)(control.ActualWidth * 128 / 96), (int)(control.ActualHeight * 128 / 96), 128, 128, System.Windows.Media.PixelFormats.Pbgra32);
             target.Render(control);
 
             //Schreibt den Canvas in einen MemoryStream
@@ -327,8 +327,8 @@ namespace altatec.scan
         public string Global_CurrentImagePath
         {
             // Works only if ToString yields a URI, as with a bitmap loaded from a file; a bitmap
-            // created in memory gives a type name and the Uri constructor throws.
-            get { return new Uri(Global_CurrentImage.ToString()).LocalPath; }
+            // created in memory gives a type name, and then, as with no image, null is returned.
+            get { Uri uri; return Global_CurrentImage != null && Uri.TryCreate(Global_CurrentImage.ToString(), UriKind.Absolute, out uri) ? uri.LocalPath : null; }
         }
 
         /// <summary>
