@@ -216,11 +216,12 @@ namespace altatec.scan.Model
 
                 return tmpimg_files;
             }
-            catch
+            catch (Exception ex)
             {
+                altatecClient.ShowExceptionWindow(ex);
             }
 
-            return null;
+            return tmpimg_files;
         }
         #endregion
 
