@@ -62,6 +62,7 @@ namespace ixdaDex.net
                 ProjectData.SetProjectError(ex);
                 Exception xError = ex;
                 ProjectData.ClearProjectError();
+                oTimer1.Change(xMinuten1, xMinuten1);
             }
         }
 
