@@ -371,8 +371,6 @@ namespace altatec.DBObjects
                         nApp.Data["anrede_brief"] = "Sehr geehrte";
                         break;
                 }
-
-                nApp.Data["anrede"] = anrede;
             }
 
             nApp.Data["ansprechpartnervorname"] = (string)vorname;
