@@ -375,14 +375,12 @@ namespace altatec.DBObjects
             
             if (nr != null)
             {
-                // The scalar is unboxed straight to int, so the counter column must come back as a
-                // 32-bit integer. Any other numeric type throws at this cast.
-                int aufnr = (int)nr + 1;
+                // The counter is raised in the database itself and the new value is read back in
+                // the same command, so each caller gets its own number.
+                int aufnr = Convert.ToInt32(Core.DB.ExecuteScalar(String.Format("UPDATE ZaehlerId SET {0}=LAST_INSERT_ID({0}+1) WHERE Nummer=1; SELECT LAST_INSERT_ID()", field)));
 
-                // The update runs through ExecuteScalar, and its result is ignored. The returned
-                // number is the value that was just written, so the first order after a counter of
-                // 41 gets 42.
-                Core.DB.ExecuteScalar(String.Format("UPDATE ZaehlerId SET {0}={1} WHERE Nummer=1", field, aufnr));
+                // The returned number is the value that was just written, so the first order after
+                // a counter of 41 gets 42.
                 return aufnr;
             }
             else
@@ -448,7 +446,7 @@ namespace altatec.DBObjects
             // kept. The counter used is always the one for client 0, whatever the order's Mandant
             // column holds. If the counter column yields null, the order is stored with -1.
             if (Data["Auftragsnummer"] == null)
-                Data["Auftragsnummer"] = _getAuftragsNummer(0);
+                Data["Auftragsnummer"] = (int)_getAuftragsNummer(0);
             
             //build netto, brutto, mwst, euro.. fields
             altatec.Helpers.PriceHelper _priceHelper = new Helpers.PriceHelper();
