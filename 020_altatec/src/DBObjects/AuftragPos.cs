@@ -60,9 +60,8 @@ namespace altatec.DBObjects
             _attributes.Add("GesamtPreis".ToLower(), new Attribute(null, "GesamtPreis", MySql.Data.MySqlClient.MySqlDbType.VarChar));
             _attributes.Add("EinzelPreisEuro".ToLower(), new Attribute(null, "EinzelPreisEuro", MySql.Data.MySqlClient.MySqlDbType.VarChar));
             _attributes.Add("GesamtPreisEuro".ToLower(), new Attribute(null, "GesamtPreisEuro", MySql.Data.MySqlClient.MySqlDbType.VarChar));
-            // The column type is VarChar, yet onBeforeInsert unboxes Data["Menge"] as an int.
-            // Before an insert the value held there must therefore be a boxed int, not a string or
-            // a double, or the cast throws InvalidCastException.
+            // The column type is VarChar, and onBeforeInsert converts Data["Menge"] to a double.
+            // Before an insert the value held there may therefore be a number or numeric text.
             _attributes.Add("Menge".ToLower(), new Attribute(null, "Menge", MySql.Data.MySqlClient.MySqlDbType.VarChar));
             _attributes.Add("MengenEinheit".ToLower(), new Attribute(null, "MengenEinheit", MySql.Data.MySqlClient.MySqlDbType.VarChar));
             _attributes.Add("AufLieferscheinNichtDruckenJN".ToLower(), new Attribute(null, "AufLieferscheinNichtDruckenJN", MySql.Data.MySqlClient.MySqlDbType.Int16));
@@ -228,10 +227,10 @@ namespace altatec.DBObjects
             // throws NullReferenceException, and a boxed int or decimal throws
             // InvalidCastException. It must be set before saving.
             double euro = (double)Data["dblEinzelPreisEuro"];
-            // The quantity is whole-numbered through the int cast. For example, a unit price of
+            // The quantity is converted to a double. For example, a unit price of
             // 12.5 with a quantity of 3 gives a total of 37.5. The product stays unrounded, so 0.1
             // * 3 is stored as the double nearest 0.30000000000000004.
-            double gesamt = euro * (int)Data["Menge"];
+            double gesamt = euro * Convert.ToDouble(Data["Menge"]);
 
             // The unit price is formatted with NachKommastellen decimals and the "€" symbol. The
             // same string goes to three columns below.
