@@ -281,6 +281,7 @@ namespace altatec.Database
             MySqlConnection mysqlcon = (MySqlConnection)GetConnection ();
             string[] restrictions = new string[]{ null, null, TableName, null };
             DataTable columns = mysqlcon.GetSchema ("Columns", restrictions);
+            this._connPool.Remove (mysqlcon);
             mysqlcon.Close ();
             return columns;
         }
