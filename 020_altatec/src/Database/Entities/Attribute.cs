@@ -102,7 +102,7 @@ namespace altatec.Database.Entities
                 str = str.Replace("'", "''");
                 return "'" + str + "'";
             } else {
-                return this._value.ToString();
+                return Convert.ToString(this.getValue());
             }
         }
 
