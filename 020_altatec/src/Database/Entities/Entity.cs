@@ -2,6 +2,7 @@ using System;
 using System.Collections.Generic;
 using MySql.Data.MySqlClient;
 using System.Text;
+using System.Globalization;
 namespace altatec.Database.Entities
 {
     public abstract class Entity : IEntity
@@ -167,7 +168,7 @@ namespace altatec.Database.Entities
 		{
 			Dictionary<string, string> keyVal = new Dictionary<string, string> ();
 			foreach (string f in this.Data.Keys) {
-                if (this.Data[f] != null)
+                if (this.Data[f] != null && !(this.Data[f] is DBNull))
                 {
                     Attribute attr = this._attributes[f];
                     string strVal;
@@ -181,8 +182,10 @@ namespace altatec.Database.Entities
                         case MySqlDbType.MediumText:
                         case MySqlDbType.LongText:
                         case MySqlDbType.Time:
-                        case MySqlDbType.Date:
                             strVal = "'" + this.addSlashes(this.Data[f].ToString()) + "'";
+                            break;
+                        case MySqlDbType.Date:
+                            strVal = "'" + this.addSlashes(this.Data[f] is DateTime ? ((DateTime)this.Data[f]).ToString("yyyy-MM-dd", CultureInfo.InvariantCulture) : this.Data[f].ToString()) + "'";
                             break;
                         case MySqlDbType.DateTime:
                             if (this.Data[f].ToString() != "") {
@@ -263,7 +266,7 @@ namespace altatec.Database.Entities
 		/// </param>
         public bool load (int id)
         {
-            if (this._id == -1 && this._id != id) {
+            if (this._id != id) {
                 this._id = id;
             }
 
