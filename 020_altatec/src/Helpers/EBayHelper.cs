@@ -27,6 +27,7 @@ namespace altatec.Helpers {
                 if (Warengruppe == null)
                     Core.DB.ExecuteScalar(String.Format("DELETE FROM Gruppen WHERE Nummer='{0}'", MySqlHelper.EscapeString(GruppenNummer)));
             }
+            mdrZuordnungen.Close();
         }
 
         /// <summary>
@@ -45,6 +46,7 @@ namespace altatec.Helpers {
                     ListArtikel.Add(EcommerceArtikel);
                 }
             }
+            mdrEcommerceArtikel.Close();
             return ListArtikel;
         }
     }
