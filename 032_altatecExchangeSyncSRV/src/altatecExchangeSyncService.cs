@@ -433,7 +433,7 @@ namespace altatecExchangeSyncSRV
                 if (altatecClass.FileExists(brinoFen.altatecClass.gWAVPfad + @"ADMINCLOSE.INI"))
                 {
                     var xINI = new StreamReader(brinoFen.altatecClass.gWAVPfad + @"ADMINCLOSE.INI");
-                    string xWert = xINI.ReadLine().Trim();
+                    string xWert = (xINI.ReadLine() ?? "").Trim();
                     xWert = xWert.Replace("\r\n", "").Trim();
                     xINI.Close();
                     // Any first-line value other than empty or "0" stops the service.

@@ -106,6 +106,8 @@ namespace altatecExchangeSyncSRV.Tests
                 var service = new altatecExchangeSyncService();
                 service.CloseAdmin();                     // no ADMINCLOSE.INI: keeps running
                 Assert.Equal(wav + @"\", altatecClass.gWAVPfad);
+                File.WriteAllText(adminClose, "");
+                service.CloseAdmin();                     // empty: keeps running
                 File.WriteAllText(adminClose, "0\r\n");
                 service.CloseAdmin();                     // "0": keeps running
 
