@@ -151,11 +151,11 @@ namespace altatec.toasts
                 APP_ID = @"";
             }
 
-            // An empty program becomes "." here, so the click handler's empty check only matches
+            // An empty program stays empty here, so the click handler's empty check can match
             // when its own test sees both values empty.
             if (sProg.Trim() == "")
             {
-                sProg = ".";
+                sProg = "";
             }
             if (sParam.Trim() == "")
             {
@@ -195,9 +195,9 @@ namespace altatec.toasts
 
 
 
-            // Throws if the module number is empty or not numeric. Nothing catches it here, so the
-            // constructor fails before any toast is shown.
-            getBild(modul, Conversions.ToLong(modulnr), true);
+            // An empty module number is passed as 0. Throws if it is not numeric. Nothing catches
+            // it here, so the constructor fails before any toast is shown.
+            getBild(modul, modulnr.Trim() == "" ? 0 : Conversions.ToLong(modulnr), true);
 
             var imageAttributes = toastXML.GetElementsByTagName("image");
             var uri = Path_Temp;
@@ -641,8 +641,8 @@ namespace altatec.toasts
 
         private void toast_launched(Windows.UI.Notifications.ToastNotification sender, object args)
         {
-            // The constructor replaces an empty program with ".", so this branch only runs if both
-            // values are blank by another route.
+            // The constructor keeps an empty program empty, so this branch runs when no program
+            // and no arguments were given.
             if ((sProg.Trim() == "" & sParam.Trim() == ""))
             {
                 xShutdown();
