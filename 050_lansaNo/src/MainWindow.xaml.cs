@@ -185,6 +185,7 @@ namespace lansaNo
             try
             {
                 p_objSynth.Volume = (int)Math.Round(btnVolume.Value);
+                p_objSynth.Rate = Convert.ToInt32(Math.Round(btnRate.Value));
                 // Selects by the combo box text, so it depends on the voice names added in
                 // Window_Loaded.
                 p_objSynth.SelectVoice(cmbInstalled.Text);
