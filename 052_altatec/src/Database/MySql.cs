@@ -22,8 +22,16 @@ namespace altatec.Database
             MySqlCommand DBCommand = new MySqlCommand(database.ConnectionString, DBConn);
 
             DBCommand.CommandText = sqlString;
-            DBConn.Open();
-            DBReader = DBCommand.ExecuteReader();
+            try
+            {
+                DBConn.Open();
+                DBReader = DBCommand.ExecuteReader();
+            }
+            catch
+            {
+                DBConn.Dispose();
+                throw;
+            }
             return new DisposableContainer(DBConn, DBReader);
         }
 
