@@ -35,7 +35,7 @@ namespace altatec.Entities.Database {
 		public SalutationType SalutationType { get { return salutationType; } set { salutationType = value; NotifyPropertyChanged("SalutationType"); } }
 
 		/// <summary>
-		/// Salutation in CultureInfo followed by the full name. Title must not be null, since it is
+		/// Salutation in CultureInfo followed by the titles and the full name. Title must not be null, since it is
 		/// enumerated first.
 		/// </summary>
 		public string Salutation {
@@ -43,7 +43,7 @@ namespace altatec.Entities.Database {
 				string titlesString = string.Empty;
 				foreach (TitleType item in Title)
 					titlesString = titlesString + item + " ";
-				return string.Format("{0} {1}", MVVM.Converter.LanguageConverter.Convert(SalutationType, null, SalutationType, CultureInfo), CompleteName).Trim();
+				return string.Format("{0} {1}{2}", MVVM.Converter.LanguageConverter.Convert(SalutationType, null, SalutationType, CultureInfo), titlesString, CompleteName).Trim();
 			}
 		}
 
@@ -52,9 +52,9 @@ namespace altatec.Entities.Database {
 				string titlesString = string.Empty;
 				foreach (TitleType item in Title)
 					titlesString = titlesString + item + " ";
-				// Like Salutation, but with titles between salutation and name, e.g. "Mr Dr John
+				// Like Salutation, but without titles between salutation and name, e.g. "Mr John
 				// Smith".
-				return string.Format("{0} {1} {2}", MVVM.Converter.LanguageConverter.Convert(SalutationType, null, SalutationType, CultureInfo), titlesString.Trim(), CompleteName).Trim();
+				return string.Format("{0} {1}", MVVM.Converter.LanguageConverter.Convert(SalutationType, null, SalutationType, CultureInfo), CompleteName).Trim();
 			}
 		}
 
