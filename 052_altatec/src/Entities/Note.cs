@@ -15,7 +15,7 @@ namespace altatec.Entities
 		public bool IsPublic
 		{
 			get { return isPublic; }
-			set { NotifyPropertyChanged("IsPublic"); }
+			set { isPublic = value; NotifyPropertyChanged("IsPublic"); }
 		}
 
 		public string Message
