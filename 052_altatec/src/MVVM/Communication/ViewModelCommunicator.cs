@@ -69,8 +69,10 @@ namespace altatec.MVVM.Communication
         {
             Type type = typeof(TNotification);
 
-            // Sending a type that was never registered throws KeyNotFoundException.
-            List<ActionIdentifier> actions = references[type];
+            // Sending a type that was never registered reaches no one.
+            List<ActionIdentifier> actions;
+            if (!references.TryGetValue(type, out actions))
+                return;
             foreach (ActionIdentifier id in actions)
             {
                 // Entries made by Register are WeakReferenceAction<T>, so they take the parameter
@@ -88,7 +90,9 @@ namespace altatec.MVVM.Communication
         {
             Type type = typeof(TNotification);
 
-            List<ActionIdentifier> actions = references[type];
+            List<ActionIdentifier> actions;
+            if (!references.TryGetValue(type, out actions))
+                return;
             foreach (ActionIdentifier id in actions)
             {
                 // The match is exact, so a null identCode only reaches handlers registered without
