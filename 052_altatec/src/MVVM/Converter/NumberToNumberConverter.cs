@@ -10,8 +10,9 @@ namespace altatec.MVVM.Converter
                object parameter, CultureInfo culture)
             {
                 // Every value must be a boxed double, because unboxing an int throws
-                // InvalidCastException. Each operator starts from 0: "+" with 2 and 3 gives 5, "-"
-                // with 5 and 3 gives -8. An unknown parameter returns 0.
+                // InvalidCastException. "+" starts from 0: "+" with 2 and 3 gives 5. "*" starts
+                // from 1. "-" and "/" take the first value and subtract or divide by the rest: "-"
+                // with 5 and 3 gives 2. An unknown parameter returns 0.
                 double erg = 0;
                 switch ((string)parameter)
                 {
@@ -22,21 +23,24 @@ namespace altatec.MVVM.Converter
                         }
                         break;
                     case "-":
-                        foreach (var value in values)
+                        erg = values.Length > 0 ? (double)values[0] : 0;
+                        for (int i = 1; i < values.Length; i++)
                         {
-                            erg -= (double)value;
+                            erg -= (double)values[i];
                         }
                         break;
                     case "*":
+                        erg = 1;
                         foreach (var value in values)
                         {
                             erg *= (double)value;
                         }
                         break;
                     case "/":
-                        foreach (var value in values)
+                        erg = values.Length > 0 ? (double)values[0] : 0;
+                        for (int i = 1; i < values.Length; i++)
                         {
-                            erg /= (double)value;
+                            erg /= (double)values[i];
                         }
                         break;
                 }
