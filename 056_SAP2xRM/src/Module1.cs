@@ -90,11 +90,13 @@ namespace SAP2xRM
                 catch (Exception ex)
                 {
                     // These calls follow the Visual Basic error-state pattern. The exception is
-                    // recorded and then cleared, so Main returns normally whether a run fails or
-                    // not.
+                    // recorded, written to the error output and then cleared, and a failed run
+                    // sets a non-zero exit code.
                     ProjectData.SetProjectError(ex);
                     Exception exception = ex;
                     string message = exception.Message;
+                    Console.Error.WriteLine(exception.ToString());
+                    Environment.ExitCode = 1;
                     ProjectData.ClearProjectError();
                 }
             }
