@@ -179,10 +179,13 @@ namespace SendeEmailToOutlook
 				}, null, null);
 				// HTMLBody is assigned after Body, so when both are filled the HTML version is the
 				// one the message keeps.
-				NewLateBinding.LateSet(oMail, null, "HTMLBody", new object[]
+				if (Operators.CompareString(sBodyHTML, "", false) != 0)
 				{
-					sBodyHTML
-				}, null, null);
+					NewLateBinding.LateSet(oMail, null, "HTMLBody", new object[]
+					{
+						sBodyHTML
+					}, null, null);
+				}
 				// A custom message class tags the item so it can be told apart from ordinary
 				// notes.
 				NewLateBinding.LateSet(oMail, null, "MessageClass", new object[]
