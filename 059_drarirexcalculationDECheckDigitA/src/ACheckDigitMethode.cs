@@ -151,16 +151,12 @@ namespace drarirex.calculation.DE.CheckDigitAccountNumber {
         }
         
         protected static int quersumme(int x, bool recursive) {
-            int iRetval = x;
-            for (int i = 0; (i < 10); i++) {
-                iRetval = (iRetval - x);
-                if ((iRetval < 0)) {
-                    iRetval = -iRetval;
-                    if (recursive) {
-                        iRetval = quersumme(iRetval, false);
-                    }
-                    return iRetval;
-                }
+            int iRetval = 0;
+            for (int iRest = x; (iRest > 0); iRest = (iRest / 10)) {
+                iRetval = (iRetval + (iRest % 10));
+            }
+            if (recursive) {
+                iRetval = quersumme(iRetval, false);
             }
             return iRetval;
         }
