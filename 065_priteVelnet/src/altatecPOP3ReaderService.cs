@@ -97,6 +97,7 @@ namespace priteVel.net
             }
             catch (Exception)
             {
+                oTimer1.Change(xMinuten1, xMinuten1);
             }
         }
 
