@@ -64,6 +64,7 @@ namespace RFID_Scanner
         private DispatcherTimer dpTimer;
         private static SerialPort serialPort1;
         private string mAnwender;
+        private string mBuffer = "";
 
         public MainWindow()
         {
@@ -99,15 +100,19 @@ namespace RFID_Scanner
         }
 
         /// <summary>
-        /// Runs on the UI thread every 100 ms. ReadLine blocks up to the 500 ms read timeout when
-        /// no full line has arrived, and the timeout is swallowed, so an idle reader stalls the
-        /// window on each tick.
+        /// Runs on the UI thread every 100 ms. Received data is collected without blocking and
+        /// one complete line is taken per tick; an idle reader does not stall the window.
         /// </summary>
         public void Read()
         {
             try
             {
-                string id = serialPort1.ReadLine();
+                mBuffer += serialPort1.ReadExisting();
+                int iEnd = mBuffer.IndexOf(serialPort1.NewLine, StringComparison.Ordinal);
+                if (iEnd < 0)
+                    return;
+                string id = mBuffer.Substring(0, iEnd);
+                mBuffer = mBuffer.Substring(iEnd + serialPort1.NewLine.Length);
                 // Blank lines from the reader are ignored; the ID is trimmed before display and
                 // lookup.
                 if (id.Trim() != "")
@@ -117,6 +122,9 @@ namespace RFID_Scanner
                 }
             }
             catch (TimeoutException ex)
+            {
+            }
+            catch (Exception ex)
             {
             }
         }
