@@ -78,6 +78,7 @@ namespace altatecSMTPMailerSRV.net
 			{
 				ProjectData.SetProjectError(ex);
 				ProjectData.ClearProjectError();
+				oTimer1.Change(xMinuten1, xMinuten1);
 			}
 		}
 
