@@ -60,7 +60,6 @@ namespace ixdaDex.net
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception xError = ex;
                 ProjectData.ClearProjectError();
                 oTimer1.Change(xMinuten1, xMinuten1);
             }
@@ -89,7 +88,6 @@ namespace ixdaDex.net
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
-                Exception xError = ex;
                 FileExists = false;
                 ProjectData.ClearProjectError();
             }

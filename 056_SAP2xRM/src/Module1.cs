@@ -93,9 +93,7 @@ namespace SAP2xRM
                     // recorded, written to the error output and then cleared, and a failed run
                     // sets a non-zero exit code.
                     ProjectData.SetProjectError(ex);
-                    Exception exception = ex;
-                    string message = exception.Message;
-                    Console.Error.WriteLine(exception.ToString());
+                    Console.Error.WriteLine(ex.ToString());
                     Environment.ExitCode = 1;
                     ProjectData.ClearProjectError();
                 }

@@ -68,8 +68,7 @@ namespace SendeZuDokumentenverwaltung
             catch (Exception ex)
             {
                 // A startup error is only shown in a message box; no shutdown follows it here.
-                Exception exc = ex;
-                Interaction.MsgBox(exc.Message);
+                Interaction.MsgBox(ex.Message);
             }
         }
 

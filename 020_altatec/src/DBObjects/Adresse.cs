@@ -373,8 +373,8 @@ namespace altatec.DBObjects
                 }
             }
 
-            nApp.Data["ansprechpartnervorname"] = (string)vorname;
-            nApp.Data["ansprechpartnernachname"] = (string)nachname;
+            nApp.Data["ansprechpartnervorname"] = vorname;
+            nApp.Data["ansprechpartnernachname"] = nachname;
             nApp.Data["Telefon"] = Data["telefon"];
             nApp.Data["Telefax"] = Data["telefax"];
             nApp.Data["E-Mail"] = Data["E-Mail"];

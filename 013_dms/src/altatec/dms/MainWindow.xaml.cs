@@ -44,7 +44,6 @@ namespace altatec.dms
                 catch (Exception ex)
                 {
                     ProjectData.SetProjectError(ex);
-                    var argEx = ex;
                     brinoFen.altatecClass.MsgBox2("Konnte Datei '" + sPDFDatei + "' nicht finden! Programm wird beendet.", MessageBoxButton.OK, "Information!", MessageBoxImage.Hand, MessageBoxOptions.None);
                     this.Loaded += (s, a) => this.Close();
                     ProjectData.ClearProjectError();
