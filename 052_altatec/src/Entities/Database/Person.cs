@@ -49,9 +49,6 @@ namespace altatec.Entities.Database {
 
 		public string SalutationWithoutTitle {
 			get {
-				string titlesString = string.Empty;
-				foreach (TitleType item in Title)
-					titlesString = titlesString + item + " ";
 				// Like Salutation, but without titles between salutation and name, e.g. "Mr John
 				// Smith".
 				return string.Format("{0} {1}", MVVM.Converter.LanguageConverter.Convert(SalutationType, null, SalutationType, CultureInfo), CompleteName).Trim();
