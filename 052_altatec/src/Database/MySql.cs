@@ -17,8 +17,8 @@ namespace altatec.Database
 
             MySqlDataReader DBReader;
             MySqlConnection DBConn = new MySqlConnection(database.ConnectionString);
-            // The first argument puts the connection string into the command text, but line 321
-            // overwrites it before execution.
+            // The first argument puts the connection string into the command text, but the assignment
+            // below overwrites it before execution.
             MySqlCommand DBCommand = new MySqlCommand(database.ConnectionString, DBConn);
 
             DBCommand.CommandText = sqlString;
