@@ -156,16 +156,8 @@ namespace altatec.Style
                         width = ((System.Drawing.Bitmap)tempString.Value).Width;
                         height = ((System.Drawing.Bitmap)tempString.Value).Height;
                         // Int32Rect.Empty converts the whole bitmap; GetHbitmap creates a new GDI
-                        // handle on each call.
-                        IntPtr hBitmap = (tempIcon as System.Drawing.Bitmap).GetHbitmap();
-                        try
-                        {
-                            image = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions());
-                        }
-                        finally
-                        {
-                            DeleteObject(hBitmap);
-                        }
+                        // handle on each call, which ToBitmapSource deletes again.
+                        image = ToBitmapSource(tempIcon as System.Drawing.Bitmap);
                         break;
                     case "System.Drawing.Icon":
                         width = ((System.Drawing.Icon)tempString.Value).Width;
@@ -173,17 +165,7 @@ namespace altatec.Style
                         // An Icon is first turned into a Bitmap so it can pass through the same
                         // HBITMAP conversion as the case above.
                         using (System.Drawing.Bitmap iconBitmap = (tempIcon as System.Drawing.Icon).ToBitmap())
-                        {
-                            IntPtr hIconBitmap = iconBitmap.GetHbitmap();
-                            try
-                            {
-                                image = System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hIconBitmap, IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions());
-                            }
-                            finally
-                            {
-                                DeleteObject(hIconBitmap);
-                            }
-                        }
+                            image = ToBitmapSource(iconBitmap);
                         break;
                 }
                 iconList.Add(new IconClass { filename = key, width = width, height = height, image = image });
@@ -192,6 +174,19 @@ namespace altatec.Style
             // Refresh on it re-filters the tiles.
             _customerView = CollectionViewSource.GetDefaultView(iconList);
             _customerView.Filter = CustomerFilter;
+        }
+
+        private static BitmapSource ToBitmapSource(System.Drawing.Bitmap bitmap)
+        {
+            IntPtr hBitmap = bitmap.GetHbitmap();
+            try
+            {
+                return System.Windows.Interop.Imaging.CreateBitmapSourceFromHBitmap(hBitmap, IntPtr.Zero, Int32Rect.Empty, BitmapSizeOptions.FromEmptyOptions());
+            }
+            finally
+            {
+                DeleteObject(hBitmap);
+            }
         }
 
         [DllImport("gdi32.dll")]
