@@ -55,12 +55,14 @@ namespace ixdaDex.net
             {
                 oTimer1.Change(-1, -1);
                 valmeVan.Library.altatecClass.StartPushServer().Wait();
-                oTimer1.Change(xMinuten1, xMinuten1);
             }
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
                 ProjectData.ClearProjectError();
+            }
+            finally
+            {
                 oTimer1.Change(xMinuten1, xMinuten1);
             }
         }

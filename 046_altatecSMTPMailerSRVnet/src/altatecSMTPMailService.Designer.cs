@@ -72,12 +72,14 @@ namespace altatecSMTPMailerSRV.net
 				{
 					SMTPMailerClass.StartSMTPMailer(false, "5", true);
 				}
-				oTimer1.Change(xMinuten1, xMinuten1);
 			}
 			catch (Exception ex)
 			{
 				ProjectData.SetProjectError(ex);
 				ProjectData.ClearProjectError();
+			}
+			finally
+			{
 				oTimer1.Change(xMinuten1, xMinuten1);
 			}
 		}

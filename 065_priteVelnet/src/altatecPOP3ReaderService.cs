@@ -73,7 +73,7 @@ namespace priteVel.net
             try
             {
                 // Stops the timer while the mailboxes are read, so a slow read cannot overlap the
-                // next tick. It is re-armed with the full interval at the end.
+                // next tick. It is re-armed with the full interval at the end, also after an error.
                 oTimer1.Change(-1, -1);
                 string path;
                 path = My.MyProject.Application.Info.DirectoryPath;
@@ -93,9 +93,11 @@ namespace priteVel.net
                     brinoFen.POP3ReaderClass.StartPOP3Reader(false, "4");
                 if (brinoFen.altatecClass.FileExists(path + "altatec.service5.ini"))
                     brinoFen.POP3ReaderClass.StartPOP3Reader(false, "5");
-                oTimer1.Change(xMinuten1, xMinuten1);
             }
             catch (Exception)
+            {
+            }
+            finally
             {
                 oTimer1.Change(xMinuten1, xMinuten1);
             }

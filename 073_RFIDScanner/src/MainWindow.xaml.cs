@@ -121,9 +121,6 @@ namespace RFID_Scanner
                     MakeLog(id.Trim());
                 }
             }
-            catch (TimeoutException ex)
-            {
-            }
             catch (Exception ex)
             {
             }
