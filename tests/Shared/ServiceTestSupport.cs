@@ -21,10 +21,14 @@ namespace altatec.ServiceTests
             return cmd;
         }
 
+        // Read once, before a test starts a service: the service's timer threads write the same settings
+        // file, and a read at that moment can find it half written.
+        private static readonly string ConnectionString = string.Format("server={0};port={1};database={2};user id={3};password={4};pooling=false",
+            Setting("ODBCSERVER"), Setting("ODBCPORT"), Setting("ODBCDBName"), Setting("ODBCUser"), brinoFen.altatecClass.Entschlüsseln(Setting("ODBCKennwort"), 1));
+
         private static MySqlConnection Open()
         {
-            var c = new MySqlConnection(string.Format("server={0};port={1};database={2};user id={3};password={4};pooling=false",
-                Setting("ODBCSERVER"), Setting("ODBCPORT"), Setting("ODBCDBName"), Setting("ODBCUser"), brinoFen.altatecClass.Entschlüsseln(Setting("ODBCKennwort"), 1)));
+            var c = new MySqlConnection(ConnectionString);
             c.Open();
             return c;
         }
