@@ -304,6 +304,8 @@ Public Class Einstellungen
 
         ' Nummer stays "" when no row exists, and the empty string then selects the INSERT branch.
         If rs.RecordCount <> 0 Then Nummer = rs.Fields("Nummer").Value.ToString
+        rs.Close()
+        conn.Close()
 
         If Not Nummer = "" Then
             ' Nummer comes from the database row and is used unquoted as a number.
@@ -335,6 +337,8 @@ Public Class Einstellungen
         rs.Open(sqlCheck, conn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockReadOnly)
 
         If rs.RecordCount <> 0 Then Nummer = rs.Fields("Nummer").Value.ToString
+        rs.Close()
+        conn.Close()
 
         If Not Nummer = "" Then
             sql = "UPDATE s_menue SET Aktiv=0 WHERE Nummer=" + Nummer
