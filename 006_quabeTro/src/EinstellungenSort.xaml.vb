@@ -106,6 +106,9 @@ Public Class EinstellungenSort
             Loop
         End If
 
+        rs.Close()
+        conn.Close()
+
         gvSortierung.ItemsSource = smenueList
     End Sub
 
@@ -129,11 +132,14 @@ Public Class EinstellungenSort
             ' This iterates the bound list, not the sorted view, so the grid's display order has
             ' no effect on what is saved.
             For Each smenu As SMenue In Me.gvSortierung.ItemsSource
-                ' Every row is written, changed or not. An exception ends the loop, leaving later
-                ' rows with their old Sort, and the window still closes flagged for restart.
-                altatecClass.SQLExecute("UPDATE s_menue SET Sort='" & smenu.Sort & "' WHERE Nummer='" & Replace(smenu.Nummer, "'", "''") & "';", "", False)
+                ' Every row is written, changed or not. A failed UPDATE ends the loop, leaving later
+                ' rows with their old Sort, and the window stays open after showing the error.
+                Dim sErr As String = altatecClass.SQLExecute("UPDATE s_menue SET Sort='" & smenu.Sort & "' WHERE Nummer='" & Replace(smenu.Nummer, "'", "''") & "';", "", False)
+                If sErr <> "" Then Throw New Exception(sErr)
             Next
         Catch ex As Exception
+            MessageBox.Show(ex.Message)
+            Exit Sub
         End Try
         ' The Restart value is the flag that the menu must restart. Cancel closes without setting
         ' it.
