@@ -96,7 +96,11 @@ Namespace My
                     ' access to T from inside that constructor then throws above instead of
                     ' recursing.
                     s_WindowBeingCreated.Add(GetType(T), Nothing)
-                    Return New T()
+                    Try
+                        Return New T()
+                    Finally
+                        s_WindowBeingCreated.Remove(GetType(T))
+                    End Try
                 Else
                     ' An existing window is returned as is; only a Nothing field leads to
                     ' construction.
