@@ -629,15 +629,11 @@ Public Class TileEvents
             If altatecClass.gRDC = False Then
                 brinoFen.altatecClass.OpenSubModule("", "WordModul", "Ticket_Kunde", , , False)
             Else
-                brinoFen.altatecClass.gWEBAbfrageUSR = ""
-                brinoFen.altatecClass.gWEBAbfragePWD = ""
                 If Trim(brinoFen.altatecClass.gWEBAbfrageUSR) <> "" Then
                     brinoFen.altatecClass.OpenSubModule("", "HTML-Viewer", "https://www.portal.example/portal.php?user=" & altatecClass.gWEBAbfrageUSR & "&pw=" & altatecClass.gWEBAbfragePWD, , , False)
                 End If
             End If
         Else
-            altatecClass.gWEBAbfrageUSR = ""
-            altatecClass.gWEBAbfragePWD = ""
             If Trim(altatecClass.gWEBAbfrageUSR) <> "" Then
                 brinoFen.altatecClass.OpenSubModule("", "HTML-Viewer.EXE", "https://www.portal.example/portal.php?user=" & altatecClass.gWEBAbfrageUSR & "&pw=" & altatecClass.gWEBAbfragePWD, , , False)
             End If
