@@ -32,6 +32,9 @@ Public Class Widget
         Dim MyData As New List(Of News)
         Dim strSQL As String = ""
 
+        Dim rs As New ADODB.Recordset
+        Dim con As New ADODB.Connection
+
         Try
 
             ' News is not per user, so no parameter is bound. The headline comes from the
@@ -44,9 +47,6 @@ Public Class Widget
             strSQL &= "TStamp BETWEEN '" & altatecClass.getSQLDatum(Date.Now.Date.AddDays(-1).ToString).Replace("'", "") & " 00:00:00' AND '"
             strSQL &= altatecClass.getSQLDatum(Date.Now.Date.ToString).Replace("'", "") & " 23:59:59' AND "
             strSQL &= "SMTPUsername<>'This RSS feed URL is deprecated' LIMIT 50;"
-
-            Dim rs As New ADODB.Recordset
-            Dim con As New ADODB.Connection
 
             con.Open(altatecClass.mySQL_ConnString)
             ' A client-side cursor makes RecordCount available before the loop.
@@ -69,6 +69,8 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadNewsData()")
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
         End Try
 
         Return MyData
@@ -204,7 +206,7 @@ Public Class Widget
 
                 Do While Not rs.EOF
 
-                    MyData.Add(New Auftraege With {.Nummer = rs.Fields("Nummer").Value.ToString, .Auftragstext1 = rs.Fields("Auftragstext1").Value.ToString, .FB1 = rs.Fields("FB1").Value.ToString})
+                    MyData.Add(New Auftraege With {.Nummer = rs.Fields("Nummer").Value.ToString, .Auftragstext1 = rs.Fields("Auftragstext1").Value.ToString, .FB1 = rs.Fields("FB1").Value.ToString, .Mandant = rs.Fields("Mandant").Value.ToString})
                     rs.MoveNext()
 
                 Loop
@@ -674,14 +676,14 @@ Public Class Widget
         Dim MyData As New List(Of Emails)
         Dim strSQL As String = ""
 
+        Dim rs As New ADODB.Recordset
+        Dim con As New ADODB.Connection
+
         Try
 
             strSQL = "SELECT Nummer, ALTATECNummer, Betreff, Uhrzeit FROM korrespondenz WHERE KZ='EE' "
             ' Only unread inbox mails (UnGelesenJN=-1) of type KZ 'EE' for the user, newest first.
             strSQL &= "AND Anwender=? AND ePfad='Posteingang' AND UnGelesenJN=-1 ORDER BY Uhrzeit DESC LIMIT 50;"
-
-            Dim rs As New ADODB.Recordset
-            Dim con As New ADODB.Connection
 
             con.Open(altatecClass.mySQL_ConnString)
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -704,6 +706,8 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadEmailsData()")
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
         End Try
 
         Return MyData
