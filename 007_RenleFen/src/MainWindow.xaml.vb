@@ -115,6 +115,7 @@ Partial Public Class MainWindow
                 Return
             End If
             Dim value = Me.currentRangeHandler.Apply("")
+            If String.IsNullOrEmpty(value) Then Return
             brinoFen.altatecClass.WriteReg("ABCRechtschreibung", value)
         End If
     End Sub
