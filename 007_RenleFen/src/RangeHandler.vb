@@ -38,7 +38,7 @@ Public Class RangeHandler
 
         For Each r As StringRange In rangeList
             r.nStart = newString.Length
-            newString &= originalString.Substring(r.Start, r.Ende - r.Start) & " "
+            If Not r.empty Then newString &= originalString.Substring(r.Start, r.Ende - r.Start + 1) & " "
             r.nEnde = newString.Length - 1
 
         Next
@@ -180,6 +180,7 @@ Public Class RangeHandler
                 rangeList.Remove(d)
             End If
         Next
+        decreaseNext(start.id, vSaldo)
 
         ' Keeps start at least one position wide after a large delete.
         If start.nEnde < start.nStart Then
@@ -234,7 +235,7 @@ Public Class RangeHandler
                             Dim reducedString1 = str
 
                             reducedString &= reducedString1
-                            Dim rs2 = originalString.Substring(lastEndIndex, m.Index + myLength - lastEndIndex)
+                            Dim rs2 = originalString.Substring(myStart + lastLineStartIndex, myLength)
                         End If
                     End If
                     lastEndIndex = m.Index + m.Length
@@ -312,10 +313,10 @@ Public Class RangeHandler
         Dim myLen As Integer = (neuesWort.Length - wort.Length)
 
         Dim counter = 0
-        ' wort is used as a regular expression pattern. Each earlier replacement shifts later
+        ' wort is matched literally. Each earlier replacement shifts later
         ' matches by myLen: replacing "ab" with "abc", the third match found at 20 sits at 22 by
         ' then.
-        For Each match As System.Text.RegularExpressions.Match In New System.Text.RegularExpressions.Regex(wort).Matches(text)
+        For Each match As System.Text.RegularExpressions.Match In New System.Text.RegularExpressions.Regex(System.Text.RegularExpressions.Regex.Escape(wort)).Matches(text)
             ' Set before every call because handleDelete clears it.
             InsertedByCode = True
             handleDelete(match.Index + myLen * counter, match.Length, neuesWort.Length)
