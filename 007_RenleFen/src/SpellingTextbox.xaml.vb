@@ -32,7 +32,7 @@ Public Class SpellingTextbox
         RemoveHandler(ByVal value As TextChangedDelegate)
             RemoveHandler _textChanged, value
         End RemoveHandler
-        RaiseEvent()
+        RaiseEvent(sender As Object, e As TextChangedEventArgs)
         End RaiseEvent
     End Event
 
@@ -154,6 +154,7 @@ Public Class SpellingTextbox
         ' An empty document returns here, so hasTextChanged stays set and WordCount keeps its old
         ' value.
         If String.IsNullOrEmpty(initialText) Then Return
+        If initialText.EndsWith(vbCrLf) Then initialText = initialText.Substring(0, initialText.Length - vbCrLf.Length)
 
         Dim correction As Integer = 0
 
@@ -349,6 +350,7 @@ Public Class SpellingTextbox
         }
         AddHandler menuItemIgnorieren.Click, Sub()
                                                  SpellCheck.Add(AktuellerFehler)
+                                                 hasTextChanged = True
                                                  initiateUnderlining = True
                                                  UnderlineErrors()
 
@@ -430,9 +432,9 @@ Public Class SpellingTextbox
         tpEnd = tpStart.GetPositionAtOffset(tpStart.GetOffsetToPosition(tpStart) + wort.Length)
 
         Dim vorschläge As List(Of String) = SpellCheck.Suggestions(wort)
-        ' The selection and AktuellerFehler change only when suggestions exist, but the menu opens
-        ' in every case.
-        If vorschläge.Count > 0 Then
+        ' The selection and AktuellerFehler change only when suggestions exist or the word fails
+        ' the check, but the menu opens in every case.
+        If vorschläge.Count > 0 OrElse Not SpellCheck.Spell(wort) Then
             txtCore.Selection.Select(tpStart, tpEnd)
             AktuellerFehler = wort
         End If
@@ -546,7 +548,7 @@ Public Class SpellingTextbox
 
         ' When the caret is on the current error, the search starts after it so the same error is
         ' not found again. If nothing is found, selection and AktuellerFehler stay unchanged.
-        Dim ranges As Object = If(tr.Text.Equals(AktuellerFehler),
+        Dim ranges As Object = If(Regex.Match(tr.Text, "[^\W\d](\w|[-']{1,2}(?=\w))*(-)?").Value.Equals(AktuellerFehler),
                         GetAllErrorRanges(txtCore.Document, tr.[End]),
                         GetAllErrorRanges(txtCore.Document, tr.Start))
 
@@ -638,7 +640,7 @@ Public Class SpellingTextbox
                 tr.ApplyPropertyValue(Inline.TextDecorationsProperty, Nothing)
                 Dim decorations As TextDecorationCollection = DirectCast(tr.GetPropertyValue(Inline.TextDecorationsProperty), TextDecorationCollection)
 
-                Dim decoratert As New TextDecorationCollection(decorations)
+                Dim decoratert As New TextDecorationCollection(If(decorations, New TextDecorationCollection()))
                 decoratert.Add(New TextDecoration With {.Pen = New Pen(FindResource("WavyBrush"), 3)})
                 tr.ApplyPropertyValue(Inline.TextDecorationsProperty, decoratert)
             End If
