@@ -108,6 +108,8 @@ Public Class Form1
             Return True
         Catch Ex As Exception
             Return False
+        Finally
+            objEventLog.Dispose()
         End Try
     End Function
 
