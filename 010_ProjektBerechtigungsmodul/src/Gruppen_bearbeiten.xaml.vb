@@ -81,6 +81,8 @@ Partial Public Class Window1
 
         Catch ex As Exception
             WriteErrLog(ex, "altatec.Berechtigungsmodul", "cmdLoeschen_Click")
+        Finally
+            If (db.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then db.Close()
         End Try
         ' Reloads after a declined or failed delete as well.
         ComboBoxLoad()
@@ -144,6 +146,9 @@ Partial Public Class Window1
         Catch ex As Exception
             ' Load errors are only shown here, not written to the error log.
             MessageBox.Show(ex.ToString)
+        Finally
+            If (rs1.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rs1.Close()
+            If (db1.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then db1.Close()
         End Try
 
         'ItemsSource füllen
