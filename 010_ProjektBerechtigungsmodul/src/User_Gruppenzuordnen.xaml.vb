@@ -147,6 +147,7 @@ Public Class Window2
 		Dim rs As ADODB.Recordset = New ADODB.RecordsetClass
 		Dim cn As ADODB.Connection = New ADODB.ConnectionClass
 		Dim xxName As String = ""
+		Dim fehler As Boolean = False
 		' With nothing selected the loop body never runs, yet the completion message still
 		' appears. Users are handled in SelectedItems order, each in its own Try, so one failure
 		' does not stop the others.
@@ -547,13 +548,20 @@ Public Class Window2
 				' failed.
 				cmdFertig.IsEnabled = True
 			Catch ex As Exception
+				fehler = True
+				If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+				If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
 				WriteErrLog(ex, "altatec.Berechtigungsmodul", "cmdSpeichern_Click")
 			End Try
 
 		Next
 
-		' Shown whether or not users failed. Only the error log tells which users were skipped.
-		result = MessageBox.Show("Der Speichervorgang ist Beendet!", "Ergebnis", MessageBoxButton.OK, MessageBoxImage.Information, MessageBoxResult.OK)
+		' The message says whether any user failed. Only the error log tells which users were skipped.
+		If fehler Then
+			result = MessageBox.Show("Beim Speichervorgang sind Fehler aufgetreten! Details stehen im Fehlerprotokoll.", "Ergebnis", MessageBoxButton.OK, MessageBoxImage.Warning, MessageBoxResult.OK)
+		Else
+			result = MessageBox.Show("Der Speichervorgang ist Beendet!", "Ergebnis", MessageBoxButton.OK, MessageBoxImage.Information, MessageBoxResult.OK)
+		End If
 		Me.IsEnabled = True
 	End Sub
 	Private Sub cmdFertig_Click(sender As Object, e As RoutedEventArgs) Handles cmdFertig.Click
