@@ -142,7 +142,7 @@ Public Class AdminAnsicht
         ' The formatting rows are built from the new report's SQL and then inserted one by one.
         Me.tabelleFormatierung.ItemsSource = erstelleFormatierungsInfos(auswertung)
         'Schritt 4 alle Formatierungseinstellungen speichern.
-        If Me.tabelleFormatierung.ItemsSource IsNot Nothing Then
+        If nummer > -1 AndAlso Me.tabelleFormatierung.ItemsSource IsNot Nothing Then
             For Each formatInfo As SpaltenFormatierung In Me.tabelleFormatierung.ItemsSource
                 formatInfo.saveFormat(CommitType.Insert)
             Next
@@ -169,7 +169,7 @@ Public Class AdminAnsicht
                 ' positions shifted, so all rows are deleted and inserted again.
                 If (formatierungsinfos.Count = fromatInfosDB.Count) Then
                     'alle Felder in der Tabelle haben ursprünglich eine Formatierung, es reicht daher lediglich ein Update 
-                    For Each formatInfo As SpaltenFormatierung In Me.tabelleFormatierung.ItemsSource
+                    For Each formatInfo As SpaltenFormatierung In If(auswertung Is Me.tabelle.SelectedItem, Me.tabelleFormatierung.ItemsSource, CType(fromatInfosDB, System.Collections.IEnumerable))
                         formatInfo.saveFormat(CommitType.Update)
                     Next
                 Else
@@ -452,6 +452,7 @@ Public Class AdminAnsicht
             AndAlso (e.Key = Key.S) Then
             Me.Speichern()
             e.Handled = True
+            Exit Sub
         End If
         Select Case e.Key
             Case Key.F2
