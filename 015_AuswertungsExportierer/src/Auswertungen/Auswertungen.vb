@@ -31,8 +31,12 @@ Public Class AuswertungsElementSammlung
     Private Sub SetData(Optional ByVal modul As String = Nothing)
         'Anzahl und Daten ermitteln für die Hauptübersicht
         Dim sFehler As String = ""
+        Dim sCountModul As String = "Verkauf"
+        If Not modul Is Nothing Then
+            sCountModul = modul.Replace("'", "''").Replace("\", "\\")
+        End If
         Dim sStatement As String = "SELECT Nummer, Modul, Bezeichnung, SQLString, Beschreibung, " & _
-                "(SELECT COUNT(DISTINCT Bezeichnung) FROM Auswertungen WHERE Modul = 'Verkauf') As Count " & _
+                "(SELECT COUNT(DISTINCT Bezeichnung) FROM Auswertungen WHERE Modul = '" & sCountModul & "') As Count " & _
                 "FROM Auswertungen"
         If Not modul Is Nothing Then
             sStatement &= " WHERE Modul = '" & modul.Replace("'", "''").Replace("\", "\\") & "'"
