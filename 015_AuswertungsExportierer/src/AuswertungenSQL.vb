@@ -79,7 +79,7 @@ Public Class AuswertungenSQL
         Dim sStatement As String = "SELECT Nummer FROM Auswertungen WHERE Bezeichnung = '" & auswertung.SQLBezeichnung & "' AND "
         sStatement &= "SQLString = '" & auswertung.SQLSQL & "' AND "
         sStatement &= "Modul = '" & SQLText(auswertung.Modul) & "' AND "
-        sStatement &= "Beschreibung = '" & auswertung.SQLBeschreibung & "';"
+        sStatement &= "Beschreibung = '" & auswertung.SQLBeschreibung & "' ORDER BY Nummer DESC;"
 
         Dim sFehler As String = ""
         Dim dt As DataTable = getDataTable(sStatement, sFehler, "")
@@ -111,7 +111,7 @@ Public Class AuswertungenSQL
     Public Shared Function gibAuswertungenVonModul(ByVal name As String)
         Dim listeAuswertungen As New List(Of Auswertungen.Auswertung)
         Dim sStatement = "SELECT Nummer, Modul, Bezeichnung, SQLString, Beschreibung, " & _
-            "(SELECT COUNT(DISTINCT Bezeichnung) FROM Auswertungen WHERE Modul = 'Verkauf') As Count " & _
+            "(SELECT COUNT(DISTINCT Bezeichnung) FROM Auswertungen WHERE Modul = '" & SQLText(name) & "') As Count " & _
             "FROM Auswertungen " & _
             "WHERE Modul = '" & SQLText(name) & "';"
         Dim sFehler = ""
@@ -134,17 +134,19 @@ Public Class AuswertungenSQL
     End Function
 
     Public Shared Function FilterFromStatement(ByVal sql As String)
-        Dim patternWERTUNG As String = "\(.*\)"
+        Dim patternWERTUNG As String = "\([^()]*\)"
         Dim bereichWERTUNG As New Regex(patternWERTUNG)
 
         'Pattern für die 1. WHERE - Klausel
         Dim patternWHERE As String = "(?<=\bfrom\b)(.*)\b(?=WHERE|ORDER|LIMIT|GROUP)\b" 'gefolgt von WHERE, ORDER, LIMIT oder GROUP
         Dim bereichWHERE As New Regex(patternWHERE, RegexOptions.IgnoreCase)
 
-        Dim bereichWHERE_STUB As New Regex("(.+)(?=WHERE|ORDER|LIMIT|GROUP)")
-        Dim bereichWHERE_STUB1 As New Regex("(?<=\bfrom\b)(.*)")
+        Dim bereichWHERE_STUB As New Regex("(.+)(?=WHERE|ORDER|LIMIT|GROUP)", RegexOptions.IgnoreCase)
+        Dim bereichWHERE_STUB1 As New Regex("(?<=\bfrom\b)(.*)", RegexOptions.IgnoreCase)
 
-        sql = bereichWERTUNG.Replace(sql, "stub")
+        While bereichWERTUNG.IsMatch(sql)
+            sql = bereichWERTUNG.Replace(sql, "stub")
+        End While
 
         Dim Matches As MatchCollection = bereichWHERE.Matches(sql)
         Dim filter As String = ""
