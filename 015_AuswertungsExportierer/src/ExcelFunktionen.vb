@@ -39,11 +39,13 @@ Public Class ExcelFunktionen
             Process.Start(sfile)
         Catch ex As Exception
             LoggingHelper.WriteErrorLog("exportAsPDF", ex.Message)
+        Finally
+            closeExcel(objWB)
         End Try
     End Sub
 
     Public Sub Print(ByVal auswertung As Auswertungen.Auswertung)
-        exportTableToExcel(auswertung.SQL, False, True, SpaltenFormatierung.getFormat(auswertung))
+        closeExcel(exportTableToExcel(auswertung.SQL, False, True, SpaltenFormatierung.getFormat(auswertung)))
     End Sub
 
     ''' <summary>
@@ -145,7 +147,7 @@ Public Class ExcelFunktionen
                 ' Dates are reformatted only when a format list is given and this column's entry
                 ' has a Formatierung. The list is read by column position, so it needs at least as
                 ' many entries as the query has columns.
-                If list IsNot Nothing AndAlso Not String.IsNullOrEmpty(list(x).Formatierung) AndAlso Date.TryParse(cell, dateHolder) Then
+                If list IsNot Nothing AndAlso list(x) IsNot Nothing AndAlso Not String.IsNullOrEmpty(list(x).Formatierung) AndAlso Date.TryParse(cell, dateHolder) Then
                     cell = Format(dateHolder, list(x).Formatierung)
                 End If
 
@@ -164,6 +166,7 @@ Public Class ExcelFunktionen
                               "Information!",
                               MessageBoxImage.Information,
                               MessageBoxOptions.DefaultDesktopOnly)
+            closeExcel(wb)
             Return Nothing
         End Try
 
@@ -273,6 +276,12 @@ Public Class ExcelFunktionen
 
         Return wb
     End Function
+
+    Private Sub closeExcel(ByVal wb As Microsoft.Office.Interop.Excel.Workbook)
+        If wb Is Nothing Then Return
+        ' DisplayAlerts is off, so Quit closes the unsaved workbook without asking.
+        wb.Application.Quit()
+    End Sub
 
     Private Sub formatValueCell(ByRef rng As Microsoft.Office.Interop.Excel.Range, ByVal color As System.Drawing.Color)
         rng.Font.Color = System.Drawing.ColorTranslator.ToOle(color)
