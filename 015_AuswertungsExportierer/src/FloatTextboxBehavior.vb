@@ -17,12 +17,12 @@ Public Class FloatTextboxBehavior : Inherits Behavior(Of TextBox)
     Private Sub CheckText(sender As Object, e As TextChangedEventArgs)
         Dim Textbox As TextBox = CType(sender, TextBox)
         Dim GueltigRegex As New Regex("(^[-]?\d{0,10}([.]?\d{0,2})?$)")
-        ' Only the text inserted by the first change is checked. It allows an optional minus, up
+        ' The whole text is checked after the first change. It allows an optional minus, up
         ' to ten digits and two decimals, e.g. "-123.45". Rejected input is removed again.
-        If (Not GueltigRegex.IsMatch(Textbox.Text.Substring(e.Changes(0).Offset, e.Changes(0).AddedLength))) Then
+        If (Not GueltigRegex.IsMatch(Textbox.Text)) Then
             Textbox.Text = Textbox.Text.Remove(e.Changes(0).Offset, e.Changes(0).AddedLength)
+            ' Setting Text moves the caret, so it is put back where the change was.
+            Textbox.CaretIndex = e.Changes(0).Offset
         End If
-        ' Setting Text moves the caret, so it is put back at the end.
-        Textbox.CaretIndex = Textbox.Text.Length
     End Sub
 End Class
