@@ -27,6 +27,7 @@ Class MainWindow
         If RechteLeser.ExportRecht = False Then
             altatecClass.MsgBox2("Sie haben keine Import-/ Exportrechte.", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.DefaultDesktopOnly)
             Application.Current.Shutdown()
+            Return
         End If
 
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.
