@@ -88,9 +88,10 @@ Public Class NutzerAnsicht
 
     Private Sub callPDFCreate()
         Dim auswertung As Auswertungen.Auswertung = ListBoxBezeichnung.SelectedItem
-        ' The filtered SQL replaces the SQL of the selected report object itself; a later call on
-        ' the same item starts from that text.
-        If auswertung IsNot Nothing Then auswertung.SQL = Call_WhereTagFenster(auswertung)
+        ' The filtered SQL replaces the SQL of the selected report object only while the export
+        ' runs; the original text is restored afterwards.
+        Dim where As String = Call_WhereTagFenster(auswertung)
+        Dim originalSQL As String = If(auswertung IsNot Nothing, auswertung.SQL, Nothing)
         Dim T As New Thread(Sub()
 
                                 If auswertung IsNot Nothing Then
@@ -98,11 +99,13 @@ Public Class NutzerAnsicht
                                     l.exportAsPDF(auswertung, Nothing)
                                 End If
                                 Me.Dispatcher.Invoke(Sub()
+                                                         auswertung.SQL = originalSQL
                                                          Me.TelerikBusyIndicator.IsBusy = False
                                                      End Sub)
                             End Sub)
 
-        If auswertung Is Nothing = False Then
+        If auswertung IsNot Nothing AndAlso String.IsNullOrEmpty(where) = False Then
+            auswertung.SQL = where
             Me.TelerikBusyIndicator.IsBusy = True
             T.Start()
         End If
@@ -115,18 +118,21 @@ Public Class NutzerAnsicht
 
     Private Sub CallPrint()
         Dim auswertung As Auswertungen.Auswertung = ListBoxBezeichnung.SelectedItem
-        If auswertung IsNot Nothing Then auswertung.SQL = Call_WhereTagFenster(auswertung)
+        Dim where As String = Call_WhereTagFenster(auswertung)
+        Dim originalSQL As String = If(auswertung IsNot Nothing, auswertung.SQL, Nothing)
         Dim T As New Thread(Sub()
                                 If auswertung IsNot Nothing Then
                                     Dim l As New ExcelFunktionen
                                     l.Print(auswertung)
                                 End If
                                 Me.Dispatcher.Invoke(Sub()
+                                                         auswertung.SQL = originalSQL
                                                          Me.TelerikBusyIndicator.IsBusy = False
                                                      End Sub)
                             End Sub)
 
-        If auswertung Is Nothing = False Then
+        If auswertung IsNot Nothing AndAlso String.IsNullOrEmpty(where) = False Then
+            auswertung.SQL = where
             Me.TelerikBusyIndicator.IsBusy = True
             T.Start()
         End If
