@@ -210,7 +210,7 @@ Public Class SpaltenFormatierung
         Dim result As String = ""
         Dim columnNumbers As New List(Of Integer)
 
-        If number < 676 Then
+        If number < 702 Then
             columnNumbers.Add(Math.Truncate((number / base)))
             columnNumbers.Add(number - (columnNumbers(0) * base))
 
