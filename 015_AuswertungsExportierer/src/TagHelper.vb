@@ -134,10 +134,11 @@ Public Class TagHelper
             While foundAbort = False
                 'es kommt vor, dass in den grenzwerten AND geschrieben wird
                 'darum prüfen wir ein teiltext immer erst ab dem ersten AND
-                StartIndex = Texte.Substring(StartIndex, Texte.Length - StartIndex).IndexOf(" and")
+                If Texte.IndexOf(" and", StartIndex) < 0 Then Exit While
+                StartIndex = Texte.IndexOf(" and", StartIndex)
 
                 'am Schluss wird die Bedingung erst später formuliert. WEnn wir das erste Mal ein AND finden wollen, welches aktuell nicht ausgefüllt ist, sind wir bereit zu aborten
-                If EvenApostrophs(Texte) = True Then
+                If EvenApostrophs(Texte.Substring(0, StartIndex)) = True Then
                     foundAbort = True
                 End If
 
@@ -181,7 +182,7 @@ Public Class TagHelper
                 words &= column & " = " & w.Value & " OR "
             Next
             If regTarget.Matches(clause).Count = 0 Then
-                Return result
+                Continue For
             End If
             words = words.Remove(words.Length - " OR ".Length)
             result = result.Replace(clause, words)
@@ -246,9 +247,9 @@ Public Class TagHelper
     Public Shared Function GetFields(ByVal sSQL As String) As String
         sSQL = sSQL.Replace(vbNewLine, " ")
 
-        Dim reg As Regex = New Regex("(\().*(\))(\s)*(AS)", RegexOptions.IgnoreCase)
+        Dim reg As Regex = New Regex("(\().*?(\))(\s)*(AS)", RegexOptions.IgnoreCase)
         sSQL = reg.Replace(sSQL, "")
-        Dim pattern As String = "(?<=\bSELECT\b).*(?=\bFROM\b)"
+        Dim pattern As String = "(?<=\bSELECT\b).*?(?=\bFROM\b)"
 
 
         Dim select_reg As Regex = New Regex(pattern, RegexOptions.IgnoreCase)
