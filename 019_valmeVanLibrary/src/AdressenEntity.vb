@@ -32,7 +32,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _matchCode = value
+            SetRowValue("MatchCode", value)
         End Set
     End Property
     Private _matchCode As String
@@ -45,7 +45,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _fb1 = value
+            SetRowValue("FB1", value)
         End Set
     End Property
     Private _fb1 As String
@@ -59,7 +59,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _fb2 = value
+            SetRowValue("FB2", value)
         End Set
     End Property
     Private _fb2 As String
@@ -73,7 +73,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _fb3 = value
+            SetRowValue("FB3", value)
         End Set
     End Property
     Private _fb3 As String
@@ -142,7 +142,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _telefon = value
+            SetRowValue("Telefon", value)
         End Set
     End Property
     Private _telefon As String
@@ -156,7 +156,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _telefax = value
+            SetRowValue("Telefax", value)
         End Set
     End Property
     Private _telefax As String
@@ -169,7 +169,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _eMail = value
+            SetRowValue("EMail", value)
         End Set
     End Property
     Private _eMail As String
@@ -182,7 +182,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _internet = value
+            SetRowValue("Internet", value)
         End Set
     End Property
     Private _internet As String
@@ -196,7 +196,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _bundesland = value
+            SetRowValue("Bundesland", value)
         End Set
     End Property
     Private _bundesland As String
@@ -210,7 +210,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _adressgruppe = value
+            SetRowValue("Adressgruppe", value)
         End Set
     End Property
     Private _adressgruppe As String
@@ -224,7 +224,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _kundennummer = value
+            SetRowValue("Kundennummer", value)
         End Set
     End Property
     Private _kundennummer As String
@@ -238,7 +238,7 @@ Public Class AdressenEntity
             End If
         End Get
         Set(value As String)
-            _lieferantennummer = value
+            SetRowValue("Lieferantennummer", value)
         End Set
     End Property
     Private _lieferantennummer As String
