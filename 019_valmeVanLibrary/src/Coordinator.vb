@@ -53,6 +53,9 @@ Public MustInherit Class Coordinator(Of T As IObjectCoordinated)
     End Sub
 
     Public Sub Clear() Implements IList(Of T).Clear
+        For Each tb As T In _items
+            RemoveHandler tb.ObjectChanged, AddressOf Me.OnItemChanged
+        Next
         _items.Clear()
     End Sub
 
@@ -77,10 +80,10 @@ Public MustInherit Class Coordinator(Of T As IObjectCoordinated)
     End Property
 
     Public Function Remove(item As T) As Boolean Implements IList(Of T).Remove
-        _items.Remove(item)
+        Dim removed As Boolean = _items.Remove(item)
         ' A new AddressOf delegate still detaches, because delegates compare by target and method.
         RemoveHandler item.ObjectChanged, AddressOf Me.OnItemChanged
-        Return True
+        Return removed
     End Function
 
     Public Function IndexOf(item As T) As Integer Implements IList(Of T).IndexOf
@@ -89,6 +92,7 @@ Public MustInherit Class Coordinator(Of T As IObjectCoordinated)
 
     Public Sub Insert(index As Integer, item As T) Implements IList(Of T).Insert
         _items.Insert(index, item)
+        AddHandler item.ObjectChanged, AddressOf Me.OnItemChanged
     End Sub
 
     Default Public Property Item(index As Integer) As T Implements IList(Of T).Item
@@ -96,12 +100,17 @@ Public MustInherit Class Coordinator(Of T As IObjectCoordinated)
             Return _items(index)
         End Get
         Set(value As T)
+            Dim old As T = _items(index)
             _items(index) = value
+            RemoveHandler old.ObjectChanged, AddressOf Me.OnItemChanged
+            AddHandler value.ObjectChanged, AddressOf Me.OnItemChanged
         End Set
     End Property
 
     Public Sub RemoveAt(index As Integer) Implements IList(Of T).RemoveAt
+        Dim tb As T = _items(index)
         _items.RemoveAt(index)
+        RemoveHandler tb.ObjectChanged, AddressOf Me.OnItemChanged
     End Sub
 
     Private Function IEnumerable_GetEnumerator() As System.Collections.IEnumerator Implements System.Collections.IEnumerable.GetEnumerator
