@@ -89,10 +89,10 @@ Public NotInheritable Class GUIMessenger
             Catch exs As Exception
                 'Fehler beim loggen, ignorieren
             End Try
-            ' Stops when the inner exception repeats the outer message or HResult, so wrapped
-            ' duplicates are not shown twice. Or evaluates both comparisons.
+            ' Stops when the inner exception repeats both the outer message and HResult, so wrapped
+            ' duplicates are not shown twice.
             If msgException.InnerException IsNot Nothing AndAlso _
-                (msgException.Message = msgException.InnerException.Message Or msgException.HResult = msgException.InnerException.HResult) Then
+                (msgException.Message = msgException.InnerException.Message AndAlso msgException.HResult = msgException.InnerException.HResult) Then
                 Exit While
             End If
             msgException = msgException.InnerException
