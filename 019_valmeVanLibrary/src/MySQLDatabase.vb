@@ -73,13 +73,15 @@ Public Class MySQLDatabase
         Dim resultAdapter As New MySqlDataAdapter(command, Me.ConnectionObject)
         Dim resultDataSet As New DataSet
         resultDataSet.EnforceConstraints = False
-        resultAdapter.Fill(resultDataSet)
+        Try
+            resultAdapter.Fill(resultDataSet)
+        Finally
+            Me.ConnectionObject.Close()
 
-        Me.ConnectionObject.Close()
-
-        resultAdapter.Dispose()
-        command = Nothing
-        Me.ConnectionObject = Nothing
+            resultAdapter.Dispose()
+            command = Nothing
+            Me.ConnectionObject = Nothing
+        End Try
 
         ' Repaired columns become string columns appended at the end, so column positions
         ' shift: with columns A (date) and B, the result is B, A. Read columns by name, not by
@@ -96,15 +98,19 @@ Public Class MySQLDatabase
         cmd.CommandType = CommandType.StoredProcedure
         cmd.Parameters.AddWithValue("rvalue", MySqlDbType.Int32)
         cmd.Parameters("rvalue").Direction = ParameterDirection.ReturnValue
-        cmd.ExecuteNonQuery()
+        Dim ID As ULong
+        Try
+            cmd.ExecuteNonQuery()
 
 
-        ' The return value is converted through its text, so a negative or non-numeric return
-        ' throws.
-        Dim ID As ULong = Convert.ToUInt64(cmd.Parameters("rvalue").Value.ToString)
-        Me.ConnectionObject.Close()
-        cmd.Dispose()
-        Me.ConnectionObject = Nothing
+            ' The return value is converted through its text, so a negative or non-numeric return
+            ' throws.
+            ID = Convert.ToUInt64(cmd.Parameters("rvalue").Value.ToString)
+        Finally
+            Me.ConnectionObject.Close()
+            cmd.Dispose()
+            Me.ConnectionObject = Nothing
+        End Try
 
         Return ID
     End Function
@@ -216,8 +222,12 @@ Public Class MySQLDatabase
     Public Sub ExecuteScalar(command As String)
         Me.Connect()
         Dim cmd As New MySqlCommand(command, Me.ConnectionObject)
-        cmd.ExecuteNonQuery()
-        Me.ConnectionObject.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            Me.ConnectionObject.Close()
+            cmd.Dispose()
+        End Try
         command = Nothing
     End Sub
     ''' <summary>
@@ -245,8 +255,11 @@ Public Class MySQLDatabase
         Me.Connect()
         Dim cmd As New MySqlCommand(command, Me.ConnectionObject)
         cmd.Parameters.AddWithValue(paramatername, data)
-        cmd.ExecuteNonQuery()
-        Me.ConnectionObject.Close()
+        Try
+            cmd.ExecuteNonQuery()
+        Finally
+            Me.ConnectionObject.Close()
+        End Try
         command = Nothing
     End Sub
 
@@ -258,9 +271,12 @@ Public Class MySQLDatabase
         myscript.Delimiter = "@@"
         myscript.Query = query
         myscript.Connection.Open()
-        myscript.Execute()
-        myscript.Connection.Close()
-        myscript.Connection.Dispose()
+        Try
+            myscript.Execute()
+        Finally
+            myscript.Connection.Close()
+            myscript.Connection.Dispose()
+        End Try
         Me.ConnectionObject.Close()
     End Sub
 
