@@ -139,15 +139,15 @@ Partial Public Class altatecClass
         Dim sHome As String = sURL
         Dim bt As Boolean = False
 
-        If sURL.Length > 9 Then
+        If sURL.Length > 0 Then
             sHome = sURL.ToLower
 
-            If sHome.Substring(0, 7) = "http://" Then bt = True
-            If sHome.Substring(0, 8) = "https://" Then bt = True
-            If sHome.Substring(0, 6) = "ftp://" Then bt = True
-            If sHome.Substring(0, 7) = "news://" Then bt = True
-            If sHome.Substring(0, 9) = "gopher://" Then bt = True
-            If sHome.Substring(0, 9) = "telnet://" Then bt = True
+            If sHome.StartsWith("http://", StringComparison.Ordinal) Then bt = True
+            If sHome.StartsWith("https://", StringComparison.Ordinal) Then bt = True
+            If sHome.StartsWith("ftp://", StringComparison.Ordinal) Then bt = True
+            If sHome.StartsWith("news://", StringComparison.Ordinal) Then bt = True
+            If sHome.StartsWith("gopher://", StringComparison.Ordinal) Then bt = True
+            If sHome.StartsWith("telnet://", StringComparison.Ordinal) Then bt = True
 
             If bt = False Then
                 sHome = "http://" & sHome
