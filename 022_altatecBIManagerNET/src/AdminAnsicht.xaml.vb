@@ -77,9 +77,9 @@ Public Class AdminAnsicht
         Dim parentPanel As DockPanel = DirectCast(Me.Parent, DockPanel)
         Me.parentWindow = win
         Me.Auswertung = auswertungObjekt
-        ' DataContext is set only here, to the object passed in (Nothing for a new definition).
+        ' DataContext is set here, to the object passed in (Nothing for a new definition).
         ' Later assignments to Auswertung do not rebind the controls, so after NeuAnlegen the
-        ' bound fields no longer feed Me.Auswertung.
+        ' bound fields feed Me.Auswertung again only once AuswertungAnlegen rebinds them.
         Me.DataContext = Auswertung
 
         If auswertungObjekt Is Nothing Then
@@ -207,6 +207,7 @@ Public Class AdminAnsicht
         ' AuswertungAnlegen returns -1 when the insert failed. Nummer has already been set to that
         ' value above.
         If result > -1 Then
+            Me.DataContext = Me.Auswertung
             Me.tabelleFormatierung.ItemsSource = erstelleFormatierungsInfos(Me.Auswertung)
             If Not Me.tabelleFormatierung.ItemsSource Is Nothing Then
                 Dim c As Integer = 0
@@ -314,7 +315,7 @@ Public Class AdminAnsicht
                 End If
 
 
-                ' Errors here are only logged. The outer handler also shows a message.
+                ' Errors here are logged and reported with a message.
                 Try
                     If Me.Neu Then
                         AuswertungAnlegen()
@@ -323,6 +324,7 @@ Public Class AdminAnsicht
                     End If
                 Catch ex As Exception
                     WriteErrLog(ex, "AdminAnsicht\Speichern", "")
+                    MsgBox2(My.Resources.AdminAnsicht.MsgSpeichernFehler, MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
                 End Try
 
 
@@ -354,8 +356,8 @@ Public Class AdminAnsicht
         eintrag = AuswertungenSQL.AuswertungIstEingetragen(ausw.Bezeichnung)
 
         ' AuswertungIstEingetragen gives -1 when the name is free. The match is compared with
-        ' Me.Auswertung.Nummer, the definition on screen, also when ausw is an imported one.
-        If eintrag > -1 And eintrag <> Auswertung.Nummer Then
+        ' the Nummer of ausw itself, also when ausw is an imported one.
+        If eintrag > -1 And eintrag <> ausw.Nummer Then
             'Bezeichnung wurde bereits angelegt!
             Dim ath As New AlternativerBezeichnungstitelFenster(ausw.Bezeichnung, Me.orignalBezeichnung)
             ath.ShowDialog()
@@ -447,7 +449,7 @@ Public Class AdminAnsicht
             Dim result As String = SQLExecute(wtr.SQL, "", False)
             If result <> "" Then
                 Dim res As String() = result.Split("'"c)
-                MsgBox2("Achtung: Die Tabelle '" & res(1) & "' existiert nicht!" & vbCrLf &
+                MsgBox2("Achtung: Die Tabelle '" & If(res.Length > 1, res(1), result) & "' existiert nicht!" & vbCrLf &
                                      "Bitte korrigieren Sie diese in Ihrer Auswertung." & vbCrLf &
                                      "SQL-String: " & wtr.SQL, MessageBoxButton.OK, "Fehler!", MessageBoxImage.Error, MessageBoxOptions.None)
                 Return
@@ -648,7 +650,7 @@ Public Class AdminAnsicht
             ' skipped so date columns yield a real value.
             Dim dt As DataTable = altatecClass.getDataTable("SELECT " & spalte & " FROM " & tabelle & " WHERE " & spalte & " IS NOT NULL AND NOT " & spalte & " = '0000-00-00 00:00:00' LIMIT 1;", fehler, "")
             Dim col As DataColumn
-            Dim typ As ExcelTypen
+            Dim typ As ExcelTypen = ExcelTypen.Text
 
             ' A failed probe yields Nothing. The column is then treated as text and named after
             ' its SQL expression.
@@ -659,7 +661,7 @@ Public Class AdminAnsicht
                         typ = ExcelTypen.Text
                     Case "DateTime"
                         typ = ExcelTypen.Datum
-                    Case "Double", "Float"
+                    Case "Double", "Float", "Decimal", "Single"
                         typ = ExcelTypen.Bruch
                     Case "Boolean"
                         typ = ExcelTypen.Zahl
@@ -692,6 +694,7 @@ Public Class AdminAnsicht
                     Dim nummer As Long = liste(i).Nummer
                     liste(i) = vorhanden
                     vorhanden.Nummer = nummer
+                    vorhanden.AuswertungsNummer = ausw.Nummer
                 End If
             Next
         End If
@@ -787,11 +790,17 @@ Public Class AdminAnsicht
 
         ' Cleared so CheckBezeichnung always looks the imported name up.
         Me.orignalBezeichnung = String.Empty
+        portable.Auswertung.Nummer = 0
         portable.Auswertung.Bezeichnung = CheckBezeichnung(portable.Auswertung, String.Empty)
 
         If String.IsNullOrEmpty(portable.Auswertung.Bezeichnung) Then Return
 
         Dim aid As Long = AuswertungenSQL.AuswertungAnlegen(portable.Auswertung)
+        If aid < 0 Then
+            MsgBox2(My.Resources.AdminAnsicht.MsgSelektionNICHTGespeichert, MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
+            Return
+        End If
+        portable.Auswertung.Nummer = aid
 
         For Each item As SpaltenFormatierung In portable.Formatierungen
             ' Imported formatting rows are attached to the newly created number.
