@@ -136,7 +136,8 @@ Public Class Application
 
         Try
             _Singleton = New Singleton(_GUID)
-            ' Startup continues only when Check returns False. Otherwise no window is created.
+            ' Startup continues only when Check returns False. Otherwise no window is created and
+            ' the application shuts down.
             If _Singleton.Check = False Then
                 handleParameter()
 
@@ -154,15 +155,18 @@ Public Class Application
                     End If
                 End If
                 startWindow.Show()
+            Else
+                Shutdown()
             End If
         Catch ex As Exception
-            ' Failures are only logged, and then no window is shown.
+            ' Failures are logged, and then the application shuts down without showing a window.
             WriteErrLog(ex, "Application_Startup", "")
+            Shutdown()
         End Try
     End Sub
 
     Private Sub Application_Exit(sender As System.Object, e As System.Windows.ExitEventArgs)
-        _Singleton.Terminate()
+        If _Singleton IsNot Nothing Then _Singleton.Terminate()
     End Sub
     Private Sub Application_DispatcherUnhandledException(sender As Object, e As System.Windows.Threading.DispatcherUnhandledExceptionEventArgs) Handles Me.DispatcherUnhandledException
         ' Only logs. e.Handled stays False, so WPF still treats the exception as unhandled.
