@@ -155,7 +155,9 @@ Public Class Auswertung
     End Sub
 
     Public Function Clone() As Object Implements System.ICloneable.Clone
-        Return Me.MemberwiseClone()
+        Dim kopie As Auswertung = CType(Me.MemberwiseClone(), Auswertung)
+        kopie.PropertyChangedEvent = Nothing
+        Return kopie
     End Function
 
 End Class
