@@ -89,7 +89,7 @@ Public Class AuswertungenSQL
             brinoFen.altatecClass.SQLExecute("INSERT INTO Auswertungen (Bezeichnung, SQLString, Modul,Beschreibung,Inaktiv,Skalierung) VALUES " &
                                             "('" & auswertung.SQLBezeichnung.trim & "', '" & auswertung.SQLSQL & "', '" & SQLText(auswertung.Modul.Trim()) & "', '" & auswertung.SQLBeschreibung & "', " & New SQLBooleanConverter().ConvertBack(auswertung.Inaktiv, Nothing, Nothing, Nothing) & ", " & auswertung.Skalierung & ");")
 
-            Dim selSql As String = "SELECT Nummer FROM Auswertungen WHERE Bezeichnung = '" & auswertung.SQLBezeichnung & "' AND "
+            Dim selSql As String = "SELECT Nummer FROM Auswertungen WHERE Bezeichnung = '" & auswertung.SQLBezeichnung.Trim & "' AND "
             Dim errMsg As String = ""
             Dim dt As DataTable = brinoFen.altatecClass.getDataTable(selSql & "SQLString = '" & auswertung.SQLSQL & "' AND Modul = '" & SQLText(auswertung.Modul.Trim()) & "' AND Beschreibung = '" & auswertung.SQLBeschreibung & "' AND Skalierung = " & auswertung.Skalierung & ";", errMsg)
             If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
@@ -138,8 +138,8 @@ Public Class AuswertungenSQL
     Public Shared Function FilterFromStatement(sql As String) As String
         sql = sql.Replace(vbNewLine, " ").Replace(vbLf, " ").Replace(vbCr, " ")
         Dim klamRegex As New Regex("\((^\(\))*\)")
-        Dim fromRegex As New Regex("(?<=\bfrom\b)(.*)\b(?=WHERE|ORDER|LIMIT|GROUP)\b", RegexOptions.IgnoreCase) 'From Statement die sich nur auf ein WHERE, ORDER BY, GROUP BY oder LIMIT Statment bezieht
-        Dim fromRegexType2 As New Regex("(.+)(?=WHERE|ORDER|LIMIT|GROUP)", RegexOptions.IgnoreCase) 'From Statement das auf ein Unter From Statement trifft
+        Dim fromRegex As New Regex("(?<=\bfrom\b)(.*)\b(?=(?:WHERE|ORDER|LIMIT|GROUP)\b)", RegexOptions.IgnoreCase) 'From Statement die sich nur auf ein WHERE, ORDER BY, GROUP BY oder LIMIT Statment bezieht
+        Dim fromRegexType2 As New Regex("(.+)(?=\b(?:WHERE|ORDER|LIMIT|GROUP)\b)", RegexOptions.IgnoreCase) 'From Statement das auf ein Unter From Statement trifft
         Dim fromRegexType3 As New Regex("(?<=\bfrom\b)(.*)", RegexOptions.IgnoreCase)  'From Statement das aisch auf einen SQL Query trifft ohne limit oder group oder where
         sql = EntferneKlammern(sql)
         Dim matches As MatchCollection = fromRegex.Matches(sql)
@@ -231,7 +231,7 @@ Public Class AuswertungenSQL
         End If
     End Function
     Public Shared Function AuswertungIstEingetragen(bezeichnung As String) As Long
-        Dim SucheSQL As String = "SELECT Nummer FROM auswertungen WHERE Bezeichnung LIKE '" + SQLText(bezeichnung.Trim) + "';"
+        Dim SucheSQL As String = "SELECT Nummer FROM auswertungen WHERE Bezeichnung = '" + SQLText(bezeichnung.Trim) + "';"
         Dim errStr As String = ""
         Dim dt = brinoFen.altatecClass.getDataTable(SucheSQL, errStr)
         If dt IsNot Nothing AndAlso dt.Rows.Count > 0 AndAlso Not IsDBNull(dt.Rows(0)(0)) Then
