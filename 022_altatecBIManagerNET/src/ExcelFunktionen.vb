@@ -49,18 +49,15 @@ Public Class ExcelFunktionen
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "exportAsPDF", "")
         Finally
+            wb.Application.Quit()
             wb = Nothing
         End Try
     End Sub
 
     Public Sub Print(auswertung As Auswertung, wtr As WhereTag_Result)
         Try
-            ' Print:=True means the print dialog has already been shown and Excel quit before this
-            ' page setup runs.
-            With CType(exportTableToExcel(auswertung, wtr, Print:=True, openExcel:=False, FormatierungsListe:=SpaltenFormatierung.getFormat(auswertung), dispose:=False).Worksheets(1), Microsoft.Office.Interop.Excel.Worksheet).PageSetup
-                .Orientation = XlPageOrientation.xlLandscape
-                .Zoom = auswertung.Skalierung
-            End With
+            ' Print:=True applies the page setup, shows the print dialog and quits Excel.
+            exportTableToExcel(auswertung, wtr, Print:=True, openExcel:=False, FormatierungsListe:=SpaltenFormatierung.getFormat(auswertung), dispose:=True)
         Catch ex As Exception
         End Try
     End Sub
@@ -100,7 +97,7 @@ Public Class ExcelFunktionen
                 xlWs = xlWb.ActiveSheet
                 xlRangeD = xlWs.Cells
             Catch fwerr As Exception
-
+                Throw
             End Try
             Try
                 xlApp.DefaultSaveFormat = Excel.XlFileFormat.xlOpenXMLWorkbook
@@ -111,6 +108,7 @@ Public Class ExcelFunktionen
             End Try
             If Print Then
                 xlWs.PageSetup.Orientation = XlPageOrientation.xlLandscape
+                xlWs.PageSetup.Zoom = auswertung.Skalierung
             End If
             Dim Spaltenliste As New List(Of String)
             Dim CheckBoxListe As New List(Of Integer)
@@ -338,6 +336,7 @@ Public Class ExcelFunktionen
                 xlRange.WrapText = False
             Catch ex As Exception
                 altatecClass.MsgBox2(My.Resources.Msg.MsgZuGross, MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
+                xlApp.Quit()
                 Return Nothing
             End Try
             Dim i1 As Integer = 0
@@ -399,6 +398,7 @@ Public Class ExcelFunktionen
         Catch exx As Exception
             If Not xlApp Is Nothing Then xlApp.WindowState = XlWindowState.xlMinimized
             altatecClass.WriteErrLog(exx, "Excel-Hauptfunktion", "")
+            If Not xlApp Is Nothing Then xlApp.Quit()
             Return Nothing
         End Try
     End Function
