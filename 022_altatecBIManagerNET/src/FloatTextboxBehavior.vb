@@ -19,14 +19,14 @@ Public Class FloatTextboxBehavior
     Private Sub CheckText(sender As Object, e As TextChangedEventArgs)
         Dim txt As TextBox = sender
         Dim re As New Regex("(^[-]?\d{0,10}([.]?\d{0,2})?$)")
-        ' Only the text added by the first change is checked, not the whole box. Typing "7"
-        ' passes; pasting "1.234" is removed again.
-        If Not re.IsMatch(txt.Text.Substring(e.Changes.ElementAtOrDefault(0).Offset, e.Changes.ElementAtOrDefault(0).AddedLength)) Then
+        ' The whole box is checked after each change; text added by a change that makes it
+        ' invalid is removed again.
+        If Not re.IsMatch(txt.Text) Then
             'Gültigen Text zurücksetzen
             txt.Text = txt.Text.Remove(e.Changes.ElementAtOrDefault(0).Offset, e.Changes.ElementAtOrDefault(0).AddedLength)
+            ' The caret returns to where the rejected change was made.
+            txt.CaretIndex = e.Changes.ElementAtOrDefault(0).Offset
         End If
-        ' The caret jumps to the end after every change.
-        txt.CaretIndex = txt.Text.Length
 
     End Sub
 End Class
