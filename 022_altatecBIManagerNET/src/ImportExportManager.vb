@@ -68,12 +68,14 @@ Public Class ImportExportManager
             ' An existing file is overwritten.
             writer = New StreamWriter(FilePath)
 
-            ' Report and formats are serialized together as one PortContainer, the type
-            ' ImportBySerialization reads back.
-            Dim xs As XmlSerializer = New XmlSerializer(PortItem.GetType())
-            xs.Serialize(writer, PortItem)
-
-            writer.Close()
+            Try
+                ' Report and formats are serialized together as one PortContainer, the type
+                ' ImportBySerialization reads back.
+                Dim xs As XmlSerializer = New XmlSerializer(PortItem.GetType())
+                xs.Serialize(writer, PortItem)
+            Finally
+                writer.Close()
+            End Try
             Return True
         Catch ex As Exception
             WriteErrLog(ex, NameOf(ImportExportManager) & "/" & NameOf(ExportBySerialization), "")
@@ -170,6 +172,7 @@ Public Class ImportExportManager
         For Each currentFile In files
             'Serialize content to object and save with replace of Editor (if exists)
             Dim container = ImportBySerialization(currentFile)
+            If container Is Nothing Then Continue For
             ' Deleting by name first makes a repeated import replace the report instead of
             ' duplicating it.
             AuswertungenSQL.DeleteByName(container.Auswertung.Bezeichnung)
@@ -245,14 +248,14 @@ Public Class ImportExportManager
             Info &= AuswertungsSpaltenEigenschaften.auswertungen_id.ToString & SEMI & Spalte.AuswertungsNummer & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_spaltenname.ToString & SEMI & Spalte.SpaltenName & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_breite.ToString & SEMI & Spalte.Spaltenbreite & vbNewLine
-            Info &= AuswertungsSpaltenEigenschaften.column_title.ToString & SEMI & Spalte.Ueberschrift & vbNewLine
+            Info &= AuswertungsSpaltenEigenschaften.column_title.ToString & SEMI & breaksToTags(Spalte.Ueberschrift) & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_format.ToString & SEMI & Spalte.Formatierung & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_type.ToString & SEMI & Spalte.DatenTyp & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_ausrichtung.ToString & SEMI & Spalte.Ausrichtung & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_background_color.ToString & SEMI & Spalte.Hintergrundfarbe & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_schrift_size.ToString & SEMI & Spalte.Schriftgroesse & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_schrift_color.ToString & SEMI & Spalte.Schriftfarbe & vbNewLine
-            Info &= AuswertungsSpaltenEigenschaften.column_sql.ToString.ToString & SEMI & Spalte.SQL & vbNewLine
+            Info &= AuswertungsSpaltenEigenschaften.column_sql.ToString.ToString & SEMI & breaksToTags(Spalte.SQL) & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_beschreibung.ToString & SEMI & Spalte.Nummer & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.SummeJN.ToString & SEMI & Spalte.HatSummenFeld & vbNewLine
 
