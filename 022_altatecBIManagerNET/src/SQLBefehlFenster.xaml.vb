@@ -107,6 +107,7 @@ Partial Public Class SQLBefehlFenster
         End If
         Dim split As String() = txtScript.Text.ToUpper.Substring(0, myCaretPos).Trim.Split(New Char() {CChar(" ")})
         Dim myField As String = listFelder.SelectedValue
+        If myField Is Nothing Then Return
         ' Field names with a hyphen are backtick-quoted, otherwise SQL would read the hyphen as a
         ' minus.
         If myField.Contains("-") Then
@@ -207,7 +208,7 @@ Partial Public Class SQLBefehlFenster
         Dim myTag As String = SQLTextboxBehavior.GetTag(txtScript.Text, myCaretPos, CStr(SQLTextboxBehavior.Call_TitleDialog(txtScript.Text, myCaretPos)))
         txtScript.Text = txtScript.Text.Insert(myCaretPos, beginOperation & "'" & myTag & "'")
         txtScript.Focus()
-        txtScript.CaretIndex = myCaretPos + myTag.Length + 2
+        txtScript.CaretIndex = myCaretPos + beginOperation.Length + myTag.Length + 2
     End Sub
 
     Private Sub prepareInsertTable()
