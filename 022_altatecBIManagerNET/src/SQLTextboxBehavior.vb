@@ -16,6 +16,7 @@ Public Class SQLTextboxBehavior
     End Sub
     Protected Overrides Sub OnDetaching()
         RemoveHandler AssociatedObject.TextChanged, AddressOf InsertTag
+        RemoveHandler AssociatedObject.MouseDoubleClick, AddressOf ExtendSelection
         MyBase.OnDetaching()
     End Sub
 
@@ -125,7 +126,7 @@ Public Class SQLTextboxBehavior
                 i = 0
             End If
             If j > text.Length - 1 Then
-                j = text.Length - 1
+                j = text.Length
 
             End If
 
