@@ -340,6 +340,7 @@ Public Class SpaltenFormatierung
         Dim fehler As String = ""
         Dim tbl As DataTable = getDataTable("SELECT Nummer, auswertungen_id, column_spaltenname, column_breite, column_title, column_format, column_ausrichtung, column_schrift_color, column_schrift_size, column_background_color, column_type, SummeJN, `SQL`, column_sql FROM auswertungen_column " _
                                             & "WHERE auswertungen_id = " & auswertung.Nummer & " ORDER BY Nummer;", fehler, "")
+        If tbl Is Nothing Then Return Nothing
         For Each row As DataRow In tbl.Rows
             Dim col As New SpaltenFormatierung
 
