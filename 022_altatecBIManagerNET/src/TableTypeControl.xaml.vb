@@ -90,6 +90,7 @@ Partial Public Class TableTypeControl
         ' In definition mode, picks leave the column value untouched.
         If Not IsDefinition Then
             Dim rdtp = DirectCast(sender, RadDateTimePicker)
+            If Not rdtp.SelectedValue.HasValue Then Return
             Dim d = CStr(rdtp.SelectedValue.Value)
             Column.AddBetween = True
             ' Only the picker named "comboDatum" sets the lower bound; every other picker sets the
