@@ -149,7 +149,7 @@ Public Class TagHelper
         Dim wordMatches As MatchCollection = wordRegex.Matches(trimmedMatch)
         Dim splitting As String() = New String() {wordMatches(0).Value, wordMatches(1).Value}
         If trimmedMatch.ToLower.Contains(" like ") Then
-            Dim indexLike As String = trimmedMatch.ToLower.IndexOf("like")
+            Dim indexLike As String = trimmedMatch.ToLower.IndexOf(" like ") + 1
             Dim restIndex As String = indexLike + "like".Length + 1
             splitting = New String() {trimmedMatch.Substring(0, indexLike), trimmedMatch.Substring(restIndex, trimmedMatch.Length - restIndex)}
         End If
@@ -224,7 +224,9 @@ Public Class TagHelper
                 Dim valueString As String = match.Value
                 Dim apostrOffen As Boolean = False
                 While Not apostrOffen
-                    Dim roughAndIndex As Integer = match.Value.ToLower.IndexOf(" and ")
+                    Dim roughAndIndex As Integer = match.Value.ToLower.IndexOf(" and ", andIndex + 1)
+                    If roughAndIndex < 0 Then Exit While
+                    valueString = match.Value.Substring(0, roughAndIndex)
                     If EvenApostrophs(valueString) Then
                         apostrOffen = True
                     End If
@@ -257,7 +259,7 @@ Public Class TagHelper
 
         Dim erg As String = text
         If text.ToLower.Contains(" in") Then
-            Dim innerTagPattern As String = "[A-Za-z0-9_äöü.]+(\s)*(IN)(\s)*\((.*?)\)"
+            Dim innerTagPattern As String = "[A-Za-z0-9_äöü.]+(\s)+(IN)(\s)*\((.*?)\)"
 
             Dim tagPatternRegex As New Regex(innerTagPattern, RegexOptions.IgnoreCase)
             Dim tagMatches As MatchCollection = tagPatternRegex.Matches(text)
@@ -271,7 +273,7 @@ Public Class TagHelper
                     replaceString += columnName + " = " + match.Value + " OR "
                 Next
                 If regcontainsNewTag.Count = 0 Then
-                    Return erg
+                    Continue For
                 End If
                 replaceString = replaceString.Remove(replaceString.Length - " OR ".Length)
                 erg = erg.Replace(mtchStr, replaceString)
@@ -304,16 +306,16 @@ Public Class TagHelper
     End Function
 
     Public Shared Function ReplaceTag(col As SQLColumn, text As String) As String
-        If col.Type.Contains("float") Or col.Type.Contains("double") Or col.Type.Contains("real") Then
+        If (col.Type.Contains("float") Or col.Type.Contains("double") Or col.Type.Contains("real")) AndAlso col.Value IsNot Nothing Then
             col.Value = col.Value.Replace(",", ".")
         End If
 
         If Not String.IsNullOrEmpty(col.Value) Then
             Dim findTagString As String
             If col.AddBetween Then
-                findTagString = "(<|>)?(=)(\s)*(')(" & col.TagFound.Replace("\", "\\").Replace("|", "\|") & ")"
+                findTagString = "(<|>)?(=)(\s)*(')(" & Regex.Escape(col.TagFound) & ")"
             Else
-                findTagString = "(" & col.TagFound.Replace("\", "\\").Replace("|", "\|") & ")"
+                findTagString = "(" & Regex.Escape(col.TagFound) & ")"
             End If
 
             Dim regTagFinder As New Regex(findTagString)
