@@ -86,6 +86,7 @@ Partial Public Class WhereClauseControl
         Select Case e.Key
             Case Key.F1
                 Dim firstColumn As TableTypeControl = ControlPanel.Children(0)
+                firstColumn.SetFocused()
                 e.Handled = True
             Case Key.F3
                 Aborted = True
