@@ -62,15 +62,16 @@ Public Class BindableTreeItemWrapperSelectedItemBehavior
                                 End Function)
 
                 If Not selectedElem Is Nothing Then
-                    ' Count is the number of root items, not the number of matches.
-                    If selectedElem.Count > 0 Then
+                    ' The entry at the matching root's index is the one that is not Nothing.
+                    Dim matchIndex = selectedElem.ToList().FindIndex(Function(x) x IsNot Nothing)
+                    If matchIndex >= 0 Then
                         ' The root generator only returns containers for root items.
-                        item = CType(CType(sender, BindableTreeItemWrapperSelectedItemBehavior).AssociatedObject.ItemContainerGenerator.ContainerFromItem(selectedElem(0)), TreeViewItem)
+                        item = CType(CType(sender, BindableTreeItemWrapperSelectedItemBehavior).AssociatedObject.ItemContainerGenerator.ContainerFromItem(selectedElem(matchIndex)), TreeViewItem)
 
                         If item Is Nothing Then
-                            ' This looks only inside the first root's container, whose
+                            ' This looks inside the matching root's container, whose
                             ' children exist once that root has generated them.
-                            item = CType(CType(CType(sender, BindableTreeItemWrapperSelectedItemBehavior).AssociatedObject.ItemContainerGenerator.ContainerFromIndex(0), TreeViewItem).ItemContainerGenerator.ContainerFromItem(selectedElem(0)), TreeViewItem)
+                            item = CType(CType(CType(sender, BindableTreeItemWrapperSelectedItemBehavior).AssociatedObject.ItemContainerGenerator.ContainerFromIndex(matchIndex), TreeViewItem).ItemContainerGenerator.ContainerFromItem(selectedElem(matchIndex)), TreeViewItem)
                         End If
 
                         If Not item Is Nothing Then
