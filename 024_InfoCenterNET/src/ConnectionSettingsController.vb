@@ -59,7 +59,7 @@ Public Property Database() As String Implements brinoFen.Database.IConnectionStr
     End Get
     Set(ByVal value As String)
         _name = value
-        OnPropertyChanged("Name")
+        OnPropertyChanged("Database")
     End Set
 End Property
 
