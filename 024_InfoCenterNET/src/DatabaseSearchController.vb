@@ -244,9 +244,8 @@ Public Class DatabaseSearchController
 
         internalTh.IsBackground = True
         internalTh.Name = "InternalQueryThread"
-        internalTh.Start()
 
-        ' External hits are added at once on the UI thread, while the internal search runs in the
+        ' External hits are added at once on the UI thread, before the internal search runs in the
         ' background.
         If ExternalQuery IsNot Nothing Then
             Dim externalTh As ObservableCollection(Of TreeItemWrapper) = ExternalQuery.Invoke()
@@ -257,6 +256,8 @@ Public Class DatabaseSearchController
                 Next
             End If
         End If
+
+        internalTh.Start()
     End Sub
 
     Private _infoFernwartungThread As Thread
@@ -288,8 +289,9 @@ Public Class DatabaseSearchController
             _infoFernwartungThread = New Thread(
             Sub()
                 '' Search by Number
-                If isNumeric(searchQuery.Replace(" ", "")) Then
-                    Dim foundAdress = EntitySelection(Of Adressen).GetSingleEntity(Convert.ToInt64(searchQuery))
+                Dim number As Long
+                If isNumeric(searchQuery.Replace(" ", "")) AndAlso Long.TryParse(searchQuery.Replace(" ", ""), number) Then
+                    Dim foundAdress = EntitySelection(Of Adressen).GetSingleEntity(number)
                     If foundAdress IsNot Nothing Then
                         coll.Add(New TreeItemWrapper(foundAdress, Nothing))
                     End If
@@ -342,24 +344,28 @@ Public Class DatabaseSearchController
             End Sub)
 
             _infoFernwartungThread.IsBackground = True
+            Dim worker As Thread = _infoFernwartungThread
 
             Dim t As New Thread(
             Sub()
                 Try
-                    If _infoFernwartungThread IsNot Nothing Then
-                        _infoFernwartungThread.Start()
-                        ' Waits for the worker to finish. A Nothing field counts as finished.
+                    If worker IsNot Nothing Then
+                        worker.Start()
+                        ' Waits for the worker to finish. A Nothing worker counts as finished.
                         SpinWait.SpinUntil(Function()
-                                               If _infoFernwartungThread IsNot Nothing Then
-                                                   Return Not _infoFernwartungThread.IsAlive
+                                               If worker IsNot Nothing Then
+                                                   Return Not worker.IsAlive
                                                End If
                                                Return True
                                            End Function)
                     End If
 
-                    ' The collected hits are published as a new collection. The Results setter
-                    ' already raises ShowResults.
-                    Results = New ObservableCollection(Of TreeItemWrapper)(coll.ToArray)
+                    ' A newer search has replaced this one, so its hits are not published.
+                    If worker IsNot _infoFernwartungThread Then Exit Sub
+
+                    ' The collected hits are published as a new collection, after the external
+                    ' hits already in Results. The Results setter already raises ShowResults.
+                    Results = New ObservableCollection(Of TreeItemWrapper)(Results.ToArray.Concat(coll.ToArray))
                     OnPropertyChanged("ShowResults")
                 Catch ex As Exception
 
@@ -402,10 +408,10 @@ Public Class DatabaseSearchController
                 ' The "Dokumente" subfolder is only added when saving the new folder succeeded.
                 If Ordner1.ToDatabase Then
                     Ordner1.Add("Dokumente")
-                End If
 
-                ' Links every remote-maintenance record of this address to the new folder.
-                SQLExecute("UPDATE fernwartung SET OrdnerID = " & Ordner1.ID & " WHERE ALTATECNummer=" & adr.ALTATECNummer, "")
+                    ' Links every remote-maintenance record of this address to the new folder.
+                    SQLExecute("UPDATE fernwartung SET OrdnerID = " & Ordner1.ID & " WHERE ALTATECNummer=" & adr.ALTATECNummer, "")
+                End If
 
                 selected = New TreeItemWrapper(Ordner1, Nothing)
 
