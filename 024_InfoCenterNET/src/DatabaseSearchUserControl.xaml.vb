@@ -27,6 +27,12 @@ Public Class DatabaseSearchUserControl
         End Try
     End Sub
 
+    Private upStartIndex As Integer = -1
+
+    Private Sub ResultsListView_PreviewKeyDown(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles ResultsListView.PreviewKeyDown
+        If e.Key = Input.Key.Up Then upStartIndex = ResultsListView.SelectedIndex
+    End Sub
+
     Private Sub ResultsListView_KeyUp(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles ResultsListView.KeyUp
         If e.Key = Input.Key.Return Then
             If Me.DataContext IsNot Nothing Then
@@ -46,7 +52,7 @@ Public Class DatabaseSearchUserControl
 
         ' Up on the first row goes back to the search box. Clearing the selection lets the next
         ' Down start again at the first row.
-        If e.Key = Input.Key.Up And ResultsListView.SelectedIndex = 0 Then
+        If e.Key = Input.Key.Up And upStartIndex = 0 Then
 
             Try
                 DirectCast(Me.DataContext, DatabaseSearchController).Query = DirectCast(Me.DataContext, DatabaseSearchController).Query
