@@ -541,6 +541,7 @@ Public NotInheritable Class TreeItemWrapper
                                            ' IN clause. For example, 101, 205 and 3070 become
                                            ' "101,205,3070".
                                            Dim addressList As String = String.Join(",", Navigator.CurrentLastAddresses.Items.Select(Function(grp) grp.ALTATECNummer))
+                                           If String.IsNullOrEmpty(addressList) Then addressList = "NULL"
                                            Dim importer As New AdressenImport(Navigator.CurrentLastAddresses.Items)
                                            importer.Start()
 
@@ -711,10 +712,8 @@ Public NotInheritable Class TreeItemWrapper
 
             DirectCast(treeItm.Item, IOrdnerReferenceable).ChangeParent(DirectCast(Me.Item, Ordner))
 
-            If Me._nodes Is Nothing Then Me._nodes = New ObservableCollection(Of TreeItemWrapper)
-
             DirectCast(treeItm.Item, EntityBase).Refresh()
-            Me._nodes.Add(New TreeItemWrapper(treeItm.Item, Me))
+            If Me._nodes IsNot Nothing Then Me._nodes.Add(New TreeItemWrapper(treeItm.Item, Me))
             treeItm.Remove()
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -763,6 +762,18 @@ Public NotInheritable Class TreeItemWrapper
 
 #Region "Delete"
 
+    Private Function GetChildItems() As List(Of IOrdnerReferenceable)
+        If Me._nodes IsNot Nothing Then Return Me._nodes.Select(Function(n) TryCast(n.Item, IOrdnerReferenceable)).ToList
+        Dim o As Ordner = DirectCast(Me.Item, Ordner)
+        Dim ret As New List(Of IOrdnerReferenceable)
+        ret.AddRange(o.GetSubOrdnerObjects.Cast(Of IOrdnerReferenceable))
+        ret.AddRange(o.GetFernwartungObjects.Cast(Of IOrdnerReferenceable))
+        ret.AddRange(o.GetInfoDbObjects.Cast(Of IOrdnerReferenceable))
+        Dim dateiAnhangList As IEnumerable(Of Dateianhang) = o.GetDateianhangObjects
+        If dateiAnhangList IsNot Nothing Then ret.AddRange(dateiAnhangList.Cast(Of IOrdnerReferenceable))
+        Return ret
+    End Function
+
     ''' <summary>
     ''' Runs on the parent node, with the child to delete passed as target; DeleteCommand calls it
     ''' that way. For a folder with children, Yes deletes them too, No moves them to the customer
@@ -793,15 +804,16 @@ Public NotInheritable Class TreeItemWrapper
                                        MsgBox($"Der Kundenordner '{target.ToString}' nicht gefunden.Aktion wird abgebrochen", MsgBoxStyle.Exclamation, "Fehler")
                                        Exit Sub
                                    Else
-                                       If target.Nodes.Count > 0 Then
+                                       Dim childItems As List(Of IOrdnerReferenceable) = target.GetChildItems()
+                                       If childItems.Count > 0 Then
                                            msgr = MsgBox($"Im Ordner '{target.ToString}' befinden sich Dateien. Möchten Sie diese auch löschen?", MsgBoxStyle.YesNoCancel, "Achtung!")
 
                                            Select Case msgr
                                                Case MsgBoxResult.Yes
                                                    DirectCast(target.Item, Ordner).DeleteAll()
                                                Case MsgBoxResult.No
-                                                   For Each knd In target.Nodes
-                                                       DirectCast(knd.Item, IOrdnerReferenceable).ChangeParent(knr)
+                                                   For Each knd In childItems
+                                                       knd.ChangeParent(knr)
                                                    Next
                                                Case MsgBoxResult.Cancel
                                                    Exit Sub
@@ -974,7 +986,7 @@ Public NotInheritable Class TreeItemWrapper
                                                      If a IsNot Nothing Then
                                                          ' The new folder is added to the current list
                                                          ' directly, without reloading from the database.
-                                                         Me.Nodes.Add(New TreeItemWrapper(a, Me))
+                                                         If Me.Nodes IsNot Nothing Then Me._nodes.Add(New TreeItemWrapper(a, Me))
                                                          Me.OnPropertyChanged("Nodes")
                                                      End If
                                                  Else
