@@ -153,13 +153,13 @@ Namespace Entities
             If MyBase.BackComparator(x, y) = True Then Return True
 
             ' Two entries without an item are not treated as equal here.
-            If x.Item Is Nothing And y.Item Is Nothing Then Return False
+            If x.Item Is Nothing OrElse y.Item Is Nothing Then Return False
 
-            If Not x.Item.[GetType]().GetInterface("IEntity") Is GetType(IEntity) And Not y.Item.[GetType]().GetInterface("IEntity") Is GetType(IEntity) Then
+            If Not x.Item.[GetType]().GetInterface("IEntity") Is GetType(IEntity) OrElse Not y.Item.[GetType]().GetInterface("IEntity") Is GetType(IEntity) Then
                 Return False
             End If
 
-            If DirectCast(x.Item, EntityBase) Is DirectCast(y.Item, EntityBase) Then
+            If TypeOf x.Item Is EntityBase AndAlso x.Item Is y.Item Then
                 Return True
             Else
                 Return False
