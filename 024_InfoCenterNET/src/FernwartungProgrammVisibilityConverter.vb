@@ -10,7 +10,7 @@ Public Class FernwartungProgrammVisibilityConverter
 
     Public Function Convert(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IValueConverter.Convert
         If value Is Nothing Then
-            Return True
+            Return Visibility.Collapsed
         Else
             Dim text = value.ToString
 
