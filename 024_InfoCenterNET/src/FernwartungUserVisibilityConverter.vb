@@ -11,7 +11,7 @@ Public Class FernwartungUserVisibilityConverter
 
     Public Function Convert(ByVal value As Object, ByVal targetType As Type, ByVal parameter As Object, ByVal culture As CultureInfo) As Object Implements IValueConverter.Convert
         If value Is Nothing Then
-            Return True
+            Return Visibility.Visible
         Else
             Dim text = value.ToString
 
@@ -21,7 +21,7 @@ Public Class FernwartungUserVisibilityConverter
                 Case "Wake on LAN"
                     Return Visibility.Collapsed
                 Case Else
-                    Return True
+                    Return Visibility.Visible
             End Select
         End If
     End Function
