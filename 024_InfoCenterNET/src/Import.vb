@@ -12,8 +12,8 @@ Public NotInheritable Class InfoCenterInstaller
 
     Public Sub Start(Optional cleanFirst As Boolean = True)
 
-        ' With cleanFirst, every folder is deleted and all links are reset, so the tree is rebuilt
-        ' from scratch.
+        ' With cleanFirst, every general-information folder is deleted and all links are reset, so
+        ' the tree is rebuilt from scratch.
         If cleanFirst Then
             Dim rb As New RollBackImport
             rb.Start()
@@ -36,7 +36,7 @@ End Class
 Public NotInheritable Class RollBackImport
     Public Sub Start()
         Application.Progress.Add(Sub()
-                                     SQLExecute("DELETE FROM ordner")
+                                     SQLExecute("DELETE FROM ordner WHERE ALTATECNummer = 999999999")
                                      ' An OrdnerID of 0 means "no folder", so no record keeps
                                      ' pointing at a deleted folder.
                                      SQLExecute("UPDATE fernwartung SET OrdnerID = 0")
