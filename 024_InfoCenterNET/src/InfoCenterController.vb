@@ -219,6 +219,7 @@ Public Class InfoCenterController
     ''' <remarks></remarks>
     Public Sub New()
         _selectedALTATECNummer = StartALTATECNummer()
+        AddHandler Me.Navigator.NavigationChanged, AddressOf OnNavigationChanged
         Try
             RefreshAll()
             ' Any start number other than the administrative address switches the application to
@@ -243,8 +244,6 @@ Public Class InfoCenterController
                     End If
                 End If
             End If
-            ' Registered last, so it is reached only if the loading above did not throw.
-            AddHandler Me.Navigator.NavigationChanged, AddressOf OnNavigationChanged
         Catch ex As Exception
 
         End Try
@@ -282,7 +281,7 @@ Public Class InfoCenterController
         If Not _hauptordner Is Nothing Then
             If _hauptordner.Count > 0 Then
                 ' Ordner nodes match only when ALTATECNummer and ParentID equal those of newOrdner
-                ' and ParentID is 0. Nodes without an item, or whose item is not an Ordner, always
+                ' and ParentID is 0. Nodes without an item, or whose item is not an Ordner, never
                 ' count as a match.
                 Dim filterresult = _hauptordner(0).Nodes.Where(Function(itm)
                                                                    If Not itm.Item Is Nothing Then
@@ -291,10 +290,10 @@ Public Class InfoCenterController
                                                                                Return (.ALTATECNummer = newOrdner.ALTATECNummer And .ParentID = newOrdner.ParentID And .ParentID = 0 And Not newOrdner.Name = "Mein InfoCenter")
                                                                            End With
                                                                        Else
-                                                                           Return True
+                                                                           Return False
                                                                        End If
                                                                    Else
-                                                                       Return True
+                                                                       Return False
                                                                    End If
                                                                End Function).Select(Function(itm) itm)
 
