@@ -34,7 +34,7 @@ Public Class MultiThreadingActionCollection(Of T)
                                        End If
                                    End If
                                End Sub)
-            ThreadList = (From currentThread In ThreadList Where currentThread IsNot Nothing Select currentThread).ToList()
+            ThreadList = (From currentThread In ThreadList Where currentThread IsNot Nothing AndAlso currentThread.Name.ToLower() <> name.ToLower() Select currentThread).ToList()
             Dim tzw As New Thread(New ThreadStart(AddressOf actionToThread.Invoke))
             ' Background threads do not keep the process alive when it exits.
             tzw.IsBackground = True
