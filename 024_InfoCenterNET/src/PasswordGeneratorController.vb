@@ -119,8 +119,8 @@ Public Class PasswordGeneratorController
         Dim bytCount As Integer = PasswordLength
         Dim bytePasswort As New List(Of Byte)
         Dim i As Integer = 0
-        ' Characters must not repeat, and only 95 values exist. The length must therefore stay
-        ' at or below 95, or this loop never ends.
+        ' Characters must not repeat, and only 94 values exist. The length must therefore stay
+        ' at or below 94, or this loop never ends.
         While i < bytCount
 
             Dim bytZufall As Integer = GetRandomNumber()
@@ -153,13 +153,13 @@ Public Class PasswordGeneratorController
             Dim buffer(0) As Byte
             While Not (bytZufallZuGross >= 97 Or bytZufallZuGross <= 97 + 28) Or bytZufallZuGross = 0
                 Do
-                    ' Bytes of 190 and above are redrawn. This way each of the 95 residues
+                    ' Bytes of 188 and above are redrawn. This way each of the 94 residues
                     ' comes from exactly two byte values and is equally likely.
                     rndGen.GetBytes(buffer)
-                Loop While buffer(0) >= 190
-                ' This maps to 33 to 127. For example, byte 100 gives 100 mod 95 = 5, which
-                ' becomes 38.
-                bytZufallZuGross = CByte(33 + buffer(0) Mod 95)
+                Loop While buffer(0) >= 188
+                ' This maps to 33 to 126, the visible characters. For example, byte 100 gives
+                ' 100 mod 94 = 6, which becomes 39.
+                bytZufallZuGross = CByte(33 + buffer(0) Mod 94)
             End While
         End Using
         Return CByte(bytZufallZuGross)
