@@ -74,7 +74,7 @@ Public Class VPN
     End Function
 
     ''' <summary>
-    ''' Setup errors are shown here. Dial errors are swallowed in DialConnection and never reach
+    ''' Setup errors are shown here. Dial errors are shown in DialConnection and never reach
     ''' this handler.
     ''' </summary>
     Public Sub Start() Implements brinoFen.Common.IProcess.Start
@@ -86,16 +86,17 @@ Public Class VPN
     End Sub
 
     ''' <summary>
-    ''' Dial blocks until the connection succeeds or fails. Any failure is ignored.
+    ''' Dial blocks until the connection succeeds or fails. Any failure is shown to the user.
     ''' </summary>
     Public Shared Sub DialConnection(ByVal EntryName As String)
         Try
-            Dim rasDialer = New RasDialer() With {.AllowUseStoredCredentials = True,
+            Using rasDialer = New RasDialer() With {.AllowUseStoredCredentials = True,
                                                     .EntryName = EntryName,
                                                     .PhoneBookPath = RasPhoneBook.GetPhoneBookPath(RasPhoneBookType.User)}
-            rasDialer.Dial()
+                rasDialer.Dial()
+            End Using
         Catch ex As Exception
-
+            MsgBox("Fehler der VPN Verbindung: " & vbNewLine & ex.Message)
         End Try
 
     End Sub
