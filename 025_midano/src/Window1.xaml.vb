@@ -45,6 +45,8 @@ Partial Public Class MainWindow
         txtVonFolder.Items.Add("")
         altatecExchangeSyncStart.OL_FolderInCombo(txtToFolder)
         txtToFolder.Items.Add("")
+        txtVonFolder.Text = altatecClass.getREG("midano_UOrdner_altatec", "")
+        txtToFolder.Text = altatecClass.getREG("midano_UOrdnerOutlook", "")
     End Sub
 
     Private Sub BtnExit_Click(sender As Object, e As RoutedEventArgs) Handles BtnExit.Click
