@@ -19,9 +19,10 @@ Partial Public Class MainWindow
             Call altatecClass.DatenLaden()
         Catch ex As Exception
             Call altatecClass.WriteErrLog(ex, "MainWindow_Initialized-1", "")
-            ' Close does not leave this method, so the second Try still runs after a failed data
+            ' Close does not leave this method, so it is left explicitly after a failed data
             ' load.
             Me.Close()
+            Exit Sub
         End Try
 
         Try
