@@ -19,6 +19,7 @@ Partial Public Class Application
             AdminClose.CheckFile()
 
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError("AdminCloseWatcher could not be started: " & ex.ToString())
         End Try
     End Sub
 
