@@ -216,6 +216,7 @@ Public Class MainWindow
             brinoFen.altatecClass.MsgBox2(ex.Message, MessageBoxButton.OK, "Achtung!", MessageBoxImage.Error, MessageBoxOptions.DefaultDesktopOnly)
             Exit Sub
         End Try
+        Con4.Close()
         brinoFen.altatecClass.MsgBox2("Datenbankverbindung OK", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.DefaultDesktopOnly)
         Me.Cursor = Cursors.Arrow
     End Sub
@@ -446,7 +447,11 @@ Public Class MainWindow
             Cmd = New MySqlCommand(sSQL, Con9)
             Cmd.Parameters.AddWithValue("@Username", If(brinoFen.altatecClass.Username, ""))
             dr = Cmd.ExecuteReader()
-            dr.Read()
+            If Not dr.Read() Then
+                Con9.Close()
+                Mailer = New ObservableCollection(Of brinoFen.altatecUser)
+                Exit Try
+            End If
             iEigentuemer = CType(dr.GetString("Nummer"), Int64)
             Con9.Close()
 
@@ -473,6 +478,7 @@ Public Class MainWindow
             Con2.ConnectionString = brinoFen.altatecClass.DB_ConnString
             Con2.Open()
         Catch ex As MySqlException
+            Con1.Close()
             Exit Sub
         End Try
         Try
@@ -519,6 +525,8 @@ Public Class MainWindow
             brinoFen.altatecClass.WriteReg("ComCenterUserSave", sRegUser)
 
         Catch
+            Con1.Close()
+            Con2.Close()
         End Try
     End Sub
 
@@ -989,10 +997,13 @@ Public Class MainWindow
             sText = dr00.GetString("eText")
             Con0.Close()
         Catch
+            Con0.Close()
         End Try
 
         WEBBrowser1.Navigate("about:blank")
-        WEBBrowser1.Document.body.Style.border = "None"
+        If WEBBrowser1.Document IsNot Nothing AndAlso WEBBrowser1.Document.body IsNot Nothing Then
+            WEBBrowser1.Document.body.Style.border = "None"
+        End If
         If sHTML.Trim <> "" Then
             WEBBrowser1.NavigateToString(sHTML)
         Else
