@@ -271,8 +271,8 @@ Partial Public Class Meldung
 
             If Not _filter_bis.HasValue Then
 
-                ' The default is today at 23:59:00, fixed on first read.
-                _filter_bis = Date.Now.Date.AddHours(23).AddMinutes(59)
+                ' The default is today at 23:59:59, fixed on first read.
+                _filter_bis = Date.Now.Date.AddHours(23).AddMinutes(59).AddSeconds(59)
 
             End If
 
@@ -306,8 +306,7 @@ Partial Public Class Meldung
         Dim ErrMsg As String = ""
         Dim meldungen = "SELECT Nummer, Betreff, Messages, Computer, Uhrzeit, User, App, Modul " &
                         "FROM s_mail_log WHERE "
-        ' Only backslashes and quotes are escaped, so % and _ in a filter value still act as LIKE
-        ' wildcards.
+        ' Backslashes and quotes are escaped, and % and _ in a filter value match literally.
         meldungen += "Betreff LIKE '" & SqlText(Filter_Betreff) & "' AND "
         meldungen += "Computer LIKE '" & SqlText(Filter_Computer) & "' AND "
         meldungen += "User LIKE '" & SqlText(Filter_Anwender) & "' AND "
@@ -352,27 +351,30 @@ Partial Public Class Meldung
 
         If Not Daten Is Nothing Then
 
-            ' If the query fails and Daten is Nothing, Count keeps its previous value and the
-            ' result is empty.
+            ' Count holds the number of rows loaded.
             Me.Count = Daten.Rows.Count
 
             For Each row As DataRow In Daten.Rows
 
                 Dim m_temp As New Meldung
-                ' Values are converted implicitly, so a DBNull in any of these columns throws an
-                ' InvalidCastException here.
+                ' Text columns that may be NULL pass through DBNullConverterString.
                 m_temp.Nummer = row("Nummer")
                 m_temp.Betreff = row("Betreff")
-                m_temp.Bemerkung = row("Messages")
-                m_temp.Computer = row("Computer")
+                m_temp.Bemerkung = altatecClass.DBNullConverterString(row("Messages"))
+                m_temp.Computer = altatecClass.DBNullConverterString(row("Computer"))
                 m_temp.Uhrzeit = row("Uhrzeit")
-                m_temp.Anwender = row("User")
-                m_temp.Anwendung = row("App")
-                m_temp.Modul = row("Modul")
+                m_temp.Anwender = altatecClass.DBNullConverterString(row("User"))
+                m_temp.Anwendung = altatecClass.DBNullConverterString(row("App"))
+                m_temp.Modul = altatecClass.DBNullConverterString(row("Modul"))
 
                 result.Add(m_temp)
 
             Next
+
+        Else
+
+            Me.Count = 0
+            altatecClass.MsgBox2(ErrMsg, MessageBoxButton.OK, "Fehler!", MessageBoxImage.Error, MessageBoxOptions.None)
 
         End If
 
@@ -382,12 +384,13 @@ Partial Public Class Meldung
 
     ''' <summary>
     ''' Doubles backslashes and single quotes for use inside a quoted SQL literal, so O'Brien
-    ''' becomes O''Brien. Nothing is returned as Nothing and concatenates as an empty string.
+    ''' becomes O''Brien, and escapes % and _ so they match literally in LIKE. Nothing is returned
+    ''' as Nothing and concatenates as an empty string.
     ''' </summary>
     Private Shared Function SqlText(value As String) As String
 
         If value Is Nothing Then Return value
-        Return value.Replace("\", "\\").Replace("'", "''")
+        Return value.Replace("\", "\\").Replace("'", "''").Replace("%", "\%").Replace("_", "\_")
 
     End Function
 
