@@ -51,11 +51,12 @@ Partial Public Class Application
             _Singleton = New brinoFen.Singleton(_GUID)
             If _Singleton.Check Then
                 ' bereits gestartet...
+                Me.Shutdown()
                 Exit Sub
             End If
 
             Dim wnd As New MainWindow
-            If Not String.IsNullOrEmpty(altatecClass.CheckDBVerbindung) And altatecClass.CheckUserLogin("", "") Then
+            If Not String.IsNullOrEmpty(altatecClass.CheckDBVerbindung) Then
                 guideToConnectionSettings(wnd)
             Else
                 If e.Args.Length = 1 Then
@@ -68,7 +69,9 @@ Partial Public Class Application
             End If
             wnd.Show()
         Catch exc As Exception
-
+            altatecClass.MsgBox2(exc.Message, MessageBoxButton.OK, "Fehler!", MessageBoxImage.Information, MessageBoxOptions.None)
+            altatecClass.WriteErrLog(exc, "Main", "")
+            Me.Shutdown()
         End Try
 
 
