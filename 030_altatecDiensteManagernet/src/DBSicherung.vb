@@ -70,7 +70,8 @@ Public Class DBSicherung
     End Sub
 
     ''' <summary>
-    ''' Returns an empty list when no table comes back; the error text is not passed on.
+    ''' Throws with the error text when the query reports an error; otherwise returns an empty
+    ''' list when no table comes back.
     ''' </summary>
     Private Function GibSicherungsEinstellungen() As List(Of altatec.DiensteManager.net.DBSicherung)
 
@@ -105,6 +106,9 @@ Public Class DBSicherung
                "FROM s_db_sicherung_spooler " &
                "ORDER BY Uhrzeit;"
         Dim dt As DataTable = altatecClass.getDataTable(SQL1, Fehler, "")
+        If IsNothing(dt) AndAlso Not String.IsNullOrEmpty(Fehler) Then
+            Throw New InvalidOperationException(Fehler)
+        End If
         If Not IsNothing(dt) Then
 
             For Each Row As DataRow In dt.Rows
