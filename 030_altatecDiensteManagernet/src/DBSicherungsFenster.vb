@@ -386,10 +386,10 @@ Public Class DBSicherungsFenster
 
         Try
             With timeUhrzeit.SelectedValue
-                Dim s As String = CStr(.Value.Minute)
+                Dim s As String = .Value.Minute.ToString("00")
                 ' Dropping the last digit rounds down to a 10-minute step, e.g. 37 gives "3",
-                ' AddMinutes(-37 + 30) = -7, so 02:37 becomes 02:30. A minute of 0 leaves an empty
-                ' string; the conversion then throws and the catch leaves the value unchanged.
+                ' AddMinutes(-37 + 30) = -7, so 02:37 becomes 02:30. Minutes below 10 are padded
+                ' to two digits, so they leave "0" and round down to the full hour.
                 s = s.Substring(0, s.Length - 1)
                 Dim minuten As Integer = CInt(s)
                 timeUhrzeit.SelectedValue = .Value.AddMinutes(0 - timeUhrzeit.SelectedValue.Value.Minute + (CDbl(s) * 10))
