@@ -320,7 +320,7 @@ Public Class Diensteinstellungen
             ' altatecClass.
             If altatecClass.FileExists(iniFile) And iniFile.Contains("\") Then
                 'Werte aus INI auslesen
-                Dim inifile_STR As StreamReader = New StreamReader(iniFile)
+                Using inifile_STR As StreamReader = New StreamReader(iniFile)
 
                 While inifile_STR.Peek() <> -1
                     Dim inizeile As String = inifile_STR.ReadLine
@@ -371,7 +371,7 @@ Public Class Diensteinstellungen
                         SAP_DB_PORT = Get_Value(inizeile)
                     End If
                 End While
-                inifile_STR.Close()
+                End Using
 
             Else
                 LadeEinstellungAusRegistry()
