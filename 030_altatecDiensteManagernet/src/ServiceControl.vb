@@ -35,7 +35,7 @@ Public Class ServiceControl
         Dim Amd As String = "create " & name & " binpath= " & ControlChars.Quote & path & """" &
                             " displayname= " & ControlChars.Quote & displayname & """"
 
-        Dim proc As Process = Process.Start(
+        Using proc As Process = Process.Start(
          New ProcessStartInfo("sc.exe", Amd) With {.WindowStyle = ProcessWindowStyle.Hidden, .UseShellExecute = False,
             .RedirectStandardError = True, .CreateNoWindow = True})
 
@@ -46,13 +46,14 @@ Public Class ServiceControl
             MsgBox2(errors, MessageBoxButton.OK, "Fehler!", MessageBoxImage.Information, MessageBoxOptions.None)
 
         End If
+        End Using
 
         Return True
     End Function
 
     Public Shared Function DeleteService(name As String)
 
-        Dim proc As Process = Process.Start(
+        Using proc As Process = Process.Start(
          New ProcessStartInfo("sc.exe", "delete " & name) With {.WindowStyle = ProcessWindowStyle.Hidden, .UseShellExecute = False,
             .RedirectStandardError = True, .CreateNoWindow = True})
 
@@ -61,6 +62,7 @@ Public Class ServiceControl
         If Not String.IsNullOrEmpty(errors) Then
             MsgBox2(errors, MessageBoxButton.OK, "Fehler!", MessageBoxImage.Information, MessageBoxOptions.None)
         End If
+        End Using
         Return True
     End Function
 
@@ -87,9 +89,10 @@ Public Class ServiceControl
             ' Checked first so that a ServiceController is never queried for an unknown name.
             If Not IsInstalled(name) Then Return False
 
-            Dim sc As New ServiceController(name)
-            Dim state As ServiceControllerStatus = sc.Status
-            If state = ServiceControllerStatus.Running Then Return True
+            Using sc As New ServiceController(name)
+                Dim state As ServiceControllerStatus = sc.Status
+                If state = ServiceControllerStatus.Running Then Return True
+            End Using
             Return False
 
         Catch ex As Exception
@@ -108,8 +111,9 @@ Public Class ServiceControl
             If String.IsNullOrEmpty(name) Then Return ServiceControllerStatus.Stopped
             If Not IsInstalled(name) Then Return ServiceControllerStatus.Stopped
 
-            Dim sc As New ServiceController(name)
-            Return sc.Status
+            Using sc As New ServiceController(name)
+                Return sc.Status
+            End Using
 
         Catch ex As Exception
             WriteErrLog(ex, "ServiceControl.GetServiceState()", "")
@@ -124,9 +128,10 @@ Public Class ServiceControl
             ' The WMI object path is keyed by service name. The Description property is null when
             ' the service has none.
             Dim qstrServiceWMIInstance As String = String.Format("Win32_Service.Name='{0}'", name)
-            Dim serviceInstance As New ManagementObject(New ManagementPath(qstrServiceWMIInstance))
+            Using serviceInstance As New ManagementObject(New ManagementPath(qstrServiceWMIInstance))
 
-            Return serviceInstance("Description")
+                Return serviceInstance("Description")
+            End Using
 
         Catch ex As Exception
             WriteErrLog(ex, "ServiceControl.GetDescription()", "")
@@ -208,10 +213,12 @@ Public Class ServiceControl
             ' Only the service key is opened writable. A missing service key makes OpenSubKey
             ' return Nothing, and the resulting exception is logged. A null description writes
             ' nothing, while an empty one is stored.
-            Microsoft.Win32.Registry.LocalMachine.OpenSubKey("System").
-                OpenSubKey("CurrentControlSet").
-                OpenSubKey("Services").OpenSubKey(serv.Name, True).
-                SetValue("Description", serv.Beschreibung)
+            Using sysKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey("System"),
+                  ccsKey As Microsoft.Win32.RegistryKey = sysKey.OpenSubKey("CurrentControlSet"),
+                  svcsKey As Microsoft.Win32.RegistryKey = ccsKey.OpenSubKey("Services"),
+                  srvKey As Microsoft.Win32.RegistryKey = svcsKey.OpenSubKey(serv.Name, True)
+                srvKey.SetValue("Description", serv.Beschreibung)
+            End Using
 
         Catch ex As Exception
             WriteErrLog(ex, "ServiceControl.SetDescription()", "")
