@@ -370,6 +370,9 @@ Public Class ZeitAufgabe
         Dim strErrMsg As String = String.Empty
         ' Ordering by Uhrzeit makes the list run from the earliest to the latest time of day.
         Dim dt As DataTable = brinoFen.altatecClass.getDataTable("SELECT * FROM s_drucksheduler ORDER BY Uhrzeit;", strErrMsg, "")
+        If Not String.IsNullOrEmpty(strErrMsg) Then
+            Throw New InvalidOperationException(strErrMsg)
+        End If
 
         ' If no table comes back, the result is an empty list rather than Nothing, so callers can
         ' iterate it without a check.
