@@ -73,6 +73,7 @@ Module OnStartModule
         'Gruppen eintrag damit es ne Statistics gibt ;-)
         t2 = Now
         Dim Nummer As Integer = getZählerID("Gruppen")
+        If Nummer < 0 Then Exit Sub
         Dim Beschreibung As String = "Teamviewerverbindung zu ''" & MySqlHelper.EscapeString(TvName) & "'' gestartet!" & vbCrLf & "FEDI ID: " & MySqlHelper.EscapeString(FEDI_ID) & vbCrLf & "Dauer: " & Left((t2 - t1).TotalMinutes.ToString, 4) & " Minuten" & If(String.IsNullOrEmpty(sMessage), "", vbCrLf & sMessage)
 
         Dim dic As New Dictionary(Of String, String)
@@ -175,7 +176,7 @@ Module OnStartModule
     End Function
 
     Function SQLExecute(ByVal sSQL As String, Optional ByVal sDB_ConnString As String = "") As String
-        Dim myConnection As MySqlConnection
+        Dim myConnection As MySqlConnection = Nothing
         SQLExecute = ""
 
         Try
@@ -203,6 +204,10 @@ Module OnStartModule
             myConnection.Dispose()
             SQLExecute = ""
         Catch ex As Exception
+            Trace.TraceError(ex.ToString)
+            SQLExecute = ex.Message
+        Finally
+            If myConnection IsNot Nothing Then myConnection.Dispose()
         End Try
     End Function
     Function getZählerID(ByVal sTabelle As String) As Long
@@ -245,7 +250,10 @@ Module OnStartModule
 
             Return __lID
         Catch ex As Exception
+            Trace.TraceError(ex.ToString)
             Return -1
+        Finally
+            myDB_Verbindung.Dispose()
         End Try
 
     End Function
