@@ -225,51 +225,51 @@ Public Class aspbankverbindung
                             FeldName = FeldName.Trim
                             Select Case FeldName
                                 Case "NUMMER"
-                                    If Daten.Reader.IsDBNull(0) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Nummer")) = False Then
                                         _aspbankverbindung.Nummer = Daten.Reader.Item("Nummer")
                                     End If
                                 Case "ASPNUMMER"
-                                    If Daten.Reader.IsDBNull(1) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("ASPNummer")) = False Then
                                         _aspbankverbindung.ASPNummer = Daten.Reader.Item("ASPNummer")
                                     End If
                                 Case "KONTOTYP"
-                                    If Daten.Reader.IsDBNull(2) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("KontoTyp")) = False Then
                                         _aspbankverbindung.KontoTyp = Daten.Reader.Item("KontoTyp").ToString()
                                     End If
                                 Case "BLZ"
-                                    If Daten.Reader.IsDBNull(3) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("BLZ")) = False Then
                                         _aspbankverbindung.BLZ = Daten.Reader.Item("BLZ").ToString()
                                     End If
                                 Case "BANK"
-                                    If Daten.Reader.IsDBNull(4) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Bank")) = False Then
                                         _aspbankverbindung.Bank = Daten.Reader.Item("Bank").ToString()
                                     End If
                                 Case "KONTONR"
-                                    If Daten.Reader.IsDBNull(5) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("KontoNr")) = False Then
                                         _aspbankverbindung.KontoNr = Daten.Reader.Item("KontoNr").ToString()
                                     End If
                                 Case "KONTOINHABER"
-                                    If Daten.Reader.IsDBNull(6) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("KontoInhaber")) = False Then
                                         _aspbankverbindung.KontoInhaber = Daten.Reader.Item("KontoInhaber").ToString()
                                     End If
                                 Case "BETREUER"
-                                    If Daten.Reader.IsDBNull(7) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Betreuer")) = False Then
                                         _aspbankverbindung.Betreuer = Daten.Reader.Item("Betreuer").ToString()
                                     End If
                                 Case "BEMERKUNG"
-                                    If Daten.Reader.IsDBNull(8) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Bemerkung")) = False Then
                                         _aspbankverbindung.Bemerkung = Daten.Reader.Item("Bemerkung").ToString()
                                     End If
                                 Case "VERPFÄNDET"
-                                    If Daten.Reader.IsDBNull(9) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Verpfändet")) = False Then
                                         _aspbankverbindung.Verpfändet = Daten.Reader.Item("Verpfändet")
                                     End If
                                 Case "DEPOT"
-                                    If Daten.Reader.IsDBNull(10) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("DEPOT")) = False Then
                                         _aspbankverbindung.DEPOT = Daten.Reader.Item("DEPOT")
                                     End If
                                 Case "TSTAMP"
-                                    If Daten.Reader.IsDBNull(11) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("TStamp")) = False Then
                                         _aspbankverbindung.TStamp = Daten.Reader.GetDateTime("TStamp")
                                     End If
                             End Select
@@ -292,7 +292,7 @@ Public Class aspbankverbindung
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
         Dim result As Boolean = False
-        Dim VorhandenBisher As Boolean = altatec.Database.MySql.existsRecord("aspbankverbindung", "Nummer", 0, Nothing)
+        Dim VorhandenBisher As Boolean = altatec.Database.MySql.existsRecord("aspbankverbindung", "Nummer", Nummer, Datenbank)
         Dim SQL As String = String.Empty
         If VorhandenBisher = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
