@@ -112,19 +112,19 @@ Public Class aspgruppenzuordnung
                             FeldName = FeldName.Trim
                             Select Case FeldName
                                 Case "NUMMER"
-                                    If Daten.Reader.IsDBNull(0) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Nummer")) = False Then
                                         _aspgruppenzuordnung.Nummer = Daten.Reader.Item("Nummer")
                                     End If
                                 Case "ASPNUMMER"
-                                    If Daten.Reader.IsDBNull(1) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("ASPNummer")) = False Then
                                         _aspgruppenzuordnung.ASPNummer = Daten.Reader.Item("ASPNummer")
                                     End If
                                 Case "GRUPPE"
-                                    If Daten.Reader.IsDBNull(2) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Gruppe")) = False Then
                                         _aspgruppenzuordnung.Gruppe = Daten.Reader.Item("Gruppe").ToString()
                                     End If
                                 Case "TSTAMP"
-                                    If Daten.Reader.IsDBNull(3) = False Then
+                                    If Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("TStamp")) = False Then
                                         _aspgruppenzuordnung.TStamp = Daten.Reader.GetDateTime("TStamp")
                                     End If
                             End Select
@@ -147,7 +147,7 @@ Public Class aspgruppenzuordnung
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
         Dim result As Boolean = False
-        Dim VorhandenBisher As Boolean = altatec.Database.MySql.existsRecord("aspgruppenzuordnung", "Nummer", 0, Nothing)
+        Dim VorhandenBisher As Boolean = altatec.Database.MySql.existsRecord("aspgruppenzuordnung", "Nummer", Nummer, Datenbank)
         Dim SQL As String = String.Empty
         If VorhandenBisher = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
