@@ -238,43 +238,43 @@ Public Class artikelseleced
                         For Each i As String In asFelder
                             Select Case i.Trim
                                 Case "NUMMER"
-                                    If Not list.Reader.IsDBNull(0) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Nummer")) Then
                                         Entry.Nummer = list.Reader.Item("Nummer")
                                     End If
                                 Case "IARTIKELNR"
-                                    If Not list.Reader.IsDBNull(1) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("iArtikelNr")) Then
                                         Entry.iArtikelNr = list.Reader.Item("iArtikelNr")
                                     End If
                                 Case "ARTIKELNR"
-                                    If Not list.Reader.IsDBNull(2) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("ArtikelNr")) Then
                                         Entry.ArtikelNr = list.Reader.Item("ArtikelNr").ToString
                                     End If
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not list.Reader.IsDBNull(3) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Artikelbezeichnung")) Then
                                         Entry.Artikelbezeichnung = list.Reader.Item("Artikelbezeichnung").ToString
                                     End If
                                 Case "USER"
-                                    If Not list.Reader.IsDBNull(4) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("User")) Then
                                         Entry.User = list.Reader.Item("User").ToString
                                     End If
                                 Case "ART"
-                                    If Not list.Reader.IsDBNull(5) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Art")) Then
                                         Entry.Art = list.Reader.Item("Art").ToString
                                     End If
                                 Case "MENGE"
-                                    If Not list.Reader.IsDBNull(6) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Menge")) Then
                                         Entry.Menge = list.Reader.Item("Menge")
                                     End If
                                 Case "TSTAMP"
-                                    If Not list.Reader.IsDBNull(7) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("TStamp")) Then
                                         Entry.TStamp = list.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "POS"
-                                    If Not list.Reader.IsDBNull(8) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Pos")) Then
                                         Entry.Pos = list.Reader.Item("Pos")
                                     End If
                                 Case "SN"
-                                    If Not list.Reader.IsDBNull(9) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("SN")) Then
                                         Entry.SN = list.Reader.Item("SN").ToString
                                     End If
 
@@ -300,10 +300,10 @@ Public Class artikelseleced
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("artikelseleced")
 
             sSQL = "INSERT INTO artikelseleced(Nummer, iArtikelNr, ArtikelNr, Artikelbezeichnung, User, Art, Menge, Pos, SN) VALUES " &
-                    "(" & Nummer & ", " & iArtikelNr & ", '" & SqlText(ArtikelNr) & "', '" & SqlText(Artikelbezeichnung) & "', '" & SqlText(User) & "', '" & SqlText(Art) & "', " & Menge & ", " & Pos & ", '" & SqlText(SN) & "');"
+                    "(" & Nummer & ", " & iArtikelNr & ", '" & SqlText(ArtikelNr) & "', '" & SqlText(Artikelbezeichnung) & "', '" & SqlText(User) & "', '" & SqlText(Art) & "', " & Menge.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " & Pos & ", '" & SqlText(SN) & "');"
         Else
             sSQL = "UPDATE artikelseleced SET Nummer = " & Nummer & ", iArtikelNr = " & iArtikelNr & ", ArtikelNr = '" & SqlText(ArtikelNr) & "', Artikelbezeichnung = '" & SqlText(Artikelbezeichnung) & "', User = '" & SqlText(User) & "'" &
-            ", Art = '" & SqlText(Art) & "', Menge = " & Menge & ", Pos = " & Pos & ", SN = '" & SqlText(SN) & "' WHERE Nummer = " & Nummer & ";"
+            ", Art = '" & SqlText(Art) & "', Menge = " & Menge.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", Pos = " & Pos & ", SN = '" & SqlText(SN) & "' WHERE Nummer = " & Nummer & ";"
         End If
 
         Return altatec.Database.MySql.ExecuteNonQuery(sSQL, Datenbank)
@@ -535,39 +535,39 @@ Public Class artikelselecedpaket
                         For Each i As String In asFelder
                             Select Case i.Trim
                                 Case "NUMMER"
-                                    If Not list.Reader.IsDBNull(0) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Nummer")) Then
                                         Entry.Nummer = list.Reader.Item("Nummer")
                                     End If
                                 Case "IARTIKELNR"
-                                    If Not list.Reader.IsDBNull(1) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("iArtikelNr")) Then
                                         Entry.iArtikelNr = list.Reader.Item("iArtikelNr")
                                     End If
                                 Case "ARTIKELNR"
-                                    If Not list.Reader.IsDBNull(2) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("ArtikelNr")) Then
                                         Entry.ArtikelNr = list.Reader.Item("ArtikelNr").ToString
                                     End If
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not list.Reader.IsDBNull(3) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Artikelbezeichnung")) Then
                                         Entry.Artikelbezeichnung = list.Reader.Item("Artikelbezeichnung").ToString
                                     End If
                                 Case "PAKET"
-                                    If Not list.Reader.IsDBNull(4) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Paket")) Then
                                         Entry.Paket = list.Reader.Item("Paket").ToString
                                     End If
                                 Case "ART"
-                                    If Not list.Reader.IsDBNull(5) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Art")) Then
                                         Entry.Art = list.Reader.Item("Art").ToString
                                     End If
                                 Case "MENGE"
-                                    If Not list.Reader.IsDBNull(6) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Menge")) Then
                                         Entry.Menge = list.Reader.Item("Menge")
                                     End If
                                 Case "TSTAMP"
-                                    If Not list.Reader.IsDBNull(7) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("TStamp")) Then
                                         Entry.TStamp = list.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "POS"
-                                    If Not list.Reader.IsDBNull(8) Then
+                                    If Not list.Reader.IsDBNull(list.Reader.GetOrdinal("Pos")) Then
                                         Entry.Pos = list.Reader.Item("Pos")
                                     End If
 
@@ -593,10 +593,10 @@ Public Class artikelselecedpaket
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("artikelselecedpaket")
 
             sSQL = "INSERT INTO artikelselecedpaket(Nummer, iArtikelNr, ArtikelNr, Artikelbezeichnung, Paket, Art, Menge, Pos) VALUES " &
-                   "(" & Nummer & ", " & iArtikelNr & ", '" & SqlText(ArtikelNr) & "', '" & SqlText(Artikelbezeichnung) & "', '" & SqlText(Paket) & "', '" & SqlText(Art) & "', " & Menge & ", " & Pos & ");"
+                   "(" & Nummer & ", " & iArtikelNr & ", '" & SqlText(ArtikelNr) & "', '" & SqlText(Artikelbezeichnung) & "', '" & SqlText(Paket) & "', '" & SqlText(Art) & "', " & Menge.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " & Pos & ");"
         Else
             sSQL = "UPDATE artikelselecedpaket SET Nummer = " & Nummer & ", iArtikelNr = " & iArtikelNr & ", ArtikelNr = '" & SqlText(ArtikelNr) & "', Artikelbezeichnung = '" & SqlText(Artikelbezeichnung) & "', " &
-                             "Paket = '" & SqlText(Paket) & "', Art = '" & SqlText(Art) & "', Menge = " & Menge & ", Pos = " & Pos & " WHERE Nummer = " & Nummer & ";"
+                             "Paket = '" & SqlText(Paket) & "', Art = '" & SqlText(Art) & "', Menge = " & Menge.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", Pos = " & Pos & " WHERE Nummer = " & Nummer & ";"
         End If
 
         Return altatec.Database.MySql.ExecuteNonQuery(sSQL, Datenbank)
