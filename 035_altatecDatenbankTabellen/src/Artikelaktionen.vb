@@ -244,18 +244,18 @@ Public Class artikelaktionen
                     Else
                         For Each f As String In sfeldArray
                             Select Case f.Trim
-                                Case "NUMMER" : If Not dc.Reader.IsDBNull(0) Then record.Nummer = CType(dc.Reader("Nummer"), Long)
-                                Case "BETREFF" : If Not dc.Reader.IsDBNull(1) Then record.Betreff = dc.Reader("Betreff").ToString
-                                Case "INTERNEARTIKELNUMMER" : If Not dc.Reader.IsDBNull(2) Then record.InterneArtikelNummer = CType(dc.Reader("InterneArtikelNummer"), Long)
-                                Case "AKTIONVON" : If Not dc.Reader.IsDBNull(3) Then record.AktionVon = dc.Reader.GetDateTime("AktionVon")
-                                Case "AKTIONBIS" : If Not dc.Reader.IsDBNull(4) Then record.AktionBis = dc.Reader.GetDateTime("AktionBis")
-                                Case "PREISKUNDENART1" : If Not dc.Reader.IsDBNull(5) Then record.PreisKundenart1 = CType(dc.Reader("PreisKundenart1"), Double)
-                                Case "PREISKUNDENART2" : If Not dc.Reader.IsDBNull(6) Then record.PreisKundenart2 = CType(dc.Reader("PreisKundenart2"), Double)
-                                Case "PREISKUNDENART3" : If Not dc.Reader.IsDBNull(7) Then record.PreisKundenart3 = CType(dc.Reader("PreisKundenart3"), Double)
-                                Case "PREISKUNDENART4" : If Not dc.Reader.IsDBNull(8) Then record.PreisKundenart4 = CType(dc.Reader("PreisKundenart4"), Double)
-                                Case "PREISKUNDENART5" : If Not dc.Reader.IsDBNull(9) Then record.PreisKundenart5 = CType(dc.Reader("PreisKundenart5"), Double)
-                                Case "PREISKUNDENART6" : If Not dc.Reader.IsDBNull(10) Then record.PreisKundenart6 = CType(dc.Reader("PreisKundenart6"), Double)
-                                Case "TSTAMP" : If Not dc.Reader.IsDBNull(11) Then record.TStamp = dc.Reader.GetDateTime("TStamp")
+                                Case "NUMMER" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Nummer")) Then record.Nummer = CType(dc.Reader("Nummer"), Long)
+                                Case "BETREFF" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betreff")) Then record.Betreff = dc.Reader("Betreff").ToString
+                                Case "INTERNEARTIKELNUMMER" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("InterneArtikelNummer")) Then record.InterneArtikelNummer = CType(dc.Reader("InterneArtikelNummer"), Long)
+                                Case "AKTIONVON" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("AktionVon")) Then record.AktionVon = dc.Reader.GetDateTime("AktionVon")
+                                Case "AKTIONBIS" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("AktionBis")) Then record.AktionBis = dc.Reader.GetDateTime("AktionBis")
+                                Case "PREISKUNDENART1" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("PreisKundenart1")) Then record.PreisKundenart1 = CType(dc.Reader("PreisKundenart1"), Double)
+                                Case "PREISKUNDENART2" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("PreisKundenart2")) Then record.PreisKundenart2 = CType(dc.Reader("PreisKundenart2"), Double)
+                                Case "PREISKUNDENART3" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("PreisKundenart3")) Then record.PreisKundenart3 = CType(dc.Reader("PreisKundenart3"), Double)
+                                Case "PREISKUNDENART4" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("PreisKundenart4")) Then record.PreisKundenart4 = CType(dc.Reader("PreisKundenart4"), Double)
+                                Case "PREISKUNDENART5" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("PreisKundenart5")) Then record.PreisKundenart5 = CType(dc.Reader("PreisKundenart5"), Double)
+                                Case "PREISKUNDENART6" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("PreisKundenart6")) Then record.PreisKundenart6 = CType(dc.Reader("PreisKundenart6"), Double)
+                                Case "TSTAMP" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) Then record.TStamp = dc.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If
@@ -276,7 +276,7 @@ Public Class artikelaktionen
     ''' <returns>True - wenn erfolgreich.</returns>
     ''' <remarks></remarks>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim exRec As Boolean = altatec.Database.MySql.existsRecord("artikelaktionen", "Nummer", Nummer, Nothing)
+        Dim exRec As Boolean = altatec.Database.MySql.existsRecord("artikelaktionen", "Nummer", Nummer, Datenbank)
         Dim SqlQuery As String = String.Empty
         Dim BetreffSql As String = Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(If(Betreff, String.Empty))
         If Not exRec And AnlegenWennNeu Then
@@ -297,28 +297,28 @@ Public Class artikelaktionen
             & Nummer & ", " _
             & "'" & BetreffSql & "', " _
             & InterneArtikelNummer & ", " _
-            & "'" & AktionVon & "', " _
-            & "'" & AktionBis & "', " _
-            & PreisKundenart1 & ", " _
-            & PreisKundenart2 & ", " _
-            & PreisKundenart3 & ", " _
-            & PreisKundenart4 & ", " _
-            & PreisKundenart5 & ", " _
-            & PreisKundenart6 _
+            & "'" & AktionVon.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', " _
+            & "'" & AktionBis.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', " _
+            & PreisKundenart1.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+            & PreisKundenart2.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+            & PreisKundenart3.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+            & PreisKundenart4.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+            & PreisKundenart5.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+            & PreisKundenart6.ToString(System.Globalization.CultureInfo.InvariantCulture) _
         & ");"
         Else
             SqlQuery = "UPDATE artikelaktionen SET " _
             & "Nummer = " & Nummer & ", " _
             & "Betreff = '" & BetreffSql & "', " _
             & "InterneArtikelNummer = " & InterneArtikelNummer & ", " _
-            & "AktionVon = '" & AktionVon & "', " _
-            & "AktionBis = '" & AktionBis & "', " _
-            & "PreisKundenart1 = " & PreisKundenart1 & ", " _
-            & "PreisKundenart2 = " & PreisKundenart2 & ", " _
-            & "PreisKundenart3 = " & PreisKundenart3 & ", " _
-            & "PreisKundenart4 = " & PreisKundenart4 & ", " _
-            & "PreisKundenart5 = " & PreisKundenart5 & ", " _
-            & "PreisKundenart6 = " & PreisKundenart6 & " " _
+            & "AktionVon = '" & AktionVon.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', " _
+            & "AktionBis = '" & AktionBis.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', " _
+            & "PreisKundenart1 = " & PreisKundenart1.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+            & "PreisKundenart2 = " & PreisKundenart2.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+            & "PreisKundenart3 = " & PreisKundenart3.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+            & "PreisKundenart4 = " & PreisKundenart4.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+            & "PreisKundenart5 = " & PreisKundenart5.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _
+            & "PreisKundenart6 = " & PreisKundenart6.ToString(System.Globalization.CultureInfo.InvariantCulture) & " " _
             & "WHERE " _
             & "Nummer = " & Nummer _
         & ";"
