@@ -368,75 +368,75 @@ Public Class chargen
                         For Each Feld As String In aFelder
                             Select Case Feld.Trim()
                                 Case "NUMMER"
-                                    If Not container.Reader.IsDBNull(0) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
                                         oChargen.Nummer = CType(container.Reader("Nummer"), Long)
                                     End If
                                 Case "IARTIKELNUMMER"
-                                    If Not container.Reader.IsDBNull(1) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("IArtikelNummer")) Then
                                         oChargen.IArtikelNummer = CType(container.Reader("IArtikelNummer"), Long)
                                     End If
                                 Case "DATUM"
-                                    If Not container.Reader.IsDBNull(2) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Datum")) Then
                                         oChargen.Datum = container.Reader.GetDateTime("Datum")
                                     End If
                                 Case "CHARGENNUMMER"
-                                    If Not container.Reader.IsDBNull(3) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Chargennummer")) Then
                                         oChargen.Chargennummer = container.Reader("Chargennummer").ToString()
                                     End If
                                 Case "VERFALLDATUM"
-                                    If Not container.Reader.IsDBNull(4) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VerfallDatum")) Then
                                         oChargen.VerfallDatum = container.Reader.GetDateTime("VerfallDatum")
                                     End If
                                 Case "TSTAMP"
-                                    If Not container.Reader.IsDBNull(5) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
                                         oChargen.TStamp = container.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "IAUFTRAGSNUMMER"
-                                    If Not container.Reader.IsDBNull(6) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("iAuftragsNummer")) Then
                                         oChargen.iAuftragsNummer = CType(container.Reader("iAuftragsNummer"), Long)
                                     End If
                                 Case "IBESTELLNUMMER"
-                                    If Not container.Reader.IsDBNull(7) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("iBestellNummer")) Then
                                         oChargen.iBestellNummer = CType(container.Reader("iBestellNummer"), Long)
                                     End If
                                 Case "IPANUMMER"
-                                    If Not container.Reader.IsDBNull(8) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("iPANummer")) Then
                                         oChargen.iPANummer = CType(container.Reader("iPANummer"), Long)
                                     End If
                                 Case "IRMANUMMER"
-                                    If Not container.Reader.IsDBNull(9) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("iRMANummer")) Then
                                         oChargen.iRMANummer = CType(container.Reader("iRMANummer"), Long)
                                     End If
                                 Case "IAUFTRAGSPOSNUMMER"
-                                    If Not container.Reader.IsDBNull(10) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("iAuftragsPOSNummer")) Then
                                         oChargen.iAuftragsPOSNummer = CType(container.Reader("iAuftragsPOSNummer"), Long)
                                     End If
                                 Case "IBESTELLPOSNUMMER"
-                                    If Not container.Reader.IsDBNull(11) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("iBestellPOSNummer")) Then
                                         oChargen.iBestellPOSNummer = CType(container.Reader("iBestellPOSNummer"), Long)
                                     End If
                                 Case "IPAPOSNUMMER"
-                                    If Not container.Reader.IsDBNull(12) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("iPAPOSNummer")) Then
                                         oChargen.iPAPOSNummer = CType(container.Reader("iPAPOSNummer"), Long)
                                     End If
                                 Case "GELOESCHTJN"
-                                    If Not container.Reader.IsDBNull(13) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GeloeschtJN")) Then
                                         oChargen.GeloeschtJN = CType(container.Reader("GeloeschtJN"), Integer)
                                     End If
                                 Case "BEMERKUNG"
-                                    If Not container.Reader.IsDBNull(14) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bemerkung")) Then
                                         oChargen.Bemerkung = container.Reader("Bemerkung").ToString()
                                     End If
                                 Case "LAGER"
-                                    If Not container.Reader.IsDBNull(15) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Lager")) Then
                                         oChargen.Lager = container.Reader("Lager").ToString()
                                     End If
                                 Case "MENGE"
-                                    If Not container.Reader.IsDBNull(16) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Menge")) Then
                                         oChargen.Menge = CType(container.Reader("Menge"), Double)
                                     End If
                                 Case "MENGENCHARGE"
-                                    If Not container.Reader.IsDBNull(17) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("MengenCharge")) Then
                                         oChargen.MengenCharge = CType(container.Reader("MengenCharge"), Integer)
                                     End If
                             End Select
@@ -456,7 +456,7 @@ Public Class chargen
     ''' </summary>
     ''' <param name="AnlegenWennNeu">set True if the record will be created, if the key dont exists</param>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim bExists As Boolean = altatec.Database.MySql.existsRecord("chargen", "Nummer", Nummer, Nothing)
+        Dim bExists As Boolean = altatec.Database.MySql.existsRecord("chargen", "Nummer", Nummer, Datenbank)
         Dim sql As String = String.Empty
 
         If bExists = False And AnlegenWennNeu Then
@@ -467,9 +467,9 @@ Public Class chargen
             sql = "INSERT INTO chargen(Nummer, IArtikelNummer, Datum, Chargennummer, VerfallDatum, iAuftragsNummer, iBestellNummer, iPANummer, iRMANummer, iAuftragsPOSNummer, iBestellPOSNummer, iPAPOSNummer, GeloeschtJN, Bemerkung, Lager, Menge, MengenCharge) " &
                         "VALUES (" & Nummer &
                         ", " & IArtikelNummer &
-                        ", '" & Datum & "'" &
+                        ", '" & Datum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'" &
                         ", '" & MySqlHelper.EscapeString(If(Chargennummer, String.Empty)) & "'" &
-                        ", '" & VerfallDatum & "'" &
+                        ", '" & VerfallDatum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'" &
                         ", " & iAuftragsNummer &
                         ", " & iBestellNummer &
                         ", " & iPANummer &
@@ -480,7 +480,7 @@ Public Class chargen
                         ", " & GeloeschtJN &
                         ", '" & MySqlHelper.EscapeString(If(Bemerkung, String.Empty)) & "'" &
                         ", '" & MySqlHelper.EscapeString(If(Lager, String.Empty)) & "'" &
-                        ", " & Menge &
+                        ", " & Menge.ToString(System.Globalization.CultureInfo.InvariantCulture) &
                         ", " & MengenCharge &
                         ");"
         Else
