@@ -134,17 +134,17 @@ Public Class ebay_angebote
 						For Each Feld In aFelder
 							Select Case Feld.Trim
 								Case "ID"
-									If Verbindung.Reader.IsDBNull(0) = False Then neueBuchtau.ID = Verbindung.Reader("ID")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("ID")) = False Then neueBuchtau.ID = Verbindung.Reader("ID")
 								Case "ANGEBOTSNUMMER"
-									If Verbindung.Reader.IsDBNull(1) = False Then neueBuchtau.angebotsnummer = Verbindung.Reader("angebotsnummer").ToString
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("angebotsnummer")) = False Then neueBuchtau.angebotsnummer = Verbindung.Reader("angebotsnummer").ToString
 								Case "ARTIKELNUMMER"
-									If Verbindung.Reader.IsDBNull(2) = False Then neueBuchtau.artikelnummer = Verbindung.Reader("artikelnummer")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("artikelnummer")) = False Then neueBuchtau.artikelnummer = Verbindung.Reader("artikelnummer")
 								Case "PROVISION"
-									If Verbindung.Reader.IsDBNull(3) = False Then neueBuchtau.provision = Verbindung.Reader("provision")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("provision")) = False Then neueBuchtau.provision = Verbindung.Reader("provision")
 								Case "DATUM"
-									If Verbindung.Reader.IsDBNull(4) = False Then neueBuchtau.datum = Verbindung.Reader.GetDateTime("datum")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("datum")) = False Then neueBuchtau.datum = Verbindung.Reader.GetDateTime("datum")
 								Case "TSTAMP"
-									If Verbindung.Reader.IsDBNull(5) = False Then neueBuchtau.TSTAMP = Verbindung.Reader.GetDateTime("TSTAMP")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("TSTAMP")) = False Then neueBuchtau.TSTAMP = Verbindung.Reader.GetDateTime("TSTAMP")
 							End Select
 						Next Feld
 					
@@ -166,20 +166,20 @@ Public Class ebay_angebote
 	
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 		
-		Dim NeueID As Boolean = altatec.Database.MySql.existsRecord("ebay_angebote", "ID", 0, Nothing)
+		Dim NeueID As Boolean = altatec.Database.MySql.existsRecord("ebay_angebote", "ID", Me.ID, Datenbank)
 		Dim sSQLBefehl As String = String.Empty
 		
 		If NeueID = False And AnlegenWennNeu = True Then
 		
 			If Me.ID = -1 Then Me.ID = New altatec.Database.Database().ZählerID("ebay_angebote")
-			sSQLBefehl = "INSERT INTO ebay_angebote(ID, angebotsnummer, artikelnummer, provision, datum) VALUES (" & Me.ID & ", '" & SqlText(Me.angebotsnummer) & "', " & Me.artikelnummer & ", " & Me.provision & ", '" & Me.datum & "');"
+			sSQLBefehl = "INSERT INTO ebay_angebote(ID, angebotsnummer, artikelnummer, provision, datum) VALUES (" & Me.ID & ", '" & SqlText(Me.angebotsnummer) & "', " & Me.artikelnummer & ", " & Me.provision.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", '" & Me.datum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "');"
 		Else
 			sSQLBefehl = "UPDATE ebay_angebote SET " _ 
 			& "ID = " & Me.ID & ", " _ 
 			& "angebotsnummer = '" & SqlText(Me.angebotsnummer) & "', " _ 
 			& "artikelnummer = " & Me.artikelnummer & ", " _ 
-			& "provision = " & Me.provision & ", " _ 
-			& "datum = '" & Me.datum & "' " _ 
+			& "provision = " & Me.provision.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " _ 
+			& "datum = '" & Me.datum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' " _ 
 			& "WHERE ID = " & Me.ID & ";"
 		End If
 		
