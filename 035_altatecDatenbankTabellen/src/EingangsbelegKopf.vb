@@ -257,35 +257,35 @@ Public Class eingangsbelegkopf
 						For Each sFeld As String In felderliste
 							Select Case sFeld.Trim
 								Case "NUMMER"
-									If Not cont.Reader.IsDBNull(0) Then eingangsbelegkopfItem.Nummer = CType(cont.Reader.Item("Nummer"), Int64)
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Nummer")) Then eingangsbelegkopfItem.Nummer = CType(cont.Reader.Item("Nummer"), Int64)
 								Case "KORRNUMMER"
-									If Not cont.Reader.IsDBNull(1) Then eingangsbelegkopfItem.KorrNummer = CType(cont.Reader.Item("KorrNummer"), Int64)
-								Case "EMISNUMMER"
-									If Not cont.Reader.IsDBNull(2) Then eingangsbelegkopfItem.ALTATECNummer = CType(cont.Reader.Item("ALTATECNummer"), Int64)
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("KorrNummer")) Then eingangsbelegkopfItem.KorrNummer = CType(cont.Reader.Item("KorrNummer"), Int64)
+								Case "ALTATECNUMMER"
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("ALTATECNummer")) Then eingangsbelegkopfItem.ALTATECNummer = CType(cont.Reader.Item("ALTATECNummer"), Int64)
 								Case "FIRMENBEZEICHNUNG"
-									If Not cont.Reader.IsDBNull(3) Then eingangsbelegkopfItem.Firmenbezeichnung = cont.Reader.Item("Firmenbezeichnung").ToString
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Firmenbezeichnung")) Then eingangsbelegkopfItem.Firmenbezeichnung = cont.Reader.Item("Firmenbezeichnung").ToString
 								Case "MWST"
-									If Not cont.Reader.IsDBNull(4) Then eingangsbelegkopfItem.MwSt = CType(cont.Reader.Item("MwSt"), Double)
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("MwSt")) Then eingangsbelegkopfItem.MwSt = CType(cont.Reader.Item("MwSt"), Double)
 								Case "RABATT"
-									If Not cont.Reader.IsDBNull(5) Then eingangsbelegkopfItem.Rabatt = CType(cont.Reader.Item("Rabatt"), Double)
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Rabatt")) Then eingangsbelegkopfItem.Rabatt = CType(cont.Reader.Item("Rabatt"), Double)
 								Case "PORTO"
-									If Not cont.Reader.IsDBNull(6) Then eingangsbelegkopfItem.Porto = CType(cont.Reader.Item("Porto"), Double)
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Porto")) Then eingangsbelegkopfItem.Porto = CType(cont.Reader.Item("Porto"), Double)
 								Case "NETTO"
-									If Not cont.Reader.IsDBNull(7) Then eingangsbelegkopfItem.Netto = CType(cont.Reader.Item("Netto"), Double)
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Netto")) Then eingangsbelegkopfItem.Netto = CType(cont.Reader.Item("Netto"), Double)
 								Case "BRUTTO"
-									If Not cont.Reader.IsDBNull(8) Then eingangsbelegkopfItem.Brutto = CType(cont.Reader.Item("Brutto"), Double)
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Brutto")) Then eingangsbelegkopfItem.Brutto = CType(cont.Reader.Item("Brutto"), Double)
 								Case "BEZAHLTJN"
-									If Not cont.Reader.IsDBNull(9) Then eingangsbelegkopfItem.BezahltJN = CType(cont.Reader.Item("BezahltJN"), Int32)
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("BezahltJN")) Then eingangsbelegkopfItem.BezahltJN = CType(cont.Reader.Item("BezahltJN"), Int32)
 								Case "TSTAMP"
-									If Not cont.Reader.IsDBNull(10) Then eingangsbelegkopfItem.TStamp = cont.Reader.GetDateTime("TStamp")
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("TStamp")) Then eingangsbelegkopfItem.TStamp = cont.Reader.GetDateTime("TStamp")
 								Case "BELEGART"
-									If Not cont.Reader.IsDBNull(11) Then eingangsbelegkopfItem.Belegart = cont.Reader.Item("Belegart").ToString
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Belegart")) Then eingangsbelegkopfItem.Belegart = cont.Reader.Item("Belegart").ToString
 								Case "BELEGDATUM"
-									If Not cont.Reader.IsDBNull(12) Then eingangsbelegkopfItem.Belegdatum = cont.Reader.GetDateTime("Belegdatum")
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Belegdatum")) Then eingangsbelegkopfItem.Belegdatum = cont.Reader.GetDateTime("Belegdatum")
 								Case "BESTELLNUMMER"
-									If Not cont.Reader.IsDBNull(13) Then eingangsbelegkopfItem.BestellNummer = CType(cont.Reader.Item("BestellNummer"), Int64)
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("BestellNummer")) Then eingangsbelegkopfItem.BestellNummer = CType(cont.Reader.Item("BestellNummer"), Int64)
 								Case "BELEGNUMMER"
-									If Not cont.Reader.IsDBNull(14) Then eingangsbelegkopfItem.Belegnummer = cont.Reader.Item("Belegnummer").ToString
+									If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Belegnummer")) Then eingangsbelegkopfItem.Belegnummer = cont.Reader.Item("Belegnummer").ToString
 							End Select
 						Next
 					End If
@@ -302,7 +302,7 @@ Public Class eingangsbelegkopf
 	Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 		Dim ret As Boolean
 		Dim sSQL As String = String.Empty
-		ret = altatec.Database.MySql.existsRecord ("eingangsbelegkopf", "Nummer", Nummer, Nothing)
+		ret = altatec.Database.MySql.existsRecord ("eingangsbelegkopf", "Nummer", Nummer, Datenbank)
 		If Not ret And AnlegenWennNeu Then
 			If Nummer = -1 Then
 				Nummer = New altatec.Database.Database().ZählerID("eingangsbelegkopf")
@@ -316,21 +316,21 @@ Public Class eingangsbelegkopf
 			", '" & _
 			SqlText(Firmenbezeichnung) & _
 			"', " & _
-			MwSt & _
+			MwSt.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
 			", " & _
-			Rabatt & _
+			Rabatt.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
 			", " & _
-			Porto & _
+			Porto.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
 			", " & _
-			Netto & _
+			Netto.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
 			", " & _
-			Brutto & _
+			Brutto.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
 			", " & _
 			BezahltJN & _
 			", '" & _
 			SqlText(Belegart) & _
 			"', '" & _
-			Belegdatum & _
+			Belegdatum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & _
 			"', " & _
 			BestellNummer & _
 			", '" & _
@@ -347,21 +347,21 @@ Public Class eingangsbelegkopf
 			", Firmenbezeichnung = '" & _
 			SqlText(Firmenbezeichnung) & _
 			"', MwSt = " & _
-			MwSt & _
+			MwSt.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
 			", Rabatt = " & _
-			Rabatt & _
+			Rabatt.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
 			", Porto = " & _
-			Porto & _
+			Porto.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
 			", Netto = " & _
-			Netto & _
+			Netto.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
 			", Brutto = " & _
-			Brutto & _
+			Brutto.ToString(System.Globalization.CultureInfo.InvariantCulture) & _
 			", BezahltJN = " & _
 			BezahltJN & _
 			", Belegart = '" & _
 			SqlText(Belegart) & _
 			"', Belegdatum = '" & _
-			Belegdatum & _
+			Belegdatum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & _
 			"', BestellNummer = " & _
 			BestellNummer & _
 			", Belegnummer = '" & _
