@@ -152,13 +152,13 @@ Public Class import
                     Else
                         For Each s As String In ua 'For Each Spalte
                             Select Case s.Trim
-                                Case "NUMMER" : If Not Container.Reader.IsDBNull(0) Then i.Nummer = CType(Container.Reader.Item("Nummer"), Long)
-                                Case "EINTRAG" : If Not Container.Reader.IsDBNull(1) Then i.Eintrag = Container.Reader.Item("Eintrag").ToString
-                                Case "TSTAMP" : If Not Container.Reader.IsDBNull(2) Then i.TStamp = CType(Container.Reader.GetDateTime("TStamp"), DateTime)
-                                Case "BETREFF" : If Not Container.Reader.IsDBNull(3) Then i.Betreff = Container.Reader.Item("Betreff").ToString
-                                Case "EMISNUMMER" : If Not Container.Reader.IsDBNull(4) Then i.ALTATECNummer = Container.Reader.Item("ALTATECNummer").ToString
-                                Case "ANWENDER" : If Not Container.Reader.IsDBNull(5) Then i.Anwender = Container.Reader.Item("Anwender").ToString
-                                Case "WAS" : If Not Container.Reader.IsDBNull(6) Then i.WAS = Container.Reader.Item("WAS").ToString
+                                Case "NUMMER" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then i.Nummer = CType(Container.Reader.Item("Nummer"), Long)
+                                Case "EINTRAG" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Eintrag")) Then i.Eintrag = Container.Reader.Item("Eintrag").ToString
+                                Case "TSTAMP" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then i.TStamp = CType(Container.Reader.GetDateTime("TStamp"), DateTime)
+                                Case "BETREFF" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Betreff")) Then i.Betreff = Container.Reader.Item("Betreff").ToString
+                                Case "ALTATECNUMMER" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) Then i.ALTATECNummer = Container.Reader.Item("ALTATECNummer").ToString
+                                Case "ANWENDER" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Anwender")) Then i.Anwender = Container.Reader.Item("Anwender").ToString
+                                Case "WAS" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WAS")) Then i.WAS = Container.Reader.Item("WAS").ToString
                             End Select
                         Next
                     End If
@@ -177,7 +177,7 @@ Public Class import
     ''' <param name="AnlegenWennNeu">Bei True wird der Datensatz angelegt, wenn er nicht vorhanden ist -> Insert</param>
     ''' <returns>True wenn erfolgreich, sonst False</returns>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("import", "Nummer", 0)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("import", "Nummer", Me.Nummer)
         Dim sSql As String = String.Empty
 
         If Not exists And AnlegenWennNeu Then
