@@ -177,15 +177,15 @@ Public Class infodb
                     Else
                         For Each s As String In ua 'For Each Spalte
                             Select Case s.Trim
-                                Case "NUMMER" : If Not Container.Reader.IsDBNull(0) Then i.Nummer = CType(Container.Reader.Item("Nummer"), Long)
-                                Case "QUELLE" : If Not Container.Reader.IsDBNull(1) Then i.Quelle = Container.Reader.Item("Quelle").ToString
-                                Case "KURZBESCHREIBUNG" : If Not Container.Reader.IsDBNull(2) Then i.Kurzbeschreibung = Container.Reader.Item("Kurzbeschreibung").ToString
-                                Case "BESCHREIBUNG" : If Not Container.Reader.IsDBNull(3) Then i.Beschreibung = Container.Reader.Item("Beschreibung").ToString
-                                Case "DATUM" : If Not Container.Reader.IsDBNull(4) Then i.Datum = CType(Container.Reader.GetDateTime("Datum"), DateTime)
-                                Case "KATEGORIE" : If Not Container.Reader.IsDBNull(5) Then i.Kategorie = Container.Reader.Item("Kategorie").ToString
-                                Case "USERNAME" : If Not Container.Reader.IsDBNull(6) Then i.Username = Container.Reader.Item("Username").ToString
-                                Case "COMPUTERNAME" : If Not Container.Reader.IsDBNull(7) Then i.Computername = Container.Reader.Item("Computername").ToString
-                                Case "TSTAMP" : If Not Container.Reader.IsDBNull(8) Then i.TStamp = CType(Container.Reader.GetDateTime("TStamp"), DateTime)
+                                Case "NUMMER" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then i.Nummer = CType(Container.Reader.Item("Nummer"), Long)
+                                Case "QUELLE" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Quelle")) Then i.Quelle = Container.Reader.Item("Quelle").ToString
+                                Case "KURZBESCHREIBUNG" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kurzbeschreibung")) Then i.Kurzbeschreibung = Container.Reader.Item("Kurzbeschreibung").ToString
+                                Case "BESCHREIBUNG" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Beschreibung")) Then i.Beschreibung = Container.Reader.Item("Beschreibung").ToString
+                                Case "DATUM" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Datum")) Then i.Datum = CType(Container.Reader.GetDateTime("Datum"), DateTime)
+                                Case "KATEGORIE" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kategorie")) Then i.Kategorie = Container.Reader.Item("Kategorie").ToString
+                                Case "USERNAME" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Username")) Then i.Username = Container.Reader.Item("Username").ToString
+                                Case "COMPUTERNAME" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Computername")) Then i.Computername = Container.Reader.Item("Computername").ToString
+                                Case "TSTAMP" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then i.TStamp = CType(Container.Reader.GetDateTime("TStamp"), DateTime)
                             End Select
                         Next
                     End If
@@ -204,7 +204,7 @@ Public Class infodb
     ''' <param name="AnlegenWennNeu">Bei True wird der Datensatz angelegt, wenn er nicht vorhanden ist -> Insert</param>
     ''' <returns>True wenn erfolgreich, sonst False</returns>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("infodb", "Nummer", 0)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("infodb", "Nummer", Me.Nummer)
         Dim sSql As String = String.Empty
 
         If Not exists And AnlegenWennNeu Then
@@ -212,9 +212,9 @@ Public Class infodb
                 Me.Nummer = New altatec.Database.Database().ZählerID("infodb")
             End If
             sSql = "INSERT INTO infodb(Nummer, Quelle, Kurzbeschreibung, Beschreibung, Datum, Kategorie, Username, Computername, TStamp) VALUES (" &
-                Nummer & ", '" & SqlText(Quelle) & "', '" & SqlText(Kurzbeschreibung) & "', '" & SqlText(Beschreibung) & "', '" & Datum & "', '" & SqlText(Kategorie) & "', '" & SqlText(Username) & "', '" & SqlText(Computername) & "', '" & TStamp & "');"
+                Nummer & ", '" & SqlText(Quelle) & "', '" & SqlText(Kurzbeschreibung) & "', '" & SqlText(Beschreibung) & "', '" & Datum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', '" & SqlText(Kategorie) & "', '" & SqlText(Username) & "', '" & SqlText(Computername) & "', '" & TStamp.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "');"
         Else
-            sSql = "UPDATE infodb SET Nummer = " & Nummer & ", Quelle = '" & SqlText(Quelle) & "', Kurzbeschreibung = '" & SqlText(Kurzbeschreibung) & "', Beschreibung = '" & SqlText(Beschreibung) & "', Datum = '" & Datum & "', Kategorie = '" & SqlText(Kategorie) & "', Username = '" & SqlText(Username) & "', Computername = '" & SqlText(Computername) & "', TStamp = '" & TStamp & "' WHERE Nummer = " & Nummer & ";"
+            sSql = "UPDATE infodb SET Nummer = " & Nummer & ", Quelle = '" & SqlText(Quelle) & "', Kurzbeschreibung = '" & SqlText(Kurzbeschreibung) & "', Beschreibung = '" & SqlText(Beschreibung) & "', Datum = '" & Datum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', Kategorie = '" & SqlText(Kategorie) & "', Username = '" & SqlText(Username) & "', Computername = '" & SqlText(Computername) & "', TStamp = '" & TStamp.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "' WHERE Nummer = " & Nummer & ";"
         End If
 
         Return CType(altatec.Database.MySql.ExecuteNonQuery(sSql, Datenbank), Boolean)
