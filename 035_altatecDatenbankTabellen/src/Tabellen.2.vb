@@ -206,7 +206,7 @@ Public Class serverdrucker
   ''' <param name="AnlegenWennNeu">Datensatz anlegen, wenn noch nicht vorhanden</param>
   ''' <param name="Datenbank">Datenbank in welcher gespeichert werden soll</param>
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-    Dim Anlegen As Boolean = altatec.Database.MySql.existsRecord("serverdrucker", "Nummer", 0, Nothing)
+    Dim Anlegen As Boolean = altatec.Database.MySql.existsRecord("serverdrucker", "Nummer", Nummer, Datenbank)
     Dim SQLUpdate As String = String.Empty
     If Anlegen = False And AnlegenWennNeu = True Then
       If Nummer = -1 Then : Nummer = (New altatec.Database.Database).ZählerID("serverdrucker") : End If
@@ -379,7 +379,7 @@ Public Class session
   ''' <param name="AnlegenWennNeu">Datensatz anlegen, wenn noch nicht vorhanden</param>
   ''' <param name="Datenbank">Datenbank in welcher gespeichert werden soll</param>
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-    Dim Anlegen As Boolean = altatec.Database.MySql.existsRecord("session", "ID", 0, Nothing)
+    Dim Anlegen As Boolean = altatec.Database.MySql.existsRecord("session", "ID", ID, Datenbank)
     Dim SQLUpdate As String = String.Empty
     If Anlegen = False And AnlegenWennNeu = True Then
       If ID = -1 Then : ID = (New altatec.Database.Database).ZählerID("session") : End If
@@ -588,10 +588,10 @@ Public Class sessions
   ''' <param name="AnlegenWennNeu">Datensatz anlegen, wenn noch nicht vorhanden</param>
   ''' <param name="Datenbank">Datenbank in welcher gespeichert werden soll</param>
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-    Dim Anlegen As Boolean = altatec.Database.MySql.existsRecord("sessions", "session_id", 0, Nothing)
+    Dim Anlegen As Boolean = altatec.Database.MySql.existsRecord("sessions", {{"session_id", session_id}}, Datenbank)
     Dim SQLUpdate As String = String.Empty
     If Anlegen = False And AnlegenWennNeu = True Then
-      If session_id = -1 Then : session_id = (New altatec.Database.Database).ZählerID("sessions") : End If
+      If session_id = "-1" Then : session_id = (New altatec.Database.Database).ZählerID("sessions") : End If
       SQLUpdate = "INSERT INTO sessions(session_id, session_last_action, session_altatec_id, session_user_cookies, session_user_password) VALUES ('" & MySqlHelper.EscapeString(If(session_id, "")) & "', " & session_last_action & ", " & session_altatec_id & ", " & session_user_cookies & ", '" & MySqlHelper.EscapeString(If(session_user_password, "")) & "');"
     Else
       SQLUpdate = "UPDATE sessions SET session_id = '" & MySqlHelper.EscapeString(If(session_id, "")) & "', session_last_action = " & session_last_action & ", session_altatec_id = " & session_altatec_id & ", session_user_cookies = " & session_user_cookies & ", session_user_password = '" & MySqlHelper.EscapeString(If(session_user_password, "")) & "' WHERE session_id = '" & MySqlHelper.EscapeString(If(session_id, "")) & "';"
