@@ -237,14 +237,14 @@ Public Class vertraege
                             Select Case Feld.Trim
                                 Case "NUMMER"
                                     If Not Dr.Reader.IsDBNull(0) Then neuesObjekt.Nummer = CLng(Dr.Reader("Nummer"))
-                                Case "EMISNUMMER"
-                                    If Not Dr.Reader.IsDBNull(1) Then neuesObjekt.ALTATECNummer = CLng(Dr.Reader("ALTATECNummer"))
+                                Case "ALTATECNUMMER"
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("ALTATECNummer")) Then neuesObjekt.ALTATECNummer = CLng(Dr.Reader("ALTATECNummer"))
                                 Case "VERTRAGSNUMMER"
                                     If Not Dr.Reader.IsDBNull(2) Then neuesObjekt.Vertragsnummer = Dr.Reader("Vertragsnummer").ToString()
                                 Case "BEGINN"
-                                    If Not Dr.Reader.IsDBNull(3) Then neuesObjekt.Beginn = Dr.Reader.GetDateTime("Beginn")
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Beginn")) Then neuesObjekt.Beginn = Dr.Reader.GetDateTime("Beginn")
                                 Case "ABLAUF"
-                                    If Not Dr.Reader.IsDBNull(4) Then neuesObjekt.Ablauf = Dr.Reader.GetDateTime("Ablauf")
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Ablauf")) Then neuesObjekt.Ablauf = Dr.Reader.GetDateTime("Ablauf")
                                 Case "PRODUKTPARTNER"
                                     If Not Dr.Reader.IsDBNull(5) Then neuesObjekt.Produktpartner = Dr.Reader("Produktpartner").ToString()
                                 Case "BETRAG"
@@ -274,13 +274,13 @@ Public Class vertraege
         Return liste
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("vertraege", "Nummer", 0, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("vertraege", "Nummer", Nummer, Nothing)
         Dim sql As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("vertraege")
-            sql = "INSERT INTO vertraege(Nummer, ALTATECNummer, Vertragsnummer, Beginn, Ablauf, Produktpartner, Betrag, Einlage, Bemerkungen, Inaktiv, ASP, Zahlweise, Vertragsart) VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & SqlText(Vertragsnummer) & "', '" & Beginn & "', '" & Ablauf & "', '" & SqlText(Produktpartner) & "', " & Betrag & ", " & Einlage & ", '" & SqlText(Bemerkungen) & "', " & Inaktiv & ", '" & SqlText(ASP) & "', '" & SqlText(Zahlweise) & "', '" & SqlText(Vertragsart) & "');"
+            sql = "INSERT INTO vertraege(Nummer, ALTATECNummer, Vertragsnummer, Beginn, Ablauf, Produktpartner, Betrag, Einlage, Bemerkungen, Inaktiv, ASP, Zahlweise, Vertragsart) VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & SqlText(Vertragsnummer) & "', '" & Beginn.ToString("yyyy-MM-dd HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "', '" & Ablauf.ToString("yyyy-MM-dd HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "', '" & SqlText(Produktpartner) & "', " & Betrag.ToString(Global.System.Globalization.CultureInfo.InvariantCulture) & ", " & Einlage.ToString(Global.System.Globalization.CultureInfo.InvariantCulture) & ", '" & SqlText(Bemerkungen) & "', " & Inaktiv & ", '" & SqlText(ASP) & "', '" & SqlText(Zahlweise) & "', '" & SqlText(Vertragsart) & "');"
         Else
-            sql = "UPDATE vertraege SET Nummer = " & Nummer & ", ALTATECNummer = " & ALTATECNummer & ", Vertragsnummer = '" & SqlText(Vertragsnummer) & "', Beginn = '" & Beginn & "', Ablauf = '" & Ablauf & "', Produktpartner = '" & SqlText(Produktpartner) & "', Betrag = " & Betrag & ", Einlage = " & Einlage & ", Bemerkungen = '" & SqlText(Bemerkungen) & "', Inaktiv = " & Inaktiv & ", ASP = '" & SqlText(ASP) & "', Zahlweise = '" & SqlText(Zahlweise) & "', Vertragsart = '" & SqlText(Vertragsart) & "' WHERE Nummer = " & Nummer & ";"
+            sql = "UPDATE vertraege SET Nummer = " & Nummer & ", ALTATECNummer = " & ALTATECNummer & ", Vertragsnummer = '" & SqlText(Vertragsnummer) & "', Beginn = '" & Beginn.ToString("yyyy-MM-dd HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "', Ablauf = '" & Ablauf.ToString("yyyy-MM-dd HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "', Produktpartner = '" & SqlText(Produktpartner) & "', Betrag = " & Betrag.ToString(Global.System.Globalization.CultureInfo.InvariantCulture) & ", Einlage = " & Einlage.ToString(Global.System.Globalization.CultureInfo.InvariantCulture) & ", Bemerkungen = '" & SqlText(Bemerkungen) & "', Inaktiv = " & Inaktiv & ", ASP = '" & SqlText(ASP) & "', Zahlweise = '" & SqlText(Zahlweise) & "', Vertragsart = '" & SqlText(Vertragsart) & "' WHERE Nummer = " & Nummer & ";"
         End If
         Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sql, Datenbank))
     End Function
@@ -404,15 +404,15 @@ Public Class vertreterplz
                         For Each Feld In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not Dr.Reader.IsDBNull(0) Then neuesObjekt.Nummer = CLng(Dr.Reader("Nummer"))
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Nummer")) Then neuesObjekt.Nummer = CLng(Dr.Reader("Nummer"))
                                 Case "VERTRETER"
-                                    If Not Dr.Reader.IsDBNull(1) Then neuesObjekt.Vertreter = Dr.Reader("Vertreter").ToString()
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Vertreter")) Then neuesObjekt.Vertreter = Dr.Reader("Vertreter").ToString()
                                 Case "PLZ"
-                                    If Not Dr.Reader.IsDBNull(2) Then neuesObjekt.PLZ = Dr.Reader("PLZ").ToString()
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("PLZ")) Then neuesObjekt.PLZ = Dr.Reader("PLZ").ToString()
                                 Case "LAND"
-                                    If Not Dr.Reader.IsDBNull(3) Then neuesObjekt.Land = Dr.Reader("Land").ToString()
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Land")) Then neuesObjekt.Land = Dr.Reader("Land").ToString()
                                 Case "TSTAMP"
-                                    If Not Dr.Reader.IsDBNull(4) Then neuesObjekt.TStamp = Dr.Reader.GetDateTime("TStamp")
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("TStamp")) Then neuesObjekt.TStamp = Dr.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If
@@ -424,7 +424,7 @@ Public Class vertreterplz
         Return liste
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("vertreterplz", "Nummer", 0, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("vertreterplz", "Nummer", Nummer, Nothing)
         Dim sql As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("vertreterplz")
