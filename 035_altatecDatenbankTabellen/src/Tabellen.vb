@@ -170,7 +170,7 @@ Public Class angebotposzusatztext
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         Dim Result As Boolean
-        Dim anlegen As Boolean = altatec.Database.MySql.existsRecord("angebotposzusatztext", "Nummer", 0, Nothing)
+        Dim anlegen As Boolean = altatec.Database.MySql.existsRecord("angebotposzusatztext", "Nummer", Me.Nummer, Datenbank)
         Dim sql As String = String.Empty
         If anlegen = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
@@ -355,7 +355,7 @@ Public Class anredeasp
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         Dim Result As Boolean
-        Dim anlegen As Boolean = altatec.Database.MySql.existsRecord("anredeasp", "Nummer", 0, Nothing)
+        Dim anlegen As Boolean = altatec.Database.MySql.existsRecord("anredeasp", "Nummer", Me.Nummer, Datenbank)
         Dim sql As String = String.Empty
         If anlegen = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
