@@ -163,7 +163,7 @@ Public Class s_usergruppen
     ''' Update an DB s_usergruppen
     ''' </summary>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim IsNew = altatec.Database.MySql.existsRecord("s_usergruppen", "Nummer", 0, Nothing)
+        Dim IsNew = altatec.Database.MySql.existsRecord("s_usergruppen", "Nummer", Nummer, Datenbank)
         Dim aSQL As String = String.Empty
 
         If IsNew = False And AnlegenWennNeu = True Then
@@ -583,18 +583,22 @@ Public Class s_userzusatz
     ''' Update an DB s_userzusatz
     ''' </summary>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim IsNew = altatec.Database.MySql.existsRecord("s_userzusatz", "Nummer", 0, Nothing)
+        Dim IsNew = altatec.Database.MySql.existsRecord("s_userzusatz", "Nummer", Nummer, Datenbank)
         Dim aSQL As String = String.Empty
 
         If IsNew = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
                 Nummer = New altatec.Database.Database().ZählerID("s_userzusatz")
             End If
-            aSQL = "INSERT INTO s_userzusatz(Nummer, SollTelMontag, SollTelDienstag, SollTelMittwoch, SollTelDonnerstag, SollTelFreitag, SollTelSamstag, SollTelSonntag, MaxWVMontag, MaxWVDienstag, MaxWVMittwoch, MaxWVDonnerstag, MaxWVFreitag, MaxWVSamstag, MaxWVSonntag) VALUES (" & Nummer & ", " & SollTelMontag & ", " & SollTelDienstag & ", " & SollTelMittwoch & ", " & SollTelDonnerstag & ", " & SollTelFreitag & ", " & SollTelSamstag & ", " & SollTelSonntag & ", " & MaxWVMontag & ", " & MaxWVDienstag & ", " & MaxWVMittwoch & ", " & MaxWVDonnerstag & ", " & MaxWVFreitag & ", " & MaxWVSamstag & ", " & MaxWVSonntag & ");"
+            aSQL = "INSERT INTO s_userzusatz(Nummer, SollTelMontag, SollTelDienstag, SollTelMittwoch, SollTelDonnerstag, SollTelFreitag, SollTelSamstag, SollTelSonntag, MaxWVMontag, MaxWVDienstag, MaxWVMittwoch, MaxWVDonnerstag, MaxWVFreitag, MaxWVSamstag, MaxWVSonntag) VALUES (" & Nummer & ", " & SqlZahl(SollTelMontag) & ", " & SqlZahl(SollTelDienstag) & ", " & SqlZahl(SollTelMittwoch) & ", " & SqlZahl(SollTelDonnerstag) & ", " & SqlZahl(SollTelFreitag) & ", " & SqlZahl(SollTelSamstag) & ", " & SqlZahl(SollTelSonntag) & ", " & SqlZahl(MaxWVMontag) & ", " & SqlZahl(MaxWVDienstag) & ", " & SqlZahl(MaxWVMittwoch) & ", " & SqlZahl(MaxWVDonnerstag) & ", " & SqlZahl(MaxWVFreitag) & ", " & SqlZahl(MaxWVSamstag) & ", " & SqlZahl(MaxWVSonntag) & ");"
         Else
-            aSQL = "UPDATE s_userzusatz SET Nummer = " & Nummer & ", SollTelMontag = " & SollTelMontag & ", SollTelDienstag = " & SollTelDienstag & ", SollTelMittwoch = " & SollTelMittwoch & ", SollTelDonnerstag = " & SollTelDonnerstag & ", SollTelFreitag = " & SollTelFreitag & ", SollTelSamstag = " & SollTelSamstag & ", SollTelSonntag = " & SollTelSonntag & ", MaxWVMontag = " & MaxWVMontag & ", MaxWVDienstag = " & MaxWVDienstag & ", MaxWVMittwoch = " & MaxWVMittwoch & ", MaxWVDonnerstag = " & MaxWVDonnerstag & ", MaxWVFreitag = " & MaxWVFreitag & ", MaxWVSamstag = " & MaxWVSamstag & ", MaxWVSonntag = " & MaxWVSonntag & " WHERE Nummer = " & Me.Nummer & ";"
+            aSQL = "UPDATE s_userzusatz SET Nummer = " & Nummer & ", SollTelMontag = " & SqlZahl(SollTelMontag) & ", SollTelDienstag = " & SqlZahl(SollTelDienstag) & ", SollTelMittwoch = " & SqlZahl(SollTelMittwoch) & ", SollTelDonnerstag = " & SqlZahl(SollTelDonnerstag) & ", SollTelFreitag = " & SqlZahl(SollTelFreitag) & ", SollTelSamstag = " & SqlZahl(SollTelSamstag) & ", SollTelSonntag = " & SqlZahl(SollTelSonntag) & ", MaxWVMontag = " & SqlZahl(MaxWVMontag) & ", MaxWVDienstag = " & SqlZahl(MaxWVDienstag) & ", MaxWVMittwoch = " & SqlZahl(MaxWVMittwoch) & ", MaxWVDonnerstag = " & SqlZahl(MaxWVDonnerstag) & ", MaxWVFreitag = " & SqlZahl(MaxWVFreitag) & ", MaxWVSamstag = " & SqlZahl(MaxWVSamstag) & ", MaxWVSonntag = " & SqlZahl(MaxWVSonntag) & " WHERE Nummer = " & Me.Nummer & ";"
         End If
         Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(aSQL, Datenbank))
+    End Function
+
+    Private Shared Function SqlZahl(value As Double) As String
+        Return value.ToString(Global.System.Globalization.CultureInfo.InvariantCulture)
     End Function
 
     ''' <summary>
