@@ -201,21 +201,21 @@ Public Class abgleichloeschen
                         For Each sFeld As String In sTemp
                             Select Case sFeld.Trim
 								Case "NUMMER"
-									If Not mySQLContainer.Reader.IsDBNull(0) Then AbgleichloeschenDatei.Nummer = CType(mySQLContainer.Reader("Nummer"), Long)
+									If Not mySQLContainer.Reader.IsDBNull(mySQLContainer.Reader.GetOrdinal("Nummer")) Then AbgleichloeschenDatei.Nummer = CType(mySQLContainer.Reader("Nummer"), Long)
 								Case "LNUMMER"
-									If Not mySQLContainer.Reader.IsDBNull(1) Then AbgleichloeschenDatei.LNummer = CType(mySQLContainer.Reader("LNummer"), Long)
+									If Not mySQLContainer.Reader.IsDBNull(mySQLContainer.Reader.GetOrdinal("LNummer")) Then AbgleichloeschenDatei.LNummer = CType(mySQLContainer.Reader("LNummer"), Long)
 								Case "LTABELLE"
-									If Not mySQLContainer.Reader.IsDBNull(2) Then AbgleichloeschenDatei.LTabelle = mySQLContainer.Reader("LTabelle").ToString
+									If Not mySQLContainer.Reader.IsDBNull(mySQLContainer.Reader.GetOrdinal("LTabelle")) Then AbgleichloeschenDatei.LTabelle = mySQLContainer.Reader("LTabelle").ToString
 								Case "LNRFELD"
-									If Not mySQLContainer.Reader.IsDBNull(3) Then AbgleichloeschenDatei.LNrFeld = mySQLContainer.Reader("LNrFeld").ToString
+									If Not mySQLContainer.Reader.IsDBNull(mySQLContainer.Reader.GetOrdinal("LNrFeld")) Then AbgleichloeschenDatei.LNrFeld = mySQLContainer.Reader("LNrFeld").ToString
 								Case "DATUM"
-									If Not mySQLContainer.Reader.IsDBNull(4) Then AbgleichloeschenDatei.Datum = mySQLContainer.Reader("Datum").ToString
+									If Not mySQLContainer.Reader.IsDBNull(mySQLContainer.Reader.GetOrdinal("Datum")) Then AbgleichloeschenDatei.Datum = mySQLContainer.Reader("Datum").ToString
 								Case "USER"
-									If Not mySQLContainer.Reader.IsDBNull(5) Then AbgleichloeschenDatei.User = mySQLContainer.Reader("User").ToString
+									If Not mySQLContainer.Reader.IsDBNull(mySQLContainer.Reader.GetOrdinal("User")) Then AbgleichloeschenDatei.User = mySQLContainer.Reader("User").ToString
 								Case "COMPUTER"
-									If Not mySQLContainer.Reader.IsDBNull(6) Then AbgleichloeschenDatei.Computer = mySQLContainer.Reader("Computer").ToString
+									If Not mySQLContainer.Reader.IsDBNull(mySQLContainer.Reader.GetOrdinal("Computer")) Then AbgleichloeschenDatei.Computer = mySQLContainer.Reader("Computer").ToString
 								Case "TSTAMP"
-									If Not mySQLContainer.Reader.IsDBNull(7) Then AbgleichloeschenDatei.TStamp = mySQLContainer.Reader.GetDateTime("TStamp")
+									If Not mySQLContainer.Reader.IsDBNull(mySQLContainer.Reader.GetOrdinal("TStamp")) Then AbgleichloeschenDatei.TStamp = mySQLContainer.Reader.GetDateTime("TStamp")
 							End Select
                         Next
                     End If
@@ -239,7 +239,7 @@ Public Class abgleichloeschen
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
         Dim bNameVorhanden As Boolean ' Merker ob der Datensatz vorhanden ist
         Dim sSQLSatz As String = String.Empty
-        bNameVorhanden = altatec.Database.MySql.existsRecord("abgleichloeschen", "Nummer", 0, Nothing)
+        bNameVorhanden = altatec.Database.MySql.existsRecord("abgleichloeschen", "Nummer", Nummer, Nothing)
         If bNameVorhanden = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
                 '----- ID von der Hauptdatenbank holen
