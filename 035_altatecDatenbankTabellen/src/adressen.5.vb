@@ -13,7 +13,7 @@ Partial Public Class adressen
         If Not _exists And AnlegenWennNeu Then
 
             If ALTATECNummer = -1 Then
-                ALTATECNummer = New altatec.Database.Database().ZählerID("adressen")
+                ALTATECNummer = If(Datenbank, New altatec.Database.Database()).ZählerID("adressen")
             End If
 
             _cmd = "INSERT INTO adressen(ALTATECNummer, MatchCode, FB1, " &
