@@ -666,91 +666,91 @@ Public Class adressenanlagen
                         For Each tmpstr In tmp
                             Select Case tmpstr.Trim
                                 Case "NUMMER"
-                                    If Not dc.Reader.IsDBNull(0) Then tmpitem.Nummer = dc.Reader.Item("Nummer")
-                                Case "EMISNUMMER"
-                                    If Not dc.Reader.IsDBNull(1) Then tmpitem.ALTATECNummer = dc.Reader.Item("ALTATECNummer")
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Nummer")) Then tmpitem.Nummer = dc.Reader.Item("Nummer")
+                                Case "ALTATECNUMMER"
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ALTATECNummer")) Then tmpitem.ALTATECNummer = dc.Reader.Item("ALTATECNummer")
                                 Case "TEXT001"
-                                    If Not dc.Reader.IsDBNull(2) Then tmpitem.Text001 = dc.Reader.Item("Text001").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text001")) Then tmpitem.Text001 = dc.Reader.Item("Text001").ToString
                                 Case "TEXT002"
-                                    If Not dc.Reader.IsDBNull(3) Then tmpitem.Text002 = dc.Reader.Item("Text002").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text002")) Then tmpitem.Text002 = dc.Reader.Item("Text002").ToString
                                 Case "TEXT003"
-                                    If Not dc.Reader.IsDBNull(4) Then tmpitem.Text003 = dc.Reader.Item("Text003").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text003")) Then tmpitem.Text003 = dc.Reader.Item("Text003").ToString
                                 Case "TEXT004"
-                                    If Not dc.Reader.IsDBNull(5) Then tmpitem.Text004 = dc.Reader.Item("Text004").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text004")) Then tmpitem.Text004 = dc.Reader.Item("Text004").ToString
                                 Case "TEXT005"
-                                    If Not dc.Reader.IsDBNull(6) Then tmpitem.Text005 = dc.Reader.Item("Text005").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text005")) Then tmpitem.Text005 = dc.Reader.Item("Text005").ToString
                                 Case "TEXT006"
-                                    If Not dc.Reader.IsDBNull(7) Then tmpitem.Text006 = dc.Reader.Item("Text006").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text006")) Then tmpitem.Text006 = dc.Reader.Item("Text006").ToString
                                 Case "TEXT007"
-                                    If Not dc.Reader.IsDBNull(8) Then tmpitem.Text007 = dc.Reader.Item("Text007").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text007")) Then tmpitem.Text007 = dc.Reader.Item("Text007").ToString
                                 Case "TEXT008"
-                                    If Not dc.Reader.IsDBNull(9) Then tmpitem.Text008 = dc.Reader.Item("Text008").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text008")) Then tmpitem.Text008 = dc.Reader.Item("Text008").ToString
                                 Case "TEXT009"
-                                    If Not dc.Reader.IsDBNull(10) Then tmpitem.Text009 = dc.Reader.Item("Text009").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text009")) Then tmpitem.Text009 = dc.Reader.Item("Text009").ToString
                                 Case "TEXT010"
-                                    If Not dc.Reader.IsDBNull(11) Then tmpitem.Text010 = dc.Reader.Item("Text010").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text010")) Then tmpitem.Text010 = dc.Reader.Item("Text010").ToString
                                 Case "TEXT011"
-                                    If Not dc.Reader.IsDBNull(12) Then tmpitem.Text011 = dc.Reader.Item("Text011").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text011")) Then tmpitem.Text011 = dc.Reader.Item("Text011").ToString
                                 Case "TEXT012"
-                                    If Not dc.Reader.IsDBNull(13) Then tmpitem.Text012 = dc.Reader.Item("Text012").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text012")) Then tmpitem.Text012 = dc.Reader.Item("Text012").ToString
                                 Case "TEXT013"
-                                    If Not dc.Reader.IsDBNull(14) Then tmpitem.Text013 = dc.Reader.Item("Text013").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text013")) Then tmpitem.Text013 = dc.Reader.Item("Text013").ToString
                                 Case "TEXT014"
-                                    If Not dc.Reader.IsDBNull(15) Then tmpitem.Text014 = dc.Reader.Item("Text014").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text014")) Then tmpitem.Text014 = dc.Reader.Item("Text014").ToString
                                 Case "TEXT015"
-                                    If Not dc.Reader.IsDBNull(16) Then tmpitem.Text015 = dc.Reader.Item("Text015").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text015")) Then tmpitem.Text015 = dc.Reader.Item("Text015").ToString
                                 Case "TEXT016"
-                                    If Not dc.Reader.IsDBNull(17) Then tmpitem.Text016 = dc.Reader.Item("Text016").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text016")) Then tmpitem.Text016 = dc.Reader.Item("Text016").ToString
                                 Case "TEXT017"
-                                    If Not dc.Reader.IsDBNull(18) Then tmpitem.Text017 = dc.Reader.Item("Text017").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text017")) Then tmpitem.Text017 = dc.Reader.Item("Text017").ToString
                                 Case "TEXT018"
-                                    If Not dc.Reader.IsDBNull(19) Then tmpitem.Text018 = dc.Reader.Item("Text018").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text018")) Then tmpitem.Text018 = dc.Reader.Item("Text018").ToString
                                 Case "TEXT019"
-                                    If Not dc.Reader.IsDBNull(20) Then tmpitem.Text019 = dc.Reader.Item("Text019").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text019")) Then tmpitem.Text019 = dc.Reader.Item("Text019").ToString
                                 Case "TEXT020"
-                                    If Not dc.Reader.IsDBNull(21) Then tmpitem.Text020 = dc.Reader.Item("Text020").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text020")) Then tmpitem.Text020 = dc.Reader.Item("Text020").ToString
                                 Case "TEXT021"
-                                    If Not dc.Reader.IsDBNull(22) Then tmpitem.Text021 = dc.Reader.Item("Text021").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text021")) Then tmpitem.Text021 = dc.Reader.Item("Text021").ToString
                                 Case "TEXT022"
-                                    If Not dc.Reader.IsDBNull(23) Then tmpitem.Text022 = dc.Reader.Item("Text022").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text022")) Then tmpitem.Text022 = dc.Reader.Item("Text022").ToString
                                 Case "TEXT023"
-                                    If Not dc.Reader.IsDBNull(24) Then tmpitem.Text023 = dc.Reader.Item("Text023").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text023")) Then tmpitem.Text023 = dc.Reader.Item("Text023").ToString
                                 Case "TEXT024"
-                                    If Not dc.Reader.IsDBNull(25) Then tmpitem.Text024 = dc.Reader.Item("Text024").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text024")) Then tmpitem.Text024 = dc.Reader.Item("Text024").ToString
                                 Case "TEXT025"
-                                    If Not dc.Reader.IsDBNull(26) Then tmpitem.Text025 = dc.Reader.Item("Text025").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text025")) Then tmpitem.Text025 = dc.Reader.Item("Text025").ToString
                                 Case "TEXT026"
-                                    If Not dc.Reader.IsDBNull(27) Then tmpitem.Text026 = dc.Reader.Item("Text026").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text026")) Then tmpitem.Text026 = dc.Reader.Item("Text026").ToString
                                 Case "TEXT027"
-                                    If Not dc.Reader.IsDBNull(28) Then tmpitem.Text027 = dc.Reader.Item("Text027").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text027")) Then tmpitem.Text027 = dc.Reader.Item("Text027").ToString
                                 Case "TEXT028"
-                                    If Not dc.Reader.IsDBNull(29) Then tmpitem.Text028 = dc.Reader.Item("Text028").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text028")) Then tmpitem.Text028 = dc.Reader.Item("Text028").ToString
                                 Case "TEXT029"
-                                    If Not dc.Reader.IsDBNull(30) Then tmpitem.Text029 = dc.Reader.Item("Text029").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text029")) Then tmpitem.Text029 = dc.Reader.Item("Text029").ToString
                                 Case "TEXT030"
-                                    If Not dc.Reader.IsDBNull(31) Then tmpitem.Text030 = dc.Reader.Item("Text030").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Text030")) Then tmpitem.Text030 = dc.Reader.Item("Text030").ToString
                                 Case "MEMO001"
-                                    If Not dc.Reader.IsDBNull(32) Then tmpitem.Memo001 = dc.Reader.Item("Memo001").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Memo001")) Then tmpitem.Memo001 = dc.Reader.Item("Memo001").ToString
                                 Case "MEMO002"
-                                    If Not dc.Reader.IsDBNull(33) Then tmpitem.Memo002 = dc.Reader.Item("Memo002").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Memo002")) Then tmpitem.Memo002 = dc.Reader.Item("Memo002").ToString
                                 Case "MEMO003"
-                                    If Not dc.Reader.IsDBNull(34) Then tmpitem.Memo003 = dc.Reader.Item("Memo003").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Memo003")) Then tmpitem.Memo003 = dc.Reader.Item("Memo003").ToString
                                 Case "MEMO004"
-                                    If Not dc.Reader.IsDBNull(35) Then tmpitem.Memo004 = dc.Reader.Item("Memo004").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Memo004")) Then tmpitem.Memo004 = dc.Reader.Item("Memo004").ToString
                                 Case "MEMO005"
-                                    If Not dc.Reader.IsDBNull(36) Then tmpitem.Memo005 = dc.Reader.Item("Memo005").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Memo005")) Then tmpitem.Memo005 = dc.Reader.Item("Memo005").ToString
                                 Case "MEMO006"
-                                    If Not dc.Reader.IsDBNull(37) Then tmpitem.Memo006 = dc.Reader.Item("Memo006").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Memo006")) Then tmpitem.Memo006 = dc.Reader.Item("Memo006").ToString
                                 Case "MEMO007"
-                                    If Not dc.Reader.IsDBNull(38) Then tmpitem.Memo007 = dc.Reader.Item("Memo007").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Memo007")) Then tmpitem.Memo007 = dc.Reader.Item("Memo007").ToString
                                 Case "MEMO008"
-                                    If Not dc.Reader.IsDBNull(39) Then tmpitem.Memo008 = dc.Reader.Item("Memo008").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Memo008")) Then tmpitem.Memo008 = dc.Reader.Item("Memo008").ToString
                                 Case "MEMO009"
-                                    If Not dc.Reader.IsDBNull(40) Then tmpitem.Memo009 = dc.Reader.Item("Memo009").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Memo009")) Then tmpitem.Memo009 = dc.Reader.Item("Memo009").ToString
                                 Case "MEMO010"
-                                    If Not dc.Reader.IsDBNull(41) Then tmpitem.Memo010 = dc.Reader.Item("Memo010").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Memo010")) Then tmpitem.Memo010 = dc.Reader.Item("Memo010").ToString
                                 Case "TSTAMP"
-                                    If Not dc.Reader.IsDBNull(42) Then tmpitem.TStamp = dc.Reader.GetDateTime("TStamp")
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) Then tmpitem.TStamp = dc.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If
@@ -765,7 +765,7 @@ Public Class adressenanlagen
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
         Dim existrec As Boolean = False
-        existrec = altatec.Database.MySql.existsRecord("adressenanlagen", "Nummer", Nummer, Nothing)
+        existrec = altatec.Database.MySql.existsRecord("adressenanlagen", "Nummer", Nummer, Datenbank)
 
         Dim cmd As String = String.Empty
         If (Not existrec) And AnlegenWennNeu = True Then
