@@ -215,31 +215,31 @@ Public Class adressenrabatt
                         For Each sFeld As String In tmpFelder
                             Select sFeld.Trim
                                 Case "NUMMER"
-                                    If Not sqlContainer.Reader.IsDBNull(0) Then tmpData.Nummer = CLng(sqlContainer.Reader("Nummer"))
-                                Case "EMISNUMMER"
-                                    If Not sqlContainer.Reader.IsDBNull(1) Then tmpData.ALTATECNummer = CLng(sqlContainer.Reader("ALTATECNummer"))
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("Nummer")) Then tmpData.Nummer = CLng(sqlContainer.Reader("Nummer"))
+                                Case "ALTATECNUMMER"
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("ALTATECNummer")) Then tmpData.ALTATECNummer = CLng(sqlContainer.Reader("ALTATECNummer"))
                                 Case "WARENGRUPPE"
-                                    If Not sqlContainer.Reader.IsDBNull(2) Then tmpData.Warengruppe = sqlContainer.Reader("Warengruppe").ToString
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("Warengruppe")) Then tmpData.Warengruppe = sqlContainer.Reader("Warengruppe").ToString
                                 Case "RABATTART1"
-                                    If Not sqlContainer.Reader.IsDBNull(3) Then tmpData.RabattArt1 = CInt(sqlContainer.Reader("RabattArt1"))
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("RabattArt1")) Then tmpData.RabattArt1 = CInt(sqlContainer.Reader("RabattArt1"))
                                 Case "RABATTART2"
-                                    If Not sqlContainer.Reader.IsDBNull(4) Then tmpData.RabattArt2 = CInt(sqlContainer.Reader("RabattArt2"))
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("RabattArt2")) Then tmpData.RabattArt2 = CInt(sqlContainer.Reader("RabattArt2"))
                                 Case "RABATTART3"
-                                    If Not sqlContainer.Reader.IsDBNull(5) Then tmpData.RabattArt3 = CInt(sqlContainer.Reader("RabattArt3"))
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("RabattArt3")) Then tmpData.RabattArt3 = CInt(sqlContainer.Reader("RabattArt3"))
                                 Case "RABATTART4"
-                                    If Not sqlContainer.Reader.IsDBNull(6) Then tmpData.RabattArt4 = CInt(sqlContainer.Reader("RabattArt4"))
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("RabattArt4")) Then tmpData.RabattArt4 = CInt(sqlContainer.Reader("RabattArt4"))
                                 Case "RABATTART5"
-                                    If Not sqlContainer.Reader.IsDBNull(7) Then tmpData.RabattArt5 = CInt(sqlContainer.Reader("RabattArt5"))
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("RabattArt5")) Then tmpData.RabattArt5 = CInt(sqlContainer.Reader("RabattArt5"))
                                 Case "RABATTART6"
-                                    If Not sqlContainer.Reader.IsDBNull(8) Then tmpData.RabattArt6 = CInt(sqlContainer.Reader("RabattArt6"))
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("RabattArt6")) Then tmpData.RabattArt6 = CInt(sqlContainer.Reader("RabattArt6"))
                                 Case "RABATTART7"
-                                    If Not sqlContainer.Reader.IsDBNull(9) Then tmpData.RabattArt7 = CInt(sqlContainer.Reader("RabattArt7"))
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("RabattArt7")) Then tmpData.RabattArt7 = CInt(sqlContainer.Reader("RabattArt7"))
                                 Case "RABATTART8"
-                                    If Not sqlContainer.Reader.IsDBNull(10) Then tmpData.RabattArt8 = CInt(sqlContainer.Reader("RabattArt8"))
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("RabattArt8")) Then tmpData.RabattArt8 = CInt(sqlContainer.Reader("RabattArt8"))
                                 Case "RABATTART9"
-                                    If Not sqlContainer.Reader.IsDBNull(11) Then tmpData.RabattArt9 = CInt(sqlContainer.Reader("RabattArt9"))
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("RabattArt9")) Then tmpData.RabattArt9 = CInt(sqlContainer.Reader("RabattArt9"))
                                 Case "TSTAMP"
-                                    If Not sqlContainer.Reader.IsDBNull(12) Then tmpData.TStamp = sqlContainer.Reader.GetDateTime("TStamp")
+                                    If Not sqlContainer.Reader.IsDBNull(sqlContainer.Reader.GetOrdinal("TStamp")) Then tmpData.TStamp = sqlContainer.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If
