@@ -120,15 +120,15 @@ Public Class Widget
         Dim MyData As New List(Of Tickets)
         Dim strSQL As String = ""
 
+        Dim rs As New ADODB.Recordset
+        Dim con As New ADODB.Connection
+
         Try
 
             ' The INNER JOIN drops tickets whose status has no row in gruppen, and GruppennameE
             ' supplies the colour. The list covers all users' tickets, oldest first, with finished
             ' and waiting states excluded.
             strSQL = "SELECT ticket.Nummer, FB, Betreff, Angelegt_Am, gruppen.GruppennameE FROM ticket INNER JOIN gruppen ON ticket.Status = gruppen.Gruppenname WHERE `STATUS`<>'Abgeschlossen' AND `STATUS`<>'Lösung ausstehend' AND `STATUS`<>'Test ausstehend' AND `STATUS`<>'Updateanforderung' ORDER BY Angelegt_Am LIMIT 50;"
-
-            Dim rs As New ADODB.Recordset
-            Dim con As New ADODB.Connection
 
             con.Open(altatecClass.mySQL_ConnString)
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -151,6 +151,8 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadTicketsData()")
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
         End Try
 
         Return MyData
@@ -193,10 +195,10 @@ Public Class Widget
             Return Nothing
         End If
 
-        Try
+        Dim rs As New ADODB.Recordset
+        Dim con As New ADODB.Connection
 
-            Dim rs As New ADODB.Recordset
-            Dim con As New ADODB.Connection
+        Try
 
             con.Open(altatecClass.mySQL_ConnString)
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -218,6 +220,8 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadAuftraegeData()")
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
         End Try
 
         Return MyData
@@ -253,10 +257,10 @@ Public Class Widget
             Return Nothing
         End If
 
-        Try
+        Dim rs As New ADODB.Recordset
+        Dim con As New ADODB.Connection
 
-            Dim rs As New ADODB.Recordset
-            Dim con As New ADODB.Connection
+        Try
 
             con.Open(altatecClass.mySQL_ConnString)
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -278,6 +282,8 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadAngeboteData()")
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
         End Try
 
         Return MyData
@@ -307,10 +313,10 @@ Public Class Widget
         ' BemerkungNeu must exist. It shows the newest 100 calls.
         Dim strSQL As String = "SELECT * FROM telefoneinheiten WHERE User=? ORDER BY Datum DESC LIMIT 100;"
 
-        Try
+        Dim rs As New ADODB.Recordset
+        Dim con As New ADODB.Connection
 
-            Dim rs As New ADODB.Recordset
-            Dim con As New ADODB.Connection
+        Try
 
             con.Open(altatecClass.mySQL_ConnString)
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -335,6 +341,8 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadAnrufeData()")
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
         End Try
 
         Return MyData
@@ -360,13 +368,13 @@ Public Class Widget
         Dim MyData As New List(Of Servicereports)
         Dim strSQL As String = ""
 
+        Dim rs As New ADODB.Recordset
+        Dim con As New ADODB.Connection
+
         Try
 
             ' Filters by creator (ErstelltVon), not by the assigned Bearbeiter.
             strSQL = "SELECT Nummer, Bearbeiter, Betreff, FB1 FROM tkb WHERE ErstelltVon=? AND abgeschlossen=0 LIMIT 50;"
-
-            Dim rs As New ADODB.Recordset
-            Dim con As New ADODB.Connection
 
             con.Open(altatecClass.mySQL_ConnString)
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -388,6 +396,8 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadServiceReportData()")
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
         End Try
 
         Return MyData
@@ -524,6 +534,9 @@ Public Class Widget
         Dim MyData As New List(Of Termine)
         Dim strSQL As String = ""
 
+        Dim rs As New ADODB.Recordset
+        Dim con As New ADODB.Connection
+
         Try
 
             ' The INNER JOIN drops appointments whose category has no row in terminplanergruppen.
@@ -532,9 +545,6 @@ Public Class Widget
             strSQL = "SELECT Anwender, Von, Bis, Betreff, terminplanergruppen.GNummer FROM terminplaner INNER JOIN terminplanergruppen ON terminplaner.Kategorie = terminplanergruppen.GNummer WHERE Anwender=? AND SchonErinnertJN=0 AND "
             strSQL &= "Datum BETWEEN '" & altatecClass.getSQLDatum(Date.Now.Date.ToString).Replace("'", "") & " 00:00:00' AND '"
             strSQL &= altatecClass.getSQLDatum(Date.Now.Date.ToString).Replace("'", "") & " 23:59:59' LIMIT 50;"
-
-            Dim rs As New ADODB.Recordset
-            Dim con As New ADODB.Connection
 
             con.Open(altatecClass.mySQL_ConnString)
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -558,6 +568,8 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadTermineData()")
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
         End Try
 
         Return MyData
@@ -609,15 +621,15 @@ Public Class Widget
         Dim MyData As New List(Of Wiedervorlagen)
         Dim strSQL As String = ""
 
+        Dim rs As New ADODB.Recordset
+        Dim con As New ADODB.Connection
+
         Try
 
             ' LIKE with the bare user name adds no wildcards, so it matches like equality unless
             ' the name itself contains % or _. Due means errinnern_am is at or before now, and the
             ' most overdue come first.
             strSQL = "SELECT Nummer, Kunden_Name_1, text, Ue50 FROM wiedervorlage WHERE an_mitarbeiter LIKE ? AND erledigt=0 AND errinnern_am<=" & altatecClass.getSQLDatumMitUhrzeit(Date.Now) & " ORDER BY errinnern_am LIMIT 50;"
-
-            Dim rs As New ADODB.Recordset
-            Dim con As New ADODB.Connection
 
             con.Open(altatecClass.mySQL_ConnString)
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -639,6 +651,8 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadWiedervorlagenData()")
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
         End Try
 
         Return MyData

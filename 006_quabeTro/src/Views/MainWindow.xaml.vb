@@ -202,14 +202,14 @@ Partial Public Class MainWindow
     ''' <summary>The user's rows of s_menue.</summary>
     Private Shared Function MenueLaden() As List(Of SMenue)
         Dim liste As New List(Of SMenue)
+        Dim con As New ADODB.Connection
+        Dim rs As New ADODB.Recordset
         Try
-            Dim con As New ADODB.Connection
             con.Open(altatecClass.mySQL_ConnString)
             Dim cmd As New ADODB.Command
             cmd.ActiveConnection = con
             cmd.CommandText = "SELECT * FROM s_menue WHERE User=?;"
             cmd.Parameters.Append(cmd.CreateParameter("User", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, 255, If(altatecClass.Username, "")))
-            Dim rs As New ADODB.Recordset
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             rs.Open(cmd, Type.Missing, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             Do While Not rs.EOF
@@ -226,6 +226,8 @@ Partial Public Class MainWindow
             con.Close()
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "MenueLaden()")
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
         End Try
         Return liste
     End Function
