@@ -79,12 +79,13 @@ Public Class WidgetTests
 
     <Fact>
     Public Sub AuftraegeOpenAndUndeliveredOfTheRepresentative()
-        Sql("INSERT INTO auftrag0 (Nummer, Auftragstext1, FB1, Vertreter, Bearbeiter, Abgeschlossen, Geliefert) VALUES (@p0, 'offen', 'Kunde A', @p3, 'x', 0, 0), (@p1, 'geliefert', 'Kunde B', @p3, 'x', 0, 1), (@p2, 'zu', 'Kunde C', @p3, 'x', 1, 0);", Basis, Basis + 1, Basis + 2, Benutzer)
+        Sql("INSERT INTO auftrag0 (Nummer, Auftragstext1, FB1, Vertreter, Bearbeiter, Mandant, Abgeschlossen, Geliefert) VALUES (@p0, 'offen', 'Kunde A', @p3, 'x', 'Mandant 2', 0, 0), (@p1, 'geliefert', 'Kunde B', @p3, 'x', '', 0, 1), (@p2, 'zu', 'Kunde C', @p3, 'x', '', 1, 0);", Basis, Basis + 1, Basis + 2, Benutzer)
 
         Dim auftraege = Widget.LoadAuftraegeData("Vertreter")
 
         Assert.Equal({Basis.ToString()}, auftraege.Select(Function(a) a.Nummer).ToArray())
         Assert.Equal("Kunde A", auftraege(0).FB1)
+        Assert.Equal("Mandant 2", auftraege(0).Mandant)
         Assert.Empty(Widget.LoadAuftraegeData("Bearbeiter"))
     End Sub
 
