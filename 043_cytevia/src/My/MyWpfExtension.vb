@@ -88,7 +88,11 @@ Namespace My
                         s_WindowBeingCreated = New Collections.Hashtable
                     End If
                     s_WindowBeingCreated.Add(GetType(T), Nothing)
-                    Return New T()
+                    Try
+                        Return New T()
+                    Finally
+                        s_WindowBeingCreated.Remove(GetType(T))
+                    End Try
                 End If
                 ' An existing window is returned as is; only a Nothing field causes a new one.
                 Return instance

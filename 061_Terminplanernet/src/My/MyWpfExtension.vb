@@ -87,7 +87,11 @@ Namespace My
                     ' Marking the type before New T() is what lets the check above catch a
                     ' re-entrant call from that constructor.
                     s_WindowBeingCreated.Add(GetType(T), Nothing)
-                    Return New T()
+                    Try
+                        Return New T()
+                    Finally
+                        s_WindowBeingCreated.Remove(GetType(T))
+                    End Try
                 Else
                     Return instance
                 End If
