@@ -362,6 +362,7 @@ Public Class SpellingTextbox
         }
         AddHandler menuItemInWörterbuchEintragen.Click, Sub()
                                                             SpellCheck.AddToDictionary(AktuellerFehler)
+                                                            hasTextChanged = True
                                                             initiateUnderlining = True
                                                             UnderlineErrors()
 
