@@ -37,7 +37,7 @@ Public Class RangeHandler
         Dim ausgabe As String = ""
         For Each x In rangeList
             x.nStart = ausgabe.Length
-            ausgabe &= originalString.Substring(x.Start, x.Ende - x.Start) & " "
+            If Not x.empty Then ausgabe &= originalString.Substring(x.Start, x.Ende - x.Start + 1) & " "
             x.nEnde = ausgabe.Length - 1
         Next
         reducedString = ausgabe
@@ -173,7 +173,7 @@ Public Class RangeHandler
                             Dim lengt As Integer = (t.Index - 1) - letzeEnde + 1
                             AddRange(actualStart + last, t.Index - 1 + last, start2, reducedString.Length + stringToAdd.Length - 1)
                             reducedString &= stringToAdd
-                            Dim ausg As String = originalString.Substring(letzeEnde, (t.Index + lengt) - letzeEnde)
+                            Dim ausg As String = originalString.Substring(actualStart + last, lengt)
                         End If
                     End If
                     letzeEnde = t.Index + t.Length
@@ -225,7 +225,7 @@ Public Class RangeHandler
         Dim offset As Integer = neuesWort.Length - wort.Length
         Dim i As Integer = 0
 
-        Dim s As New System.Text.RegularExpressions.Regex(wort)
+        Dim s As New System.Text.RegularExpressions.Regex(System.Text.RegularExpressions.Regex.Escape(wort))
 
         For Each m As System.Text.RegularExpressions.Match In s.Matches(text)
             InsertedByCode = True
