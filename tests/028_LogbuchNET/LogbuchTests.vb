@@ -83,4 +83,19 @@ Public Class LogbuchTests
             Sql("DELETE FROM s_mail_log WHERE Computer = @p0", Tag)
         End Try
     End Sub
+
+    ' A row logged in today's last minute and a row without user, application or module show in the default view;
+    ' an underscore in a chosen computer name matches only itself.
+    <Fact>
+    Public Sub LateAndIncompleteRowsShow_AndUnderscoreIsNoWildcard()
+        Log("Nachricht", "spaet", "Anna", "priteVel.net", "POP3", Now.Date.AddHours(23).AddMinutes(59).AddSeconds(30))
+        Sql("INSERT INTO s_mail_log (Betreff, Messages, Computer, Uhrzeit) VALUES ('Nachricht', 'ohne', @p0, @p1)", Tag, Now)
+        Sql("INSERT INTO s_mail_log (Betreff, Messages, Computer, Uhrzeit) VALUES ('Nachricht', 'u', @p0, @p2), ('Nachricht', 'x', @p1, @p2)", Tag & "_1", Tag & "x1", Now)
+        Try
+            Assert.Equal({"ohne", "spaet"}, Texte(New Meldung With {.Filter_Computer = Tag}, False))
+            Assert.Equal({"u"}, Texte(New Meldung With {.Filter_Computer = Tag & "_1"}, False))
+        Finally
+            Sql("DELETE FROM s_mail_log WHERE Computer IN (@p0, @p1, @p2)", Tag, Tag & "_1", Tag & "x1")
+        End Try
+    End Sub
 End Class
