@@ -63,6 +63,9 @@ Partial Public Class MainWindow
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "altatec.Berechtigungsmodul", "Berechtigungsmodul_Loaded")
+        Finally
+            If (rsread.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rsread.Close()
+            If (conread.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then conread.Close()
         End Try
         ' Bound outside the Try, so the list box gets the collection even when loading failed part
         ' way. Since it is an ObservableCollection, later Adds show without rebinding.
@@ -802,6 +805,9 @@ Partial Public Class MainWindow
 
         Catch ex As Exception
             brinoFen.altatecClass.WriteErrLog(ex, "altatec.Berechtigungsmodul", "Lesen")
+        Finally
+            If (rsread.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rsread.Close()
+            If (conread.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then conread.Close()
         End Try
 
     End Sub

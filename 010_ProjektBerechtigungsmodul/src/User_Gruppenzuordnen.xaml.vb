@@ -49,6 +49,9 @@ Public Class Window2
 			cn.Close()
 		Catch ex As Exception
 			WriteErrLog(ex, "altatec.Berechtigungsmodul", "lbUser_Loaded(")
+		Finally
+			If (rs.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rs.Close()
+			If (cn.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then cn.Close()
 		End Try
 		' Bound even if the query failed, so the list then shows whatever was read, possibly
 		' nothing.
