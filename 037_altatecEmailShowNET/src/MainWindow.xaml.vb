@@ -1478,6 +1478,7 @@ Partial Public Class MainWindow
       AddHandler AdminClose.ExitRequest, AddressOf OnExitRequest
       AdminClose.CheckFile()
     Catch ex As Exception
+      System.Diagnostics.Trace.TraceError("AdminCloseWatcher could not be started: " & ex.ToString())
     End Try
   End Sub
 

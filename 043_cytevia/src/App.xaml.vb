@@ -12,6 +12,7 @@ Public Class Application
             AddHandler AdminClose.ExitRequest, AddressOf OnExitRequest
             AdminClose.CheckFile()
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError("AdminCloseWatcher could not be started: " & ex.ToString())
         End Try
     End Sub
     Private Sub Application_Startup(ByVal sender As Object, ByVal e As System.Windows.StartupEventArgs) Handles Me.Startup

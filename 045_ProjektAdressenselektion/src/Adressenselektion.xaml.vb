@@ -48,6 +48,7 @@ Public Class Application
             AddHandler AdminClose.ExitRequest, AddressOf OnExitRequest
             AdminClose.CheckFile()
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError("AdminCloseWatcher could not be started: " & ex.ToString())
 
         End Try
 

@@ -39,6 +39,7 @@ namespace altatec.dms
             catch (Exception ex)
             {
                 ProjectData.SetProjectError(ex);
+                System.Diagnostics.Trace.TraceError("AdminCloseWatcher could not be started: " + ex.ToString());
                 ProjectData.ClearProjectError();
             }
         }
