@@ -122,9 +122,10 @@ Public Class MainWindow
                 brinoFen.altatecClass.DatenLaden()
             Catch ex As Exception
                 brinoFen.altatecClass.WriteErrLog(ex, "MainWindow_Initialized-1", "")
-                ' Close does not leave this handler, so the database connection and report load
-                ' below still run after this point.
+                ' Close does not leave this handler, so it is left explicitly after a failed data
+                ' load.
                 Me.Close()
+                Exit Sub
             End Try
 
             Try
