@@ -727,6 +727,7 @@ Public Class AdminAnsicht
         If (Keyboard.IsKeyDown(Key.LeftCtrl) Or Keyboard.IsKeyDown(Key.RightCtrl)) AndAlso e.Key = Key.S Then
             Speichern()
             e.Handled = True
+            Exit Sub
         End If
         Select Case e.Key
             ' Keeps the text fields and clears only grid and whitelist. Not handled, so the key
