@@ -812,6 +812,7 @@ Public Class AdminAnsicht
         altatecClass.MsgBox2(My.Resources.AdminAnsicht.MsgImportiert, MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
 
         Me.Auswertung = portable.Auswertung
+        Me.DataContext = Me.Auswertung
         Me.tabelleFormatierung.ItemsSource = portable.Formatierungen
 
         Me.txtBezeichnung.Text = Me.Auswertung.Bezeichnung
