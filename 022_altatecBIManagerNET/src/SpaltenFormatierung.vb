@@ -314,8 +314,8 @@ Public Class SpaltenFormatierung
 
         Dim ordi As New Generic.List(Of Int32)
 
-        ' Covers indexes 0 to 675, i.e. A to YZ. Index 676 and above returns an empty string.
-        If number < base * base Then 'Greifen nur Buchstabenkombis in der gültigen Spaltenanzahl Spalten 
+        ' Covers indexes 0 to 701, i.e. A to ZZ. Index 702 and above returns an empty string.
+        If number < base * base + base Then 'Greifen nur Buchstabenkombis in der gültigen Spaltenanzahl Spalten 
             ' For example, 27 splits into 1 and 1. The first digit is shifted down by one, giving
             ' "AB", and 26 gives "AA".
             ordi.Add(number \ base)
