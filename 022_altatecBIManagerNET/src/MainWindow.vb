@@ -97,6 +97,7 @@ Partial Public Class MainWindow
 				Call MsgBox2(My.Resources.MainWindow.MsgKeineRechte, MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
 
 				Application.Current.Shutdown()
+				Return
 			End If
 
 			' From here on, ContentPanel holds exactly one child, the current view. Most
