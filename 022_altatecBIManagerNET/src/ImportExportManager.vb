@@ -179,6 +179,7 @@ Public Class ImportExportManager
 
             Dim AuswertungsNummer As Long
             AuswertungsNummer = AuswertungenSQL.AuswertungAnlegen(container.Auswertung)
+            If AuswertungsNummer < 0 Then Continue For
 
             ' Formatierung anlegen
             For Each Formatierung In container.Formatierungen
