@@ -118,6 +118,34 @@ Public Class BIManagerTests
     End Sub
 
     <Fact>
+    Public Sub FilterTags_NumericBetween_MinCall_AndATitleWithParentheses_AreHandled()
+        ' A BETWEEN of numbers before a quoted condition: the search for its AND comes to an end.
+        Dim lauf = Threading.Tasks.Task.Run(Function() TagHelper.SimplifySQLBetween("SELECT a FROM t WHERE Menge BETWEEN 1 AND 5 AND Name = 'x'"))
+        Assert.True(lauf.Wait(10000), "SimplifySQLBetween does not return")
+
+        ' MIN( is no IN list, and an IN list without tags does not stop the later one with a tag.
+        Assert.Equal("SELECT MIN(Preis) FROM t WHERE Gruppe IN ('A') AND Lager = '#|#1|Lager#\#'",
+                     TagHelper.SimplifyIn("SELECT MIN(Preis) FROM t WHERE Gruppe IN ('A') AND Lager IN ('#|#1|Lager#\#')"))
+
+        ' A tag whose title holds parentheses gets the typed value.
+        Dim spalte As New SQLColumn With {.Type = "varchar", .TagFound = "#|#1|Preis (netto)#\#", .Value = "5"}
+        Assert.Equal("SELECT a FROM t WHERE p = '5'", TagHelper.ReplaceTag(spalte, "SELECT a FROM t WHERE p = '#|#1|Preis (netto)#\#'"))
+    End Sub
+
+    <Fact>
+    Public Sub ReportNames_ALeadingSpaceStillGivesTheNewNumber_AndAnUnderscoreMatchesOnlyItself()
+        Try
+            Dim a As New Auswertung With {.Bezeichnung = " " & Benutzer & "Umsatz-2020", .Modul = "Test" & Benutzer, .SQL = "SELECT 1", .Beschreibung = "Test", .Skalierung = 100}
+            Dim nummer = AuswertungenSQL.AuswertungAnlegen(a)
+            Assert.True(nummer > 0)
+            Assert.Equal(nummer, AuswertungenSQL.AuswertungIstEingetragen(Benutzer & "Umsatz-2020"))
+            Assert.Equal(-1L, AuswertungenSQL.AuswertungIstEingetragen(Benutzer & "Umsatz_2020"))
+        Finally
+            Aufraeumen()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Whitelist_ShowsTheUserHisReportsAndTheUnrestrictedOnes_NotOthersOrInactive()
         Try
             Dim eigene = Anlegen("Eigene", "SELECT 1")
@@ -174,6 +202,28 @@ Public Class BIManagerTests
             Assert.Equal("#FF0000", s.Schriftfarbe)
             Assert.Empty(Tabelle("SELECT Nummer FROM auswertungen_column WHERE auswertungen_id = @p0", a.Nummer).Rows)
         Finally
+            Aufraeumen()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub CommandLineImport_SkipsAFileThatIsNoReport()
+        Dim ordner = Path.Combine(altatecClass.gWAVPfad, "Auswertungen")
+        Directory.CreateDirectory(ordner)
+        Dim bi = Path.Combine(ordner, "Fremd.bi")
+        Dim fremd = Path.Combine(ordner, "liesmich.txt")
+        Try
+            Dim a = Anlegen("Fremd", "SELECT 5")
+            Assert.True(ImportExportManager.ExportBySerialization(a, bi))
+            File.WriteAllText(fremd, "kein Bericht")
+            Sql("UPDATE auswertungen SET SQLString = 'SELECT 0' WHERE Nummer = @p0", a.Nummer)
+
+            ImportExportManager.ImportAll()
+
+            Assert.Equal("SELECT 5", ErsterWert("SELECT SQLString FROM auswertungen WHERE Bezeichnung = @p0", a.Bezeichnung))
+        Finally
+            File.Delete(bi)
+            File.Delete(fremd)
             Aufraeumen()
         End Try
     End Sub
