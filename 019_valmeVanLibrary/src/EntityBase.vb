@@ -79,6 +79,7 @@ Public Class EntityBase
 
 
     Public Sub SetRowValue(Of T)(ByVal elementName As String, ByVal value As T)
+        If _row IsNot Nothing AndAlso _row.Table.Columns.Contains(elementName) Then _row(elementName) = value
     End Sub
 
     Private _row As DataRow = Nothing
