@@ -17,7 +17,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _zaehler = value
+            SetRowValue("Zähler", value)
         End Set
     End Property
     Private _zaehler As String
@@ -31,7 +31,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _altatecNummer = value
+            SetRowValue("ALTATECNummer", value)
         End Set
     End Property
     Private _altatecNummer As String
@@ -45,7 +45,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _anrede = value
+            SetRowValue("Anrede", value)
         End Set
     End Property
     Private _anrede As String
@@ -59,7 +59,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _vorname = value
+            SetRowValue("AnsprechpartnerVorname", value)
         End Set
     End Property
     Private _vorname As String
@@ -73,7 +73,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _nachname = value
+            SetRowValue("AnsprechpartnerNachname", value)
         End Set
     End Property
     Private _nachname As String
@@ -87,7 +87,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _funktion = value
+            SetRowValue("Funktion", value)
         End Set
     End Property
     Private _funktion As String
@@ -101,7 +101,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _abteilung = value
+            SetRowValue("Abteilung", value)
         End Set
     End Property
     Private _abteilung As String
@@ -115,7 +115,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _telefon = value
+            SetRowValue("Telefon", value)
         End Set
     End Property
     Private _telefon As String
@@ -129,7 +129,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _telefax = value
+            SetRowValue("Telefax", value)
         End Set
     End Property
     Private _telefax As String
@@ -143,7 +143,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _eMail = value
+            SetRowValue("EMail", value)
         End Set
     End Property
     Private _eMail As String
@@ -157,7 +157,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _mobiltelefon = value
+            SetRowValue("Mobiltelefon", value)
         End Set
     End Property
     Private _mobiltelefon As String
@@ -171,7 +171,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _p_telefon = value
+            SetRowValue("P_Telefon", value)
         End Set
     End Property
     Private _p_telefon As String
@@ -185,7 +185,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _p_telefax = value
+            SetRowValue("P_Telefax", value)
         End Set
     End Property
     Private _p_telefax As String
@@ -199,7 +199,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _p_eMail = value
+            SetRowValue("P_EMail", value)
         End Set
     End Property
     Private _p_eMail As String
@@ -213,7 +213,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _p_mobil = value
+            SetRowValue("P_Mobil", value)
         End Set
     End Property
     Private _p_mobil As String
@@ -227,7 +227,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _skypeadresse = value
+            SetRowValue("SkypeAdresse", value)
         End Set
     End Property
     Private _skypeadresse As String
@@ -241,7 +241,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _p_internet = value
+            SetRowValue("P_Internet", value)
         End Set
     End Property
     Private _p_internet As String
@@ -286,7 +286,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _telefonPrivat = value
+            SetRowValue("P_Telefon", value)
         End Set
     End Property
     Private _telefonPrivat As String
@@ -300,7 +300,7 @@ Public Class AnsprechpartnerEntity
             End If
         End Get
         Set(value As String)
-            _internet = value
+            SetRowValue("P_Internet", value)
         End Set
     End Property
     Private _internet As String
