@@ -65,9 +65,7 @@ Partial Public Class Application
                 'prüfen ob arbeitsumgebung und timer (AdminCloseWatcher / FileWatcher) richtig eingestellt wurden
                 Dim window As New MainWindow
 
-                ' With And (not AndAlso), CheckDBVerbindung and CheckUserLogin are both always
-                ' called.
-                If Not String.IsNullOrEmpty(brinoFen.altatecClass.CheckDBVerbindung()) And brinoFen.altatecClass.CheckUserLogin("", "") Then
+                If Not String.IsNullOrEmpty(brinoFen.altatecClass.CheckDBVerbindung()) Then
                     guideToConnectionSettings(window)
                 Else
                     ' Exactly one argument equal to the fixed key keeps settings as the default
