@@ -326,8 +326,7 @@ Public Class ExchangeSyncEntity
     End Property
 
     ''' <summary>
-    ''' Returns all rows ordered by Sort. If the query fails and no table comes back, the result is
-    ''' an empty list, not Nothing, and the error text in t_temp_error is not passed on.
+    ''' Returns all rows ordered by Sort. If the query fails, it throws with the error text.
     ''' </summary>
     Public Shared Function getExchangeSyncEntities() As List(Of ExchangeSyncEntity)
         Dim entities = New List(Of ExchangeSyncEntity)
@@ -344,6 +343,9 @@ Public Class ExchangeSyncEntity
                                                               "EMLFileGesendeteElemente, Sort, ExchangeVersion, FSchluessel, " &
                                                               "EmailsLoeschen, TermineInOL_Loeschen, TermineInALTATEC_Loeschen " &
                                                               "FROM s_exchange_sync ORDER BY Sort;", t_temp_error, "")
+        If Not String.IsNullOrEmpty(t_temp_error) Then
+            Throw New InvalidOperationException(t_temp_error)
+        End If
 
         ' A returned table with no rows skips the loop and also yields an empty list.
         If Not dt_temp Is Nothing Then
