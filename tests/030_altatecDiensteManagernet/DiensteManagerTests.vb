@@ -116,6 +116,19 @@ Public Class DiensteManagerTests
     End Sub
 
     <Fact>
+    Public Sub JobLists_OnAnUnreachableDatabase_ReportTheError_InsteadOfShowingNoJobs()
+        Dim alteVerbindung = altatecClass.DB_ConnString
+        altatecClass.DB_ConnString = "server=127.0.0.1;port=1;database=ALTATEC;user id=altatec;pooling=false;Connect Timeout=2"
+        Try
+            Assert.Throws(Of InvalidOperationException)(Function() New ZeitAufgabe().Einstellungen)
+            Assert.Throws(Of InvalidOperationException)(Function() New DBSicherung().Einstellungen)
+            Assert.Throws(Of InvalidOperationException)(Function() ExchangeSyncEntity.getExchangeSyncEntities())
+        Finally
+            altatecClass.DB_ConnString = alteVerbindung
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ExchangeSyncAccount_IsSavedDuplicatedUpdatedAndDeleted()
         Dim adresse = Tag & "@example.test"
         Dim konto As New ExchangeSyncEntity With {.Anwender = "T030", .Emailadresse = adresse, .Passwort = "pw", .Domain = "FIRMA",
