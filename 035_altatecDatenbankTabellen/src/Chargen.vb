@@ -487,9 +487,9 @@ Public Class chargen
             sql = "UPDATE chargen SET " &
                         "Nummer = " & Nummer & "" &
                         ", IArtikelNummer = " & IArtikelNummer & "" &
-                        ", Datum = '" & Datum & "'" &
+                        ", Datum = '" & Datum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'" &
                         ", Chargennummer = '" & MySqlHelper.EscapeString(If(Chargennummer, String.Empty)) & "'" &
-                        ", VerfallDatum = '" & VerfallDatum & "'" &
+                        ", VerfallDatum = '" & VerfallDatum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "'" &
                         ", iAuftragsNummer = " & iAuftragsNummer & "" &
                         ", iBestellNummer = " & iBestellNummer & "" &
                         ", iPANummer = " & iPANummer & "" &
@@ -500,7 +500,7 @@ Public Class chargen
                         ", GeloeschtJN = " & GeloeschtJN & "" &
                         ", Bemerkung = '" & MySqlHelper.EscapeString(If(Bemerkung, String.Empty)) & "'" &
                         ", Lager = '" & MySqlHelper.EscapeString(If(Lager, String.Empty)) & "'" &
-                        ", Menge = " & Menge & "" &
+                        ", Menge = " & Menge.ToString(System.Globalization.CultureInfo.InvariantCulture) & "" &
                         ", MengenCharge = " & MengenCharge & "" &
                         " WHERE Nummer = " & Nummer & ";"
         End If
