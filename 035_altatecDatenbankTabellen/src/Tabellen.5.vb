@@ -236,33 +236,33 @@ Public Class vertraege
                         For Each Feld In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not Dr.Reader.IsDBNull(0) Then neuesObjekt.Nummer = CLng(Dr.Reader("Nummer"))
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Nummer")) Then neuesObjekt.Nummer = CLng(Dr.Reader("Nummer"))
                                 Case "ALTATECNUMMER"
                                     If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("ALTATECNummer")) Then neuesObjekt.ALTATECNummer = CLng(Dr.Reader("ALTATECNummer"))
                                 Case "VERTRAGSNUMMER"
-                                    If Not Dr.Reader.IsDBNull(2) Then neuesObjekt.Vertragsnummer = Dr.Reader("Vertragsnummer").ToString()
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Vertragsnummer")) Then neuesObjekt.Vertragsnummer = Dr.Reader("Vertragsnummer").ToString()
                                 Case "BEGINN"
                                     If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Beginn")) Then neuesObjekt.Beginn = Dr.Reader.GetDateTime("Beginn")
                                 Case "ABLAUF"
                                     If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Ablauf")) Then neuesObjekt.Ablauf = Dr.Reader.GetDateTime("Ablauf")
                                 Case "PRODUKTPARTNER"
-                                    If Not Dr.Reader.IsDBNull(5) Then neuesObjekt.Produktpartner = Dr.Reader("Produktpartner").ToString()
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Produktpartner")) Then neuesObjekt.Produktpartner = Dr.Reader("Produktpartner").ToString()
                                 Case "BETRAG"
-                                    If Not Dr.Reader.IsDBNull(6) Then neuesObjekt.Betrag = CDbl(Dr.Reader("Betrag"))
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Betrag")) Then neuesObjekt.Betrag = CDbl(Dr.Reader("Betrag"))
                                 Case "EINLAGE"
-                                    If Not Dr.Reader.IsDBNull(7) Then neuesObjekt.Einlage = CDbl(Dr.Reader("Einlage"))
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Einlage")) Then neuesObjekt.Einlage = CDbl(Dr.Reader("Einlage"))
                                 Case "BEMERKUNGEN"
-                                    If Not Dr.Reader.IsDBNull(8) Then neuesObjekt.Bemerkungen = Dr.Reader("Bemerkungen").ToString()
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Bemerkungen")) Then neuesObjekt.Bemerkungen = Dr.Reader("Bemerkungen").ToString()
                                 Case "INAKTIV"
-                                    If Not Dr.Reader.IsDBNull(9) Then neuesObjekt.Inaktiv = CInt(Dr.Reader("Inaktiv"))
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Inaktiv")) Then neuesObjekt.Inaktiv = CInt(Dr.Reader("Inaktiv"))
                                 Case "ASP"
-                                    If Not Dr.Reader.IsDBNull(10) Then neuesObjekt.ASP = Dr.Reader("ASP").ToString()
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("ASP")) Then neuesObjekt.ASP = Dr.Reader("ASP").ToString()
                                 Case "TSTAMP"
-                                    If Not Dr.Reader.IsDBNull(11) Then neuesObjekt.TStamp = Dr.Reader.GetDateTime("TStamp")
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("TStamp")) Then neuesObjekt.TStamp = Dr.Reader.GetDateTime("TStamp")
                                 Case "ZAHLWEISE"
-                                    If Not Dr.Reader.IsDBNull(12) Then neuesObjekt.Zahlweise = Dr.Reader("Zahlweise").ToString()
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Zahlweise")) Then neuesObjekt.Zahlweise = Dr.Reader("Zahlweise").ToString()
                                 Case "VERTRAGSART"
-                                    If Not Dr.Reader.IsDBNull(13) Then neuesObjekt.Vertragsart = Dr.Reader("Vertragsart").ToString()
+                                    If Not Dr.Reader.IsDBNull(Dr.Reader.GetOrdinal("Vertragsart")) Then neuesObjekt.Vertragsart = Dr.Reader("Vertragsart").ToString()
                             End Select
                         Next
                     End If
