@@ -66,14 +66,14 @@ namespace altatec.Database
         }
 
         /// <summary>
-        /// Reads the counter column named by tabelle and then increments it, always on
-        /// CurrentDatabase. The read and the update are two separate statements, so two callers can
+        /// Reads the counter column named by tabelle and then increments it, on this database when it
+        /// has connection settings, else on CurrentDatabase. The read and the update are two separate statements, so two callers can
         /// get the same id. Returns -1 when the table has no row.
         /// </summary>
         public Int64 ZählerID(String tabelle)
         {
             Int64 id = -1;
-            using (DisposableContainer container = MySql.GetContainer(String.Format("SELECT {0} FROM zaehlerid", tabelle), null))
+            using (DisposableContainer container = MySql.GetContainer(String.Format("SELECT {0} FROM zaehlerid", tabelle), _connectionString == null ? null : this))
             {
                 if(container.Reader.HasRows)
                 { 
@@ -84,7 +84,7 @@ namespace altatec.Database
                 }
             }
 
-            MySql.ExecuteNonQuery(String.Format("UPDATE zaehlerid SET {0} = {0} + 1;", tabelle), null);
+            MySql.ExecuteNonQuery(String.Format("UPDATE zaehlerid SET {0} = {0} + 1;", tabelle), _connectionString == null ? null : this);
 
             return id;
         }
