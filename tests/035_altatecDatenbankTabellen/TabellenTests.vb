@@ -45,4 +45,31 @@ Public Class TabellenTests
         Assert.Empty(New s_plz().Gets_plz("*", "Stadt = '" & stadt & "'", Nothing))
     End Sub
 
+    ''' <summary>
+    ''' An info entry saved again with Update(True) is updated, not inserted a second time; its date goes
+    ''' into the SQL in the database's format under a German culture too, and a field list of one column
+    ''' (not the table's first) reads that column.
+    ''' </summary>
+    <Fact>
+    Public Sub InfoEntrySavedAgainUnderGermanCultureAndReadByOneColumn()
+        Dim nummer As Long = 700000000 + New Random().Next(1000000)
+        Dim datum As New Date(2024, 3, 5, 14, 30, 0)
+        Dim eintrag As New infodb(nummer, "T7", "erst", "", datum, "", "", "", Date.Now)
+        Dim kultur = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.True(eintrag.Update(True, Nothing))
+            eintrag.Kurzbeschreibung = "zweit"
+            Assert.True(eintrag.Update(True, Nothing))
+            Threading.Thread.CurrentThread.CurrentCulture = kultur
+
+            Dim gelesen = New infodb().Getinfodb("Kurzbeschreibung", "Nummer = " & nummer, Nothing).Single()
+            Assert.Equal("zweit", gelesen.Kurzbeschreibung)
+            Assert.Equal(datum, New infodb().Getinfodb("*", "Nummer = " & nummer, Nothing).Single().Datum)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = kultur
+            eintrag.Delete(Nothing)
+        End Try
+    End Sub
+
 End Class
