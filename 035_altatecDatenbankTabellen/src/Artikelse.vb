@@ -632,7 +632,7 @@ Public Class artikelse
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         ' den passenden Datensatz aus der Datenbank holen 
-        Dim existiert As Boolean = altatec.Database.MySql.existsRecord("artikelse", "Nummer", 0, Nothing)
+        Dim existiert As Boolean = altatec.Database.MySql.existsRecord("artikelse", "Nummer", Me.Nummer, Nothing)
         Dim SQL As String = String.Empty
         If (Not existiert) And AnlegenWennNeu Then
             If (Me.Nummer = -1) Then

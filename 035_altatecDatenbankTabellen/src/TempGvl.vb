@@ -1841,7 +1841,7 @@ Public Class tempgvl
         Return AlleErgebnisse
     End Function
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim Vorhanden As Boolean = altatec.Database.MySql.existsRecord("tempgvl", "Nummer", 0, Nothing)
+        Dim Vorhanden As Boolean = altatec.Database.MySql.existsRecord("tempgvl", "Nummer", Me.Nummer, Nothing)
         Dim sSql As String = String.Empty
 
         If Not Vorhanden And AnlegenWennNeu Then

@@ -797,7 +797,7 @@ Public Class akonto
     ''' <returns>Boolean.</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim Objektexistiert As Boolean = altatec.Database.MySql.existsRecord("akonto", "Nummer", 0, Nothing)
+        Dim Objektexistiert As Boolean = altatec.Database.MySql.existsRecord("akonto", "Nummer", Me.Nummer, Nothing)
 
         Dim strSQL As String = String.Empty
 

@@ -2336,7 +2336,7 @@ Public Class angebotkopf
     ''' <param name="Datenbank">Die Datenbank, wo der Datensatz geändert oder angelegt werden soll.</param>
     ''' <returns>True, wenn es erfolgreich ist. False, wenn nicht.</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim angebotkopfExists As Boolean = altatec.Database.MySql.existsRecord("angebotkopf", "Nummer", 0, Nothing)
+        Dim angebotkopfExists As Boolean = altatec.Database.MySql.existsRecord("angebotkopf", "Nummer", Me.Nummer, Nothing)
 
         '-----------------------------------------------
         '-----------------------------------------------

@@ -501,7 +501,7 @@ Public Class arbeitsschritt
 
 	Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 		' Prüfung ob Datensatz bereits vorhanden ist
-		Dim existsArtikel As Boolean = altatec.Database.MySql.existsRecord("arbeitsschritt", "Nummer", 0, Nothing)
+		Dim existsArtikel As Boolean = altatec.Database.MySql.existsRecord("arbeitsschritt", "Nummer", Me.Nummer, Nothing)
 		Dim strSQL As String = String.Empty
 		If Not existsArtikel And AnlegenWennNeu Then
 			If Nummer = -1 Then

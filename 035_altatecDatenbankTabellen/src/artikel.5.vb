@@ -17,9 +17,7 @@ Partial Public Class artikel
         ' ExecuteNonQuery.
         Dim strSQL As String = String.Empty
 
-        ' The branch below depends only on this result and on AnlegenWennNeu. The current Nummer
-        ' does not take part in the choice beyond what this call checks.
-        ExistiertSchon = altatec.Database.MySql.existsRecord("artikel", "Nummer", 0, Nothing)
+        ExistiertSchon = altatec.Database.MySql.existsRecord("artikel", "Nummer", Me.Nummer, Nothing)
 
         ' With AnlegenWennNeu = False, the Else branch runs even for an article that isn't in the
         ' table. That UPDATE then matches no row and changes nothing.

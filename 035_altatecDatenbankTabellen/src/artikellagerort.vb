@@ -282,7 +282,7 @@ Public Class artikellagerort
     ''' <param name="Datenbank">Datenbank</param>
     ''' <returns>True / False</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim existiert As Boolean = existsRecord("artikellagerort", "Nummer", 0, Nothing)
+        Dim existiert As Boolean = existsRecord("artikellagerort", "Nummer", Me.Nummer, Nothing)
         Dim sSql As String = String.Empty
         If Not existiert And AnlegenWennNeu Then
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("artikellagerort")

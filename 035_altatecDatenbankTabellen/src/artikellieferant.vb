@@ -2283,7 +2283,7 @@ Public Class artikellieferant
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim bTableHatRecord As Boolean = altatec.Database.MySql.existsRecord("artikellieferant", "Nummer", 0, Nothing)
+        Dim bTableHatRecord As Boolean = altatec.Database.MySql.existsRecord("artikellieferant", "Nummer", Me.Nummer, Nothing)
         Dim strStmt As String = String.Empty
 
 

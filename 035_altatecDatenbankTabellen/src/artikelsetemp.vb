@@ -410,7 +410,7 @@ Public Class artikelsetemp
     ''' <param name="AnlegenWennNeu">Bei True, wird ein DS gleich angelegt wenn es noch nicht existiert.</param>
     ''' <returns>Bei erfolgreichen Einfügen oder Update wird True zurückgegeben.</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim _Existiert As Boolean = altatec.Database.MySql.existsRecord("artikelsetemp", "Nummer", 0, Nothing)
+        Dim _Existiert As Boolean = altatec.Database.MySql.existsRecord("artikelsetemp", "Nummer", Me.Nummer, Nothing)
         Dim _sql As String = String.Empty
         If Not _Existiert And AnlegenWennNeu Then
             '//Neuen Primärschlüssel ziehen

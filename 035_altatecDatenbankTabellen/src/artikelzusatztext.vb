@@ -220,7 +220,7 @@ Public Class artikelzusatztext
 
 	 Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 
-			Dim DoNew As Boolean = altatec.Database.MySql.existsRecord("artikelzusatztext", "Nummer", 0, Nothing) 
+			Dim DoNew As Boolean = altatec.Database.MySql.existsRecord("artikelzusatztext", "Nummer", Me.Nummer, Nothing) 
 			Dim SQL As String = String.Empty
 
 			If Not  DoNew And AnlegenWennNeu Then 

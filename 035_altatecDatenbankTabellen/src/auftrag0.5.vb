@@ -4,7 +4,7 @@ Partial Public Class auftrag0
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Optional Datenbank As altatec.Database.Database = Nothing) As Boolean
 
-        Dim bolNeuerDatensatz As Boolean = altatec.Database.MySql.existsRecord("auftrag0", "Nummer", 0, Nothing)
+        Dim bolNeuerDatensatz As Boolean = altatec.Database.MySql.existsRecord("auftrag0", "Nummer", Me.Nummer, Nothing)
 
         Dim strCommand As String = String.Empty
 

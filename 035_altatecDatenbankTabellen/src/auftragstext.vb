@@ -164,7 +164,7 @@ Public Class auftragstext
     End Function
 
     Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim _isRecord As Boolean = altatec.Database.MySql.existsRecord("auftragstext", "Nummer", 0, Nothing)
+        Dim _isRecord As Boolean = altatec.Database.MySql.existsRecord("auftragstext", "Nummer", Me.Nummer, Nothing)
         Dim sSql As String = String.Empty
         If _isRecord = False And AnlegenWennNeu Then
             If Nummer = -1 Then Nummer = New Database.Database().ZählerID("auftragstext")

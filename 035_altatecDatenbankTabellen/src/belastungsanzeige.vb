@@ -505,7 +505,7 @@ End Function
 ''' <returns>Boolean</returns>
 Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-	Dim bExists As Boolean = altatec.Database.MySql.existsRecord("belastungsanzeige", "Nummer", 0, Nothing)
+	Dim bExists As Boolean = altatec.Database.MySql.existsRecord("belastungsanzeige", "Nummer", Me.Nummer, Nothing)
 
 	Dim strSQL As String = String.Empty
 

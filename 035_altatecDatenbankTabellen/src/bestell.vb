@@ -2429,7 +2429,7 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim exists As Boolean = Global.altatec.Database.MySql.existsRecord("bestell", "Nummer", 0, Nothing)
+        Dim exists As Boolean = Global.altatec.Database.MySql.existsRecord("bestell", "Nummer", Me.Nummer, Nothing)
         Dim sqlStr As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
 

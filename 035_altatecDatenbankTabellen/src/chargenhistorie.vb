@@ -648,7 +648,7 @@ Public Class chargenhistorie
 
 		Dim Sql As String = String.Empty
 
-		Dim bAnlegen = altatec.Database.MySql.existsRecord("chargenhistorie", "Nummer", 0, Nothing)
+		Dim bAnlegen = altatec.Database.MySql.existsRecord("chargenhistorie", "Nummer", Me.Nummer, Nothing)
 
 
 		If Not bAnlegen And AnlegenWennNeu Then

@@ -251,7 +251,7 @@ Public Class dateianhang_ordner   ' TABLE
         Dim existiert As Boolean
 
         ' HINWEIS Für verschiedene Tabellen kann die Aktion anders aussehen
-        existiert = existsRecord("dateianhang_ordner", "Nummer", 0, Nothing)
+        existiert = existsRecord("dateianhang_ordner", "Nummer", Me.Nummer, Nothing)
 
         Dim sqlBefehl As String = String.Empty
         If existiert = False And AnlegenWennNeu = True Then

@@ -185,7 +185,7 @@ Public Class devices   ' TABLE
         Dim existiert As Boolean
 
         ' HINWEIS Für verschiedene Tabellen kann die Aktion anders aussehen
-        existiert = existsRecord("devices", "ID", 0, Nothing)
+        existiert = existsRecord("devices", "ID", Me.ID, Nothing)
 
         Dim sqlBefehl As String = String.Empty
         If existiert = False And AnlegenWennNeu = True Then

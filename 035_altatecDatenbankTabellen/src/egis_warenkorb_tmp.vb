@@ -427,7 +427,7 @@ NotifyPropertyChanged("ArtikelNummerIntern")
     ''' <param name="AnlegenWennNeu">True, prüft ob er existiert, falls nicht vorhanden, Insert selbst wir valide Daten vorhanden sind</param>
 public function Update (ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) as boolean
 
-        Dim ExistRecord As Boolean = altatec.Database.MySql.existsRecord("egis_warenkorb_tmp", "Nummer", 0, Nothing) 
+        Dim ExistRecord As Boolean = altatec.Database.MySql.existsRecord("egis_warenkorb_tmp", "Nummer", Me.Nummer, Nothing) 
         Dim SQL As String = string.empty            'Transaktions-SQL aufzeichnen
 
         If Not ExistRecord And AnlegenWennNeu Then                    'Insert der Werte

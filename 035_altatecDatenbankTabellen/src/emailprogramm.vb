@@ -626,7 +626,7 @@ Public Class emailprogramm
         , ByVal Datenbank As Database.Database _
         ) As Boolean
 
-        Dim istNeu As Boolean = altatec.Database.MySql.existsRecord("emailprogramm", "Nummer", 0, Nothing)
+        Dim istNeu As Boolean = altatec.Database.MySql.existsRecord("emailprogramm", "Nummer", Me.Nummer, Nothing)
         Dim sql As String = String.Empty
         If istNeu = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then Nummer = New Database.Database().ZählerID("emailprogramm")

@@ -173,7 +173,7 @@ Public Class emailzuordnung
 
     Public Function Update(AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
 
-        Dim NeuerRecord As Boolean = altatec.Database.MySql.existsRecord("emailzuordnung", "Nummer", 0, Nothing)
+        Dim NeuerRecord As Boolean = altatec.Database.MySql.existsRecord("emailzuordnung", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String = String.Empty
 
         If NeuerRecord = False And AnlegenWennNeu = True Then

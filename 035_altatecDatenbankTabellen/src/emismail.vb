@@ -285,7 +285,7 @@ Public Class emismail
 
     Public Function Update(AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
 
-        Dim NeuerRecord As Boolean = altatec.Database.MySql.existsRecord("emismail", "Nummer", 0, Nothing)
+        Dim NeuerRecord As Boolean = altatec.Database.MySql.existsRecord("emismail", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String = String.Empty
 
         If NeuerRecord = False And AnlegenWennNeu = True Then

@@ -154,7 +154,7 @@ Public Class fibu
 
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim CheckID As Boolean = altatec.Database.MySql.existsRecord("fibu", "Nummer", 0, Nothing)
+        Dim CheckID As Boolean = altatec.Database.MySql.existsRecord("fibu", "Nummer", Me.Nummer, Nothing)
         Dim sBefehl As String = String.Empty
 
         If Not CheckID And AnlegenWennNeu Then

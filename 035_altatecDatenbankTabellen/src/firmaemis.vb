@@ -2297,7 +2297,7 @@ Public Class firmaemis
 	End Function
 
 	Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-		Dim bNewEntrie As Boolean = altatec.Database.MySql.existsRecord("firmaemis", "Nummer", 0, Nothing)
+		Dim bNewEntrie As Boolean = altatec.Database.MySql.existsRecord("firmaemis", "Nummer", Me.Nummer, Nothing)
 		Dim sSQL As String = String.Empty
 
 		If bNewEntrie = False And AnlegenWennNeu = True Then

@@ -200,7 +200,7 @@ Public Class infodbdatei
                     ByVal Datenbank As Global.altatec.Database.Database) As Boolean
         'Datensatz speichern, sofern er geändert ist oder noch nicht in der DB enthalten ist und soll angelegt werden
 
-        Dim NeuerDatensatz As Boolean = Global.altatec.Database.MySql.existsRecord("infodbdatei", "Nummer", 0, Nothing)
+        Dim NeuerDatensatz As Boolean = Global.altatec.Database.MySql.existsRecord("infodbdatei", "Nummer", Me.Nummer, Nothing)
         Dim SQL As String = String.Empty
 
         If (Not NeuerDatensatz And AnlegenWennNeu) Then

@@ -257,7 +257,7 @@ Public Class internetdb
                     ByVal Datenbank As Global.altatec.Database.Database) As Boolean
         'Datensatz speichern, sofern er geändert ist oder noch nicht in der DB enthalten ist und soll angelegt werden
 
-        Dim NeuerDatensatz As Boolean = Global.altatec.Database.MySql.existsRecord("internetdb", "Nummer", 0, Nothing)
+        Dim NeuerDatensatz As Boolean = Global.altatec.Database.MySql.existsRecord("internetdb", "Nummer", Me.Nummer, Nothing)
         Dim SQL As String = String.Empty
 
         If (Not NeuerDatensatz And AnlegenWennNeu) Then

@@ -996,7 +996,7 @@ Public Class kasse
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         Dim rowExist As Boolean = False
         Dim sSQL As String = String.Empty
-        rowExist = altatec.Database.MySql.existsRecord("kasse", "Nummer", 0, Nothing)
+        rowExist = altatec.Database.MySql.existsRecord("kasse", "Nummer", Me.Nummer, Nothing)
 
         If rowExist = False And AnlegenWennNeu Then
             'Neuen Eintrag anlegen

@@ -532,7 +532,7 @@ Public Class kassenbuch : Inherits EntitieBase
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim recExists As Boolean = altatec.Database.MySql.existsRecord("kassenbuch", "Nummer", 0, Nothing)
+        Dim recExists As Boolean = altatec.Database.MySql.existsRecord("kassenbuch", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String = String.Empty
 
         If recExists = False And (AnlegenWennNeu = True) Then

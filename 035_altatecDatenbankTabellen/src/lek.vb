@@ -175,7 +175,7 @@ Public Class lek
 
   Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
     Dim sSql As String = String.Empty
-    Dim bNeu As Boolean = altatec.Database.MySql.existsRecord("lek", "Nummer", 0, Nothing)
+    Dim bNeu As Boolean = altatec.Database.MySql.existsRecord("lek", "Nummer", Me.Nummer, Nothing)
     If bNeu = False And AnlegenWennNeu Then
       If Me.Nummer = -1 Then Me.Nummer = New altatec.Database.Database().ZählerID("lek")
       sSql = "INSERT INTO lek(Nummer, iArtNummer, Datum, dblMenge, dblEK, Anwender) VALUES (" & Me.Nummer & ", " & Me.iArtNummer & ", '" & Me.Datum & "', " & Me.dblMenge & ", " & Me.dblEK & ", '" & SqlText(Me.Anwender) & "');"

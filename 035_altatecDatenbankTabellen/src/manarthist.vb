@@ -246,7 +246,7 @@ Public Class manarthist
     ''' <returns>TRUE wenn der Vorgang erfolgreich war</returns>
     ''' <remarks>Bei einem neuen Datensatz wird der Schlüsselwert als ZählerID vergeben.</remarks>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim ExistsRec As Boolean = altatec.Database.MySql.existsRecord("manarthist", "Nummer", 0, Nothing)
+        Dim ExistsRec As Boolean = altatec.Database.MySql.existsRecord("manarthist", "Nummer", Me.Nummer, Nothing)
         Dim SQL As String = String.Empty
 
         If Not ExistsRec And AnlegenWennNeu Then

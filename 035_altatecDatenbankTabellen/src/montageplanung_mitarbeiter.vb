@@ -152,7 +152,7 @@ Inherits altatec.MVVM.EntitieBase
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim insert As Boolean = altatec.Database.MySql.existsRecord("montageplanung_mitarbeiter", "Nummer", 0, Nothing)
+        Dim insert As Boolean = altatec.Database.MySql.existsRecord("montageplanung_mitarbeiter", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String = String.Empty
 
         If insert = False And AnlegenWennNeu = True Then 'insert

@@ -169,7 +169,7 @@ Inherits altatec.MVVM.EntitieBase
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim insert As Boolean = altatec.Database.MySql.existsRecord("msnzuordnung", "Nummer", 0, Nothing)
+        Dim insert As Boolean = altatec.Database.MySql.existsRecord("msnzuordnung", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String = String.Empty
 
         If insert = False And AnlegenWennNeu = True Then 'insert

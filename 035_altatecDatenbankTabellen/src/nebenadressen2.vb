@@ -265,7 +265,7 @@ Public Class nebenadressen2
         Return back
     End Function
     Public Function Update(AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim existsRecord = altatec.Database.MySql.existsRecord("nebenadressen2", "Nummer", 0, Nothing)
+        Dim existsRecord = altatec.Database.MySql.existsRecord("nebenadressen2", "Nummer", Me.Nummer, Nothing)
         Dim sql As String = String.Empty
 
         If Not existsRecord And AnlegenWennNeu = True Then

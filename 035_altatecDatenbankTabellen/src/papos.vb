@@ -342,7 +342,7 @@ Public Class papos
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim Neu As Boolean = altatec.Database.MySql.existsRecord("papos", "Nummer", 0, Nothing)
+        Dim Neu As Boolean = altatec.Database.MySql.existsRecord("papos", "Nummer", Me.Nummer, Nothing)
         Dim sql As String = String.Empty
         If Not Neu And AnlegenWennNeu Then
             If Nummer = -1 Then Nummer = New Database.Database().ZählerID("papos")

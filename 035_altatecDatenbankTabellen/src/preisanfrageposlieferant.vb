@@ -400,7 +400,7 @@ Public Class preisanfrageposlieferant
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
         'Bool zur Prüfung ob Datensatz bereits existiert
-        Dim schonVorhanden As Boolean = altatec.Database.MySql.existsRecord("preisanfrageposlieferant", "Nummer", Nothing, Nothing)
+        Dim schonVorhanden As Boolean = altatec.Database.MySql.existsRecord("preisanfrageposlieferant", "Nummer", Me.Nummer, Nothing)
 
         'String mit SQL-Update Statement erzeugen
         Dim sql_insert As String = String.Empty

@@ -1153,7 +1153,7 @@ Public Class projektgruppen
 	End Function
 
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-		Dim NummernkreisErhoehen As Boolean = existsRecord("projektgruppen", "Nummer", 0, Nothing)
+		Dim NummernkreisErhoehen As Boolean = existsRecord("projektgruppen", "Nummer", Me.Nummer, Nothing)
 		Dim sSQL As String = String.Empty
 		
 		If NummernkreisErhoehen = False And AnlegenWennNeu = True

@@ -581,7 +581,7 @@ Public Class reklamation
     End Function
     
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim fExists As Boolean = existsRecord("reklamation", "Nummer", 0, Nothing)
+        Dim fExists As Boolean = existsRecord("reklamation", "Nummer", Me.Nummer, Nothing)
         Dim strSQL As String = String.Empty
 
         If Not fExists And AnlegenWennNeu Then

@@ -135,7 +135,7 @@ Public Class s_bl
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("s_bl", "Nummer", 0, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("s_bl", "Nummer", Me.Nummer, Nothing)
         Dim myStatement As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then

@@ -120,7 +120,7 @@ Public Class s_bl2
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("s_bl2", "Nummer", 0, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("s_bl2", "Nummer", Me.Nummer, Nothing)
         Dim myStatement As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then

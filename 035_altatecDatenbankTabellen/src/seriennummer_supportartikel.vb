@@ -193,7 +193,7 @@ Public Class seriennummer_supportartikel
     ''' <param name="Datenbank">Database Object</param>
     ''' <returns>Boolean</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("seriennummer_supportartikel", "Nummer", 0, Nothing)
+        Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("seriennummer_supportartikel", "Nummer", Me.Nummer, Nothing)
         Dim strSQL As String = String.Empty
 
         If vorhanden = False And AnlegenWennNeu = True Then

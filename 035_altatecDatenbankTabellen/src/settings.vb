@@ -1061,7 +1061,7 @@ End Sub
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim bNeu = altatec.Database.MySql.existsRecord("settings","Nummer",0,Nothing) 
+        Dim bNeu = altatec.Database.MySql.existsRecord("settings","Nummer",Me.Nummer,Nothing) 
         Dim sSQL As String = String.empty
         IF bNeu = false AND AnlegenWennNeu
             If Nummer = -1

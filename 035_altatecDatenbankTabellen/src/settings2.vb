@@ -1189,7 +1189,7 @@ Public Class settings2
         Return MySqlHelper.EscapeString(value)
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim ex As Boolean = altatec.Database.MySql.existsRecord("settings2", "Nummer", 0, Nothing)
+        Dim ex As Boolean = altatec.Database.MySql.existsRecord("settings2", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String
         sSQL = String.Empty
         If ex = False And AnlegenWennNeu = True Then

@@ -160,7 +160,7 @@ Public Class shop_artikelzuordnung
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_artikelzuordnung", "ID", 0, Nothing)
+        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_artikelzuordnung", "ID", Me.ID, Nothing)
         Dim stmt As String = String.Empty
         If Not isNew And AnlegenWennNeu Then
             If ID = -1 Then ID = New Database.Database().ZählerID("shop_artikelzuordnung")

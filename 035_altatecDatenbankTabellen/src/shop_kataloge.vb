@@ -145,7 +145,7 @@ Public Class shop_kataloge
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_kataloge", "ID", 0, Nothing)
+        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_kataloge", "ID", Me.ID, Nothing)
         Dim stmt As String = String.Empty
         If Not isNew And AnlegenWennNeu Then
             If ID = -1 Then ID = New Database.Database().ZählerID("shop_kataloge")

@@ -845,7 +845,7 @@ Public Class spedition
     ''' <returns>Ergebnis der SQLKommandos.</returns>
     Public Function Update(Optional ByVal AnlegenWennNeu As Boolean = True) As Boolean
 
-        Dim fExists As Boolean = altatec.Database.MySql.existsRecord("spedition", "Nummer", 0, Nothing)
+        Dim fExists As Boolean = altatec.Database.MySql.existsRecord("spedition", "Nummer", Me.Nummer, Nothing)
 
         Dim SQL As String = String.Empty
 

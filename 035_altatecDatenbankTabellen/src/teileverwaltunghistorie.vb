@@ -276,7 +276,7 @@ Public Class teileverwaltunghistorie
         Return OC
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim NeuerDatensatz As Boolean = existsRecord("teileverwaltunghistorie", "Nummer", 0)
+        Dim NeuerDatensatz As Boolean = existsRecord("teileverwaltunghistorie", "Nummer", Me.Nummer)
         Dim xSql As String = String.Empty
 
         If NeuerDatensatz = False And AnlegenWennNeu = True Then

@@ -240,7 +240,7 @@ Public Class teileverwaltungkopf
         Return OC
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim NeuerDatensatz As Boolean = existsRecord("teileverwaltungkopf", "Nummer", 0)
+        Dim NeuerDatensatz As Boolean = existsRecord("teileverwaltungkopf", "Nummer", Me.Nummer)
         Dim xSql As String = String.Empty
 
         If NeuerDatensatz = False And AnlegenWennNeu = True Then

@@ -482,7 +482,7 @@ Public Class telefoneinheiten
   End Function
 
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-    Dim bNew As Boolean = altatec.Database.MySql.existsRecord("telefoneinheiten", "Zähler", 0, Nothing)
+    Dim bNew As Boolean = altatec.Database.MySql.existsRecord("telefoneinheiten", "Zähler", Me.Zähler, Nothing)
     Dim sAbfrage As String = String.Empty
     If Not bNew And AnlegenWennNeu Then
       If Me.Zähler = -1 Then

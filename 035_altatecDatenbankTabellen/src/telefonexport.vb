@@ -177,7 +177,7 @@ Public Class telefonexport
 	''' <param name="Datenbank">Datenbank, in die geschrieben wird</param>
 	''' <returns>True, wenn erfolgreich; False, wenn fehlgeschlagen</returns>
 	Public Function Update( AnlegenWennNeu As Boolean, Datenbank As altatec.database.Database) As Boolean 
-		Dim Exists As Boolean = altatec.Database.MySql.existsRecord("telefonexport", "Nummer", 0L, Nothing)
+		Dim Exists As Boolean = altatec.Database.MySql.existsRecord("telefonexport", "Nummer", Me.Nummer, Nothing)
 		Dim SQL As String = String.Empty
 
 		If Not Exists And AnlegenWennNeu Then

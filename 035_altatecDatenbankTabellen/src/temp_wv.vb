@@ -307,7 +307,7 @@ End Function
 
 Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-Dim DatensatzExistiert As Boolean = existsRecord("temp_wv", "Nummer", 0, Nothing)
+Dim DatensatzExistiert As Boolean = existsRecord("temp_wv", "Nummer", Me.Nummer, Nothing)
 
 Dim sSQLBefehl As String =String.empty
 

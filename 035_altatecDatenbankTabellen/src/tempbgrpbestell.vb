@@ -242,7 +242,7 @@ Public Class tempbgrpbestell
   ''' <param name="Datenbank">Datenbank. [Optional, bei Angabe von NULL, wird die als Standard angemeldete Datenbank verwendet]</param>
   ''' <returns>True wenn Geklappt hat.</returns>
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-    Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("tempbgrpbestell", "Nummer", 0, Nothing)
+    Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("tempbgrpbestell", "Nummer", Me.Nummer, Nothing)
     Dim sSQL As String = String.Empty
     Dim sMenge As String = Menge.ToString(Globalization.CultureInfo.InvariantCulture)
 

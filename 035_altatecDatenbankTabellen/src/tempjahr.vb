@@ -320,7 +320,7 @@ Public Class tempjahr
                            Datenbank As altatec.Database.Database) As Boolean
         Dim result As Boolean
         Dim Actualizar As Boolean
-        Actualizar = altatec.Database.MySql.existsRecord("tempjahr", "Nummer", 0, Nothing)
+        Actualizar = altatec.Database.MySql.existsRecord("tempjahr", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String = String.Empty
         'Select Statement dynamisch zusammensetzen
         If Not Actualizar And AnlegenWennNeu Then

@@ -1164,7 +1164,7 @@ Public Class tempkalender
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim Exist As Boolean = altatec.Database.MySql.existsRecord("tempkalender", "Nummer", Nothing, Nothing)
+        Dim Exist As Boolean = altatec.Database.MySql.existsRecord("tempkalender", "Nummer", Me.Nummer, Nothing)
         Dim sql As String = String.Empty
         If Exist = False And AnlegenWennNeu = True Then
 

@@ -217,7 +217,7 @@ Public Class tempstrukturliste
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim Bestehend As Boolean = altatec.Database.MySql.existsRecord("tempstrukturliste", "Nummer", 0, Nothing)
+        Dim Bestehend As Boolean = altatec.Database.MySql.existsRecord("tempstrukturliste", "Nummer", Me.Nummer, Nothing)
         Dim SQL As String = String.Empty
 
         If Not Bestehend And AnlegenWennNeu Then

@@ -278,7 +278,7 @@ Public Class tempstueckliste
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
-        Dim Found As Boolean = altatec.Database.MySql.existsRecord("tempstueckliste", "Nummer", 0, Nothing)
+        Dim Found As Boolean = altatec.Database.MySql.existsRecord("tempstueckliste", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String = String.Empty
 
         If Not Found And AnlegenWennNeu Then

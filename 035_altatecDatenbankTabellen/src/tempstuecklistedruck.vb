@@ -244,7 +244,7 @@ Public Class tempstuecklistedruck
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
-        Dim Found As Boolean = altatec.Database.MySql.existsRecord("tempstuecklistedruck", "Nummer", 0, Nothing)
+        Dim Found As Boolean = altatec.Database.MySql.existsRecord("tempstuecklistedruck", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String = String.Empty
 
         If Not Found And AnlegenWennNeu Then

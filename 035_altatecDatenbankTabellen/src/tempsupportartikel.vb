@@ -235,7 +235,7 @@ Inherits altatec.MVVM.EntitieBase
     Public Overloads Function Update(ByVal AnlegenWennNeu As Boolean, _
                                      ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim bExistiertBereits As Boolean = altatec.Database.MySql.existsRecord("tempsupportartikel", "Nummer", 0, Nothing)
+        Dim bExistiertBereits As Boolean = altatec.Database.MySql.existsRecord("tempsupportartikel", "Nummer", Me.Nummer, Nothing)
         Dim m_strSQL As String = String.Empty
         If Not bExistiertBereits And AnlegenWennNeu Then
             'Einfügen mit AutoIncrement-ID

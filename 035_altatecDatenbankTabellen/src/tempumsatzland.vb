@@ -261,7 +261,7 @@ Public Class tempumsatzland
     ''' <param name="Datenbank"></param>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         Dim Erg As Boolean
-        Dim InsertOrUpdate As Boolean = altatec.Database.MySql.existsRecord("tempumsatzland", "Nummer", 0, Nothing)
+        Dim InsertOrUpdate As Boolean = altatec.Database.MySql.existsRecord("tempumsatzland", "Nummer", Me.Nummer, Nothing)
         Dim sql As String = String.Empty
 
         If InsertOrUpdate = False And AnlegenWennNeu = True Then

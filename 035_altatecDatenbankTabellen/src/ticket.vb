@@ -1268,7 +1268,7 @@ Public Class ticket
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
         Dim _Return As Boolean = False
 
-        Dim existigerTicket As Boolean = altatec.Database.MySql.existsRecord("ticket", "Nummer", 0, Nothing)
+        Dim existigerTicket As Boolean = altatec.Database.MySql.existsRecord("ticket", "Nummer", Me.Nummer, Nothing)
 
         Dim QueryString As String = String.Empty
         If Not existigerTicket And AnlegenWennNeu Then

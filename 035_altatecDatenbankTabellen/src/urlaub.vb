@@ -254,7 +254,7 @@ Public Class urlaub
 #End Region
 #Region "Insert oder Update"
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim blnRecordExists As Boolean = altatec.Database.MySql.existsRecord("urlaub", "Nummer", 0, Nothing)
+        Dim blnRecordExists As Boolean = altatec.Database.MySql.existsRecord("urlaub", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String = String.Empty
         If blnRecordExists = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then Me.Nummer = New Database.Database().ZählerID("urlaub") 'Primary über Zählertabelle versorgen

@@ -222,7 +222,7 @@ Public Class vertreterprovision
     ''' <returns>Der Pass aktuellen Datensatzes in der Datenbank</returns>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
         Dim Neu As Boolean = False
-        Neu = altatec.Database.MySql.existsRecord("vertreterprovision", "Nummer", 0, Nothing)
+        Neu = altatec.Database.MySql.existsRecord("vertreterprovision", "Nummer", Me.Nummer, Nothing)
 
         Dim res As Boolean
         Dim strSQL As String = String.Empty

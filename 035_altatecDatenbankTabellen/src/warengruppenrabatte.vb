@@ -577,7 +577,7 @@ Public Class warengruppenrabatte
     Public Function Update( _
         ByVal AnlegenWennNeu As Boolean, _
         ByVal Datenbank As Database.Database) As Boolean
-        Dim bNeuerDatensatz As Boolean = altatec.Database.MySql.existsRecord("warengruppenrabatte", "Nummer", 0, Nothing)
+        Dim bNeuerDatensatz As Boolean = altatec.Database.MySql.existsRecord("warengruppenrabatte", "Nummer", Me.Nummer, Nothing)
         Dim sSQL As String = String.Empty
         If bNeuerDatensatz = False And AnlegenWennNeu = True Then
             'muss angelegt werden

@@ -303,7 +303,7 @@ Public Class webauftragpos
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim bisvorhanden = existsRecord("webauftragpos", "Nummer", 0, Nothing)
+        Dim bisvorhanden = existsRecord("webauftragpos", "Nummer", Me.Nummer, Nothing)
         Dim sql = String.Empty
 
         If bisvorhanden = False And AnlegenWennNeu = True Then

@@ -655,7 +655,7 @@ Public Class werkstattauftragkopf : Inherits altatec.MVVM.EntitieBase
 
        Public Function Update(ByVal AnlegenWennNeu As Boolean, _
                   ByVal Datenbank As altatec.Database.Database) As Boolean
-           Dim recordExists As Boolean = altatec.Database.MySql.existsRecord("werkstattauftragkopf", "Nummer", 0, Nothing)
+           Dim recordExists As Boolean = altatec.Database.MySql.existsRecord("werkstattauftragkopf", "Nummer", Me.Nummer, Nothing)
            Dim strSql As String = String.Empty
 
            If recordExists = False And AnlegenWennNeu = True Then

@@ -786,7 +786,7 @@ Public Class wiedervorlage : Inherits altatec.MVVM.EntitieBase
         Return liste
     End Function
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean    'speichert das Objekt wiedervorlage
-        Dim JaNeinExist As Boolean = altatec.Database.MySql.existsRecord("wiedervorlage", "nummer", 0, Nothing)
+        Dim JaNeinExist As Boolean = altatec.Database.MySql.existsRecord("wiedervorlage", "nummer", Me.nummer, Nothing)
         Dim strSQL As String = String.Empty
         If Not JaNeinExist And AnlegenWennNeu Then
 

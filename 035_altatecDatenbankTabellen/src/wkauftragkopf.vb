@@ -513,7 +513,7 @@ Public Class wkauftragkopf
     End Function
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
-        Dim entryExists = existsRecord("wkauftragkopf", "Nummer", 0, Nothing)
+        Dim entryExists = existsRecord("wkauftragkopf", "Nummer", Me.Nummer, Nothing)
         Dim sql = String.Empty
 
         If Not entryExists And AnlegenWennNeu Then

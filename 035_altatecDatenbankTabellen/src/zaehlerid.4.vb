@@ -12,9 +12,7 @@ Partial Public Class zaehlerid : Inherits altatec.MVVM.EntitieBase
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
         Dim VorhandenZaehlerId As Boolean
-        ' The lookup passes the literal 0 and Nothing, not this object's Nummer. So the
-        ' insert/update choice does not depend on which Nummer this instance holds.
-        VorhandenZaehlerId = altatec.Database.MySql.existsRecord("zaehlerid", "Nummer", 0, Nothing)
+        VorhandenZaehlerId = altatec.Database.MySql.existsRecord("zaehlerid", "Nummer", Me.Nummer, Nothing)
         ' Both branches below assign Sql, so this empty start value never reaches the database.
         Dim Sql As String = String.Empty
 

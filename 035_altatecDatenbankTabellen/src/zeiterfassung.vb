@@ -382,7 +382,7 @@ Public Class zeiterfassung
   End Function
 
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-    Dim SatzExistiert As Boolean = altatec.Database.MySql.existsRecord("zeiterfassung", "Nummer", 0, Nothing)
+    Dim SatzExistiert As Boolean = altatec.Database.MySql.existsRecord("zeiterfassung", "Nummer", Me.Nummer, Nothing)
     Dim SQLBefehl As String = String.Empty
     If SatzExistiert = False And AnlegenWennNeu = True Then
       If Nummer = -1 Then

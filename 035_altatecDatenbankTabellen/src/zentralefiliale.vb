@@ -134,7 +134,7 @@ Public Class zentralefiliale
   End Function
 
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-    Dim SatzExistiert As Boolean = altatec.Database.MySql.existsRecord("zentralefiliale", "ALTATECNummer1", 0, Nothing)
+    Dim SatzExistiert As Boolean = altatec.Database.MySql.existsRecord("zentralefiliale", "ALTATECNummer1", Me.ALTATECNummer1, Nothing)
     Dim SQLBefehl As String = String.Empty
     If SatzExistiert = False And AnlegenWennNeu = True Then
       If ALTATECNummer1 = -1 Then
