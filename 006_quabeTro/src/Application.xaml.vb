@@ -45,13 +45,14 @@ Public Partial Class Application
         nIcon.Text = "altatec - Auswahlmenü"
         nIcon.Visible = True
 
-        ' If the watcher cannot be set up, the error is swallowed and the menu runs without admin
+        ' If the watcher cannot be set up, the error goes to the trace and the menu runs without admin
         ' close.
         Try
             _AdminClose = New AdminCloseWatcher
             AddHandler _AdminClose.ExitRequest, AddressOf OnExitRequest
             AdminClose.CheckFile()
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError("AdminCloseWatcher could not be started: " & ex.ToString())
 
         End Try
         

@@ -37,10 +37,11 @@ Public Class Application
         Try
             AdminClose = New AdminCloseWatcher
             AddHandler AdminClose.ExitRequest, AddressOf OnExitRequest
-            ' Errors while setting up the watcher are swallowed, so the application still starts
+            ' Errors while setting up the watcher go to the trace, and the application still starts
             ' without it.
             AdminClose.CheckFile()
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError("AdminCloseWatcher could not be started: " & ex.ToString())
 
         End Try
 
