@@ -144,9 +144,7 @@ Public Class Application
 
                 Dim startWindow As MainWindow = New MainWindow
 
-                ' And does not short-circuit, so CheckDBVerbindung and CheckUserLogin both always
-                ' run.
-                If String.IsNullOrEmpty(CheckDBVerbindung()) = False And CheckUserLogin("", "") = True Then
+                If String.IsNullOrEmpty(CheckDBVerbindung()) = False Then
                     guideToConnectionSettings(startWindow)
                 Else
                     ' e.Args excludes the executable path, so e.Args(0) is the same value
