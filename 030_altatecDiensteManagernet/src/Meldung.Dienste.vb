@@ -47,12 +47,12 @@ Partial Public Class Meldung
                 retVal.Add(New Meldung With {
                            .Nummer = dr("Nummer"),
                            .Betreff = dr("Betreff"),
-                           .Bemerkung = dr("Messages"),
-                           .Computer = dr("Computer"),
+                           .Bemerkung = brinoFen.altatecClass.DBNullConverterString(dr("Messages")),
+                           .Computer = brinoFen.altatecClass.DBNullConverterString(dr("Computer")),
                            .Uhrzeit = CDate(dr("Uhrzeit")),
-                           .Anwender = dr("User"),
-                           .Anwendung = dr("App"),
-                           .Modul = dr("Modul")
+                           .Anwender = brinoFen.altatecClass.DBNullConverterString(dr("User")),
+                           .Anwendung = brinoFen.altatecClass.DBNullConverterString(dr("App")),
+                           .Modul = brinoFen.altatecClass.DBNullConverterString(dr("Modul"))
                        })
             Next
         End If
