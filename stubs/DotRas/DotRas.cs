@@ -92,7 +92,8 @@ namespace DotRas
         public void HangUp() { }
     }
 
-    public class RasDialer
+    // A component, as DotRas's own RasDialer is, so a caller can dispose it (024's VPN dial does).
+    public class RasDialer : System.ComponentModel.Component
     {
         public bool AllowUseStoredCredentials { get; set; }
         public string EntryName { get; set; }
