@@ -31,7 +31,7 @@ Namespace Entities.Common
             End Get
             Set(value As String)
                 altatecClass.WriteReg("ODBCDBName", value)
-                OnPropertyChanged("Name")
+                OnPropertyChanged("Database")
             End Set
         End Property
 
