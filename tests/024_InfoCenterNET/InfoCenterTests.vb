@@ -15,6 +15,8 @@ Public Class InfoCenterTests
     Private Const App As String = "Lantelix EDV - Dienstleistungen"
     Private ReadOnly nr As Long = 870000000 + New Random().Next(9999999)
     Private ReadOnly firma As String = "T024 Firma " & Guid.NewGuid().ToString("N").Substring(0, 8)
+    ' The general-information folder a test had to create (-1: none).
+    Private allgemeinId As Long = -1
 
     Public Sub New()
         altatecClass.getDBConn()
@@ -112,9 +114,49 @@ Public Class InfoCenterTests
         Assert.Equal(1L, CLng(ErsterWert("SELECT COUNT(*) FROM ordner WHERE ALTATECNummer = @p0 AND ParentID = 0", nr)))
     End Sub
 
+    <Fact>
+    Public Sub EntryDroppedOnAFolderNotYetOpenedJoinsTheFoldersEntries()
+        Dim hauptordner = New AdressenImport(Adresse()).Start().Single()
+        Dim ziel = hauptordner.Add("T024 Ziel")
+        Assert.True(New Infodb With {.Kurzbeschreibung = "T024 Vorhanden", .OrdnerID = ziel.ID, .Datum = Date.Now}.ToDatabase())
+        Dim verschoben As New Infodb With {.Kurzbeschreibung = "T024 Verschoben", .OrdnerID = hauptordner.ID, .Datum = Date.Now}
+        Assert.True(verschoben.ToDatabase())
+
+        ' The target folder's entries were never loaded when the entry is dropped on it.
+        Dim tree As New TreeItemWrapper(ziel, Nothing)
+        tree.Drop(New GongSolutions.Wpf.DragDrop.DropInfo(New TreeItemWrapper(verschoben, Nothing), tree))
+
+        Dim loaded As New Threading.ManualResetEventSlim()
+        AddHandler tree.PropertyChanged, Sub(s, e) If e.PropertyName = "Nodes" Then loaded.Set()
+        If tree.Nodes Is Nothing Then Assert.True(loaded.Wait(30000))
+        Assert.Equal({"T024 Verschoben", "T024 Vorhanden"}, tree.Nodes.Select(Function(n) n.ToString()).OrderBy(Function(n) n).ToList())
+    End Sub
+
+    <Fact>
+    Public Sub RootOfAUserWithoutRecentAddressesShowsTheGeneralInformationFolder()
+        Dim user = "t024 " & nr
+        Sql("INSERT INTO s_user (Username) VALUES (@p0)", user)
+        altatecClass.Username = user
+        If TreeItemWrapperHistory.Instance IsNot Nothing Then altatecClass.FireDatenGeladen()
+        If CLng(ErsterWert("SELECT COUNT(*) FROM ordner WHERE ParentID = 0 AND Name = 'Allgemeine Informationen'")) = 0 Then
+            Dim allgemein As New Ordner With {.Name = "Allgemeine Informationen", .ParentID = 0, .ALTATECNummer = 999999999}
+            Assert.True(allgemein.ToDatabase())
+            allgemeinId = allgemein.ID
+        End If
+
+        Dim tree As New TreeItemWrapper(New Ordner With {.Name = "Mein InfoCenter", .ParentID = -1}, Nothing)
+        Dim loaded As New Threading.ManualResetEventSlim()
+        AddHandler tree.PropertyChanged, Sub(s, e) If e.PropertyName = "Nodes" Then loaded.Set()
+        tree.ReloadNodes()
+        Assert.True(loaded.Wait(30000))
+
+        Assert.Contains("Allgemeine Informationen", tree.Nodes.Select(Function(n) n.ToString()))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Sql("DELETE FROM gruppen WHERE Gruppenname = @p0", "t024 " & nr)
         Sql("DELETE FROM s_user WHERE Username = @p0", "t024 " & nr)
+        Sql("DELETE FROM ordner WHERE ID = @p0", allgemeinId)
         For Each n In {nr, nr + 1}
             Sql("DELETE FROM infodb WHERE OrdnerID IN (SELECT ID FROM ordner WHERE ALTATECNummer = @p0)", n)
             Sql("DELETE FROM ordner WHERE ALTATECNummer = @p0", n)
