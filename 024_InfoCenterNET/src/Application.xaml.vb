@@ -106,12 +106,13 @@ Class Application
     End Sub
 
     Private Sub SetupAdminClose()
-        ' If setup throws, the application runs without admin shutdown.
+        ' If setup throws, the error goes to the trace and the application runs without admin shutdown.
         Try
             AdminClose = New AdminCloseWatcher
             AddHandler AdminClose.ExitRequest, AddressOf OnExitRequest
             AdminClose.CheckFile()
         Catch ex As Exception
+            System.Diagnostics.Trace.TraceError("AdminCloseWatcher could not be started: " & ex.ToString())
 
         End Try
     End Sub
