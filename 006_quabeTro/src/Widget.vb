@@ -19,6 +19,12 @@ Public Class Widget
         Return cmd
     End Function
 
+    ''' <summary>Closes what a load left open when its query or a row failed.</summary>
+    Friend Shared Sub CloseAfterFailedLoad(rs As ADODB.Recordset, con As ADODB.Connection)
+        If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+        If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+    End Sub
+
 #Region "News"
     Public Class News
 
@@ -69,8 +75,7 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadNewsData()")
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+            CloseAfterFailedLoad(rs, con)
         End Try
 
         Return MyData
@@ -151,8 +156,7 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadTicketsData()")
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+            CloseAfterFailedLoad(rs, con)
         End Try
 
         Return MyData
@@ -220,8 +224,7 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadAuftraegeData()")
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+            CloseAfterFailedLoad(rs, con)
         End Try
 
         Return MyData
@@ -282,8 +285,7 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadAngeboteData()")
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+            CloseAfterFailedLoad(rs, con)
         End Try
 
         Return MyData
@@ -341,8 +343,7 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadAnrufeData()")
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+            CloseAfterFailedLoad(rs, con)
         End Try
 
         Return MyData
@@ -396,8 +397,7 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadServiceReportData()")
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+            CloseAfterFailedLoad(rs, con)
         End Try
 
         Return MyData
@@ -568,8 +568,7 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadTermineData()")
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+            CloseAfterFailedLoad(rs, con)
         End Try
 
         Return MyData
@@ -651,8 +650,7 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadWiedervorlagenData()")
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+            CloseAfterFailedLoad(rs, con)
         End Try
 
         Return MyData
@@ -720,8 +718,7 @@ Public Class Widget
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "LoadEmailsData()")
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+            CloseAfterFailedLoad(rs, con)
         End Try
 
         Return MyData

@@ -226,8 +226,7 @@ Partial Public Class MainWindow
             con.Close()
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "quabeTro.NET", "MenueLaden()")
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+            Widget.CloseAfterFailedLoad(rs, con)
         End Try
         Return liste
     End Function
