@@ -1,16 +1,13 @@
 Public Class RechteLeser
 
-    Private Shared _leseFehler As Boolean
-
     Private Shared _exportRecht As Boolean?
 
     Public Shared ReadOnly Property ExportRecht As Boolean
         Get
             If Not _exportRecht.HasValue Then
                 _exportRecht = GetRight(24)
-                If _leseFehler Then _exportRecht = Nothing : Return False
             End If
-            Return _exportRecht
+            Return If(_exportRecht, False)
         End Get
     End Property
 
@@ -20,9 +17,8 @@ Public Class RechteLeser
         Get
             If Not _adminRecht.HasValue Then
                 _adminRecht = GetRight(7)
-                If _leseFehler Then _adminRecht = Nothing : Return False
             End If
-            Return _adminRecht
+            Return If(_adminRecht, False)
         End Get
     End Property
 
@@ -31,18 +27,18 @@ Public Class RechteLeser
         Get
             If Not _auftragsStatistikRecht.HasValue Then
                 _auftragsStatistikRecht = GetRight(18)
-                If _leseFehler Then _auftragsStatistikRecht = Nothing : Return False
             End If
-            Return _auftragsStatistikRecht
+            Return If(_auftragsStatistikRecht, False)
         End Get
     End Property
 
-    Private Shared Function GetRight(id As Integer) As Boolean
+    ''' <summary>The right, or Nothing when it could not be read, so that it is read again next time.</summary>
+    Private Shared Function GetRight(id As Integer) As Boolean?
         Dim errStr As String = ""
         Dim dt As DataTable = brinoFen.altatecClass.getDataTable("SELECT Recht" & id & " FROM s_user WHERE Username = '" & AuswertungenSQL.SQLText(brinoFen.altatecClass.Username) & "';", errStr)
-        _leseFehler = Not String.IsNullOrEmpty(errStr)
+        If Not String.IsNullOrEmpty(errStr) Then Return Nothing
         If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
-            Return dt.Rows(0)("Recht" & id)
+            Return CBool(dt.Rows(0)("Recht" & id))
         End If
         Return False
     End Function
