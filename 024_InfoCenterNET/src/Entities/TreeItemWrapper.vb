@@ -986,7 +986,7 @@ Public NotInheritable Class TreeItemWrapper
                                                      If a IsNot Nothing Then
                                                          ' The new folder is added to the current list
                                                          ' directly, without reloading from the database.
-                                                         If Me.Nodes IsNot Nothing Then Me._nodes.Add(New TreeItemWrapper(a, Me))
+                                                         If Me._nodes IsNot Nothing Then Me._nodes.Add(New TreeItemWrapper(a, Me))
                                                          Me.OnPropertyChanged("Nodes")
                                                      End If
                                                  Else
