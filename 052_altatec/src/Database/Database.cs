@@ -73,7 +73,8 @@ namespace altatec.Database
         public Int64 ZählerID(String tabelle)
         {
             Int64 id = -1;
-            using (DisposableContainer container = MySql.GetContainer(String.Format("SELECT {0} FROM zaehlerid", tabelle), _connectionString == null ? null : this))
+            Database database = _connectionString == null ? null : this;
+            using (DisposableContainer container = MySql.GetContainer(String.Format("SELECT {0} FROM zaehlerid", tabelle), database))
             {
                 if(container.Reader.HasRows)
                 { 
@@ -84,7 +85,7 @@ namespace altatec.Database
                 }
             }
 
-            MySql.ExecuteNonQuery(String.Format("UPDATE zaehlerid SET {0} = {0} + 1;", tabelle), _connectionString == null ? null : this);
+            MySql.ExecuteNonQuery(String.Format("UPDATE zaehlerid SET {0} = {0} + 1;", tabelle), database);
 
             return id;
         }
