@@ -134,8 +134,8 @@ Public Class TagHelper
             While foundAbort = False
                 'es kommt vor, dass in den grenzwerten AND geschrieben wird
                 'darum prüfen wir ein teiltext immer erst ab dem ersten AND
-                If Texte.IndexOf(" and", StartIndex) < 0 Then Exit While
                 StartIndex = Texte.IndexOf(" and", StartIndex)
+                If StartIndex < 0 Then Exit While
 
                 'am Schluss wird die Bedingung erst später formuliert. WEnn wir das erste Mal ein AND finden wollen, welches aktuell nicht ausgefüllt ist, sind wir bereit zu aborten
                 If EvenApostrophs(Texte.Substring(0, StartIndex)) = True Then
