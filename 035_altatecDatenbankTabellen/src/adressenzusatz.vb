@@ -648,172 +648,172 @@ Public Class adressenzusatz
                     Else
                         For Each Feld As String In FeldArray
                             Select Case Feld.Trim
-                                Case "EMISNUMMER"
-                                    If Not Cont.Reader.IsDBNull(0) Then
+                                Case "EMISNUMMER", "ALTATECNUMMER"
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ALTATECNummer")) Then
                                         toAdd.ALTATECNummer = Cont.Reader.Item("ALTATECNummer")
                                     End If
                                 Case "TEXT001"
-                                    If Not Cont.Reader.IsDBNull(1) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text001")) Then
                                         toAdd.Text001 = Cont.Reader.Item("Text001").ToString
                                     End If
                                 Case "TEXT002"
-                                    If Not Cont.Reader.IsDBNull(2) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text002")) Then
                                         toAdd.Text002 = Cont.Reader.Item("Text002").ToString
                                     End If
                                 Case "TEXT003"
-                                    If Not Cont.Reader.IsDBNull(3) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text003")) Then
                                         toAdd.Text003 = Cont.Reader.Item("Text003").ToString
                                     End If
                                 Case "TEXT004"
-                                    If Not Cont.Reader.IsDBNull(4) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text004")) Then
                                         toAdd.Text004 = Cont.Reader.Item("Text004").ToString
                                     End If
                                 Case "TEXT005"
-                                    If Not Cont.Reader.IsDBNull(5) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text005")) Then
                                         toAdd.Text005 = Cont.Reader.Item("Text005").ToString
                                     End If
                                 Case "TEXT006"
-                                    If Not Cont.Reader.IsDBNull(6) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text006")) Then
                                         toAdd.Text006 = Cont.Reader.Item("Text006").ToString
                                     End If
                                 Case "TEXT007"
-                                    If Not Cont.Reader.IsDBNull(7) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text007")) Then
                                         toAdd.Text007 = Cont.Reader.Item("Text007").ToString
                                     End If
                                 Case "TEXT008"
-                                    If Not Cont.Reader.IsDBNull(8) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text008")) Then
                                         toAdd.Text008 = Cont.Reader.Item("Text008").ToString
                                     End If
                                 Case "TEXT009"
-                                    If Not Cont.Reader.IsDBNull(9) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text009")) Then
                                         toAdd.Text009 = Cont.Reader.Item("Text009").ToString
                                     End If
                                 Case "TEXT010"
-                                    If Not Cont.Reader.IsDBNull(10) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text010")) Then
                                         toAdd.Text010 = Cont.Reader.Item("Text010").ToString
                                     End If
                                 Case "TEXT011"
-                                    If Not Cont.Reader.IsDBNull(11) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text011")) Then
                                         toAdd.Text011 = Cont.Reader.Item("Text011").ToString
                                     End If
                                 Case "TEXT012"
-                                    If Not Cont.Reader.IsDBNull(12) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text012")) Then
                                         toAdd.Text012 = Cont.Reader.Item("Text012").ToString
                                     End If
                                 Case "TEXT013"
-                                    If Not Cont.Reader.IsDBNull(13) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text013")) Then
                                         toAdd.Text013 = Cont.Reader.Item("Text013").ToString
                                     End If
                                 Case "TEXT014"
-                                    If Not Cont.Reader.IsDBNull(14) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text014")) Then
                                         toAdd.Text014 = Cont.Reader.Item("Text014").ToString
                                     End If
                                 Case "TEXT015"
-                                    If Not Cont.Reader.IsDBNull(15) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text015")) Then
                                         toAdd.Text015 = Cont.Reader.Item("Text015").ToString
                                     End If
                                 Case "TEXT016"
-                                    If Not Cont.Reader.IsDBNull(16) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text016")) Then
                                         toAdd.Text016 = Cont.Reader.Item("Text016").ToString
                                     End If
                                 Case "TEXT017"
-                                    If Not Cont.Reader.IsDBNull(17) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text017")) Then
                                         toAdd.Text017 = Cont.Reader.Item("Text017").ToString
                                     End If
                                 Case "TEXT018"
-                                    If Not Cont.Reader.IsDBNull(18) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text018")) Then
                                         toAdd.Text018 = Cont.Reader.Item("Text018").ToString
                                     End If
                                 Case "TEXT019"
-                                    If Not Cont.Reader.IsDBNull(19) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text019")) Then
                                         toAdd.Text019 = Cont.Reader.Item("Text019").ToString
                                     End If
                                 Case "TEXT020"
-                                    If Not Cont.Reader.IsDBNull(20) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text020")) Then
                                         toAdd.Text020 = Cont.Reader.Item("Text020").ToString
                                     End If
                                 Case "TEXT021"
-                                    If Not Cont.Reader.IsDBNull(21) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text021")) Then
                                         toAdd.Text021 = Cont.Reader.Item("Text021").ToString
                                     End If
                                 Case "TEXT022"
-                                    If Not Cont.Reader.IsDBNull(22) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text022")) Then
                                         toAdd.Text022 = Cont.Reader.Item("Text022").ToString
                                     End If
                                 Case "TEXT023"
-                                    If Not Cont.Reader.IsDBNull(23) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text023")) Then
                                         toAdd.Text023 = Cont.Reader.Item("Text023").ToString
                                     End If
                                 Case "TEXT024"
-                                    If Not Cont.Reader.IsDBNull(24) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text024")) Then
                                         toAdd.Text024 = Cont.Reader.Item("Text024").ToString
                                     End If
                                 Case "TEXT025"
-                                    If Not Cont.Reader.IsDBNull(25) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text025")) Then
                                         toAdd.Text025 = Cont.Reader.Item("Text025").ToString
                                     End If
                                 Case "TEXT026"
-                                    If Not Cont.Reader.IsDBNull(26) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text026")) Then
                                         toAdd.Text026 = Cont.Reader.Item("Text026").ToString
                                     End If
                                 Case "TEXT027"
-                                    If Not Cont.Reader.IsDBNull(27) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text027")) Then
                                         toAdd.Text027 = Cont.Reader.Item("Text027").ToString
                                     End If
                                 Case "TEXT028"
-                                    If Not Cont.Reader.IsDBNull(28) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text028")) Then
                                         toAdd.Text028 = Cont.Reader.Item("Text028").ToString
                                     End If
                                 Case "TEXT029"
-                                    If Not Cont.Reader.IsDBNull(29) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text029")) Then
                                         toAdd.Text029 = Cont.Reader.Item("Text029").ToString
                                     End If
                                 Case "TEXT030"
-                                    If Not Cont.Reader.IsDBNull(30) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text030")) Then
                                         toAdd.Text030 = Cont.Reader.Item("Text030").ToString
                                     End If
                                 Case "MEMO001"
-                                    If Not Cont.Reader.IsDBNull(31) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Memo001")) Then
                                         toAdd.Memo001 = Cont.Reader.Item("Memo001").ToString
                                     End If
                                 Case "MEMO002"
-                                    If Not Cont.Reader.IsDBNull(32) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Memo002")) Then
                                         toAdd.Memo002 = Cont.Reader.Item("Memo002").ToString
                                     End If
                                 Case "MEMO003"
-                                    If Not Cont.Reader.IsDBNull(33) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Memo003")) Then
                                         toAdd.Memo003 = Cont.Reader.Item("Memo003").ToString
                                     End If
                                 Case "MEMO004"
-                                    If Not Cont.Reader.IsDBNull(34) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Memo004")) Then
                                         toAdd.Memo004 = Cont.Reader.Item("Memo004").ToString
                                     End If
                                 Case "MEMO005"
-                                    If Not Cont.Reader.IsDBNull(35) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Memo005")) Then
                                         toAdd.Memo005 = Cont.Reader.Item("Memo005").ToString
                                     End If
                                 Case "MEMO006"
-                                    If Not Cont.Reader.IsDBNull(36) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Memo006")) Then
                                         toAdd.Memo006 = Cont.Reader.Item("Memo006").ToString
                                     End If
                                 Case "MEMO007"
-                                    If Not Cont.Reader.IsDBNull(37) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Memo007")) Then
                                         toAdd.Memo007 = Cont.Reader.Item("Memo007").ToString
                                     End If
                                 Case "MEMO008"
-                                    If Not Cont.Reader.IsDBNull(38) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Memo008")) Then
                                         toAdd.Memo008 = Cont.Reader.Item("Memo008").ToString
                                     End If
                                 Case "MEMO009"
-                                    If Not Cont.Reader.IsDBNull(39) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Memo009")) Then
                                         toAdd.Memo009 = Cont.Reader.Item("Memo009").ToString
                                     End If
                                 Case "MEMO010"
-                                    If Not Cont.Reader.IsDBNull(40) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Memo010")) Then
                                         toAdd.Memo010 = Cont.Reader.Item("Memo010").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not Cont.Reader.IsDBNull(41) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("TStamp")) Then
                                         toAdd.TStamp = Cont.Reader.GetDateTime("TStamp")
                                     End If
                             End Select
