@@ -489,67 +489,67 @@ Public Class aktionen
 						For Each sFeld As String In arrFelder
 							Select Case sFeld.Trim()
 								Case "KZ_EMAILAKTION"
-									If Not objContainer.Reader.IsDBNull(0) Then objAktion.KZ_EmailAktion = objContainer.Reader("KZ_EmailAktion").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("KZ_EmailAktion")) Then objAktion.KZ_EmailAktion = objContainer.Reader("KZ_EmailAktion").ToString()
 								Case "TEXTBETREFF"
-									If Not objContainer.Reader.IsDBNull(1) Then objAktion.TextBetreff = objContainer.Reader("TextBetreff").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("TextBetreff")) Then objAktion.TextBetreff = objContainer.Reader("TextBetreff").ToString()
 								Case "DATEINAME_BRIEFKOPFGRAFIK"
-									If Not objContainer.Reader.IsDBNull(2) Then objAktion.Dateiname_BriefKopfgrafik = objContainer.Reader("Dateiname_BriefKopfgrafik").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Dateiname_BriefKopfgrafik")) Then objAktion.Dateiname_BriefKopfgrafik = objContainer.Reader("Dateiname_BriefKopfgrafik").ToString()
 								Case "DATEINAME_FUSSGRAFIK"
-									If Not objContainer.Reader.IsDBNull(3) Then objAktion.Dateiname_Fussgrafik = objContainer.Reader("Dateiname_Fussgrafik").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Dateiname_Fussgrafik")) Then objAktion.Dateiname_Fussgrafik = objContainer.Reader("Dateiname_Fussgrafik").ToString()
 								Case "EMAIL_ABTEILUNGABSENDER"
-									If Not objContainer.Reader.IsDBNull(4) Then objAktion.Email_AbteilungAbsender = objContainer.Reader("Email_AbteilungAbsender").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Email_AbteilungAbsender")) Then objAktion.Email_AbteilungAbsender = objContainer.Reader("Email_AbteilungAbsender").ToString()
 								Case "TYP_NEWSLETTER"
-									If Not objContainer.Reader.IsDBNull(5) Then objAktion.Typ_Newsletter = objContainer.Reader("Typ_Newsletter").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Typ_Newsletter")) Then objAktion.Typ_Newsletter = objContainer.Reader("Typ_Newsletter").ToString()
 								Case "FAX_DATEINAME_KOPFGRAFIK"
-									If Not objContainer.Reader.IsDBNull(6) Then objAktion.Fax_Dateiname_Kopfgrafik = objContainer.Reader("Fax_Dateiname_Kopfgrafik").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Fax_Dateiname_Kopfgrafik")) Then objAktion.Fax_Dateiname_Kopfgrafik = objContainer.Reader("Fax_Dateiname_Kopfgrafik").ToString()
 								Case "FAX_SLOGAN"
-									If Not objContainer.Reader.IsDBNull(7) Then objAktion.Fax_Slogan = objContainer.Reader("Fax_Slogan").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Fax_Slogan")) Then objAktion.Fax_Slogan = objContainer.Reader("Fax_Slogan").ToString()
 								Case "FAX_FUSS_A_HEADER"
-									If Not objContainer.Reader.IsDBNull(8) Then objAktion.Fax_Fuss_A_Header = objContainer.Reader("Fax_Fuss_A_Header").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Fax_Fuss_A_Header")) Then objAktion.Fax_Fuss_A_Header = objContainer.Reader("Fax_Fuss_A_Header").ToString()
 								Case "FAX_FUSS_B_HEADER"
-									If Not objContainer.Reader.IsDBNull(9) Then objAktion.Fax_Fuss_B_Header = objContainer.Reader("Fax_Fuss_B_Header").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Fax_Fuss_B_Header")) Then objAktion.Fax_Fuss_B_Header = objContainer.Reader("Fax_Fuss_B_Header").ToString()
 								Case "FAX_FUSS_C_HEADER"
-									If Not objContainer.Reader.IsDBNull(10) Then objAktion.Fax_Fuss_C_Header = objContainer.Reader("Fax_Fuss_C_Header").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Fax_Fuss_C_Header")) Then objAktion.Fax_Fuss_C_Header = objContainer.Reader("Fax_Fuss_C_Header").ToString()
 								Case "TEXTEMAIL"
-									If Not objContainer.Reader.IsDBNull(11) Then objAktion.TextEMail = objContainer.Reader("TextEMail").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("TextEMail")) Then objAktion.TextEMail = objContainer.Reader("TextEMail").ToString()
 								Case "HTMLEINZELSTAFFEL"
-									If Not objContainer.Reader.IsDBNull(12) Then objAktion.HtmlEinzelstaffel = objContainer.Reader("HtmlEinzelstaffel").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("HtmlEinzelstaffel")) Then objAktion.HtmlEinzelstaffel = objContainer.Reader("HtmlEinzelstaffel").ToString()
 								Case "DATEINAME_ANHANG"
-									If Not objContainer.Reader.IsDBNull(13) Then objAktion.Dateiname_Anhang = objContainer.Reader("Dateiname_Anhang").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Dateiname_Anhang")) Then objAktion.Dateiname_Anhang = objContainer.Reader("Dateiname_Anhang").ToString()
 								Case "HTMLEMAIL"
-									If Not objContainer.Reader.IsDBNull(14) Then objAktion.HtmlEMail = objContainer.Reader("HtmlEMail").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("HtmlEMail")) Then objAktion.HtmlEMail = objContainer.Reader("HtmlEMail").ToString()
 								Case "HTMLGERAETEBLOCK"
-									If Not objContainer.Reader.IsDBNull(15) Then objAktion.HtmlGeraeteblock = objContainer.Reader("HtmlGeraeteblock").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("HtmlGeraeteblock")) Then objAktion.HtmlGeraeteblock = objContainer.Reader("HtmlGeraeteblock").ToString()
 								Case "HTMLGERAETESTAFFEL"
-									If Not objContainer.Reader.IsDBNull(16) Then objAktion.HtmlGeraetestaffel = objContainer.Reader("HtmlGeraetestaffel").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("HtmlGeraetestaffel")) Then objAktion.HtmlGeraetestaffel = objContainer.Reader("HtmlGeraetestaffel").ToString()
 								Case "FAX_KOPFTEXT"
-									If Not objContainer.Reader.IsDBNull(17) Then objAktion.Fax_Kopftext = objContainer.Reader("Fax_Kopftext").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Fax_Kopftext")) Then objAktion.Fax_Kopftext = objContainer.Reader("Fax_Kopftext").ToString()
 								Case "FAX_FUSS_A_TEXT"
-									If Not objContainer.Reader.IsDBNull(18) Then objAktion.Fax_Fuss_A_Text = objContainer.Reader("Fax_Fuss_A_Text").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Fax_Fuss_A_Text")) Then objAktion.Fax_Fuss_A_Text = objContainer.Reader("Fax_Fuss_A_Text").ToString()
 								Case "FAX_FUSS_B_TEXT"
-									If Not objContainer.Reader.IsDBNull(19) Then objAktion.Fax_Fuss_B_Text = objContainer.Reader("Fax_Fuss_B_Text").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Fax_Fuss_B_Text")) Then objAktion.Fax_Fuss_B_Text = objContainer.Reader("Fax_Fuss_B_Text").ToString()
 								Case "FAX_FUSS_C_TEXT"
-									If Not objContainer.Reader.IsDBNull(20) Then objAktion.Fax_Fuss_C_Text = objContainer.Reader("Fax_Fuss_C_Text").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("Fax_Fuss_C_Text")) Then objAktion.Fax_Fuss_C_Text = objContainer.Reader("Fax_Fuss_C_Text").ToString()
 								Case "GERAETEBLOCKDRUCKEN"
-									If Not objContainer.Reader.IsDBNull(21) Then objAktion.GeraeteBlockDrucken = CInt(objContainer.Reader("GeraeteBlockDrucken"))
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("GeraeteBlockDrucken")) Then objAktion.GeraeteBlockDrucken = CInt(objContainer.Reader("GeraeteBlockDrucken"))
 								Case "EMAILPRIORITAET"
-									If Not objContainer.Reader.IsDBNull(22) Then objAktion.EmailPrioritaet = CInt(objContainer.Reader("EmailPrioritaet"))
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("EmailPrioritaet")) Then objAktion.EmailPrioritaet = CInt(objContainer.Reader("EmailPrioritaet"))
 								Case "ENZELVERSANDSACHBEARBEITER"
-									If Not objContainer.Reader.IsDBNull(23) Then objAktion.EnzelversandSachbearbeiter = CInt(objContainer.Reader("EnzelversandSachbearbeiter"))
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("EnzelversandSachbearbeiter")) Then objAktion.EnzelversandSachbearbeiter = CInt(objContainer.Reader("EnzelversandSachbearbeiter"))
 								Case "DATUMVON"
-									If Not objContainer.Reader.IsDBNull(24) Then objAktion.DatumVon = objContainer.Reader.GetDateTime("DatumVon")
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("DatumVon")) Then objAktion.DatumVon = objContainer.Reader.GetDateTime("DatumVon")
 								Case "DATUMBIS"
-									If Not objContainer.Reader.IsDBNull(25) Then objAktion.DatumBis = objContainer.Reader.GetDateTime("DatumBis")
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("DatumBis")) Then objAktion.DatumBis = objContainer.Reader.GetDateTime("DatumBis")
 								Case "ANGELEGTVON"
-									If Not objContainer.Reader.IsDBNull(26) Then objAktion.AngelegtVon = objContainer.Reader("AngelegtVon").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("AngelegtVon")) Then objAktion.AngelegtVon = objContainer.Reader("AngelegtVon").ToString()
 								Case "ANGELEGTAM"
-									If Not objContainer.Reader.IsDBNull(27) Then objAktion.AngelegtAm = objContainer.Reader.GetDateTime("AngelegtAm")
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("AngelegtAm")) Then objAktion.AngelegtAm = objContainer.Reader.GetDateTime("AngelegtAm")
 								Case "GEAENDERTVON"
-									If Not objContainer.Reader.IsDBNull(28) Then objAktion.GeaendertVon = objContainer.Reader("GeaendertVon").ToString()
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("GeaendertVon")) Then objAktion.GeaendertVon = objContainer.Reader("GeaendertVon").ToString()
 								Case "GEAENDERTAM"
-									If Not objContainer.Reader.IsDBNull(29) Then objAktion.GeaendertAm = objContainer.Reader.GetDateTime("GeaendertAm")
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("GeaendertAm")) Then objAktion.GeaendertAm = objContainer.Reader.GetDateTime("GeaendertAm")
 								Case "TSTAMP"
-									If Not objContainer.Reader.IsDBNull(30) Then objAktion.TStamp = objContainer.Reader.GetDateTime("TStamp")
+									If Not objContainer.Reader.IsDBNull(objContainer.Reader.GetOrdinal("TStamp")) Then objAktion.TStamp = objContainer.Reader.GetDateTime("TStamp")
 							End Select
 						Next
 					End If
@@ -563,7 +563,7 @@ Public Class aktionen
 	End Function
 
 	Public Function Update (AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-		Dim bIstNeu As Boolean = altatec.Database.MySql.existsRecord("aktionen", "KZ_EmailAktion", 0, Nothing)
+		Dim bIstNeu As Boolean = altatec.Database.MySql.existsRecord("aktionen", "KZ_EmailAktion", KZ_EmailAktion, Datenbank)
 
 		Dim SQL As String = String.Empty
 
@@ -625,12 +625,12 @@ Public Class aktionen
 			& GeraeteBlockDrucken & ", " _
 			& EmailPrioritaet & ", " _
 			& EnzelversandSachbearbeiter & ", " _
-			& "'" & DatumVon & "', " _
-			& "'" & DatumBis & "', " _
+			& "'" & SqlDatum(DatumVon) & "', " _
+			& "'" & SqlDatum(DatumBis) & "', " _
 			& "'" & SqlText(AngelegtVon) & "', " _
-			& "'" & AngelegtAm & "', " _
+			& "'" & SqlDatum(AngelegtAm) & "', " _
 			& "'" & SqlText(GeaendertVon) & "', " _
-			& "'" & GeaendertAm & "');"
+			& "'" & SqlDatum(GeaendertAm) & "');"
 		Else
 			SQL = "UPDATE aktionen SET " _
 			& "KZ_EmailAktion = '" & SqlText(KZ_EmailAktion) & "', " _
@@ -657,12 +657,12 @@ Public Class aktionen
 			& "GeraeteBlockDrucken = " & GeraeteBlockDrucken & ", " _
 			& "EmailPrioritaet = " & EmailPrioritaet & ", " _
 			& "EnzelversandSachbearbeiter = " & EnzelversandSachbearbeiter & ", " _
-			& "DatumVon = '" & DatumVon & "', " _
-			& "DatumBis = '" & DatumBis & "', " _
+			& "DatumVon = '" & SqlDatum(DatumVon) & "', " _
+			& "DatumBis = '" & SqlDatum(DatumBis) & "', " _
 			& "AngelegtVon = '" & SqlText(AngelegtVon) & "', " _
-			& "AngelegtAm = '" & AngelegtAm & "', " _
+			& "AngelegtAm = '" & SqlDatum(AngelegtAm) & "', " _
 			& "GeaendertVon = '" & SqlText(GeaendertVon) & "', " _
-			& "GeaendertAm = '" & GeaendertAm & "' " _
+			& "GeaendertAm = '" & SqlDatum(GeaendertAm) & "' " _
 			& "WHERE KZ_EmailAktion = '" & SqlText(KZ_EmailAktion) & "';"
 		End If
 
