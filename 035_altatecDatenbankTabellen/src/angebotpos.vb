@@ -959,143 +959,143 @@ Public Class angebotpos
                         For Each sProperty As String In arrF
                             Select Case sProperty.Trim
                                 Case "NUMMER"
-                                    If Not Container.Reader.IsDBNull(0) Then _angebotpos.Nummer = Container.Reader.Item("Nummer")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then _angebotpos.Nummer = Container.Reader.Item("Nummer")
                                 Case "INTERNEANGEBOTNUMMER"
-                                    If Not Container.Reader.IsDBNull(1) Then _angebotpos.InterneAngebotNummer = Container.Reader.Item("InterneAngebotNummer")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InterneAngebotNummer")) Then _angebotpos.InterneAngebotNummer = Container.Reader.Item("InterneAngebotNummer")
                                 Case "POSITIONSNUMMER"
-                                    If Not Container.Reader.IsDBNull(2) Then _angebotpos.Positionsnummer = Container.Reader.Item("Positionsnummer").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Positionsnummer")) Then _angebotpos.Positionsnummer = Container.Reader.Item("Positionsnummer").ToString
                                 Case "INTERNEARTIKELNUMMER"
-                                    If Not Container.Reader.IsDBNull(3) Then _angebotpos.InterneArtikelnummer = Container.Reader.Item("InterneArtikelnummer").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InterneArtikelnummer")) Then _angebotpos.InterneArtikelnummer = Container.Reader.Item("InterneArtikelnummer").ToString
                                 Case "ARTIKELNUMMERKUNDE"
-                                    If Not Container.Reader.IsDBNull(4) Then _angebotpos.ArtikelnummerKunde = Container.Reader.Item("ArtikelnummerKunde").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ArtikelnummerKunde")) Then _angebotpos.ArtikelnummerKunde = Container.Reader.Item("ArtikelnummerKunde").ToString
                                 Case "ARTIKELNUMMERDRUCK"
-                                    If Not Container.Reader.IsDBNull(5) Then _angebotpos.ArtikelnummerDruck = Container.Reader.Item("ArtikelnummerDruck").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ArtikelnummerDruck")) Then _angebotpos.ArtikelnummerDruck = Container.Reader.Item("ArtikelnummerDruck").ToString
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not Container.Reader.IsDBNull(6) Then _angebotpos.Artikelbezeichnung = Container.Reader.Item("Artikelbezeichnung").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Artikelbezeichnung")) Then _angebotpos.Artikelbezeichnung = Container.Reader.Item("Artikelbezeichnung").ToString
                                 Case "EINZELPREISEURO"
-                                    If Not Container.Reader.IsDBNull(7) Then _angebotpos.EinzelPreisEuro = Container.Reader.Item("EinzelPreisEuro").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("EinzelPreisEuro")) Then _angebotpos.EinzelPreisEuro = Container.Reader.Item("EinzelPreisEuro").ToString
                                 Case "GESAMTPREISEURO"
-                                    If Not Container.Reader.IsDBNull(8) Then _angebotpos.GesamtPreisEuro = Container.Reader.Item("GesamtPreisEuro").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("GesamtPreisEuro")) Then _angebotpos.GesamtPreisEuro = Container.Reader.Item("GesamtPreisEuro").ToString
                                 Case "MENGE"
-                                    If Not Container.Reader.IsDBNull(9) Then _angebotpos.Menge = Container.Reader.Item("Menge").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge")) Then _angebotpos.Menge = Container.Reader.Item("Menge").ToString
                                 Case "MENGENEINHEIT"
-                                    If Not Container.Reader.IsDBNull(10) Then _angebotpos.MengenEinheit = Container.Reader.Item("MengenEinheit").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MengenEinheit")) Then _angebotpos.MengenEinheit = Container.Reader.Item("MengenEinheit").ToString
                                 Case "MWST"
-                                    If Not Container.Reader.IsDBNull(11) Then _angebotpos.MwSt = Container.Reader.Item("MwSt").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MwSt")) Then _angebotpos.MwSt = Container.Reader.Item("MwSt").ToString
                                 Case "DBLEINZELPREISEURO"
-                                    If Not Container.Reader.IsDBNull(12) Then _angebotpos.dblEinzelPreisEuro = Container.Reader.Item("dblEinzelPreisEuro")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblEinzelPreisEuro")) Then _angebotpos.dblEinzelPreisEuro = Container.Reader.Item("dblEinzelPreisEuro")
                                 Case "DBLGESAMTPREISEURO"
-                                    If Not Container.Reader.IsDBNull(13) Then _angebotpos.dblGesamtPreisEuro = Container.Reader.Item("dblGesamtPreisEuro")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblGesamtPreisEuro")) Then _angebotpos.dblGesamtPreisEuro = Container.Reader.Item("dblGesamtPreisEuro")
                                 Case "WERTUNG"
-                                    If Not Container.Reader.IsDBNull(14) Then _angebotpos.Wertung = Container.Reader.Item("Wertung")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Wertung")) Then _angebotpos.Wertung = Container.Reader.Item("Wertung")
                                 Case "ALTERNATIV"
-                                    If Not Container.Reader.IsDBNull(15) Then _angebotpos.Alternativ = Container.Reader.Item("Alternativ")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Alternativ")) Then _angebotpos.Alternativ = Container.Reader.Item("Alternativ")
                                 Case "IINTERNEARTIKELNUMMER"
-                                    If Not Container.Reader.IsDBNull(16) Then _angebotpos.iInterneArtikelnummer = Container.Reader.Item("iInterneArtikelnummer")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("iInterneArtikelnummer")) Then _angebotpos.iInterneArtikelnummer = Container.Reader.Item("iInterneArtikelnummer")
                                 Case "ARTIKELBEZ_UND_BESCH"
-                                    If Not Container.Reader.IsDBNull(17) Then _angebotpos.ArtikelBez_und_Besch = Container.Reader.Item("ArtikelBez_und_Besch")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ArtikelBez_und_Besch")) Then _angebotpos.ArtikelBez_und_Besch = Container.Reader.Item("ArtikelBez_und_Besch")
                                 Case "LK_EPREIS"
-                                    If Not Container.Reader.IsDBNull(18) Then _angebotpos.LK_EPreis = Container.Reader.Item("LK_EPreis")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("LK_EPreis")) Then _angebotpos.LK_EPreis = Container.Reader.Item("LK_EPreis")
                                 Case "LK_GPREIS"
-                                    If Not Container.Reader.IsDBNull(19) Then _angebotpos.LK_GPreis = Container.Reader.Item("LK_GPreis")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("LK_GPreis")) Then _angebotpos.LK_GPreis = Container.Reader.Item("LK_GPreis")
                                 Case "UE48"
-                                    If Not Container.Reader.IsDBNull(20) Then _angebotpos.Ue48 = Container.Reader.Item("Ue48")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ue48")) Then _angebotpos.Ue48 = Container.Reader.Item("Ue48")
                                 Case "UE49"
-                                    If Not Container.Reader.IsDBNull(21) Then _angebotpos.Ue49 = Container.Reader.Item("Ue49")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ue49")) Then _angebotpos.Ue49 = Container.Reader.Item("Ue49")
                                 Case "UE50"
-                                    If Not Container.Reader.IsDBNull(22) Then _angebotpos.Ue50 = Container.Reader.Item("Ue50")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ue50")) Then _angebotpos.Ue50 = Container.Reader.Item("Ue50")
                                 Case "GRUPPE"
-                                    If Not Container.Reader.IsDBNull(23) Then _angebotpos.Gruppe = Container.Reader.Item("Gruppe").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppe")) Then _angebotpos.Gruppe = Container.Reader.Item("Gruppe").ToString
                                 Case "EMPFVK"
-                                    If Not Container.Reader.IsDBNull(24) Then _angebotpos.EmpfVK = Container.Reader.Item("EmpfVK")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("EmpfVK")) Then _angebotpos.EmpfVK = Container.Reader.Item("EmpfVK")
                                 Case "MENGEVPE"
-                                    If Not Container.Reader.IsDBNull(25) Then _angebotpos.MengeVPE = Container.Reader.Item("MengeVPE")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MengeVPE")) Then _angebotpos.MengeVPE = Container.Reader.Item("MengeVPE")
                                 Case "ARTIKELBEZEICHNUNG2"
-                                    If Not Container.Reader.IsDBNull(26) Then _angebotpos.Artikelbezeichnung2 = Container.Reader.Item("Artikelbezeichnung2").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Artikelbezeichnung2")) Then _angebotpos.Artikelbezeichnung2 = Container.Reader.Item("Artikelbezeichnung2").ToString
                                 Case "ARTIKELBEZEICHNUNG3"
-                                    If Not Container.Reader.IsDBNull(27) Then _angebotpos.Artikelbezeichnung3 = Container.Reader.Item("Artikelbezeichnung3").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Artikelbezeichnung3")) Then _angebotpos.Artikelbezeichnung3 = Container.Reader.Item("Artikelbezeichnung3").ToString
                                 Case "LIEFERANT"
-                                    If Not Container.Reader.IsDBNull(28) Then _angebotpos.Lieferant = Container.Reader.Item("Lieferant").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Lieferant")) Then _angebotpos.Lieferant = Container.Reader.Item("Lieferant").ToString
                                 Case "DBLEK"
-                                    If Not Container.Reader.IsDBNull(29) Then _angebotpos.dblEK = Container.Reader.Item("dblEK")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblEK")) Then _angebotpos.dblEK = Container.Reader.Item("dblEK")
                                 Case "DBLGEK"
-                                    If Not Container.Reader.IsDBNull(30) Then _angebotpos.dblGEK = Container.Reader.Item("dblGEK")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblGEK")) Then _angebotpos.dblGEK = Container.Reader.Item("dblGEK")
                                 Case "VORTEXT"
-                                    If Not Container.Reader.IsDBNull(31) Then _angebotpos.VorText = Container.Reader.Item("VorText").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("VorText")) Then _angebotpos.VorText = Container.Reader.Item("VorText").ToString
                                 Case "NACHTEXT"
-                                    If Not Container.Reader.IsDBNull(32) Then _angebotpos.NachText = Container.Reader.Item("NachText").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("NachText")) Then _angebotpos.NachText = Container.Reader.Item("NachText").ToString
                                 Case "DBLRABATT"
-                                    If Not Container.Reader.IsDBNull(33) Then _angebotpos.dblRabatt = Container.Reader.Item("dblRabatt")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblRabatt")) Then _angebotpos.dblRabatt = Container.Reader.Item("dblRabatt")
                                 Case "SEITENWECHSEL"
-                                    If Not Container.Reader.IsDBNull(34) Then _angebotpos.Seitenwechsel = Container.Reader.Item("Seitenwechsel")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Seitenwechsel")) Then _angebotpos.Seitenwechsel = Container.Reader.Item("Seitenwechsel")
                                 Case "VERTRETER"
-                                    If Not Container.Reader.IsDBNull(35) Then _angebotpos.Vertreter = Container.Reader.Item("Vertreter").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vertreter")) Then _angebotpos.Vertreter = Container.Reader.Item("Vertreter").ToString
                                 Case "VERTRETERPROZ"
-                                    If Not Container.Reader.IsDBNull(36) Then _angebotpos.VertreterProz = Container.Reader.Item("VertreterProz")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("VertreterProz")) Then _angebotpos.VertreterProz = Container.Reader.Item("VertreterProz")
                                 Case "ARTIKELNUMMERKUNDEN"
-                                    If Not Container.Reader.IsDBNull(37) Then _angebotpos.ArtikelnummerKunden = Container.Reader.Item("ArtikelnummerKunden").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ArtikelnummerKunden")) Then _angebotpos.ArtikelnummerKunden = Container.Reader.Item("ArtikelnummerKunden").ToString
                                 Case "TSTAMP"
-                                    If Not Container.Reader.IsDBNull(38) Then _angebotpos.TStamp = Container.Reader.GetDateTime("TStamp")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then _angebotpos.TStamp = Container.Reader.GetDateTime("TStamp")
                                 Case "DBLBREITE"
-                                    If Not Container.Reader.IsDBNull(39) Then _angebotpos.dblBreite = Container.Reader.Item("dblBreite")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblBreite")) Then _angebotpos.dblBreite = Container.Reader.Item("dblBreite")
                                 Case "DBLLAENGE"
-                                    If Not Container.Reader.IsDBNull(40) Then _angebotpos.dblLaenge = Container.Reader.Item("dblLaenge")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblLaenge")) Then _angebotpos.dblLaenge = Container.Reader.Item("dblLaenge")
                                 Case "DBLTIEFE"
-                                    If Not Container.Reader.IsDBNull(41) Then _angebotpos.dblTiefe = Container.Reader.Item("dblTiefe")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblTiefe")) Then _angebotpos.dblTiefe = Container.Reader.Item("dblTiefe")
                                 Case "PFADBILDERWAWI"
-                                    If Not Container.Reader.IsDBNull(42) Then _angebotpos.PfadBilderWAWI = Container.Reader.Item("PfadBilderWAWI").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("PfadBilderWAWI")) Then _angebotpos.PfadBilderWAWI = Container.Reader.Item("PfadBilderWAWI").ToString
                                 Case "GRAFIKJN"
-                                    If Not Container.Reader.IsDBNull(43) Then _angebotpos.GrafikJN = Container.Reader.Item("GrafikJN")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("GrafikJN")) Then _angebotpos.GrafikJN = Container.Reader.Item("GrafikJN")
                                 Case "DBLSONSTIGES01"
-                                    If Not Container.Reader.IsDBNull(44) Then _angebotpos.dblSonstiges01 = Container.Reader.Item("dblSonstiges01")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstiges01")) Then _angebotpos.dblSonstiges01 = Container.Reader.Item("dblSonstiges01")
                                 Case "DBLSONSTIGES02"
-                                    If Not Container.Reader.IsDBNull(45) Then _angebotpos.dblSonstiges02 = Container.Reader.Item("dblSonstiges02")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstiges02")) Then _angebotpos.dblSonstiges02 = Container.Reader.Item("dblSonstiges02")
                                 Case "KOSTENSTELLE"
-                                    If Not Container.Reader.IsDBNull(46) Then _angebotpos.Kostenstelle = Container.Reader.Item("Kostenstelle").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kostenstelle")) Then _angebotpos.Kostenstelle = Container.Reader.Item("Kostenstelle").ToString
                                 Case "KOSTENTRÄGER"
-                                    If Not Container.Reader.IsDBNull(47) Then _angebotpos.Kostenträger = Container.Reader.Item("Kostenträger").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kostenträger")) Then _angebotpos.Kostenträger = Container.Reader.Item("Kostenträger").ToString
                                 Case "LEIHE_VON"
-                                    If Not Container.Reader.IsDBNull(48) Then _angebotpos.Leihe_Von = Container.Reader.GetDateTime("Leihe_Von")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Leihe_Von")) Then _angebotpos.Leihe_Von = Container.Reader.GetDateTime("Leihe_Von")
                                 Case "LEIHE_BIS"
-                                    If Not Container.Reader.IsDBNull(49) Then _angebotpos.Leihe_Bis = Container.Reader.GetDateTime("Leihe_Bis")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Leihe_Bis")) Then _angebotpos.Leihe_Bis = Container.Reader.GetDateTime("Leihe_Bis")
                                 Case "MENGE_VK_EH1"
-                                    If Not Container.Reader.IsDBNull(50) Then _angebotpos.Menge_VK_EH1 = Container.Reader.Item("Menge_VK_EH1")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge_VK_EH1")) Then _angebotpos.Menge_VK_EH1 = Container.Reader.Item("Menge_VK_EH1")
                                 Case "MENGE_VK_EH2"
-                                    If Not Container.Reader.IsDBNull(51) Then _angebotpos.Menge_VK_EH2 = Container.Reader.Item("Menge_VK_EH2")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge_VK_EH2")) Then _angebotpos.Menge_VK_EH2 = Container.Reader.Item("Menge_VK_EH2")
                                 Case "MENGE_VK_EH3"
-                                    If Not Container.Reader.IsDBNull(52) Then _angebotpos.Menge_VK_EH3 = Container.Reader.Item("Menge_VK_EH3")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge_VK_EH3")) Then _angebotpos.Menge_VK_EH3 = Container.Reader.Item("Menge_VK_EH3")
                                 Case "MENGE_VK_EH4"
-                                    If Not Container.Reader.IsDBNull(53) Then _angebotpos.Menge_VK_EH4 = Container.Reader.Item("Menge_VK_EH4")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge_VK_EH4")) Then _angebotpos.Menge_VK_EH4 = Container.Reader.Item("Menge_VK_EH4")
                                 Case "MENGE_VK_EH5"
-                                    If Not Container.Reader.IsDBNull(54) Then _angebotpos.Menge_VK_EH5 = Container.Reader.Item("Menge_VK_EH5")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge_VK_EH5")) Then _angebotpos.Menge_VK_EH5 = Container.Reader.Item("Menge_VK_EH5")
                                 Case "PREIS_RE_EH1"
-                                    If Not Container.Reader.IsDBNull(55) Then _angebotpos.Preis_RE_EH1 = Container.Reader.Item("Preis_RE_EH1")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Preis_RE_EH1")) Then _angebotpos.Preis_RE_EH1 = Container.Reader.Item("Preis_RE_EH1")
                                 Case "PREIS_RE_EH2"
-                                    If Not Container.Reader.IsDBNull(56) Then _angebotpos.Preis_RE_EH2 = Container.Reader.Item("Preis_RE_EH2")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Preis_RE_EH2")) Then _angebotpos.Preis_RE_EH2 = Container.Reader.Item("Preis_RE_EH2")
                                 Case "PREIS_RE_EH3"
-                                    If Not Container.Reader.IsDBNull(57) Then _angebotpos.Preis_RE_EH3 = Container.Reader.Item("Preis_RE_EH3")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Preis_RE_EH3")) Then _angebotpos.Preis_RE_EH3 = Container.Reader.Item("Preis_RE_EH3")
                                 Case "PREIS_RE_EH4"
-                                    If Not Container.Reader.IsDBNull(58) Then _angebotpos.Preis_RE_EH4 = Container.Reader.Item("Preis_RE_EH4")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Preis_RE_EH4")) Then _angebotpos.Preis_RE_EH4 = Container.Reader.Item("Preis_RE_EH4")
                                 Case "PREIS_RE_EH5"
-                                    If Not Container.Reader.IsDBNull(59) Then _angebotpos.Preis_RE_EH5 = Container.Reader.Item("Preis_RE_EH5")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Preis_RE_EH5")) Then _angebotpos.Preis_RE_EH5 = Container.Reader.Item("Preis_RE_EH5")
                                 Case "GERAET"
-                                    If Not Container.Reader.IsDBNull(60) Then _angebotpos.Geraet = Container.Reader.Item("Geraet").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Geraet")) Then _angebotpos.Geraet = Container.Reader.Item("Geraet").ToString
                                 Case "SONSTIGESTEXT01"
-                                    If Not Container.Reader.IsDBNull(61) Then _angebotpos.SonstigesText01 = Container.Reader.Item("SonstigesText01").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText01")) Then _angebotpos.SonstigesText01 = Container.Reader.Item("SonstigesText01").ToString
                                 Case "SONSTIGESTEXT02"
-                                    If Not Container.Reader.IsDBNull(62) Then _angebotpos.SonstigesText02 = Container.Reader.Item("SonstigesText02").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText02")) Then _angebotpos.SonstigesText02 = Container.Reader.Item("SonstigesText02").ToString
                                 Case "SONSTIGESTEXT03"
-                                    If Not Container.Reader.IsDBNull(63) Then _angebotpos.SonstigesText03 = Container.Reader.Item("SonstigesText03").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText03")) Then _angebotpos.SonstigesText03 = Container.Reader.Item("SonstigesText03").ToString
                                 Case "SONSTIGESTEXT04"
-                                    If Not Container.Reader.IsDBNull(64) Then _angebotpos.SonstigesText04 = Container.Reader.Item("SonstigesText04").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText04")) Then _angebotpos.SonstigesText04 = Container.Reader.Item("SonstigesText04").ToString
                                 Case "SONSTIGESTEXT05"
-                                    If Not Container.Reader.IsDBNull(65) Then _angebotpos.SonstigesText05 = Container.Reader.Item("SonstigesText05").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText05")) Then _angebotpos.SonstigesText05 = Container.Reader.Item("SonstigesText05").ToString
                                 Case "SONSTIGESTEXT06"
-                                    If Not Container.Reader.IsDBNull(66) Then _angebotpos.SonstigesText06 = Container.Reader.Item("SonstigesText06").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText06")) Then _angebotpos.SonstigesText06 = Container.Reader.Item("SonstigesText06").ToString
                                 Case "AUSSCHREIBUNGSTEXTKURZ"
-                                    If Not Container.Reader.IsDBNull(67) Then _angebotpos.AusschreibungsTextKurz = Container.Reader.Item("AusschreibungsTextKurz").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AusschreibungsTextKurz")) Then _angebotpos.AusschreibungsTextKurz = Container.Reader.Item("AusschreibungsTextKurz").ToString
                                 Case "AUSSCHREIBUNGSTEXTLANG"
-                                    If Not Container.Reader.IsDBNull(68) Then _angebotpos.AusschreibungsTextLang = Container.Reader.Item("AusschreibungsTextLang").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AusschreibungsTextLang")) Then _angebotpos.AusschreibungsTextLang = Container.Reader.Item("AusschreibungsTextLang").ToString
                             End Select
                         Next
                     End If
@@ -1108,11 +1108,11 @@ Public Class angebotpos
 
     Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim bExistiert As Boolean = altatec.Database.MySql.existsRecord("angebotpos", "Nummer", Nummer, Nothing)
+        Dim bExistiert As Boolean = altatec.Database.MySql.existsRecord("angebotpos", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If bExistiert = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("angebotpos")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("angebotpos")
             sSQL = "INSERT INTO angebotpos(" _
             & "Nummer," _
             & "InterneAngebotNummer," _
@@ -1194,53 +1194,53 @@ Public Class angebotpos
             & SqlText(Menge) & "', '" _
             & SqlText(MengenEinheit) & "', '" _
             & SqlText(MwSt) & "', " _
-            & dblEinzelPreisEuro & ", " _
-            & dblGesamtPreisEuro & ", " _
+            & SqlZahl(dblEinzelPreisEuro) & ", " _
+            & SqlZahl(dblGesamtPreisEuro) & ", " _
             & Wertung & ", " _
             & Alternativ & ", " _
             & iInterneArtikelnummer & ", " _
             & ArtikelBez_und_Besch & ", " _
-            & LK_EPreis & ", " _
-            & LK_GPreis & ", " _
+            & SqlZahl(LK_EPreis) & ", " _
+            & SqlZahl(LK_GPreis) & ", " _
             & Ue48 & ", " _
             & Ue49 & ", " _
             & Ue50 & ", '" _
             & SqlText(Gruppe) & "', " _
-            & EmpfVK & ", " _
-            & MengeVPE & ", '" _
+            & SqlZahl(EmpfVK) & ", " _
+            & SqlZahl(MengeVPE) & ", '" _
             & SqlText(Artikelbezeichnung2) & "', '" _
             & SqlText(Artikelbezeichnung3) & "', '" _
             & SqlText(Lieferant) & "', " _
-            & dblEK & ", " _
-            & dblGEK & ", '" _
+            & SqlZahl(dblEK) & ", " _
+            & SqlZahl(dblGEK) & ", '" _
             & SqlText(VorText) & "', '" _
             & SqlText(NachText) & "', " _
-            & dblRabatt & ", " _
+            & SqlZahl(dblRabatt) & ", " _
             & Seitenwechsel & ", '" _
             & SqlText(Vertreter) & "', " _
-            & VertreterProz & ", '" _
+            & SqlZahl(VertreterProz) & ", '" _
             & SqlText(ArtikelnummerKunden) & "', " _
-            & dblBreite & ", " _
-            & dblLaenge & ", " _
-            & dblTiefe & ", '" _
+            & SqlZahl(dblBreite) & ", " _
+            & SqlZahl(dblLaenge) & ", " _
+            & SqlZahl(dblTiefe) & ", '" _
             & SqlText(PfadBilderWAWI) & "', " _
             & GrafikJN & ", " _
-            & dblSonstiges01 & ", " _
-            & dblSonstiges02 & ", '" _
+            & SqlZahl(dblSonstiges01) & ", " _
+            & SqlZahl(dblSonstiges02) & ", '" _
             & SqlText(Kostenstelle) & "', '" _
             & SqlText(Kostenträger) & "', '" _
-            & Leihe_Von & "', '" _
-            & Leihe_Bis & "', " _
-            & Menge_VK_EH1 & ", " _
-            & Menge_VK_EH2 & ", " _
-            & Menge_VK_EH3 & ", " _
-            & Menge_VK_EH4 & ", " _
-            & Menge_VK_EH5 & ", " _
-            & Preis_RE_EH1 & ", " _
-            & Preis_RE_EH2 & ", " _
-            & Preis_RE_EH3 & ", " _
-            & Preis_RE_EH4 & ", " _
-            & Preis_RE_EH5 & ", '" _
+            & SqlDatum(Leihe_Von) & "', '" _
+            & SqlDatum(Leihe_Bis) & "', " _
+            & SqlZahl(Menge_VK_EH1) & ", " _
+            & SqlZahl(Menge_VK_EH2) & ", " _
+            & SqlZahl(Menge_VK_EH3) & ", " _
+            & SqlZahl(Menge_VK_EH4) & ", " _
+            & SqlZahl(Menge_VK_EH5) & ", " _
+            & SqlZahl(Preis_RE_EH1) & ", " _
+            & SqlZahl(Preis_RE_EH2) & ", " _
+            & SqlZahl(Preis_RE_EH3) & ", " _
+            & SqlZahl(Preis_RE_EH4) & ", " _
+            & SqlZahl(Preis_RE_EH5) & ", '" _
             & SqlText(Geraet) & "', '" _
             & SqlText(SonstigesText01) & "', '" _
             & SqlText(SonstigesText02) & "', '" _
@@ -1264,53 +1264,53 @@ Public Class angebotpos
             & "Menge = '" & SqlText(Menge) & "', " _
             & "MengenEinheit = '" & SqlText(MengenEinheit) & "', " _
             & "MwSt = '" & SqlText(MwSt) & "', " _
-            & "dblEinzelPreisEuro = " & dblEinzelPreisEuro & ", " _
-            & "dblGesamtPreisEuro = " & dblGesamtPreisEuro & ", " _
+            & "dblEinzelPreisEuro = " & SqlZahl(dblEinzelPreisEuro) & ", " _
+            & "dblGesamtPreisEuro = " & SqlZahl(dblGesamtPreisEuro) & ", " _
             & "Wertung = " & Wertung & ", " _
             & "Alternativ = " & Alternativ & ", " _
             & "iInterneArtikelnummer = " & iInterneArtikelnummer & ", " _
             & "ArtikelBez_und_Besch = " & ArtikelBez_und_Besch & ", " _
-            & "LK_EPreis = " & LK_EPreis & ", " _
-            & "LK_GPreis = " & LK_GPreis & ", " _
+            & "LK_EPreis = " & SqlZahl(LK_EPreis) & ", " _
+            & "LK_GPreis = " & SqlZahl(LK_GPreis) & ", " _
             & "Ue48 = " & Ue48 & ", " _
             & "Ue49 = " & Ue49 & ", " _
             & "Ue50 = " & Ue50 & ", " _
             & "Gruppe = '" & SqlText(Gruppe) & "', " _
-            & "EmpfVK = " & EmpfVK & ", " _
-            & "MengeVPE = " & MengeVPE & ", " _
+            & "EmpfVK = " & SqlZahl(EmpfVK) & ", " _
+            & "MengeVPE = " & SqlZahl(MengeVPE) & ", " _
             & "Artikelbezeichnung2 = '" & SqlText(Artikelbezeichnung2) & "', " _
             & "Artikelbezeichnung3 = '" & SqlText(Artikelbezeichnung3) & "', " _
             & "Lieferant = '" & SqlText(Lieferant) & "', " _
-            & "dblEK = " & dblEK & ", " _
-            & "dblGEK = " & dblGEK & ", " _
+            & "dblEK = " & SqlZahl(dblEK) & ", " _
+            & "dblGEK = " & SqlZahl(dblGEK) & ", " _
             & "VorText = '" & SqlText(VorText) & "', " _
             & "NachText = '" & SqlText(NachText) & "', " _
-            & "dblRabatt = " & dblRabatt & ", " _
+            & "dblRabatt = " & SqlZahl(dblRabatt) & ", " _
             & "Seitenwechsel = " & Seitenwechsel & ", " _
             & "Vertreter = '" & SqlText(Vertreter) & "', " _
-            & "VertreterProz = " & VertreterProz & ", " _
+            & "VertreterProz = " & SqlZahl(VertreterProz) & ", " _
             & "ArtikelnummerKunden = '" & SqlText(ArtikelnummerKunden) & "', " _
-            & "dblBreite = " & dblBreite & ", " _
-            & "dblLaenge = " & dblLaenge & ", " _
-            & "dblTiefe = " & dblTiefe & ", " _
+            & "dblBreite = " & SqlZahl(dblBreite) & ", " _
+            & "dblLaenge = " & SqlZahl(dblLaenge) & ", " _
+            & "dblTiefe = " & SqlZahl(dblTiefe) & ", " _
             & "PfadBilderWAWI = '" & SqlText(PfadBilderWAWI) & "', " _
             & "GrafikJN = " & GrafikJN & ", " _
-            & "dblSonstiges01 = " & dblSonstiges01 & ", " _
-            & "dblSonstiges02 = " & dblSonstiges02 & ", " _
+            & "dblSonstiges01 = " & SqlZahl(dblSonstiges01) & ", " _
+            & "dblSonstiges02 = " & SqlZahl(dblSonstiges02) & ", " _
             & "Kostenstelle = '" & SqlText(Kostenstelle) & "', " _
             & "Kostenträger = '" & SqlText(Kostenträger) & "', " _
-            & "Leihe_Von = '" & Leihe_Von & "', " _
-            & "Leihe_Bis = '" & Leihe_Bis & "', " _
-            & "Menge_VK_EH1 = " & Menge_VK_EH1 & ", " _
-            & "Menge_VK_EH2 = " & Menge_VK_EH2 & ", " _
-            & "Menge_VK_EH3 = " & Menge_VK_EH3 & ", " _
-            & "Menge_VK_EH4 = " & Menge_VK_EH4 & ", " _
-            & "Menge_VK_EH5 = " & Menge_VK_EH5 & ", " _
-            & "Preis_RE_EH1 = " & Preis_RE_EH1 & ", " _
-            & "Preis_RE_EH2 = " & Preis_RE_EH2 & ", " _
-            & "Preis_RE_EH3 = " & Preis_RE_EH3 & ", " _
-            & "Preis_RE_EH4 = " & Preis_RE_EH4 & ", " _
-            & "Preis_RE_EH5 = " & Preis_RE_EH5 & ", " _
+            & "Leihe_Von = '" & SqlDatum(Leihe_Von) & "', " _
+            & "Leihe_Bis = '" & SqlDatum(Leihe_Bis) & "', " _
+            & "Menge_VK_EH1 = " & SqlZahl(Menge_VK_EH1) & ", " _
+            & "Menge_VK_EH2 = " & SqlZahl(Menge_VK_EH2) & ", " _
+            & "Menge_VK_EH3 = " & SqlZahl(Menge_VK_EH3) & ", " _
+            & "Menge_VK_EH4 = " & SqlZahl(Menge_VK_EH4) & ", " _
+            & "Menge_VK_EH5 = " & SqlZahl(Menge_VK_EH5) & ", " _
+            & "Preis_RE_EH1 = " & SqlZahl(Preis_RE_EH1) & ", " _
+            & "Preis_RE_EH2 = " & SqlZahl(Preis_RE_EH2) & ", " _
+            & "Preis_RE_EH3 = " & SqlZahl(Preis_RE_EH3) & ", " _
+            & "Preis_RE_EH4 = " & SqlZahl(Preis_RE_EH4) & ", " _
+            & "Preis_RE_EH5 = " & SqlZahl(Preis_RE_EH5) & ", " _
             & "Geraet = '" & SqlText(Geraet) & "', " _
             & "SonstigesText01 = '" & SqlText(SonstigesText01) & "', " _
             & "SonstigesText02 = '" & SqlText(SonstigesText02) & "', " _
