@@ -1810,223 +1810,223 @@ Inherits EntitieBase
                         For Each Feld As String In Felder
                             Select Case Feld.Trim
                                 Case "ZÄHLER"
-                                    If Not DB.Reader.IsDBNull(0) Then EntitieItem.Zähler = CType(DB.Reader.Item("Zähler"), Int64)
-                                Case "EMISNUMMER"
-                                    If Not DB.Reader.IsDBNull(1) Then EntitieItem.ALTATECNummer = CType(DB.Reader.Item("ALTATECNummer"), Int64)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Zähler")) Then EntitieItem.Zähler = CType(DB.Reader.Item("Zähler"), Int64)
+                                Case "EMISNUMMER", "ALTATECNUMMER"
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ALTATECNummer")) Then EntitieItem.ALTATECNummer = CType(DB.Reader.Item("ALTATECNummer"), Int64)
                                 Case "ANREDE"
-                                    If Not DB.Reader.IsDBNull(2) Then EntitieItem.Anrede = DB.Reader.Item("Anrede").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Anrede")) Then EntitieItem.Anrede = DB.Reader.Item("Anrede").ToString
                                 Case "ANSPRECHPARTNERVORNAME"
-                                    If Not DB.Reader.IsDBNull(3) Then EntitieItem.AnsprechpartnerVorname = DB.Reader.Item("AnsprechpartnerVorname").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AnsprechpartnerVorname")) Then EntitieItem.AnsprechpartnerVorname = DB.Reader.Item("AnsprechpartnerVorname").ToString
                                 Case "ANSPRECHPARTNERVORNAME_VERWENDEN"
-                                    If Not DB.Reader.IsDBNull(4) Then EntitieItem.AnsprechpartnerVorname_verwenden = CType(DB.Reader.Item("AnsprechpartnerVorname_verwenden"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AnsprechpartnerVorname_verwenden")) Then EntitieItem.AnsprechpartnerVorname_verwenden = CType(DB.Reader.Item("AnsprechpartnerVorname_verwenden"), Integer)
                                 Case "ANSPRECHPARTNERNACHNAME"
-                                    If Not DB.Reader.IsDBNull(5) Then EntitieItem.AnsprechpartnerNachname = DB.Reader.Item("AnsprechpartnerNachname").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AnsprechpartnerNachname")) Then EntitieItem.AnsprechpartnerNachname = DB.Reader.Item("AnsprechpartnerNachname").ToString
                                 Case "FUNKTION"
-                                    If Not DB.Reader.IsDBNull(6) Then EntitieItem.Funktion = DB.Reader.Item("Funktion").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Funktion")) Then EntitieItem.Funktion = DB.Reader.Item("Funktion").ToString
                                 Case "ABTEILUNG"
-                                    If Not DB.Reader.IsDBNull(7) Then EntitieItem.Abteilung = DB.Reader.Item("Abteilung").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Abteilung")) Then EntitieItem.Abteilung = DB.Reader.Item("Abteilung").ToString
                                 Case "ANREDE_BRIEF"
-                                    If Not DB.Reader.IsDBNull(8) Then EntitieItem.Anrede_Brief = DB.Reader.Item("Anrede_Brief").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Anrede_Brief")) Then EntitieItem.Anrede_Brief = DB.Reader.Item("Anrede_Brief").ToString
                                 Case "TELEFON"
-                                    If Not DB.Reader.IsDBNull(9) Then EntitieItem.Telefon = DB.Reader.Item("Telefon").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Telefon")) Then EntitieItem.Telefon = DB.Reader.Item("Telefon").ToString
                                 Case "TELEFAX"
-                                    If Not DB.Reader.IsDBNull(10) Then EntitieItem.Telefax = DB.Reader.Item("Telefax").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Telefax")) Then EntitieItem.Telefax = DB.Reader.Item("Telefax").ToString
                                 Case "MOBILTELEFON"
-                                    If Not DB.Reader.IsDBNull(11) Then EntitieItem.Mobiltelefon = DB.Reader.Item("Mobiltelefon").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Mobiltelefon")) Then EntitieItem.Mobiltelefon = DB.Reader.Item("Mobiltelefon").ToString
                                 Case "EMAIL"
-                                    If Not DB.Reader.IsDBNull(12) Then EntitieItem.EMail = DB.Reader.Item("EMail").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EMail")) Then EntitieItem.EMail = DB.Reader.Item("EMail").ToString
                                 Case "SERIENBRIEF"
-                                    If Not DB.Reader.IsDBNull(13) Then EntitieItem.Serienbrief = CType(DB.Reader.Item("Serienbrief"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Serienbrief")) Then EntitieItem.Serienbrief = CType(DB.Reader.Item("Serienbrief"), Integer)
                                 Case "BEMERKUNG"
-                                    If Not DB.Reader.IsDBNull(14) Then EntitieItem.Bemerkung = DB.Reader.Item("Bemerkung").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bemerkung")) Then EntitieItem.Bemerkung = DB.Reader.Item("Bemerkung").ToString
                                 Case "GEÄNDERT_VON"
-                                    If Not DB.Reader.IsDBNull(15) Then EntitieItem.Geändert_Von = DB.Reader.Item("Geändert_Von").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Geändert_Von")) Then EntitieItem.Geändert_Von = DB.Reader.Item("Geändert_Von").ToString
                                 Case "GEÄNDERT_AM"
-                                    If Not DB.Reader.IsDBNull(16) Then EntitieItem.Geändert_Am = DB.Reader.GetDateTime("Geändert_Am")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Geändert_Am")) Then EntitieItem.Geändert_Am = DB.Reader.GetDateTime("Geändert_Am")
                                 Case "ANGELEGT_VON"
-                                    If Not DB.Reader.IsDBNull(17) Then EntitieItem.Angelegt_Von = DB.Reader.Item("Angelegt_Von").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Angelegt_Von")) Then EntitieItem.Angelegt_Von = DB.Reader.Item("Angelegt_Von").ToString
                                 Case "ANGELEGT_AM"
-                                    If Not DB.Reader.IsDBNull(18) Then EntitieItem.Angelegt_Am = DB.Reader.GetDateTime("Angelegt_Am")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Angelegt_Am")) Then EntitieItem.Angelegt_Am = DB.Reader.GetDateTime("Angelegt_Am")
                                 Case "P_STRASSE"
-                                    If Not DB.Reader.IsDBNull(19) Then EntitieItem.P_Strasse = DB.Reader.Item("P_Strasse").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("P_Strasse")) Then EntitieItem.P_Strasse = DB.Reader.Item("P_Strasse").ToString
                                 Case "P_LAND"
-                                    If Not DB.Reader.IsDBNull(20) Then EntitieItem.P_Land = DB.Reader.Item("P_Land").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("P_Land")) Then EntitieItem.P_Land = DB.Reader.Item("P_Land").ToString
                                 Case "P_PLZ"
-                                    If Not DB.Reader.IsDBNull(21) Then EntitieItem.P_PLZ = DB.Reader.Item("P_PLZ").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("P_PLZ")) Then EntitieItem.P_PLZ = DB.Reader.Item("P_PLZ").ToString
                                 Case "P_ORT"
-                                    If Not DB.Reader.IsDBNull(22) Then EntitieItem.P_Ort = DB.Reader.Item("P_Ort").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("P_Ort")) Then EntitieItem.P_Ort = DB.Reader.Item("P_Ort").ToString
                                 Case "P_BEMERKUNG"
-                                    If Not DB.Reader.IsDBNull(23) Then EntitieItem.P_Bemerkung = DB.Reader.Item("P_Bemerkung").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("P_Bemerkung")) Then EntitieItem.P_Bemerkung = DB.Reader.Item("P_Bemerkung").ToString
                                 Case "P_TELEFON"
-                                    If Not DB.Reader.IsDBNull(24) Then EntitieItem.P_Telefon = DB.Reader.Item("P_Telefon").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("P_Telefon")) Then EntitieItem.P_Telefon = DB.Reader.Item("P_Telefon").ToString
                                 Case "P_TELEFAX"
-                                    If Not DB.Reader.IsDBNull(25) Then EntitieItem.P_Telefax = DB.Reader.Item("P_Telefax").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("P_Telefax")) Then EntitieItem.P_Telefax = DB.Reader.Item("P_Telefax").ToString
                                 Case "P_EMAIL"
-                                    If Not DB.Reader.IsDBNull(26) Then EntitieItem.P_EMail = DB.Reader.Item("P_EMail").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("P_EMail")) Then EntitieItem.P_EMail = DB.Reader.Item("P_EMail").ToString
                                 Case "P_INTERNET"
-                                    If Not DB.Reader.IsDBNull(27) Then EntitieItem.P_Internet = DB.Reader.Item("P_Internet").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("P_Internet")) Then EntitieItem.P_Internet = DB.Reader.Item("P_Internet").ToString
                                 Case "P_MOBIL"
-                                    If Not DB.Reader.IsDBNull(28) Then EntitieItem.P_Mobil = DB.Reader.Item("P_Mobil").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("P_Mobil")) Then EntitieItem.P_Mobil = DB.Reader.Item("P_Mobil").ToString
                                 Case "BILD"
-                                    If Not DB.Reader.IsDBNull(29) Then EntitieItem.Bild = DB.Reader.Item("Bild").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bild")) Then EntitieItem.Bild = DB.Reader.Item("Bild").ToString
                                 Case "GEBURTSTAG"
-                                    If Not DB.Reader.IsDBNull(30) Then EntitieItem.Geburtstag = DB.Reader.GetDateTime("Geburtstag")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Geburtstag")) Then EntitieItem.Geburtstag = DB.Reader.GetDateTime("Geburtstag")
                                 Case "TELEFONJN"
-                                    If Not DB.Reader.IsDBNull(31) Then EntitieItem.TelefonJN = CType(DB.Reader.Item("TelefonJN"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TelefonJN")) Then EntitieItem.TelefonJN = CType(DB.Reader.Item("TelefonJN"), Integer)
                                 Case "MOBILJN"
-                                    If Not DB.Reader.IsDBNull(32) Then EntitieItem.MobilJN = CType(DB.Reader.Item("MobilJN"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("MobilJN")) Then EntitieItem.MobilJN = CType(DB.Reader.Item("MobilJN"), Integer)
                                 Case "PTELEFONJN"
-                                    If Not DB.Reader.IsDBNull(33) Then EntitieItem.PTelefonJN = CType(DB.Reader.Item("PTelefonJN"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("PTelefonJN")) Then EntitieItem.PTelefonJN = CType(DB.Reader.Item("PTelefonJN"), Integer)
                                 Case "PMOBILJN"
-                                    If Not DB.Reader.IsDBNull(34) Then EntitieItem.PMobilJN = CType(DB.Reader.Item("PMobilJN"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("PMobilJN")) Then EntitieItem.PMobilJN = CType(DB.Reader.Item("PMobilJN"), Integer)
                                 Case "KURZNAME"
-                                    If Not DB.Reader.IsDBNull(35) Then EntitieItem.Kurzname = DB.Reader.Item("Kurzname").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kurzname")) Then EntitieItem.Kurzname = DB.Reader.Item("Kurzname").ToString
                                 Case "SONSTIGES1"
-                                    If Not DB.Reader.IsDBNull(36) Then EntitieItem.Sonstiges1 = DB.Reader.Item("Sonstiges1").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges1")) Then EntitieItem.Sonstiges1 = DB.Reader.Item("Sonstiges1").ToString
                                 Case "SONSTIGES2"
-                                    If Not DB.Reader.IsDBNull(37) Then EntitieItem.Sonstiges2 = DB.Reader.Item("Sonstiges2").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges2")) Then EntitieItem.Sonstiges2 = DB.Reader.Item("Sonstiges2").ToString
                                 Case "SONSTIGES3"
-                                    If Not DB.Reader.IsDBNull(38) Then EntitieItem.Sonstiges3 = DB.Reader.Item("Sonstiges3").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges3")) Then EntitieItem.Sonstiges3 = DB.Reader.Item("Sonstiges3").ToString
                                 Case "SONSTIGES4"
-                                    If Not DB.Reader.IsDBNull(39) Then EntitieItem.Sonstiges4 = DB.Reader.Item("Sonstiges4").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges4")) Then EntitieItem.Sonstiges4 = DB.Reader.Item("Sonstiges4").ToString
                                 Case "SONSTIGES5"
-                                    If Not DB.Reader.IsDBNull(40) Then EntitieItem.Sonstiges5 = DB.Reader.Item("Sonstiges5").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges5")) Then EntitieItem.Sonstiges5 = DB.Reader.Item("Sonstiges5").ToString
                                 Case "SONSTIGES6"
-                                    If Not DB.Reader.IsDBNull(41) Then EntitieItem.Sonstiges6 = DB.Reader.Item("Sonstiges6").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges6")) Then EntitieItem.Sonstiges6 = DB.Reader.Item("Sonstiges6").ToString
                                 Case "KHKNR1"
-                                    If Not DB.Reader.IsDBNull(42) Then EntitieItem.KHKNr1 = DB.Reader.Item("KHKNr1").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KHKNr1")) Then EntitieItem.KHKNr1 = DB.Reader.Item("KHKNr1").ToString
                                 Case "KHKNR2"
-                                    If Not DB.Reader.IsDBNull(43) Then EntitieItem.KHKNr2 = DB.Reader.Item("KHKNr2").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KHKNr2")) Then EntitieItem.KHKNr2 = DB.Reader.Item("KHKNr2").ToString
                                 Case "KHKKZ"
-                                    If Not DB.Reader.IsDBNull(44) Then EntitieItem.KHKKZ = CType(DB.Reader.Item("KHKKZ"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KHKKZ")) Then EntitieItem.KHKKZ = CType(DB.Reader.Item("KHKKZ"), Integer)
                                 Case "SONSTIGESJN01"
-                                    If Not DB.Reader.IsDBNull(45) Then EntitieItem.SonstigesJN01 = CType(DB.Reader.Item("SonstigesJN01"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesJN01")) Then EntitieItem.SonstigesJN01 = CType(DB.Reader.Item("SonstigesJN01"), Integer)
                                 Case "SONSTIGESJN02"
-                                    If Not DB.Reader.IsDBNull(46) Then EntitieItem.SonstigesJN02 = CType(DB.Reader.Item("SonstigesJN02"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesJN02")) Then EntitieItem.SonstigesJN02 = CType(DB.Reader.Item("SonstigesJN02"), Integer)
                                 Case "SONSTIGESJN03"
-                                    If Not DB.Reader.IsDBNull(47) Then EntitieItem.SonstigesJN03 = CType(DB.Reader.Item("SonstigesJN03"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesJN03")) Then EntitieItem.SonstigesJN03 = CType(DB.Reader.Item("SonstigesJN03"), Integer)
                                 Case "SONSTIGESJN04"
-                                    If Not DB.Reader.IsDBNull(48) Then EntitieItem.SonstigesJN04 = CType(DB.Reader.Item("SonstigesJN04"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesJN04")) Then EntitieItem.SonstigesJN04 = CType(DB.Reader.Item("SonstigesJN04"), Integer)
                                 Case "SONSTIGESJN05"
-                                    If Not DB.Reader.IsDBNull(49) Then EntitieItem.SonstigesJN05 = CType(DB.Reader.Item("SonstigesJN05"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesJN05")) Then EntitieItem.SonstigesJN05 = CType(DB.Reader.Item("SonstigesJN05"), Integer)
                                 Case "SONSTIGESJN06"
-                                    If Not DB.Reader.IsDBNull(50) Then EntitieItem.SonstigesJN06 = CType(DB.Reader.Item("SonstigesJN06"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesJN06")) Then EntitieItem.SonstigesJN06 = CType(DB.Reader.Item("SonstigesJN06"), Integer)
                                 Case "SONSTIGESJN07"
-                                    If Not DB.Reader.IsDBNull(51) Then EntitieItem.SonstigesJN07 = CType(DB.Reader.Item("SonstigesJN07"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesJN07")) Then EntitieItem.SonstigesJN07 = CType(DB.Reader.Item("SonstigesJN07"), Integer)
                                 Case "SONSTIGESJN08"
-                                    If Not DB.Reader.IsDBNull(52) Then EntitieItem.SonstigesJN08 = CType(DB.Reader.Item("SonstigesJN08"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesJN08")) Then EntitieItem.SonstigesJN08 = CType(DB.Reader.Item("SonstigesJN08"), Integer)
                                 Case "SONSTIGESJN09"
-                                    If Not DB.Reader.IsDBNull(53) Then EntitieItem.SonstigesJN09 = CType(DB.Reader.Item("SonstigesJN09"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesJN09")) Then EntitieItem.SonstigesJN09 = CType(DB.Reader.Item("SonstigesJN09"), Integer)
                                 Case "SONSTIGESJN10"
-                                    If Not DB.Reader.IsDBNull(54) Then EntitieItem.SonstigesJN10 = CType(DB.Reader.Item("SonstigesJN10"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesJN10")) Then EntitieItem.SonstigesJN10 = CType(DB.Reader.Item("SonstigesJN10"), Integer)
                                 Case "SONSTIGESTEXT01"
-                                    If Not DB.Reader.IsDBNull(55) Then EntitieItem.SonstigesText01 = DB.Reader.Item("SonstigesText01").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesText01")) Then EntitieItem.SonstigesText01 = DB.Reader.Item("SonstigesText01").ToString
                                 Case "SONSTIGESTEXT02"
-                                    If Not DB.Reader.IsDBNull(56) Then EntitieItem.SonstigesText02 = DB.Reader.Item("SonstigesText02").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesText02")) Then EntitieItem.SonstigesText02 = DB.Reader.Item("SonstigesText02").ToString
                                 Case "SONSTIGESTEXT03"
-                                    If Not DB.Reader.IsDBNull(57) Then EntitieItem.SonstigesText03 = DB.Reader.Item("SonstigesText03").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesText03")) Then EntitieItem.SonstigesText03 = DB.Reader.Item("SonstigesText03").ToString
                                 Case "SONSTIGESTEXT04"
-                                    If Not DB.Reader.IsDBNull(58) Then EntitieItem.SonstigesText04 = DB.Reader.Item("SonstigesText04").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesText04")) Then EntitieItem.SonstigesText04 = DB.Reader.Item("SonstigesText04").ToString
                                 Case "SONSTIGESTEXT05"
-                                    If Not DB.Reader.IsDBNull(59) Then EntitieItem.SonstigesText05 = DB.Reader.Item("SonstigesText05").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesText05")) Then EntitieItem.SonstigesText05 = DB.Reader.Item("SonstigesText05").ToString
                                 Case "SONSTIGESTEXT06"
-                                    If Not DB.Reader.IsDBNull(60) Then EntitieItem.SonstigesText06 = DB.Reader.Item("SonstigesText06").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesText06")) Then EntitieItem.SonstigesText06 = DB.Reader.Item("SonstigesText06").ToString
                                 Case "SONSTIGESTEXT07"
-                                    If Not DB.Reader.IsDBNull(61) Then EntitieItem.SonstigesText07 = DB.Reader.Item("SonstigesText07").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesText07")) Then EntitieItem.SonstigesText07 = DB.Reader.Item("SonstigesText07").ToString
                                 Case "SONSTIGESTEXT08"
-                                    If Not DB.Reader.IsDBNull(62) Then EntitieItem.SonstigesText08 = DB.Reader.Item("SonstigesText08").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesText08")) Then EntitieItem.SonstigesText08 = DB.Reader.Item("SonstigesText08").ToString
                                 Case "SONSTIGESTEXT09"
-                                    If Not DB.Reader.IsDBNull(63) Then EntitieItem.SonstigesText09 = DB.Reader.Item("SonstigesText09").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesText09")) Then EntitieItem.SonstigesText09 = DB.Reader.Item("SonstigesText09").ToString
                                 Case "SONSTIGESTEXT10"
-                                    If Not DB.Reader.IsDBNull(64) Then EntitieItem.SonstigesText10 = DB.Reader.Item("SonstigesText10").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesText10")) Then EntitieItem.SonstigesText10 = DB.Reader.Item("SonstigesText10").ToString
                                 Case "SONSTIGESMEMO01"
-                                    If Not DB.Reader.IsDBNull(65) Then EntitieItem.SonstigesMemo01 = DB.Reader.Item("SonstigesMemo01").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesMemo01")) Then EntitieItem.SonstigesMemo01 = DB.Reader.Item("SonstigesMemo01").ToString
                                 Case "SONSTIGESMEMO02"
-                                    If Not DB.Reader.IsDBNull(66) Then EntitieItem.SonstigesMemo02 = DB.Reader.Item("SonstigesMemo02").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesMemo02")) Then EntitieItem.SonstigesMemo02 = DB.Reader.Item("SonstigesMemo02").ToString
                                 Case "SONSTIGESMEMO03"
-                                    If Not DB.Reader.IsDBNull(67) Then EntitieItem.SonstigesMemo03 = DB.Reader.Item("SonstigesMemo03").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesMemo03")) Then EntitieItem.SonstigesMemo03 = DB.Reader.Item("SonstigesMemo03").ToString
                                 Case "SONSTIGESMEMO04"
-                                    If Not DB.Reader.IsDBNull(68) Then EntitieItem.SonstigesMemo04 = DB.Reader.Item("SonstigesMemo04").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesMemo04")) Then EntitieItem.SonstigesMemo04 = DB.Reader.Item("SonstigesMemo04").ToString
                                 Case "SONSTIGESMEMO05"
-                                    If Not DB.Reader.IsDBNull(69) Then EntitieItem.SonstigesMemo05 = DB.Reader.Item("SonstigesMemo05").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesMemo05")) Then EntitieItem.SonstigesMemo05 = DB.Reader.Item("SonstigesMemo05").ToString
                                 Case "SONSTIGESMEMO06"
-                                    If Not DB.Reader.IsDBNull(70) Then EntitieItem.SonstigesMemo06 = DB.Reader.Item("SonstigesMemo06").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesMemo06")) Then EntitieItem.SonstigesMemo06 = DB.Reader.Item("SonstigesMemo06").ToString
                                 Case "SONSTIGESMEMO07"
-                                    If Not DB.Reader.IsDBNull(71) Then EntitieItem.SonstigesMemo07 = DB.Reader.Item("SonstigesMemo07").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesMemo07")) Then EntitieItem.SonstigesMemo07 = DB.Reader.Item("SonstigesMemo07").ToString
                                 Case "SONSTIGESMEMO08"
-                                    If Not DB.Reader.IsDBNull(72) Then EntitieItem.SonstigesMemo08 = DB.Reader.Item("SonstigesMemo08").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesMemo08")) Then EntitieItem.SonstigesMemo08 = DB.Reader.Item("SonstigesMemo08").ToString
                                 Case "SONSTIGESMEMO09"
-                                    If Not DB.Reader.IsDBNull(73) Then EntitieItem.SonstigesMemo09 = DB.Reader.Item("SonstigesMemo09").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesMemo09")) Then EntitieItem.SonstigesMemo09 = DB.Reader.Item("SonstigesMemo09").ToString
                                 Case "SONSTIGESMEMO10"
-                                    If Not DB.Reader.IsDBNull(74) Then EntitieItem.SonstigesMemo10 = DB.Reader.Item("SonstigesMemo10").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigesMemo10")) Then EntitieItem.SonstigesMemo10 = DB.Reader.Item("SonstigesMemo10").ToString
                                 Case "UE48"
-                                    If Not DB.Reader.IsDBNull(75) Then EntitieItem.Ue48 = CType(DB.Reader.Item("Ue48"), Int64)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Ue48")) Then EntitieItem.Ue48 = CType(DB.Reader.Item("Ue48"), Int64)
                                 Case "UE49"
-                                    If Not DB.Reader.IsDBNull(76) Then EntitieItem.Ue49 = CType(DB.Reader.Item("Ue49"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Ue49")) Then EntitieItem.Ue49 = CType(DB.Reader.Item("Ue49"), Integer)
                                 Case "UE50"
-                                    If Not DB.Reader.IsDBNull(77) Then EntitieItem.Ue50 = CType(DB.Reader.Item("Ue50"), Int64)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Ue50")) Then EntitieItem.Ue50 = CType(DB.Reader.Item("Ue50"), Int64)
                                 Case "FUZZY"
-                                    If Not DB.Reader.IsDBNull(78) Then EntitieItem.Fuzzy = DB.Reader.Item("Fuzzy").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Fuzzy")) Then EntitieItem.Fuzzy = DB.Reader.Item("Fuzzy").ToString
                                 Case "TITEL"
-                                    If Not DB.Reader.IsDBNull(79) Then EntitieItem.Titel = DB.Reader.Item("Titel").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Titel")) Then EntitieItem.Titel = DB.Reader.Item("Titel").ToString
                                 Case "OLID"
-                                    If Not DB.Reader.IsDBNull(80) Then EntitieItem.OLID = DB.Reader.Item("OLID").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("OLID")) Then EntitieItem.OLID = DB.Reader.Item("OLID").ToString
                                 Case "HAUSPOSTCODE"
-                                    If Not DB.Reader.IsDBNull(81) Then EntitieItem.Hauspostcode = DB.Reader.Item("Hauspostcode").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Hauspostcode")) Then EntitieItem.Hauspostcode = DB.Reader.Item("Hauspostcode").ToString
                                 Case "FAMIILIENSTAND"
-                                    If Not DB.Reader.IsDBNull(82) Then EntitieItem.Famiilienstand = DB.Reader.Item("Famiilienstand").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Famiilienstand")) Then EntitieItem.Famiilienstand = DB.Reader.Item("Famiilienstand").ToString
                                 Case "GUETERSTAND"
-                                    If Not DB.Reader.IsDBNull(83) Then EntitieItem.Gueterstand = DB.Reader.Item("Gueterstand").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Gueterstand")) Then EntitieItem.Gueterstand = DB.Reader.Item("Gueterstand").ToString
                                 Case "GEBURTSNAME"
-                                    If Not DB.Reader.IsDBNull(84) Then EntitieItem.Geburtsname = DB.Reader.Item("Geburtsname").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Geburtsname")) Then EntitieItem.Geburtsname = DB.Reader.Item("Geburtsname").ToString
                                 Case "GEBURTSORT"
-                                    If Not DB.Reader.IsDBNull(85) Then EntitieItem.Geburtsort = DB.Reader.Item("Geburtsort").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Geburtsort")) Then EntitieItem.Geburtsort = DB.Reader.Item("Geburtsort").ToString
                                 Case "NATIONALITÄT"
-                                    If Not DB.Reader.IsDBNull(86) Then EntitieItem.Nationalität = DB.Reader.Item("Nationalität").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nationalität")) Then EntitieItem.Nationalität = DB.Reader.Item("Nationalität").ToString
                                 Case "STEUERDATENFINANZAMT"
-                                    If Not DB.Reader.IsDBNull(87) Then EntitieItem.SteuerdatenFinanzamt = DB.Reader.Item("SteuerdatenFinanzamt").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SteuerdatenFinanzamt")) Then EntitieItem.SteuerdatenFinanzamt = DB.Reader.Item("SteuerdatenFinanzamt").ToString
                                 Case "STEUERDATENSTEUERNUMMER"
-                                    If Not DB.Reader.IsDBNull(88) Then EntitieItem.SteuerdatenSteuernummer = DB.Reader.Item("SteuerdatenSteuernummer").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SteuerdatenSteuernummer")) Then EntitieItem.SteuerdatenSteuernummer = DB.Reader.Item("SteuerdatenSteuernummer").ToString
                                 Case "AUSWEISDUKUMENT"
-                                    If Not DB.Reader.IsDBNull(89) Then EntitieItem.AusweisDukument = DB.Reader.Item("AusweisDukument").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AusweisDukument")) Then EntitieItem.AusweisDukument = DB.Reader.Item("AusweisDukument").ToString
                                 Case "AUSWEISNUMMER"
-                                    If Not DB.Reader.IsDBNull(90) Then EntitieItem.AusweisNummer = DB.Reader.Item("AusweisNummer").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AusweisNummer")) Then EntitieItem.AusweisNummer = DB.Reader.Item("AusweisNummer").ToString
                                 Case "AUSWEISBEHÖRDE"
-                                    If Not DB.Reader.IsDBNull(91) Then EntitieItem.AusweisBehörde = DB.Reader.Item("AusweisBehörde").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AusweisBehörde")) Then EntitieItem.AusweisBehörde = DB.Reader.Item("AusweisBehörde").ToString
                                 Case "AUSWEISAUSSTELLUNGSORT"
-                                    If Not DB.Reader.IsDBNull(92) Then EntitieItem.AusweisAusstellungsort = DB.Reader.Item("AusweisAusstellungsort").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AusweisAusstellungsort")) Then EntitieItem.AusweisAusstellungsort = DB.Reader.Item("AusweisAusstellungsort").ToString
                                 Case "AUSWEISAUSSTELLUNGSDATUM"
-                                    If Not DB.Reader.IsDBNull(93) Then EntitieItem.AusweisAusstellungsdatum = DB.Reader.Item("AusweisAusstellungsdatum").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AusweisAusstellungsdatum")) Then EntitieItem.AusweisAusstellungsdatum = DB.Reader.Item("AusweisAusstellungsdatum").ToString
                                 Case "AUSWEISGUELTIGBIS"
-                                    If Not DB.Reader.IsDBNull(94) Then EntitieItem.AusweisGueltigBis = DB.Reader.Item("AusweisGueltigBis").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AusweisGueltigBis")) Then EntitieItem.AusweisGueltigBis = DB.Reader.Item("AusweisGueltigBis").ToString
                                 Case "SPERRE_EMAIL"
-                                    If Not DB.Reader.IsDBNull(95) Then EntitieItem.Sperre_EMail = CType(DB.Reader.Item("Sperre_EMail"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sperre_EMail")) Then EntitieItem.Sperre_EMail = CType(DB.Reader.Item("Sperre_EMail"), Integer)
                                 Case "SPERRE_TELEFAX"
-                                    If Not DB.Reader.IsDBNull(96) Then EntitieItem.Sperre_Telefax = CType(DB.Reader.Item("Sperre_Telefax"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sperre_Telefax")) Then EntitieItem.Sperre_Telefax = CType(DB.Reader.Item("Sperre_Telefax"), Integer)
                                 Case "SPERRE_BRIEF"
-                                    If Not DB.Reader.IsDBNull(97) Then EntitieItem.Sperre_Brief = CType(DB.Reader.Item("Sperre_Brief"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sperre_Brief")) Then EntitieItem.Sperre_Brief = CType(DB.Reader.Item("Sperre_Brief"), Integer)
                                 Case "SPERRE_TELEFON"
-                                    If Not DB.Reader.IsDBNull(98) Then EntitieItem.Sperre_Telefon = CType(DB.Reader.Item("Sperre_Telefon"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sperre_Telefon")) Then EntitieItem.Sperre_Telefon = CType(DB.Reader.Item("Sperre_Telefon"), Integer)
                                 Case "SPERRE_SMS"
-                                    If Not DB.Reader.IsDBNull(99) Then EntitieItem.Sperre_SMS = CType(DB.Reader.Item("Sperre_SMS"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sperre_SMS")) Then EntitieItem.Sperre_SMS = CType(DB.Reader.Item("Sperre_SMS"), Integer)
                                 Case "BERUF"
-                                    If Not DB.Reader.IsDBNull(100) Then EntitieItem.Beruf = DB.Reader.Item("Beruf").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Beruf")) Then EntitieItem.Beruf = DB.Reader.Item("Beruf").ToString
                                 Case "PRIORITAET"
-                                    If Not DB.Reader.IsDBNull(101) Then EntitieItem.Prioritaet = DB.Reader.Item("Prioritaet").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Prioritaet")) Then EntitieItem.Prioritaet = DB.Reader.Item("Prioritaet").ToString
                                 Case "ADRESSARTASP"
-                                    If Not DB.Reader.IsDBNull(102) Then EntitieItem.AdressartASP = DB.Reader.Item("AdressartASP").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AdressartASP")) Then EntitieItem.AdressartASP = DB.Reader.Item("AdressartASP").ToString
                                 Case "GEBMONAT"
-                                    If Not DB.Reader.IsDBNull(103) Then EntitieItem.GEBMonat = CType(DB.Reader.Item("GEBMonat"), Int64)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("GEBMonat")) Then EntitieItem.GEBMonat = CType(DB.Reader.Item("GEBMonat"), Int64)
                                 Case "SBJN"
-                                    If Not DB.Reader.IsDBNull(104) Then EntitieItem.SBJN = CType(DB.Reader.Item("SBJN"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SBJN")) Then EntitieItem.SBJN = CType(DB.Reader.Item("SBJN"), Integer)
                                 Case "TSTAMP"
-                                    If Not DB.Reader.IsDBNull(105) Then EntitieItem.TStamp = DB.Reader.GetDateTime("TStamp")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) Then EntitieItem.TStamp = DB.Reader.GetDateTime("TStamp")
                                 Case "WEBKUNDEJN"
-                                    If Not DB.Reader.IsDBNull(106) Then EntitieItem.webkundejn = CType(DB.Reader.Item("webkundejn"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("webkundejn")) Then EntitieItem.webkundejn = CType(DB.Reader.Item("webkundejn"), Integer)
                                 Case "WEBSHOPPWD"
-                                    If Not DB.Reader.IsDBNull(107) Then EntitieItem.webshoppwd = DB.Reader.Item("webshoppwd").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("webshoppwd")) Then EntitieItem.webshoppwd = DB.Reader.Item("webshoppwd").ToString
                                 Case "GEPRUEFTJN"
-                                    If Not DB.Reader.IsDBNull(108) Then EntitieItem.GeprueftJN = CType(DB.Reader.Item("GeprueftJN"), Integer)
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("GeprueftJN")) Then EntitieItem.GeprueftJN = CType(DB.Reader.Item("GeprueftJN"), Integer)
 
                             End Select
                         Next
@@ -2076,9 +2076,9 @@ Inherits EntitieBase
                          Me.Serienbrief & ", '" & _
                          SqlText(Me.Bemerkung) & "', '" & _
                          SqlText(Me.Geändert_Von) & "', '" & _
-                         Me.Geändert_Am & "', '" & _
+                         SqlDatum(Me.Geändert_Am) & "', '" & _
                          SqlText(Me.Angelegt_Von) & "', '" & _
-                         Me.Angelegt_Am & "', '" & _
+                         SqlDatum(Me.Angelegt_Am) & "', '" & _
                          SqlText(Me.P_Strasse) & "', '" & _
                          SqlText(Me.P_Land) & "', '" & _
                          SqlText(Me.P_PLZ) & "', '" & _
@@ -2090,7 +2090,7 @@ Inherits EntitieBase
                          SqlText(Me.P_Internet) & "', '" & _
                          SqlText(Me.P_Mobil) & "', '" & _
                          SqlText(Me.Bild) & "', '" & _
-                         Me.Geburtstag & "', " & _
+                         SqlDatum(Me.Geburtstag) & "', " & _
                          Me.TelefonJN & ", " & _
                          Me.MobilJN & ", " & _
                          Me.PTelefonJN & ", " & _
@@ -2186,9 +2186,9 @@ Inherits EntitieBase
                         Me.Serienbrief & ", Bemerkung = '" & _
                         SqlText(Me.Bemerkung) & "', Geändert_Von = '" & _
                         SqlText(Me.Geändert_Von) & "', Geändert_Am = '" & _
-                        Me.Geändert_Am & "', Angelegt_Von = '" & _
+                        SqlDatum(Me.Geändert_Am) & "', Angelegt_Von = '" & _
                         SqlText(Me.Angelegt_Von) & "', Angelegt_Am = '" & _
-                        Me.Angelegt_Am & "', P_Strasse = '" & _
+                        SqlDatum(Me.Angelegt_Am) & "', P_Strasse = '" & _
                         SqlText(Me.P_Strasse) & "', P_Land = '" & _
                         SqlText(Me.P_Land) & "', P_PLZ = '" & _
                         SqlText(Me.P_PLZ) & "', P_Ort = '" & _
@@ -2200,7 +2200,7 @@ Inherits EntitieBase
                         SqlText(Me.P_Internet) & "', P_Mobil = '" & _
                         SqlText(Me.P_Mobil) & "', Bild = '" & _
                         SqlText(Me.Bild) & "', Geburtstag = '" & _
-                        Me.Geburtstag & "', TelefonJN = " & _
+                        SqlDatum(Me.Geburtstag) & "', TelefonJN = " & _
                         Me.TelefonJN & ", MobilJN = " & _
                         Me.MobilJN & ", PTelefonJN = " & _
                         Me.PTelefonJN & ", PMobilJN = " & _
