@@ -191,25 +191,25 @@ Public Class artikelinventurstapel
                         For Each sSpalte As String In sSplit
                             Select Case sSpalte.Trim
                                 Case "NUMMER"
-                                    If con.Reader.IsDBNull(0) = False Then temp.Nummer = CType(con.Reader.Item("Nummer"), Long)
+                                    If con.Reader.IsDBNull(con.Reader.GetOrdinal("Nummer")) = False Then temp.Nummer = CType(con.Reader.Item("Nummer"), Long)
                                 Case "IARTIKELNUMMER"
-                                    If con.Reader.IsDBNull(1) = False Then temp.iArtikelNummer = CType(con.Reader.Item("iArtikelNummer"), Long)
+                                    If con.Reader.IsDBNull(con.Reader.GetOrdinal("iArtikelNummer")) = False Then temp.iArtikelNummer = CType(con.Reader.Item("iArtikelNummer"), Long)
                                 Case "DMENGE"
-                                    If con.Reader.IsDBNull(2) = False Then temp.dMenge = CType(con.Reader.Item("dMenge"), Double)
+                                    If con.Reader.IsDBNull(con.Reader.GetOrdinal("dMenge")) = False Then temp.dMenge = CType(con.Reader.Item("dMenge"), Double)
                                 Case "ANGELEGTAM"
-                                    If con.Reader.IsDBNull(3) = False Then temp.AngelegtAm = con.Reader.Item("AngelegtAm").ToString
+                                    If con.Reader.IsDBNull(con.Reader.GetOrdinal("AngelegtAm")) = False Then temp.AngelegtAm = con.Reader.Item("AngelegtAm").ToString
                                 Case "ANGELEGTVON"
-                                    If con.Reader.IsDBNull(4) = False Then temp.AngelegtVon = con.Reader.Item("AngelegtVon").ToString
+                                    If con.Reader.IsDBNull(con.Reader.GetOrdinal("AngelegtVon")) = False Then temp.AngelegtVon = con.Reader.Item("AngelegtVon").ToString
                                 Case "GEAENDERTAM"
-                                    If con.Reader.IsDBNull(5) = False Then temp.GeaendertAm = con.Reader.Item("GeaendertAm").ToString
+                                    If con.Reader.IsDBNull(con.Reader.GetOrdinal("GeaendertAm")) = False Then temp.GeaendertAm = con.Reader.Item("GeaendertAm").ToString
                                 Case "GEAENDERTVON"
-                                    If con.Reader.IsDBNull(6) = False Then temp.GeaendertVon = con.Reader.Item("GeaendertVon").ToString
+                                    If con.Reader.IsDBNull(con.Reader.GetOrdinal("GeaendertVon")) = False Then temp.GeaendertVon = con.Reader.Item("GeaendertVon").ToString
                                 Case "EINGELESENJN"
-                                    If con.Reader.IsDBNull(7) = False Then temp.EingelesenJN = con.Reader.Item("EingelesenJN").ToString
+                                    If con.Reader.IsDBNull(con.Reader.GetOrdinal("EingelesenJN")) = False Then temp.EingelesenJN = con.Reader.Item("EingelesenJN").ToString
                                 Case "LAGERNUMMER"
-                                    If con.Reader.IsDBNull(8) = False Then temp.Lagernummer = CType(con.Reader.Item("Lagernummer"), Long)
+                                    If con.Reader.IsDBNull(con.Reader.GetOrdinal("Lagernummer")) = False Then temp.Lagernummer = CType(con.Reader.Item("Lagernummer"), Long)
                                 Case "TSTAMP"
-                                    If con.Reader.IsDBNull(9) = False Then temp.TStamp = CType(con.Reader.GetDateTime("TStamp"), DateTime)
+                                    If con.Reader.IsDBNull(con.Reader.GetOrdinal("TStamp")) = False Then temp.TStamp = CType(con.Reader.GetDateTime("TStamp"), DateTime)
                             End Select
                         Next
                     End If
@@ -223,7 +223,7 @@ Public Class artikelinventurstapel
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim blnExist As Boolean = altatec.Database.MySql.existsRecord("artikelinventurstapel", "Nummer", Me.Nummer, Nothing)
+        Dim blnExist As Boolean = altatec.Database.MySql.existsRecord("artikelinventurstapel", "Nummer", Me.Nummer, Datenbank)
         Dim Result As Boolean
         Dim sSQL As String = String.Empty
         If blnExist = False And AnlegenWennNeu = True Then
