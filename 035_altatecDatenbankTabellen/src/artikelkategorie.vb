@@ -95,13 +95,13 @@ End Sub
 					For Each c As String In Felder
 						Select Case c.Trim
 							Case "KATEGORIENUMMER"
-								If Not con.Reader.IsDBNull(0) Then t.KategorieNummer = CType(con.Reader("KategorieNummer"), Long)
+								If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("KategorieNummer")) Then t.KategorieNummer = CType(con.Reader("KategorieNummer"), Long)
 							Case "KATEGORIENAME"
-								If Not con.Reader.IsDBNull(1) Then t.KategorieName = con.Reader("KategorieName").ToString
+								If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("KategorieName")) Then t.KategorieName = con.Reader("KategorieName").ToString
 							Case "NUMMER"
-								If Not con.Reader.IsDBNull(2) Then t.Nummer = CType(con.Reader("Nummer"), Long)
+								If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Nummer")) Then t.Nummer = CType(con.Reader("Nummer"), Long)
 							Case "TSTAMP"
-								If Not con.Reader.IsDBNull(3) Then t.TStamp = CType(con.Reader.GetDateTime("TStamp"), Date)
+								If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("TStamp")) Then t.TStamp = CType(con.Reader.GetDateTime("TStamp"), Date)
 						End Select
 					Next
 				End If
@@ -116,11 +116,11 @@ End Sub
 End Function
 
 	Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-	Dim Exists As Boolean = altatec.Database.MySql.existsRecord("artikelkategorie", "KategorieNummer", Me.KategorieNummer, Nothing)
+	Dim Exists As Boolean = altatec.Database.MySql.existsRecord("artikelkategorie", "KategorieNummer", Me.KategorieNummer, Datenbank)
 	Dim cmdText As String = String.Empty
 	Dim sName As String = Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(If(Me.KategorieName, String.Empty))
 	If Exists = False And AnlegenWennNeu = True Then
-		If Me.KategorieNummer = -1 Then Me.KategorieNummer = (New altatec.Database.Database()).ZählerID("artikelkategorie")
+		If Me.KategorieNummer = -1 Then Me.KategorieNummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikelkategorie")
 		cmdText = "INSERT INTO artikelkategorie(KategorieNummer, KategorieName, Nummer) VALUES (" & Me.KategorieNummer & ", '" & sName & "', " & Me.Nummer & ");"
 	Else
 		' Erst mal aktualisieren
