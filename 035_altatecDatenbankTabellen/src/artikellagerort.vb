@@ -249,19 +249,19 @@ Public Class artikellagerort
 
                         For Each Feld As String In aFelder
                             Select Case Feld.Trim
-                                Case "NUMMER" : If Not MyContainer.Reader.IsDBNull(0) Then newartikellagerortEntity.Nummer = CLng(MyContainer.Reader("Nummer"))
-                                Case "ARTIKELNUMMER" : If Not MyContainer.Reader.IsDBNull(1) Then newartikellagerortEntity.Artikelnummer = CLng(MyContainer.Reader("Artikelnummer"))
-                                Case "STELLPLATZNUMMER" : If Not MyContainer.Reader.IsDBNull(2) Then newartikellagerortEntity.Stellplatznummer = CLng(MyContainer.Reader("Stellplatznummer"))
-                                Case "STELLPLATZ" : If Not MyContainer.Reader.IsDBNull(3) Then newartikellagerortEntity.Stellplatz = (MyContainer.Reader("Stellplatz")).ToString()
-                                Case "BESAND" : If Not MyContainer.Reader.IsDBNull(4) Then newartikellagerortEntity.Besand = CDbl(MyContainer.Reader("Besand"))
-                                Case "BEMERKUNG" : If Not MyContainer.Reader.IsDBNull(5) Then newartikellagerortEntity.Bemerkung = (MyContainer.Reader("Bemerkung")).ToString()
-                                Case "FULLPATH" : If Not MyContainer.Reader.IsDBNull(6) Then newartikellagerortEntity.FullPath = (MyContainer.Reader("FullPath")).ToString()
-                                Case "MINBESTAND" : If Not MyContainer.Reader.IsDBNull(7) Then newartikellagerortEntity.MinBestand = CDbl(MyContainer.Reader("MinBestand"))
-                                Case "ANGELEGT_AM" : If Not MyContainer.Reader.IsDBNull(8) Then newartikellagerortEntity.Angelegt_Am = MyContainer.Reader.GetDateTime("Angelegt_Am")
-                                Case "ANGELEGT_VON" : If Not MyContainer.Reader.IsDBNull(9) Then newartikellagerortEntity.Angelegt_Von = (MyContainer.Reader("Angelegt_Von")).ToString()
-                                Case "ALTBESTAND" : If Not MyContainer.Reader.IsDBNull(10) Then newartikellagerortEntity.AltBestand = CDbl(MyContainer.Reader("AltBestand"))
-                                Case "TSTAMP" : If Not MyContainer.Reader.IsDBNull(11) Then newartikellagerortEntity.TStamp = MyContainer.Reader.GetDateTime("TStamp")
-                                Case "CHARGEN" : If Not MyContainer.Reader.IsDBNull(12) Then newartikellagerortEntity.Chargen = (MyContainer.Reader("Chargen")).ToString()
+                                Case "NUMMER" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Nummer")) Then newartikellagerortEntity.Nummer = CLng(MyContainer.Reader("Nummer"))
+                                Case "ARTIKELNUMMER" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Artikelnummer")) Then newartikellagerortEntity.Artikelnummer = CLng(MyContainer.Reader("Artikelnummer"))
+                                Case "STELLPLATZNUMMER" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Stellplatznummer")) Then newartikellagerortEntity.Stellplatznummer = CLng(MyContainer.Reader("Stellplatznummer"))
+                                Case "STELLPLATZ" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Stellplatz")) Then newartikellagerortEntity.Stellplatz = (MyContainer.Reader("Stellplatz")).ToString()
+                                Case "BESAND" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Besand")) Then newartikellagerortEntity.Besand = CDbl(MyContainer.Reader("Besand"))
+                                Case "BEMERKUNG" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Bemerkung")) Then newartikellagerortEntity.Bemerkung = (MyContainer.Reader("Bemerkung")).ToString()
+                                Case "FULLPATH" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("FullPath")) Then newartikellagerortEntity.FullPath = (MyContainer.Reader("FullPath")).ToString()
+                                Case "MINBESTAND" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("MinBestand")) Then newartikellagerortEntity.MinBestand = CDbl(MyContainer.Reader("MinBestand"))
+                                Case "ANGELEGT_AM" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Angelegt_Am")) Then newartikellagerortEntity.Angelegt_Am = MyContainer.Reader.GetDateTime("Angelegt_Am")
+                                Case "ANGELEGT_VON" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Angelegt_Von")) Then newartikellagerortEntity.Angelegt_Von = (MyContainer.Reader("Angelegt_Von")).ToString()
+                                Case "ALTBESTAND" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("AltBestand")) Then newartikellagerortEntity.AltBestand = CDbl(MyContainer.Reader("AltBestand"))
+                                Case "TSTAMP" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("TStamp")) Then newartikellagerortEntity.TStamp = MyContainer.Reader.GetDateTime("TStamp")
+                                Case "CHARGEN" : If Not MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Chargen")) Then newartikellagerortEntity.Chargen = (MyContainer.Reader("Chargen")).ToString()
 
                             End Select
                         Next
@@ -293,13 +293,13 @@ Public Class artikellagerort
                    Artikelnummer & ", " & _
                    Stellplatznummer & ", '" & _
                    SqlText(Stellplatz) & "', " & _
-                   Besand & ", '" & _
+                   SqlZahl(Besand) & ", '" & _
                    SqlText(Bemerkung) & "', '" & _
                    SqlText(FullPath) & "', " & _
-                   MinBestand & ", '" & _
-                   Angelegt_Am & "', '" & _
+                   SqlZahl(MinBestand) & ", '" & _
+                   SqlDatum(Angelegt_Am) & "', '" & _
                    SqlText(Angelegt_Von) & "', " & _
-                   AltBestand & ", '" & _
+                   SqlZahl(AltBestand) & ", '" & _
                    SqlText(Chargen) & "');"
 
         Else
@@ -308,13 +308,13 @@ Public Class artikellagerort
                     "Artikelnummer = " & Artikelnummer & ", " & _
                     "Stellplatznummer = " & Stellplatznummer & ", " & _
                     "Stellplatz = '" & SqlText(Stellplatz) & "', " & _
-                    "Besand = " & Besand & ", " & _
+                    "Besand = " & SqlZahl(Besand) & ", " & _
                     "Bemerkung = '" & SqlText(Bemerkung) & "', " & _
                     "FullPath = '" & SqlText(FullPath) & "', " & _
-                    "MinBestand = " & MinBestand & ", " & _
-                    "Angelegt_Am = '" & Angelegt_Am & "', " & _
+                    "MinBestand = " & SqlZahl(MinBestand) & ", " & _
+                    "Angelegt_Am = '" & SqlDatum(Angelegt_Am) & "', " & _
                     "Angelegt_Von = '" & SqlText(Angelegt_Von) & "', " & _
-                    "AltBestand = " & AltBestand & ", " & _
+                    "AltBestand = " & SqlZahl(AltBestand) & ", " & _
                     "Chargen = '" & SqlText(Chargen) & "' " & _
                     "WHERE Nummer = " & Nummer & ";"
 
