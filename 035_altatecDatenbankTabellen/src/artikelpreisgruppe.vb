@@ -124,15 +124,15 @@ Public Class artikelpreisgruppe
                 Select Case feld.Trim 
                     
                     Case "NUMMER"
-						If container.Reader.IsDBNull(0) = false Then neu.Nummer = CLng(container.Reader("Nummer"))
+						If container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) = false Then neu.Nummer = CLng(container.Reader("Nummer"))
                     Case "ARTIKELNRUMMER"
-						If container.Reader.IsDBNull(1) = false Then neu.ArtikelNrummer = CLng(container.Reader("ArtikelNrummer"))
+						If container.Reader.IsDBNull(container.Reader.GetOrdinal("ArtikelNrummer")) = false Then neu.ArtikelNrummer = CLng(container.Reader("ArtikelNrummer"))
                     Case "PREISGRUPPE"
-						If container.Reader.IsDBNull(2) = false Then neu.Preisgruppe = container.Reader("Preisgruppe").ToString
+						If container.Reader.IsDBNull(container.Reader.GetOrdinal("Preisgruppe")) = false Then neu.Preisgruppe = container.Reader("Preisgruppe").ToString
                     Case "VK"
-						If container.Reader.IsDBNull(3) = false Then neu.VK = container.Reader("VK").ToString
+						If container.Reader.IsDBNull(container.Reader.GetOrdinal("VK")) = false Then neu.VK = container.Reader("VK").ToString
                     Case "TSTAMP"
-						If container.Reader.IsDBNull(4) = false Then neu.TStamp = container.Reader.GetDateTime("TStamp")
+						If container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) = false Then neu.TStamp = container.Reader.GetDateTime("TStamp")
                 End Select
             Next 
         End If 
