@@ -295,39 +295,39 @@ Public Class auftragadressen
                         For Each Str As String In Felder
                             Select Case Str.Trim
                                 Case "NUMMER"
-                                    If Not conn.Reader.IsDBNull(0) Then emisobj.Nummer = CType(conn.Reader.Item("Nummer"), Long)
-                                Case "EMISNUMMER"
-                                    If Not conn.Reader.IsDBNull(1) Then emisobj.ALTATECNummer = CType(conn.Reader.Item("ALTATECNummer"), Long)
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Nummer")) Then emisobj.Nummer = CType(conn.Reader.Item("Nummer"), Long)
+                                Case "EMISNUMMER", "ALTATECNUMMER"
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("ALTATECNummer")) Then emisobj.ALTATECNummer = CType(conn.Reader.Item("ALTATECNummer"), Long)
                                 Case "GRUPPE"
-                                    If Not conn.Reader.IsDBNull(2) Then emisobj.Gruppe = conn.Reader.Item("Gruppe").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Gruppe")) Then emisobj.Gruppe = conn.Reader.Item("Gruppe").ToString
                                 Case "FB"
-                                    If Not conn.Reader.IsDBNull(3) Then emisobj.FB = conn.Reader.Item("FB").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("FB")) Then emisobj.FB = conn.Reader.Item("FB").ToString
                                 Case "ANREDE"
-                                    If Not conn.Reader.IsDBNull(4) Then emisobj.Anrede = conn.Reader.Item("Anrede").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Anrede")) Then emisobj.Anrede = conn.Reader.Item("Anrede").ToString
                                 Case "STRASSE"
-                                    If Not conn.Reader.IsDBNull(5) Then emisobj.Strasse = conn.Reader.Item("Strasse").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Strasse")) Then emisobj.Strasse = conn.Reader.Item("Strasse").ToString
                                 Case "LANDPLZORT"
-                                    If Not conn.Reader.IsDBNull(6) Then emisobj.LandPLZOrt = conn.Reader.Item("LandPLZOrt").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("LandPLZOrt")) Then emisobj.LandPLZOrt = conn.Reader.Item("LandPLZOrt").ToString
                                 Case "ANREDE_BRIEF"
-                                    If Not conn.Reader.IsDBNull(7) Then emisobj.Anrede_Brief = conn.Reader.Item("Anrede_Brief").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Anrede_Brief")) Then emisobj.Anrede_Brief = conn.Reader.Item("Anrede_Brief").ToString
                                 Case "TELEFON"
-                                    If Not conn.Reader.IsDBNull(8) Then emisobj.Telefon = conn.Reader.Item("Telefon").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Telefon")) Then emisobj.Telefon = conn.Reader.Item("Telefon").ToString
                                 Case "LANDKURZ"
-                                    If Not conn.Reader.IsDBNull(9) Then emisobj.LandKurz = conn.Reader.Item("LandKurz").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("LandKurz")) Then emisobj.LandKurz = conn.Reader.Item("LandKurz").ToString
                                 Case "LANDLANG"
-                                    If Not conn.Reader.IsDBNull(10) Then emisobj.LandLang = conn.Reader.Item("LandLang").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("LandLang")) Then emisobj.LandLang = conn.Reader.Item("LandLang").ToString
                                 Case "PLZ"
-                                    If Not conn.Reader.IsDBNull(11) Then emisobj.PLZ = conn.Reader.Item("PLZ").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("PLZ")) Then emisobj.PLZ = conn.Reader.Item("PLZ").ToString
                                 Case "FB2"
-                                    If Not conn.Reader.IsDBNull(12) Then emisobj.FB2 = conn.Reader.Item("FB2").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("FB2")) Then emisobj.FB2 = conn.Reader.Item("FB2").ToString
                                 Case "FB3"
-                                    If Not conn.Reader.IsDBNull(13) Then emisobj.FB3 = conn.Reader.Item("FB3").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("FB3")) Then emisobj.FB3 = conn.Reader.Item("FB3").ToString
                                 Case "TSTAMP"
-                                    If Not conn.Reader.IsDBNull(14) Then emisobj.TStamp = conn.Reader.GetDateTime("TStamp")
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("TStamp")) Then emisobj.TStamp = conn.Reader.GetDateTime("TStamp")
                                 Case "LEMISNUMMER"
-                                    If Not conn.Reader.IsDBNull(15) Then emisobj.LEMISNummer = conn.Reader.Item("LEMISNummer").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("LEMISNummer")) Then emisobj.LEMISNummer = conn.Reader.Item("LEMISNummer").ToString
                                 Case "TELEFAX"
-                                    If Not conn.Reader.IsDBNull(16) Then emisobj.Telefax = conn.Reader.Item("Telefax").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Telefax")) Then emisobj.Telefax = conn.Reader.Item("Telefax").ToString
                             End Select
                         Next
                     End If
