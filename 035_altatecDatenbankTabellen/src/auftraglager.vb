@@ -206,43 +206,43 @@ Public Class auftraglager
                             sFeld = sFeld.Trim
                             Select Case sFeld
                                 Case "NUMMER"
-                                    If Not rs.Reader.IsDBNull(0) Then
+                                    If Not rs.Reader.IsDBNull(rs.Reader.GetOrdinal("Nummer")) Then
                                         neu.Nummer = CLng(rs.Reader("Nummer"))
                                     End If
                                 Case "MANDANT"
-                                    If Not rs.Reader.IsDBNull(1) Then
+                                    If Not rs.Reader.IsDBNull(rs.Reader.GetOrdinal("Mandant")) Then
                                         neu.Mandant = CInt(rs.Reader("Mandant"))
                                     End If
                                 Case "AUFTRAGSNUMMER"
-                                    If Not rs.Reader.IsDBNull(2) Then
+                                    If Not rs.Reader.IsDBNull(rs.Reader.GetOrdinal("AuftragsNummer")) Then
                                         neu.AuftragsNummer = CLng(rs.Reader("AuftragsNummer"))
                                     End If
                                 Case "ARTIKELNUMMER"
-                                    If Not rs.Reader.IsDBNull(3) Then
+                                    If Not rs.Reader.IsDBNull(rs.Reader.GetOrdinal("ArtikelNummer")) Then
                                         neu.ArtikelNummer = CLng(rs.Reader("ArtikelNummer"))
                                     End If
                                 Case "LAGERORT"
-                                    If Not rs.Reader.IsDBNull(4) Then
+                                    If Not rs.Reader.IsDBNull(rs.Reader.GetOrdinal("Lagerort")) Then
                                         neu.Lagerort = rs.Reader("Lagerort").ToString
                                     End If
                                 Case "MENGE"
-                                    If Not rs.Reader.IsDBNull(5) Then
+                                    If Not rs.Reader.IsDBNull(rs.Reader.GetOrdinal("Menge")) Then
                                         neu.Menge = rs.Reader("Menge").ToString
                                     End If
                                 Case "POSITION"
-                                    If Not rs.Reader.IsDBNull(6) Then
+                                    If Not rs.Reader.IsDBNull(rs.Reader.GetOrdinal("Position")) Then
                                         neu.Position = rs.Reader("Position").ToString
                                     End If
                                 Case "TEMPPOSITION"
-                                    If Not rs.Reader.IsDBNull(7) Then
+                                    If Not rs.Reader.IsDBNull(rs.Reader.GetOrdinal("TempPosition")) Then
                                         neu.TempPosition = CLng(rs.Reader("TempPosition"))
                                     End If
                                 Case "BEMERKUNG"
-                                    If Not rs.Reader.IsDBNull(8) Then
+                                    If Not rs.Reader.IsDBNull(rs.Reader.GetOrdinal("Bemerkung")) Then
                                         neu.Bemerkung = rs.Reader("Bemerkung").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not rs.Reader.IsDBNull(9) Then
+                                    If Not rs.Reader.IsDBNull(rs.Reader.GetOrdinal("TStamp")) Then
                                         neu.TStamp = rs.Reader.GetDateTime("TStamp")
                                     End If
                             End Select
