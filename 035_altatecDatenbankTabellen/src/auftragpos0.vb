@@ -1867,309 +1867,309 @@ Public Class auftragpos0
                         For Each Spalte As String In abf
                             Select Case Spalte.Trim
                                 Case "NUMMER"
-                                    If Reader.Reader.IsDBNull(0) = False Then derDatensatz.Nummer = CType(Reader.Reader("Nummer"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Nummer")) = False Then derDatensatz.Nummer = CType(Reader.Reader("Nummer"), Long)
                                 Case "INTERNEAUFTRAGSNUMMER"
-                                    If Reader.Reader.IsDBNull(1) = False Then derDatensatz.InterneAuftragsnummer = CType(Reader.Reader("InterneAuftragsnummer"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("InterneAuftragsnummer")) = False Then derDatensatz.InterneAuftragsnummer = CType(Reader.Reader("InterneAuftragsnummer"), Long)
                                 Case "POSITIONSNUMMER"
-                                    If Reader.Reader.IsDBNull(2) = False Then derDatensatz.Positionsnummer = Reader.Reader("Positionsnummer").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Positionsnummer")) = False Then derDatensatz.Positionsnummer = Reader.Reader("Positionsnummer").ToString
                                 Case "INTERNEARTIKELNUMMER"
-                                    If Reader.Reader.IsDBNull(3) = False Then derDatensatz.InterneArtikelnummer = Reader.Reader("InterneArtikelnummer").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("InterneArtikelnummer")) = False Then derDatensatz.InterneArtikelnummer = Reader.Reader("InterneArtikelnummer").ToString
                                 Case "ARTIKELNUMMERKUNDE"
-                                    If Reader.Reader.IsDBNull(4) = False Then derDatensatz.ArtikelnummerKunde = Reader.Reader("ArtikelnummerKunde").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ArtikelnummerKunde")) = False Then derDatensatz.ArtikelnummerKunde = Reader.Reader("ArtikelnummerKunde").ToString
                                 Case "ARTIKELNUMMERDRUCK"
-                                    If Reader.Reader.IsDBNull(5) = False Then derDatensatz.ArtikelnummerDruck = Reader.Reader("ArtikelnummerDruck").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ArtikelnummerDruck")) = False Then derDatensatz.ArtikelnummerDruck = Reader.Reader("ArtikelnummerDruck").ToString
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Reader.Reader.IsDBNull(6) = False Then derDatensatz.Artikelbezeichnung = Reader.Reader("Artikelbezeichnung").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Artikelbezeichnung")) = False Then derDatensatz.Artikelbezeichnung = Reader.Reader("Artikelbezeichnung").ToString
                                 Case "EINZELPREIS"
-                                    If Reader.Reader.IsDBNull(7) = False Then derDatensatz.EinzelPreis = Reader.Reader("EinzelPreis").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("EinzelPreis")) = False Then derDatensatz.EinzelPreis = Reader.Reader("EinzelPreis").ToString
                                 Case "GESAMTPREIS"
-                                    If Reader.Reader.IsDBNull(8) = False Then derDatensatz.GesamtPreis = Reader.Reader("GesamtPreis").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("GesamtPreis")) = False Then derDatensatz.GesamtPreis = Reader.Reader("GesamtPreis").ToString
                                 Case "EINZELPREISEURO"
-                                    If Reader.Reader.IsDBNull(9) = False Then derDatensatz.EinzelPreisEuro = Reader.Reader("EinzelPreisEuro").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("EinzelPreisEuro")) = False Then derDatensatz.EinzelPreisEuro = Reader.Reader("EinzelPreisEuro").ToString
                                 Case "GESAMTPREISEURO"
-                                    If Reader.Reader.IsDBNull(10) = False Then derDatensatz.GesamtPreisEuro = Reader.Reader("GesamtPreisEuro").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("GesamtPreisEuro")) = False Then derDatensatz.GesamtPreisEuro = Reader.Reader("GesamtPreisEuro").ToString
                                 Case "MENGE"
-                                    If Reader.Reader.IsDBNull(11) = False Then derDatensatz.Menge = Reader.Reader("Menge").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Menge")) = False Then derDatensatz.Menge = Reader.Reader("Menge").ToString
                                 Case "MENGENEINHEIT"
-                                    If Reader.Reader.IsDBNull(12) = False Then derDatensatz.MengenEinheit = Reader.Reader("MengenEinheit").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("MengenEinheit")) = False Then derDatensatz.MengenEinheit = Reader.Reader("MengenEinheit").ToString
                                 Case "AUFLIEFERSCHEINNICHTDRUCKENJN"
-                                    If Reader.Reader.IsDBNull(13) = False Then derDatensatz.AufLieferscheinNichtDruckenJN = CType(Reader.Reader("AufLieferscheinNichtDruckenJN"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("AufLieferscheinNichtDruckenJN")) = False Then derDatensatz.AufLieferscheinNichtDruckenJN = CType(Reader.Reader("AufLieferscheinNichtDruckenJN"), Integer)
                                 Case "LAGERNUMMER"
-                                    If Reader.Reader.IsDBNull(14) = False Then derDatensatz.Lagernummer = CType(Reader.Reader("Lagernummer"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Lagernummer")) = False Then derDatensatz.Lagernummer = CType(Reader.Reader("Lagernummer"), Long)
                                 Case "LAGER"
-                                    If Reader.Reader.IsDBNull(15) = False Then derDatensatz.Lager = Reader.Reader("Lager").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Lager")) = False Then derDatensatz.Lager = Reader.Reader("Lager").ToString
                                 Case "STELLPLATZNUMMER"
-                                    If Reader.Reader.IsDBNull(16) = False Then derDatensatz.Stellplatznummer = CType(Reader.Reader("Stellplatznummer"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Stellplatznummer")) = False Then derDatensatz.Stellplatznummer = CType(Reader.Reader("Stellplatznummer"), Long)
                                 Case "STAMMARTIKEL"
-                                    If Reader.Reader.IsDBNull(17) = False Then derDatensatz.StammArtikel = CType(Reader.Reader("StammArtikel"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("StammArtikel")) = False Then derDatensatz.StammArtikel = CType(Reader.Reader("StammArtikel"), Integer)
                                 Case "INTERNEAUFTRAGSNUMMERALT"
-                                    If Reader.Reader.IsDBNull(18) = False Then derDatensatz.InterneAuftragsnummerALT = CType(Reader.Reader("InterneAuftragsnummerALT"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("InterneAuftragsnummerALT")) = False Then derDatensatz.InterneAuftragsnummerALT = CType(Reader.Reader("InterneAuftragsnummerALT"), Long)
                                 Case "SERIENNUMMER"
-                                    If Reader.Reader.IsDBNull(19) = False Then derDatensatz.Seriennummer = Reader.Reader("Seriennummer").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Seriennummer")) = False Then derDatensatz.Seriennummer = Reader.Reader("Seriennummer").ToString
                                 Case "MENGELIEFERN"
-                                    If Reader.Reader.IsDBNull(20) = False Then derDatensatz.MengeLiefern = Reader.Reader("MengeLiefern").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("MengeLiefern")) = False Then derDatensatz.MengeLiefern = Reader.Reader("MengeLiefern").ToString
                                 Case "MENGESCHONGELIEFERT"
-                                    If Reader.Reader.IsDBNull(21) = False Then derDatensatz.MengeSchonGeliefert = Reader.Reader("MengeSchonGeliefert").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("MengeSchonGeliefert")) = False Then derDatensatz.MengeSchonGeliefert = Reader.Reader("MengeSchonGeliefert").ToString
                                 Case "MENGENOCHZULIEFERN1"
-                                    If Reader.Reader.IsDBNull(22) = False Then derDatensatz.MengeNochzuliefern1 = Reader.Reader("MengeNochzuliefern1").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("MengeNochzuliefern1")) = False Then derDatensatz.MengeNochzuliefern1 = Reader.Reader("MengeNochzuliefern1").ToString
                                 Case "MENGENOCHZULIEFERN2"
-                                    If Reader.Reader.IsDBNull(23) = False Then derDatensatz.MengeNochzuliefern2 = Reader.Reader("MengeNochzuliefern2").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("MengeNochzuliefern2")) = False Then derDatensatz.MengeNochzuliefern2 = Reader.Reader("MengeNochzuliefern2").ToString
                                 Case "MENGELIEFERNTEXT"
-                                    If Reader.Reader.IsDBNull(24) = False Then derDatensatz.MengeLiefernText = Reader.Reader("MengeLiefernText").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("MengeLiefernText")) = False Then derDatensatz.MengeLiefernText = Reader.Reader("MengeLiefernText").ToString
                                 Case "MANDANT"
-                                    If Reader.Reader.IsDBNull(25) = False Then derDatensatz.Mandant = CType(Reader.Reader("Mandant"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Mandant")) = False Then derDatensatz.Mandant = CType(Reader.Reader("Mandant"), Long)
                                 Case "AUFTRAGNRALT"
-                                    If Reader.Reader.IsDBNull(26) = False Then derDatensatz.AuftragNrAlt = CType(Reader.Reader("AuftragNrAlt"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("AuftragNrAlt")) = False Then derDatensatz.AuftragNrAlt = CType(Reader.Reader("AuftragNrAlt"), Long)
                                 Case "DRUCKBETRAGEINZEL"
-                                    If Reader.Reader.IsDBNull(27) = False Then derDatensatz.DruckBetragEinzel = Reader.Reader("DruckBetragEinzel").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("DruckBetragEinzel")) = False Then derDatensatz.DruckBetragEinzel = Reader.Reader("DruckBetragEinzel").ToString
                                 Case "DRUCKBETRAGGESAMT"
-                                    If Reader.Reader.IsDBNull(28) = False Then derDatensatz.DruckBetragGesamt = Reader.Reader("DruckBetragGesamt").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("DruckBetragGesamt")) = False Then derDatensatz.DruckBetragGesamt = Reader.Reader("DruckBetragGesamt").ToString
                                 Case "SCHWUND"
-                                    If Reader.Reader.IsDBNull(29) = False Then derDatensatz.Schwund = CType(Reader.Reader("Schwund"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Schwund")) = False Then derDatensatz.Schwund = CType(Reader.Reader("Schwund"), Double)
                                 Case "MWST"
-                                    If Reader.Reader.IsDBNull(30) = False Then derDatensatz.MwSt = Reader.Reader("MwSt").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("MwSt")) = False Then derDatensatz.MwSt = Reader.Reader("MwSt").ToString
                                 Case "TEMPARTIKELNUMMER"
-                                    If Reader.Reader.IsDBNull(31) = False Then derDatensatz.TEMPArtikelNummer = CType(Reader.Reader("TEMPArtikelNummer"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TEMPArtikelNummer")) = False Then derDatensatz.TEMPArtikelNummer = CType(Reader.Reader("TEMPArtikelNummer"), Long)
                                 Case "TEMPMENGE"
-                                    If Reader.Reader.IsDBNull(32) = False Then derDatensatz.TEMPMenge = CType(Reader.Reader("TEMPMenge"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TEMPMenge")) = False Then derDatensatz.TEMPMenge = CType(Reader.Reader("TEMPMenge"), Double)
                                 Case "DBLEINZELPREISDM"
-                                    If Reader.Reader.IsDBNull(33) = False Then derDatensatz.dblEinzelPreisDM = CType(Reader.Reader("dblEinzelPreisDM"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblEinzelPreisDM")) = False Then derDatensatz.dblEinzelPreisDM = CType(Reader.Reader("dblEinzelPreisDM"), Double)
                                 Case "DBLEINZELPREISEURO"
-                                    If Reader.Reader.IsDBNull(34) = False Then derDatensatz.dblEinzelPreisEuro = CType(Reader.Reader("dblEinzelPreisEuro"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblEinzelPreisEuro")) = False Then derDatensatz.dblEinzelPreisEuro = CType(Reader.Reader("dblEinzelPreisEuro"), Double)
                                 Case "DBLGESAMTPREISDM"
-                                    If Reader.Reader.IsDBNull(35) = False Then derDatensatz.dblGesamtPreisDM = CType(Reader.Reader("dblGesamtPreisDM"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblGesamtPreisDM")) = False Then derDatensatz.dblGesamtPreisDM = CType(Reader.Reader("dblGesamtPreisDM"), Double)
                                 Case "DBLGESAMTPREISEURO"
-                                    If Reader.Reader.IsDBNull(36) = False Then derDatensatz.dblGesamtPreisEuro = CType(Reader.Reader("dblGesamtPreisEuro"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblGesamtPreisEuro")) = False Then derDatensatz.dblGesamtPreisEuro = CType(Reader.Reader("dblGesamtPreisEuro"), Double)
                                 Case "WARENZOLLNUMMER"
-                                    If Reader.Reader.IsDBNull(37) = False Then derDatensatz.Warenzollnummer = Reader.Reader("Warenzollnummer").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Warenzollnummer")) = False Then derDatensatz.Warenzollnummer = Reader.Reader("Warenzollnummer").ToString
                                 Case "STORNO"
-                                    If Reader.Reader.IsDBNull(38) = False Then derDatensatz.Storno = CType(Reader.Reader("Storno"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Storno")) = False Then derDatensatz.Storno = CType(Reader.Reader("Storno"), Integer)
                                 Case "DBLSTORNOEINZELBETRAG"
-                                    If Reader.Reader.IsDBNull(39) = False Then derDatensatz.dblStornoEinzelBetrag = CType(Reader.Reader("dblStornoEinzelBetrag"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblStornoEinzelBetrag")) = False Then derDatensatz.dblStornoEinzelBetrag = CType(Reader.Reader("dblStornoEinzelBetrag"), Double)
                                 Case "DBLRABATT"
-                                    If Reader.Reader.IsDBNull(40) = False Then derDatensatz.dblRabatt = CType(Reader.Reader("dblRabatt"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblRabatt")) = False Then derDatensatz.dblRabatt = CType(Reader.Reader("dblRabatt"), Double)
                                 Case "DBLEMPFVK"
-                                    If Reader.Reader.IsDBNull(41) = False Then derDatensatz.dblEmpfVK = CType(Reader.Reader("dblEmpfVK"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblEmpfVK")) = False Then derDatensatz.dblEmpfVK = CType(Reader.Reader("dblEmpfVK"), Double)
                                 Case "LK_EPREIS"
-                                    If Reader.Reader.IsDBNull(42) = False Then derDatensatz.LK_EPreis = CType(Reader.Reader("LK_EPreis"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LK_EPreis")) = False Then derDatensatz.LK_EPreis = CType(Reader.Reader("LK_EPreis"), Double)
                                 Case "LK_GPREIS"
-                                    If Reader.Reader.IsDBNull(43) = False Then derDatensatz.LK_GPreis = CType(Reader.Reader("LK_GPreis"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LK_GPreis")) = False Then derDatensatz.LK_GPreis = CType(Reader.Reader("LK_GPreis"), Double)
                                 Case "TEMPMANDANT"
-                                    If Reader.Reader.IsDBNull(44) = False Then derDatensatz.TempMandant = CType(Reader.Reader("TempMandant"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempMandant")) = False Then derDatensatz.TempMandant = CType(Reader.Reader("TempMandant"), Integer)
                                 Case "TEMPBERECHNET"
-                                    If Reader.Reader.IsDBNull(45) = False Then derDatensatz.TempBerechnet = CType(Reader.Reader("TempBerechnet"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempBerechnet")) = False Then derDatensatz.TempBerechnet = CType(Reader.Reader("TempBerechnet"), Integer)
                                 Case "TEMPBEZAHLT"
-                                    If Reader.Reader.IsDBNull(46) = False Then derDatensatz.TempBezahlt = CType(Reader.Reader("TempBezahlt"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempBezahlt")) = False Then derDatensatz.TempBezahlt = CType(Reader.Reader("TempBezahlt"), Integer)
                                 Case "TEMPABGESCHLOSSEN"
-                                    If Reader.Reader.IsDBNull(47) = False Then derDatensatz.TempAbgeschlossen = CType(Reader.Reader("TempAbgeschlossen"), Integer)
-                                Case "TEMPEMISNUMMER"
-                                    If Reader.Reader.IsDBNull(48) = False Then derDatensatz.TempALTATECNummer = CType(Reader.Reader("TempALTATECNummer"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempAbgeschlossen")) = False Then derDatensatz.TempAbgeschlossen = CType(Reader.Reader("TempAbgeschlossen"), Integer)
+                                Case "TEMPEMISNUMMER", "TEMPALTATECNUMMER"
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempALTATECNummer")) = False Then derDatensatz.TempALTATECNummer = CType(Reader.Reader("TempALTATECNummer"), Long)
                                 Case "TEMPRNGDRUCKDATUM"
-                                    If Reader.Reader.IsDBNull(49) = False Then derDatensatz.TempRngDruckDatum = Reader.Reader.GetDateTime("TempRngDruckDatum")
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempRngDruckDatum")) = False Then derDatensatz.TempRngDruckDatum = Reader.Reader.GetDateTime("TempRngDruckDatum")
                                 Case "TEMPVERTRETER"
-                                    If Reader.Reader.IsDBNull(50) = False Then derDatensatz.TempVertreter = Reader.Reader("TempVertreter").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempVertreter")) = False Then derDatensatz.TempVertreter = Reader.Reader("TempVertreter").ToString
                                 Case "LIZDRUCKJN"
-                                    If Reader.Reader.IsDBNull(51) = False Then derDatensatz.LizDruckJN = CType(Reader.Reader("LizDruckJN"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LizDruckJN")) = False Then derDatensatz.LizDruckJN = CType(Reader.Reader("LizDruckJN"), Integer)
                                 Case "LIZABGESCHLJN"
-                                    If Reader.Reader.IsDBNull(52) = False Then derDatensatz.LizAbgeschlJN = CType(Reader.Reader("LizAbgeschlJN"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LizAbgeschlJN")) = False Then derDatensatz.LizAbgeschlJN = CType(Reader.Reader("LizAbgeschlJN"), Integer)
                                 Case "LIZBETRAG"
-                                    If Reader.Reader.IsDBNull(53) = False Then derDatensatz.LizBetrag = CType(Reader.Reader("LizBetrag"), Double)
-                                Case "LIZEMISNR"
-                                    If Reader.Reader.IsDBNull(54) = False Then derDatensatz.LizALTATECNr = CType(Reader.Reader("LizALTATECNr"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LizBetrag")) = False Then derDatensatz.LizBetrag = CType(Reader.Reader("LizBetrag"), Double)
+                                Case "LIZEMISNR", "LIZALTATECNR"
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LizALTATECNr")) = False Then derDatensatz.LizALTATECNr = CType(Reader.Reader("LizALTATECNr"), Long)
                                 Case "PROVISIONJN"
-                                    If Reader.Reader.IsDBNull(55) = False Then derDatensatz.ProvisionJN = CType(Reader.Reader("ProvisionJN"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ProvisionJN")) = False Then derDatensatz.ProvisionJN = CType(Reader.Reader("ProvisionJN"), Integer)
                                 Case "PROVISIONGEBUCHT"
-                                    If Reader.Reader.IsDBNull(56) = False Then derDatensatz.ProvisionGebucht = CType(Reader.Reader("ProvisionGebucht"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ProvisionGebucht")) = False Then derDatensatz.ProvisionGebucht = CType(Reader.Reader("ProvisionGebucht"), Long)
                                 Case "GRUPPE"
-                                    If Reader.Reader.IsDBNull(57) = False Then derDatensatz.Gruppe = Reader.Reader("Gruppe").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Gruppe")) = False Then derDatensatz.Gruppe = Reader.Reader("Gruppe").ToString
                                 Case "TEMPEK"
-                                    If Reader.Reader.IsDBNull(58) = False Then derDatensatz.TempEK = CType(Reader.Reader("TempEK"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempEK")) = False Then derDatensatz.TempEK = CType(Reader.Reader("TempEK"), Double)
                                 Case "TEMPGEWINN"
-                                    If Reader.Reader.IsDBNull(59) = False Then derDatensatz.TempGewinn = CType(Reader.Reader("TempGewinn"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempGewinn")) = False Then derDatensatz.TempGewinn = CType(Reader.Reader("TempGewinn"), Double)
                                 Case "ARBEITSSCHRITT"
-                                    If Reader.Reader.IsDBNull(60) = False Then derDatensatz.Arbeitsschritt = CType(Reader.Reader("Arbeitsschritt"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Arbeitsschritt")) = False Then derDatensatz.Arbeitsschritt = CType(Reader.Reader("Arbeitsschritt"), Long)
                                 Case "STATUS"
-                                    If Reader.Reader.IsDBNull(61) = False Then derDatensatz.Status = CType(Reader.Reader("Status"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Status")) = False Then derDatensatz.Status = CType(Reader.Reader("Status"), Long)
                                 Case "BEMARBEITSSCHRITT"
-                                    If Reader.Reader.IsDBNull(62) = False Then derDatensatz.BemArbeitsschritt = Reader.Reader("BemArbeitsschritt").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("BemArbeitsschritt")) = False Then derDatensatz.BemArbeitsschritt = Reader.Reader("BemArbeitsschritt").ToString
                                 Case "ANZARBEITSSCHRITTE"
-                                    If Reader.Reader.IsDBNull(63) = False Then derDatensatz.AnzArbeitsschritte = Reader.Reader("AnzArbeitsschritte").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("AnzArbeitsschritte")) = False Then derDatensatz.AnzArbeitsschritte = Reader.Reader("AnzArbeitsschritte").ToString
                                 Case "MENGEVPE"
-                                    If Reader.Reader.IsDBNull(64) = False Then derDatensatz.MengeVPE = CType(Reader.Reader("MengeVPE"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("MengeVPE")) = False Then derDatensatz.MengeVPE = CType(Reader.Reader("MengeVPE"), Double)
                                 Case "BESTELLTJN"
-                                    If Reader.Reader.IsDBNull(65) = False Then derDatensatz.BestelltJN = CType(Reader.Reader("BestelltJN"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("BestelltJN")) = False Then derDatensatz.BestelltJN = CType(Reader.Reader("BestelltJN"), Integer)
                                 Case "BSTATUS"
-                                    If Reader.Reader.IsDBNull(66) = False Then derDatensatz.BStatus = CType(Reader.Reader("BStatus"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("BStatus")) = False Then derDatensatz.BStatus = CType(Reader.Reader("BStatus"), Double)
                                 Case "BFM"
-                                    If Reader.Reader.IsDBNull(67) = False Then derDatensatz.BFM = CType(Reader.Reader("BFM"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("BFM")) = False Then derDatensatz.BFM = CType(Reader.Reader("BFM"), Double)
                                 Case "DBLEK"
-                                    If Reader.Reader.IsDBNull(68) = False Then derDatensatz.dblEK = CType(Reader.Reader("dblEK"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblEK")) = False Then derDatensatz.dblEK = CType(Reader.Reader("dblEK"), Double)
                                 Case "DBLGEK"
-                                    If Reader.Reader.IsDBNull(69) = False Then derDatensatz.dblGEK = CType(Reader.Reader("dblGEK"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblGEK")) = False Then derDatensatz.dblGEK = CType(Reader.Reader("dblGEK"), Double)
                                 Case "BESCHREIBUNGDRUCKENJN"
-                                    If Reader.Reader.IsDBNull(70) = False Then derDatensatz.BeschreibungdruckenJN = CType(Reader.Reader("BeschreibungdruckenJN"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("BeschreibungdruckenJN")) = False Then derDatensatz.BeschreibungdruckenJN = CType(Reader.Reader("BeschreibungdruckenJN"), Integer)
                                 Case "VERPACKUNG"
-                                    If Reader.Reader.IsDBNull(71) = False Then derDatensatz.Verpackung = Reader.Reader("Verpackung").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Verpackung")) = False Then derDatensatz.Verpackung = Reader.Reader("Verpackung").ToString
                                 Case "BESTELLPOSNO"
-                                    If Reader.Reader.IsDBNull(72) = False Then derDatensatz.BestellPosNo = CType(Reader.Reader("BestellPosNo"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("BestellPosNo")) = False Then derDatensatz.BestellPosNo = CType(Reader.Reader("BestellPosNo"), Long)
                                 Case "BESTELLNO"
-                                    If Reader.Reader.IsDBNull(73) = False Then derDatensatz.BestellNo = CType(Reader.Reader("BestellNo"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("BestellNo")) = False Then derDatensatz.BestellNo = CType(Reader.Reader("BestellNo"), Long)
                                 Case "VORTEXT"
-                                    If Reader.Reader.IsDBNull(74) = False Then derDatensatz.VorText = Reader.Reader("VorText").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("VorText")) = False Then derDatensatz.VorText = Reader.Reader("VorText").ToString
                                 Case "NACHTEXT"
-                                    If Reader.Reader.IsDBNull(75) = False Then derDatensatz.NachText = Reader.Reader("NachText").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("NachText")) = False Then derDatensatz.NachText = Reader.Reader("NachText").ToString
                                 Case "CHARGE"
-                                    If Reader.Reader.IsDBNull(76) = False Then derDatensatz.Charge = Reader.Reader("Charge").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Charge")) = False Then derDatensatz.Charge = Reader.Reader("Charge").ToString
                                 Case "RESTMENGE"
-                                    If Reader.Reader.IsDBNull(77) = False Then derDatensatz.RestMenge = CType(Reader.Reader("RestMenge"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("RestMenge")) = False Then derDatensatz.RestMenge = CType(Reader.Reader("RestMenge"), Double)
                                 Case "VERPACKUNGART"
-                                    If Reader.Reader.IsDBNull(78) = False Then derDatensatz.VerpackungArt = Reader.Reader("VerpackungArt").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("VerpackungArt")) = False Then derDatensatz.VerpackungArt = Reader.Reader("VerpackungArt").ToString
                                 Case "LIEFERANT"
-                                    If Reader.Reader.IsDBNull(79) = False Then derDatensatz.Lieferant = Reader.Reader("Lieferant").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Lieferant")) = False Then derDatensatz.Lieferant = Reader.Reader("Lieferant").ToString
                                 Case "BESTELLT"
-                                    If Reader.Reader.IsDBNull(80) = False Then derDatensatz.Bestellt = CType(Reader.Reader("Bestellt"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Bestellt")) = False Then derDatensatz.Bestellt = CType(Reader.Reader("Bestellt"), Integer)
                                 Case "GELIEFERT"
-                                    If Reader.Reader.IsDBNull(81) = False Then derDatensatz.Geliefert = CType(Reader.Reader("Geliefert"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Geliefert")) = False Then derDatensatz.Geliefert = CType(Reader.Reader("Geliefert"), Integer)
                                 Case "GEPACKT"
-                                    If Reader.Reader.IsDBNull(82) = False Then derDatensatz.Gepackt = CType(Reader.Reader("Gepackt"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Gepackt")) = False Then derDatensatz.Gepackt = CType(Reader.Reader("Gepackt"), Integer)
                                 Case "SEITENWECHSEL"
-                                    If Reader.Reader.IsDBNull(83) = False Then derDatensatz.Seitenwechsel = CType(Reader.Reader("Seitenwechsel"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Seitenwechsel")) = False Then derDatensatz.Seitenwechsel = CType(Reader.Reader("Seitenwechsel"), Integer)
                                 Case "TEMPSN"
-                                    If Reader.Reader.IsDBNull(84) = False Then derDatensatz.TempSN = Reader.Reader("TempSN").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempSN")) = False Then derDatensatz.TempSN = Reader.Reader("TempSN").ToString
                                 Case "TEMPPORTO1234"
-                                    If Reader.Reader.IsDBNull(85) = False Then derDatensatz.TEMPPorto1234 = CType(Reader.Reader("TEMPPorto1234"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TEMPPorto1234")) = False Then derDatensatz.TEMPPorto1234 = CType(Reader.Reader("TEMPPorto1234"), Double)
                                 Case "MENGEVOMLAGERABGEBUCHT"
-                                    If Reader.Reader.IsDBNull(86) = False Then derDatensatz.MengeVomLagerAbgebucht = CType(Reader.Reader("MengeVomLagerAbgebucht"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("MengeVomLagerAbgebucht")) = False Then derDatensatz.MengeVomLagerAbgebucht = CType(Reader.Reader("MengeVomLagerAbgebucht"), Double)
                                 Case "BESTELL_AM"
-                                    If Reader.Reader.IsDBNull(87) = False Then derDatensatz.Bestell_Am = Reader.Reader.GetDateTime("Bestell_Am")
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Bestell_Am")) = False Then derDatensatz.Bestell_Am = Reader.Reader.GetDateTime("Bestell_Am")
                                 Case "LIEFERTERMIN_AM"
-                                    If Reader.Reader.IsDBNull(88) = False Then derDatensatz.Liefertermin_Am = Reader.Reader.GetDateTime("Liefertermin_Am")
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Liefertermin_Am")) = False Then derDatensatz.Liefertermin_Am = Reader.Reader.GetDateTime("Liefertermin_Am")
                                 Case "CU_EPREIS"
-                                    If Reader.Reader.IsDBNull(89) = False Then derDatensatz.CU_EPreis = CType(Reader.Reader("CU_EPreis"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("CU_EPreis")) = False Then derDatensatz.CU_EPreis = CType(Reader.Reader("CU_EPreis"), Double)
                                 Case "CU_GPREIS"
-                                    If Reader.Reader.IsDBNull(90) = False Then derDatensatz.CU_GPreis = CType(Reader.Reader("CU_GPreis"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("CU_GPreis")) = False Then derDatensatz.CU_GPreis = CType(Reader.Reader("CU_GPreis"), Double)
                                 Case "DBLMENGE"
-                                    If Reader.Reader.IsDBNull(91) = False Then derDatensatz.dblMenge = CType(Reader.Reader("dblMenge"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblMenge")) = False Then derDatensatz.dblMenge = CType(Reader.Reader("dblMenge"), Double)
                                 Case "DBLINHALT"
-                                    If Reader.Reader.IsDBNull(92) = False Then derDatensatz.dblInhalt = CType(Reader.Reader("dblInhalt"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblInhalt")) = False Then derDatensatz.dblInhalt = CType(Reader.Reader("dblInhalt"), Double)
                                 Case "DBLMENGE2"
-                                    If Reader.Reader.IsDBNull(93) = False Then derDatensatz.dblMenge2 = CType(Reader.Reader("dblMenge2"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblMenge2")) = False Then derDatensatz.dblMenge2 = CType(Reader.Reader("dblMenge2"), Double)
                                 Case "VERTRETER"
-                                    If Reader.Reader.IsDBNull(94) = False Then derDatensatz.Vertreter = Reader.Reader("Vertreter").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Vertreter")) = False Then derDatensatz.Vertreter = Reader.Reader("Vertreter").ToString
                                 Case "VERTRETERPROZ"
-                                    If Reader.Reader.IsDBNull(95) = False Then derDatensatz.VertreterProz = CType(Reader.Reader("VertreterProz"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("VertreterProz")) = False Then derDatensatz.VertreterProz = CType(Reader.Reader("VertreterProz"), Double)
                                 Case "AUFPROFORMARENICHTDRUCKENJN"
-                                    If Reader.Reader.IsDBNull(96) = False Then derDatensatz.AufProformaRENichtDruckenJN = CType(Reader.Reader("AufProformaRENichtDruckenJN"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("AufProformaRENichtDruckenJN")) = False Then derDatensatz.AufProformaRENichtDruckenJN = CType(Reader.Reader("AufProformaRENichtDruckenJN"), Integer)
                                 Case "LIEFERTAG"
-                                    If Reader.Reader.IsDBNull(97) = False Then derDatensatz.Liefertag = Reader.Reader("Liefertag").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Liefertag")) = False Then derDatensatz.Liefertag = Reader.Reader("Liefertag").ToString
                                 Case "ARTIKELNUMMERKUNDEN"
-                                    If Reader.Reader.IsDBNull(98) = False Then derDatensatz.ArtikelnummerKunden = Reader.Reader("ArtikelnummerKunden").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ArtikelnummerKunden")) = False Then derDatensatz.ArtikelnummerKunden = Reader.Reader("ArtikelnummerKunden").ToString
                                 Case "TEMPWG"
-                                    If Reader.Reader.IsDBNull(99) = False Then derDatensatz.TempWG = Reader.Reader("TempWG").ToString
-                                Case "LIEFERSCHEINEMISNUMMER"
-                                    If Reader.Reader.IsDBNull(100) = False Then derDatensatz.LieferscheinALTATECNummer = CType(Reader.Reader("LieferscheinALTATECNummer"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempWG")) = False Then derDatensatz.TempWG = Reader.Reader("TempWG").ToString
+                                Case "LIEFERSCHEINEMISNUMMER", "LIEFERSCHEINALTATECNUMMER"
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LieferscheinALTATECNummer")) = False Then derDatensatz.LieferscheinALTATECNummer = CType(Reader.Reader("LieferscheinALTATECNummer"), Long)
                                 Case "LIEFERSCHEINTELEFAX"
-                                    If Reader.Reader.IsDBNull(101) = False Then derDatensatz.LieferscheinTelefax = Reader.Reader("LieferscheinTelefax").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LieferscheinTelefax")) = False Then derDatensatz.LieferscheinTelefax = Reader.Reader("LieferscheinTelefax").ToString
                                 Case "TSTAMP"
-                                    If Reader.Reader.IsDBNull(102) = False Then derDatensatz.TStamp = Reader.Reader.GetDateTime("TStamp")
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TStamp")) = False Then derDatensatz.TStamp = Reader.Reader.GetDateTime("TStamp")
                                 Case "DBLBREITE"
-                                    If Reader.Reader.IsDBNull(103) = False Then derDatensatz.dblBreite = CType(Reader.Reader("dblBreite"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblBreite")) = False Then derDatensatz.dblBreite = CType(Reader.Reader("dblBreite"), Double)
                                 Case "DBLLAENGE"
-                                    If Reader.Reader.IsDBNull(104) = False Then derDatensatz.dblLaenge = CType(Reader.Reader("dblLaenge"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblLaenge")) = False Then derDatensatz.dblLaenge = CType(Reader.Reader("dblLaenge"), Double)
                                 Case "DBLTIEFE"
-                                    If Reader.Reader.IsDBNull(105) = False Then derDatensatz.dblTiefe = CType(Reader.Reader("dblTiefe"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblTiefe")) = False Then derDatensatz.dblTiefe = CType(Reader.Reader("dblTiefe"), Double)
                                 Case "EGIS_WARENKORBJN"
-                                    If Reader.Reader.IsDBNull(106) = False Then derDatensatz.EGIS_WarenkorbJN = CType(Reader.Reader("EGIS_WarenkorbJN"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("EGIS_WarenkorbJN")) = False Then derDatensatz.EGIS_WarenkorbJN = CType(Reader.Reader("EGIS_WarenkorbJN"), Integer)
                                 Case "ZWISCHENSUMME"
-                                    If Reader.Reader.IsDBNull(107) = False Then derDatensatz.ZwischenSumme = CType(Reader.Reader("ZwischenSumme"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ZwischenSumme")) = False Then derDatensatz.ZwischenSumme = CType(Reader.Reader("ZwischenSumme"), Integer)
                                 Case "SKONTOJN"
-                                    If Reader.Reader.IsDBNull(108) = False Then derDatensatz.SkontoJN = CType(Reader.Reader("SkontoJN"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SkontoJN")) = False Then derDatensatz.SkontoJN = CType(Reader.Reader("SkontoJN"), Integer)
                                 Case "LAGERUMBUCHUNG"
-                                    If Reader.Reader.IsDBNull(109) = False Then derDatensatz.LagerUmbuchung = CType(Reader.Reader("LagerUmbuchung"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LagerUmbuchung")) = False Then derDatensatz.LagerUmbuchung = CType(Reader.Reader("LagerUmbuchung"), Double)
                                 Case "LEIHGERÄT"
-                                    If Reader.Reader.IsDBNull(110) = False Then derDatensatz.Leihgerät = CType(Reader.Reader("Leihgerät"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Leihgerät")) = False Then derDatensatz.Leihgerät = CType(Reader.Reader("Leihgerät"), Integer)
                                 Case "PROBESTELLUNG"
-                                    If Reader.Reader.IsDBNull(111) = False Then derDatensatz.Probestellung = CType(Reader.Reader("Probestellung"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Probestellung")) = False Then derDatensatz.Probestellung = CType(Reader.Reader("Probestellung"), Integer)
                                 Case "POSNUMMERKUNDE"
-                                    If Reader.Reader.IsDBNull(112) = False Then derDatensatz.PosNummerKunde = Reader.Reader("PosNummerKunde").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("PosNummerKunde")) = False Then derDatensatz.PosNummerKunde = Reader.Reader("PosNummerKunde").ToString
                                 Case "POSABLADESTELLE"
-                                    If Reader.Reader.IsDBNull(113) = False Then derDatensatz.PosAbladestelle = Reader.Reader("PosAbladestelle").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("PosAbladestelle")) = False Then derDatensatz.PosAbladestelle = Reader.Reader("PosAbladestelle").ToString
                                 Case "POSWERK"
-                                    If Reader.Reader.IsDBNull(114) = False Then derDatensatz.PosWerk = Reader.Reader("PosWerk").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("PosWerk")) = False Then derDatensatz.PosWerk = Reader.Reader("PosWerk").ToString
                                 Case "LSTATUS"
-                                    If Reader.Reader.IsDBNull(115) = False Then derDatensatz.LStatus = CType(Reader.Reader("LStatus"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LStatus")) = False Then derDatensatz.LStatus = CType(Reader.Reader("LStatus"), Double)
                                 Case "DBLSONSTIGES01"
-                                    If Reader.Reader.IsDBNull(116) = False Then derDatensatz.dblSonstiges01 = CType(Reader.Reader("dblSonstiges01"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblSonstiges01")) = False Then derDatensatz.dblSonstiges01 = CType(Reader.Reader("dblSonstiges01"), Double)
                                 Case "LAGERWERT"
-                                    If Reader.Reader.IsDBNull(117) = False Then derDatensatz.LagerWert = CType(Reader.Reader("LagerWert"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LagerWert")) = False Then derDatensatz.LagerWert = CType(Reader.Reader("LagerWert"), Double)
                                 Case "LAGERWERTVORDRUCK"
-                                    If Reader.Reader.IsDBNull(118) = False Then derDatensatz.LagerWertVorDruck = CType(Reader.Reader("LagerWertVorDruck"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("LagerWertVorDruck")) = False Then derDatensatz.LagerWertVorDruck = CType(Reader.Reader("LagerWertVorDruck"), Double)
                                 Case "NIEDERLASSUNG"
-                                    If Reader.Reader.IsDBNull(119) = False Then derDatensatz.Niederlassung = Reader.Reader("Niederlassung").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Niederlassung")) = False Then derDatensatz.Niederlassung = Reader.Reader("Niederlassung").ToString
                                 Case "TEMPJN"
-                                    If Reader.Reader.IsDBNull(120) = False Then derDatensatz.TempJN = CType(Reader.Reader("TempJN"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TempJN")) = False Then derDatensatz.TempJN = CType(Reader.Reader("TempJN"), Integer)
                                 Case "SONSTIGESDBL01"
-                                    If Reader.Reader.IsDBNull(121) = False Then derDatensatz.SonstigesDBL01 = CType(Reader.Reader("SonstigesDBL01"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SonstigesDBL01")) = False Then derDatensatz.SonstigesDBL01 = CType(Reader.Reader("SonstigesDBL01"), Double)
                                 Case "SONSTIGESDBL02"
-                                    If Reader.Reader.IsDBNull(122) = False Then derDatensatz.SonstigesDBL02 = CType(Reader.Reader("SonstigesDBL02"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SonstigesDBL02")) = False Then derDatensatz.SonstigesDBL02 = CType(Reader.Reader("SonstigesDBL02"), Double)
                                 Case "SONSTIGESDBL03"
-                                    If Reader.Reader.IsDBNull(123) = False Then derDatensatz.SonstigesDBL03 = CType(Reader.Reader("SonstigesDBL03"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SonstigesDBL03")) = False Then derDatensatz.SonstigesDBL03 = CType(Reader.Reader("SonstigesDBL03"), Double)
                                 Case "SONSTIGESDBL04"
-                                    If Reader.Reader.IsDBNull(124) = False Then derDatensatz.SonstigesDBL04 = CType(Reader.Reader("SonstigesDBL04"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SonstigesDBL04")) = False Then derDatensatz.SonstigesDBL04 = CType(Reader.Reader("SonstigesDBL04"), Double)
                                 Case "KOSTENSTELLE"
-                                    If Reader.Reader.IsDBNull(125) = False Then derDatensatz.Kostenstelle = Reader.Reader("Kostenstelle").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Kostenstelle")) = False Then derDatensatz.Kostenstelle = Reader.Reader("Kostenstelle").ToString
                                 Case "KOSTENTRÄGER"
-                                    If Reader.Reader.IsDBNull(126) = False Then derDatensatz.Kostenträger = Reader.Reader("Kostenträger").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Kostenträger")) = False Then derDatensatz.Kostenträger = Reader.Reader("Kostenträger").ToString
                                 Case "DBLTEMPMENGE"
-                                    If Reader.Reader.IsDBNull(127) = False Then derDatensatz.dblTempMenge = CType(Reader.Reader("dblTempMenge"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("dblTempMenge")) = False Then derDatensatz.dblTempMenge = CType(Reader.Reader("dblTempMenge"), Double)
                                 Case "LEIHE_VON"
-                                    If Reader.Reader.IsDBNull(128) = False Then derDatensatz.Leihe_Von = Reader.Reader.GetDateTime("Leihe_Von")
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Leihe_Von")) = False Then derDatensatz.Leihe_Von = Reader.Reader.GetDateTime("Leihe_Von")
                                 Case "LEIHE_BIS"
-                                    If Reader.Reader.IsDBNull(129) = False Then derDatensatz.Leihe_Bis = Reader.Reader.GetDateTime("Leihe_Bis")
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Leihe_Bis")) = False Then derDatensatz.Leihe_Bis = Reader.Reader.GetDateTime("Leihe_Bis")
                                 Case "MONTIERT"
-                                    If Reader.Reader.IsDBNull(130) = False Then derDatensatz.Montiert = CType(Reader.Reader("Montiert"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Montiert")) = False Then derDatensatz.Montiert = CType(Reader.Reader("Montiert"), Integer)
                                 Case "KOMPLETTIERT"
-                                    If Reader.Reader.IsDBNull(131) = False Then derDatensatz.Komplettiert = CType(Reader.Reader("Komplettiert"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Komplettiert")) = False Then derDatensatz.Komplettiert = CType(Reader.Reader("Komplettiert"), Integer)
                                 Case "ABGENOMMEN"
-                                    If Reader.Reader.IsDBNull(132) = False Then derDatensatz.Abgenommen = CType(Reader.Reader("Abgenommen"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Abgenommen")) = False Then derDatensatz.Abgenommen = CType(Reader.Reader("Abgenommen"), Integer)
                                 Case "ABVORHANDEN"
-                                    If Reader.Reader.IsDBNull(133) = False Then derDatensatz.ABvorhanden = CType(Reader.Reader("ABvorhanden"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ABvorhanden")) = False Then derDatensatz.ABvorhanden = CType(Reader.Reader("ABvorhanden"), Integer)
                                 Case "ABIO"
-                                    If Reader.Reader.IsDBNull(134) = False Then derDatensatz.ABio = CType(Reader.Reader("ABio"), Integer)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ABio")) = False Then derDatensatz.ABio = CType(Reader.Reader("ABio"), Integer)
                                 Case "SONSTIGESTEXT01"
-                                    If Reader.Reader.IsDBNull(135) = False Then derDatensatz.SonstigesText01 = Reader.Reader("SonstigesText01").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SonstigesText01")) = False Then derDatensatz.SonstigesText01 = Reader.Reader("SonstigesText01").ToString
                                 Case "SONSTIGESTEXT02"
-                                    If Reader.Reader.IsDBNull(136) = False Then derDatensatz.SonstigesText02 = Reader.Reader("SonstigesText02").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SonstigesText02")) = False Then derDatensatz.SonstigesText02 = Reader.Reader("SonstigesText02").ToString
                                 Case "SONSTIGESTEXT03"
-                                    If Reader.Reader.IsDBNull(137) = False Then derDatensatz.SonstigesText03 = Reader.Reader("SonstigesText03").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SonstigesText03")) = False Then derDatensatz.SonstigesText03 = Reader.Reader("SonstigesText03").ToString
                                 Case "KAPAZITAETSTUNDEN"
-                                    If Reader.Reader.IsDBNull(138) = False Then derDatensatz.KapazitaetStunden = CType(Reader.Reader("KapazitaetStunden"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("KapazitaetStunden")) = False Then derDatensatz.KapazitaetStunden = CType(Reader.Reader("KapazitaetStunden"), Double)
                                 Case "KAPAZITAETSTUNDENE"
-                                    If Reader.Reader.IsDBNull(139) = False Then derDatensatz.KapazitaetStundenE = CType(Reader.Reader("KapazitaetStundenE"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("KapazitaetStundenE")) = False Then derDatensatz.KapazitaetStundenE = CType(Reader.Reader("KapazitaetStundenE"), Double)
                                 Case "RABATT2"
-                                    If Reader.Reader.IsDBNull(140) = False Then derDatensatz.Rabatt2 = CType(Reader.Reader("Rabatt2"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Rabatt2")) = False Then derDatensatz.Rabatt2 = CType(Reader.Reader("Rabatt2"), Double)
                                 Case "RABATT3"
-                                    If Reader.Reader.IsDBNull(141) = False Then derDatensatz.Rabatt3 = CType(Reader.Reader("Rabatt3"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Rabatt3")) = False Then derDatensatz.Rabatt3 = CType(Reader.Reader("Rabatt3"), Double)
                                 Case "RABATT4"
-                                    If Reader.Reader.IsDBNull(142) = False Then derDatensatz.Rabatt4 = CType(Reader.Reader("Rabatt4"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Rabatt4")) = False Then derDatensatz.Rabatt4 = CType(Reader.Reader("Rabatt4"), Double)
                                 Case "RABATT5"
-                                    If Reader.Reader.IsDBNull(143) = False Then derDatensatz.Rabatt5 = CType(Reader.Reader("Rabatt5"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Rabatt5")) = False Then derDatensatz.Rabatt5 = CType(Reader.Reader("Rabatt5"), Double)
                                 Case "RABATT6"
-                                    If Reader.Reader.IsDBNull(144) = False Then derDatensatz.Rabatt6 = CType(Reader.Reader("Rabatt6"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Rabatt6")) = False Then derDatensatz.Rabatt6 = CType(Reader.Reader("Rabatt6"), Double)
                                 Case "SONSTIGESTEXT04"
-                                    If Reader.Reader.IsDBNull(145) = False Then derDatensatz.SonstigesText04 = Reader.Reader("SonstigesText04").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SonstigesText04")) = False Then derDatensatz.SonstigesText04 = Reader.Reader("SonstigesText04").ToString
                                 Case "SONSTIGESTEXT05"
-                                    If Reader.Reader.IsDBNull(146) = False Then derDatensatz.SonstigesText05 = Reader.Reader("SonstigesText05").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SonstigesText05")) = False Then derDatensatz.SonstigesText05 = Reader.Reader("SonstigesText05").ToString
                                 Case "SONSTIGESTEXT06"
-                                    If Reader.Reader.IsDBNull(147) = False Then derDatensatz.SonstigesText06 = Reader.Reader("SonstigesText06").ToString
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SonstigesText06")) = False Then derDatensatz.SonstigesText06 = Reader.Reader("SonstigesText06").ToString
                                 Case "KDNBESTELLMENGE"
-                                    If Reader.Reader.IsDBNull(148) = False Then derDatensatz.KdnBestellMenge = CType(Reader.Reader("KdnBestellMenge"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("KdnBestellMenge")) = False Then derDatensatz.KdnBestellMenge = CType(Reader.Reader("KdnBestellMenge"), Double)
                                 Case "KUNDENARTBETRAG"
-                                    If Reader.Reader.IsDBNull(149) = False Then derDatensatz.KundenartBetrag = CType(Reader.Reader("KundenartBetrag"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("KundenartBetrag")) = False Then derDatensatz.KundenartBetrag = CType(Reader.Reader("KundenartBetrag"), Double)
                                 Case "KUNDENARTPROZENT"
-                                    If Reader.Reader.IsDBNull(150) = False Then derDatensatz.KundenartProzent = CType(Reader.Reader("KundenartProzent"), Long)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("KundenartProzent")) = False Then derDatensatz.KundenartProzent = CType(Reader.Reader("KundenartProzent"), Long)
                                 Case "MENGELIEFERSCHEIN"
-                                    If Reader.Reader.IsDBNull(151) = False Then derDatensatz.MengeLieferschein = CType(Reader.Reader("MengeLieferschein"), Double)
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("MengeLieferschein")) = False Then derDatensatz.MengeLieferschein = CType(Reader.Reader("MengeLieferschein"), Double)
                             End Select
                         Next
                     End If
@@ -2187,7 +2187,7 @@ Public Class auftragpos0
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim existiertDerDatensatz As Boolean = altatec.Database.MySql.existsRecord("auftragpos0", "Nummer", New Long, Nothing)
+        Dim existiertDerDatensatz As Boolean = altatec.Database.MySql.existsRecord("auftragpos0", "Nummer", Nummer, Datenbank)
         Dim sb As String = String.Empty
 
         If existiertDerDatensatz = False And AnlegenWennNeu = True Then
@@ -2222,47 +2222,47 @@ Public Class auftragpos0
 "" & AuftragNrAlt & ", " & _
 "'" & SqlText(DruckBetragEinzel) & "', " & _
 "'" & SqlText(DruckBetragGesamt) & "', " & _
-"" & Schwund & ", " & _
+"" & SqlZahl(Schwund) & ", " & _
 "'" & SqlText(MwSt) & "', " & _
 "" & TEMPArtikelNummer & ", " & _
-"" & TEMPMenge & ", " & _
-"" & dblEinzelPreisDM & ", " & _
-"" & dblEinzelPreisEuro & ", " & _
-"" & dblGesamtPreisDM & ", " & _
-"" & dblGesamtPreisEuro & ", " & _
+"" & SqlZahl(TEMPMenge) & ", " & _
+"" & SqlZahl(dblEinzelPreisDM) & ", " & _
+"" & SqlZahl(dblEinzelPreisEuro) & ", " & _
+"" & SqlZahl(dblGesamtPreisDM) & ", " & _
+"" & SqlZahl(dblGesamtPreisEuro) & ", " & _
 "'" & SqlText(Warenzollnummer) & "', " & _
 "" & Storno & ", " & _
-"" & dblStornoEinzelBetrag & ", " & _
-"" & dblRabatt & ", " & _
-"" & dblEmpfVK & ", " & _
-"" & LK_EPreis & ", " & _
-"" & LK_GPreis & ", " & _
+"" & SqlZahl(dblStornoEinzelBetrag) & ", " & _
+"" & SqlZahl(dblRabatt) & ", " & _
+"" & SqlZahl(dblEmpfVK) & ", " & _
+"" & SqlZahl(LK_EPreis) & ", " & _
+"" & SqlZahl(LK_GPreis) & ", " & _
 "" & TempMandant & ", " & _
 "" & TempBerechnet & ", " & _
 "" & TempBezahlt & ", " & _
 "" & TempAbgeschlossen & ", " & _
 "" & TempALTATECNummer & ", " & _
-"'" & TempRngDruckDatum & "', " & _
+"'" & SqlDatum(TempRngDruckDatum) & "', " & _
 "'" & SqlText(TempVertreter) & "', " & _
 "" & LizDruckJN & ", " & _
 "" & LizAbgeschlJN & ", " & _
-"" & LizBetrag & ", " & _
+"" & SqlZahl(LizBetrag) & ", " & _
 "" & LizALTATECNr & ", " & _
 "" & ProvisionJN & ", " & _
 "" & ProvisionGebucht & ", " & _
 "'" & SqlText(Gruppe) & "', " & _
-"" & TempEK & ", " & _
-"" & TempGewinn & ", " & _
+"" & SqlZahl(TempEK) & ", " & _
+"" & SqlZahl(TempGewinn) & ", " & _
 "" & Arbeitsschritt & ", " & _
 "" & Status & ", " & _
 "'" & SqlText(BemArbeitsschritt) & "', " & _
 "'" & SqlText(AnzArbeitsschritte) & "', " & _
-"" & MengeVPE & ", " & _
+"" & SqlZahl(MengeVPE) & ", " & _
 "" & BestelltJN & ", " & _
-"" & BStatus & ", " & _
-"" & BFM & ", " & _
-"" & dblEK & ", " & _
-"" & dblGEK & ", " & _
+"" & SqlZahl(BStatus) & ", " & _
+"" & SqlZahl(BFM) & ", " & _
+"" & SqlZahl(dblEK) & ", " & _
+"" & SqlZahl(dblGEK) & ", " & _
 "" & BeschreibungdruckenJN & ", " & _
 "'" & SqlText(Verpackung) & "', " & _
 "" & BestellPosNo & ", " & _
@@ -2270,7 +2270,7 @@ Public Class auftragpos0
 "'" & SqlText(VorText) & "', " & _
 "'" & SqlText(NachText) & "', " & _
 "'" & SqlText(Charge) & "', " & _
-"" & RestMenge & ", " & _
+"" & SqlZahl(RestMenge) & ", " & _
 "'" & SqlText(VerpackungArt) & "', " & _
 "'" & SqlText(Lieferant) & "', " & _
 "" & Bestellt & ", " & _
@@ -2278,50 +2278,50 @@ Public Class auftragpos0
 "" & Gepackt & ", " & _
 "" & Seitenwechsel & ", " & _
 "'" & SqlText(TempSN) & "', " & _
-"" & TEMPPorto1234 & ", " & _
-"" & MengeVomLagerAbgebucht & ", " & _
-"'" & Bestell_Am & "', " & _
-"'" & Liefertermin_Am & "', " & _
-"" & CU_EPreis & ", " & _
-"" & CU_GPreis & ", " & _
-"" & dblMenge & ", " & _
-"" & dblInhalt & ", " & _
-"" & dblMenge2 & ", " & _
+"" & SqlZahl(TEMPPorto1234) & ", " & _
+"" & SqlZahl(MengeVomLagerAbgebucht) & ", " & _
+"'" & SqlDatum(Bestell_Am) & "', " & _
+"'" & SqlDatum(Liefertermin_Am) & "', " & _
+"" & SqlZahl(CU_EPreis) & ", " & _
+"" & SqlZahl(CU_GPreis) & ", " & _
+"" & SqlZahl(dblMenge) & ", " & _
+"" & SqlZahl(dblInhalt) & ", " & _
+"" & SqlZahl(dblMenge2) & ", " & _
 "'" & SqlText(Vertreter) & "', " & _
-"" & VertreterProz & ", " & _
+"" & SqlZahl(VertreterProz) & ", " & _
 "" & AufProformaRENichtDruckenJN & ", " & _
 "'" & SqlText(Liefertag) & "', " & _
 "'" & SqlText(ArtikelnummerKunden) & "', " & _
 "'" & SqlText(TempWG) & "', " & _
 "" & LieferscheinALTATECNummer & ", " & _
 "'" & SqlText(LieferscheinTelefax) & "', " & _
-"" & dblBreite & ", " & _
-"" & dblLaenge & ", " & _
-"" & dblTiefe & ", " & _
+"" & SqlZahl(dblBreite) & ", " & _
+"" & SqlZahl(dblLaenge) & ", " & _
+"" & SqlZahl(dblTiefe) & ", " & _
 "" & EGIS_WarenkorbJN & ", " & _
 "" & ZwischenSumme & ", " & _
 "" & SkontoJN & ", " & _
-"" & LagerUmbuchung & ", " & _
+"" & SqlZahl(LagerUmbuchung) & ", " & _
 "" & Leihgerät & ", " & _
 "" & Probestellung & ", " & _
 "'" & SqlText(PosNummerKunde) & "', " & _
 "'" & SqlText(PosAbladestelle) & "', " & _
 "'" & SqlText(PosWerk) & "', " & _
-"" & LStatus & ", " & _
-"" & dblSonstiges01 & ", " & _
-"" & LagerWert & ", " & _
-"" & LagerWertVorDruck & ", " & _
+"" & SqlZahl(LStatus) & ", " & _
+"" & SqlZahl(dblSonstiges01) & ", " & _
+"" & SqlZahl(LagerWert) & ", " & _
+"" & SqlZahl(LagerWertVorDruck) & ", " & _
 "'" & SqlText(Niederlassung) & "', " & _
 "" & TempJN & ", " & _
-"" & SonstigesDBL01 & ", " & _
-"" & SonstigesDBL02 & ", " & _
-"" & SonstigesDBL03 & ", " & _
-"" & SonstigesDBL04 & ", " & _
+"" & SqlZahl(SonstigesDBL01) & ", " & _
+"" & SqlZahl(SonstigesDBL02) & ", " & _
+"" & SqlZahl(SonstigesDBL03) & ", " & _
+"" & SqlZahl(SonstigesDBL04) & ", " & _
 "'" & SqlText(Kostenstelle) & "', " & _
 "'" & SqlText(Kostenträger) & "', " & _
-"" & dblTempMenge & ", " & _
-"'" & Leihe_Von & "', " & _
-"'" & Leihe_Bis & "', " & _
+"" & SqlZahl(dblTempMenge) & ", " & _
+"'" & SqlDatum(Leihe_Von) & "', " & _
+"'" & SqlDatum(Leihe_Bis) & "', " & _
 "" & Montiert & ", " & _
 "" & Komplettiert & ", " & _
 "" & Abgenommen & ", " & _
@@ -2330,20 +2330,20 @@ Public Class auftragpos0
 "'" & SqlText(SonstigesText01) & "', " & _
 "'" & SqlText(SonstigesText02) & "', " & _
 "'" & SqlText(SonstigesText03) & "', " & _
-"" & KapazitaetStunden & ", " & _
-"" & KapazitaetStundenE & ", " & _
-"" & Rabatt2 & ", " & _
-"" & Rabatt3 & ", " & _
-"" & Rabatt4 & ", " & _
-"" & Rabatt5 & ", " & _
-"" & Rabatt6 & ", " & _
+"" & SqlZahl(KapazitaetStunden) & ", " & _
+"" & SqlZahl(KapazitaetStundenE) & ", " & _
+"" & SqlZahl(Rabatt2) & ", " & _
+"" & SqlZahl(Rabatt3) & ", " & _
+"" & SqlZahl(Rabatt4) & ", " & _
+"" & SqlZahl(Rabatt5) & ", " & _
+"" & SqlZahl(Rabatt6) & ", " & _
 "'" & SqlText(SonstigesText04) & "', " & _
 "'" & SqlText(SonstigesText05) & "', " & _
 "'" & SqlText(SonstigesText06) & "', " & _
-"" & KdnBestellMenge & ", " & _
-"" & KundenartBetrag & ", " & _
+"" & SqlZahl(KdnBestellMenge) & ", " & _
+"" & SqlZahl(KundenartBetrag) & ", " & _
 "" & KundenartProzent & ", " & _
-"" & MengeLieferschein & ");"
+"" & SqlZahl(MengeLieferschein) & ");"
         Else
             sb = "UPDATE auftragpos0 SET " & _
 "Nummer = " & Nummer & ", " & _
@@ -2375,47 +2375,47 @@ Public Class auftragpos0
 "AuftragNrAlt = " & AuftragNrAlt & ", " & _
 "DruckBetragEinzel = '" & SqlText(DruckBetragEinzel) & "', " & _
 "DruckBetragGesamt = '" & SqlText(DruckBetragGesamt) & "', " & _
-"Schwund = " & Schwund & ", " & _
+"Schwund = " & SqlZahl(Schwund) & ", " & _
 "MwSt = '" & SqlText(MwSt) & "', " & _
 "TEMPArtikelNummer = " & TEMPArtikelNummer & ", " & _
-"TEMPMenge = " & TEMPMenge & ", " & _
-"dblEinzelPreisDM = " & dblEinzelPreisDM & ", " & _
-"dblEinzelPreisEuro = " & dblEinzelPreisEuro & ", " & _
-"dblGesamtPreisDM = " & dblGesamtPreisDM & ", " & _
-"dblGesamtPreisEuro = " & dblGesamtPreisEuro & ", " & _
+"TEMPMenge = " & SqlZahl(TEMPMenge) & ", " & _
+"dblEinzelPreisDM = " & SqlZahl(dblEinzelPreisDM) & ", " & _
+"dblEinzelPreisEuro = " & SqlZahl(dblEinzelPreisEuro) & ", " & _
+"dblGesamtPreisDM = " & SqlZahl(dblGesamtPreisDM) & ", " & _
+"dblGesamtPreisEuro = " & SqlZahl(dblGesamtPreisEuro) & ", " & _
 "Warenzollnummer = '" & SqlText(Warenzollnummer) & "', " & _
 "Storno = " & Storno & ", " & _
-"dblStornoEinzelBetrag = " & dblStornoEinzelBetrag & ", " & _
-"dblRabatt = " & dblRabatt & ", " & _
-"dblEmpfVK = " & dblEmpfVK & ", " & _
-"LK_EPreis = " & LK_EPreis & ", " & _
-"LK_GPreis = " & LK_GPreis & ", " & _
+"dblStornoEinzelBetrag = " & SqlZahl(dblStornoEinzelBetrag) & ", " & _
+"dblRabatt = " & SqlZahl(dblRabatt) & ", " & _
+"dblEmpfVK = " & SqlZahl(dblEmpfVK) & ", " & _
+"LK_EPreis = " & SqlZahl(LK_EPreis) & ", " & _
+"LK_GPreis = " & SqlZahl(LK_GPreis) & ", " & _
 "TempMandant = " & TempMandant & ", " & _
 "TempBerechnet = " & TempBerechnet & ", " & _
 "TempBezahlt = " & TempBezahlt & ", " & _
 "TempAbgeschlossen = " & TempAbgeschlossen & ", " & _
 "TempALTATECNummer = " & TempALTATECNummer & ", " & _
-"TempRngDruckDatum = '" & TempRngDruckDatum & "', " & _
+"TempRngDruckDatum = '" & SqlDatum(TempRngDruckDatum) & "', " & _
 "TempVertreter = '" & SqlText(TempVertreter) & "', " & _
 "LizDruckJN = " & LizDruckJN & ", " & _
 "LizAbgeschlJN = " & LizAbgeschlJN & ", " & _
-"LizBetrag = " & LizBetrag & ", " & _
+"LizBetrag = " & SqlZahl(LizBetrag) & ", " & _
 "LizALTATECNr = " & LizALTATECNr & ", " & _
 "ProvisionJN = " & ProvisionJN & ", " & _
 "ProvisionGebucht = " & ProvisionGebucht & ", " & _
 "Gruppe = '" & SqlText(Gruppe) & "', " & _
-"TempEK = " & TempEK & ", " & _
-"TempGewinn = " & TempGewinn & ", " & _
+"TempEK = " & SqlZahl(TempEK) & ", " & _
+"TempGewinn = " & SqlZahl(TempGewinn) & ", " & _
 "Arbeitsschritt = " & Arbeitsschritt & ", " & _
 "Status = " & Status & ", " & _
 "BemArbeitsschritt = '" & SqlText(BemArbeitsschritt) & "', " & _
 "AnzArbeitsschritte = '" & SqlText(AnzArbeitsschritte) & "', " & _
-"MengeVPE = " & MengeVPE & ", " & _
+"MengeVPE = " & SqlZahl(MengeVPE) & ", " & _
 "BestelltJN = " & BestelltJN & ", " & _
-"BStatus = " & BStatus & ", " & _
-"BFM = " & BFM & ", " & _
-"dblEK = " & dblEK & ", " & _
-"dblGEK = " & dblGEK & ", " & _
+"BStatus = " & SqlZahl(BStatus) & ", " & _
+"BFM = " & SqlZahl(BFM) & ", " & _
+"dblEK = " & SqlZahl(dblEK) & ", " & _
+"dblGEK = " & SqlZahl(dblGEK) & ", " & _
 "BeschreibungdruckenJN = " & BeschreibungdruckenJN & ", " & _
 "Verpackung = '" & SqlText(Verpackung) & "', " & _
 "BestellPosNo = " & BestellPosNo & ", " & _
@@ -2423,7 +2423,7 @@ Public Class auftragpos0
 "VorText = '" & SqlText(VorText) & "', " & _
 "NachText = '" & SqlText(NachText) & "', " & _
 "Charge = '" & SqlText(Charge) & "', " & _
-"RestMenge = " & RestMenge & ", " & _
+"RestMenge = " & SqlZahl(RestMenge) & ", " & _
 "VerpackungArt = '" & SqlText(VerpackungArt) & "', " & _
 "Lieferant = '" & SqlText(Lieferant) & "', " & _
 "Bestellt = " & Bestellt & ", " & _
@@ -2431,50 +2431,50 @@ Public Class auftragpos0
 "Gepackt = " & Gepackt & ", " & _
 "Seitenwechsel = " & Seitenwechsel & ", " & _
 "TempSN = '" & SqlText(TempSN) & "', " & _
-"TEMPPorto1234 = " & TEMPPorto1234 & ", " & _
-"MengeVomLagerAbgebucht = " & MengeVomLagerAbgebucht & ", " & _
-"Bestell_Am = '" & Bestell_Am & "', " & _
-"Liefertermin_Am = '" & Liefertermin_Am & "', " & _
-"CU_EPreis = " & CU_EPreis & ", " & _
-"CU_GPreis = " & CU_GPreis & ", " & _
-"dblMenge = " & dblMenge & ", " & _
-"dblInhalt = " & dblInhalt & ", " & _
-"dblMenge2 = " & dblMenge2 & ", " & _
+"TEMPPorto1234 = " & SqlZahl(TEMPPorto1234) & ", " & _
+"MengeVomLagerAbgebucht = " & SqlZahl(MengeVomLagerAbgebucht) & ", " & _
+"Bestell_Am = '" & SqlDatum(Bestell_Am) & "', " & _
+"Liefertermin_Am = '" & SqlDatum(Liefertermin_Am) & "', " & _
+"CU_EPreis = " & SqlZahl(CU_EPreis) & ", " & _
+"CU_GPreis = " & SqlZahl(CU_GPreis) & ", " & _
+"dblMenge = " & SqlZahl(dblMenge) & ", " & _
+"dblInhalt = " & SqlZahl(dblInhalt) & ", " & _
+"dblMenge2 = " & SqlZahl(dblMenge2) & ", " & _
 "Vertreter = '" & SqlText(Vertreter) & "', " & _
-"VertreterProz = " & VertreterProz & ", " & _
+"VertreterProz = " & SqlZahl(VertreterProz) & ", " & _
 "AufProformaRENichtDruckenJN = " & AufProformaRENichtDruckenJN & ", " & _
 "Liefertag = '" & SqlText(Liefertag) & "', " & _
 "ArtikelnummerKunden = '" & SqlText(ArtikelnummerKunden) & "', " & _
 "TempWG = '" & SqlText(TempWG) & "', " & _
 "LieferscheinALTATECNummer = " & LieferscheinALTATECNummer & ", " & _
 "LieferscheinTelefax = '" & SqlText(LieferscheinTelefax) & "', " & _
-"dblBreite = " & dblBreite & ", " & _
-"dblLaenge = " & dblLaenge & ", " & _
-"dblTiefe = " & dblTiefe & ", " & _
+"dblBreite = " & SqlZahl(dblBreite) & ", " & _
+"dblLaenge = " & SqlZahl(dblLaenge) & ", " & _
+"dblTiefe = " & SqlZahl(dblTiefe) & ", " & _
 "EGIS_WarenkorbJN = " & EGIS_WarenkorbJN & ", " & _
 "ZwischenSumme = " & ZwischenSumme & ", " & _
 "SkontoJN = " & SkontoJN & ", " & _
-"LagerUmbuchung = " & LagerUmbuchung & ", " & _
+"LagerUmbuchung = " & SqlZahl(LagerUmbuchung) & ", " & _
 "Leihgerät = " & Leihgerät & ", " & _
 "Probestellung = " & Probestellung & ", " & _
 "PosNummerKunde = '" & SqlText(PosNummerKunde) & "', " & _
 "PosAbladestelle = '" & SqlText(PosAbladestelle) & "', " & _
 "PosWerk = '" & SqlText(PosWerk) & "', " & _
-"LStatus = " & LStatus & ", " & _
-"dblSonstiges01 = " & dblSonstiges01 & ", " & _
-"LagerWert = " & LagerWert & ", " & _
-"LagerWertVorDruck = " & LagerWertVorDruck & ", " & _
+"LStatus = " & SqlZahl(LStatus) & ", " & _
+"dblSonstiges01 = " & SqlZahl(dblSonstiges01) & ", " & _
+"LagerWert = " & SqlZahl(LagerWert) & ", " & _
+"LagerWertVorDruck = " & SqlZahl(LagerWertVorDruck) & ", " & _
 "Niederlassung = '" & SqlText(Niederlassung) & "', " & _
 "TempJN = " & TempJN & ", " & _
-"SonstigesDBL01 = " & SonstigesDBL01 & ", " & _
-"SonstigesDBL02 = " & SonstigesDBL02 & ", " & _
-"SonstigesDBL03 = " & SonstigesDBL03 & ", " & _
-"SonstigesDBL04 = " & SonstigesDBL04 & ", " & _
+"SonstigesDBL01 = " & SqlZahl(SonstigesDBL01) & ", " & _
+"SonstigesDBL02 = " & SqlZahl(SonstigesDBL02) & ", " & _
+"SonstigesDBL03 = " & SqlZahl(SonstigesDBL03) & ", " & _
+"SonstigesDBL04 = " & SqlZahl(SonstigesDBL04) & ", " & _
 "Kostenstelle = '" & SqlText(Kostenstelle) & "', " & _
 "Kostenträger = '" & SqlText(Kostenträger) & "', " & _
-"dblTempMenge = " & dblTempMenge & ", " & _
-"Leihe_Von = '" & Leihe_Von & "', " & _
-"Leihe_Bis = '" & Leihe_Bis & "', " & _
+"dblTempMenge = " & SqlZahl(dblTempMenge) & ", " & _
+"Leihe_Von = '" & SqlDatum(Leihe_Von) & "', " & _
+"Leihe_Bis = '" & SqlDatum(Leihe_Bis) & "', " & _
 "Montiert = " & Montiert & ", " & _
 "Komplettiert = " & Komplettiert & ", " & _
 "Abgenommen = " & Abgenommen & ", " & _
@@ -2483,20 +2483,20 @@ Public Class auftragpos0
 "SonstigesText01 = '" & SqlText(SonstigesText01) & "', " & _
 "SonstigesText02 = '" & SqlText(SonstigesText02) & "', " & _
 "SonstigesText03 = '" & SqlText(SonstigesText03) & "', " & _
-"KapazitaetStunden = " & KapazitaetStunden & ", " & _
-"KapazitaetStundenE = " & KapazitaetStundenE & ", " & _
-"Rabatt2 = " & Rabatt2 & ", " & _
-"Rabatt3 = " & Rabatt3 & ", " & _
-"Rabatt4 = " & Rabatt4 & ", " & _
-"Rabatt5 = " & Rabatt5 & ", " & _
-"Rabatt6 = " & Rabatt6 & ", " & _
+"KapazitaetStunden = " & SqlZahl(KapazitaetStunden) & ", " & _
+"KapazitaetStundenE = " & SqlZahl(KapazitaetStundenE) & ", " & _
+"Rabatt2 = " & SqlZahl(Rabatt2) & ", " & _
+"Rabatt3 = " & SqlZahl(Rabatt3) & ", " & _
+"Rabatt4 = " & SqlZahl(Rabatt4) & ", " & _
+"Rabatt5 = " & SqlZahl(Rabatt5) & ", " & _
+"Rabatt6 = " & SqlZahl(Rabatt6) & ", " & _
 "SonstigesText04 = '" & SqlText(SonstigesText04) & "', " & _
 "SonstigesText05 = '" & SqlText(SonstigesText05) & "', " & _
 "SonstigesText06 = '" & SqlText(SonstigesText06) & "', " & _
-"KdnBestellMenge = " & KdnBestellMenge & ", " & _
-"KundenartBetrag = " & KundenartBetrag & ", " & _
+"KdnBestellMenge = " & SqlZahl(KdnBestellMenge) & ", " & _
+"KundenartBetrag = " & SqlZahl(KundenartBetrag) & ", " & _
 "KundenartProzent = " & KundenartProzent & ", " & _
-"MengeLieferschein = " & MengeLieferschein & " WHERE Nummer = " & Nummer & ";"
+"MengeLieferschein = " & SqlZahl(MengeLieferschein) & " WHERE Nummer = " & Nummer & ";"
 
         End If
         Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sb, Datenbank))
