@@ -902,277 +902,277 @@ Public Class auftragposzusatz
                             Select Case Feld.Trim
 
                                 Case "NUMMER"
-                                    If Not Cont.Reader.IsDBNull(0) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Nummer")) Then
                                         COut.Nummer = CLng(Cont.Reader.Item("Nummer"))
                                     End If
 
                                 Case "TEXT01"
-                                    If Not Cont.Reader.IsDBNull(1) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text01")) Then
                                         COut.Text01 = Cont.Reader.Item("Text01").ToString
                                     End If
 
                                 Case "TEXT02"
-                                    If Not Cont.Reader.IsDBNull(2) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text02")) Then
                                         COut.Text02 = Cont.Reader.Item("Text02").ToString
                                     End If
 
                                 Case "TEXT03"
-                                    If Not Cont.Reader.IsDBNull(3) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text03")) Then
                                         COut.Text03 = Cont.Reader.Item("Text03").ToString
                                     End If
 
                                 Case "TEXT04"
-                                    If Not Cont.Reader.IsDBNull(4) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text04")) Then
                                         COut.Text04 = Cont.Reader.Item("Text04").ToString
                                     End If
 
                                 Case "TEXT05"
-                                    If Not Cont.Reader.IsDBNull(5) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text05")) Then
                                         COut.Text05 = Cont.Reader.Item("Text05").ToString
                                     End If
 
                                 Case "TEXT06"
-                                    If Not Cont.Reader.IsDBNull(6) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text06")) Then
                                         COut.Text06 = Cont.Reader.Item("Text06").ToString
                                     End If
 
                                 Case "TEXT07"
-                                    If Not Cont.Reader.IsDBNull(7) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text07")) Then
                                         COut.Text07 = Cont.Reader.Item("Text07").ToString
                                     End If
 
                                 Case "TEXT08"
-                                    If Not Cont.Reader.IsDBNull(8) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text08")) Then
                                         COut.Text08 = Cont.Reader.Item("Text08").ToString
                                     End If
 
                                 Case "TEXT09"
-                                    If Not Cont.Reader.IsDBNull(9) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text09")) Then
                                         COut.Text09 = Cont.Reader.Item("Text09").ToString
                                     End If
 
                                 Case "TEXT10"
-                                    If Not Cont.Reader.IsDBNull(10) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text10")) Then
                                         COut.Text10 = Cont.Reader.Item("Text10").ToString
                                     End If
 
                                 Case "TEXT11"
-                                    If Not Cont.Reader.IsDBNull(11) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text11")) Then
                                         COut.Text11 = Cont.Reader.Item("Text11").ToString
                                     End If
 
                                 Case "TEXT12"
-                                    If Not Cont.Reader.IsDBNull(12) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text12")) Then
                                         COut.Text12 = Cont.Reader.Item("Text12").ToString
                                     End If
 
                                 Case "TEXT13"
-                                    If Not Cont.Reader.IsDBNull(13) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text13")) Then
                                         COut.Text13 = Cont.Reader.Item("Text13").ToString
                                     End If
 
                                 Case "TEXT14"
-                                    If Not Cont.Reader.IsDBNull(14) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text14")) Then
                                         COut.Text14 = Cont.Reader.Item("Text14").ToString
                                     End If
 
                                 Case "TEXT15"
-                                    If Not Cont.Reader.IsDBNull(15) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text15")) Then
                                         COut.Text15 = Cont.Reader.Item("Text15").ToString
                                     End If
 
                                 Case "TEXT16"
-                                    If Not Cont.Reader.IsDBNull(16) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text16")) Then
                                         COut.Text16 = Cont.Reader.Item("Text16").ToString
                                     End If
 
                                 Case "TEXT17"
-                                    If Not Cont.Reader.IsDBNull(17) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text17")) Then
                                         COut.Text17 = Cont.Reader.Item("Text17").ToString
                                     End If
 
                                 Case "TEXT18"
-                                    If Not Cont.Reader.IsDBNull(18) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text18")) Then
                                         COut.Text18 = Cont.Reader.Item("Text18").ToString
                                     End If
 
                                 Case "TEXT19"
-                                    If Not Cont.Reader.IsDBNull(19) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text19")) Then
                                         COut.Text19 = Cont.Reader.Item("Text19").ToString
                                     End If
 
                                 Case "TEXT20"
-                                    If Not Cont.Reader.IsDBNull(20) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text20")) Then
                                         COut.Text20 = Cont.Reader.Item("Text20").ToString
                                     End If
 
                                 Case "TEXT21"
-                                    If Not Cont.Reader.IsDBNull(21) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text21")) Then
                                         COut.Text21 = Cont.Reader.Item("Text21").ToString
                                     End If
 
                                 Case "TEXT22"
-                                    If Not Cont.Reader.IsDBNull(22) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text22")) Then
                                         COut.Text22 = Cont.Reader.Item("Text22").ToString
                                     End If
 
                                 Case "TEXT23"
-                                    If Not Cont.Reader.IsDBNull(23) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text23")) Then
                                         COut.Text23 = Cont.Reader.Item("Text23").ToString
                                     End If
 
                                 Case "TEXT24"
-                                    If Not Cont.Reader.IsDBNull(24) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text24")) Then
                                         COut.Text24 = Cont.Reader.Item("Text24").ToString
                                     End If
 
                                 Case "TEXT25"
-                                    If Not Cont.Reader.IsDBNull(25) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text25")) Then
                                         COut.Text25 = Cont.Reader.Item("Text25").ToString
                                     End If
 
                                 Case "TEXT26"
-                                    If Not Cont.Reader.IsDBNull(26) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text26")) Then
                                         COut.Text26 = Cont.Reader.Item("Text26").ToString
                                     End If
 
                                 Case "TEXT27"
-                                    If Not Cont.Reader.IsDBNull(27) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text27")) Then
                                         COut.Text27 = Cont.Reader.Item("Text27").ToString
                                     End If
 
                                 Case "TEXT28"
-                                    If Not Cont.Reader.IsDBNull(28) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text28")) Then
                                         COut.Text28 = Cont.Reader.Item("Text28").ToString
                                     End If
 
                                 Case "TEXT29"
-                                    If Not Cont.Reader.IsDBNull(29) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text29")) Then
                                         COut.Text29 = Cont.Reader.Item("Text29").ToString
                                     End If
 
                                 Case "TEXT30"
-                                    If Not Cont.Reader.IsDBNull(30) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text30")) Then
                                         COut.Text30 = Cont.Reader.Item("Text30").ToString
                                     End If
 
                                 Case "TEXT31"
-                                    If Not Cont.Reader.IsDBNull(31) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text31")) Then
                                         COut.Text31 = Cont.Reader.Item("Text31").ToString
                                     End If
 
                                 Case "TEXT32"
-                                    If Not Cont.Reader.IsDBNull(32) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text32")) Then
                                         COut.Text32 = Cont.Reader.Item("Text32").ToString
                                     End If
 
                                 Case "TEXT33"
-                                    If Not Cont.Reader.IsDBNull(33) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text33")) Then
                                         COut.Text33 = Cont.Reader.Item("Text33").ToString
                                     End If
 
                                 Case "TEXT34"
-                                    If Not Cont.Reader.IsDBNull(34) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text34")) Then
                                         COut.Text34 = Cont.Reader.Item("Text34").ToString
                                     End If
 
                                 Case "TEXT35"
-                                    If Not Cont.Reader.IsDBNull(35) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text35")) Then
                                         COut.Text35 = Cont.Reader.Item("Text35").ToString
                                     End If
 
                                 Case "TEXT36"
-                                    If Not Cont.Reader.IsDBNull(36) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text36")) Then
                                         COut.Text36 = Cont.Reader.Item("Text36").ToString
                                     End If
 
                                 Case "TEXT37"
-                                    If Not Cont.Reader.IsDBNull(37) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text37")) Then
                                         COut.Text37 = Cont.Reader.Item("Text37").ToString
                                     End If
 
                                 Case "TEXT38"
-                                    If Not Cont.Reader.IsDBNull(38) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text38")) Then
                                         COut.Text38 = Cont.Reader.Item("Text38").ToString
                                     End If
 
                                 Case "TEXT39"
-                                    If Not Cont.Reader.IsDBNull(39) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text39")) Then
                                         COut.Text39 = Cont.Reader.Item("Text39").ToString
                                     End If
 
                                 Case "TEXT40"
-                                    If Not Cont.Reader.IsDBNull(40) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text40")) Then
                                         COut.Text40 = Cont.Reader.Item("Text40").ToString
                                     End If
 
                                 Case "TEXT41"
-                                    If Not Cont.Reader.IsDBNull(41) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text41")) Then
                                         COut.Text41 = Cont.Reader.Item("Text41").ToString
                                     End If
 
                                 Case "TEXT42"
-                                    If Not Cont.Reader.IsDBNull(42) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text42")) Then
                                         COut.Text42 = Cont.Reader.Item("Text42").ToString
                                     End If
 
                                 Case "TEXT43"
-                                    If Not Cont.Reader.IsDBNull(43) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text43")) Then
                                         COut.Text43 = Cont.Reader.Item("Text43").ToString
                                     End If
 
                                 Case "TEXT44"
-                                    If Not Cont.Reader.IsDBNull(44) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text44")) Then
                                         COut.Text44 = Cont.Reader.Item("Text44").ToString
                                     End If
 
                                 Case "TEXT45"
-                                    If Not Cont.Reader.IsDBNull(45) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text45")) Then
                                         COut.Text45 = Cont.Reader.Item("Text45").ToString
                                     End If
 
                                 Case "TEXT46"
-                                    If Not Cont.Reader.IsDBNull(46) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text46")) Then
                                         COut.Text46 = Cont.Reader.Item("Text46").ToString
                                     End If
 
                                 Case "TEXT47"
-                                    If Not Cont.Reader.IsDBNull(47) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text47")) Then
                                         COut.Text47 = Cont.Reader.Item("Text47").ToString
                                     End If
 
                                 Case "TEXT48"
-                                    If Not Cont.Reader.IsDBNull(48) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text48")) Then
                                         COut.Text48 = Cont.Reader.Item("Text48").ToString
                                     End If
 
                                 Case "TEXT49"
-                                    If Not Cont.Reader.IsDBNull(49) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text49")) Then
                                         COut.Text49 = Cont.Reader.Item("Text49").ToString
                                     End If
 
                                 Case "TEXT50"
-                                    If Not Cont.Reader.IsDBNull(50) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text50")) Then
                                         COut.Text50 = Cont.Reader.Item("Text50").ToString
                                     End If
 
                                 Case "MEMO01"
-                                    If Not Cont.Reader.IsDBNull(51) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("MEMO01")) Then
                                         COut.MEMO01 = Cont.Reader.Item("MEMO01").ToString
                                     End If
 
                                 Case "MEMO02"
-                                    If Not Cont.Reader.IsDBNull(52) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("MEMO02")) Then
                                         COut.MEMO02 = Cont.Reader.Item("MEMO02").ToString
                                     End If
 
                                 Case "MEMO03"
-                                    If Not Cont.Reader.IsDBNull(53) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("MEMO03")) Then
                                         COut.MEMO03 = Cont.Reader.Item("MEMO03").ToString
                                     End If
 
                                 Case "TSTAMP"
-                                    If Not Cont.Reader.IsDBNull(54) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("TStamp")) Then
                                         COut.TStamp = Cont.Reader.GetDateTime("TStamp")
                                     End If
 
