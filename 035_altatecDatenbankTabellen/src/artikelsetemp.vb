@@ -347,49 +347,49 @@ Public Class artikelsetemp
                         For Each Feld As String In aFelder
                             Select Case Feld.Trim
                                 Case "NUMMER" 'Nummer
-                                    If Not conn.Reader.IsDBNull(0) Then tp.Nummer = conn.Reader("Nummer")
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Nummer")) Then tp.Nummer = conn.Reader("Nummer")
                                 Case "ID" 'ID
-                                    If Not conn.Reader.IsDBNull(1) Then tp.ID = conn.Reader("ID")
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("ID")) Then tp.ID = conn.Reader("ID")
                                 Case "LANG" 'Lang
-                                    If Not conn.Reader.IsDBNull(2) Then tp.Lang = conn.Reader("Lang")
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Lang")) Then tp.Lang = conn.Reader("Lang")
                                 Case "MODEL" 'Model
-                                    If Not conn.Reader.IsDBNull(3) Then tp.Model = conn.Reader("Model").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Model")) Then tp.Model = conn.Reader("Model").ToString
                                 Case "NAME" 'Name
-                                    If Not conn.Reader.IsDBNull(4) Then tp.Name = conn.Reader("Name").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Name")) Then tp.Name = conn.Reader("Name").ToString
                                 Case "DESCRIPTION" 'Description
-                                    If Not conn.Reader.IsDBNull(5) Then tp.Description = conn.Reader("Description").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Description")) Then tp.Description = conn.Reader("Description").ToString
                                 Case "CATID" 'CatID
-                                    If Not conn.Reader.IsDBNull(6) Then tp.CatID = conn.Reader("CatID").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("CatID")) Then tp.CatID = conn.Reader("CatID").ToString
                                 Case "PRICE" 'Price
-                                    If Not conn.Reader.IsDBNull(7) Then tp.Price = conn.Reader("Price").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Price")) Then tp.Price = conn.Reader("Price").ToString
                                 Case "TAX" 'Tax
-                                    If Not conn.Reader.IsDBNull(8) Then tp.Tax = conn.Reader("Tax").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Tax")) Then tp.Tax = conn.Reader("Tax").ToString
                                 Case "QTY" 'Qty
-                                    If Not conn.Reader.IsDBNull(9) Then tp.Qty = conn.Reader("Qty").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Qty")) Then tp.Qty = conn.Reader("Qty").ToString
                                 Case "STATUS" 'Status
-                                    If Not conn.Reader.IsDBNull(10) Then tp.Status = conn.Reader("Status").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Status")) Then tp.Status = conn.Reader("Status").ToString
                                 Case "MANUFACTURER" 'Manufacturer
-                                    If Not conn.Reader.IsDBNull(11) Then tp.Manufacturer = conn.Reader("Manufacturer")
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Manufacturer")) Then tp.Manufacturer = conn.Reader("Manufacturer")
                                 Case "AVAILABLE" 'Available
-                                    If Not conn.Reader.IsDBNull(12) Then tp.Available = conn.Reader("Available").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Available")) Then tp.Available = conn.Reader("Available").ToString
                                 Case "IMAGE" 'Image
-                                    If Not conn.Reader.IsDBNull(13) Then tp.Image = conn.Reader("Image").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Image")) Then tp.Image = conn.Reader("Image").ToString
                                 Case "WEIGHT" 'Weight
-                                    If Not conn.Reader.IsDBNull(14) Then tp.Weight = conn.Reader("Weight").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Weight")) Then tp.Weight = conn.Reader("Weight").ToString
                                 Case "URL" 'Url
-                                    If Not conn.Reader.IsDBNull(15) Then tp.Url = conn.Reader("Url").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Url")) Then tp.Url = conn.Reader("Url").ToString
                                 Case "BIMAGE" 'BImage
-                                    If Not conn.Reader.IsDBNull(16) Then tp.BImage = conn.Reader("BImage").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("BImage")) Then tp.BImage = conn.Reader("BImage").ToString
                                 Case "OPTIONS_ID" 'Options_ID
-                                    If Not conn.Reader.IsDBNull(17) Then tp.Options_ID = conn.Reader("Options_ID").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Options_ID")) Then tp.Options_ID = conn.Reader("Options_ID").ToString
                                 Case "OPTIONS_VALUES_ID" 'Options_Values_ID
-                                    If Not conn.Reader.IsDBNull(18) Then tp.Options_Values_ID = conn.Reader("Options_Values_ID").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Options_Values_ID")) Then tp.Options_Values_ID = conn.Reader("Options_Values_ID").ToString
                                 Case "OPTIONS_VALUES_PRICE" 'Options_Values_Price
-                                    If Not conn.Reader.IsDBNull(19) Then tp.Options_Values_Price = conn.Reader("Options_Values_Price").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Options_Values_Price")) Then tp.Options_Values_Price = conn.Reader("Options_Values_Price").ToString
                                 Case "STAMM_OPTIONS" 'Stamm_Options
-                                    If Not conn.Reader.IsDBNull(20) Then tp.Stamm_Options = conn.Reader("Stamm_Options").ToString
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Stamm_Options")) Then tp.Stamm_Options = conn.Reader("Stamm_Options").ToString
                                 Case "TSTAMP" 'TStamp
-                                    If Not conn.Reader.IsDBNull(21) Then tp.TStamp = conn.Reader.GetDateTime("TStamp")
+                                    If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("TStamp")) Then tp.TStamp = conn.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

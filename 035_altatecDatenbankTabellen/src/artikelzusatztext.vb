@@ -170,37 +170,37 @@ Public Class artikelzusatztext
 							For Each sneedle As String in enArt 
 								Select Case sneedle.trim()
 									Case "NUMMER"
-										If Not dc.Reader.IsDBNull(0) Then
+										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Nummer")) Then
 											mAnza.Nummer = CLng(dc.Reader("Nummer"))
 										End If
 									
 									Case "IARTNR"
-										If Not dc.Reader.IsDBNull(1) Then
+										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("IArtNr")) Then
 											mAnza.IArtNr = CLng(dc.Reader("IArtNr"))
 										End If
 									
 									Case "ZTEXT1"
-										If Not dc.Reader.IsDBNull(2) Then
+										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText1")) Then
 											mAnza.ZText1 = dc.Reader("ZText1").ToString()
 										End If
 									
 									Case "ZTEXT2"
-										If Not dc.Reader.IsDBNull(3) Then
+										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText2")) Then
 											mAnza.ZText2 = dc.Reader("ZText2").ToString()
 										End If
 									
 									Case "ZTEXT3"
-										If Not dc.Reader.IsDBNull(4) Then
+										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText3")) Then
 											mAnza.ZText3 = dc.Reader("ZText3").ToString()
 										End If
 									
 									Case "ZTEXT4"
-										If Not dc.Reader.IsDBNull(5) Then
+										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText4")) Then
 											mAnza.ZText4 = dc.Reader("ZText4").ToString()
 										End If
 									
 									Case "TSTAMP"
-										If Not dc.Reader.IsDBNull(6) Then
+										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) Then
 											mAnza.TStamp = dc.Reader.GetDateTime("TStamp")
 										End If
 									
