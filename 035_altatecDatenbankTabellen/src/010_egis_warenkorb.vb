@@ -283,67 +283,67 @@ Public Class egeko_pos
                         For Each sField As String In aFelder
                             Select Case sField.Trim()
                                 Case "NUMMER"
-                                    If Not cmd.Reader.IsDBNull(0) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("Nummer")) Then
                                         newegeko_pos.Nummer = cmd.Reader.Item("Nummer")
                                     End If
                                 Case "EGEKOKOPFNUMMER"
-                                    If Not cmd.Reader.IsDBNull(1) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("EgekoKopfNummer")) Then
                                         newegeko_pos.EgekoKopfNummer = cmd.Reader.Item("EgekoKopfNummer")
                                     End If
                                 Case "EMISANGEBOTPOSNUMMER"
-                                    If Not cmd.Reader.IsDBNull(2) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("ALTATECAngebotPosNummer")) Then
                                         newegeko_pos.ALTATECAngebotPosNummer = cmd.Reader.Item("ALTATECAngebotPosNummer")
                                     End If
                                 Case "ADDITIONAL_FEE"
-                                    If Not cmd.Reader.IsDBNull(3) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("additional_fee")) Then
                                         newegeko_pos.additional_fee = cmd.Reader.Item("additional_fee")
                                     End If
                                 Case "ADDITIONAL_PAYMENT"
-                                    If Not cmd.Reader.IsDBNull(4) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("additional_payment")) Then
                                         newegeko_pos.additional_payment = cmd.Reader.Item("additional_payment")
                                     End If
                                 Case "HMV_NUMBER"
-                                    If Not cmd.Reader.IsDBNull(5) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("hmv_number")) Then
                                         newegeko_pos.hmv_number = cmd.Reader.Item("hmv_number").ToString
                                     End If
                                 Case "OWN_CONTRIBUTION"
-                                    If Not cmd.Reader.IsDBNull(6) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("own_contribution")) Then
                                         newegeko_pos.own_contribution = cmd.Reader.Item("own_contribution")
                                     End If
                                 Case "PHARMA_CENTRAL_NUMBER"
-                                    If Not cmd.Reader.IsDBNull(7) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("pharma_central_number")) Then
                                         newegeko_pos.pharma_central_number = cmd.Reader.Item("pharma_central_number").ToString
                                     End If
                                 Case "SERVICE_INDICATOR"
-                                    If Not cmd.Reader.IsDBNull(8) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("service_indicator")) Then
                                         newegeko_pos.service_indicator = cmd.Reader.Item("service_indicator").ToString
                                     End If
                                 Case "LEGS"
-                                    If Not cmd.Reader.IsDBNull(9) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("legs")) Then
                                         newegeko_pos.legs = cmd.Reader.Item("legs").ToString
                                     End If
                                 Case "SERIAL_NUMBER"
-                                    If Not cmd.Reader.IsDBNull(10) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("serial_number")) Then
                                         newegeko_pos.serial_number = cmd.Reader.Item("serial_number").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not cmd.Reader.IsDBNull(11) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("TStamp")) Then
                                         newegeko_pos.TStamp = cmd.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "SUPPLY_PERIOD_FROM"
-                                    If Not cmd.Reader.IsDBNull(12) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("supply_period_from")) Then
                                         newegeko_pos.supply_period_from = cmd.Reader.GetDateTime("supply_period_from")
                                     End If
                                 Case "SUPPLY_PERIOD_UNTIL"
-                                    If Not cmd.Reader.IsDBNull(13) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("supply_period_until")) Then
                                         newegeko_pos.supply_period_until = cmd.Reader.GetDateTime("supply_period_until")
                                     End If
                                 Case "POOL_NUMBER"
-                                    If Not cmd.Reader.IsDBNull(14) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("pool_number")) Then
                                         newegeko_pos.pool_number = cmd.Reader.Item("pool_number").ToString
                                     End If
                                 Case "EDV_NUMBER"
-                                    If Not cmd.Reader.IsDBNull(15) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("edv_number")) Then
                                         newegeko_pos.edv_number = cmd.Reader.Item("edv_number").ToString
                                     End If
                             End Select
@@ -506,23 +506,23 @@ Public Class egis_warenkorb
                         For Each sField As String In aFelder
                             Select Case sField.Trim()
                                 Case "NUMMER"
-                                    If Not cmd.Reader.IsDBNull(0) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("Nummer")) Then
                                         newegis_warenkorb.Nummer = cmd.Reader.Item("Nummer")
                                     End If
                                 Case "IARTIKELNUMMER"
-                                    If Not cmd.Reader.IsDBNull(1) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("iArtikelnummer")) Then
                                         newegis_warenkorb.iArtikelnummer = cmd.Reader.Item("iArtikelnummer")
                                     End If
                                 Case "DBLMENGE"
-                                    If Not cmd.Reader.IsDBNull(2) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("dblMenge")) Then
                                         newegis_warenkorb.dblMenge = cmd.Reader.Item("dblMenge")
                                     End If
                                 Case "EGIS_WARENKORBJN"
-                                    If Not cmd.Reader.IsDBNull(3) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("EGIS_WarenkorbJN")) Then
                                         newegis_warenkorb.EGIS_WarenkorbJN = cmd.Reader.Item("EGIS_WarenkorbJN")
                                     End If
                                 Case "TSTAMP"
-                                    If Not cmd.Reader.IsDBNull(4) Then
+                                    If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("TStamp")) Then
                                         newegis_warenkorb.TStamp = cmd.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

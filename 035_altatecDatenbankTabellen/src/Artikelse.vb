@@ -521,97 +521,97 @@ Public Class artikelse
                         Dim s As String
                         For Each s In sFelderListe
                             Select Case s.Trim
-                                Case "NUMMER" : If Not conn.Reader.IsDBNull(0) Then
+                                Case "NUMMER" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Nummer")) Then
                                         eintrittDto.Nummer = CType(conn.Reader("Nummer"), Long)
                                     End If
-                                Case "SE_ID" : If Not conn.Reader.IsDBNull(1) Then
+                                Case "SE_ID" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_ID")) Then
                                         eintrittDto.SE_ID = CType(conn.Reader("SE_ID"), Long)
                                     End If
-                                Case "SE_MODEL" : If Not conn.Reader.IsDBNull(2) Then
+                                Case "SE_MODEL" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_Model")) Then
                                         eintrittDto.SE_Model = conn.Reader("SE_Model").ToString
                                     End If
-                                Case "SE_CATID" : If Not conn.Reader.IsDBNull(3) Then
+                                Case "SE_CATID" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_CatID")) Then
                                         eintrittDto.SE_CatID = conn.Reader("SE_CatID").ToString
                                     End If
-                                Case "SE_PRICE" : If Not conn.Reader.IsDBNull(4) Then
+                                Case "SE_PRICE" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_Price")) Then
                                         eintrittDto.SE_Price = conn.Reader("SE_Price").ToString
                                     End If
-                                Case "SE_STATUS" : If Not conn.Reader.IsDBNull(5) Then
+                                Case "SE_STATUS" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_Status")) Then
                                         eintrittDto.SE_Status = CType(conn.Reader("SE_Status"), Integer)
                                     End If
-                                Case "SE_MANUFACTURER" : If Not conn.Reader.IsDBNull(6) Then
+                                Case "SE_MANUFACTURER" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_Manufacturer")) Then
                                         eintrittDto.SE_Manufacturer = CType(conn.Reader("SE_Manufacturer"), Long)
                                     End If
-                                Case "SE_AVAILABLE" : If Not conn.Reader.IsDBNull(7) Then
+                                Case "SE_AVAILABLE" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_Available")) Then
                                         eintrittDto.SE_Available = conn.Reader("SE_Available").ToString
                                     End If
-                                Case "SE_IMAGE" : If Not conn.Reader.IsDBNull(8) Then
+                                Case "SE_IMAGE" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_Image")) Then
                                         eintrittDto.SE_Image = conn.Reader("SE_Image").ToString
                                     End If
-                                Case "SE_BIMAGE" : If Not conn.Reader.IsDBNull(9) Then
+                                Case "SE_BIMAGE" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BImage")) Then
                                         eintrittDto.SE_BImage = conn.Reader("SE_BImage").ToString
                                     End If
-                                Case "SE_WEIGHT" : If Not conn.Reader.IsDBNull(10) Then
+                                Case "SE_WEIGHT" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_Weight")) Then
                                         eintrittDto.SE_Weight = conn.Reader("SE_Weight").ToString
                                     End If
-                                Case "SE_URL" : If Not conn.Reader.IsDBNull(11) Then
+                                Case "SE_URL" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_Url")) Then
                                         eintrittDto.SE_Url = conn.Reader("SE_Url").ToString
                                     End If
-                                Case "SE_BEZL1" : If Not conn.Reader.IsDBNull(12) Then
+                                Case "SE_BEZL1" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BezL1")) Then
                                         eintrittDto.SE_BezL1 = conn.Reader("SE_BezL1").ToString
                                     End If
-                                Case "SE_BESCHL1" : If Not conn.Reader.IsDBNull(13) Then
+                                Case "SE_BESCHL1" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BeschL1")) Then
                                         eintrittDto.SE_BeschL1 = conn.Reader("SE_BeschL1").ToString
                                     End If
-                                Case "SE_BEZL2" : If Not conn.Reader.IsDBNull(14) Then
+                                Case "SE_BEZL2" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BezL2")) Then
                                         eintrittDto.SE_BezL2 = conn.Reader("SE_BezL2").ToString
                                     End If
-                                Case "SE_BESCHL2" : If Not conn.Reader.IsDBNull(15) Then
+                                Case "SE_BESCHL2" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BeschL2")) Then
                                         eintrittDto.SE_BeschL2 = conn.Reader("SE_BeschL2").ToString
                                     End If
-                                Case "SE_BEZL3" : If Not conn.Reader.IsDBNull(16) Then
+                                Case "SE_BEZL3" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BezL3")) Then
                                         eintrittDto.SE_BezL3 = conn.Reader("SE_BezL3").ToString
                                     End If
-                                Case "SE_BESCHL3" : If Not conn.Reader.IsDBNull(17) Then
+                                Case "SE_BESCHL3" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BeschL3")) Then
                                         eintrittDto.SE_BeschL3 = conn.Reader("SE_BeschL3").ToString
                                     End If
-                                Case "SE_BEZL4" : If Not conn.Reader.IsDBNull(18) Then
+                                Case "SE_BEZL4" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BezL4")) Then
                                         eintrittDto.SE_BezL4 = conn.Reader("SE_BezL4").ToString
                                     End If
-                                Case "SE_BESCHL4" : If Not conn.Reader.IsDBNull(19) Then
+                                Case "SE_BESCHL4" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BeschL4")) Then
                                         eintrittDto.SE_BeschL4 = conn.Reader("SE_BeschL4").ToString
                                     End If
-                                Case "SE_BEZL5" : If Not conn.Reader.IsDBNull(20) Then
+                                Case "SE_BEZL5" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BezL5")) Then
                                         eintrittDto.SE_BezL5 = conn.Reader("SE_BezL5").ToString
                                     End If
-                                Case "SE_BESCHL5" : If Not conn.Reader.IsDBNull(21) Then
+                                Case "SE_BESCHL5" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BeschL5")) Then
                                         eintrittDto.SE_BeschL5 = conn.Reader("SE_BeschL5").ToString
                                     End If
-                                Case "SE_BEZL6" : If Not conn.Reader.IsDBNull(22) Then
+                                Case "SE_BEZL6" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BezL6")) Then
                                         eintrittDto.SE_BezL6 = conn.Reader("SE_BezL6").ToString
                                     End If
-                                Case "SE_BESCHL6" : If Not conn.Reader.IsDBNull(23) Then
+                                Case "SE_BESCHL6" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BeschL6")) Then
                                         eintrittDto.SE_BeschL6 = conn.Reader("SE_BeschL6").ToString
                                     End If
-                                Case "SE_BEZL7" : If Not conn.Reader.IsDBNull(24) Then
+                                Case "SE_BEZL7" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BezL7")) Then
                                         eintrittDto.SE_BezL7 = conn.Reader("SE_BezL7").ToString
                                     End If
-                                Case "SE_BESCHL7" : If Not conn.Reader.IsDBNull(25) Then
+                                Case "SE_BESCHL7" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BeschL7")) Then
                                         eintrittDto.SE_BeschL7 = conn.Reader("SE_BeschL7").ToString
                                     End If
-                                Case "SE_BEZL8" : If Not conn.Reader.IsDBNull(26) Then
+                                Case "SE_BEZL8" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BezL8")) Then
                                         eintrittDto.SE_BezL8 = conn.Reader("SE_BezL8").ToString
                                     End If
-                                Case "SE_BESCHL8" : If Not conn.Reader.IsDBNull(27) Then
+                                Case "SE_BESCHL8" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_BeschL8")) Then
                                         eintrittDto.SE_BeschL8 = conn.Reader("SE_BeschL8").ToString
                                     End If
-                                Case "SE_STAMMVARJN" : If Not conn.Reader.IsDBNull(28) Then
+                                Case "SE_STAMMVARJN" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_StammVarJN")) Then
                                         eintrittDto.SE_StammVarJN = conn.Reader("SE_StammVarJN").ToString
                                     End If
-                                Case "SE_VARNO" : If Not conn.Reader.IsDBNull(29) Then
+                                Case "SE_VARNO" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("SE_VarNo")) Then
                                         eintrittDto.SE_VarNo = CType(conn.Reader("SE_VarNo"), Long)
                                     End If
-                                Case "TSTAMP" : If Not conn.Reader.IsDBNull(30) Then
+                                Case "TSTAMP" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("TStamp")) Then
                                         eintrittDto.TStamp = conn.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

@@ -145,13 +145,13 @@ Public Property ZText4() As String
                         'oder einzelene felder
                         For Each _Col As String In sCols
                             Select Case _Col.Trim
-                                Case "NUMMER" : If dc.Reader.IsDBNull(0) = False Then o.Nummer = CLng(dc.Reader.Item("Nummer"))
-                                Case "IPOSNR" : If dc.Reader.IsDBNull(1) = False Then o.IPosNr = CLng(dc.Reader.Item("IPosNr"))
-                                Case "ZTEXT1" : If dc.Reader.IsDBNull(2) = False Then o.ZText1 = dc.Reader.Item("ZText1").ToString
-                                Case "ZTEXT2" : If dc.Reader.IsDBNull(3) = False Then o.ZText2 = dc.Reader.Item("ZText2").ToString
-                                Case "ZTEXT3" : If dc.Reader.IsDBNull(4) = False Then o.ZText3 = dc.Reader.Item("ZText3").ToString
-                                Case "ZTEXT4" : If dc.Reader.IsDBNull(5) = False Then o.ZText4 = dc.Reader.Item("ZText4").ToString
-                                Case "TSTAMP" : If dc.Reader.IsDBNull(6) = False Then o.TStamp = dc.Reader.GetDateTime("TStamp")
+                                Case "NUMMER" : If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Nummer")) = False Then o.Nummer = CLng(dc.Reader.Item("Nummer"))
+                                Case "IPOSNR" : If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("IPosNr")) = False Then o.IPosNr = CLng(dc.Reader.Item("IPosNr"))
+                                Case "ZTEXT1" : If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText1")) = False Then o.ZText1 = dc.Reader.Item("ZText1").ToString
+                                Case "ZTEXT2" : If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText2")) = False Then o.ZText2 = dc.Reader.Item("ZText2").ToString
+                                Case "ZTEXT3" : If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText3")) = False Then o.ZText3 = dc.Reader.Item("ZText3").ToString
+                                Case "ZTEXT4" : If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText4")) = False Then o.ZText4 = dc.Reader.Item("ZText4").ToString
+                                Case "TSTAMP" : If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) = False Then o.TStamp = dc.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -148,23 +148,23 @@ Public Class ticketdateien
                         For Each sDatenfeld In TeileFelder
                             Select Case sDatenfeld.Trim
                                 Case "NUMMER"
-                                    If (conToClone.Reader.IsDBNull(0) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("Nummer")) = False) Then
                                         tmp.Nummer = CLng(conToClone.Reader.Item("Nummer"))
                                     End If
                                 Case "TICKETNUMMER"
-                                    If (conToClone.Reader.IsDBNull(1) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("TicketNummer")) = False) Then
                                         tmp.TicketNummer = CLng(conToClone.Reader.Item("TicketNummer"))
                                     End If
                                 Case "DATEI"
-                                    If (conToClone.Reader.IsDBNull(2) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("Datei")) = False) Then
                                         tmp.Datei = conToClone.Reader.Item("Datei").ToString
                                     End If
                                 Case "DATEINAME"
-                                    If (conToClone.Reader.IsDBNull(3) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("Dateiname")) = False) Then
                                         tmp.Dateiname = conToClone.Reader.Item("Dateiname").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If (conToClone.Reader.IsDBNull(4) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("TStamp")) = False) Then
                                         tmp.TStamp = conToClone.Reader.GetDateTime("TStamp")
                                     End If
                             End Select
@@ -450,47 +450,47 @@ Public Class tkabgleich
                         For Each sDatenfeld In TeileFelder
                             Select Case sDatenfeld.Trim
                                 Case "NUMMER"
-                                    If (conToClone.Reader.IsDBNull(0) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("Nummer")) = False) Then
                                         tmp.Nummer = CLng(conToClone.Reader.Item("Nummer"))
                                     End If
                                 Case "EMISNUMMER"
-                                    If (conToClone.Reader.IsDBNull(1) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("ALTATECNummer")) = False) Then
                                         tmp.ALTATECNummer = CLng(conToClone.Reader.Item("ALTATECNummer"))
                                     End If
                                 Case "ASPNUMMER"
-                                    If (conToClone.Reader.IsDBNull(2) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("ASPNummer")) = False) Then
                                         tmp.ASPNummer = CLng(conToClone.Reader.Item("ASPNummer"))
                                     End If
                                 Case "USER"
-                                    If (conToClone.Reader.IsDBNull(3) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("User")) = False) Then
                                         tmp.User = conToClone.Reader.Item("User").ToString
                                     End If
                                 Case "NAME"
-                                    If (conToClone.Reader.IsDBNull(4) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("Name")) = False) Then
                                         tmp.Name = conToClone.Reader.Item("Name").ToString
                                     End If
                                 Case "TELEFON"
-                                    If (conToClone.Reader.IsDBNull(5) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("Telefon")) = False) Then
                                         tmp.Telefon = CInt(conToClone.Reader.Item("Telefon"))
                                     End If
                                 Case "MOBIL"
-                                    If (conToClone.Reader.IsDBNull(6) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("Mobil")) = False) Then
                                         tmp.Mobil = CInt(conToClone.Reader.Item("Mobil"))
                                     End If
                                 Case "PTELEFON"
-                                    If (conToClone.Reader.IsDBNull(7) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("PTelefon")) = False) Then
                                         tmp.PTelefon = CInt(conToClone.Reader.Item("PTelefon"))
                                     End If
                                 Case "PMOBIL"
-                                    If (conToClone.Reader.IsDBNull(8) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("PMobil")) = False) Then
                                         tmp.PMobil = CInt(conToClone.Reader.Item("PMobil"))
                                     End If
                                 Case "PALM"
-                                    If (conToClone.Reader.IsDBNull(9) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("Palm")) = False) Then
                                         tmp.Palm = CInt(conToClone.Reader.Item("Palm"))
                                     End If
                                 Case "TSTAMP"
-                                    If (conToClone.Reader.IsDBNull(10) = False) Then
+                                    If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("TStamp")) = False) Then
                                         tmp.TStamp = conToClone.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

@@ -1594,241 +1594,241 @@ Public Class tempgvl
                         For Each Feld As String In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not Container.Reader.IsDBNull(0) Then neu.Nummer = Container.Reader("Nummer")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then neu.Nummer = Container.Reader("Nummer")
                                 Case "EMISNUMMER"
-                                    If Not Container.Reader.IsDBNull(1) Then neu.ALTATECNummer = Container.Reader("ALTATECNummer")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) Then neu.ALTATECNummer = Container.Reader("ALTATECNummer")
                                 Case "KUNDENNUMMER"
-                                    If Not Container.Reader.IsDBNull(2) Then neu.Kundennummer = Container.Reader("Kundennummer").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundennummer")) Then neu.Kundennummer = Container.Reader("Kundennummer").ToString
                                 Case "KUNDENNAME"
-                                    If Not Container.Reader.IsDBNull(3) Then neu.Kundenname = Container.Reader("Kundenname").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenname")) Then neu.Kundenname = Container.Reader("Kundenname").ToString
                                 Case "IARTIKELNUMMER"
-                                    If Not Container.Reader.IsDBNull(4) Then neu.iArtikelnummer = Container.Reader("iArtikelnummer")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("iArtikelnummer")) Then neu.iArtikelnummer = Container.Reader("iArtikelnummer")
                                 Case "ARTIKELNUMMER"
-                                    If Not Container.Reader.IsDBNull(5) Then neu.Artikelnummer = Container.Reader("Artikelnummer").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Artikelnummer")) Then neu.Artikelnummer = Container.Reader("Artikelnummer").ToString
                                 Case "COMPUTERNAME"
-                                    If Not Container.Reader.IsDBNull(6) Then neu.Computername = Container.Reader("Computername").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Computername")) Then neu.Computername = Container.Reader("Computername").ToString
                                 Case "ANWENDER"
-                                    If Not Container.Reader.IsDBNull(7) Then neu.Anwender = Container.Reader("Anwender").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Anwender")) Then neu.Anwender = Container.Reader("Anwender").ToString
                                 Case "JAHR"
-                                    If Not Container.Reader.IsDBNull(8) Then neu.Jahr = Container.Reader("Jahr").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Jahr")) Then neu.Jahr = Container.Reader("Jahr").ToString
                                 Case "VERTRETER"
-                                    If Not Container.Reader.IsDBNull(9) Then neu.Vertreter = Container.Reader("Vertreter").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vertreter")) Then neu.Vertreter = Container.Reader("Vertreter").ToString
                                 Case "UMSATZ01"
-                                    If Not Container.Reader.IsDBNull(10) Then neu.Umsatz01 = Container.Reader("Umsatz01")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz01")) Then neu.Umsatz01 = Container.Reader("Umsatz01")
                                 Case "MENGE01"
-                                    If Not Container.Reader.IsDBNull(11) Then neu.Menge01 = Container.Reader("Menge01")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge01")) Then neu.Menge01 = Container.Reader("Menge01")
                                 Case "UMSATZ02"
-                                    If Not Container.Reader.IsDBNull(12) Then neu.Umsatz02 = Container.Reader("Umsatz02")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz02")) Then neu.Umsatz02 = Container.Reader("Umsatz02")
                                 Case "MENGE02"
-                                    If Not Container.Reader.IsDBNull(13) Then neu.Menge02 = Container.Reader("Menge02")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge02")) Then neu.Menge02 = Container.Reader("Menge02")
                                 Case "UMSATZ03"
-                                    If Not Container.Reader.IsDBNull(14) Then neu.Umsatz03 = Container.Reader("Umsatz03")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz03")) Then neu.Umsatz03 = Container.Reader("Umsatz03")
                                 Case "MENGE03"
-                                    If Not Container.Reader.IsDBNull(15) Then neu.Menge03 = Container.Reader("Menge03")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge03")) Then neu.Menge03 = Container.Reader("Menge03")
                                 Case "UMSATZ04"
-                                    If Not Container.Reader.IsDBNull(16) Then neu.Umsatz04 = Container.Reader("Umsatz04")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz04")) Then neu.Umsatz04 = Container.Reader("Umsatz04")
                                 Case "MENGE04"
-                                    If Not Container.Reader.IsDBNull(17) Then neu.Menge04 = Container.Reader("Menge04")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge04")) Then neu.Menge04 = Container.Reader("Menge04")
                                 Case "UMSATZ05"
-                                    If Not Container.Reader.IsDBNull(18) Then neu.Umsatz05 = Container.Reader("Umsatz05")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz05")) Then neu.Umsatz05 = Container.Reader("Umsatz05")
                                 Case "MENGE05"
-                                    If Not Container.Reader.IsDBNull(19) Then neu.Menge05 = Container.Reader("Menge05")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge05")) Then neu.Menge05 = Container.Reader("Menge05")
                                 Case "UMSATZ06"
-                                    If Not Container.Reader.IsDBNull(20) Then neu.Umsatz06 = Container.Reader("Umsatz06")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz06")) Then neu.Umsatz06 = Container.Reader("Umsatz06")
                                 Case "MENGE06"
-                                    If Not Container.Reader.IsDBNull(21) Then neu.Menge06 = Container.Reader("Menge06")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge06")) Then neu.Menge06 = Container.Reader("Menge06")
                                 Case "UMSATZ07"
-                                    If Not Container.Reader.IsDBNull(22) Then neu.Umsatz07 = Container.Reader("Umsatz07")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz07")) Then neu.Umsatz07 = Container.Reader("Umsatz07")
                                 Case "MENGE07"
-                                    If Not Container.Reader.IsDBNull(23) Then neu.Menge07 = Container.Reader("Menge07")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge07")) Then neu.Menge07 = Container.Reader("Menge07")
                                 Case "UMSATZ08"
-                                    If Not Container.Reader.IsDBNull(24) Then neu.Umsatz08 = Container.Reader("Umsatz08")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz08")) Then neu.Umsatz08 = Container.Reader("Umsatz08")
                                 Case "MENGE08"
-                                    If Not Container.Reader.IsDBNull(25) Then neu.Menge08 = Container.Reader("Menge08")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge08")) Then neu.Menge08 = Container.Reader("Menge08")
                                 Case "UMSATZ09"
-                                    If Not Container.Reader.IsDBNull(26) Then neu.Umsatz09 = Container.Reader("Umsatz09")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz09")) Then neu.Umsatz09 = Container.Reader("Umsatz09")
                                 Case "MENGE09"
-                                    If Not Container.Reader.IsDBNull(27) Then neu.Menge09 = Container.Reader("Menge09")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge09")) Then neu.Menge09 = Container.Reader("Menge09")
                                 Case "UMSATZ10"
-                                    If Not Container.Reader.IsDBNull(28) Then neu.Umsatz10 = Container.Reader("Umsatz10")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz10")) Then neu.Umsatz10 = Container.Reader("Umsatz10")
                                 Case "MENGE10"
-                                    If Not Container.Reader.IsDBNull(29) Then neu.Menge10 = Container.Reader("Menge10")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge10")) Then neu.Menge10 = Container.Reader("Menge10")
                                 Case "UMSATZ11"
-                                    If Not Container.Reader.IsDBNull(30) Then neu.Umsatz11 = Container.Reader("Umsatz11")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz11")) Then neu.Umsatz11 = Container.Reader("Umsatz11")
                                 Case "MENGE11"
-                                    If Not Container.Reader.IsDBNull(31) Then neu.Menge11 = Container.Reader("Menge11")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge11")) Then neu.Menge11 = Container.Reader("Menge11")
                                 Case "UMSATZ12"
-                                    If Not Container.Reader.IsDBNull(32) Then neu.Umsatz12 = Container.Reader("Umsatz12")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz12")) Then neu.Umsatz12 = Container.Reader("Umsatz12")
                                 Case "MENGE12"
-                                    If Not Container.Reader.IsDBNull(33) Then neu.Menge12 = Container.Reader("Menge12")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge12")) Then neu.Menge12 = Container.Reader("Menge12")
                                 Case "UMSATZ13"
-                                    If Not Container.Reader.IsDBNull(34) Then neu.Umsatz13 = Container.Reader("Umsatz13")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz13")) Then neu.Umsatz13 = Container.Reader("Umsatz13")
                                 Case "MENGE13"
-                                    If Not Container.Reader.IsDBNull(35) Then neu.Menge13 = Container.Reader("Menge13")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge13")) Then neu.Menge13 = Container.Reader("Menge13")
                                 Case "UMSATZ14"
-                                    If Not Container.Reader.IsDBNull(36) Then neu.Umsatz14 = Container.Reader("Umsatz14")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz14")) Then neu.Umsatz14 = Container.Reader("Umsatz14")
                                 Case "MENGE14"
-                                    If Not Container.Reader.IsDBNull(37) Then neu.Menge14 = Container.Reader("Menge14")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge14")) Then neu.Menge14 = Container.Reader("Menge14")
                                 Case "UMSATZ15"
-                                    If Not Container.Reader.IsDBNull(38) Then neu.Umsatz15 = Container.Reader("Umsatz15")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz15")) Then neu.Umsatz15 = Container.Reader("Umsatz15")
                                 Case "MENGE15"
-                                    If Not Container.Reader.IsDBNull(39) Then neu.Menge15 = Container.Reader("Menge15")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge15")) Then neu.Menge15 = Container.Reader("Menge15")
                                 Case "UMSATZ16"
-                                    If Not Container.Reader.IsDBNull(40) Then neu.Umsatz16 = Container.Reader("Umsatz16")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz16")) Then neu.Umsatz16 = Container.Reader("Umsatz16")
                                 Case "MENGE16"
-                                    If Not Container.Reader.IsDBNull(41) Then neu.Menge16 = Container.Reader("Menge16")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge16")) Then neu.Menge16 = Container.Reader("Menge16")
                                 Case "UMSATZ17"
-                                    If Not Container.Reader.IsDBNull(42) Then neu.Umsatz17 = Container.Reader("Umsatz17")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz17")) Then neu.Umsatz17 = Container.Reader("Umsatz17")
                                 Case "MENGE17"
-                                    If Not Container.Reader.IsDBNull(43) Then neu.Menge17 = Container.Reader("Menge17")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge17")) Then neu.Menge17 = Container.Reader("Menge17")
                                 Case "UMSATZ18"
-                                    If Not Container.Reader.IsDBNull(44) Then neu.Umsatz18 = Container.Reader("Umsatz18")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz18")) Then neu.Umsatz18 = Container.Reader("Umsatz18")
                                 Case "MENGE18"
-                                    If Not Container.Reader.IsDBNull(45) Then neu.Menge18 = Container.Reader("Menge18")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge18")) Then neu.Menge18 = Container.Reader("Menge18")
                                 Case "UMSATZ19"
-                                    If Not Container.Reader.IsDBNull(46) Then neu.Umsatz19 = Container.Reader("Umsatz19")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz19")) Then neu.Umsatz19 = Container.Reader("Umsatz19")
                                 Case "MENGE19"
-                                    If Not Container.Reader.IsDBNull(47) Then neu.Menge19 = Container.Reader("Menge19")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge19")) Then neu.Menge19 = Container.Reader("Menge19")
                                 Case "UMSATZ20"
-                                    If Not Container.Reader.IsDBNull(48) Then neu.Umsatz20 = Container.Reader("Umsatz20")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz20")) Then neu.Umsatz20 = Container.Reader("Umsatz20")
                                 Case "MENGE20"
-                                    If Not Container.Reader.IsDBNull(49) Then neu.Menge20 = Container.Reader("Menge20")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge20")) Then neu.Menge20 = Container.Reader("Menge20")
                                 Case "UMSATZ21"
-                                    If Not Container.Reader.IsDBNull(50) Then neu.Umsatz21 = Container.Reader("Umsatz21")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz21")) Then neu.Umsatz21 = Container.Reader("Umsatz21")
                                 Case "MENGE21"
-                                    If Not Container.Reader.IsDBNull(51) Then neu.Menge21 = Container.Reader("Menge21")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge21")) Then neu.Menge21 = Container.Reader("Menge21")
                                 Case "UMSATZ22"
-                                    If Not Container.Reader.IsDBNull(52) Then neu.Umsatz22 = Container.Reader("Umsatz22")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz22")) Then neu.Umsatz22 = Container.Reader("Umsatz22")
                                 Case "MENGE22"
-                                    If Not Container.Reader.IsDBNull(53) Then neu.Menge22 = Container.Reader("Menge22")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge22")) Then neu.Menge22 = Container.Reader("Menge22")
                                 Case "UMSATZ23"
-                                    If Not Container.Reader.IsDBNull(54) Then neu.Umsatz23 = Container.Reader("Umsatz23")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz23")) Then neu.Umsatz23 = Container.Reader("Umsatz23")
                                 Case "MENGE23"
-                                    If Not Container.Reader.IsDBNull(55) Then neu.Menge23 = Container.Reader("Menge23")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge23")) Then neu.Menge23 = Container.Reader("Menge23")
                                 Case "UMSATZ24"
-                                    If Not Container.Reader.IsDBNull(56) Then neu.Umsatz24 = Container.Reader("Umsatz24")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz24")) Then neu.Umsatz24 = Container.Reader("Umsatz24")
                                 Case "MENGE24"
-                                    If Not Container.Reader.IsDBNull(57) Then neu.Menge24 = Container.Reader("Menge24")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge24")) Then neu.Menge24 = Container.Reader("Menge24")
                                 Case "UMSATZ25"
-                                    If Not Container.Reader.IsDBNull(58) Then neu.Umsatz25 = Container.Reader("Umsatz25")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz25")) Then neu.Umsatz25 = Container.Reader("Umsatz25")
                                 Case "MENGE25"
-                                    If Not Container.Reader.IsDBNull(59) Then neu.Menge25 = Container.Reader("Menge25")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge25")) Then neu.Menge25 = Container.Reader("Menge25")
                                 Case "UMSATZ26"
-                                    If Not Container.Reader.IsDBNull(60) Then neu.Umsatz26 = Container.Reader("Umsatz26")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz26")) Then neu.Umsatz26 = Container.Reader("Umsatz26")
                                 Case "MENGE26"
-                                    If Not Container.Reader.IsDBNull(61) Then neu.Menge26 = Container.Reader("Menge26")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge26")) Then neu.Menge26 = Container.Reader("Menge26")
                                 Case "UMSATZ27"
-                                    If Not Container.Reader.IsDBNull(62) Then neu.Umsatz27 = Container.Reader("Umsatz27")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz27")) Then neu.Umsatz27 = Container.Reader("Umsatz27")
                                 Case "MENGE27"
-                                    If Not Container.Reader.IsDBNull(63) Then neu.Menge27 = Container.Reader("Menge27")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge27")) Then neu.Menge27 = Container.Reader("Menge27")
                                 Case "UMSATZ28"
-                                    If Not Container.Reader.IsDBNull(64) Then neu.Umsatz28 = Container.Reader("Umsatz28")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz28")) Then neu.Umsatz28 = Container.Reader("Umsatz28")
                                 Case "MENGE28"
-                                    If Not Container.Reader.IsDBNull(65) Then neu.Menge28 = Container.Reader("Menge28")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge28")) Then neu.Menge28 = Container.Reader("Menge28")
                                 Case "UMSATZ29"
-                                    If Not Container.Reader.IsDBNull(66) Then neu.Umsatz29 = Container.Reader("Umsatz29")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz29")) Then neu.Umsatz29 = Container.Reader("Umsatz29")
                                 Case "MENGE29"
-                                    If Not Container.Reader.IsDBNull(67) Then neu.Menge29 = Container.Reader("Menge29")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge29")) Then neu.Menge29 = Container.Reader("Menge29")
                                 Case "UMSATZ30"
-                                    If Not Container.Reader.IsDBNull(68) Then neu.Umsatz30 = Container.Reader("Umsatz30")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz30")) Then neu.Umsatz30 = Container.Reader("Umsatz30")
                                 Case "MENGE30"
-                                    If Not Container.Reader.IsDBNull(69) Then neu.Menge30 = Container.Reader("Menge30")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge30")) Then neu.Menge30 = Container.Reader("Menge30")
                                 Case "UMSATZ31"
-                                    If Not Container.Reader.IsDBNull(70) Then neu.Umsatz31 = Container.Reader("Umsatz31")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz31")) Then neu.Umsatz31 = Container.Reader("Umsatz31")
                                 Case "MENGE31"
-                                    If Not Container.Reader.IsDBNull(71) Then neu.Menge31 = Container.Reader("Menge31")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge31")) Then neu.Menge31 = Container.Reader("Menge31")
                                 Case "UMSATZ32"
-                                    If Not Container.Reader.IsDBNull(72) Then neu.Umsatz32 = Container.Reader("Umsatz32")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz32")) Then neu.Umsatz32 = Container.Reader("Umsatz32")
                                 Case "MENGE32"
-                                    If Not Container.Reader.IsDBNull(73) Then neu.Menge32 = Container.Reader("Menge32")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge32")) Then neu.Menge32 = Container.Reader("Menge32")
                                 Case "UMSATZ33"
-                                    If Not Container.Reader.IsDBNull(74) Then neu.Umsatz33 = Container.Reader("Umsatz33")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz33")) Then neu.Umsatz33 = Container.Reader("Umsatz33")
                                 Case "MENGE33"
-                                    If Not Container.Reader.IsDBNull(75) Then neu.Menge33 = Container.Reader("Menge33")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge33")) Then neu.Menge33 = Container.Reader("Menge33")
                                 Case "UMSATZ34"
-                                    If Not Container.Reader.IsDBNull(76) Then neu.Umsatz34 = Container.Reader("Umsatz34")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz34")) Then neu.Umsatz34 = Container.Reader("Umsatz34")
                                 Case "MENGE34"
-                                    If Not Container.Reader.IsDBNull(77) Then neu.Menge34 = Container.Reader("Menge34")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge34")) Then neu.Menge34 = Container.Reader("Menge34")
                                 Case "UMSATZ35"
-                                    If Not Container.Reader.IsDBNull(78) Then neu.Umsatz35 = Container.Reader("Umsatz35")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz35")) Then neu.Umsatz35 = Container.Reader("Umsatz35")
                                 Case "MENGE35"
-                                    If Not Container.Reader.IsDBNull(79) Then neu.Menge35 = Container.Reader("Menge35")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge35")) Then neu.Menge35 = Container.Reader("Menge35")
                                 Case "UMSATZ36"
-                                    If Not Container.Reader.IsDBNull(80) Then neu.Umsatz36 = Container.Reader("Umsatz36")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz36")) Then neu.Umsatz36 = Container.Reader("Umsatz36")
                                 Case "MENGE36"
-                                    If Not Container.Reader.IsDBNull(81) Then neu.Menge36 = Container.Reader("Menge36")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge36")) Then neu.Menge36 = Container.Reader("Menge36")
                                 Case "UMSATZ37"
-                                    If Not Container.Reader.IsDBNull(82) Then neu.Umsatz37 = Container.Reader("Umsatz37")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz37")) Then neu.Umsatz37 = Container.Reader("Umsatz37")
                                 Case "MENGE37"
-                                    If Not Container.Reader.IsDBNull(83) Then neu.Menge37 = Container.Reader("Menge37")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge37")) Then neu.Menge37 = Container.Reader("Menge37")
                                 Case "UMSATZ38"
-                                    If Not Container.Reader.IsDBNull(84) Then neu.Umsatz38 = Container.Reader("Umsatz38")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz38")) Then neu.Umsatz38 = Container.Reader("Umsatz38")
                                 Case "MENGE38"
-                                    If Not Container.Reader.IsDBNull(85) Then neu.Menge38 = Container.Reader("Menge38")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge38")) Then neu.Menge38 = Container.Reader("Menge38")
                                 Case "UMSATZ39"
-                                    If Not Container.Reader.IsDBNull(86) Then neu.Umsatz39 = Container.Reader("Umsatz39")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz39")) Then neu.Umsatz39 = Container.Reader("Umsatz39")
                                 Case "MENGE39"
-                                    If Not Container.Reader.IsDBNull(87) Then neu.Menge39 = Container.Reader("Menge39")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge39")) Then neu.Menge39 = Container.Reader("Menge39")
                                 Case "UMSATZ40"
-                                    If Not Container.Reader.IsDBNull(88) Then neu.Umsatz40 = Container.Reader("Umsatz40")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz40")) Then neu.Umsatz40 = Container.Reader("Umsatz40")
                                 Case "MENGE40"
-                                    If Not Container.Reader.IsDBNull(89) Then neu.Menge40 = Container.Reader("Menge40")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge40")) Then neu.Menge40 = Container.Reader("Menge40")
                                 Case "UMSATZ41"
-                                    If Not Container.Reader.IsDBNull(90) Then neu.Umsatz41 = Container.Reader("Umsatz41")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz41")) Then neu.Umsatz41 = Container.Reader("Umsatz41")
                                 Case "MENGE41"
-                                    If Not Container.Reader.IsDBNull(91) Then neu.Menge41 = Container.Reader("Menge41")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge41")) Then neu.Menge41 = Container.Reader("Menge41")
                                 Case "UMSATZ42"
-                                    If Not Container.Reader.IsDBNull(92) Then neu.Umsatz42 = Container.Reader("Umsatz42")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz42")) Then neu.Umsatz42 = Container.Reader("Umsatz42")
                                 Case "MENGE42"
-                                    If Not Container.Reader.IsDBNull(93) Then neu.Menge42 = Container.Reader("Menge42")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge42")) Then neu.Menge42 = Container.Reader("Menge42")
                                 Case "UMSATZ43"
-                                    If Not Container.Reader.IsDBNull(94) Then neu.Umsatz43 = Container.Reader("Umsatz43")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz43")) Then neu.Umsatz43 = Container.Reader("Umsatz43")
                                 Case "MENGE43"
-                                    If Not Container.Reader.IsDBNull(95) Then neu.Menge43 = Container.Reader("Menge43")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge43")) Then neu.Menge43 = Container.Reader("Menge43")
                                 Case "UMSATZ44"
-                                    If Not Container.Reader.IsDBNull(96) Then neu.Umsatz44 = Container.Reader("Umsatz44")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz44")) Then neu.Umsatz44 = Container.Reader("Umsatz44")
                                 Case "MENGE44"
-                                    If Not Container.Reader.IsDBNull(97) Then neu.Menge44 = Container.Reader("Menge44")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge44")) Then neu.Menge44 = Container.Reader("Menge44")
                                 Case "UMSATZ45"
-                                    If Not Container.Reader.IsDBNull(98) Then neu.Umsatz45 = Container.Reader("Umsatz45")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz45")) Then neu.Umsatz45 = Container.Reader("Umsatz45")
                                 Case "MENGE45"
-                                    If Not Container.Reader.IsDBNull(99) Then neu.Menge45 = Container.Reader("Menge45")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge45")) Then neu.Menge45 = Container.Reader("Menge45")
                                 Case "UMSATZ46"
-                                    If Not Container.Reader.IsDBNull(100) Then neu.Umsatz46 = Container.Reader("Umsatz46")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz46")) Then neu.Umsatz46 = Container.Reader("Umsatz46")
                                 Case "MENGE46"
-                                    If Not Container.Reader.IsDBNull(101) Then neu.Menge46 = Container.Reader("Menge46")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge46")) Then neu.Menge46 = Container.Reader("Menge46")
                                 Case "UMSATZ47"
-                                    If Not Container.Reader.IsDBNull(102) Then neu.Umsatz47 = Container.Reader("Umsatz47")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz47")) Then neu.Umsatz47 = Container.Reader("Umsatz47")
                                 Case "MENGE47"
-                                    If Not Container.Reader.IsDBNull(103) Then neu.Menge47 = Container.Reader("Menge47")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge47")) Then neu.Menge47 = Container.Reader("Menge47")
                                 Case "UMSATZ48"
-                                    If Not Container.Reader.IsDBNull(104) Then neu.Umsatz48 = Container.Reader("Umsatz48")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz48")) Then neu.Umsatz48 = Container.Reader("Umsatz48")
                                 Case "MENGE48"
-                                    If Not Container.Reader.IsDBNull(105) Then neu.Menge48 = Container.Reader("Menge48")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge48")) Then neu.Menge48 = Container.Reader("Menge48")
                                 Case "UMSATZ49"
-                                    If Not Container.Reader.IsDBNull(106) Then neu.Umsatz49 = Container.Reader("Umsatz49")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz49")) Then neu.Umsatz49 = Container.Reader("Umsatz49")
                                 Case "MENGE49"
-                                    If Not Container.Reader.IsDBNull(107) Then neu.Menge49 = Container.Reader("Menge49")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge49")) Then neu.Menge49 = Container.Reader("Menge49")
                                 Case "UMSATZ50"
-                                    If Not Container.Reader.IsDBNull(108) Then neu.Umsatz50 = Container.Reader("Umsatz50")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz50")) Then neu.Umsatz50 = Container.Reader("Umsatz50")
                                 Case "MENGE50"
-                                    If Not Container.Reader.IsDBNull(109) Then neu.Menge50 = Container.Reader("Menge50")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge50")) Then neu.Menge50 = Container.Reader("Menge50")
                                 Case "UMSATZ51"
-                                    If Not Container.Reader.IsDBNull(110) Then neu.Umsatz51 = Container.Reader("Umsatz51")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz51")) Then neu.Umsatz51 = Container.Reader("Umsatz51")
                                 Case "MENGE51"
-                                    If Not Container.Reader.IsDBNull(111) Then neu.Menge51 = Container.Reader("Menge51")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge51")) Then neu.Menge51 = Container.Reader("Menge51")
                                 Case "UMSATZ52"
-                                    If Not Container.Reader.IsDBNull(112) Then neu.Umsatz52 = Container.Reader("Umsatz52")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz52")) Then neu.Umsatz52 = Container.Reader("Umsatz52")
                                 Case "MENGE52"
-                                    If Not Container.Reader.IsDBNull(113) Then neu.Menge52 = Container.Reader("Menge52")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge52")) Then neu.Menge52 = Container.Reader("Menge52")
                                 Case "UMSATZ53"
-                                    If Not Container.Reader.IsDBNull(114) Then neu.Umsatz53 = Container.Reader("Umsatz53")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Umsatz53")) Then neu.Umsatz53 = Container.Reader("Umsatz53")
                                 Case "MENGE53"
-                                    If Not Container.Reader.IsDBNull(115) Then neu.Menge53 = Container.Reader("Menge53")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge53")) Then neu.Menge53 = Container.Reader("Menge53")
                                 Case "TSTAMP"
-                                    If Not Container.Reader.IsDBNull(116) Then neu.TStamp = Container.Reader.GetDateTime("TStamp")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then neu.TStamp = Container.Reader.GetDateTime("TStamp")
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not Container.Reader.IsDBNull(117) Then neu.Artikelbezeichnung = Container.Reader("Artikelbezeichnung").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Artikelbezeichnung")) Then neu.Artikelbezeichnung = Container.Reader("Artikelbezeichnung").ToString
 
                             End Select
                         Next

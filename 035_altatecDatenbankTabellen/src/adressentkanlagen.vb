@@ -1213,149 +1213,149 @@ Public Class adressentkanlagen
                         For Each sFeldDefinition As String In saFelder
                             Select Case sFeldDefinition.Trim
                                 Case "NUMMER"
-                                    If Not container.Reader.IsDBNull(0) Then objadressentkanlagen.Nummer = container.Reader("Nummer")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then objadressentkanlagen.Nummer = container.Reader("Nummer")
                                 Case "EMISNUMMER"
-                                    If Not container.Reader.IsDBNull(1) Then objadressentkanlagen.ALTATECNummer = container.Reader("ALTATECNummer")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then objadressentkanlagen.ALTATECNummer = container.Reader("ALTATECNummer")
                                 Case "CONSULTER"
-                                    If Not container.Reader.IsDBNull(2) Then objadressentkanlagen.Consulter = container.Reader("Consulter").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Consulter")) Then objadressentkanlagen.Consulter = container.Reader("Consulter").ToString()
                                 Case "ENTSCHEIDUNGSZEITPUNKT"
-                                    If Not container.Reader.IsDBNull(3) Then objadressentkanlagen.Entscheidungszeitpunkt = container.Reader.GetDateTime("Entscheidungszeitpunkt")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Entscheidungszeitpunkt")) Then objadressentkanlagen.Entscheidungszeitpunkt = container.Reader.GetDateTime("Entscheidungszeitpunkt")
                                 Case "BEZUGWANN"
-                                    If Not container.Reader.IsDBNull(4) Then objadressentkanlagen.BezugWann = container.Reader.GetDateTime("BezugWann")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("BezugWann")) Then objadressentkanlagen.BezugWann = container.Reader.GetDateTime("BezugWann")
                                 Case "ANSCHLUSSNETZBETREIBER"
-                                    If Not container.Reader.IsDBNull(5) Then objadressentkanlagen.AnschlussNetzBetreiber = container.Reader("AnschlussNetzBetreiber").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AnschlussNetzBetreiber")) Then objadressentkanlagen.AnschlussNetzBetreiber = container.Reader("AnschlussNetzBetreiber").ToString()
                                 Case "VERBINDUNGSNETZBETREIBER"
-                                    If Not container.Reader.IsDBNull(6) Then objadressentkanlagen.VerbindungsnetzBetreiber = container.Reader("VerbindungsnetzBetreiber").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VerbindungsnetzBetreiber")) Then objadressentkanlagen.VerbindungsnetzBetreiber = container.Reader("VerbindungsnetzBetreiber").ToString()
                                 Case "ANZAHLACCESSPOINTS"
-                                    If Not container.Reader.IsDBNull(7) Then objadressentkanlagen.AnzahlAccessPoints = container.Reader("AnzahlAccessPoints").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AnzahlAccessPoints")) Then objadressentkanlagen.AnzahlAccessPoints = container.Reader("AnzahlAccessPoints").ToString()
                                 Case "LIEFERANTINTERNET"
-                                    If Not container.Reader.IsDBNull(8) Then objadressentkanlagen.LieferantInternet = container.Reader("LieferantInternet").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LieferantInternet")) Then objadressentkanlagen.LieferantInternet = container.Reader("LieferantInternet").ToString()
                                 Case "BETREIBER"
-                                    If Not container.Reader.IsDBNull(9) Then objadressentkanlagen.Betreiber = container.Reader("Betreiber").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Betreiber")) Then objadressentkanlagen.Betreiber = container.Reader("Betreiber").ToString()
                                 Case "INTERNETLOESUNG"
-                                    If Not container.Reader.IsDBNull(10) Then objadressentkanlagen.InternetLoesung = container.Reader("InternetLoesung").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("InternetLoesung")) Then objadressentkanlagen.InternetLoesung = container.Reader("InternetLoesung").ToString()
                                 Case "FRONTOFFICESYSTEM"
-                                    If Not container.Reader.IsDBNull(11) Then objadressentkanlagen.FrontOfficeSystem = container.Reader("FrontOfficeSystem").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("FrontOfficeSystem")) Then objadressentkanlagen.FrontOfficeSystem = container.Reader("FrontOfficeSystem").ToString()
                                 Case "INTERNETGATEWAY"
-                                    If Not container.Reader.IsDBNull(12) Then objadressentkanlagen.InternetGateway = container.Reader("InternetGateway").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("InternetGateway")) Then objadressentkanlagen.InternetGateway = container.Reader("InternetGateway").ToString()
                                 Case "VERTRAGSENDEINTERNET"
-                                    If Not container.Reader.IsDBNull(13) Then objadressentkanlagen.VertragsendeInternet = container.Reader.GetDateTime("VertragsendeInternet")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VertragsendeInternet")) Then objadressentkanlagen.VertragsendeInternet = container.Reader.GetDateTime("VertragsendeInternet")
                                 Case "ZIMMERANZAHL"
-                                    If Not container.Reader.IsDBNull(14) Then objadressentkanlagen.ZimmerAnzahl = container.Reader("ZimmerAnzahl").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ZimmerAnzahl")) Then objadressentkanlagen.ZimmerAnzahl = container.Reader("ZimmerAnzahl").ToString()
                                 Case "KONFERENZRAEUME"
-                                    If Not container.Reader.IsDBNull(15) Then objadressentkanlagen.Konferenzraeume = container.Reader("Konferenzraeume").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Konferenzraeume")) Then objadressentkanlagen.Konferenzraeume = container.Reader("Konferenzraeume").ToString()
                                 Case "LIEFERANTTK"
-                                    If Not container.Reader.IsDBNull(16) Then objadressentkanlagen.LieferantTK = container.Reader("LieferantTK").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LieferantTK")) Then objadressentkanlagen.LieferantTK = container.Reader("LieferantTK").ToString()
                                 Case "ANLAGENTYP"
-                                    If Not container.Reader.IsDBNull(17) Then objadressentkanlagen.Anlagentyp = container.Reader("Anlagentyp").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Anlagentyp")) Then objadressentkanlagen.Anlagentyp = container.Reader("Anlagentyp").ToString()
                                 Case "INSTALLATIONSJAHRANLAGE"
-                                    If Not container.Reader.IsDBNull(18) Then objadressentkanlagen.InstallationsJahrAnlage = container.Reader("InstallationsJahrAnlage").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("InstallationsJahrAnlage")) Then objadressentkanlagen.InstallationsJahrAnlage = container.Reader("InstallationsJahrAnlage").ToString()
                                 Case "VERTRAGSARTTKANLAGE"
-                                    If Not container.Reader.IsDBNull(19) Then objadressentkanlagen.VertragsartTKAnlage = container.Reader("VertragsartTKAnlage").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VertragsartTKAnlage")) Then objadressentkanlagen.VertragsartTKAnlage = container.Reader("VertragsartTKAnlage").ToString()
                                 Case "VERTRAGSENDETKANLAGE"
-                                    If Not container.Reader.IsDBNull(20) Then objadressentkanlagen.VertragsendeTKAnlage = container.Reader.GetDateTime("VertragsendeTKAnlage")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VertragsendeTKAnlage")) Then objadressentkanlagen.VertragsendeTKAnlage = container.Reader.GetDateTime("VertragsendeTKAnlage")
                                 Case "SONSTIGERLIEFERANT"
-                                    If Not container.Reader.IsDBNull(21) Then objadressentkanlagen.SonstigerLieferant = container.Reader("SonstigerLieferant").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("SonstigerLieferant")) Then objadressentkanlagen.SonstigerLieferant = container.Reader("SonstigerLieferant").ToString()
                                 Case "RELEASESTAND"
-                                    If Not container.Reader.IsDBNull(22) Then objadressentkanlagen.Releasestand = container.Reader("Releasestand").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Releasestand")) Then objadressentkanlagen.Releasestand = container.Reader("Releasestand").ToString()
                                 Case "ANZAHLNEBENSTELLEN"
-                                    If Not container.Reader.IsDBNull(23) Then objadressentkanlagen.AnzahlNebenstellen = container.Reader("AnzahlNebenstellen").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AnzahlNebenstellen")) Then objadressentkanlagen.AnzahlNebenstellen = container.Reader("AnzahlNebenstellen").ToString()
                                 Case "VERKABELUNGSTYP"
-                                    If Not container.Reader.IsDBNull(24) Then objadressentkanlagen.VerkabelungsTyp = container.Reader("VerkabelungsTyp").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VerkabelungsTyp")) Then objadressentkanlagen.VerkabelungsTyp = container.Reader("VerkabelungsTyp").ToString()
                                 Case "AKTIVEKOMPONENTEN"
-                                    If Not container.Reader.IsDBNull(25) Then objadressentkanlagen.AktiveKomponenten = container.Reader("AktiveKomponenten").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AktiveKomponenten")) Then objadressentkanlagen.AktiveKomponenten = container.Reader("AktiveKomponenten").ToString()
                                 Case "NETZTOPOLOGIEN"
-                                    If Not container.Reader.IsDBNull(26) Then objadressentkanlagen.NetzTopologien = container.Reader("NetzTopologien").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("NetzTopologien")) Then objadressentkanlagen.NetzTopologien = container.Reader("NetzTopologien").ToString()
                                 Case "LIEFERANTVERKABELUNG"
-                                    If Not container.Reader.IsDBNull(27) Then objadressentkanlagen.LieferantVerkabelung = container.Reader("LieferantVerkabelung").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LieferantVerkabelung")) Then objadressentkanlagen.LieferantVerkabelung = container.Reader("LieferantVerkabelung").ToString()
                                 Case "INSTALLATIONSJAHRVERKABELUNG"
-                                    If Not container.Reader.IsDBNull(28) Then objadressentkanlagen.InstallationsJahrVerkabelung = container.Reader("InstallationsJahrVerkabelung").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("InstallationsJahrVerkabelung")) Then objadressentkanlagen.InstallationsJahrVerkabelung = container.Reader("InstallationsJahrVerkabelung").ToString()
                                 Case "OLYMPKDNNR"
-                                    If Not container.Reader.IsDBNull(29) Then objadressentkanlagen.OlympKdnNr = container.Reader("OlympKdnNr").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("OlympKdnNr")) Then objadressentkanlagen.OlympKdnNr = container.Reader("OlympKdnNr").ToString()
                                 Case "VERTRAGSART"
-                                    If Not container.Reader.IsDBNull(30) Then objadressentkanlagen.VertragsArt = container.Reader("VertragsArt").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VertragsArt")) Then objadressentkanlagen.VertragsArt = container.Reader("VertragsArt").ToString()
                                 Case "VERTRAGSDATUM"
-                                    If Not container.Reader.IsDBNull(31) Then objadressentkanlagen.VertragsDatum = container.Reader.GetDateTime("VertragsDatum")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VertragsDatum")) Then objadressentkanlagen.VertragsDatum = container.Reader.GetDateTime("VertragsDatum")
                                 Case "VERTRAGSENDEOLYMP"
-                                    If Not container.Reader.IsDBNull(32) Then objadressentkanlagen.VertragsEndeOlymp = container.Reader.GetDateTime("VertragsEndeOlymp")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VertragsEndeOlymp")) Then objadressentkanlagen.VertragsEndeOlymp = container.Reader.GetDateTime("VertragsEndeOlymp")
                                 Case "VERTRAGSNUMMER"
-                                    If Not container.Reader.IsDBNull(33) Then objadressentkanlagen.VertragsNummer = container.Reader("VertragsNummer").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VertragsNummer")) Then objadressentkanlagen.VertragsNummer = container.Reader("VertragsNummer").ToString()
                                 Case "MIETVERTRAGSENDE"
-                                    If Not container.Reader.IsDBNull(34) Then objadressentkanlagen.MietVertragsEnde = container.Reader.GetDateTime("MietVertragsEnde")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("MietVertragsEnde")) Then objadressentkanlagen.MietVertragsEnde = container.Reader.GetDateTime("MietVertragsEnde")
                                 Case "ABNAHMEDATUM"
-                                    If Not container.Reader.IsDBNull(35) Then objadressentkanlagen.Abnahmedatum = container.Reader.GetDateTime("Abnahmedatum")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Abnahmedatum")) Then objadressentkanlagen.Abnahmedatum = container.Reader.GetDateTime("Abnahmedatum")
                                 Case "SERVICEVERTRAGSTYP"
-                                    If Not container.Reader.IsDBNull(36) Then objadressentkanlagen.ServicevertragsTyp = container.Reader("ServicevertragsTyp").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ServicevertragsTyp")) Then objadressentkanlagen.ServicevertragsTyp = container.Reader("ServicevertragsTyp").ToString()
                                 Case "SERVICEVERTRAGSDAUER"
-                                    If Not container.Reader.IsDBNull(37) Then objadressentkanlagen.ServiceVertragsDauer = container.Reader("ServiceVertragsDauer").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ServiceVertragsDauer")) Then objadressentkanlagen.ServiceVertragsDauer = container.Reader("ServiceVertragsDauer").ToString()
                                 Case "SERVICEVERTRAGSENDE"
-                                    If Not container.Reader.IsDBNull(38) Then objadressentkanlagen.ServiceVertragsEnde = container.Reader.GetDateTime("ServiceVertragsEnde")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ServiceVertragsEnde")) Then objadressentkanlagen.ServiceVertragsEnde = container.Reader.GetDateTime("ServiceVertragsEnde")
                                 Case "LEASINGDAUER"
-                                    If Not container.Reader.IsDBNull(39) Then objadressentkanlagen.LeasingDauer = container.Reader("LeasingDauer").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LeasingDauer")) Then objadressentkanlagen.LeasingDauer = container.Reader("LeasingDauer").ToString()
                                 Case "LEASINGVERTRAGSENDE"
-                                    If Not container.Reader.IsDBNull(40) Then objadressentkanlagen.LeasingVertragsEnde = container.Reader.GetDateTime("LeasingVertragsEnde")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LeasingVertragsEnde")) Then objadressentkanlagen.LeasingVertragsEnde = container.Reader.GetDateTime("LeasingVertragsEnde")
                                 Case "DIENSTLEISTER"
-                                    If Not container.Reader.IsDBNull(41) Then objadressentkanlagen.Dienstleister = container.Reader("Dienstleister").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Dienstleister")) Then objadressentkanlagen.Dienstleister = container.Reader("Dienstleister").ToString()
                                 Case "RESTWERT"
-                                    If Not container.Reader.IsDBNull(42) Then objadressentkanlagen.Restwert = container.Reader("Restwert").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Restwert")) Then objadressentkanlagen.Restwert = container.Reader("Restwert").ToString()
                                 Case "MANAGEDSERVVERTRAGENDE"
-                                    If Not container.Reader.IsDBNull(43) Then objadressentkanlagen.ManagedServVertragEnde = container.Reader.GetDateTime("ManagedServVertragEnde")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ManagedServVertragEnde")) Then objadressentkanlagen.ManagedServVertragEnde = container.Reader.GetDateTime("ManagedServVertragEnde")
                                 Case "MANAGEDSERVVERTRAGTYP"
-                                    If Not container.Reader.IsDBNull(44) Then objadressentkanlagen.ManagedServVertragTyp = container.Reader("ManagedServVertragTyp").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ManagedServVertragTyp")) Then objadressentkanlagen.ManagedServVertragTyp = container.Reader("ManagedServVertragTyp").ToString()
                                 Case "MANAGEDSERVVERTRAGDAUER"
-                                    If Not container.Reader.IsDBNull(45) Then objadressentkanlagen.ManagedServVertragDauer = container.Reader("ManagedServVertragDauer").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ManagedServVertragDauer")) Then objadressentkanlagen.ManagedServVertragDauer = container.Reader("ManagedServVertragDauer").ToString()
                                 Case "NEUERSTANDORT"
-                                    If Not container.Reader.IsDBNull(46) Then objadressentkanlagen.NeuerStandort = container.Reader("NeuerStandort")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("NeuerStandort")) Then objadressentkanlagen.NeuerStandort = container.Reader("NeuerStandort")
                                 Case "DECTJN"
-                                    If Not container.Reader.IsDBNull(47) Then objadressentkanlagen.DectJN = container.Reader("DectJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("DectJN")) Then objadressentkanlagen.DectJN = container.Reader("DectJN")
                                 Case "CTIJN"
-                                    If Not container.Reader.IsDBNull(48) Then objadressentkanlagen.CTIJN = container.Reader("CTIJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("CTIJN")) Then objadressentkanlagen.CTIJN = container.Reader("CTIJN")
                                 Case "UNIFIEDMESSAGINGJN"
-                                    If Not container.Reader.IsDBNull(49) Then objadressentkanlagen.UnifiedMessagingJN = container.Reader("UnifiedMessagingJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("UnifiedMessagingJN")) Then objadressentkanlagen.UnifiedMessagingJN = container.Reader("UnifiedMessagingJN")
                                 Case "INDMUSIKANSJN"
-                                    If Not container.Reader.IsDBNull(50) Then objadressentkanlagen.IndMusikAnsJN = container.Reader("IndMusikAnsJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("IndMusikAnsJN")) Then objadressentkanlagen.IndMusikAnsJN = container.Reader("IndMusikAnsJN")
                                 Case "GDEJN"
-                                    If Not container.Reader.IsDBNull(51) Then objadressentkanlagen.GDEJN = container.Reader("GDEJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GDEJN")) Then objadressentkanlagen.GDEJN = container.Reader("GDEJN")
                                 Case "ANNAJN"
-                                    If Not container.Reader.IsDBNull(52) Then objadressentkanlagen.ANNAJN = container.Reader("ANNAJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ANNAJN")) Then objadressentkanlagen.ANNAJN = container.Reader("ANNAJN")
                                 Case "VOWLANJN"
-                                    If Not container.Reader.IsDBNull(53) Then objadressentkanlagen.VoWLANJN = container.Reader("VoWLANJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VoWLANJN")) Then objadressentkanlagen.VoWLANJN = container.Reader("VoWLANJN")
                                 Case "VOIPTLNJN"
-                                    If Not container.Reader.IsDBNull(54) Then objadressentkanlagen.VOIPTlnJN = container.Reader("VOIPTlnJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VOIPTlnJN")) Then objadressentkanlagen.VOIPTlnJN = container.Reader("VOIPTlnJN")
                                 Case "CALLCENTERJN"
-                                    If Not container.Reader.IsDBNull(55) Then objadressentkanlagen.CallCenterJN = container.Reader("CallCenterJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("CallCenterJN")) Then objadressentkanlagen.CallCenterJN = container.Reader("CallCenterJN")
                                 Case "ALARMSERVERJN"
-                                    If Not container.Reader.IsDBNull(56) Then objadressentkanlagen.AlarmserverJN = container.Reader("AlarmserverJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AlarmserverJN")) Then objadressentkanlagen.AlarmserverJN = container.Reader("AlarmserverJN")
                                 Case "HOMEOFFICESJN"
-                                    If Not container.Reader.IsDBNull(57) Then objadressentkanlagen.HomeOfficesJN = container.Reader("HomeOfficesJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("HomeOfficesJN")) Then objadressentkanlagen.HomeOfficesJN = container.Reader("HomeOfficesJN")
                                 Case "VERNETZUNGJN"
-                                    If Not container.Reader.IsDBNull(58) Then objadressentkanlagen.VernetzungJN = container.Reader("VernetzungJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VernetzungJN")) Then objadressentkanlagen.VernetzungJN = container.Reader("VernetzungJN")
                                 Case "GSMCLIENTJN"
-                                    If Not container.Reader.IsDBNull(59) Then objadressentkanlagen.GSMClientJN = container.Reader("GSMClientJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GSMClientJN")) Then objadressentkanlagen.GSMClientJN = container.Reader("GSMClientJN")
                                 Case "UNIFIEDCOMMUNICATIONJN"
-                                    If Not container.Reader.IsDBNull(60) Then objadressentkanlagen.UnifiedCommunicationJN = container.Reader("UnifiedCommunicationJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("UnifiedCommunicationJN")) Then objadressentkanlagen.UnifiedCommunicationJN = container.Reader("UnifiedCommunicationJN")
                                 Case "WEBFOXJN"
-                                    If Not container.Reader.IsDBNull(61) Then objadressentkanlagen.WebFoxJN = container.Reader("WebFoxJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("WebFoxJN")) Then objadressentkanlagen.WebFoxJN = container.Reader("WebFoxJN")
                                 Case "INTERNETMAILJN"
-                                    If Not container.Reader.IsDBNull(62) Then objadressentkanlagen.InternetMailJN = container.Reader("InternetMailJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("InternetMailJN")) Then objadressentkanlagen.InternetMailJN = container.Reader("InternetMailJN")
                                 Case "WLANJN"
-                                    If Not container.Reader.IsDBNull(63) Then objadressentkanlagen.WlanJN = container.Reader("WlanJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("WlanJN")) Then objadressentkanlagen.WlanJN = container.Reader("WlanJN")
                                 Case "MIETVERTRAGJN"
-                                    If Not container.Reader.IsDBNull(64) Then objadressentkanlagen.MietVertragJN = container.Reader("MietVertragJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("MietVertragJN")) Then objadressentkanlagen.MietVertragJN = container.Reader("MietVertragJN")
                                 Case "SERVICEVERTRAGJN"
-                                    If Not container.Reader.IsDBNull(65) Then objadressentkanlagen.ServiceVertragJN = container.Reader("ServiceVertragJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ServiceVertragJN")) Then objadressentkanlagen.ServiceVertragJN = container.Reader("ServiceVertragJN")
                                 Case "LEASINGVERTRAGJN"
-                                    If Not container.Reader.IsDBNull(66) Then objadressentkanlagen.LeasingVertragJN = container.Reader("LeasingVertragJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LeasingVertragJN")) Then objadressentkanlagen.LeasingVertragJN = container.Reader("LeasingVertragJN")
                                 Case "MANAGEDSERVVERTRAGJN"
-                                    If Not container.Reader.IsDBNull(67) Then objadressentkanlagen.ManagedServVertragJN = container.Reader("ManagedServVertragJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ManagedServVertragJN")) Then objadressentkanlagen.ManagedServVertragJN = container.Reader("ManagedServVertragJN")
                                 Case "WLANGEWERBLICHJN"
-                                    If Not container.Reader.IsDBNull(68) Then objadressentkanlagen.WlanGewerblichJN = container.Reader("WlanGewerblichJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("WlanGewerblichJN")) Then objadressentkanlagen.WlanGewerblichJN = container.Reader("WlanGewerblichJN")
                                 Case "DATENSATZGEAENDERTJN"
-                                    If Not container.Reader.IsDBNull(69) Then objadressentkanlagen.DatensatzGeaendertJN = container.Reader("DatensatzGeaendertJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("DatensatzGeaendertJN")) Then objadressentkanlagen.DatensatzGeaendertJN = container.Reader("DatensatzGeaendertJN")
                                 Case "MONATLICHEKOSTEN"
-                                    If Not container.Reader.IsDBNull(70) Then objadressentkanlagen.MonatlicheKosten = container.Reader("MonatlicheKosten").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("MonatlicheKosten")) Then objadressentkanlagen.MonatlicheKosten = container.Reader("MonatlicheKosten").ToString()
                                 Case "TSTAMP"
-                                    If Not container.Reader.IsDBNull(71) Then objadressentkanlagen.TStamp = container.Reader.GetDateTime("TStamp")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then objadressentkanlagen.TStamp = container.Reader.GetDateTime("TStamp")
 
                             End Select
                         Next

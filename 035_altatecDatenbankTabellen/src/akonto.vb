@@ -607,157 +607,157 @@ Public Class akonto
                             Select Case Feld.Trim
 
                                 Case "NUMMER"
-                                    If Not DB.Reader.IsDBNull(0) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) Then
                                         akonto_Object.Nummer = DB.Reader.Item("Nummer")
                                     End If
 
                                 Case "IAUFTRAGSNUMMER"
-                                    If Not DB.Reader.IsDBNull(1) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("iAuftragsnummer")) Then
                                         akonto_Object.iAuftragsnummer = DB.Reader.Item("iAuftragsnummer")
                                     End If
 
                                 Case "POSITION"
-                                    If Not DB.Reader.IsDBNull(2) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Position")) Then
                                         akonto_Object.Position = DB.Reader.Item("Position")
                                     End If
 
                                 Case "DBLBETRAG"
-                                    If Not DB.Reader.IsDBNull(3) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblBetrag")) Then
                                         akonto_Object.dblBetrag = DB.Reader.Item("dblBetrag")
                                     End If
 
                                 Case "DBLBETRAGLW"
-                                    If Not DB.Reader.IsDBNull(4) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblBetragLW")) Then
                                         akonto_Object.dblBetragLW = DB.Reader.Item("dblBetragLW")
                                     End If
 
                                 Case "DBLBEZAHLT"
-                                    If Not DB.Reader.IsDBNull(5) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblBezahlt")) Then
                                         akonto_Object.dblBezahlt = DB.Reader.Item("dblBezahlt")
                                     End If
 
                                 Case "DBLBEZAHLTLW"
-                                    If Not DB.Reader.IsDBNull(6) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblBezahltLW")) Then
                                         akonto_Object.dblBezahltLW = DB.Reader.Item("dblBezahltLW")
                                     End If
 
                                 Case "DBLOFFEN"
-                                    If Not DB.Reader.IsDBNull(7) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblOffen")) Then
                                         akonto_Object.dblOffen = DB.Reader.Item("dblOffen")
                                     End If
 
                                 Case "DBLOFFENLW"
-                                    If Not DB.Reader.IsDBNull(8) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblOffenLW")) Then
                                         akonto_Object.dblOffenLW = DB.Reader.Item("dblOffenLW")
                                     End If
 
                                 Case "DBLMWST"
-                                    If Not DB.Reader.IsDBNull(9) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblMwSt")) Then
                                         akonto_Object.dblMwSt = DB.Reader.Item("dblMwSt")
                                     End If
 
                                 Case "DBLMWSTLW"
-                                    If Not DB.Reader.IsDBNull(10) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblMwStLW")) Then
                                         akonto_Object.dblMwStLW = DB.Reader.Item("dblMwStLW")
                                     End If
 
                                 Case "DBLPROZENT"
-                                    If Not DB.Reader.IsDBNull(11) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblProzent")) Then
                                         akonto_Object.dblProzent = DB.Reader.Item("dblProzent")
                                     End If
 
                                 Case "BEZAHLDATUM"
-                                    If Not DB.Reader.IsDBNull(12) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("BezahlDatum")) Then
                                         akonto_Object.BezahlDatum = DB.Reader.GetDateTime("BezahlDatum")
                                     End If
 
                                 Case "RECHNUNGSDATUM"
-                                    If Not DB.Reader.IsDBNull(13) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RechnungsDatum")) Then
                                         akonto_Object.RechnungsDatum = DB.Reader.GetDateTime("RechnungsDatum")
                                     End If
 
                                 Case "RECHNUNGSNUMMER"
-                                    If Not DB.Reader.IsDBNull(14) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer")) Then
                                         akonto_Object.Rechnungsnummer = DB.Reader.Item("Rechnungsnummer").ToString()
                                     End If
 
                                 Case "ZAHLUNGSBEDINGUNGEN"
-                                    If Not DB.Reader.IsDBNull(15) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Zahlungsbedingungen")) Then
                                         akonto_Object.Zahlungsbedingungen = DB.Reader.Item("Zahlungsbedingungen").ToString()
                                     End If
 
                                 Case "DBLGESAMTBRUTTO"
-                                    If Not DB.Reader.IsDBNull(16) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblGesamtBrutto")) Then
                                         akonto_Object.dblGesamtBrutto = DB.Reader.Item("dblGesamtBrutto")
                                     End If
 
                                 Case "DBLNETTOTAGE"
-                                    If Not DB.Reader.IsDBNull(17) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblNettoTage")) Then
                                         akonto_Object.dblNettoTage = DB.Reader.Item("dblNettoTage")
                                     End If
 
                                 Case "DBLSKONTOTAGE"
-                                    If Not DB.Reader.IsDBNull(18) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblSkontoTage")) Then
                                         akonto_Object.dblSkontoTage = DB.Reader.Item("dblSkontoTage")
                                     End If
 
                                 Case "DBLSKONTOPROZENT"
-                                    If Not DB.Reader.IsDBNull(19) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblSkontoProzent")) Then
                                         akonto_Object.dblSkontoProzent = DB.Reader.Item("dblSkontoProzent")
                                     End If
 
                                 Case "DBLSKONTOBETRAG"
-                                    If Not DB.Reader.IsDBNull(20) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblSkontoBetrag")) Then
                                         akonto_Object.dblSkontoBetrag = DB.Reader.Item("dblSkontoBetrag")
                                     End If
 
                                 Case "SKONTODATUM"
-                                    If Not DB.Reader.IsDBNull(21) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SkontoDatum")) Then
                                         akonto_Object.SkontoDatum = DB.Reader.GetDateTime("SkontoDatum")
                                     End If
 
                                 Case "WAEHRUNG"
-                                    If Not DB.Reader.IsDBNull(22) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Waehrung")) Then
                                         akonto_Object.Waehrung = DB.Reader.Item("Waehrung").ToString()
                                     End If
 
                                 Case "DBLSKONTOBETRAGLW"
-                                    If Not DB.Reader.IsDBNull(23) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblSkontoBetragLW")) Then
                                         akonto_Object.dblSkontoBetragLW = DB.Reader.Item("dblSkontoBetragLW")
                                     End If
 
                                 Case "DBLKURS"
-                                    If Not DB.Reader.IsDBNull(24) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblKurs")) Then
                                         akonto_Object.dblKurs = DB.Reader.Item("dblKurs")
                                     End If
 
                                 Case "TSTAMP"
-                                    If Not DB.Reader.IsDBNull(25) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) Then
                                         akonto_Object.TStamp = DB.Reader.GetDateTime("TStamp")
                                     End If
 
                                 Case "FIBU"
-                                    If Not DB.Reader.IsDBNull(26) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("fibu")) Then
                                         akonto_Object.fibu = DB.Reader.Item("fibu")
                                     End If
 
                                 Case "DBLMWSTPROZENT"
-                                    If Not DB.Reader.IsDBNull(27) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblMwStProzent")) Then
                                         akonto_Object.dblMwStProzent = DB.Reader.Item("dblMwStProzent")
                                     End If
 
                                 Case "DBLBETRAGNETTO"
-                                    If Not DB.Reader.IsDBNull(28) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblBetragNetto")) Then
                                         akonto_Object.dblBetragNetto = DB.Reader.Item("dblBetragNetto")
                                     End If
 
                                 Case "DBLBEZAHLTNETTO"
-                                    If Not DB.Reader.IsDBNull(29) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblBezahltNetto")) Then
                                         akonto_Object.dblBezahltNetto = DB.Reader.Item("dblBezahltNetto")
                                     End If
 
                                 Case "EMISNUMMER"
-                                    If Not DB.Reader.IsDBNull(30) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ALTATECNummer")) Then
                                         akonto_Object.ALTATECNummer = DB.Reader.Item("ALTATECNummer")
                                     End If
 

@@ -403,82 +403,82 @@ Public Class akontopos
                For Each Feld As String In Felderliste
                   Select Case Feld.Trim
                   Case "NUMMER"
-                     If container.Reader.IsDBNull(0) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then Continue For
                      n.Nummer = container.Reader.Item("Nummer")
                   Case "AUFTRAGSNUMMER"
-                     If container.Reader.IsDBNull(1) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("AuftragsNummer")) Then Continue For
                      n.AuftragsNummer = container.Reader.Item("AuftragsNummer")
                   Case "AKONTONUMMER"
-                     If container.Reader.IsDBNull(2) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("AkontoNummer")) Then Continue For
                      n.AkontoNummer = container.Reader.Item("AkontoNummer")
                   Case "POSITIONSNUMMER"
-                     If container.Reader.IsDBNull(3) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("Positionsnummer")) Then Continue For
                      n.Positionsnummer = container.Reader.Item("Positionsnummer").ToString()
                   Case "AUFTRAGPOSNR"
-                     If container.Reader.IsDBNull(4) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("AuftragPosNr")) Then Continue For
                      n.AuftragPosNr = container.Reader.Item("AuftragPosNr")
                   Case "INTERNEARTIKELNUMMER"
-                     If container.Reader.IsDBNull(5) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("InterneArtikelnummer")) Then Continue For
                      n.InterneArtikelnummer = container.Reader.Item("InterneArtikelnummer")
                   Case "ARTIKELNUMMERKUNDE"
-                     If container.Reader.IsDBNull(6) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("ArtikelnummerKunde")) Then Continue For
                      n.ArtikelnummerKunde = container.Reader.Item("ArtikelnummerKunde").ToString()
                   Case "ARTIKELBEZEICHNUNG"
-                     If container.Reader.IsDBNull(7) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("ArtikelBezeichnung")) Then Continue For
                      n.ArtikelBezeichnung = container.Reader.Item("ArtikelBezeichnung").ToString()
                   Case "EINZELPREIS"
-                     If container.Reader.IsDBNull(8) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("EinzelPreis")) Then Continue For
                      n.EinzelPreis = container.Reader.Item("EinzelPreis").ToString()
                   Case "GESAMTPREIS"
-                     If container.Reader.IsDBNull(9) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("GesamtPreis")) Then Continue For
                      n.GesamtPreis = container.Reader.Item("GesamtPreis").ToString()
                   Case "MENGE"
-                     If container.Reader.IsDBNull(10) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("Menge")) Then Continue For
                      n.Menge = container.Reader.Item("Menge").ToString()
                   Case "MENGENEINHEIT"
-                     If container.Reader.IsDBNull(11) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("MengenEinheit")) Then Continue For
                      n.MengenEinheit = container.Reader.Item("MengenEinheit").ToString()
                   Case "DBLMENGE"
-                     If container.Reader.IsDBNull(12) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblMenge")) Then Continue For
                      n.dblMenge = container.Reader.Item("dblMenge")
                   Case "DBLEINZELPREISEURO"
-                     If container.Reader.IsDBNull(13) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblEinzelPreisEuro")) Then Continue For
                      n.dblEinzelPreisEuro = container.Reader.Item("dblEinzelPreisEuro")
                   Case "DBLGESAMTPREISEURO"
-                     If container.Reader.IsDBNull(14) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblGesamtPreisEuro")) Then Continue For
                      n.dblGesamtPreisEuro = container.Reader.Item("dblGesamtPreisEuro")
                   Case "MWST"
-                     If container.Reader.IsDBNull(15) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("MwSt")) Then Continue For
                      n.MwSt = container.Reader.Item("MwSt").ToString()
                   Case "DBLRABATT"
-                     If container.Reader.IsDBNull(16) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblRabatt")) Then Continue For
                      n.dblRabatt = container.Reader.Item("dblRabatt")
                   Case "DBLEK"
-                     If container.Reader.IsDBNull(17) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblEK")) Then Continue For
                      n.dblEK = container.Reader.Item("dblEK")
                   Case "VORTEXT"
-                     If container.Reader.IsDBNull(18) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("VorText")) Then Continue For
                      n.VorText = container.Reader.Item("VorText").ToString()
                   Case "NACHTEXT"
-                     If container.Reader.IsDBNull(19) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("NachText")) Then Continue For
                      n.NachText = container.Reader.Item("NachText").ToString()
                   Case "DBLBREITE"
-                     If container.Reader.IsDBNull(20) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblBreite")) Then Continue For
                      n.dblBreite = container.Reader.Item("dblBreite")
                   Case "DBLLAENGE"
-                     If container.Reader.IsDBNull(21) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblLaenge")) Then Continue For
                      n.dblLaenge = container.Reader.Item("dblLaenge")
                   Case "DBLTIEFE"
-                     If container.Reader.IsDBNull(22) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblTiefe")) Then Continue For
                      n.dblTiefe = container.Reader.Item("dblTiefe")
                   Case "AZNUMMER"
-                     If container.Reader.IsDBNull(23) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("AZNummer")) Then Continue For
                      n.AZNummer = container.Reader.Item("AZNummer")
                   Case "AZPROZENT"
-                     If container.Reader.IsDBNull(24) Then Continue For
+                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("AZProzent")) Then Continue For
                      n.AZProzent = container.Reader.Item("AZProzent")
                   Case "TSTAMP"
-                     If Not container.Reader.IsDBNull(25) Then n.TStamp = container.Reader.GetDateTime("TStamp")
+                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then n.TStamp = container.Reader.GetDateTime("TStamp")
                 end select
                Next
 

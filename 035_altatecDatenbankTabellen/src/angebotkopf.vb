@@ -2004,299 +2004,299 @@ Public Class angebotkopf
                         For Each aFeld In Felder
                             Select Case aFeld.Trim
                                 Case "NUMMER"
-                                    If Container.Reader.IsDBNull(0) = False Then Eintrag.Nummer = Container.Reader.Item("Nummer")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) = False Then Eintrag.Nummer = Container.Reader.Item("Nummer")
                                 Case "AUFTRAGSTEXTINTERN"
-                                    If Container.Reader.IsDBNull(1) = False Then Eintrag.AuftragstextIntern = Container.Reader.Item("AuftragstextIntern").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AuftragstextIntern")) = False Then Eintrag.AuftragstextIntern = Container.Reader.Item("AuftragstextIntern").ToString
                                 Case "EMISNUMMER"
-                                    If Container.Reader.IsDBNull(2) = False Then Eintrag.ALTATECNummer = Container.Reader.Item("ALTATECNummer")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) = False Then Eintrag.ALTATECNummer = Container.Reader.Item("ALTATECNummer")
                                 Case "KUNDEMATCHCODE"
-                                    If Container.Reader.IsDBNull(3) = False Then Eintrag.KundeMatchCode = Container.Reader.Item("KundeMatchCode").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("KundeMatchCode")) = False Then Eintrag.KundeMatchCode = Container.Reader.Item("KundeMatchCode").ToString
                                 Case "FB1"
-                                    If Container.Reader.IsDBNull(4) = False Then Eintrag.FB1 = Container.Reader.Item("FB1").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("FB1")) = False Then Eintrag.FB1 = Container.Reader.Item("FB1").ToString
                                 Case "ASP"
-                                    If Container.Reader.IsDBNull(5) = False Then Eintrag.ASP = Container.Reader.Item("ASP").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ASP")) = False Then Eintrag.ASP = Container.Reader.Item("ASP").ToString
                                 Case "ADRESSE"
-                                    If Container.Reader.IsDBNull(6) = False Then Eintrag.Adresse = Container.Reader.Item("Adresse").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Adresse")) = False Then Eintrag.Adresse = Container.Reader.Item("Adresse").ToString
                                 Case "ANREDE"
-                                    If Container.Reader.IsDBNull(7) = False Then Eintrag.Anrede = Container.Reader.Item("Anrede").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Anrede")) = False Then Eintrag.Anrede = Container.Reader.Item("Anrede").ToString
                                 Case "KUNDENART"
-                                    If Container.Reader.IsDBNull(8) = False Then Eintrag.Kundenart = Container.Reader.Item("Kundenart")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart")) = False Then Eintrag.Kundenart = Container.Reader.Item("Kundenart")
                                 Case "TELEFON"
-                                    If Container.Reader.IsDBNull(9) = False Then Eintrag.Telefon = Container.Reader.Item("Telefon").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Telefon")) = False Then Eintrag.Telefon = Container.Reader.Item("Telefon").ToString
                                 Case "TELEFAX"
-                                    If Container.Reader.IsDBNull(10) = False Then Eintrag.Telefax = Container.Reader.Item("Telefax").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Telefax")) = False Then Eintrag.Telefax = Container.Reader.Item("Telefax").ToString
                                 Case "EMAIL"
-                                    If Container.Reader.IsDBNull(11) = False Then Eintrag.EMail = Container.Reader.Item("EMail").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("EMail")) = False Then Eintrag.EMail = Container.Reader.Item("EMail").ToString
                                 Case "MWST"
-                                    If Container.Reader.IsDBNull(12) = False Then Eintrag.MwSt = Container.Reader.Item("MwSt").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MwSt")) = False Then Eintrag.MwSt = Container.Reader.Item("MwSt").ToString
                                 Case "ABGESCHLOSSEN"
-                                    If Container.Reader.IsDBNull(13) = False Then Eintrag.Abgeschlossen = Container.Reader.Item("Abgeschlossen")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Abgeschlossen")) = False Then Eintrag.Abgeschlossen = Container.Reader.Item("Abgeschlossen")
                                 Case "GEÄNDERT_VON"
-                                    If Container.Reader.IsDBNull(14) = False Then Eintrag.Geändert_Von = Container.Reader.Item("Geändert_Von").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Geändert_Von")) = False Then Eintrag.Geändert_Von = Container.Reader.Item("Geändert_Von").ToString
                                 Case "GEÄNDERT_AM"
-                                    If Container.Reader.IsDBNull(15) = False Then Eintrag.Geändert_Am = Container.Reader.GetDateTime("Geändert_Am")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Geändert_Am")) = False Then Eintrag.Geändert_Am = Container.Reader.GetDateTime("Geändert_Am")
                                 Case "ANGELEGT_VON"
-                                    If Container.Reader.IsDBNull(16) = False Then Eintrag.Angelegt_Von = Container.Reader.Item("Angelegt_Von").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Angelegt_Von")) = False Then Eintrag.Angelegt_Von = Container.Reader.Item("Angelegt_Von").ToString
                                 Case "ANGELEGT_AM"
-                                    If Container.Reader.IsDBNull(17) = False Then Eintrag.Angelegt_Am = Container.Reader.GetDateTime("Angelegt_Am")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Angelegt_Am")) = False Then Eintrag.Angelegt_Am = Container.Reader.GetDateTime("Angelegt_Am")
                                 Case "GÜLTIGBIS"
-                                    If Container.Reader.IsDBNull(18) = False Then Eintrag.GültigBis = Container.Reader.GetDateTime("GültigBis")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("GültigBis")) = False Then Eintrag.GültigBis = Container.Reader.GetDateTime("GültigBis")
                                 Case "ANGEBOT1"
-                                    If Container.Reader.IsDBNull(19) = False Then Eintrag.Angebot1 = Container.Reader.Item("Angebot1").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Angebot1")) = False Then Eintrag.Angebot1 = Container.Reader.Item("Angebot1").ToString
                                 Case "ANGEBOT2"
-                                    If Container.Reader.IsDBNull(20) = False Then Eintrag.Angebot2 = Container.Reader.Item("Angebot2").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Angebot2")) = False Then Eintrag.Angebot2 = Container.Reader.Item("Angebot2").ToString
                                 Case "NETTOEURO"
-                                    If Container.Reader.IsDBNull(21) = False Then Eintrag.NettoEuro = Container.Reader.Item("NettoEuro").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("NettoEuro")) = False Then Eintrag.NettoEuro = Container.Reader.Item("NettoEuro").ToString
                                 Case "BRUTTOEURO"
-                                    If Container.Reader.IsDBNull(22) = False Then Eintrag.BruttoEuro = Container.Reader.Item("BruttoEuro").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("BruttoEuro")) = False Then Eintrag.BruttoEuro = Container.Reader.Item("BruttoEuro").ToString
                                 Case "MWSTEURO"
-                                    If Container.Reader.IsDBNull(23) = False Then Eintrag.MwStEuro = Container.Reader.Item("MwStEuro").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MwStEuro")) = False Then Eintrag.MwStEuro = Container.Reader.Item("MwStEuro").ToString
                                 Case "DBLNETTOEURO"
-                                    If Container.Reader.IsDBNull(24) = False Then Eintrag.dblNettoEuro = Container.Reader.Item("dblNettoEuro")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblNettoEuro")) = False Then Eintrag.dblNettoEuro = Container.Reader.Item("dblNettoEuro")
                                 Case "DBLBRUTTOEURO"
-                                    If Container.Reader.IsDBNull(25) = False Then Eintrag.dblBruttoEuro = Container.Reader.Item("dblBruttoEuro")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblBruttoEuro")) = False Then Eintrag.dblBruttoEuro = Container.Reader.Item("dblBruttoEuro")
                                 Case "DBLMWSTEURO"
-                                    If Container.Reader.IsDBNull(26) = False Then Eintrag.dblMwStEuro = Container.Reader.Item("dblMwStEuro")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblMwStEuro")) = False Then Eintrag.dblMwStEuro = Container.Reader.Item("dblMwStEuro")
                                 Case "WERTUNG"
-                                    If Container.Reader.IsDBNull(27) = False Then Eintrag.Wertung = Container.Reader.Item("Wertung").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Wertung")) = False Then Eintrag.Wertung = Container.Reader.Item("Wertung").ToString
                                 Case "DBLWERTUNG"
-                                    If Container.Reader.IsDBNull(28) = False Then Eintrag.dblWertung = Container.Reader.Item("dblWertung")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblWertung")) = False Then Eintrag.dblWertung = Container.Reader.Item("dblWertung")
                                 Case "TELEFAXANWAHLSTRING"
-                                    If Container.Reader.IsDBNull(29) = False Then Eintrag.TelefaxAnwahlString = Container.Reader.Item("TelefaxAnwahlString").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TelefaxAnwahlString")) = False Then Eintrag.TelefaxAnwahlString = Container.Reader.Item("TelefaxAnwahlString").ToString
                                 Case "PROJEKTNUMMER"
-                                    If Container.Reader.IsDBNull(30) = False Then Eintrag.Projektnummer = Container.Reader.Item("Projektnummer")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Projektnummer")) = False Then Eintrag.Projektnummer = Container.Reader.Item("Projektnummer")
                                 Case "PROJEKT"
-                                    If Container.Reader.IsDBNull(31) = False Then Eintrag.Projekt = Container.Reader.Item("Projekt").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Projekt")) = False Then Eintrag.Projekt = Container.Reader.Item("Projekt").ToString
                                 Case "MANDANT"
-                                    If Container.Reader.IsDBNull(32) = False Then Eintrag.Mandant = Container.Reader.Item("Mandant").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Mandant")) = False Then Eintrag.Mandant = Container.Reader.Item("Mandant").ToString
                                 Case "DE_EN"
-                                    If Container.Reader.IsDBNull(33) = False Then Eintrag.DE_EN = Container.Reader.Item("DE_EN")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("DE_EN")) = False Then Eintrag.DE_EN = Container.Reader.Item("DE_EN")
                                 Case "AB1"
-                                    If Container.Reader.IsDBNull(34) = False Then Eintrag.AB1 = Container.Reader.Item("AB1").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AB1")) = False Then Eintrag.AB1 = Container.Reader.Item("AB1").ToString
                                 Case "AB2"
-                                    If Container.Reader.IsDBNull(35) = False Then Eintrag.AB2 = Container.Reader.Item("AB2").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AB2")) = False Then Eintrag.AB2 = Container.Reader.Item("AB2").ToString
                                 Case "GÜLTIGBIS2"
-                                    If Container.Reader.IsDBNull(36) = False Then Eintrag.GültigBis2 = Container.Reader.Item("GültigBis2").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("GültigBis2")) = False Then Eintrag.GültigBis2 = Container.Reader.Item("GültigBis2").ToString
                                 Case "LK_NETTO"
-                                    If Container.Reader.IsDBNull(37) = False Then Eintrag.LK_Netto = Container.Reader.Item("LK_Netto")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("LK_Netto")) = False Then Eintrag.LK_Netto = Container.Reader.Item("LK_Netto")
                                 Case "LK_BRUTTO"
-                                    If Container.Reader.IsDBNull(38) = False Then Eintrag.LK_Brutto = Container.Reader.Item("LK_Brutto")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("LK_Brutto")) = False Then Eintrag.LK_Brutto = Container.Reader.Item("LK_Brutto")
                                 Case "LK_PORTO"
-                                    If Container.Reader.IsDBNull(39) = False Then Eintrag.LK_Porto = Container.Reader.Item("LK_Porto")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("LK_Porto")) = False Then Eintrag.LK_Porto = Container.Reader.Item("LK_Porto")
                                 Case "LK_MWST"
-                                    If Container.Reader.IsDBNull(40) = False Then Eintrag.LK_MwSt = Container.Reader.Item("LK_MwSt")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("LK_MwSt")) = False Then Eintrag.LK_MwSt = Container.Reader.Item("LK_MwSt")
                                 Case "KURS"
-                                    If Container.Reader.IsDBNull(41) = False Then Eintrag.Kurs = Container.Reader.Item("Kurs")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kurs")) = False Then Eintrag.Kurs = Container.Reader.Item("Kurs")
                                 Case "WÄHRUNG"
-                                    If Container.Reader.IsDBNull(42) = False Then Eintrag.Währung = Container.Reader.Item("Währung").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Währung")) = False Then Eintrag.Währung = Container.Reader.Item("Währung").ToString
                                 Case "UE48"
-                                    If Container.Reader.IsDBNull(43) = False Then Eintrag.Ue48 = Container.Reader.Item("Ue48")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ue48")) = False Then Eintrag.Ue48 = Container.Reader.Item("Ue48")
                                 Case "UE49"
-                                    If Container.Reader.IsDBNull(44) = False Then Eintrag.Ue49 = Container.Reader.Item("Ue49")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ue49")) = False Then Eintrag.Ue49 = Container.Reader.Item("Ue49")
                                 Case "UE50"
-                                    If Container.Reader.IsDBNull(45) = False Then Eintrag.Ue50 = Container.Reader.Item("Ue50")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ue50")) = False Then Eintrag.Ue50 = Container.Reader.Item("Ue50")
                                 Case "LOST"
-                                    If Container.Reader.IsDBNull(46) = False Then Eintrag.Lost = Container.Reader.Item("Lost")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Lost")) = False Then Eintrag.Lost = Container.Reader.Item("Lost")
                                 Case "SPRACHE"
-                                    If Container.Reader.IsDBNull(47) = False Then Eintrag.Sprache = Container.Reader.Item("Sprache").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Sprache")) = False Then Eintrag.Sprache = Container.Reader.Item("Sprache").ToString
                                 Case "DRUCKLOGO"
-                                    If Container.Reader.IsDBNull(48) = False Then Eintrag.DruckLogo = Container.Reader.Item("DruckLogo")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("DruckLogo")) = False Then Eintrag.DruckLogo = Container.Reader.Item("DruckLogo")
                                 Case "WASDRUCKEN"
-                                    If Container.Reader.IsDBNull(49) = False Then Eintrag.WasDrucken = Container.Reader.Item("WasDrucken")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WasDrucken")) = False Then Eintrag.WasDrucken = Container.Reader.Item("WasDrucken")
                                 Case "DRUCKENMANDANT"
-                                    If Container.Reader.IsDBNull(50) = False Then Eintrag.DruckenMandant = Container.Reader.Item("DruckenMandant")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("DruckenMandant")) = False Then Eintrag.DruckenMandant = Container.Reader.Item("DruckenMandant")
                                 Case "PROJEKTBESCHREIBUNG"
-                                    If Container.Reader.IsDBNull(51) = False Then Eintrag.ProjektBeschreibung = Container.Reader.Item("ProjektBeschreibung").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ProjektBeschreibung")) = False Then Eintrag.ProjektBeschreibung = Container.Reader.Item("ProjektBeschreibung").ToString
                                 Case "USER"
-                                    If Container.Reader.IsDBNull(52) = False Then Eintrag.User = Container.Reader.Item("User").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("User")) = False Then Eintrag.User = Container.Reader.Item("User").ToString
                                 Case "USEREMAIL"
-                                    If Container.Reader.IsDBNull(53) = False Then Eintrag.UserEMail = Container.Reader.Item("UserEMail").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("UserEMail")) = False Then Eintrag.UserEMail = Container.Reader.Item("UserEMail").ToString
                                 Case "USERZEICHEN"
-                                    If Container.Reader.IsDBNull(54) = False Then Eintrag.UserZeichen = Container.Reader.Item("UserZeichen").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("UserZeichen")) = False Then Eintrag.UserZeichen = Container.Reader.Item("UserZeichen").ToString
                                 Case "USERTELEFON"
-                                    If Container.Reader.IsDBNull(55) = False Then Eintrag.UserTelefon = Container.Reader.Item("UserTelefon").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("UserTelefon")) = False Then Eintrag.UserTelefon = Container.Reader.Item("UserTelefon").ToString
                                 Case "USERTELEFAX"
-                                    If Container.Reader.IsDBNull(56) = False Then Eintrag.UserTelefax = Container.Reader.Item("UserTelefax").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("UserTelefax")) = False Then Eintrag.UserTelefax = Container.Reader.Item("UserTelefax").ToString
                                 Case "USERMOBIL"
-                                    If Container.Reader.IsDBNull(57) = False Then Eintrag.UserMobil = Container.Reader.Item("UserMobil").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("UserMobil")) = False Then Eintrag.UserMobil = Container.Reader.Item("UserMobil").ToString
                                 Case "USERTITEL"
-                                    If Container.Reader.IsDBNull(58) = False Then Eintrag.UserTitel = Container.Reader.Item("UserTitel").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("UserTitel")) = False Then Eintrag.UserTitel = Container.Reader.Item("UserTitel").ToString
                                 Case "LIEFERANTENNUMMER"
-                                    If Container.Reader.IsDBNull(59) = False Then Eintrag.Lieferantennummer = Container.Reader.Item("Lieferantennummer").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Lieferantennummer")) = False Then Eintrag.Lieferantennummer = Container.Reader.Item("Lieferantennummer").ToString
                                 Case "ZAHLUNGSBEDINGUNGEN"
-                                    If Container.Reader.IsDBNull(60) = False Then Eintrag.Zahlungsbedingungen = Container.Reader.Item("Zahlungsbedingungen").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Zahlungsbedingungen")) = False Then Eintrag.Zahlungsbedingungen = Container.Reader.Item("Zahlungsbedingungen").ToString
                                 Case "LIEFERART"
-                                    If Container.Reader.IsDBNull(61) = False Then Eintrag.Lieferart = Container.Reader.Item("Lieferart").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Lieferart")) = False Then Eintrag.Lieferart = Container.Reader.Item("Lieferart").ToString
                                 Case "LIEFERTERMIN"
-                                    If Container.Reader.IsDBNull(62) = False Then Eintrag.Liefertermin = Container.Reader.Item("Liefertermin").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Liefertermin")) = False Then Eintrag.Liefertermin = Container.Reader.Item("Liefertermin").ToString
                                 Case "SONSTIGES1"
-                                    If Container.Reader.IsDBNull(63) = False Then Eintrag.Sonstiges1 = Container.Reader.Item("Sonstiges1").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Sonstiges1")) = False Then Eintrag.Sonstiges1 = Container.Reader.Item("Sonstiges1").ToString
                                 Case "SONSTIGES2"
-                                    If Container.Reader.IsDBNull(64) = False Then Eintrag.Sonstiges2 = Container.Reader.Item("Sonstiges2").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Sonstiges2")) = False Then Eintrag.Sonstiges2 = Container.Reader.Item("Sonstiges2").ToString
                                 Case "SONSTIGES3"
-                                    If Container.Reader.IsDBNull(65) = False Then Eintrag.Sonstiges3 = Container.Reader.Item("Sonstiges3").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Sonstiges3")) = False Then Eintrag.Sonstiges3 = Container.Reader.Item("Sonstiges3").ToString
                                 Case "PROJEKTNR"
-                                    If Container.Reader.IsDBNull(66) = False Then Eintrag.ProjektNr = Container.Reader.Item("ProjektNr").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ProjektNr")) = False Then Eintrag.ProjektNr = Container.Reader.Item("ProjektNr").ToString
                                 Case "LIEFERBEDINGUNGEN"
-                                    If Container.Reader.IsDBNull(67) = False Then Eintrag.Lieferbedingungen = Container.Reader.Item("Lieferbedingungen").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Lieferbedingungen")) = False Then Eintrag.Lieferbedingungen = Container.Reader.Item("Lieferbedingungen").ToString
                                 Case "IHREANFRAGE"
-                                    If Container.Reader.IsDBNull(68) = False Then Eintrag.IhreAnfrage = Container.Reader.Item("IhreAnfrage").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("IhreAnfrage")) = False Then Eintrag.IhreAnfrage = Container.Reader.Item("IhreAnfrage").ToString
                                 Case "MWST1"
-                                    If Container.Reader.IsDBNull(69) = False Then Eintrag.MwSt1 = Container.Reader.Item("MwSt1")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MwSt1")) = False Then Eintrag.MwSt1 = Container.Reader.Item("MwSt1")
                                 Case "MWST2"
-                                    If Container.Reader.IsDBNull(70) = False Then Eintrag.MwSt2 = Container.Reader.Item("MwSt2")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MwSt2")) = False Then Eintrag.MwSt2 = Container.Reader.Item("MwSt2")
                                 Case "VERSION"
-                                    If Container.Reader.IsDBNull(71) = False Then Eintrag.Version = Container.Reader.Item("Version")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Version")) = False Then Eintrag.Version = Container.Reader.Item("Version")
                                 Case "VERSIONGEAENDERT"
-                                    If Container.Reader.IsDBNull(72) = False Then Eintrag.VersionGeaendert = Container.Reader.Item("VersionGeaendert")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("VersionGeaendert")) = False Then Eintrag.VersionGeaendert = Container.Reader.Item("VersionGeaendert")
                                 Case "AUFTRAGNO"
-                                    If Container.Reader.IsDBNull(73) = False Then Eintrag.AuftragNo = Container.Reader.Item("AuftragNo")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AuftragNo")) = False Then Eintrag.AuftragNo = Container.Reader.Item("AuftragNo")
                                 Case "BESCHREIBUNG"
-                                    If Container.Reader.IsDBNull(74) = False Then Eintrag.Beschreibung = Container.Reader.Item("Beschreibung").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Beschreibung")) = False Then Eintrag.Beschreibung = Container.Reader.Item("Beschreibung").ToString
                                 Case "DBLEK"
-                                    If Container.Reader.IsDBNull(75) = False Then Eintrag.dblEK = Container.Reader.Item("dblEK")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblEK")) = False Then Eintrag.dblEK = Container.Reader.Item("dblEK")
                                 Case "DBLMARSCHE"
-                                    If Container.Reader.IsDBNull(76) = False Then Eintrag.dblMarsche = Container.Reader.Item("dblMarsche")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblMarsche")) = False Then Eintrag.dblMarsche = Container.Reader.Item("dblMarsche")
                                 Case "SONSTIGESJN01"
-                                    If Container.Reader.IsDBNull(77) = False Then Eintrag.SonstigesJN01 = Container.Reader.Item("SonstigesJN01")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesJN01")) = False Then Eintrag.SonstigesJN01 = Container.Reader.Item("SonstigesJN01")
                                 Case "SONSTIGESJN02"
-                                    If Container.Reader.IsDBNull(78) = False Then Eintrag.SonstigesJN02 = Container.Reader.Item("SonstigesJN02")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesJN02")) = False Then Eintrag.SonstigesJN02 = Container.Reader.Item("SonstigesJN02")
                                 Case "SONSTIGESJN03"
-                                    If Container.Reader.IsDBNull(79) = False Then Eintrag.SonstigesJN03 = Container.Reader.Item("SonstigesJN03")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesJN03")) = False Then Eintrag.SonstigesJN03 = Container.Reader.Item("SonstigesJN03")
                                 Case "SONSTIGESJN04"
-                                    If Container.Reader.IsDBNull(80) = False Then Eintrag.SonstigesJN04 = Container.Reader.Item("SonstigesJN04")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesJN04")) = False Then Eintrag.SonstigesJN04 = Container.Reader.Item("SonstigesJN04")
                                 Case "SONSTIGESJN05"
-                                    If Container.Reader.IsDBNull(81) = False Then Eintrag.SonstigesJN05 = Container.Reader.Item("SonstigesJN05")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesJN05")) = False Then Eintrag.SonstigesJN05 = Container.Reader.Item("SonstigesJN05")
                                 Case "SONSTIGESJN06"
-                                    If Container.Reader.IsDBNull(82) = False Then Eintrag.SonstigesJN06 = Container.Reader.Item("SonstigesJN06")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesJN06")) = False Then Eintrag.SonstigesJN06 = Container.Reader.Item("SonstigesJN06")
                                 Case "SONSTIGESJN07"
-                                    If Container.Reader.IsDBNull(83) = False Then Eintrag.SonstigesJN07 = Container.Reader.Item("SonstigesJN07")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesJN07")) = False Then Eintrag.SonstigesJN07 = Container.Reader.Item("SonstigesJN07")
                                 Case "SONSTIGESJN08"
-                                    If Container.Reader.IsDBNull(84) = False Then Eintrag.SonstigesJN08 = Container.Reader.Item("SonstigesJN08")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesJN08")) = False Then Eintrag.SonstigesJN08 = Container.Reader.Item("SonstigesJN08")
                                 Case "SONSTIGESJN09"
-                                    If Container.Reader.IsDBNull(85) = False Then Eintrag.SonstigesJN09 = Container.Reader.Item("SonstigesJN09")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesJN09")) = False Then Eintrag.SonstigesJN09 = Container.Reader.Item("SonstigesJN09")
                                 Case "SONSTIGESJN10"
-                                    If Container.Reader.IsDBNull(86) = False Then Eintrag.SonstigesJN10 = Container.Reader.Item("SonstigesJN10")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesJN10")) = False Then Eintrag.SonstigesJN10 = Container.Reader.Item("SonstigesJN10")
                                 Case "SONSTIGESTEXT01"
-                                    If Container.Reader.IsDBNull(87) = False Then Eintrag.SonstigesText01 = Container.Reader.Item("SonstigesText01").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText01")) = False Then Eintrag.SonstigesText01 = Container.Reader.Item("SonstigesText01").ToString
                                 Case "SONSTIGESTEXT02"
-                                    If Container.Reader.IsDBNull(88) = False Then Eintrag.SonstigesText02 = Container.Reader.Item("SonstigesText02").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText02")) = False Then Eintrag.SonstigesText02 = Container.Reader.Item("SonstigesText02").ToString
                                 Case "SONSTIGESTEXT03"
-                                    If Container.Reader.IsDBNull(89) = False Then Eintrag.SonstigesText03 = Container.Reader.Item("SonstigesText03").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText03")) = False Then Eintrag.SonstigesText03 = Container.Reader.Item("SonstigesText03").ToString
                                 Case "SONSTIGESTEXT04"
-                                    If Container.Reader.IsDBNull(90) = False Then Eintrag.SonstigesText04 = Container.Reader.Item("SonstigesText04").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText04")) = False Then Eintrag.SonstigesText04 = Container.Reader.Item("SonstigesText04").ToString
                                 Case "SONSTIGESTEXT05"
-                                    If Container.Reader.IsDBNull(91) = False Then Eintrag.SonstigesText05 = Container.Reader.Item("SonstigesText05").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText05")) = False Then Eintrag.SonstigesText05 = Container.Reader.Item("SonstigesText05").ToString
                                 Case "SONSTIGESTEXT06"
-                                    If Container.Reader.IsDBNull(92) = False Then Eintrag.SonstigesText06 = Container.Reader.Item("SonstigesText06").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText06")) = False Then Eintrag.SonstigesText06 = Container.Reader.Item("SonstigesText06").ToString
                                 Case "SONSTIGESTEXT07"
-                                    If Container.Reader.IsDBNull(93) = False Then Eintrag.SonstigesText07 = Container.Reader.Item("SonstigesText07").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText07")) = False Then Eintrag.SonstigesText07 = Container.Reader.Item("SonstigesText07").ToString
                                 Case "SONSTIGESTEXT08"
-                                    If Container.Reader.IsDBNull(94) = False Then Eintrag.SonstigesText08 = Container.Reader.Item("SonstigesText08").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText08")) = False Then Eintrag.SonstigesText08 = Container.Reader.Item("SonstigesText08").ToString
                                 Case "SONSTIGESTEXT09"
-                                    If Container.Reader.IsDBNull(95) = False Then Eintrag.SonstigesText09 = Container.Reader.Item("SonstigesText09").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText09")) = False Then Eintrag.SonstigesText09 = Container.Reader.Item("SonstigesText09").ToString
                                 Case "SONSTIGESTEXT10"
-                                    If Container.Reader.IsDBNull(96) = False Then Eintrag.SonstigesText10 = Container.Reader.Item("SonstigesText10").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesText10")) = False Then Eintrag.SonstigesText10 = Container.Reader.Item("SonstigesText10").ToString
                                 Case "SONSTIGESMEMO01"
-                                    If Container.Reader.IsDBNull(97) = False Then Eintrag.SonstigesMemo01 = Container.Reader.Item("SonstigesMemo01").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo01")) = False Then Eintrag.SonstigesMemo01 = Container.Reader.Item("SonstigesMemo01").ToString
                                 Case "SONSTIGESMEMO02"
-                                    If Container.Reader.IsDBNull(98) = False Then Eintrag.SonstigesMemo02 = Container.Reader.Item("SonstigesMemo02").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo02")) = False Then Eintrag.SonstigesMemo02 = Container.Reader.Item("SonstigesMemo02").ToString
                                 Case "SONSTIGESMEMO03"
-                                    If Container.Reader.IsDBNull(99) = False Then Eintrag.SonstigesMemo03 = Container.Reader.Item("SonstigesMemo03").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo03")) = False Then Eintrag.SonstigesMemo03 = Container.Reader.Item("SonstigesMemo03").ToString
                                 Case "SONSTIGESMEMO04"
-                                    If Container.Reader.IsDBNull(100) = False Then Eintrag.SonstigesMemo04 = Container.Reader.Item("SonstigesMemo04").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo04")) = False Then Eintrag.SonstigesMemo04 = Container.Reader.Item("SonstigesMemo04").ToString
                                 Case "SONSTIGESMEMO05"
-                                    If Container.Reader.IsDBNull(101) = False Then Eintrag.SonstigesMemo05 = Container.Reader.Item("SonstigesMemo05").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo05")) = False Then Eintrag.SonstigesMemo05 = Container.Reader.Item("SonstigesMemo05").ToString
                                 Case "SONSTIGESMEMO06"
-                                    If Container.Reader.IsDBNull(102) = False Then Eintrag.SonstigesMemo06 = Container.Reader.Item("SonstigesMemo06").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo06")) = False Then Eintrag.SonstigesMemo06 = Container.Reader.Item("SonstigesMemo06").ToString
                                 Case "SONSTIGESMEMO07"
-                                    If Container.Reader.IsDBNull(103) = False Then Eintrag.SonstigesMemo07 = Container.Reader.Item("SonstigesMemo07").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo07")) = False Then Eintrag.SonstigesMemo07 = Container.Reader.Item("SonstigesMemo07").ToString
                                 Case "SONSTIGESMEMO08"
-                                    If Container.Reader.IsDBNull(104) = False Then Eintrag.SonstigesMemo08 = Container.Reader.Item("SonstigesMemo08").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo08")) = False Then Eintrag.SonstigesMemo08 = Container.Reader.Item("SonstigesMemo08").ToString
                                 Case "SONSTIGESMEMO09"
-                                    If Container.Reader.IsDBNull(105) = False Then Eintrag.SonstigesMemo09 = Container.Reader.Item("SonstigesMemo09").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo09")) = False Then Eintrag.SonstigesMemo09 = Container.Reader.Item("SonstigesMemo09").ToString
                                 Case "SONSTIGESMEMO10"
-                                    If Container.Reader.IsDBNull(106) = False Then Eintrag.SonstigesMemo10 = Container.Reader.Item("SonstigesMemo10").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo10")) = False Then Eintrag.SonstigesMemo10 = Container.Reader.Item("SonstigesMemo10").ToString
                                 Case "PORTO"
-                                    If Container.Reader.IsDBNull(107) = False Then Eintrag.Porto = Container.Reader.Item("Porto").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Porto")) = False Then Eintrag.Porto = Container.Reader.Item("Porto").ToString
                                 Case "IHRENACHRICHT"
-                                    If Container.Reader.IsDBNull(108) = False Then Eintrag.IhreNachricht = Container.Reader.Item("IhreNachricht").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("IhreNachricht")) = False Then Eintrag.IhreNachricht = Container.Reader.Item("IhreNachricht").ToString
                                 Case "IHRZEICHEN"
-                                    If Container.Reader.IsDBNull(109) = False Then Eintrag.IhrZeichen = Container.Reader.Item("IhrZeichen").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("IhrZeichen")) = False Then Eintrag.IhrZeichen = Container.Reader.Item("IhrZeichen").ToString
                                 Case "VERTRETER"
-                                    If Container.Reader.IsDBNull(110) = False Then Eintrag.Vertreter = Container.Reader.Item("Vertreter").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vertreter")) = False Then Eintrag.Vertreter = Container.Reader.Item("Vertreter").ToString
                                 Case "KOMMISSIONSNO"
-                                    If Container.Reader.IsDBNull(111) = False Then Eintrag.KommissionsNo = Container.Reader.Item("KommissionsNo").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("KommissionsNo")) = False Then Eintrag.KommissionsNo = Container.Reader.Item("KommissionsNo").ToString
                                 Case "BELEGDATUM"
-                                    If Container.Reader.IsDBNull(112) = False Then Eintrag.Belegdatum = Container.Reader.Item("Belegdatum").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Belegdatum")) = False Then Eintrag.Belegdatum = Container.Reader.Item("Belegdatum").ToString
                                 Case "GESAMTEURO"
-                                    If Container.Reader.IsDBNull(113) = False Then Eintrag.GesamtEuro = Container.Reader.Item("GesamtEuro").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("GesamtEuro")) = False Then Eintrag.GesamtEuro = Container.Reader.Item("GesamtEuro").ToString
                                 Case "LK_GESAMT"
-                                    If Container.Reader.IsDBNull(114) = False Then Eintrag.LK_Gesamt = Container.Reader.Item("LK_Gesamt")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("LK_Gesamt")) = False Then Eintrag.LK_Gesamt = Container.Reader.Item("LK_Gesamt")
                                 Case "GESAMTPROZENT"
-                                    If Container.Reader.IsDBNull(115) = False Then Eintrag.GesamtProzent = Container.Reader.Item("GesamtProzent")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("GesamtProzent")) = False Then Eintrag.GesamtProzent = Container.Reader.Item("GesamtProzent")
                                 Case "RABATT1"
-                                    If Container.Reader.IsDBNull(116) = False Then Eintrag.Rabatt1 = Container.Reader.Item("Rabatt1")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Rabatt1")) = False Then Eintrag.Rabatt1 = Container.Reader.Item("Rabatt1")
                                 Case "RABATT2"
-                                    If Container.Reader.IsDBNull(117) = False Then Eintrag.Rabatt2 = Container.Reader.Item("Rabatt2")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Rabatt2")) = False Then Eintrag.Rabatt2 = Container.Reader.Item("Rabatt2")
                                 Case "RABATT3"
-                                    If Container.Reader.IsDBNull(118) = False Then Eintrag.Rabatt3 = Container.Reader.Item("Rabatt3")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Rabatt3")) = False Then Eintrag.Rabatt3 = Container.Reader.Item("Rabatt3")
                                 Case "RABATT4"
-                                    If Container.Reader.IsDBNull(119) = False Then Eintrag.Rabatt4 = Container.Reader.Item("Rabatt4")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Rabatt4")) = False Then Eintrag.Rabatt4 = Container.Reader.Item("Rabatt4")
                                 Case "ZAHLUNGSBEDINGUNGLANG"
-                                    If Container.Reader.IsDBNull(120) = False Then Eintrag.ZahlungsbedingungLang = Container.Reader.Item("ZahlungsbedingungLang").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ZahlungsbedingungLang")) = False Then Eintrag.ZahlungsbedingungLang = Container.Reader.Item("ZahlungsbedingungLang").ToString
                                 Case "ASPNUMMER"
-                                    If Container.Reader.IsDBNull(121) = False Then Eintrag.ASPNummer = Container.Reader.Item("ASPNummer")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ASPNummer")) = False Then Eintrag.ASPNummer = Container.Reader.Item("ASPNummer")
                                 Case "ZUSATZBEM"
-                                    If Container.Reader.IsDBNull(122) = False Then Eintrag.ZusatzBem = Container.Reader.Item("ZusatzBem").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ZusatzBem")) = False Then Eintrag.ZusatzBem = Container.Reader.Item("ZusatzBem").ToString
                                 Case "USERANREDE"
-                                    If Container.Reader.IsDBNull(123) = False Then Eintrag.UserAnrede = Container.Reader.Item("UserAnrede").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("UserAnrede")) = False Then Eintrag.UserAnrede = Container.Reader.Item("UserAnrede").ToString
                                 Case "USERABTEILUNG"
-                                    If Container.Reader.IsDBNull(124) = False Then Eintrag.UserAbteilung = Container.Reader.Item("UserAbteilung").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("UserAbteilung")) = False Then Eintrag.UserAbteilung = Container.Reader.Item("UserAbteilung").ToString
                                 Case "WEBANGEBOTSNUMMER"
-                                    If Container.Reader.IsDBNull(125) = False Then Eintrag.WEBAngebotsNummer = Container.Reader.Item("WEBAngebotsNummer").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WEBAngebotsNummer")) = False Then Eintrag.WEBAngebotsNummer = Container.Reader.Item("WEBAngebotsNummer").ToString
                                 Case "VERS_NAME1"
-                                    If Container.Reader.IsDBNull(126) = False Then Eintrag.Vers_Name1 = Container.Reader.Item("Vers_Name1").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_Name1")) = False Then Eintrag.Vers_Name1 = Container.Reader.Item("Vers_Name1").ToString
                                 Case "VERS_NAME2"
-                                    If Container.Reader.IsDBNull(127) = False Then Eintrag.Vers_Name2 = Container.Reader.Item("Vers_Name2").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_Name2")) = False Then Eintrag.Vers_Name2 = Container.Reader.Item("Vers_Name2").ToString
                                 Case "VERS_NAME3"
-                                    If Container.Reader.IsDBNull(128) = False Then Eintrag.Vers_Name3 = Container.Reader.Item("Vers_Name3").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_Name3")) = False Then Eintrag.Vers_Name3 = Container.Reader.Item("Vers_Name3").ToString
                                 Case "VERS_STRASSE"
-                                    If Container.Reader.IsDBNull(129) = False Then Eintrag.Vers_Strasse = Container.Reader.Item("Vers_Strasse").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_Strasse")) = False Then Eintrag.Vers_Strasse = Container.Reader.Item("Vers_Strasse").ToString
                                 Case "VERS_PLZ"
-                                    If Container.Reader.IsDBNull(130) = False Then Eintrag.Vers_PLZ = Container.Reader.Item("Vers_PLZ").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_PLZ")) = False Then Eintrag.Vers_PLZ = Container.Reader.Item("Vers_PLZ").ToString
                                 Case "VERS_ORT"
-                                    If Container.Reader.IsDBNull(131) = False Then Eintrag.Vers_Ort = Container.Reader.Item("Vers_Ort").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_Ort")) = False Then Eintrag.Vers_Ort = Container.Reader.Item("Vers_Ort").ToString
                                 Case "VERS_LAND"
-                                    If Container.Reader.IsDBNull(132) = False Then Eintrag.Vers_Land = Container.Reader.Item("Vers_Land").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_Land")) = False Then Eintrag.Vers_Land = Container.Reader.Item("Vers_Land").ToString
                                 Case "VERS_ASP"
-                                    If Container.Reader.IsDBNull(133) = False Then Eintrag.Vers_ASP = Container.Reader.Item("Vers_ASP").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_ASP")) = False Then Eintrag.Vers_ASP = Container.Reader.Item("Vers_ASP").ToString
                                 Case "LIEFERANSCHRIFT"
-                                    If Container.Reader.IsDBNull(134) = False Then Eintrag.Lieferanschrift = Container.Reader.Item("Lieferanschrift").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Lieferanschrift")) = False Then Eintrag.Lieferanschrift = Container.Reader.Item("Lieferanschrift").ToString
                                 Case "TSTAMP"
-                                    If Container.Reader.IsDBNull(135) = False Then Eintrag.TStamp = Container.Reader.GetDateTime("TStamp")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) = False Then Eintrag.TStamp = Container.Reader.GetDateTime("TStamp")
                                 Case "ABWEICHENDELIEFANSCH"
-                                    If Container.Reader.IsDBNull(136) = False Then Eintrag.AbweichendeLiefAnsch = Container.Reader.Item("AbweichendeLiefAnsch")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AbweichendeLiefAnsch")) = False Then Eintrag.AbweichendeLiefAnsch = Container.Reader.Item("AbweichendeLiefAnsch")
                                 Case "MWST3"
-                                    If Container.Reader.IsDBNull(137) = False Then Eintrag.MwSt3 = Container.Reader.Item("MwSt3")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MwSt3")) = False Then Eintrag.MwSt3 = Container.Reader.Item("MwSt3")
                                 Case "REALISIERUNGSDATUM"
-                                    If Container.Reader.IsDBNull(138) = False Then Eintrag.RealisierungsDatum = Container.Reader.GetDateTime("RealisierungsDatum")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("RealisierungsDatum")) = False Then Eintrag.RealisierungsDatum = Container.Reader.GetDateTime("RealisierungsDatum")
                                 Case "DBLCHANGE"
-                                    If Container.Reader.IsDBNull(139) = False Then Eintrag.dblChange = Container.Reader.Item("dblChange")
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblChange")) = False Then Eintrag.dblChange = Container.Reader.Item("dblChange")
                                 Case "VERTRIEBSINFO"
-                                    If Container.Reader.IsDBNull(140) = False Then Eintrag.Vertriebsinfo = Container.Reader.Item("Vertriebsinfo").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vertriebsinfo")) = False Then Eintrag.Vertriebsinfo = Container.Reader.Item("Vertriebsinfo").ToString
                                 Case "VERS_EMISNUMMER"
-                                    If Container.Reader.IsDBNull(141) = False Then Eintrag.Vers_ALTATECNummer = Container.Reader.Item("Vers_ALTATECNummer").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_ALTATECNummer")) = False Then Eintrag.Vers_ALTATECNummer = Container.Reader.Item("Vers_ALTATECNummer").ToString
                                 Case "VERS_TELEFON"
-                                    If Container.Reader.IsDBNull(142) = False Then Eintrag.Vers_Telefon = Container.Reader.Item("Vers_Telefon").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_Telefon")) = False Then Eintrag.Vers_Telefon = Container.Reader.Item("Vers_Telefon").ToString
                                 Case "VERS_TELEFAX"
-                                    If Container.Reader.IsDBNull(143) = False Then Eintrag.Vers_Telefax = Container.Reader.Item("Vers_Telefax").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_Telefax")) = False Then Eintrag.Vers_Telefax = Container.Reader.Item("Vers_Telefax").ToString
                                 Case "AUSSCHREIBUNGSTEXT1"
-                                    If Container.Reader.IsDBNull(144) = False Then Eintrag.AusschreibungsText1 = Container.Reader.Item("AusschreibungsText1").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AusschreibungsText1")) = False Then Eintrag.AusschreibungsText1 = Container.Reader.Item("AusschreibungsText1").ToString
                                 Case "AUSSCHREIBUNGSTEXT2"
-                                    If Container.Reader.IsDBNull(145) = False Then Eintrag.AusschreibungsText2 = Container.Reader.Item("AusschreibungsText2").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AusschreibungsText2")) = False Then Eintrag.AusschreibungsText2 = Container.Reader.Item("AusschreibungsText2").ToString
                                 Case "AUSSCHREIBUNGSHINWEIS"
-                                    If Container.Reader.IsDBNull(146) = False Then Eintrag.AusschreibungsHinweis = Container.Reader.Item("AusschreibungsHinweis").ToString
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AusschreibungsHinweis")) = False Then Eintrag.AusschreibungsHinweis = Container.Reader.Item("AusschreibungsHinweis").ToString
                             End Select
                         Next
                     End If

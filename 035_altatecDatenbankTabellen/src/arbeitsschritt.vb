@@ -394,95 +394,95 @@ Public Class arbeitsschritt
 						For Each Felder_Item As String In Felder
 							Select Case Felder_Item.Trim
 								Case "NUMMER"
-									If Not DC.Reader.IsDBNull(0) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Nummer")) Then
 										TemparbeitsschrittItem.Nummer = CType(DC.Reader("Nummer"), Long)
 									End If
 								Case "IAUFTRAGSNUMMER"
-									If Not DC.Reader.IsDBNull(1) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("IAuftragsNummer")) Then
 										TemparbeitsschrittItem.IAuftragsNummer = CType(DC.Reader("IAuftragsNummer"), Long)
 									End If
 								Case "IAUFTRAGSPOSNUMMER"
-									If Not DC.Reader.IsDBNull(2) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("IAuftragsPosNummer")) Then
 										TemparbeitsschrittItem.IAuftragsPosNummer = CType(DC.Reader("IAuftragsPosNummer"), Long)
 									End If
 								Case "POSNUMMER"
-									If Not DC.Reader.IsDBNull(3) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("PosNummer")) Then
 										TemparbeitsschrittItem.PosNummer = CType(DC.Reader("PosNummer"), Double)
 									End If
 								Case "ARTIKELNUMMER"
-									If Not DC.Reader.IsDBNull(4) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("ArtikelNummer")) Then
 										TemparbeitsschrittItem.ArtikelNummer = CType(DC.Reader("ArtikelNummer"), Long)
 									End If
 								Case "BARCODE"
-									If Not DC.Reader.IsDBNull(5) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("BarCode")) Then
 										TemparbeitsschrittItem.BarCode = DC.Reader("BarCode").ToString
 									End If
 								Case "STARTZEIT"
-									If Not DC.Reader.IsDBNull(6) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("StartZeit")) Then
 										TemparbeitsschrittItem.StartZeit = DC.Reader("StartZeit").ToString
 									End If
 								Case "ENDZEIT"
-									If Not DC.Reader.IsDBNull(7) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("EndZeit")) Then
 										TemparbeitsschrittItem.EndZeit = DC.Reader("EndZeit").ToString
 									End If
 								Case "STARTUSER"
-									If Not DC.Reader.IsDBNull(8) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("StartUser")) Then
 										TemparbeitsschrittItem.StartUser = DC.Reader("StartUser").ToString
 									End If
 								Case "ENDUSER"
-									If Not DC.Reader.IsDBNull(9) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("EndUser")) Then
 										TemparbeitsschrittItem.EndUser = DC.Reader("EndUser").ToString
 									End If
 								Case "STATUS"
-									If Not DC.Reader.IsDBNull(10) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Status")) Then
 										TemparbeitsschrittItem.Status = CType(DC.Reader("Status"), Long)
 									End If
 								Case "BEMERKUNG1"
-									If Not DC.Reader.IsDBNull(11) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Bemerkung1")) Then
 										TemparbeitsschrittItem.Bemerkung1 = DC.Reader("Bemerkung1").ToString
 									End If
 								Case "BEMERKUNG2"
-									If Not DC.Reader.IsDBNull(12) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Bemerkung2")) Then
 										TemparbeitsschrittItem.Bemerkung2 = DC.Reader("Bemerkung2").ToString
 									End If
 								Case "BEMERKUNG3"
-									If Not DC.Reader.IsDBNull(13) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Bemerkung3")) Then
 										TemparbeitsschrittItem.Bemerkung3 = DC.Reader("Bemerkung3").ToString
 									End If
 								Case "ANGELEGTAM"
-									If Not DC.Reader.IsDBNull(14) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("AngelegtAm")) Then
 										TemparbeitsschrittItem.AngelegtAm = DC.Reader("AngelegtAm").ToString
 									End If
 								Case "ANGELEGTVON"
-									If Not DC.Reader.IsDBNull(15) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("AngelegtVon")) Then
 										TemparbeitsschrittItem.AngelegtVon = DC.Reader("AngelegtVon").ToString
 									End If
 								Case "LIEFERTERMIN"
-									If Not DC.Reader.IsDBNull(16) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Liefertermin")) Then
 										TemparbeitsschrittItem.Liefertermin = DC.Reader.GetDateTime("Liefertermin")
 									End If
 								Case "BARCODE2"
-									If Not DC.Reader.IsDBNull(17) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("BarCode2")) Then
 										TemparbeitsschrittItem.BarCode2 = DC.Reader("BarCode2").ToString
 									End If
 								Case "STAMMNR"
-									If Not DC.Reader.IsDBNull(18) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("StammNr")) Then
 										TemparbeitsschrittItem.StammNr = CType(DC.Reader("StammNr"), Long)
 									End If
 								Case "WAS"
-									If Not DC.Reader.IsDBNull(19) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("WAS")) Then
 										TemparbeitsschrittItem.WAS = DC.Reader("WAS").ToString
 									End If
 								Case "TSTAMP"
-									If Not DC.Reader.IsDBNull(20) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("TStamp")) Then
 										TemparbeitsschrittItem.TStamp = DC.Reader.GetDateTime("TStamp")
 									End If
 								Case "VORPOSOFFEN"
-									If Not DC.Reader.IsDBNull(21) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("VorPosOffen")) Then
 										TemparbeitsschrittItem.VorPosOffen = CType(DC.Reader("VorPosOffen"), Int32)
 									End If
 								Case "MITARBEITER"
-									If Not DC.Reader.IsDBNull(22) Then
+									If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Mitarbeiter")) Then
 										TemparbeitsschrittItem.Mitarbeiter = DC.Reader("Mitarbeiter").ToString
 									End If
 							End Select

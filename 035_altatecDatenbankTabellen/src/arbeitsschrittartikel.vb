@@ -178,25 +178,25 @@ End Property
 				        For Each aField As String In aSplittedFelder
 						Select Case aField.Trim
 							Case "NUMMER"
-								If Not dc.Reader.IsDBNull(0) Then localarbeitsschrittartikelItem.Nummer = CLng(dc.Reader.Item("Nummer"))
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Nummer")) Then localarbeitsschrittartikelItem.Nummer = CLng(dc.Reader.Item("Nummer"))
 							Case "POSNUMMER"
-								If Not dc.Reader.IsDBNull(1) Then localarbeitsschrittartikelItem.PosNummer = CDbl(dc.Reader.Item("PosNummer"))
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("PosNummer")) Then localarbeitsschrittartikelItem.PosNummer = CDbl(dc.Reader.Item("PosNummer"))
 							Case "ARTIKELNUMMER"
-								If Not dc.Reader.IsDBNull(2) Then localarbeitsschrittartikelItem.ArtikelNummer = CLng(dc.Reader.Item("ArtikelNummer"))
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ArtikelNummer")) Then localarbeitsschrittartikelItem.ArtikelNummer = CLng(dc.Reader.Item("ArtikelNummer"))
 							Case "BEMERKUNG1"
-								If Not dc.Reader.IsDBNull(3) Then localarbeitsschrittartikelItem.Bemerkung1 = dc.Reader.Item("Bemerkung1").ToString
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Bemerkung1")) Then localarbeitsschrittartikelItem.Bemerkung1 = dc.Reader.Item("Bemerkung1").ToString
 							Case "BEMERKUNG2"
-								If Not dc.Reader.IsDBNull(4) Then localarbeitsschrittartikelItem.Bemerkung2 = dc.Reader.Item("Bemerkung2").ToString
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Bemerkung2")) Then localarbeitsschrittartikelItem.Bemerkung2 = dc.Reader.Item("Bemerkung2").ToString
 							Case "BEMERKUNG3"
-								If Not dc.Reader.IsDBNull(5) Then localarbeitsschrittartikelItem.Bemerkung3 = dc.Reader.Item("Bemerkung3").ToString
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Bemerkung3")) Then localarbeitsschrittartikelItem.Bemerkung3 = dc.Reader.Item("Bemerkung3").ToString
 							Case "ANGELEGTAM"
-								If Not dc.Reader.IsDBNull(6) Then localarbeitsschrittartikelItem.AngelegtAm = dc.Reader.Item("AngelegtAm").ToString
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("AngelegtAm")) Then localarbeitsschrittartikelItem.AngelegtAm = dc.Reader.Item("AngelegtAm").ToString
 							Case "ANGELEGTVON"
-								If Not dc.Reader.IsDBNull(7) Then localarbeitsschrittartikelItem.AngelegtVon = dc.Reader.Item("AngelegtVon").ToString
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("AngelegtVon")) Then localarbeitsschrittartikelItem.AngelegtVon = dc.Reader.Item("AngelegtVon").ToString
 							Case "TSTAMP"
-								If Not dc.Reader.IsDBNull(8) Then localarbeitsschrittartikelItem.TStamp = dc.Reader.GetDateTime("TStamp")
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) Then localarbeitsschrittartikelItem.TStamp = dc.Reader.GetDateTime("TStamp")
 							Case "MITARBEITER"
-								If Not dc.Reader.IsDBNull(9) Then localarbeitsschrittartikelItem.Mitarbeiter = dc.Reader.Item("Mitarbeiter").ToString
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Mitarbeiter")) Then localarbeitsschrittartikelItem.Mitarbeiter = dc.Reader.Item("Mitarbeiter").ToString
 						End Select
 				    Next
 				End If

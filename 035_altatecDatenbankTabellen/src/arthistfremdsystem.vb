@@ -190,27 +190,27 @@ End Property
 				        For Each aField As String In aSplittedFelder
 						Select Case aField.Trim
 							Case "NUMMER"
-								If Not dc.Reader.IsDBNull(0) Then localarthistfremdsystemItem.nummer = CLng(dc.Reader.Item("nummer"))
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("nummer")) Then localarthistfremdsystemItem.nummer = CLng(dc.Reader.Item("nummer"))
 							Case "INTERNEARTIKELNUMMER"
-								If Not dc.Reader.IsDBNull(1) Then localarthistfremdsystemItem.InterneArtikelNummer = CLng(dc.Reader.Item("InterneArtikelNummer"))
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("InterneArtikelNummer")) Then localarthistfremdsystemItem.InterneArtikelNummer = CLng(dc.Reader.Item("InterneArtikelNummer"))
 							Case "ARTIKELNUMMER"
-								If Not dc.Reader.IsDBNull(2) Then localarthistfremdsystemItem.ArtikelNummer = dc.Reader.Item("ArtikelNummer").ToString
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ArtikelNummer")) Then localarthistfremdsystemItem.ArtikelNummer = dc.Reader.Item("ArtikelNummer").ToString
 							Case "ARTIKELBEZEICHNUNG"
-								If Not dc.Reader.IsDBNull(3) Then localarthistfremdsystemItem.ArtikelBezeichnung = dc.Reader.Item("ArtikelBezeichnung").ToString
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ArtikelBezeichnung")) Then localarthistfremdsystemItem.ArtikelBezeichnung = dc.Reader.Item("ArtikelBezeichnung").ToString
 							Case "EMISNUMMER"
-								If Not dc.Reader.IsDBNull(4) Then localarthistfremdsystemItem.ALTATECNummer = CLng(dc.Reader.Item("ALTATECNummer"))
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ALTATECNummer")) Then localarthistfremdsystemItem.ALTATECNummer = CLng(dc.Reader.Item("ALTATECNummer"))
 							Case "FIRMENBEZEICHNUNG"
-								If Not dc.Reader.IsDBNull(5) Then localarthistfremdsystemItem.Firmenbezeichnung = dc.Reader.Item("Firmenbezeichnung").ToString
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Firmenbezeichnung")) Then localarthistfremdsystemItem.Firmenbezeichnung = dc.Reader.Item("Firmenbezeichnung").ToString
 							Case "MENGE"
-								If Not dc.Reader.IsDBNull(6) Then localarthistfremdsystemItem.Menge = CDbl(dc.Reader.Item("Menge"))
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Menge")) Then localarthistfremdsystemItem.Menge = CDbl(dc.Reader.Item("Menge"))
 							Case "PREIS"
-								If Not dc.Reader.IsDBNull(7) Then localarthistfremdsystemItem.Preis = CDbl(dc.Reader.Item("Preis"))
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Preis")) Then localarthistfremdsystemItem.Preis = CDbl(dc.Reader.Item("Preis"))
 							Case "DATUM"
-								If Not dc.Reader.IsDBNull(8) Then localarthistfremdsystemItem.Datum = dc.Reader.GetDateTime("Datum")
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Datum")) Then localarthistfremdsystemItem.Datum = dc.Reader.GetDateTime("Datum")
 							Case "RECHNUNGSNUMMER"
-								If Not dc.Reader.IsDBNull(9) Then localarthistfremdsystemItem.RechnungsNummer = dc.Reader.Item("RechnungsNummer").ToString
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("RechnungsNummer")) Then localarthistfremdsystemItem.RechnungsNummer = dc.Reader.Item("RechnungsNummer").ToString
 							Case "TSTAMP"
-								If Not dc.Reader.IsDBNull(10) Then localarthistfremdsystemItem.TStamp = dc.Reader.GetDateTime("TStamp")
+								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) Then localarthistfremdsystemItem.TStamp = dc.Reader.GetDateTime("TStamp")
 						End Select
 				    Next
 				End If

@@ -467,94 +467,94 @@ Public Class artikelkalkulation
                             Select Case key
 
                                 Case "NUMMER"
-                                    If Not DB.Reader.IsDBNull(0) Then HelpArtikelkalkulation.Nummer = DB.Reader.Item("Nummer")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) Then HelpArtikelkalkulation.Nummer = DB.Reader.Item("Nummer")
 
                                 Case "ARTIKELNUMMERINTERN"
-                                    If Not DB.Reader.IsDBNull(1) Then HelpArtikelkalkulation.ArtikelNummerIntern = DB.Reader.Item("ArtikelNummerIntern")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ArtikelNummerIntern")) Then HelpArtikelkalkulation.ArtikelNummerIntern = DB.Reader.Item("ArtikelNummerIntern")
 
                                 Case "ANGELEGTAM"
-                                    If Not DB.Reader.IsDBNull(2) Then HelpArtikelkalkulation.AngelegtAm = DB.Reader.GetDateTime("AngelegtAm")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AngelegtAm")) Then HelpArtikelkalkulation.AngelegtAm = DB.Reader.GetDateTime("AngelegtAm")
 
                                 Case "ANGELEGTVON"
-                                    If Not DB.Reader.IsDBNull(3) Then HelpArtikelkalkulation.AngelegtVon = DB.Reader.Item("AngelegtVon").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AngelegtVon")) Then HelpArtikelkalkulation.AngelegtVon = DB.Reader.Item("AngelegtVon").ToString
 
                                 Case "GEAENDERTAM"
-                                    If Not DB.Reader.IsDBNull(4) Then HelpArtikelkalkulation.GeaendertAm = DB.Reader.GetDateTime("GeaendertAm")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("GeaendertAm")) Then HelpArtikelkalkulation.GeaendertAm = DB.Reader.GetDateTime("GeaendertAm")
 
                                 Case "GEAENDERTVON"
-                                    If Not DB.Reader.IsDBNull(5) Then HelpArtikelkalkulation.GeaendertVon = DB.Reader.Item("GeaendertVon").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("GeaendertVon")) Then HelpArtikelkalkulation.GeaendertVon = DB.Reader.Item("GeaendertVon").ToString
 
                                 Case "BEMERKUNG"
-                                    If Not DB.Reader.IsDBNull(6) Then HelpArtikelkalkulation.Bemerkung = DB.Reader.Item("Bemerkung").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bemerkung")) Then HelpArtikelkalkulation.Bemerkung = DB.Reader.Item("Bemerkung").ToString
 
                                 Case "EKDM"
-                                    If Not DB.Reader.IsDBNull(7) Then HelpArtikelkalkulation.EKDM = DB.Reader.Item("EKDM").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EKDM")) Then HelpArtikelkalkulation.EKDM = DB.Reader.Item("EKDM").ToString
 
                                 Case "EKEURO"
-                                    If Not DB.Reader.IsDBNull(8) Then HelpArtikelkalkulation.EKEuro = DB.Reader.Item("EKEuro").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EKEuro")) Then HelpArtikelkalkulation.EKEuro = DB.Reader.Item("EKEuro").ToString
 
                                 Case "RABATTDM"
-                                    If Not DB.Reader.IsDBNull(9) Then HelpArtikelkalkulation.RabattDM = DB.Reader.Item("RabattDM").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RabattDM")) Then HelpArtikelkalkulation.RabattDM = DB.Reader.Item("RabattDM").ToString
 
                                 Case "RABATTEURO"
-                                    If Not DB.Reader.IsDBNull(10) Then HelpArtikelkalkulation.RabattEuro = DB.Reader.Item("RabattEuro").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RabattEuro")) Then HelpArtikelkalkulation.RabattEuro = DB.Reader.Item("RabattEuro").ToString
 
                                 Case "RABATTPROZENT"
-                                    If Not DB.Reader.IsDBNull(11) Then HelpArtikelkalkulation.RabattProzent = DB.Reader.Item("RabattProzent").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RabattProzent")) Then HelpArtikelkalkulation.RabattProzent = DB.Reader.Item("RabattProzent").ToString
 
                                 Case "FRACHTKOSTENDM"
-                                    If Not DB.Reader.IsDBNull(12) Then HelpArtikelkalkulation.FrachtkostenDM = DB.Reader.Item("FrachtkostenDM").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FrachtkostenDM")) Then HelpArtikelkalkulation.FrachtkostenDM = DB.Reader.Item("FrachtkostenDM").ToString
 
                                 Case "FRACHTKOSTENEURO"
-                                    If Not DB.Reader.IsDBNull(13) Then HelpArtikelkalkulation.FrachtkostenEuro = DB.Reader.Item("FrachtkostenEuro").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FrachtkostenEuro")) Then HelpArtikelkalkulation.FrachtkostenEuro = DB.Reader.Item("FrachtkostenEuro").ToString
 
                                 Case "FRACHTKOSTENPROZENT"
-                                    If Not DB.Reader.IsDBNull(14) Then HelpArtikelkalkulation.FrachtkostenProzent = DB.Reader.Item("FrachtkostenProzent").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FrachtkostenProzent")) Then HelpArtikelkalkulation.FrachtkostenProzent = DB.Reader.Item("FrachtkostenProzent").ToString
 
                                 Case "LAGERKOSTENDM"
-                                    If Not DB.Reader.IsDBNull(15) Then HelpArtikelkalkulation.LagerkostenDM = DB.Reader.Item("LagerkostenDM").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("LagerkostenDM")) Then HelpArtikelkalkulation.LagerkostenDM = DB.Reader.Item("LagerkostenDM").ToString
 
                                 Case "LAGERKOSTENEURO"
-                                    If Not DB.Reader.IsDBNull(16) Then HelpArtikelkalkulation.LagerkostenEuro = DB.Reader.Item("LagerkostenEuro").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("LagerkostenEuro")) Then HelpArtikelkalkulation.LagerkostenEuro = DB.Reader.Item("LagerkostenEuro").ToString
 
                                 Case "LAGERKOSTENPROZENT"
-                                    If Not DB.Reader.IsDBNull(17) Then HelpArtikelkalkulation.LagerkostenProzent = DB.Reader.Item("LagerkostenProzent").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("LagerkostenProzent")) Then HelpArtikelkalkulation.LagerkostenProzent = DB.Reader.Item("LagerkostenProzent").ToString
 
                                 Case "SONSTIGEDM"
-                                    If Not DB.Reader.IsDBNull(18) Then HelpArtikelkalkulation.SonstigeDM = DB.Reader.Item("SonstigeDM").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigeDM")) Then HelpArtikelkalkulation.SonstigeDM = DB.Reader.Item("SonstigeDM").ToString
 
                                 Case "SONSTIGEEURO"
-                                    If Not DB.Reader.IsDBNull(19) Then HelpArtikelkalkulation.SonstigeEuro = DB.Reader.Item("SonstigeEuro").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigeEuro")) Then HelpArtikelkalkulation.SonstigeEuro = DB.Reader.Item("SonstigeEuro").ToString
 
                                 Case "SONSTIGEPROZENT"
-                                    If Not DB.Reader.IsDBNull(20) Then HelpArtikelkalkulation.SonstigeProzent = DB.Reader.Item("SonstigeProzent").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SonstigeProzent")) Then HelpArtikelkalkulation.SonstigeProzent = DB.Reader.Item("SonstigeProzent").ToString
 
                                 Case "GEMEINKOSTENDM"
-                                    If Not DB.Reader.IsDBNull(21) Then HelpArtikelkalkulation.GemeinkostenDM = DB.Reader.Item("GemeinkostenDM").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("GemeinkostenDM")) Then HelpArtikelkalkulation.GemeinkostenDM = DB.Reader.Item("GemeinkostenDM").ToString
 
                                 Case "GEMEINKOSTENEURO"
-                                    If Not DB.Reader.IsDBNull(22) Then HelpArtikelkalkulation.GemeinkostenEuro = DB.Reader.Item("GemeinkostenEuro").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("GemeinkostenEuro")) Then HelpArtikelkalkulation.GemeinkostenEuro = DB.Reader.Item("GemeinkostenEuro").ToString
 
                                 Case "GEMEINKOSTENPROZENT"
-                                    If Not DB.Reader.IsDBNull(23) Then HelpArtikelkalkulation.GemeinkostenProzent = DB.Reader.Item("GemeinkostenProzent").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("GemeinkostenProzent")) Then HelpArtikelkalkulation.GemeinkostenProzent = DB.Reader.Item("GemeinkostenProzent").ToString
 
                                 Case "GEWINNDM"
-                                    If Not DB.Reader.IsDBNull(24) Then HelpArtikelkalkulation.GewinnDM = DB.Reader.Item("GewinnDM").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("GewinnDM")) Then HelpArtikelkalkulation.GewinnDM = DB.Reader.Item("GewinnDM").ToString
 
                                 Case "GEWINNEURO"
-                                    If Not DB.Reader.IsDBNull(25) Then HelpArtikelkalkulation.GewinnEuro = DB.Reader.Item("GewinnEuro").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("GewinnEuro")) Then HelpArtikelkalkulation.GewinnEuro = DB.Reader.Item("GewinnEuro").ToString
 
                                 Case "GEWINNPROZENT"
-                                    If Not DB.Reader.IsDBNull(26) Then HelpArtikelkalkulation.GewinnProzent = DB.Reader.Item("GewinnProzent").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("GewinnProzent")) Then HelpArtikelkalkulation.GewinnProzent = DB.Reader.Item("GewinnProzent").ToString
 
                                 Case "VKDM"
-                                    If Not DB.Reader.IsDBNull(27) Then HelpArtikelkalkulation.VKDM = DB.Reader.Item("VKDM").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("VKDM")) Then HelpArtikelkalkulation.VKDM = DB.Reader.Item("VKDM").ToString
 
                                 Case "VKEURO"
-                                    If Not DB.Reader.IsDBNull(28) Then HelpArtikelkalkulation.VKEuro = DB.Reader.Item("VKEuro").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("VKEuro")) Then HelpArtikelkalkulation.VKEuro = DB.Reader.Item("VKEuro").ToString
 
                                 Case "TSTAMP"
-                                    If Not DB.Reader.IsDBNull(29) Then HelpArtikelkalkulation.TStamp = DB.Reader.GetDateTime("TStamp")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) Then HelpArtikelkalkulation.TStamp = DB.Reader.GetDateTime("TStamp")
 
                             End Select
                         Next

@@ -495,131 +495,131 @@ Public Class artikelkunde
                         For Each Feld As String In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not c.Reader.IsDBNull(0) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Nummer")) Then
                                         tart.Nummer = CType(c.Reader("Nummer"), Long)
                                     End If
                                 Case "ARTIKELNUMMER"
-                                    If Not c.Reader.IsDBNull(1) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Artikelnummer")) Then
                                         tart.Artikelnummer = CType(c.Reader("Artikelnummer"), Long)
                                     End If
                                 Case "KUNDENNUMMER"
-                                    If Not c.Reader.IsDBNull(2) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Kundennummer")) Then
                                         tart.Kundennummer = CType(c.Reader("Kundennummer"), Long)
                                     End If
                                 Case "KDNPREIS"
-                                    If Not c.Reader.IsDBNull(3) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("KdnPreis")) Then
                                         tart.KdnPreis = c.Reader("KdnPreis").ToString()
                                     End If
                                 Case "KDNPREISEURO"
-                                    If Not c.Reader.IsDBNull(4) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("KdnPreisEuro")) Then
                                         tart.KdnPreisEuro = c.Reader("KdnPreisEuro").ToString()
                                     End If
                                 Case "FB1"
-                                    If Not c.Reader.IsDBNull(5) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("FB1")) Then
                                         tart.FB1 = c.Reader("FB1").ToString()
                                     End If
                                 Case "FB2"
-                                    If Not c.Reader.IsDBNull(6) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("FB2")) Then
                                         tart.FB2 = c.Reader("FB2").ToString()
                                     End If
                                 Case "BEMERKUNG1"
-                                    If Not c.Reader.IsDBNull(7) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Bemerkung1")) Then
                                         tart.Bemerkung1 = c.Reader("Bemerkung1").ToString()
                                     End If
                                 Case "BEMERKUNG2"
-                                    If Not c.Reader.IsDBNull(8) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Bemerkung2")) Then
                                         tart.Bemerkung2 = c.Reader("Bemerkung2").ToString()
                                     End If
                                 Case "BEMERKUNG3"
-                                    If Not c.Reader.IsDBNull(9) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Bemerkung3")) Then
                                         tart.Bemerkung3 = c.Reader("Bemerkung3").ToString()
                                     End If
                                 Case "ARTIKELNUMMERKUNDE"
-                                    If Not c.Reader.IsDBNull(10) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ArtikelnummerKunde")) Then
                                         tart.ArtikelnummerKunde = c.Reader("ArtikelnummerKunde").ToString()
                                     End If
                                 Case "RABATT"
-                                    If Not c.Reader.IsDBNull(11) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Rabatt")) Then
                                         tart.Rabatt = CType(c.Reader("Rabatt"), Double)
                                     End If
                                 Case "ARTIKELZUSATZ"
-                                    If Not c.Reader.IsDBNull(12) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Artikelzusatz")) Then
                                         tart.Artikelzusatz = c.Reader("Artikelzusatz").ToString()
                                     End If
                                 Case "GUELTIGVON"
-                                    If Not c.Reader.IsDBNull(13) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("GueltigVon")) Then
                                         tart.GueltigVon = c.Reader.GetDateTime("GueltigVon")
                                     End If
                                 Case "GUELTIGBIS"
-                                    If Not c.Reader.IsDBNull(14) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("GueltigBis")) Then
                                         tart.GueltigBis = c.Reader.GetDateTime("GueltigBis")
                                     End If
                                 Case "ABSCHLUSSMENGE"
-                                    If Not c.Reader.IsDBNull(15) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Abschlussmenge")) Then
                                         tart.Abschlussmenge = c.Reader("Abschlussmenge").ToString()
                                     End If
                                 Case "TSTAMP"
-                                    If Not c.Reader.IsDBNull(16) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("TStamp")) Then
                                         tart.TStamp = c.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "STAFFELK1"
-                                    If Not c.Reader.IsDBNull(17) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("StaffelK1")) Then
                                         tart.StaffelK1 = CType(c.Reader("StaffelK1"), Long)
                                     End If
                                 Case "STAFFELK2"
-                                    If Not c.Reader.IsDBNull(18) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("StaffelK2")) Then
                                         tart.StaffelK2 = CType(c.Reader("StaffelK2"), Long)
                                     End If
                                 Case "STAFFELK3"
-                                    If Not c.Reader.IsDBNull(19) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("StaffelK3")) Then
                                         tart.StaffelK3 = CType(c.Reader("StaffelK3"), Long)
                                     End If
                                 Case "STAFFELK4"
-                                    If Not c.Reader.IsDBNull(20) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("StaffelK4")) Then
                                         tart.StaffelK4 = CType(c.Reader("StaffelK4"), Long)
                                     End If
                                 Case "STAFFELK5"
-                                    If Not c.Reader.IsDBNull(21) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("StaffelK5")) Then
                                         tart.StaffelK5 = CType(c.Reader("StaffelK5"), Long)
                                     End If
                                 Case "PREISK1"
-                                    If Not c.Reader.IsDBNull(22) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("PreisK1")) Then
                                         tart.PreisK1 = CType(c.Reader("PreisK1"), Double)
                                     End If
                                 Case "PREISK2"
-                                    If Not c.Reader.IsDBNull(23) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("PreisK2")) Then
                                         tart.PreisK2 = CType(c.Reader("PreisK2"), Double)
                                     End If
                                 Case "PREISK3"
-                                    If Not c.Reader.IsDBNull(24) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("PreisK3")) Then
                                         tart.PreisK3 = CType(c.Reader("PreisK3"), Double)
                                     End If
                                 Case "PREISK4"
-                                    If Not c.Reader.IsDBNull(25) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("PreisK4")) Then
                                         tart.PreisK4 = CType(c.Reader("PreisK4"), Double)
                                     End If
                                 Case "PREISK5"
-                                    If Not c.Reader.IsDBNull(26) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("PreisK5")) Then
                                         tart.PreisK5 = CType(c.Reader("PreisK5"), Double)
                                     End If
                                 Case "MINDEST_DB"
-                                    If Not c.Reader.IsDBNull(27) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Mindest_DB")) Then
                                         tart.Mindest_DB = CType(c.Reader("Mindest_DB"), Double)
                                     End If
                                 Case "ANGELEGTAM"
-                                    If Not c.Reader.IsDBNull(28) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AngelegtAm")) Then
                                         tart.AngelegtAm = c.Reader.GetDateTime("AngelegtAm")
                                     End If
                                 Case "ANGELEGTVON"
-                                    If Not c.Reader.IsDBNull(29) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AngelegtVon")) Then
                                         tart.AngelegtVon = c.Reader("AngelegtVon").ToString()
                                     End If
                                 Case "GEÄNDERTAM"
-                                    If Not c.Reader.IsDBNull(30) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("GeändertAm")) Then
                                         tart.GeändertAm = c.Reader.GetDateTime("GeändertAm")
                                     End If
                                 Case "GEÄNDERTVON"
-                                    If Not c.Reader.IsDBNull(31) Then
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("GeändertVon")) Then
                                         tart.GeändertVon = c.Reader("GeändertVon").ToString()
                                     End If
                             End Select

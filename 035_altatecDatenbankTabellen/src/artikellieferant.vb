@@ -1828,447 +1828,447 @@ Public Class artikellieferant
                         For Each sFeld As String In sBen
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If Not container.Reader.IsDBNull(0) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
                                         einartikellieferant.Nummer = container.Reader.Item("Nummer")
                                     End If
                                 Case "ARTIKELNUMMER"
-                                    If Not container.Reader.IsDBNull(1) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Artikelnummer")) Then
                                         einartikellieferant.Artikelnummer = container.Reader.Item("Artikelnummer")
                                     End If
                                 Case "FB1"
-                                    If Not container.Reader.IsDBNull(2) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("FB1")) Then
                                         einartikellieferant.FB1 = container.Reader.Item("FB1").ToString
                                     End If
                                 Case "FB2"
-                                    If Not container.Reader.IsDBNull(3) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("FB2")) Then
                                         einartikellieferant.FB2 = container.Reader.Item("FB2").ToString
                                     End If
                                 Case "ASP"
-                                    If Not container.Reader.IsDBNull(4) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ASP")) Then
                                         einartikellieferant.ASP = container.Reader.Item("ASP").ToString
                                     End If
                                 Case "TELEFON"
-                                    If Not container.Reader.IsDBNull(5) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Telefon")) Then
                                         einartikellieferant.Telefon = container.Reader.Item("Telefon").ToString
                                     End If
                                 Case "TELEFAX"
-                                    If Not container.Reader.IsDBNull(6) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Telefax")) Then
                                         einartikellieferant.Telefax = container.Reader.Item("Telefax").ToString
                                     End If
                                 Case "LIEFARTIKELNUMMER"
-                                    If Not container.Reader.IsDBNull(7) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefArtikelnummer")) Then
                                         einartikellieferant.LiefArtikelnummer = container.Reader.Item("LiefArtikelnummer").ToString
                                     End If
                                 Case "LIEFKUNDENNUMMER"
-                                    If Not container.Reader.IsDBNull(8) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefKundennummer")) Then
                                         einartikellieferant.LiefKundennummer = container.Reader.Item("LiefKundennummer").ToString
                                     End If
                                 Case "LIEFEKDEM"
-                                    If Not container.Reader.IsDBNull(9) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKDEM")) Then
                                         einartikellieferant.LiefEKDEM = container.Reader.Item("LiefEKDEM").ToString
                                     End If
                                 Case "LIEFEKEURO"
-                                    If Not container.Reader.IsDBNull(10) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro")) Then
                                         einartikellieferant.LiefEKEuro = container.Reader.Item("LiefEKEuro").ToString
                                     End If
                                 Case "EMISNUMMER"
-                                    If Not container.Reader.IsDBNull(11) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then
                                         einartikellieferant.ALTATECNummer = container.Reader.Item("ALTATECNummer")
                                     End If
                                 Case "LIEFEKDEM2"
-                                    If Not container.Reader.IsDBNull(12) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKDEM2")) Then
                                         einartikellieferant.LiefEKDEM2 = container.Reader.Item("LiefEKDEM2").ToString
                                     End If
                                 Case "LIEFEKEURO2"
-                                    If Not container.Reader.IsDBNull(13) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro2")) Then
                                         einartikellieferant.LiefEKEuro2 = container.Reader.Item("LiefEKEuro2").ToString
                                     End If
                                 Case "LIEFEKDEM3"
-                                    If Not container.Reader.IsDBNull(14) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKDEM3")) Then
                                         einartikellieferant.LiefEKDEM3 = container.Reader.Item("LiefEKDEM3").ToString
                                     End If
                                 Case "LIEFEKEURO3"
-                                    If Not container.Reader.IsDBNull(15) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro3")) Then
                                         einartikellieferant.LiefEKEuro3 = container.Reader.Item("LiefEKEuro3").ToString
                                     End If
                                 Case "LIEFEKDEM4"
-                                    If Not container.Reader.IsDBNull(16) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKDEM4")) Then
                                         einartikellieferant.LiefEKDEM4 = container.Reader.Item("LiefEKDEM4").ToString
                                     End If
                                 Case "LIEFEKEURO4"
-                                    If Not container.Reader.IsDBNull(17) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro4")) Then
                                         einartikellieferant.LiefEKEuro4 = container.Reader.Item("LiefEKEuro4").ToString
                                     End If
                                 Case "LIEFEKDEM5"
-                                    If Not container.Reader.IsDBNull(18) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKDEM5")) Then
                                         einartikellieferant.LiefEKDEM5 = container.Reader.Item("LiefEKDEM5").ToString
                                     End If
                                 Case "LIEFEKEURO5"
-                                    If Not container.Reader.IsDBNull(19) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro5")) Then
                                         einartikellieferant.LiefEKEuro5 = container.Reader.Item("LiefEKEuro5").ToString
                                     End If
                                 Case "LIEFERZEIT"
-                                    If Not container.Reader.IsDBNull(20) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Lieferzeit")) Then
                                         einartikellieferant.Lieferzeit = container.Reader.Item("Lieferzeit").ToString
                                     End If
                                 Case "BESTELLMENGE"
-                                    If Not container.Reader.IsDBNull(21) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge")) Then
                                         einartikellieferant.Bestellmenge = container.Reader.Item("Bestellmenge").ToString
                                     End If
                                 Case "BESTELLMENGE1"
-                                    If Not container.Reader.IsDBNull(22) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge1")) Then
                                         einartikellieferant.Bestellmenge1 = container.Reader.Item("Bestellmenge1")
                                     End If
                                 Case "BESTELLMENGE2"
-                                    If Not container.Reader.IsDBNull(23) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge2")) Then
                                         einartikellieferant.Bestellmenge2 = container.Reader.Item("Bestellmenge2")
                                     End If
                                 Case "BESTELLMENGE3"
-                                    If Not container.Reader.IsDBNull(24) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge3")) Then
                                         einartikellieferant.Bestellmenge3 = container.Reader.Item("Bestellmenge3")
                                     End If
                                 Case "BESTELLMENGE4"
-                                    If Not container.Reader.IsDBNull(25) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge4")) Then
                                         einartikellieferant.Bestellmenge4 = container.Reader.Item("Bestellmenge4")
                                     End If
                                 Case "BESTELLMENGE5"
-                                    If Not container.Reader.IsDBNull(26) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge5")) Then
                                         einartikellieferant.Bestellmenge5 = container.Reader.Item("Bestellmenge5")
                                     End If
                                 Case "RABATT"
-                                    If Not container.Reader.IsDBNull(27) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Rabatt")) Then
                                         einartikellieferant.Rabatt = container.Reader.Item("Rabatt").ToString
                                     End If
                                 Case "MENGE"
-                                    If Not container.Reader.IsDBNull(28) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Menge")) Then
                                         einartikellieferant.Menge = container.Reader.Item("Menge").ToString
                                     End If
                                 Case "MENGENEINHEIT"
-                                    If Not container.Reader.IsDBNull(29) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Mengeneinheit")) Then
                                         einartikellieferant.Mengeneinheit = container.Reader.Item("Mengeneinheit").ToString
                                     End If
                                 Case "LIEFEKEURO6"
-                                    If Not container.Reader.IsDBNull(30) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro6")) Then
                                         einartikellieferant.LiefEKEuro6 = container.Reader.Item("LiefEKEuro6").ToString
                                     End If
                                 Case "LIEFEKEURO7"
-                                    If Not container.Reader.IsDBNull(31) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro7")) Then
                                         einartikellieferant.LiefEKEuro7 = container.Reader.Item("LiefEKEuro7").ToString
                                     End If
                                 Case "LIEFEKEURO8"
-                                    If Not container.Reader.IsDBNull(32) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro8")) Then
                                         einartikellieferant.LiefEKEuro8 = container.Reader.Item("LiefEKEuro8").ToString
                                     End If
                                 Case "LIEFEKEURO9"
-                                    If Not container.Reader.IsDBNull(33) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro9")) Then
                                         einartikellieferant.LiefEKEuro9 = container.Reader.Item("LiefEKEuro9").ToString
                                     End If
                                 Case "LIEFEKEURO10"
-                                    If Not container.Reader.IsDBNull(34) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro10")) Then
                                         einartikellieferant.LiefEKEuro10 = container.Reader.Item("LiefEKEuro10").ToString
                                     End If
                                 Case "LIEFEKEURO11"
-                                    If Not container.Reader.IsDBNull(35) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro11")) Then
                                         einartikellieferant.LiefEKEuro11 = container.Reader.Item("LiefEKEuro11").ToString
                                     End If
                                 Case "LIEFEKEURO12"
-                                    If Not container.Reader.IsDBNull(36) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro12")) Then
                                         einartikellieferant.LiefEKEuro12 = container.Reader.Item("LiefEKEuro12").ToString
                                     End If
                                 Case "LIEFEKEURO13"
-                                    If Not container.Reader.IsDBNull(37) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro13")) Then
                                         einartikellieferant.LiefEKEuro13 = container.Reader.Item("LiefEKEuro13").ToString
                                     End If
                                 Case "LIEFEKEURO14"
-                                    If Not container.Reader.IsDBNull(38) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro14")) Then
                                         einartikellieferant.LiefEKEuro14 = container.Reader.Item("LiefEKEuro14").ToString
                                     End If
                                 Case "LIEFEKEURO15"
-                                    If Not container.Reader.IsDBNull(39) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro15")) Then
                                         einartikellieferant.LiefEKEuro15 = container.Reader.Item("LiefEKEuro15").ToString
                                     End If
                                 Case "BESTELLMENGE6"
-                                    If Not container.Reader.IsDBNull(40) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge6")) Then
                                         einartikellieferant.Bestellmenge6 = container.Reader.Item("Bestellmenge6")
                                     End If
                                 Case "BESTELLMENGE7"
-                                    If Not container.Reader.IsDBNull(41) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge7")) Then
                                         einartikellieferant.Bestellmenge7 = container.Reader.Item("Bestellmenge7")
                                     End If
                                 Case "BESTELLMENGE8"
-                                    If Not container.Reader.IsDBNull(42) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge8")) Then
                                         einartikellieferant.Bestellmenge8 = container.Reader.Item("Bestellmenge8")
                                     End If
                                 Case "BESTELLMENGE9"
-                                    If Not container.Reader.IsDBNull(43) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge9")) Then
                                         einartikellieferant.Bestellmenge9 = container.Reader.Item("Bestellmenge9")
                                     End If
                                 Case "BESTELLMENGE10"
-                                    If Not container.Reader.IsDBNull(44) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge10")) Then
                                         einartikellieferant.Bestellmenge10 = container.Reader.Item("Bestellmenge10")
                                     End If
                                 Case "BESTELLMENGE11"
-                                    If Not container.Reader.IsDBNull(45) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge11")) Then
                                         einartikellieferant.Bestellmenge11 = container.Reader.Item("Bestellmenge11")
                                     End If
                                 Case "BESTELLMENGE12"
-                                    If Not container.Reader.IsDBNull(46) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge12")) Then
                                         einartikellieferant.Bestellmenge12 = container.Reader.Item("Bestellmenge12")
                                     End If
                                 Case "BESTELLMENGE13"
-                                    If Not container.Reader.IsDBNull(47) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge13")) Then
                                         einartikellieferant.Bestellmenge13 = container.Reader.Item("Bestellmenge13")
                                     End If
                                 Case "BESTELLMENGE14"
-                                    If Not container.Reader.IsDBNull(48) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge14")) Then
                                         einartikellieferant.Bestellmenge14 = container.Reader.Item("Bestellmenge14")
                                     End If
                                 Case "BESTELLMENGE15"
-                                    If Not container.Reader.IsDBNull(49) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellmenge15")) Then
                                         einartikellieferant.Bestellmenge15 = container.Reader.Item("Bestellmenge15")
                                     End If
                                 Case "KALKKDN1"
-                                    If Not container.Reader.IsDBNull(50) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KalkKdn1")) Then
                                         einartikellieferant.KalkKdn1 = container.Reader.Item("KalkKdn1").ToString
                                     End If
                                 Case "KALKKDN2"
-                                    If Not container.Reader.IsDBNull(51) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KalkKdn2")) Then
                                         einartikellieferant.KalkKdn2 = container.Reader.Item("KalkKdn2").ToString
                                     End If
                                 Case "KALKKDN3"
-                                    If Not container.Reader.IsDBNull(52) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KalkKdn3")) Then
                                         einartikellieferant.KalkKdn3 = container.Reader.Item("KalkKdn3").ToString
                                     End If
                                 Case "KALK1KDN1"
-                                    If Not container.Reader.IsDBNull(53) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk1Kdn1")) Then
                                         einartikellieferant.Kalk1Kdn1 = container.Reader.Item("Kalk1Kdn1").ToString
                                     End If
                                 Case "KALK1KDN2"
-                                    If Not container.Reader.IsDBNull(54) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk1Kdn2")) Then
                                         einartikellieferant.Kalk1Kdn2 = container.Reader.Item("Kalk1Kdn2").ToString
                                     End If
                                 Case "KALK1KDN3"
-                                    If Not container.Reader.IsDBNull(55) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk1Kdn3")) Then
                                         einartikellieferant.Kalk1Kdn3 = container.Reader.Item("Kalk1Kdn3").ToString
                                     End If
                                 Case "KALK2KDN1"
-                                    If Not container.Reader.IsDBNull(56) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk2Kdn1")) Then
                                         einartikellieferant.Kalk2Kdn1 = container.Reader.Item("Kalk2Kdn1").ToString
                                     End If
                                 Case "KALK2KDN2"
-                                    If Not container.Reader.IsDBNull(57) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk2Kdn2")) Then
                                         einartikellieferant.Kalk2Kdn2 = container.Reader.Item("Kalk2Kdn2").ToString
                                     End If
                                 Case "KALK2KDN3"
-                                    If Not container.Reader.IsDBNull(58) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk2Kdn3")) Then
                                         einartikellieferant.Kalk2Kdn3 = container.Reader.Item("Kalk2Kdn3").ToString
                                     End If
                                 Case "KALK3KDN1"
-                                    If Not container.Reader.IsDBNull(59) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk3Kdn1")) Then
                                         einartikellieferant.Kalk3Kdn1 = container.Reader.Item("Kalk3Kdn1").ToString
                                     End If
                                 Case "KALK3KDN2"
-                                    If Not container.Reader.IsDBNull(60) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk3Kdn2")) Then
                                         einartikellieferant.Kalk3Kdn2 = container.Reader.Item("Kalk3Kdn2").ToString
                                     End If
                                 Case "KALK3KDN3"
-                                    If Not container.Reader.IsDBNull(61) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk3Kdn3")) Then
                                         einartikellieferant.Kalk3Kdn3 = container.Reader.Item("Kalk3Kdn3").ToString
                                     End If
                                 Case "KALK4KDN1"
-                                    If Not container.Reader.IsDBNull(62) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk4Kdn1")) Then
                                         einartikellieferant.Kalk4Kdn1 = container.Reader.Item("Kalk4Kdn1").ToString
                                     End If
                                 Case "KALK4KDN2"
-                                    If Not container.Reader.IsDBNull(63) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk4Kdn2")) Then
                                         einartikellieferant.Kalk4Kdn2 = container.Reader.Item("Kalk4Kdn2").ToString
                                     End If
                                 Case "KALK4KDN3"
-                                    If Not container.Reader.IsDBNull(64) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk4Kdn3")) Then
                                         einartikellieferant.Kalk4Kdn3 = container.Reader.Item("Kalk4Kdn3").ToString
                                     End If
                                 Case "KALK5KDN1"
-                                    If Not container.Reader.IsDBNull(65) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk5Kdn1")) Then
                                         einartikellieferant.Kalk5Kdn1 = container.Reader.Item("Kalk5Kdn1").ToString
                                     End If
                                 Case "KALK5KDN2"
-                                    If Not container.Reader.IsDBNull(66) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk5Kdn2")) Then
                                         einartikellieferant.Kalk5Kdn2 = container.Reader.Item("Kalk5Kdn2").ToString
                                     End If
                                 Case "KALK5KDN3"
-                                    If Not container.Reader.IsDBNull(67) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk5Kdn3")) Then
                                         einartikellieferant.Kalk5Kdn3 = container.Reader.Item("Kalk5Kdn3").ToString
                                     End If
                                 Case "KALK6KDN1"
-                                    If Not container.Reader.IsDBNull(68) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk6Kdn1")) Then
                                         einartikellieferant.Kalk6Kdn1 = container.Reader.Item("Kalk6Kdn1").ToString
                                     End If
                                 Case "KALK6KDN2"
-                                    If Not container.Reader.IsDBNull(69) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk6Kdn2")) Then
                                         einartikellieferant.Kalk6Kdn2 = container.Reader.Item("Kalk6Kdn2").ToString
                                     End If
                                 Case "KALK6KDN3"
-                                    If Not container.Reader.IsDBNull(70) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk6Kdn3")) Then
                                         einartikellieferant.Kalk6Kdn3 = container.Reader.Item("Kalk6Kdn3").ToString
                                     End If
                                 Case "KALK7KDN1"
-                                    If Not container.Reader.IsDBNull(71) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk7Kdn1")) Then
                                         einartikellieferant.Kalk7Kdn1 = container.Reader.Item("Kalk7Kdn1").ToString
                                     End If
                                 Case "KALK7KDN2"
-                                    If Not container.Reader.IsDBNull(72) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk7Kdn2")) Then
                                         einartikellieferant.Kalk7Kdn2 = container.Reader.Item("Kalk7Kdn2").ToString
                                     End If
                                 Case "KALK7KDN3"
-                                    If Not container.Reader.IsDBNull(73) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk7Kdn3")) Then
                                         einartikellieferant.Kalk7Kdn3 = container.Reader.Item("Kalk7Kdn3").ToString
                                     End If
                                 Case "KALK8KDN1"
-                                    If Not container.Reader.IsDBNull(74) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk8Kdn1")) Then
                                         einartikellieferant.Kalk8Kdn1 = container.Reader.Item("Kalk8Kdn1").ToString
                                     End If
                                 Case "KALK8KDN2"
-                                    If Not container.Reader.IsDBNull(75) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk8Kdn2")) Then
                                         einartikellieferant.Kalk8Kdn2 = container.Reader.Item("Kalk8Kdn2").ToString
                                     End If
                                 Case "KALK8KDN3"
-                                    If Not container.Reader.IsDBNull(76) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk8Kdn3")) Then
                                         einartikellieferant.Kalk8Kdn3 = container.Reader.Item("Kalk8Kdn3").ToString
                                     End If
                                 Case "KALK9KDN1"
-                                    If Not container.Reader.IsDBNull(77) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk9Kdn1")) Then
                                         einartikellieferant.Kalk9Kdn1 = container.Reader.Item("Kalk9Kdn1").ToString
                                     End If
                                 Case "KALK9KDN2"
-                                    If Not container.Reader.IsDBNull(78) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk9Kdn2")) Then
                                         einartikellieferant.Kalk9Kdn2 = container.Reader.Item("Kalk9Kdn2").ToString
                                     End If
                                 Case "KALK9KDN3"
-                                    If Not container.Reader.IsDBNull(79) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk9Kdn3")) Then
                                         einartikellieferant.Kalk9Kdn3 = container.Reader.Item("Kalk9Kdn3").ToString
                                     End If
                                 Case "KALK10KDN1"
-                                    If Not container.Reader.IsDBNull(80) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk10Kdn1")) Then
                                         einartikellieferant.Kalk10Kdn1 = container.Reader.Item("Kalk10Kdn1").ToString
                                     End If
                                 Case "KALK10KDN2"
-                                    If Not container.Reader.IsDBNull(81) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk10Kdn2")) Then
                                         einartikellieferant.Kalk10Kdn2 = container.Reader.Item("Kalk10Kdn2").ToString
                                     End If
                                 Case "KALK10KDN3"
-                                    If Not container.Reader.IsDBNull(82) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk10Kdn3")) Then
                                         einartikellieferant.Kalk10Kdn3 = container.Reader.Item("Kalk10Kdn3").ToString
                                     End If
                                 Case "KALK11KDN1"
-                                    If Not container.Reader.IsDBNull(83) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk11Kdn1")) Then
                                         einartikellieferant.Kalk11Kdn1 = container.Reader.Item("Kalk11Kdn1").ToString
                                     End If
                                 Case "KALK11KDN2"
-                                    If Not container.Reader.IsDBNull(84) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk11Kdn2")) Then
                                         einartikellieferant.Kalk11Kdn2 = container.Reader.Item("Kalk11Kdn2").ToString
                                     End If
                                 Case "KALK11KDN3"
-                                    If Not container.Reader.IsDBNull(85) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk11Kdn3")) Then
                                         einartikellieferant.Kalk11Kdn3 = container.Reader.Item("Kalk11Kdn3").ToString
                                     End If
                                 Case "KALK12KDN1"
-                                    If Not container.Reader.IsDBNull(86) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk12Kdn1")) Then
                                         einartikellieferant.Kalk12Kdn1 = container.Reader.Item("Kalk12Kdn1").ToString
                                     End If
                                 Case "KALK12KDN2"
-                                    If Not container.Reader.IsDBNull(87) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk12Kdn2")) Then
                                         einartikellieferant.Kalk12Kdn2 = container.Reader.Item("Kalk12Kdn2").ToString
                                     End If
                                 Case "KALK12KDN3"
-                                    If Not container.Reader.IsDBNull(88) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk12Kdn3")) Then
                                         einartikellieferant.Kalk12Kdn3 = container.Reader.Item("Kalk12Kdn3").ToString
                                     End If
                                 Case "KALK13KDN1"
-                                    If Not container.Reader.IsDBNull(89) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk13Kdn1")) Then
                                         einartikellieferant.Kalk13Kdn1 = container.Reader.Item("Kalk13Kdn1").ToString
                                     End If
                                 Case "KALK13KDN2"
-                                    If Not container.Reader.IsDBNull(90) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk13Kdn2")) Then
                                         einartikellieferant.Kalk13Kdn2 = container.Reader.Item("Kalk13Kdn2").ToString
                                     End If
                                 Case "KALK13KDN3"
-                                    If Not container.Reader.IsDBNull(91) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk13Kdn3")) Then
                                         einartikellieferant.Kalk13Kdn3 = container.Reader.Item("Kalk13Kdn3").ToString
                                     End If
                                 Case "KALK14KDN1"
-                                    If Not container.Reader.IsDBNull(92) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk14Kdn1")) Then
                                         einartikellieferant.Kalk14Kdn1 = container.Reader.Item("Kalk14Kdn1").ToString
                                     End If
                                 Case "KALK14KDN2"
-                                    If Not container.Reader.IsDBNull(93) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk14Kdn2")) Then
                                         einartikellieferant.Kalk14Kdn2 = container.Reader.Item("Kalk14Kdn2").ToString
                                     End If
                                 Case "KALK14KDN3"
-                                    If Not container.Reader.IsDBNull(94) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk14Kdn3")) Then
                                         einartikellieferant.Kalk14Kdn3 = container.Reader.Item("Kalk14Kdn3").ToString
                                     End If
                                 Case "KALK15KDN1"
-                                    If Not container.Reader.IsDBNull(95) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk15Kdn1")) Then
                                         einartikellieferant.Kalk15Kdn1 = container.Reader.Item("Kalk15Kdn1").ToString
                                     End If
                                 Case "KALK15KDN2"
-                                    If Not container.Reader.IsDBNull(96) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk15Kdn2")) Then
                                         einartikellieferant.Kalk15Kdn2 = container.Reader.Item("Kalk15Kdn2").ToString
                                     End If
                                 Case "KALK15KDN3"
-                                    If Not container.Reader.IsDBNull(97) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kalk15Kdn3")) Then
                                         einartikellieferant.Kalk15Kdn3 = container.Reader.Item("Kalk15Kdn3").ToString
                                     End If
                                 Case "BESTAND"
-                                    If Not container.Reader.IsDBNull(98) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestand")) Then
                                         einartikellieferant.Bestand = container.Reader.Item("Bestand")
                                     End If
                                 Case "PREISVOM"
-                                    If Not container.Reader.IsDBNull(99) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("PreisVom")) Then
                                         einartikellieferant.PreisVom = container.Reader.Item("PreisVom").ToString
                                     End If
                                 Case "LIEFERANTENARBEZ"
-                                    If Not container.Reader.IsDBNull(100) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LieferantenArBez")) Then
                                         einartikellieferant.LieferantenArBez = container.Reader.Item("LieferantenArBez").ToString
                                     End If
                                 Case "EK_LW1"
-                                    If Not container.Reader.IsDBNull(101) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EK_LW1")) Then
                                         einartikellieferant.EK_LW1 = container.Reader.Item("EK_LW1").ToString
                                     End If
                                 Case "EK_LW2"
-                                    If Not container.Reader.IsDBNull(102) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EK_LW2")) Then
                                         einartikellieferant.EK_LW2 = container.Reader.Item("EK_LW2").ToString
                                     End If
                                 Case "EK_LW3"
-                                    If Not container.Reader.IsDBNull(103) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EK_LW3")) Then
                                         einartikellieferant.EK_LW3 = container.Reader.Item("EK_LW3").ToString
                                     End If
                                 Case "EK_LW4"
-                                    If Not container.Reader.IsDBNull(104) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EK_LW4")) Then
                                         einartikellieferant.EK_LW4 = container.Reader.Item("EK_LW4").ToString
                                     End If
                                 Case "EK_LW5"
-                                    If Not container.Reader.IsDBNull(105) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EK_LW5")) Then
                                         einartikellieferant.EK_LW5 = container.Reader.Item("EK_LW5").ToString
                                     End If
                                 Case "SORT"
-                                    If Not container.Reader.IsDBNull(106) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Sort")) Then
                                         einartikellieferant.Sort = container.Reader.Item("Sort")
                                     End If
                                 Case "TSTAMP"
-                                    If Not container.Reader.IsDBNull(107) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
                                         einartikellieferant.TStamp = container.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "DBLLIEFEKEURO"
-                                    If Not container.Reader.IsDBNull(108) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblLiefEKEuro")) Then
                                         einartikellieferant.dblLiefEKEuro = container.Reader.Item("dblLiefEKEuro")
                                     End If
                                 Case "DBLEKZOLL"
-                                    If Not container.Reader.IsDBNull(109) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblEKZoll")) Then
                                         einartikellieferant.dblEKZoll = container.Reader.Item("dblEKZoll")
                                     End If
                                 Case "DBLEKNEBENKOSTEN"
-                                    If Not container.Reader.IsDBNull(110) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblEKNebenkosten")) Then
                                         einartikellieferant.dblEKNebenkosten = container.Reader.Item("dblEKNebenkosten")
                                     End If
                             End Select

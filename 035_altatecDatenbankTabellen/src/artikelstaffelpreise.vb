@@ -342,67 +342,67 @@ Public Class artikelstaffelpreise
                             Select Case sSpalte.Trim
 
                                 Case "NUMMER"
-                                    If Not Datencontainer.Reader.IsDBNull(0) Then Datensatz.Nummer = CType(Datencontainer.Reader.Item("Nummer"), Long)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("Nummer")) Then Datensatz.Nummer = CType(Datencontainer.Reader.Item("Nummer"), Long)
 
                                 Case "INTERNEARTIKELNUMMER"
-                                    If Not Datencontainer.Reader.IsDBNull(1) Then Datensatz.InterneArtikelnummer = CType(Datencontainer.Reader.Item("InterneArtikelnummer"), Long)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("InterneArtikelnummer")) Then Datensatz.InterneArtikelnummer = CType(Datencontainer.Reader.Item("InterneArtikelnummer"), Long)
 
                                 Case "KUNDENART"
-                                    If Not Datencontainer.Reader.IsDBNull(2) Then Datensatz.Kundenart = CType(Datencontainer.Reader.Item("Kundenart"), Long)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("Kundenart")) Then Datensatz.Kundenart = CType(Datencontainer.Reader.Item("Kundenart"), Long)
 
                                 Case "MENGEVON"
-                                    If Not Datencontainer.Reader.IsDBNull(3) Then Datensatz.MengeVon = CType(Datencontainer.Reader.Item("MengeVon"), Long)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("MengeVon")) Then Datensatz.MengeVon = CType(Datencontainer.Reader.Item("MengeVon"), Long)
 
                                 Case "MENGEBIS"
-                                    If Not Datencontainer.Reader.IsDBNull(4) Then Datensatz.MengeBis = CType(Datencontainer.Reader.Item("MengeBis"), Long)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("MengeBis")) Then Datensatz.MengeBis = CType(Datencontainer.Reader.Item("MengeBis"), Long)
 
                                 Case "BETRAGDM"
-                                    If Not Datencontainer.Reader.IsDBNull(5) Then Datensatz.BetragDM = Datencontainer.Reader.Item("BetragDM").ToString
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("BetragDM")) Then Datensatz.BetragDM = Datencontainer.Reader.Item("BetragDM").ToString
 
                                 Case "BETRAGEURO"
-                                    If Not Datencontainer.Reader.IsDBNull(6) Then Datensatz.BetragEuro = Datencontainer.Reader.Item("BetragEuro").ToString
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("BetragEuro")) Then Datensatz.BetragEuro = Datencontainer.Reader.Item("BetragEuro").ToString
 
                                 Case "BETRAG2DM"
-                                    If Not Datencontainer.Reader.IsDBNull(7) Then Datensatz.Betrag2DM = Datencontainer.Reader.Item("Betrag2DM").ToString
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("Betrag2DM")) Then Datensatz.Betrag2DM = Datencontainer.Reader.Item("Betrag2DM").ToString
 
                                 Case "BETRAG2EURO"
-                                    If Not Datencontainer.Reader.IsDBNull(8) Then Datensatz.Betrag2Euro = Datencontainer.Reader.Item("Betrag2Euro").ToString
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("Betrag2Euro")) Then Datensatz.Betrag2Euro = Datencontainer.Reader.Item("Betrag2Euro").ToString
 
                                 Case "BETRAG3DM"
-                                    If Not Datencontainer.Reader.IsDBNull(9) Then Datensatz.Betrag3DM = Datencontainer.Reader.Item("Betrag3DM").ToString
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("Betrag3DM")) Then Datensatz.Betrag3DM = Datencontainer.Reader.Item("Betrag3DM").ToString
 
                                 Case "BETRAG3EURO"
-                                    If Not Datencontainer.Reader.IsDBNull(10) Then Datensatz.Betrag3Euro = Datencontainer.Reader.Item("Betrag3Euro").ToString
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("Betrag3Euro")) Then Datensatz.Betrag3Euro = Datencontainer.Reader.Item("Betrag3Euro").ToString
 
                                 Case "BETRAG4EURO"
-                                    If Not Datencontainer.Reader.IsDBNull(11) Then Datensatz.Betrag4Euro = Datencontainer.Reader.Item("Betrag4Euro").ToString
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("Betrag4Euro")) Then Datensatz.Betrag4Euro = Datencontainer.Reader.Item("Betrag4Euro").ToString
 
                                 Case "BETRAG5EURO"
-                                    If Not Datencontainer.Reader.IsDBNull(12) Then Datensatz.Betrag5Euro = Datencontainer.Reader.Item("Betrag5Euro").ToString
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("Betrag5Euro")) Then Datensatz.Betrag5Euro = Datencontainer.Reader.Item("Betrag5Euro").ToString
 
                                 Case "BETRAG6EURO"
-                                    If Not Datencontainer.Reader.IsDBNull(13) Then Datensatz.Betrag6Euro = Datencontainer.Reader.Item("Betrag6Euro").ToString
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("Betrag6Euro")) Then Datensatz.Betrag6Euro = Datencontainer.Reader.Item("Betrag6Euro").ToString
 
                                 Case "NEUERVK1"
-                                    If Not Datencontainer.Reader.IsDBNull(14) Then Datensatz.NeuerVK1 = CType(Datencontainer.Reader.Item("NeuerVK1"), Double)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("NeuerVK1")) Then Datensatz.NeuerVK1 = CType(Datencontainer.Reader.Item("NeuerVK1"), Double)
 
                                 Case "NEUERVK2"
-                                    If Not Datencontainer.Reader.IsDBNull(15) Then Datensatz.NeuerVK2 = CType(Datencontainer.Reader.Item("NeuerVK2"), Double)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("NeuerVK2")) Then Datensatz.NeuerVK2 = CType(Datencontainer.Reader.Item("NeuerVK2"), Double)
 
                                 Case "NEUERVK3"
-                                    If Not Datencontainer.Reader.IsDBNull(16) Then Datensatz.NeuerVK3 = CType(Datencontainer.Reader.Item("NeuerVK3"), Double)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("NeuerVK3")) Then Datensatz.NeuerVK3 = CType(Datencontainer.Reader.Item("NeuerVK3"), Double)
 
                                 Case "NEUERVK4"
-                                    If Not Datencontainer.Reader.IsDBNull(17) Then Datensatz.NeuerVK4 = CType(Datencontainer.Reader.Item("NeuerVK4"), Double)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("NeuerVK4")) Then Datensatz.NeuerVK4 = CType(Datencontainer.Reader.Item("NeuerVK4"), Double)
 
                                 Case "NEUERVK5"
-                                    If Not Datencontainer.Reader.IsDBNull(18) Then Datensatz.NeuerVK5 = CType(Datencontainer.Reader.Item("NeuerVK5"), Double)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("NeuerVK5")) Then Datensatz.NeuerVK5 = CType(Datencontainer.Reader.Item("NeuerVK5"), Double)
 
                                 Case "NEUERVK6"
-                                    If Not Datencontainer.Reader.IsDBNull(19) Then Datensatz.NeuerVK6 = CType(Datencontainer.Reader.Item("NeuerVK6"), Double)
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("NeuerVK6")) Then Datensatz.NeuerVK6 = CType(Datencontainer.Reader.Item("NeuerVK6"), Double)
 
                                 Case "TSTAMP"
-                                    If Not Datencontainer.Reader.IsDBNull(20) Then Datensatz.TStamp = Datencontainer.Reader.GetDateTime("TStamp")
+                                    If Not Datencontainer.Reader.IsDBNull(Datencontainer.Reader.GetOrdinal("TStamp")) Then Datensatz.TStamp = Datencontainer.Reader.GetDateTime("TStamp")
 
                             End Select
                         Next

@@ -1076,271 +1076,271 @@ Public Class artikelzusatz
 
                             Select Case sF.Trim
                                 Case "NUMMER"
-                                    If Container.Reader.IsDBNull(0) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) = False Then
                                         temp.Nummer = Container.Reader.Item("Nummer")
                                     End If
                                 Case "TEXT01"
-                                    If Container.Reader.IsDBNull(1) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text01")) = False Then
                                         temp.Text01 = Container.Reader.Item("Text01").ToString
                                     End If
                                 Case "TEXT02"
-                                    If Container.Reader.IsDBNull(2) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text02")) = False Then
                                         temp.Text02 = Container.Reader.Item("Text02").ToString
                                     End If
                                 Case "TEXT03"
-                                    If Container.Reader.IsDBNull(3) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text03")) = False Then
                                         temp.Text03 = Container.Reader.Item("Text03").ToString
                                     End If
                                 Case "TEXT04"
-                                    If Container.Reader.IsDBNull(4) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text04")) = False Then
                                         temp.Text04 = Container.Reader.Item("Text04").ToString
                                     End If
                                 Case "TEXT05"
-                                    If Container.Reader.IsDBNull(5) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text05")) = False Then
                                         temp.Text05 = Container.Reader.Item("Text05").ToString
                                     End If
                                 Case "TEXT06"
-                                    If Container.Reader.IsDBNull(6) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text06")) = False Then
                                         temp.Text06 = Container.Reader.Item("Text06").ToString
                                     End If
                                 Case "TEXT07"
-                                    If Container.Reader.IsDBNull(7) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text07")) = False Then
                                         temp.Text07 = Container.Reader.Item("Text07").ToString
                                     End If
                                 Case "TEXT08"
-                                    If Container.Reader.IsDBNull(8) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text08")) = False Then
                                         temp.Text08 = Container.Reader.Item("Text08").ToString
                                     End If
                                 Case "TEXT09"
-                                    If Container.Reader.IsDBNull(9) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text09")) = False Then
                                         temp.Text09 = Container.Reader.Item("Text09").ToString
                                     End If
                                 Case "TEXT10"
-                                    If Container.Reader.IsDBNull(10) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text10")) = False Then
                                         temp.Text10 = Container.Reader.Item("Text10").ToString
                                     End If
                                 Case "TEXT11"
-                                    If Container.Reader.IsDBNull(11) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text11")) = False Then
                                         temp.Text11 = Container.Reader.Item("Text11").ToString
                                     End If
                                 Case "TEXT12"
-                                    If Container.Reader.IsDBNull(12) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text12")) = False Then
                                         temp.Text12 = Container.Reader.Item("Text12").ToString
                                     End If
                                 Case "TEXT13"
-                                    If Container.Reader.IsDBNull(13) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text13")) = False Then
                                         temp.Text13 = Container.Reader.Item("Text13").ToString
                                     End If
                                 Case "TEXT14"
-                                    If Container.Reader.IsDBNull(14) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text14")) = False Then
                                         temp.Text14 = Container.Reader.Item("Text14").ToString
                                     End If
                                 Case "TEXT15"
-                                    If Container.Reader.IsDBNull(15) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text15")) = False Then
                                         temp.Text15 = Container.Reader.Item("Text15").ToString
                                     End If
                                 Case "TEXT16"
-                                    If Container.Reader.IsDBNull(16) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text16")) = False Then
                                         temp.Text16 = Container.Reader.Item("Text16").ToString
                                     End If
                                 Case "TEXT17"
-                                    If Container.Reader.IsDBNull(17) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text17")) = False Then
                                         temp.Text17 = Container.Reader.Item("Text17").ToString
                                     End If
                                 Case "TEXT18"
-                                    If Container.Reader.IsDBNull(18) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text18")) = False Then
                                         temp.Text18 = Container.Reader.Item("Text18").ToString
                                     End If
                                 Case "TEXT19"
-                                    If Container.Reader.IsDBNull(19) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text19")) = False Then
                                         temp.Text19 = Container.Reader.Item("Text19").ToString
                                     End If
                                 Case "TEXT20"
-                                    If Container.Reader.IsDBNull(20) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text20")) = False Then
                                         temp.Text20 = Container.Reader.Item("Text20").ToString
                                     End If
                                 Case "TEXT21"
-                                    If Container.Reader.IsDBNull(21) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text21")) = False Then
                                         temp.Text21 = Container.Reader.Item("Text21").ToString
                                     End If
                                 Case "TEXT22"
-                                    If Container.Reader.IsDBNull(22) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text22")) = False Then
                                         temp.Text22 = Container.Reader.Item("Text22").ToString
                                     End If
                                 Case "TEXT23"
-                                    If Container.Reader.IsDBNull(23) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text23")) = False Then
                                         temp.Text23 = Container.Reader.Item("Text23").ToString
                                     End If
                                 Case "TEXT24"
-                                    If Container.Reader.IsDBNull(24) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text24")) = False Then
                                         temp.Text24 = Container.Reader.Item("Text24").ToString
                                     End If
                                 Case "TEXT25"
-                                    If Container.Reader.IsDBNull(25) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text25")) = False Then
                                         temp.Text25 = Container.Reader.Item("Text25").ToString
                                     End If
                                 Case "TEXT26"
-                                    If Container.Reader.IsDBNull(26) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text26")) = False Then
                                         temp.Text26 = Container.Reader.Item("Text26").ToString
                                     End If
                                 Case "TEXT27"
-                                    If Container.Reader.IsDBNull(27) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text27")) = False Then
                                         temp.Text27 = Container.Reader.Item("Text27").ToString
                                     End If
                                 Case "TEXT28"
-                                    If Container.Reader.IsDBNull(28) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text28")) = False Then
                                         temp.Text28 = Container.Reader.Item("Text28").ToString
                                     End If
                                 Case "TEXT29"
-                                    If Container.Reader.IsDBNull(29) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text29")) = False Then
                                         temp.Text29 = Container.Reader.Item("Text29").ToString
                                     End If
                                 Case "TEXT30"
-                                    If Container.Reader.IsDBNull(30) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text30")) = False Then
                                         temp.Text30 = Container.Reader.Item("Text30").ToString
                                     End If
                                 Case "TEXT31"
-                                    If Container.Reader.IsDBNull(31) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text31")) = False Then
                                         temp.Text31 = Container.Reader.Item("Text31").ToString
                                     End If
                                 Case "TEXT32"
-                                    If Container.Reader.IsDBNull(32) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text32")) = False Then
                                         temp.Text32 = Container.Reader.Item("Text32").ToString
                                     End If
                                 Case "TEXT33"
-                                    If Container.Reader.IsDBNull(33) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text33")) = False Then
                                         temp.Text33 = Container.Reader.Item("Text33").ToString
                                     End If
                                 Case "TEXT34"
-                                    If Container.Reader.IsDBNull(34) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text34")) = False Then
                                         temp.Text34 = Container.Reader.Item("Text34").ToString
                                     End If
                                 Case "TEXT35"
-                                    If Container.Reader.IsDBNull(35) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text35")) = False Then
                                         temp.Text35 = Container.Reader.Item("Text35").ToString
                                     End If
                                 Case "TEXT36"
-                                    If Container.Reader.IsDBNull(36) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text36")) = False Then
                                         temp.Text36 = Container.Reader.Item("Text36").ToString
                                     End If
                                 Case "TEXT37"
-                                    If Container.Reader.IsDBNull(37) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text37")) = False Then
                                         temp.Text37 = Container.Reader.Item("Text37").ToString
                                     End If
                                 Case "TEXT38"
-                                    If Container.Reader.IsDBNull(38) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text38")) = False Then
                                         temp.Text38 = Container.Reader.Item("Text38").ToString
                                     End If
                                 Case "TEXT39"
-                                    If Container.Reader.IsDBNull(39) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text39")) = False Then
                                         temp.Text39 = Container.Reader.Item("Text39").ToString
                                     End If
                                 Case "TEXT40"
-                                    If Container.Reader.IsDBNull(40) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text40")) = False Then
                                         temp.Text40 = Container.Reader.Item("Text40").ToString
                                     End If
                                 Case "TEXT41"
-                                    If Container.Reader.IsDBNull(41) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text41")) = False Then
                                         temp.Text41 = Container.Reader.Item("Text41").ToString
                                     End If
                                 Case "TEXT42"
-                                    If Container.Reader.IsDBNull(42) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text42")) = False Then
                                         temp.Text42 = Container.Reader.Item("Text42").ToString
                                     End If
                                 Case "TEXT43"
-                                    If Container.Reader.IsDBNull(43) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text43")) = False Then
                                         temp.Text43 = Container.Reader.Item("Text43").ToString
                                     End If
                                 Case "TEXT44"
-                                    If Container.Reader.IsDBNull(44) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text44")) = False Then
                                         temp.Text44 = Container.Reader.Item("Text44").ToString
                                     End If
                                 Case "TEXT45"
-                                    If Container.Reader.IsDBNull(45) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text45")) = False Then
                                         temp.Text45 = Container.Reader.Item("Text45").ToString
                                     End If
                                 Case "TEXT46"
-                                    If Container.Reader.IsDBNull(46) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text46")) = False Then
                                         temp.Text46 = Container.Reader.Item("Text46").ToString
                                     End If
                                 Case "TEXT47"
-                                    If Container.Reader.IsDBNull(47) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text47")) = False Then
                                         temp.Text47 = Container.Reader.Item("Text47").ToString
                                     End If
                                 Case "TEXT48"
-                                    If Container.Reader.IsDBNull(48) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text48")) = False Then
                                         temp.Text48 = Container.Reader.Item("Text48").ToString
                                     End If
                                 Case "TEXT49"
-                                    If Container.Reader.IsDBNull(49) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text49")) = False Then
                                         temp.Text49 = Container.Reader.Item("Text49").ToString
                                     End If
                                 Case "TEXT50"
-                                    If Container.Reader.IsDBNull(50) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Text50")) = False Then
                                         temp.Text50 = Container.Reader.Item("Text50").ToString
                                     End If
                                 Case "MEMO01"
-                                    If Container.Reader.IsDBNull(51) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MEMO01")) = False Then
                                         temp.MEMO01 = Container.Reader.Item("MEMO01").ToString
                                     End If
                                 Case "MEMO02"
-                                    If Container.Reader.IsDBNull(52) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MEMO02")) = False Then
                                         temp.MEMO02 = Container.Reader.Item("MEMO02").ToString
                                     End If
                                 Case "MEMO03"
-                                    If Container.Reader.IsDBNull(53) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MEMO03")) = False Then
                                         temp.MEMO03 = Container.Reader.Item("MEMO03").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Container.Reader.IsDBNull(54) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) = False Then
                                         temp.TStamp = Container.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "KUNDENART1BETRAG"
-                                    If Container.Reader.IsDBNull(55) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart1Betrag")) = False Then
                                         temp.Kundenart1Betrag = Container.Reader.Item("Kundenart1Betrag")
                                     End If
                                 Case "KUNDENART1PROZENT"
-                                    If Container.Reader.IsDBNull(56) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart1Prozent")) = False Then
                                         temp.Kundenart1Prozent = Container.Reader.Item("Kundenart1Prozent")
                                     End If
                                 Case "KUNDENART2BETRAG"
-                                    If Container.Reader.IsDBNull(57) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart2Betrag")) = False Then
                                         temp.Kundenart2Betrag = Container.Reader.Item("Kundenart2Betrag")
                                     End If
                                 Case "KUNDENART2PROZENT"
-                                    If Container.Reader.IsDBNull(58) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart2Prozent")) = False Then
                                         temp.Kundenart2Prozent = Container.Reader.Item("Kundenart2Prozent")
                                     End If
                                 Case "KUNDENART3BETRAG"
-                                    If Container.Reader.IsDBNull(59) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart3Betrag")) = False Then
                                         temp.Kundenart3Betrag = Container.Reader.Item("Kundenart3Betrag")
                                     End If
                                 Case "KUNDENART3PROZENT"
-                                    If Container.Reader.IsDBNull(60) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart3Prozent")) = False Then
                                         temp.Kundenart3Prozent = Container.Reader.Item("Kundenart3Prozent")
                                     End If
                                 Case "KUNDENART4BETRAG"
-                                    If Container.Reader.IsDBNull(61) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart4Betrag")) = False Then
                                         temp.Kundenart4Betrag = Container.Reader.Item("Kundenart4Betrag")
                                     End If
                                 Case "KUNDENART4PROZENT"
-                                    If Container.Reader.IsDBNull(62) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart4Prozent")) = False Then
                                         temp.Kundenart4Prozent = Container.Reader.Item("Kundenart4Prozent")
                                     End If
                                 Case "KUNDENART5BETRAG"
-                                    If Container.Reader.IsDBNull(63) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart5Betrag")) = False Then
                                         temp.Kundenart5Betrag = Container.Reader.Item("Kundenart5Betrag")
                                     End If
                                 Case "KUNDENART5PROZENT"
-                                    If Container.Reader.IsDBNull(64) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart5Prozent")) = False Then
                                         temp.Kundenart5Prozent = Container.Reader.Item("Kundenart5Prozent")
                                     End If
                                 Case "KUNDENART6BETRAG"
-                                    If Container.Reader.IsDBNull(65) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart6Betrag")) = False Then
                                         temp.Kundenart6Betrag = Container.Reader.Item("Kundenart6Betrag")
                                     End If
                                 Case "KUNDENART6PROZENT"
-                                    If Container.Reader.IsDBNull(66) = False Then
+                                    If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenart6Prozent")) = False Then
                                         temp.Kundenart6Prozent = Container.Reader.Item("Kundenart6Prozent")
                                     End If
                             End Select

@@ -878,113 +878,113 @@ Public Class artikelzusatzrf
                             
                             Select Case s.Trim()
                             Case "NUMMER"
-                                If Not cont.Reader.IsDBNull(0) Then tmpData.Nummer = CLng(cont.Reader.Item("Nummer"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Nummer")) Then tmpData.Nummer = CLng(cont.Reader.Item("Nummer"))
                             Case "TSTAMP"
-                                If Not cont.Reader.IsDBNull(1) Then tmpData.TStamp = cont.Reader.GetDateTime("TStamp")
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("TStamp")) Then tmpData.TStamp = cont.Reader.GetDateTime("TStamp")
                             Case "STAFFEL1"
-                                If Not cont.Reader.IsDBNull(2) Then tmpData.Staffel1 = CLng(cont.Reader.Item("Staffel1"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Staffel1")) Then tmpData.Staffel1 = CLng(cont.Reader.Item("Staffel1"))
                             Case "STAFFEL2"
-                                If Not cont.Reader.IsDBNull(3) Then tmpData.Staffel2 = CLng(cont.Reader.Item("Staffel2"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Staffel2")) Then tmpData.Staffel2 = CLng(cont.Reader.Item("Staffel2"))
                             Case "STAFFEL3"
-                                If Not cont.Reader.IsDBNull(4) Then tmpData.Staffel3 = CLng(cont.Reader.Item("Staffel3"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Staffel3")) Then tmpData.Staffel3 = CLng(cont.Reader.Item("Staffel3"))
                             Case "STAFFEL4"
-                                If Not cont.Reader.IsDBNull(5) Then tmpData.Staffel4 = CLng(cont.Reader.Item("Staffel4"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Staffel4")) Then tmpData.Staffel4 = CLng(cont.Reader.Item("Staffel4"))
                             Case "STAFFEL5"
-                                If Not cont.Reader.IsDBNull(6) Then tmpData.Staffel5 = CLng(cont.Reader.Item("Staffel5"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Staffel5")) Then tmpData.Staffel5 = CLng(cont.Reader.Item("Staffel5"))
                             Case "PREISSTAFFEL1"
-                                If Not cont.Reader.IsDBNull(7) Then tmpData.PreisStaffel1 = CDbl(cont.Reader.Item("PreisStaffel1"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisStaffel1")) Then tmpData.PreisStaffel1 = CDbl(cont.Reader.Item("PreisStaffel1"))
                             Case "PREISSTAFFEL2"
-                                If Not cont.Reader.IsDBNull(8) Then tmpData.PreisStaffel2 = CDbl(cont.Reader.Item("PreisStaffel2"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisStaffel2")) Then tmpData.PreisStaffel2 = CDbl(cont.Reader.Item("PreisStaffel2"))
                             Case "PREISSTAFFEL3"
-                                If Not cont.Reader.IsDBNull(9) Then tmpData.PreisStaffel3 = CDbl(cont.Reader.Item("PreisStaffel3"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisStaffel3")) Then tmpData.PreisStaffel3 = CDbl(cont.Reader.Item("PreisStaffel3"))
                             Case "PREISSTAFFEL4"
-                                If Not cont.Reader.IsDBNull(10) Then tmpData.PreisStaffel4 = CDbl(cont.Reader.Item("PreisStaffel4"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisStaffel4")) Then tmpData.PreisStaffel4 = CDbl(cont.Reader.Item("PreisStaffel4"))
                             Case "PREISSTAFFEL5"
-                                If Not cont.Reader.IsDBNull(11) Then tmpData.PreisStaffel5 = CDbl(cont.Reader.Item("PreisStaffel5"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisStaffel5")) Then tmpData.PreisStaffel5 = CDbl(cont.Reader.Item("PreisStaffel5"))
                             Case "PREISSTAFFEL_GUELTIG_SEIT"
-                                If Not cont.Reader.IsDBNull(12) Then tmpData.PreisStaffel_Gueltig_seit = cont.Reader.GetDateTime("PreisStaffel_Gueltig_seit")
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisStaffel_Gueltig_seit")) Then tmpData.PreisStaffel_Gueltig_seit = cont.Reader.GetDateTime("PreisStaffel_Gueltig_seit")
                             Case "SONDERGUELTIG_VON"
-                                If Not cont.Reader.IsDBNull(13) Then tmpData.SonderGueltig_von = cont.Reader.GetDateTime("SonderGueltig_von")
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("SonderGueltig_von")) Then tmpData.SonderGueltig_von = cont.Reader.GetDateTime("SonderGueltig_von")
                             Case "SONDERGUELTIG_BIS"
-                                If Not cont.Reader.IsDBNull(14) Then tmpData.SonderGueltig_bis = cont.Reader.GetDateTime("SonderGueltig_bis")
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("SonderGueltig_bis")) Then tmpData.SonderGueltig_bis = cont.Reader.GetDateTime("SonderGueltig_bis")
                             Case "STAFFELSONDER1"
-                                If Not cont.Reader.IsDBNull(15) Then tmpData.StaffelSonder1 = CLng(cont.Reader.Item("StaffelSonder1"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("StaffelSonder1")) Then tmpData.StaffelSonder1 = CLng(cont.Reader.Item("StaffelSonder1"))
                             Case "STAFFELSONDER2"
-                                If Not cont.Reader.IsDBNull(16) Then tmpData.StaffelSonder2 = CLng(cont.Reader.Item("StaffelSonder2"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("StaffelSonder2")) Then tmpData.StaffelSonder2 = CLng(cont.Reader.Item("StaffelSonder2"))
                             Case "STAFFELSONDER3"
-                                If Not cont.Reader.IsDBNull(17) Then tmpData.StaffelSonder3 = CLng(cont.Reader.Item("StaffelSonder3"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("StaffelSonder3")) Then tmpData.StaffelSonder3 = CLng(cont.Reader.Item("StaffelSonder3"))
                             Case "STAFFELSONDER4"
-                                If Not cont.Reader.IsDBNull(18) Then tmpData.StaffelSonder4 = CLng(cont.Reader.Item("StaffelSonder4"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("StaffelSonder4")) Then tmpData.StaffelSonder4 = CLng(cont.Reader.Item("StaffelSonder4"))
                             Case "STAFFELSONDER5"
-                                If Not cont.Reader.IsDBNull(19) Then tmpData.StaffelSonder5 = CLng(cont.Reader.Item("StaffelSonder5"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("StaffelSonder5")) Then tmpData.StaffelSonder5 = CLng(cont.Reader.Item("StaffelSonder5"))
                             Case "PREISSONDER1"
-                                If Not cont.Reader.IsDBNull(20) Then tmpData.PreisSonder1 = CDbl(cont.Reader.Item("PreisSonder1"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisSonder1")) Then tmpData.PreisSonder1 = CDbl(cont.Reader.Item("PreisSonder1"))
                             Case "PREISSONDER2"
-                                If Not cont.Reader.IsDBNull(21) Then tmpData.PreisSonder2 = CDbl(cont.Reader.Item("PreisSonder2"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisSonder2")) Then tmpData.PreisSonder2 = CDbl(cont.Reader.Item("PreisSonder2"))
                             Case "PREISSONDER3"
-                                If Not cont.Reader.IsDBNull(22) Then tmpData.PreisSonder3 = CDbl(cont.Reader.Item("PreisSonder3"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisSonder3")) Then tmpData.PreisSonder3 = CDbl(cont.Reader.Item("PreisSonder3"))
                             Case "PREISSONDER4"
-                                If Not cont.Reader.IsDBNull(23) Then tmpData.PreisSonder4 = CDbl(cont.Reader.Item("PreisSonder4"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisSonder4")) Then tmpData.PreisSonder4 = CDbl(cont.Reader.Item("PreisSonder4"))
                             Case "PREISSONDER5"
-                                If Not cont.Reader.IsDBNull(24) Then tmpData.PreisSonder5 = CDbl(cont.Reader.Item("PreisSonder5"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("PreisSonder5")) Then tmpData.PreisSonder5 = CDbl(cont.Reader.Item("PreisSonder5"))
                             Case "BONUSSONDER1"
-                                If Not cont.Reader.IsDBNull(25) Then tmpData.BonusSonder1 = CLng(cont.Reader.Item("BonusSonder1"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("BonusSonder1")) Then tmpData.BonusSonder1 = CLng(cont.Reader.Item("BonusSonder1"))
                             Case "BONUSSONDER2"
-                                If Not cont.Reader.IsDBNull(26) Then tmpData.BonusSonder2 = CLng(cont.Reader.Item("BonusSonder2"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("BonusSonder2")) Then tmpData.BonusSonder2 = CLng(cont.Reader.Item("BonusSonder2"))
                             Case "BONUSSONDER3"
-                                If Not cont.Reader.IsDBNull(27) Then tmpData.BonusSonder3 = CLng(cont.Reader.Item("BonusSonder3"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("BonusSonder3")) Then tmpData.BonusSonder3 = CLng(cont.Reader.Item("BonusSonder3"))
                             Case "BONUSSONDER4"
-                                If Not cont.Reader.IsDBNull(28) Then tmpData.BonusSonder4 = CLng(cont.Reader.Item("BonusSonder4"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("BonusSonder4")) Then tmpData.BonusSonder4 = CLng(cont.Reader.Item("BonusSonder4"))
                             Case "BONUSSONDER5"
-                                If Not cont.Reader.IsDBNull(29) Then tmpData.BonusSonder5 = CLng(cont.Reader.Item("BonusSonder5"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("BonusSonder5")) Then tmpData.BonusSonder5 = CLng(cont.Reader.Item("BonusSonder5"))
                             Case "BONUSSONDERWERT"
-                                If Not cont.Reader.IsDBNull(30) Then tmpData.BonusSonderWert = CLng(cont.Reader.Item("BonusSonderWert"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("BonusSonderWert")) Then tmpData.BonusSonderWert = CLng(cont.Reader.Item("BonusSonderWert"))
                             Case "MATCHCODE_ARTIKELALT"
-                                If Not cont.Reader.IsDBNull(31) Then tmpData.MatchCode_ArtikelAlt = cont.Reader.Item("MatchCode_ArtikelAlt").ToString()
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("MatchCode_ArtikelAlt")) Then tmpData.MatchCode_ArtikelAlt = cont.Reader.Item("MatchCode_ArtikelAlt").ToString()
                             Case "LIEFBESTNR"
-                                If Not cont.Reader.IsDBNull(32) Then tmpData.LiefBestNr = cont.Reader.Item("LiefBestNr").ToString()
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("LiefBestNr")) Then tmpData.LiefBestNr = cont.Reader.Item("LiefBestNr").ToString()
                             Case "KZEMAILAKTION"
-                                If Not cont.Reader.IsDBNull(33) Then tmpData.KZEmailAktion = cont.Reader.Item("KZEmailAktion").ToString()
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("KZEmailAktion")) Then tmpData.KZEmailAktion = cont.Reader.Item("KZEmailAktion").ToString()
                             Case "VERTRIEBSUNTERDRUECKUNG"
-                                If Not cont.Reader.IsDBNull(34) Then tmpData.VertriebsUnterdrueckung = CInt(cont.Reader.Item("VertriebsUnterdrueckung"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("VertriebsUnterdrueckung")) Then tmpData.VertriebsUnterdrueckung = CInt(cont.Reader.Item("VertriebsUnterdrueckung"))
                             Case "BESTANDSFÜHRUNG"
-                                If Not cont.Reader.IsDBNull(35) Then tmpData.Bestandsführung = CInt(cont.Reader.Item("Bestandsführung"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Bestandsführung")) Then tmpData.Bestandsführung = CInt(cont.Reader.Item("Bestandsführung"))
                             Case "BESTELLBAR"
-                                If Not cont.Reader.IsDBNull(36) Then tmpData.Bestellbar = CInt(cont.Reader.Item("Bestellbar"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Bestellbar")) Then tmpData.Bestellbar = CInt(cont.Reader.Item("Bestellbar"))
                             Case "NR_OBERARTIKEL"
-                                If Not cont.Reader.IsDBNull(37) Then tmpData.NR_OberArtikel = cont.Reader.Item("NR_OberArtikel").ToString()
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("NR_OberArtikel")) Then tmpData.NR_OberArtikel = cont.Reader.Item("NR_OberArtikel").ToString()
                             Case "NR_PREISVERGLEICHSARTIKEL"
-                                If Not cont.Reader.IsDBNull(38) Then tmpData.NR_PreisvergleichsArtikel = cont.Reader.Item("NR_PreisvergleichsArtikel").ToString()
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("NR_PreisvergleichsArtikel")) Then tmpData.NR_PreisvergleichsArtikel = cont.Reader.Item("NR_PreisvergleichsArtikel").ToString()
                             Case "NORALPREIS"
-                                If Not cont.Reader.IsDBNull(39) Then tmpData.Noralpreis = CDbl(cont.Reader.Item("Noralpreis"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Noralpreis")) Then tmpData.Noralpreis = CDbl(cont.Reader.Item("Noralpreis"))
                             Case "MINDESTBESTELLMENGE"
-                                If Not cont.Reader.IsDBNull(40) Then tmpData.Mindestbestellmenge = CDbl(cont.Reader.Item("Mindestbestellmenge"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Mindestbestellmenge")) Then tmpData.Mindestbestellmenge = CDbl(cont.Reader.Item("Mindestbestellmenge"))
                             Case "ZUSATZKOSTEN"
-                                If Not cont.Reader.IsDBNull(41) Then tmpData.Zusatzkosten = CDbl(cont.Reader.Item("Zusatzkosten"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Zusatzkosten")) Then tmpData.Zusatzkosten = CDbl(cont.Reader.Item("Zusatzkosten"))
                             Case "AUFSCHLAG"
-                                If Not cont.Reader.IsDBNull(42) Then tmpData.Aufschlag = CDbl(cont.Reader.Item("Aufschlag"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Aufschlag")) Then tmpData.Aufschlag = CDbl(cont.Reader.Item("Aufschlag"))
                             Case "Z_BESTAND"
-                                If Not cont.Reader.IsDBNull(43) Then tmpData.Z_Bestand = CDbl(cont.Reader.Item("Z_Bestand"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Z_Bestand")) Then tmpData.Z_Bestand = CDbl(cont.Reader.Item("Z_Bestand"))
                             Case "Z_EK_LETZTER"
-                                If Not cont.Reader.IsDBNull(44) Then tmpData.Z_EK_Letzter = CDbl(cont.Reader.Item("Z_EK_Letzter"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Z_EK_Letzter")) Then tmpData.Z_EK_Letzter = CDbl(cont.Reader.Item("Z_EK_Letzter"))
                             Case "Z_ZUSATZKOSTEN"
-                                If Not cont.Reader.IsDBNull(45) Then tmpData.Z_ZusatzKosten = CDbl(cont.Reader.Item("Z_ZusatzKosten"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Z_ZusatzKosten")) Then tmpData.Z_ZusatzKosten = CDbl(cont.Reader.Item("Z_ZusatzKosten"))
                             Case "Z_AUFSCHLAG"
-                                If Not cont.Reader.IsDBNull(46) Then tmpData.Z_Aufschlag = CDbl(cont.Reader.Item("Z_Aufschlag"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Z_Aufschlag")) Then tmpData.Z_Aufschlag = CDbl(cont.Reader.Item("Z_Aufschlag"))
                             Case "ID"
-                                If Not cont.Reader.IsDBNull(47) Then tmpData.ID = CLng(cont.Reader.Item("ID"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("ID")) Then tmpData.ID = CLng(cont.Reader.Item("ID"))
                             Case "OHNEGERAETEZWANG"
-                                If Not cont.Reader.IsDBNull(48) Then tmpData.Ohnegeraetezwang = CInt(cont.Reader.Item("Ohnegeraetezwang"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Ohnegeraetezwang")) Then tmpData.Ohnegeraetezwang = CInt(cont.Reader.Item("Ohnegeraetezwang"))
                             Case "EXPORTIEREN"
-                                If Not cont.Reader.IsDBNull(49) Then tmpData.Exportieren = CInt(cont.Reader.Item("Exportieren"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Exportieren")) Then tmpData.Exportieren = CInt(cont.Reader.Item("Exportieren"))
                             Case "EIGENERARTIKEL"
-                                If Not cont.Reader.IsDBNull(50) Then tmpData.EigenerArtikel = CInt(cont.Reader.Item("EigenerArtikel"))
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("EigenerArtikel")) Then tmpData.EigenerArtikel = CInt(cont.Reader.Item("EigenerArtikel"))
                             Case "DAT_Z_EK_LETZTER"
-                                If Not cont.Reader.IsDBNull(51) Then tmpData.dat_Z_Ek_Letzter = cont.Reader.GetDateTime("dat_Z_Ek_Letzter")
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("dat_Z_Ek_Letzter")) Then tmpData.dat_Z_Ek_Letzter = cont.Reader.GetDateTime("dat_Z_Ek_Letzter")
                             Case "ARTIKELCODE"
-                                If Not cont.Reader.IsDBNull(52) Then tmpData.ArtikelCode = cont.Reader.Item("ArtikelCode").ToString()
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("ArtikelCode")) Then tmpData.ArtikelCode = cont.Reader.Item("ArtikelCode").ToString()
                             Case "HINWEIS_LOKAL"
-                                If Not cont.Reader.IsDBNull(53) Then tmpData.Hinweis_Lokal = cont.Reader.Item("Hinweis_Lokal").ToString()
+                                If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Hinweis_Lokal")) Then tmpData.Hinweis_Lokal = cont.Reader.Item("Hinweis_Lokal").ToString()
                             End Select
                         Next 
                     End If

@@ -173,25 +173,25 @@ Public Class attachments
             For Each sFeld As String In Felder
               Select Case sFeld.Trim
                 Case "NUMMER"
-                  If dispCon.Reader.IsDBNull(0) = False Then act.Nummer = dispCon.Reader("Nummer")
+                  If dispCon.Reader.IsDBNull(dispCon.Reader.GetOrdinal("Nummer")) = False Then act.Nummer = dispCon.Reader("Nummer")
                 Case "KORRNUMMER"
-                  If dispCon.Reader.IsDBNull(1) = False Then act.KorrNummer = dispCon.Reader("KorrNummer")
+                  If dispCon.Reader.IsDBNull(dispCon.Reader.GetOrdinal("KorrNummer")) = False Then act.KorrNummer = dispCon.Reader("KorrNummer")
                 Case "DATEINAME"
-                  If dispCon.Reader.IsDBNull(2) = False Then act.Dateiname = dispCon.Reader("Dateiname").ToString
+                  If dispCon.Reader.IsDBNull(dispCon.Reader.GetOrdinal("Dateiname")) = False Then act.Dateiname = dispCon.Reader("Dateiname").ToString
                 Case "DATEITYP"
-                  If dispCon.Reader.IsDBNull(3) = False Then act.Dateityp = dispCon.Reader("Dateityp").ToString
+                  If dispCon.Reader.IsDBNull(dispCon.Reader.GetOrdinal("Dateityp")) = False Then act.Dateityp = dispCon.Reader("Dateityp").ToString
                 Case "PFAD"
-                  If dispCon.Reader.IsDBNull(4) = False Then act.Pfad = dispCon.Reader("Pfad").ToString
+                  If dispCon.Reader.IsDBNull(dispCon.Reader.GetOrdinal("Pfad")) = False Then act.Pfad = dispCon.Reader("Pfad").ToString
                 Case "DATEIGROESSE"
-                  If dispCon.Reader.IsDBNull(5) = False Then act.Dateigroesse = dispCon.Reader("Dateigroesse")
+                  If dispCon.Reader.IsDBNull(dispCon.Reader.GetOrdinal("Dateigroesse")) = False Then act.Dateigroesse = dispCon.Reader("Dateigroesse")
                 Case "EMBEDDEDJN"
-                  If dispCon.Reader.IsDBNull(6) = False Then act.embeddedjn = dispCon.Reader("embeddedjn")
+                  If dispCon.Reader.IsDBNull(dispCon.Reader.GetOrdinal("embeddedjn")) = False Then act.embeddedjn = dispCon.Reader("embeddedjn")
                 Case "TSTAMP"
-                  If dispCon.Reader.IsDBNull(7) = False Then act.TStamp = dispCon.Reader.GetDateTime("TStamp")
+                  If dispCon.Reader.IsDBNull(dispCon.Reader.GetOrdinal("TStamp")) = False Then act.TStamp = dispCon.Reader.GetDateTime("TStamp")
                 Case "DATEI"
-                  If dispCon.Reader.IsDBNull(8) = False Then act.Datei = dispCon.Reader("Datei").ToString
+                  If dispCon.Reader.IsDBNull(dispCon.Reader.GetOrdinal("Datei")) = False Then act.Datei = dispCon.Reader("Datei").ToString
                 Case "POSITION"
-                  If dispCon.Reader.IsDBNull(9) = False Then act.Position = dispCon.Reader("Position")
+                  If dispCon.Reader.IsDBNull(dispCon.Reader.GetOrdinal("Position")) = False Then act.Position = dispCon.Reader("Position")
               End Select
             Next
           End If

@@ -1697,161 +1697,161 @@ Public Class auftrag0zusatz
                         For Each Feld In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If DbC.Reader.IsDBNull(0) = False Then nEL.Nummer = DbC.Reader("Nummer")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Nummer")) = False Then nEL.Nummer = DbC.Reader("Nummer")
                                 Case "VERS_NAME1"
-                                    If DbC.Reader.IsDBNull(1) = False Then nEL.Vers_Name1 = DbC.Reader("Vers_Name1").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Vers_Name1")) = False Then nEL.Vers_Name1 = DbC.Reader("Vers_Name1").ToString
                                 Case "VERS_NAME2"
-                                    If DbC.Reader.IsDBNull(2) = False Then nEL.Vers_Name2 = DbC.Reader("Vers_Name2").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Vers_Name2")) = False Then nEL.Vers_Name2 = DbC.Reader("Vers_Name2").ToString
                                 Case "VERS_NAME3"
-                                    If DbC.Reader.IsDBNull(3) = False Then nEL.Vers_Name3 = DbC.Reader("Vers_Name3").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Vers_Name3")) = False Then nEL.Vers_Name3 = DbC.Reader("Vers_Name3").ToString
                                 Case "VERS_STRASSE"
-                                    If DbC.Reader.IsDBNull(4) = False Then nEL.Vers_Strasse = DbC.Reader("Vers_Strasse").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Vers_Strasse")) = False Then nEL.Vers_Strasse = DbC.Reader("Vers_Strasse").ToString
                                 Case "VERS_PLZ"
-                                    If DbC.Reader.IsDBNull(5) = False Then nEL.Vers_PLZ = DbC.Reader("Vers_PLZ").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Vers_PLZ")) = False Then nEL.Vers_PLZ = DbC.Reader("Vers_PLZ").ToString
                                 Case "VERS_ORT"
-                                    If DbC.Reader.IsDBNull(6) = False Then nEL.Vers_Ort = DbC.Reader("Vers_Ort").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Vers_Ort")) = False Then nEL.Vers_Ort = DbC.Reader("Vers_Ort").ToString
                                 Case "VERS_LAND"
-                                    If DbC.Reader.IsDBNull(7) = False Then nEL.Vers_Land = DbC.Reader("Vers_Land").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Vers_Land")) = False Then nEL.Vers_Land = DbC.Reader("Vers_Land").ToString
                                 Case "VERS_ASP"
-                                    If DbC.Reader.IsDBNull(8) = False Then nEL.Vers_ASP = DbC.Reader("Vers_ASP").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Vers_ASP")) = False Then nEL.Vers_ASP = DbC.Reader("Vers_ASP").ToString
                                 Case "SONSTIGESJN01"
-                                    If DbC.Reader.IsDBNull(9) = False Then nEL.SonstigesJN01 = DbC.Reader("SonstigesJN01")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesJN01")) = False Then nEL.SonstigesJN01 = DbC.Reader("SonstigesJN01")
                                 Case "SONSTIGESJN02"
-                                    If DbC.Reader.IsDBNull(10) = False Then nEL.SonstigesJN02 = DbC.Reader("SonstigesJN02")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesJN02")) = False Then nEL.SonstigesJN02 = DbC.Reader("SonstigesJN02")
                                 Case "SONSTIGESJN03"
-                                    If DbC.Reader.IsDBNull(11) = False Then nEL.SonstigesJN03 = DbC.Reader("SonstigesJN03")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesJN03")) = False Then nEL.SonstigesJN03 = DbC.Reader("SonstigesJN03")
                                 Case "SONSTIGESJN04"
-                                    If DbC.Reader.IsDBNull(12) = False Then nEL.SonstigesJN04 = DbC.Reader("SonstigesJN04")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesJN04")) = False Then nEL.SonstigesJN04 = DbC.Reader("SonstigesJN04")
                                 Case "SONSTIGESJN05"
-                                    If DbC.Reader.IsDBNull(13) = False Then nEL.SonstigesJN05 = DbC.Reader("SonstigesJN05")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesJN05")) = False Then nEL.SonstigesJN05 = DbC.Reader("SonstigesJN05")
                                 Case "SONSTIGESJN06"
-                                    If DbC.Reader.IsDBNull(14) = False Then nEL.SonstigesJN06 = DbC.Reader("SonstigesJN06")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesJN06")) = False Then nEL.SonstigesJN06 = DbC.Reader("SonstigesJN06")
                                 Case "SONSTIGESJN07"
-                                    If DbC.Reader.IsDBNull(15) = False Then nEL.SonstigesJN07 = DbC.Reader("SonstigesJN07")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesJN07")) = False Then nEL.SonstigesJN07 = DbC.Reader("SonstigesJN07")
                                 Case "SONSTIGESJN08"
-                                    If DbC.Reader.IsDBNull(16) = False Then nEL.SonstigesJN08 = DbC.Reader("SonstigesJN08")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesJN08")) = False Then nEL.SonstigesJN08 = DbC.Reader("SonstigesJN08")
                                 Case "SONSTIGESJN09"
-                                    If DbC.Reader.IsDBNull(17) = False Then nEL.SonstigesJN09 = DbC.Reader("SonstigesJN09")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesJN09")) = False Then nEL.SonstigesJN09 = DbC.Reader("SonstigesJN09")
                                 Case "SONSTIGESJN10"
-                                    If DbC.Reader.IsDBNull(18) = False Then nEL.SonstigesJN10 = DbC.Reader("SonstigesJN10")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesJN10")) = False Then nEL.SonstigesJN10 = DbC.Reader("SonstigesJN10")
                                 Case "SONSTIGESTEXT01"
-                                    If DbC.Reader.IsDBNull(19) = False Then nEL.SonstigesText01 = DbC.Reader("SonstigesText01").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText01")) = False Then nEL.SonstigesText01 = DbC.Reader("SonstigesText01").ToString
                                 Case "SONSTIGESTEXT02"
-                                    If DbC.Reader.IsDBNull(20) = False Then nEL.SonstigesText02 = DbC.Reader("SonstigesText02").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText02")) = False Then nEL.SonstigesText02 = DbC.Reader("SonstigesText02").ToString
                                 Case "SONSTIGESTEXT03"
-                                    If DbC.Reader.IsDBNull(21) = False Then nEL.SonstigesText03 = DbC.Reader("SonstigesText03").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText03")) = False Then nEL.SonstigesText03 = DbC.Reader("SonstigesText03").ToString
                                 Case "SONSTIGESTEXT04"
-                                    If DbC.Reader.IsDBNull(22) = False Then nEL.SonstigesText04 = DbC.Reader("SonstigesText04").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText04")) = False Then nEL.SonstigesText04 = DbC.Reader("SonstigesText04").ToString
                                 Case "SONSTIGESTEXT05"
-                                    If DbC.Reader.IsDBNull(23) = False Then nEL.SonstigesText05 = DbC.Reader("SonstigesText05").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText05")) = False Then nEL.SonstigesText05 = DbC.Reader("SonstigesText05").ToString
                                 Case "SONSTIGESTEXT06"
-                                    If DbC.Reader.IsDBNull(24) = False Then nEL.SonstigesText06 = DbC.Reader("SonstigesText06").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText06")) = False Then nEL.SonstigesText06 = DbC.Reader("SonstigesText06").ToString
                                 Case "SONSTIGESTEXT07"
-                                    If DbC.Reader.IsDBNull(25) = False Then nEL.SonstigesText07 = DbC.Reader("SonstigesText07").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText07")) = False Then nEL.SonstigesText07 = DbC.Reader("SonstigesText07").ToString
                                 Case "SONSTIGESTEXT08"
-                                    If DbC.Reader.IsDBNull(26) = False Then nEL.SonstigesText08 = DbC.Reader("SonstigesText08").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText08")) = False Then nEL.SonstigesText08 = DbC.Reader("SonstigesText08").ToString
                                 Case "SONSTIGESTEXT09"
-                                    If DbC.Reader.IsDBNull(27) = False Then nEL.SonstigesText09 = DbC.Reader("SonstigesText09").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText09")) = False Then nEL.SonstigesText09 = DbC.Reader("SonstigesText09").ToString
                                 Case "SONSTIGESTEXT10"
-                                    If DbC.Reader.IsDBNull(28) = False Then nEL.SonstigesText10 = DbC.Reader("SonstigesText10").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText10")) = False Then nEL.SonstigesText10 = DbC.Reader("SonstigesText10").ToString
                                 Case "SONSTIGESMEMO01"
-                                    If DbC.Reader.IsDBNull(29) = False Then nEL.SonstigesMemo01 = DbC.Reader("SonstigesMemo01").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo01")) = False Then nEL.SonstigesMemo01 = DbC.Reader("SonstigesMemo01").ToString
                                 Case "SONSTIGESMEMO02"
-                                    If DbC.Reader.IsDBNull(30) = False Then nEL.SonstigesMemo02 = DbC.Reader("SonstigesMemo02").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo02")) = False Then nEL.SonstigesMemo02 = DbC.Reader("SonstigesMemo02").ToString
                                 Case "SONSTIGESMEMO03"
-                                    If DbC.Reader.IsDBNull(31) = False Then nEL.SonstigesMemo03 = DbC.Reader("SonstigesMemo03").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo03")) = False Then nEL.SonstigesMemo03 = DbC.Reader("SonstigesMemo03").ToString
                                 Case "SONSTIGESMEMO04"
-                                    If DbC.Reader.IsDBNull(32) = False Then nEL.SonstigesMemo04 = DbC.Reader("SonstigesMemo04").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo04")) = False Then nEL.SonstigesMemo04 = DbC.Reader("SonstigesMemo04").ToString
                                 Case "SONSTIGESMEMO05"
-                                    If DbC.Reader.IsDBNull(33) = False Then nEL.SonstigesMemo05 = DbC.Reader("SonstigesMemo05").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo05")) = False Then nEL.SonstigesMemo05 = DbC.Reader("SonstigesMemo05").ToString
                                 Case "SONSTIGESMEMO06"
-                                    If DbC.Reader.IsDBNull(34) = False Then nEL.SonstigesMemo06 = DbC.Reader("SonstigesMemo06").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo06")) = False Then nEL.SonstigesMemo06 = DbC.Reader("SonstigesMemo06").ToString
                                 Case "SONSTIGESMEMO07"
-                                    If DbC.Reader.IsDBNull(35) = False Then nEL.SonstigesMemo07 = DbC.Reader("SonstigesMemo07").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo07")) = False Then nEL.SonstigesMemo07 = DbC.Reader("SonstigesMemo07").ToString
                                 Case "SONSTIGESMEMO08"
-                                    If DbC.Reader.IsDBNull(36) = False Then nEL.SonstigesMemo08 = DbC.Reader("SonstigesMemo08").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo08")) = False Then nEL.SonstigesMemo08 = DbC.Reader("SonstigesMemo08").ToString
                                 Case "SONSTIGESMEMO09"
-                                    If DbC.Reader.IsDBNull(37) = False Then nEL.SonstigesMemo09 = DbC.Reader("SonstigesMemo09").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo09")) = False Then nEL.SonstigesMemo09 = DbC.Reader("SonstigesMemo09").ToString
                                 Case "SONSTIGESMEMO10"
-                                    If DbC.Reader.IsDBNull(38) = False Then nEL.SonstigesMemo10 = DbC.Reader("SonstigesMemo10").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo10")) = False Then nEL.SonstigesMemo10 = DbC.Reader("SonstigesMemo10").ToString
                                 Case "NAME1"
-                                    If DbC.Reader.IsDBNull(39) = False Then nEL.Name1 = DbC.Reader("Name1").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Name1")) = False Then nEL.Name1 = DbC.Reader("Name1").ToString
                                 Case "START1"
-                                    If DbC.Reader.IsDBNull(40) = False Then nEL.Start1 = DbC.Reader.GetDateTime("Start1")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Start1")) = False Then nEL.Start1 = DbC.Reader.GetDateTime("Start1")
                                 Case "ENDE1"
-                                    If DbC.Reader.IsDBNull(41) = False Then nEL.Ende1 = DbC.Reader.GetDateTime("Ende1")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Ende1")) = False Then nEL.Ende1 = DbC.Reader.GetDateTime("Ende1")
                                 Case "ABGESCHLOSSEN1"
-                                    If DbC.Reader.IsDBNull(42) = False Then nEL.Abgeschlossen1 = DbC.Reader("Abgeschlossen1")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Abgeschlossen1")) = False Then nEL.Abgeschlossen1 = DbC.Reader("Abgeschlossen1")
                                 Case "NAME2"
-                                    If DbC.Reader.IsDBNull(43) = False Then nEL.Name2 = DbC.Reader("Name2").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Name2")) = False Then nEL.Name2 = DbC.Reader("Name2").ToString
                                 Case "START2"
-                                    If DbC.Reader.IsDBNull(44) = False Then nEL.Start2 = DbC.Reader.GetDateTime("Start2")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Start2")) = False Then nEL.Start2 = DbC.Reader.GetDateTime("Start2")
                                 Case "ENDE2"
-                                    If DbC.Reader.IsDBNull(45) = False Then nEL.Ende2 = DbC.Reader.GetDateTime("Ende2")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Ende2")) = False Then nEL.Ende2 = DbC.Reader.GetDateTime("Ende2")
                                 Case "ABGESCHLOSSEN2"
-                                    If DbC.Reader.IsDBNull(46) = False Then nEL.Abgeschlossen2 = DbC.Reader("Abgeschlossen2")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Abgeschlossen2")) = False Then nEL.Abgeschlossen2 = DbC.Reader("Abgeschlossen2")
                                 Case "NAME3"
-                                    If DbC.Reader.IsDBNull(47) = False Then nEL.Name3 = DbC.Reader("Name3").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Name3")) = False Then nEL.Name3 = DbC.Reader("Name3").ToString
                                 Case "START3"
-                                    If DbC.Reader.IsDBNull(48) = False Then nEL.Start3 = DbC.Reader.GetDateTime("Start3")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Start3")) = False Then nEL.Start3 = DbC.Reader.GetDateTime("Start3")
                                 Case "ENDE3"
-                                    If DbC.Reader.IsDBNull(49) = False Then nEL.Ende3 = DbC.Reader.GetDateTime("Ende3")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Ende3")) = False Then nEL.Ende3 = DbC.Reader.GetDateTime("Ende3")
                                 Case "ABGESCHLOSSEN3"
-                                    If DbC.Reader.IsDBNull(50) = False Then nEL.Abgeschlossen3 = DbC.Reader("Abgeschlossen3")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Abgeschlossen3")) = False Then nEL.Abgeschlossen3 = DbC.Reader("Abgeschlossen3")
                                 Case "NAME4"
-                                    If DbC.Reader.IsDBNull(51) = False Then nEL.Name4 = DbC.Reader("Name4").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Name4")) = False Then nEL.Name4 = DbC.Reader("Name4").ToString
                                 Case "START4"
-                                    If DbC.Reader.IsDBNull(52) = False Then nEL.Start4 = DbC.Reader.GetDateTime("Start4")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Start4")) = False Then nEL.Start4 = DbC.Reader.GetDateTime("Start4")
                                 Case "ENDE4"
-                                    If DbC.Reader.IsDBNull(53) = False Then nEL.Ende4 = DbC.Reader.GetDateTime("Ende4")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Ende4")) = False Then nEL.Ende4 = DbC.Reader.GetDateTime("Ende4")
                                 Case "ABGESCHLOSSEN4"
-                                    If DbC.Reader.IsDBNull(54) = False Then nEL.Abgeschlossen4 = DbC.Reader("Abgeschlossen4")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Abgeschlossen4")) = False Then nEL.Abgeschlossen4 = DbC.Reader("Abgeschlossen4")
                                 Case "NAME5"
-                                    If DbC.Reader.IsDBNull(55) = False Then nEL.Name5 = DbC.Reader("Name5").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Name5")) = False Then nEL.Name5 = DbC.Reader("Name5").ToString
                                 Case "START5"
-                                    If DbC.Reader.IsDBNull(56) = False Then nEL.Start5 = DbC.Reader.GetDateTime("Start5")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Start5")) = False Then nEL.Start5 = DbC.Reader.GetDateTime("Start5")
                                 Case "ENDE5"
-                                    If DbC.Reader.IsDBNull(57) = False Then nEL.Ende5 = DbC.Reader.GetDateTime("Ende5")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Ende5")) = False Then nEL.Ende5 = DbC.Reader.GetDateTime("Ende5")
                                 Case "ABGESCHLOSSEN5"
-                                    If DbC.Reader.IsDBNull(58) = False Then nEL.Abgeschlossen5 = DbC.Reader("Abgeschlossen5")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Abgeschlossen5")) = False Then nEL.Abgeschlossen5 = DbC.Reader("Abgeschlossen5")
                                 Case "TSTAMP"
-                                    If DbC.Reader.IsDBNull(59) = False Then nEL.TStamp = DbC.Reader.GetDateTime("TStamp")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("TStamp")) = False Then nEL.TStamp = DbC.Reader.GetDateTime("TStamp")
                                 Case "MAHNUNG1"
-                                    If DbC.Reader.IsDBNull(60) = False Then nEL.Mahnung1 = DbC.Reader.GetDateTime("Mahnung1")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Mahnung1")) = False Then nEL.Mahnung1 = DbC.Reader.GetDateTime("Mahnung1")
                                 Case "MAHNUNG2"
-                                    If DbC.Reader.IsDBNull(61) = False Then nEL.Mahnung2 = DbC.Reader.GetDateTime("Mahnung2")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Mahnung2")) = False Then nEL.Mahnung2 = DbC.Reader.GetDateTime("Mahnung2")
                                 Case "MAHNUNG3"
-                                    If DbC.Reader.IsDBNull(62) = False Then nEL.Mahnung3 = DbC.Reader.GetDateTime("Mahnung3")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Mahnung3")) = False Then nEL.Mahnung3 = DbC.Reader.GetDateTime("Mahnung3")
                                 Case "MAHNUNG4"
-                                    If DbC.Reader.IsDBNull(63) = False Then nEL.Mahnung4 = DbC.Reader.GetDateTime("Mahnung4")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Mahnung4")) = False Then nEL.Mahnung4 = DbC.Reader.GetDateTime("Mahnung4")
                                 Case "VERS_TELEFON"
-                                    If DbC.Reader.IsDBNull(64) = False Then nEL.Vers_Telefon = DbC.Reader("Vers_Telefon").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Vers_Telefon")) = False Then nEL.Vers_Telefon = DbC.Reader("Vers_Telefon").ToString
                                 Case "VERS_TELEFAX"
-                                    If DbC.Reader.IsDBNull(65) = False Then nEL.Vers_Telefax = DbC.Reader("Vers_Telefax").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Vers_Telefax")) = False Then nEL.Vers_Telefax = DbC.Reader("Vers_Telefax").ToString
                                 Case "UPSLINKAUFTRAGSNR1"
-                                    If DbC.Reader.IsDBNull(66) = False Then nEL.UPSLinkAuftragsNr1 = DbC.Reader("UPSLinkAuftragsNr1").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("UPSLinkAuftragsNr1")) = False Then nEL.UPSLinkAuftragsNr1 = DbC.Reader("UPSLinkAuftragsNr1").ToString
                                 Case "UPSLINKAUFTRAGSNR2"
-                                    If DbC.Reader.IsDBNull(67) = False Then nEL.UPSLinkAuftragsNr2 = DbC.Reader("UPSLinkAuftragsNr2").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("UPSLinkAuftragsNr2")) = False Then nEL.UPSLinkAuftragsNr2 = DbC.Reader("UPSLinkAuftragsNr2").ToString
                                 Case "UPSLINKAUFTRAGSNR3"
-                                    If DbC.Reader.IsDBNull(68) = False Then nEL.UPSLinkAuftragsNr3 = DbC.Reader("UPSLinkAuftragsNr3").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("UPSLinkAuftragsNr3")) = False Then nEL.UPSLinkAuftragsNr3 = DbC.Reader("UPSLinkAuftragsNr3").ToString
                                 Case "UPSLINKAUFTRAGSNR4"
-                                    If DbC.Reader.IsDBNull(69) = False Then nEL.UPSLinkAuftragsNr4 = DbC.Reader("UPSLinkAuftragsNr4").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("UPSLinkAuftragsNr4")) = False Then nEL.UPSLinkAuftragsNr4 = DbC.Reader("UPSLinkAuftragsNr4").ToString
                                 Case "UPSLINKAUFTRAGSNR5"
-                                    If DbC.Reader.IsDBNull(70) = False Then nEL.UPSLinkAuftragsNr5 = DbC.Reader("UPSLinkAuftragsNr5").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("UPSLinkAuftragsNr5")) = False Then nEL.UPSLinkAuftragsNr5 = DbC.Reader("UPSLinkAuftragsNr5").ToString
                                 Case "UPSLINKAUFTRAGSNR6"
-                                    If DbC.Reader.IsDBNull(71) = False Then nEL.UPSLinkAuftragsNr6 = DbC.Reader("UPSLinkAuftragsNr6").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("UPSLinkAuftragsNr6")) = False Then nEL.UPSLinkAuftragsNr6 = DbC.Reader("UPSLinkAuftragsNr6").ToString
                                 Case "UPSLINKAUFTRAGSQNR"
-                                    If DbC.Reader.IsDBNull(72) = False Then nEL.UPSLinkAuftragsQNr = DbC.Reader("UPSLinkAuftragsQNr").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("UPSLinkAuftragsQNr")) = False Then nEL.UPSLinkAuftragsQNr = DbC.Reader("UPSLinkAuftragsQNr").ToString
                                 Case "TEILLIEFERUNG"
-                                    If DbC.Reader.IsDBNull(73) = False Then nEL.Teillieferung = DbC.Reader("Teillieferung")
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("Teillieferung")) = False Then nEL.Teillieferung = DbC.Reader("Teillieferung")
                                 Case "SONSTIGESTEXT11"
-                                    If DbC.Reader.IsDBNull(74) = False Then nEL.SonstigesText11 = DbC.Reader("SonstigesText11").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText11")) = False Then nEL.SonstigesText11 = DbC.Reader("SonstigesText11").ToString
                                 Case "SONSTIGESTEXT12"
-                                    If DbC.Reader.IsDBNull(75) = False Then nEL.SonstigesText12 = DbC.Reader("SonstigesText12").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesText12")) = False Then nEL.SonstigesText12 = DbC.Reader("SonstigesText12").ToString
                                 Case "SONSTIGESMEMO11"
-                                    If DbC.Reader.IsDBNull(76) = False Then nEL.SonstigesMemo11 = DbC.Reader("SonstigesMemo11").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo11")) = False Then nEL.SonstigesMemo11 = DbC.Reader("SonstigesMemo11").ToString
                                 Case "SONSTIGESMEMO12"
-                                    If DbC.Reader.IsDBNull(77) = False Then nEL.SonstigesMemo12 = DbC.Reader("SonstigesMemo12").ToString
+                                    If DbC.Reader.IsDBNull(DbC.Reader.GetOrdinal("SonstigesMemo12")) = False Then nEL.SonstigesMemo12 = DbC.Reader("SonstigesMemo12").ToString
                             End Select
                         Next
                     End If

@@ -151,19 +151,19 @@ Public Class auftragposzusatztext
                         For Each sFeld As String In Felder
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If container.Reader.IsDBNull(0) = False Then _entitie.Nummer = CType(container.Reader("Nummer"), Long)
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) = False Then _entitie.Nummer = CType(container.Reader("Nummer"), Long)
                                 Case "IPOSNR"
-                                    If container.Reader.IsDBNull(1) = False Then _entitie.IPosNr = CType(container.Reader("IPosNr"), Long)
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("IPosNr")) = False Then _entitie.IPosNr = CType(container.Reader("IPosNr"), Long)
                                 Case "ZTEXT1"
-                                    If container.Reader.IsDBNull(2) = False Then _entitie.ZText1 = container.Reader("ZText1").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ZText1")) = False Then _entitie.ZText1 = container.Reader("ZText1").ToString
                                 Case "ZTEXT2"
-                                    If container.Reader.IsDBNull(3) = False Then _entitie.ZText2 = container.Reader("ZText2").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ZText2")) = False Then _entitie.ZText2 = container.Reader("ZText2").ToString
                                 Case "ZTEXT3"
-                                    If container.Reader.IsDBNull(4) = False Then _entitie.ZText3 = container.Reader("ZText3").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ZText3")) = False Then _entitie.ZText3 = container.Reader("ZText3").ToString
                                 Case "ZTEXT4"
-                                    If container.Reader.IsDBNull(5) = False Then _entitie.ZText4 = container.Reader("ZText4").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ZText4")) = False Then _entitie.ZText4 = container.Reader("ZText4").ToString
                                 Case "TSTAMP"
-                                    If container.Reader.IsDBNull(6) = False Then _entitie.TStamp = container.Reader.GetDateTime("TStamp")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) = False Then _entitie.TStamp = container.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -137,17 +137,17 @@ Public Class auftragstext
                         For Each sFeld As String In Felder
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If container.Reader.IsDBNull(0) = False Then _entitie.Nummer = CType(container.Reader("Nummer"), Long)
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) = False Then _entitie.Nummer = CType(container.Reader("Nummer"), Long)
                                 Case "TEXTNUMMER"
-                                    If container.Reader.IsDBNull(1) = False Then _entitie.TextNummer = container.Reader("TextNummer").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("TextNummer")) = False Then _entitie.TextNummer = container.Reader("TextNummer").ToString
                                 Case "TEXT"
-                                    If container.Reader.IsDBNull(2) = False Then _entitie.Text = container.Reader("Text").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Text")) = False Then _entitie.Text = container.Reader("Text").ToString
                                 Case "MANDANT"
-                                    If container.Reader.IsDBNull(3) = False Then _entitie.Mandant = CType(container.Reader("Mandant"), Long)
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Mandant")) = False Then _entitie.Mandant = CType(container.Reader("Mandant"), Long)
                                 Case "SPRACHE"
-                                    If container.Reader.IsDBNull(4) = False Then _entitie.Sprache = container.Reader("Sprache").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Sprache")) = False Then _entitie.Sprache = container.Reader("Sprache").ToString
                                 Case "TSTAMP"
-                                    If container.Reader.IsDBNull(5) = False Then _entitie.TStamp = container.Reader.GetDateTime("TStamp")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) = False Then _entitie.TStamp = container.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

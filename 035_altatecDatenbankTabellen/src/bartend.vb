@@ -571,175 +571,175 @@ Public Class bartend
                                 
                                 Case "ARTIKELNUMMERINTERN"
                                     
-                                    If Not DB.Reader.IsDBNull(0) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ArtikelNummerIntern")) Then
                                         Record.ArtikelNummerIntern = DB.Reader("ArtikelNummerIntern")
                                     End If
                                     
                                 Case "SYMBOL01"
                                     
-                                    If Not DB.Reader.IsDBNull(1) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Symbol01")) Then
                                         Record.Symbol01 = DB.Reader("Symbol01").ToString
                                     End If
                                     
                                 Case "SYMBOL02"
                                     
-                                    If Not DB.Reader.IsDBNull(2) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Symbol02")) Then
                                         Record.Symbol02 = DB.Reader("Symbol02").ToString
                                     End If
                                     
                                 Case "SYMBOL03"
                                     
-                                    If Not DB.Reader.IsDBNull(3) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Symbol03")) Then
                                         Record.Symbol03 = DB.Reader("Symbol03").ToString
                                     End If
                                     
                                 Case "SYMBOL04"
                                     
-                                    If Not DB.Reader.IsDBNull(4) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Symbol04")) Then
                                         Record.Symbol04 = DB.Reader("Symbol04").ToString
                                     End If
                                     
                                 Case "SYMBOL05"
                                     
-                                    If Not DB.Reader.IsDBNull(5) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Symbol05")) Then
                                         Record.Symbol05 = DB.Reader("Symbol05").ToString
                                     End If
                                     
                                 Case "SYMBOL06"
                                     
-                                    If Not DB.Reader.IsDBNull(6) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Symbol06")) Then
                                         Record.Symbol06 = DB.Reader("Symbol06").ToString
                                     End If
                                     
                                 Case "SYMBOL07"
                                     
-                                    If Not DB.Reader.IsDBNull(7) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Symbol07")) Then
                                         Record.Symbol07 = DB.Reader("Symbol07").ToString
                                     End If
                                     
                                 Case "SYMBOL08"
                                     
-                                    If Not DB.Reader.IsDBNull(8) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Symbol08")) Then
                                         Record.Symbol08 = DB.Reader("Symbol08").ToString
                                     End If
                                     
                                 Case "SYMBOL09"
                                     
-                                    If Not DB.Reader.IsDBNull(9) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Symbol09")) Then
                                         Record.Symbol09 = DB.Reader("Symbol09").ToString
                                     End If
                                     
                                 Case "SYMBOL10"
                                     
-                                    If Not DB.Reader.IsDBNull(10) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Symbol10")) Then
                                         Record.Symbol10 = DB.Reader("Symbol10").ToString
                                     End If
                                     
                                 Case "BEZEICHNUNG01"
                                     
-                                    If Not DB.Reader.IsDBNull(11) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bezeichnung01")) Then
                                         Record.Bezeichnung01 = DB.Reader("Bezeichnung01").ToString
                                     End If
                                     
                                 Case "BEZEICHNUNG02"
                                     
-                                    If Not DB.Reader.IsDBNull(12) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bezeichnung02")) Then
                                         Record.Bezeichnung02 = DB.Reader("Bezeichnung02").ToString
                                     End If
                                     
                                 Case "BEZEICHNUNG03"
                                     
-                                    If Not DB.Reader.IsDBNull(13) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bezeichnung03")) Then
                                         Record.Bezeichnung03 = DB.Reader("Bezeichnung03").ToString
                                     End If
                                     
                                 Case "BEZEICHNUNG04"
                                     
-                                    If Not DB.Reader.IsDBNull(14) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bezeichnung04")) Then
                                         Record.Bezeichnung04 = DB.Reader("Bezeichnung04").ToString
                                     End If
                                     
                                 Case "BEZEICHNUNG05"
                                     
-                                    If Not DB.Reader.IsDBNull(15) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bezeichnung05")) Then
                                         Record.Bezeichnung05 = DB.Reader("Bezeichnung05").ToString
                                     End If
                                     
                                 Case "BEZEICHNUNG06"
                                     
-                                    If Not DB.Reader.IsDBNull(16) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bezeichnung06")) Then
                                         Record.Bezeichnung06 = DB.Reader("Bezeichnung06").ToString
                                     End If
                                     
                                 Case "BEZEICHNUNG07"
                                     
-                                    If Not DB.Reader.IsDBNull(17) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bezeichnung07")) Then
                                         Record.Bezeichnung07 = DB.Reader("Bezeichnung07").ToString
                                     End If
                                     
                                 Case "BEZEICHNUNG08"
                                     
-                                    If Not DB.Reader.IsDBNull(18) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bezeichnung08")) Then
                                         Record.Bezeichnung08 = DB.Reader("Bezeichnung08").ToString
                                     End If
                                     
                                 Case "BEZEICHNUNG09"
                                     
-                                    If Not DB.Reader.IsDBNull(19) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bezeichnung09")) Then
                                         Record.Bezeichnung09 = DB.Reader("Bezeichnung09").ToString
                                     End If
                                     
                                 Case "BEZEICHNUNG10"
                                     
-                                    If Not DB.Reader.IsDBNull(20) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bezeichnung10")) Then
                                         Record.Bezeichnung10 = DB.Reader("Bezeichnung10").ToString
                                     End If
                                     
                                 Case "SONSTIGES01"
                                     
-                                    If Not DB.Reader.IsDBNull(21) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges01")) Then
                                         Record.Sonstiges01 = DB.Reader("Sonstiges01").ToString
                                     End If
                                     
                                 Case "SONSTIGES02"
                                     
-                                    If Not DB.Reader.IsDBNull(22) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges02")) Then
                                         Record.Sonstiges02 = DB.Reader("Sonstiges02").ToString
                                     End If
                                     
                                 Case "SONSTIGES03"
                                     
-                                    If Not DB.Reader.IsDBNull(23) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges03")) Then
                                         Record.Sonstiges03 = DB.Reader("Sonstiges03").ToString
                                     End If
                                     
                                 Case "SONSTIGES04"
                                     
-                                    If Not DB.Reader.IsDBNull(24) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges04")) Then
                                         Record.Sonstiges04 = DB.Reader("Sonstiges04").ToString
                                     End If
                                     
                                 Case "SONSTIGES05"
                                     
-                                    If Not DB.Reader.IsDBNull(25) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sonstiges05")) Then
                                         Record.Sonstiges05 = DB.Reader("Sonstiges05").ToString
                                     End If
                                     
                                 Case "ETIKETT"
                                     
-                                    If Not DB.Reader.IsDBNull(26) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Etikett")) Then
                                         Record.Etikett = DB.Reader("Etikett").ToString
                                     End If
                                     
                                 Case "KOPIEN"
                                     
-                                    If Not DB.Reader.IsDBNull(27) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kopien")) Then
                                         Record.Kopien = DB.Reader("Kopien")
                                     End If
                                     
                                 Case "TSTAMP"
                                     
-                                    If Not DB.Reader.IsDBNull(28) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) Then
                                         Record.TStamp = DB.Reader.GetDateTime("TStamp")
                                     End If
                                     

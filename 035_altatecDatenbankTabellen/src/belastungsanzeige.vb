@@ -421,57 +421,57 @@ Public Function Getbelastungsanzeige(ByVal sFelder As String, ByVal WhereBedieng
 						Select Case sToken.Trim()
 
 							Case "NUMMER"
-								If Not tmpContainer.Reader.IsDBNull(0) Then tmpbelastungsanzeige.Nummer = CType(tmpContainer.Reader("Nummer"), Long)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Nummer")) Then tmpbelastungsanzeige.Nummer = CType(tmpContainer.Reader("Nummer"), Long)
 							Case "EMISNUMMER"
-								If Not tmpContainer.Reader.IsDBNull(1) Then tmpbelastungsanzeige.ALTATECNummer = CType(tmpContainer.Reader("ALTATECNummer"), Long)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("ALTATECNummer")) Then tmpbelastungsanzeige.ALTATECNummer = CType(tmpContainer.Reader("ALTATECNummer"), Long)
 							Case "ASPNUMMER"
-								If Not tmpContainer.Reader.IsDBNull(2) Then tmpbelastungsanzeige.ASPNummer = CType(tmpContainer.Reader("ASPNummer"), Long)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("ASPNummer")) Then tmpbelastungsanzeige.ASPNummer = CType(tmpContainer.Reader("ASPNummer"), Long)
 							Case "IARTNUMMER"
-								If Not tmpContainer.Reader.IsDBNull(3) Then tmpbelastungsanzeige.iArtNummer = CType(tmpContainer.Reader("iArtNummer"), Long)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("iArtNummer")) Then tmpbelastungsanzeige.iArtNummer = CType(tmpContainer.Reader("iArtNummer"), Long)
 							Case "FB"
-								If Not tmpContainer.Reader.IsDBNull(4) Then tmpbelastungsanzeige.FB = tmpContainer.Reader("FB").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("FB")) Then tmpbelastungsanzeige.FB = tmpContainer.Reader("FB").ToString
 							Case "ASP"
-								If Not tmpContainer.Reader.IsDBNull(5) Then tmpbelastungsanzeige.ASP = tmpContainer.Reader("ASP").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("ASP")) Then tmpbelastungsanzeige.ASP = tmpContainer.Reader("ASP").ToString
 							Case "ASPANREDE"
-								If Not tmpContainer.Reader.IsDBNull(6) Then tmpbelastungsanzeige.ASPAnrede = tmpContainer.Reader("ASPAnrede").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("ASPAnrede")) Then tmpbelastungsanzeige.ASPAnrede = tmpContainer.Reader("ASPAnrede").ToString
 							Case "EMAIL"
-								If Not tmpContainer.Reader.IsDBNull(7) Then tmpbelastungsanzeige.EMail = tmpContainer.Reader("EMail").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("EMail")) Then tmpbelastungsanzeige.EMail = tmpContainer.Reader("EMail").ToString
 							Case "TELEFAX"
-								If Not tmpContainer.Reader.IsDBNull(8) Then tmpbelastungsanzeige.Telefax = tmpContainer.Reader("Telefax").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Telefax")) Then tmpbelastungsanzeige.Telefax = tmpContainer.Reader("Telefax").ToString
 							Case "BETREFF"
-								If Not tmpContainer.Reader.IsDBNull(9) Then tmpbelastungsanzeige.Betreff = tmpContainer.Reader("Betreff").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Betreff")) Then tmpbelastungsanzeige.Betreff = tmpContainer.Reader("Betreff").ToString
 							Case "SPRACHE"
-								If Not tmpContainer.Reader.IsDBNull(10) Then tmpbelastungsanzeige.Sprache = tmpContainer.Reader("Sprache").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Sprache")) Then tmpbelastungsanzeige.Sprache = tmpContainer.Reader("Sprache").ToString
 							Case "LOGOJN"
-								If Not tmpContainer.Reader.IsDBNull(11) Then tmpbelastungsanzeige.LogoJN = tmpContainer.Reader("LogoJN").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("LogoJN")) Then tmpbelastungsanzeige.LogoJN = tmpContainer.Reader("LogoJN").ToString
 							Case "ARTIKELNUMMER"
-								If Not tmpContainer.Reader.IsDBNull(12) Then tmpbelastungsanzeige.Artikelnummer = tmpContainer.Reader("Artikelnummer").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Artikelnummer")) Then tmpbelastungsanzeige.Artikelnummer = tmpContainer.Reader("Artikelnummer").ToString
 							Case "DATUM"
-								If Not tmpContainer.Reader.IsDBNull(13) Then tmpbelastungsanzeige.Datum = tmpContainer.Reader.GetDateTime("Datum")
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Datum")) Then tmpbelastungsanzeige.Datum = tmpContainer.Reader.GetDateTime("Datum")
 							Case "DBLMENGE"
-								If Not tmpContainer.Reader.IsDBNull(14) Then tmpbelastungsanzeige.dblMenge = CType(tmpContainer.Reader("dblMenge"), Double)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("dblMenge")) Then tmpbelastungsanzeige.dblMenge = CType(tmpContainer.Reader("dblMenge"), Double)
 							Case "DBLEPREIS"
-								If Not tmpContainer.Reader.IsDBNull(15) Then tmpbelastungsanzeige.dblEPreis = CType(tmpContainer.Reader("dblEPreis"), Double)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("dblEPreis")) Then tmpbelastungsanzeige.dblEPreis = CType(tmpContainer.Reader("dblEPreis"), Double)
 							Case "DBLGPREIS"
-								If Not tmpContainer.Reader.IsDBNull(16) Then tmpbelastungsanzeige.dblGPreis = CType(tmpContainer.Reader("dblGPreis"), Double)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("dblGPreis")) Then tmpbelastungsanzeige.dblGPreis = CType(tmpContainer.Reader("dblGPreis"), Double)
 							Case "DBLMWST"
-								If Not tmpContainer.Reader.IsDBNull(17) Then tmpbelastungsanzeige.dblMwSt = CType(tmpContainer.Reader("dblMwSt"), Double)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("dblMwSt")) Then tmpbelastungsanzeige.dblMwSt = CType(tmpContainer.Reader("dblMwSt"), Double)
 							Case "DBLMWSTBETRAG"
-								If Not tmpContainer.Reader.IsDBNull(18) Then tmpbelastungsanzeige.dblMwStBetrag = CType(tmpContainer.Reader("dblMwStBetrag"), Double)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("dblMwStBetrag")) Then tmpbelastungsanzeige.dblMwStBetrag = CType(tmpContainer.Reader("dblMwStBetrag"), Double)
 							Case "DBLBRUTTO"
-								If Not tmpContainer.Reader.IsDBNull(19) Then tmpbelastungsanzeige.dblBrutto = CType(tmpContainer.Reader("dblBrutto"), Double)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("dblBrutto")) Then tmpbelastungsanzeige.dblBrutto = CType(tmpContainer.Reader("dblBrutto"), Double)
 							Case "VORTEXT"
-								If Not tmpContainer.Reader.IsDBNull(20) Then tmpbelastungsanzeige.VorText = tmpContainer.Reader("VorText").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("VorText")) Then tmpbelastungsanzeige.VorText = tmpContainer.Reader("VorText").ToString
 							Case "NACHTEXT"
-								If Not tmpContainer.Reader.IsDBNull(21) Then tmpbelastungsanzeige.NachText = tmpContainer.Reader("NachText").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("NachText")) Then tmpbelastungsanzeige.NachText = tmpContainer.Reader("NachText").ToString
 							Case "ANSCHRIFT"
-								If Not tmpContainer.Reader.IsDBNull(22) Then tmpbelastungsanzeige.Anschrift = tmpContainer.Reader("Anschrift").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Anschrift")) Then tmpbelastungsanzeige.Anschrift = tmpContainer.Reader("Anschrift").ToString
 							Case "ARTIKELBEZEICHNUNG"
-								If Not tmpContainer.Reader.IsDBNull(23) Then tmpbelastungsanzeige.Artikelbezeichnung = tmpContainer.Reader("Artikelbezeichnung").ToString
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Artikelbezeichnung")) Then tmpbelastungsanzeige.Artikelbezeichnung = tmpContainer.Reader("Artikelbezeichnung").ToString
 							Case "DBLPREISEINHAIT"
-								If Not tmpContainer.Reader.IsDBNull(24) Then tmpbelastungsanzeige.dblPreiseinhait = CType(tmpContainer.Reader("dblPreiseinhait"), Double)
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("dblPreiseinhait")) Then tmpbelastungsanzeige.dblPreiseinhait = CType(tmpContainer.Reader("dblPreiseinhait"), Double)
 							Case "TSTAMP"
-								If Not tmpContainer.Reader.IsDBNull(25) Then tmpbelastungsanzeige.TStamp = tmpContainer.Reader.GetDateTime("TStamp")
+								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("TStamp")) Then tmpbelastungsanzeige.TStamp = tmpContainer.Reader.GetDateTime("TStamp")
 						End Select
 					Next
 				End If

@@ -1912,499 +1912,499 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
 
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If entity.Reader.IsDBNull(0) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Nummer")) = False Then
                                         DatensatzLaden.Nummer = CLng(entity.Reader("Nummer"))
                                     End If
                                 Case "BESTELLNUMMER"
-                                    If entity.Reader.IsDBNull(1) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Bestellnummer")) = False Then
                                         DatensatzLaden.Bestellnummer = entity.Reader("Bestellnummer").ToString
                                     End If
                                 Case "LIEFERANTENNUMMER"
-                                    If entity.Reader.IsDBNull(2) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Lieferantennummer")) = False Then
                                         DatensatzLaden.Lieferantennummer = CLng(entity.Reader("Lieferantennummer"))
                                     End If
                                 Case "LIEFERANT"
-                                    If entity.Reader.IsDBNull(3) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Lieferant")) = False Then
                                         DatensatzLaden.Lieferant = entity.Reader("Lieferant").ToString
                                     End If
                                 Case "LIEFERANTMATCHCODE"
-                                    If entity.Reader.IsDBNull(4) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LieferantMatchCode")) = False Then
                                         DatensatzLaden.LieferantMatchCode = entity.Reader("LieferantMatchCode").ToString
                                     End If
                                 Case "LIEFERANTANSCHRIFT"
-                                    If entity.Reader.IsDBNull(5) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LieferantAnschrift")) = False Then
                                         DatensatzLaden.LieferantAnschrift = entity.Reader("LieferantAnschrift").ToString
                                     End If
                                 Case "LIEFERANTASP"
-                                    If entity.Reader.IsDBNull(6) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LieferantASP")) = False Then
                                         DatensatzLaden.LieferantASP = entity.Reader("LieferantASP").ToString
                                     End If
                                 Case "LIEFERANTASPANREDE"
-                                    If entity.Reader.IsDBNull(7) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LieferantASPAnrede")) = False Then
                                         DatensatzLaden.LieferantASPAnrede = entity.Reader("LieferantASPAnrede").ToString
                                     End If
                                 Case "LIEFERANTTELEFON"
-                                    If entity.Reader.IsDBNull(8) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LieferantTelefon")) = False Then
                                         DatensatzLaden.LieferantTelefon = entity.Reader("LieferantTelefon").ToString
                                     End If
                                 Case "LIEFERANTTELEFAX"
-                                    If entity.Reader.IsDBNull(9) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LieferantTelefax")) = False Then
                                         DatensatzLaden.LieferantTelefax = entity.Reader("LieferantTelefax").ToString
                                     End If
                                 Case "ANGELIEFERTJN"
-                                    If entity.Reader.IsDBNull(10) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("AngeliefertJN")) = False Then
                                         DatensatzLaden.AngeliefertJN = CInt(entity.Reader("AngeliefertJN"))
                                     End If
                                 Case "ANGESCHLOSSENJN"
-                                    If entity.Reader.IsDBNull(11) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("AngeschlossenJN")) = False Then
                                         DatensatzLaden.AngeschlossenJN = CInt(entity.Reader("AngeschlossenJN"))
                                     End If
                                 Case "INKASSEUEBERNOMMENJN"
-                                    If entity.Reader.IsDBNull(12) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("InKasseUebernommenJN")) = False Then
                                         DatensatzLaden.InKasseUebernommenJN = CInt(entity.Reader("InKasseUebernommenJN"))
                                     End If
                                 Case "BESTELLTJN"
-                                    If entity.Reader.IsDBNull(13) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("BestelltJN")) = False Then
                                         DatensatzLaden.BestelltJN = CInt(entity.Reader("BestelltJN"))
                                     End If
                                 Case "BESTELLUNGGEDRUCKTAM"
-                                    If entity.Reader.IsDBNull(14) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("BestellungGedrucktAm")) = False Then
                                         DatensatzLaden.BestellungGedrucktAm = entity.Reader.GetDateTime("BestellungGedrucktAm")
                                     End If
                                 Case "BESTELLUNGGEDRUCKTVON"
-                                    If entity.Reader.IsDBNull(15) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("BestellungGedrucktVon")) = False Then
                                         DatensatzLaden.BestellungGedrucktVon = entity.Reader("BestellungGedrucktVon").ToString
                                     End If
                                 Case "ANGELEGTAM"
-                                    If entity.Reader.IsDBNull(16) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("AngelegtAm")) = False Then
                                         DatensatzLaden.AngelegtAm = entity.Reader.GetDateTime("AngelegtAm")
                                     End If
                                 Case "ANGELEGTVON"
-                                    If entity.Reader.IsDBNull(17) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("AngelegtVon")) = False Then
                                         DatensatzLaden.AngelegtVon = entity.Reader("AngelegtVon").ToString
                                     End If
                                 Case "GEAENDERTAM"
-                                    If entity.Reader.IsDBNull(18) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("GeaendertAm")) = False Then
                                         DatensatzLaden.GeaendertAm = entity.Reader.GetDateTime("GeaendertAm")
                                     End If
                                 Case "GEAENDERTVON"
-                                    If entity.Reader.IsDBNull(19) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("GeaendertVon")) = False Then
                                         DatensatzLaden.GeaendertVon = entity.Reader("GeaendertVon").ToString
                                     End If
                                 Case "BEZAHLTAM"
-                                    If entity.Reader.IsDBNull(20) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("BezahltAm")) = False Then
                                         DatensatzLaden.BezahltAm = entity.Reader.GetDateTime("BezahltAm")
                                     End If
                                 Case "BEZAHLTVON"
-                                    If entity.Reader.IsDBNull(21) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("BezahltVon")) = False Then
                                         DatensatzLaden.BezahltVon = entity.Reader("BezahltVon").ToString
                                     End If
                                 Case "BESCHREIBUNG"
-                                    If entity.Reader.IsDBNull(22) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Beschreibung")) = False Then
                                         DatensatzLaden.Beschreibung = entity.Reader("Beschreibung").ToString
                                     End If
                                 Case "BEMERKUNG"
-                                    If entity.Reader.IsDBNull(23) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Bemerkung")) = False Then
                                         DatensatzLaden.Bemerkung = entity.Reader("Bemerkung").ToString
                                     End If
                                 Case "BEZAHLUNG"
-                                    If entity.Reader.IsDBNull(24) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Bezahlung")) = False Then
                                         DatensatzLaden.Bezahlung = entity.Reader("Bezahlung").ToString
                                     End If
                                 Case "WÄHRUNG"
-                                    If entity.Reader.IsDBNull(25) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Währung")) = False Then
                                         DatensatzLaden.Währung = entity.Reader("Währung").ToString
                                     End If
                                 Case "RECHNUNGSANSCHRIFT"
-                                    If entity.Reader.IsDBNull(26) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Rechnungsanschrift")) = False Then
                                         DatensatzLaden.Rechnungsanschrift = entity.Reader("Rechnungsanschrift").ToString
                                     End If
                                 Case "LIEFERANSCHRIFT"
-                                    If entity.Reader.IsDBNull(27) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Lieferanschrift")) = False Then
                                         DatensatzLaden.Lieferanschrift = entity.Reader("Lieferanschrift").ToString
                                     End If
                                 Case "NETTODM"
-                                    If entity.Reader.IsDBNull(28) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("NettoDM")) = False Then
                                         DatensatzLaden.NettoDM = entity.Reader("NettoDM").ToString
                                     End If
                                 Case "NETTOEURO"
-                                    If entity.Reader.IsDBNull(29) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("NettoEuro")) = False Then
                                         DatensatzLaden.NettoEuro = entity.Reader("NettoEuro").ToString
                                     End If
                                 Case "BRUTTODM"
-                                    If entity.Reader.IsDBNull(30) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("BruttoDM")) = False Then
                                         DatensatzLaden.BruttoDM = entity.Reader("BruttoDM").ToString
                                     End If
                                 Case "BRUTTOEURO"
-                                    If entity.Reader.IsDBNull(31) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("BruttoEuro")) = False Then
                                         DatensatzLaden.BruttoEuro = entity.Reader("BruttoEuro").ToString
                                     End If
                                 Case "PROTODM"
-                                    If entity.Reader.IsDBNull(32) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("ProtoDM")) = False Then
                                         DatensatzLaden.ProtoDM = entity.Reader("ProtoDM").ToString
                                     End If
                                 Case "PORTOEURO"
-                                    If entity.Reader.IsDBNull(33) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("PortoEuro")) = False Then
                                         DatensatzLaden.PortoEuro = entity.Reader("PortoEuro").ToString
                                     End If
                                 Case "DRUCKNETTO"
-                                    If entity.Reader.IsDBNull(34) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("DruckNetto")) = False Then
                                         DatensatzLaden.DruckNetto = entity.Reader("DruckNetto").ToString
                                     End If
                                 Case "DRUCKBRUTTO"
-                                    If entity.Reader.IsDBNull(35) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("DruckBrutto")) = False Then
                                         DatensatzLaden.DruckBrutto = entity.Reader("DruckBrutto").ToString
                                     End If
                                 Case "DRUCKPROTO"
-                                    If entity.Reader.IsDBNull(36) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("DruckProto")) = False Then
                                         DatensatzLaden.DruckProto = entity.Reader("DruckProto").ToString
                                     End If
                                 Case "DRUCKMWST"
-                                    If entity.Reader.IsDBNull(37) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("DruckMwSt")) = False Then
                                         DatensatzLaden.DruckMwSt = entity.Reader("DruckMwSt").ToString
                                     End If
                                 Case "DBLNETTODM"
-                                    If entity.Reader.IsDBNull(38) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblNettoDM")) = False Then
                                         DatensatzLaden.dblNettoDM = CDbl(entity.Reader("dblNettoDM"))
                                     End If
                                 Case "DBLNETTOEURO"
-                                    If entity.Reader.IsDBNull(39) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblNettoEuro")) = False Then
                                         DatensatzLaden.dblNettoEuro = CDbl(entity.Reader("dblNettoEuro"))
                                     End If
                                 Case "DBLBRUTTODM"
-                                    If entity.Reader.IsDBNull(40) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblBruttoDM")) = False Then
                                         DatensatzLaden.dblBruttoDM = CDbl(entity.Reader("dblBruttoDM"))
                                     End If
                                 Case "DBLBRUTTOEURO"
-                                    If entity.Reader.IsDBNull(41) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblBruttoEuro")) = False Then
                                         DatensatzLaden.dblBruttoEuro = CDbl(entity.Reader("dblBruttoEuro"))
                                     End If
                                 Case "DBLPROTODM"
-                                    If entity.Reader.IsDBNull(42) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblProtoDM")) = False Then
                                         DatensatzLaden.dblProtoDM = CDbl(entity.Reader("dblProtoDM"))
                                     End If
                                 Case "DBLPORTOEURO"
-                                    If entity.Reader.IsDBNull(43) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblPortoEuro")) = False Then
                                         DatensatzLaden.dblPortoEuro = CDbl(entity.Reader("dblPortoEuro"))
                                     End If
                                 Case "DBLDRUCKNETTO"
-                                    If entity.Reader.IsDBNull(44) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblDruckNetto")) = False Then
                                         DatensatzLaden.dblDruckNetto = CDbl(entity.Reader("dblDruckNetto"))
                                     End If
                                 Case "DBLDRUCKBRUTTO"
-                                    If entity.Reader.IsDBNull(45) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblDruckBrutto")) = False Then
                                         DatensatzLaden.dblDruckBrutto = CDbl(entity.Reader("dblDruckBrutto"))
                                     End If
                                 Case "MWST"
-                                    If entity.Reader.IsDBNull(46) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("MwSt")) = False Then
                                         DatensatzLaden.MwSt = entity.Reader("MwSt").ToString
                                     End If
                                 Case "MANDANT"
-                                    If entity.Reader.IsDBNull(47) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Mandant")) = False Then
                                         DatensatzLaden.Mandant = entity.Reader("Mandant").ToString
                                     End If
                                 Case "PROTOFREIDM"
-                                    If entity.Reader.IsDBNull(48) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("ProtoFreiDM")) = False Then
                                         DatensatzLaden.ProtoFreiDM = entity.Reader("ProtoFreiDM").ToString
                                     End If
                                 Case "PROTOFREIEURO"
-                                    If entity.Reader.IsDBNull(49) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("ProtoFreiEuro")) = False Then
                                         DatensatzLaden.ProtoFreiEuro = entity.Reader("ProtoFreiEuro").ToString
                                     End If
                                 Case "LIEFERANTPROTODM"
-                                    If entity.Reader.IsDBNull(50) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LieferantProtoDM")) = False Then
                                         DatensatzLaden.LieferantProtoDM = entity.Reader("LieferantProtoDM").ToString
                                     End If
                                 Case "LIEFERANTPROTOEURO"
-                                    If entity.Reader.IsDBNull(51) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LieferantProtoEuro")) = False Then
                                         DatensatzLaden.LieferantProtoEuro = entity.Reader("LieferantProtoEuro").ToString
                                     End If
                                 Case "KUNDENNUMMER"
-                                    If entity.Reader.IsDBNull(52) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Kundennummer")) = False Then
                                         DatensatzLaden.Kundennummer = entity.Reader("Kundennummer").ToString
                                     End If
                                 Case "LIEFERANTENRABATT"
-                                    If entity.Reader.IsDBNull(53) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Lieferantenrabatt")) = False Then
                                         DatensatzLaden.Lieferantenrabatt = entity.Reader("Lieferantenrabatt").ToString
                                     End If
                                 Case "LIEFERANTENEMAIL"
-                                    If entity.Reader.IsDBNull(54) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LieferantenEMail")) = False Then
                                         DatensatzLaden.LieferantenEMail = entity.Reader("LieferantenEMail").ToString
                                     End If
                                 Case "WUNSCHTERMIN"
-                                    If entity.Reader.IsDBNull(55) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("WunschTermin")) = False Then
                                         DatensatzLaden.WunschTermin = entity.Reader("WunschTermin").ToString
                                     End If
                                 Case "TELEFAXANWAHLSTRING"
-                                    If entity.Reader.IsDBNull(56) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("TelefaxAnwahlString")) = False Then
                                         DatensatzLaden.TelefaxAnwahlString = entity.Reader("TelefaxAnwahlString").ToString
                                     End If
                                 Case "ZUSATZ"
-                                    If entity.Reader.IsDBNull(57) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Zusatz")) = False Then
                                         DatensatzLaden.Zusatz = entity.Reader("Zusatz").ToString
                                     End If
                                 Case "LK_NETTO"
-                                    If entity.Reader.IsDBNull(58) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LK_Netto")) = False Then
                                         DatensatzLaden.LK_Netto = CDbl(entity.Reader("LK_Netto"))
                                     End If
                                 Case "LK_BRUTTO"
-                                    If entity.Reader.IsDBNull(59) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LK_Brutto")) = False Then
                                         DatensatzLaden.LK_Brutto = CDbl(entity.Reader("LK_Brutto"))
                                     End If
                                 Case "LK_PORTO"
-                                    If entity.Reader.IsDBNull(60) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LK_Porto")) = False Then
                                         DatensatzLaden.LK_Porto = CDbl(entity.Reader("LK_Porto"))
                                     End If
                                 Case "LK_MWST"
-                                    If entity.Reader.IsDBNull(61) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LK_MwSt")) = False Then
                                         DatensatzLaden.LK_MwSt = CDbl(entity.Reader("LK_MwSt"))
                                     End If
                                 Case "KURS"
-                                    If entity.Reader.IsDBNull(62) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Kurs")) = False Then
                                         DatensatzLaden.Kurs = CDbl(entity.Reader("Kurs"))
                                     End If
                                 Case "PROJEKTNUMMER"
-                                    If entity.Reader.IsDBNull(63) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Projektnummer")) = False Then
                                         DatensatzLaden.Projektnummer = entity.Reader("Projektnummer").ToString
                                     End If
                                 Case "SPRACHE"
-                                    If entity.Reader.IsDBNull(64) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Sprache")) = False Then
                                         DatensatzLaden.Sprache = entity.Reader("Sprache").ToString
                                     End If
                                 Case "DRUCKLOGO"
-                                    If entity.Reader.IsDBNull(65) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("DruckLogo")) = False Then
                                         DatensatzLaden.DruckLogo = CLng(entity.Reader("DruckLogo"))
                                     End If
                                 Case "WASDRUCKEN"
-                                    If entity.Reader.IsDBNull(66) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("WasDrucken")) = False Then
                                         DatensatzLaden.WasDrucken = CLng(entity.Reader("WasDrucken"))
                                     End If
                                 Case "DRUCKENMANDANT"
-                                    If entity.Reader.IsDBNull(67) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("DruckenMandant")) = False Then
                                         DatensatzLaden.DruckenMandant = CLng(entity.Reader("DruckenMandant"))
                                     End If
                                 Case "LIEFADR"
-                                    If entity.Reader.IsDBNull(68) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LiefAdr")) = False Then
                                         DatensatzLaden.LiefAdr = CLng(entity.Reader("LiefAdr"))
                                     End If
                                 Case "RECHADR"
-                                    If entity.Reader.IsDBNull(69) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("RechAdr")) = False Then
                                         DatensatzLaden.RechAdr = CLng(entity.Reader("RechAdr"))
                                     End If
                                 Case "PROJEKTBESCHREIBUNG"
-                                    If entity.Reader.IsDBNull(70) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("ProjektBeschreibung")) = False Then
                                         DatensatzLaden.ProjektBeschreibung = entity.Reader("ProjektBeschreibung").ToString
                                     End If
                                 Case "USER"
-                                    If entity.Reader.IsDBNull(71) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("User")) = False Then
                                         DatensatzLaden.User = entity.Reader("User").ToString
                                     End If
                                 Case "USEREMAIL"
-                                    If entity.Reader.IsDBNull(72) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("UserEMail")) = False Then
                                         DatensatzLaden.UserEMail = entity.Reader("UserEMail").ToString
                                     End If
                                 Case "USERZEICHEN"
-                                    If entity.Reader.IsDBNull(73) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("UserZeichen")) = False Then
                                         DatensatzLaden.UserZeichen = entity.Reader("UserZeichen").ToString
                                     End If
                                 Case "USERTELEFON"
-                                    If entity.Reader.IsDBNull(74) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("UserTelefon")) = False Then
                                         DatensatzLaden.UserTelefon = entity.Reader("UserTelefon").ToString
                                     End If
                                 Case "USERTELEFAX"
-                                    If entity.Reader.IsDBNull(75) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("UserTelefax")) = False Then
                                         DatensatzLaden.UserTelefax = entity.Reader("UserTelefax").ToString
                                     End If
                                 Case "USERMOBIL"
-                                    If entity.Reader.IsDBNull(76) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("UserMobil")) = False Then
                                         DatensatzLaden.UserMobil = entity.Reader("UserMobil").ToString
                                     End If
                                 Case "USERTITEL"
-                                    If entity.Reader.IsDBNull(77) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("UserTitel")) = False Then
                                         DatensatzLaden.UserTitel = entity.Reader("UserTitel").ToString
                                     End If
                                 Case "ZAHLUNGSBEDINGUNGEN"
-                                    If entity.Reader.IsDBNull(78) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Zahlungsbedingungen")) = False Then
                                         DatensatzLaden.Zahlungsbedingungen = entity.Reader("Zahlungsbedingungen").ToString
                                     End If
                                 Case "LIEFERART"
-                                    If entity.Reader.IsDBNull(79) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Lieferart")) = False Then
                                         DatensatzLaden.Lieferart = entity.Reader("Lieferart").ToString
                                     End If
                                 Case "LIEFERTERMIN"
-                                    If entity.Reader.IsDBNull(80) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Liefertermin")) = False Then
                                         DatensatzLaden.Liefertermin = entity.Reader("Liefertermin").ToString
                                     End If
                                 Case "SONSTIGES1"
-                                    If entity.Reader.IsDBNull(81) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Sonstiges1")) = False Then
                                         DatensatzLaden.Sonstiges1 = entity.Reader("Sonstiges1").ToString
                                     End If
                                 Case "SONSTIGES2"
-                                    If entity.Reader.IsDBNull(82) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Sonstiges2")) = False Then
                                         DatensatzLaden.Sonstiges2 = entity.Reader("Sonstiges2").ToString
                                     End If
                                 Case "SONSTIGES3"
-                                    If entity.Reader.IsDBNull(83) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Sonstiges3")) = False Then
                                         DatensatzLaden.Sonstiges3 = entity.Reader("Sonstiges3").ToString
                                     End If
                                 Case "INBEARBEITUNG"
-                                    If entity.Reader.IsDBNull(84) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("InBearbeitung")) = False Then
                                         DatensatzLaden.InBearbeitung = CLng(entity.Reader("InBearbeitung"))
                                     End If
                                 Case "AUFTRAGNO"
-                                    If entity.Reader.IsDBNull(85) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("AuftragNo")) = False Then
                                         DatensatzLaden.AuftragNo = CLng(entity.Reader("AuftragNo"))
                                     End If
                                 Case "IRT"
-                                    If entity.Reader.IsDBNull(86) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("IRT")) = False Then
                                         DatensatzLaden.IRT = entity.Reader("IRT").ToString
                                     End If
                                 Case "EMCD"
-                                    If entity.Reader.IsDBNull(87) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("EMCD")) = False Then
                                         DatensatzLaden.EMCD = entity.Reader("EMCD").ToString
                                     End If
                                 Case "RECHNUNGSNUMMER"
-                                    If entity.Reader.IsDBNull(88) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Rechnungsnummer")) = False Then
                                         DatensatzLaden.Rechnungsnummer = entity.Reader("Rechnungsnummer").ToString
                                     End If
                                 Case "LIEFERSCHEINNUMMER"
-                                    If entity.Reader.IsDBNull(89) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Lieferscheinnummer")) = False Then
                                         DatensatzLaden.Lieferscheinnummer = entity.Reader("Lieferscheinnummer").ToString
                                     End If
                                 Case "LIEFERSCHEINDATUM"
-                                    If entity.Reader.IsDBNull(90) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Lieferscheindatum")) = False Then
                                         DatensatzLaden.Lieferscheindatum = entity.Reader.GetDateTime("Lieferscheindatum")
                                     End If
                                 Case "DATEWUNSCHTERMIN"
-                                    If entity.Reader.IsDBNull(91) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dateWunschTermin")) = False Then
                                         DatensatzLaden.dateWunschTermin = entity.Reader.GetDateTime("dateWunschTermin")
                                     End If
                                 Case "RECHNUNGBEZAHLTAM"
-                                    If entity.Reader.IsDBNull(92) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("RechnungBezahltAm")) = False Then
                                         DatensatzLaden.RechnungBezahltAm = entity.Reader.GetDateTime("RechnungBezahltAm")
                                     End If
                                 Case "RECHNUNGEINGEGANGENAM"
-                                    If entity.Reader.IsDBNull(93) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("RechnungEingegangenAm")) = False Then
                                         DatensatzLaden.RechnungEingegangenAm = entity.Reader.GetDateTime("RechnungEingegangenAm")
                                     End If
                                 Case "TEMPSUCHEN"
-                                    If entity.Reader.IsDBNull(94) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("TEMPSuchen")) = False Then
                                         DatensatzLaden.TEMPSuchen = CInt(entity.Reader("TEMPSuchen"))
                                     End If
                                 Case "DRUCKSELEKTION"
-                                    If entity.Reader.IsDBNull(95) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("DruckSelektion")) = False Then
                                         DatensatzLaden.DruckSelektion = CInt(entity.Reader("DruckSelektion"))
                                     End If
                                 Case "LSTATUS"
-                                    If entity.Reader.IsDBNull(96) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("LStatus")) = False Then
                                         DatensatzLaden.LStatus = CLng(entity.Reader("LStatus"))
                                     End If
                                 Case "KOMMISSIONSNO"
-                                    If entity.Reader.IsDBNull(97) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("KommissionsNo")) = False Then
                                         DatensatzLaden.KommissionsNo = entity.Reader("KommissionsNo").ToString
                                     End If
                                 Case "ABEINGETROFFEN"
-                                    If entity.Reader.IsDBNull(98) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("ABeingetroffen")) = False Then
                                         DatensatzLaden.ABeingetroffen = CInt(entity.Reader("ABeingetroffen"))
                                     End If
                                 Case "DRUCKDATUM"
-                                    If entity.Reader.IsDBNull(99) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Druckdatum")) = False Then
                                         DatensatzLaden.Druckdatum = entity.Reader.GetDateTime("Druckdatum")
                                     End If
                                 Case "ABTERMIN"
-                                    If entity.Reader.IsDBNull(100) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("ABTermin")) = False Then
                                         DatensatzLaden.ABTermin = entity.Reader.GetDateTime("ABTermin")
                                     End If
                                 Case "LIEFERBEDINGUNGEN"
-                                    If entity.Reader.IsDBNull(101) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Lieferbedingungen")) = False Then
                                         DatensatzLaden.Lieferbedingungen = entity.Reader("Lieferbedingungen").ToString
                                     End If
                                 Case "VORTEXT"
-                                    If entity.Reader.IsDBNull(102) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("VorText")) = False Then
                                         DatensatzLaden.VorText = entity.Reader("VorText").ToString
                                     End If
                                 Case "NACHTEXT"
-                                    If entity.Reader.IsDBNull(103) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("NachText")) = False Then
                                         DatensatzLaden.NachText = entity.Reader("NachText").ToString
                                     End If
                                 Case "STATUS"
-                                    If entity.Reader.IsDBNull(104) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Status")) = False Then
                                         DatensatzLaden.Status = CLng(entity.Reader("Status"))
                                     End If
                                 Case "TSTAMP"
-                                    If entity.Reader.IsDBNull(105) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("TStamp")) = False Then
                                         DatensatzLaden.TStamp = entity.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "ABRUFBESTELLUNGJN"
-                                    If entity.Reader.IsDBNull(106) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("AbrufBestellungJN")) = False Then
                                         DatensatzLaden.AbrufBestellungJN = CInt(entity.Reader("AbrufBestellungJN"))
                                     End If
                                 Case "QUELLBESTELLNUMMER"
-                                    If entity.Reader.IsDBNull(107) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("QuellBestellnummer")) = False Then
                                         DatensatzLaden.QuellBestellnummer = CLng(entity.Reader("QuellBestellnummer"))
                                     End If
                                 Case "BESTELLNRLIEFERANT"
-                                    If entity.Reader.IsDBNull(108) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("BestellNrLieferant")) = False Then
                                         DatensatzLaden.BestellNrLieferant = entity.Reader("BestellNrLieferant").ToString
                                     End If
                                 Case "BESTELLSTATUSLIEFERANT"
-                                    If entity.Reader.IsDBNull(109) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("BestellStatusLieferant")) = False Then
                                         DatensatzLaden.BestellStatusLieferant = entity.Reader("BestellStatusLieferant").ToString
                                     End If
                                 Case "DBLSKONTOTAGE"
-                                    If entity.Reader.IsDBNull(110) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblSkontoTage")) = False Then
                                         DatensatzLaden.dblSkontoTage = CDbl(entity.Reader("dblSkontoTage"))
                                     End If
                                 Case "DBLSKONTOPROZENT"
-                                    If entity.Reader.IsDBNull(111) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblSkontoProzent")) = False Then
                                         DatensatzLaden.dblSkontoProzent = CDbl(entity.Reader("dblSkontoProzent"))
                                     End If
                                 Case "DBLNETTOTAGE"
-                                    If entity.Reader.IsDBNull(112) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("dblNettoTage")) = False Then
                                         DatensatzLaden.dblNettoTage = CDbl(entity.Reader("dblNettoTage"))
                                     End If
                                 Case "NEBENKOSTENEUR"
-                                    If entity.Reader.IsDBNull(113) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("NebenkostenEUR")) = False Then
                                         DatensatzLaden.NebenkostenEUR = entity.Reader("NebenkostenEUR").ToString
                                     End If
                                 Case "ASPNUMMER"
-                                    If entity.Reader.IsDBNull(114) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("ASPNummer")) = False Then
                                         DatensatzLaden.ASPNummer = CLng(entity.Reader("ASPNummer"))
                                     End If
                                 Case "ABNUMMER"
-                                    If entity.Reader.IsDBNull(115) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("ABNummer")) = False Then
                                         DatensatzLaden.ABNummer = entity.Reader("ABNummer").ToString
                                     End If
                                 Case "MWST1"
-                                    If entity.Reader.IsDBNull(116) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("MwSt1")) = False Then
                                         DatensatzLaden.MwSt1 = CDbl(entity.Reader("MwSt1"))
                                     End If
                                 Case "MWST2"
-                                    If entity.Reader.IsDBNull(117) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("MwSt2")) = False Then
                                         DatensatzLaden.MwSt2 = CDbl(entity.Reader("MwSt2"))
                                     End If
                                 Case "MWST3"
-                                    If entity.Reader.IsDBNull(118) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("MwSt3")) = False Then
                                         DatensatzLaden.MwSt3 = CDbl(entity.Reader("MwSt3"))
                                     End If
                                 Case "ANLIEFERWOCHE"
-                                    If entity.Reader.IsDBNull(119) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Anlieferwoche")) = False Then
                                         DatensatzLaden.Anlieferwoche = entity.Reader("Anlieferwoche").ToString
                                     End If
                                 Case "VERKEHRSZWEIG"
-                                    If entity.Reader.IsDBNull(120) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("Verkehrszweig")) = False Then
                                         DatensatzLaden.Verkehrszweig = entity.Reader("Verkehrszweig").ToString
                                     End If
                                 Case "BESTAETIGTERLIEFERTERMIN"
-                                    If entity.Reader.IsDBNull(121) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("BestaetigterLieferTermin")) = False Then
                                         DatensatzLaden.BestaetigterLieferTermin = entity.Reader.GetDateTime("BestaetigterLieferTermin")
                                     End If
                                 Case "ABINHALTLICHIO"
-                                    If entity.Reader.IsDBNull(122) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("ABInhaltlichIO")) = False Then
                                         DatensatzLaden.ABInhaltlichIO = CInt(entity.Reader("ABInhaltlichIO"))
                                     End If
                                 Case "TEMPJN"
-                                    If entity.Reader.IsDBNull(123) = False Then
+                                    If entity.Reader.IsDBNull(entity.Reader.GetOrdinal("TempJN")) = False Then
                                         DatensatzLaden.TempJN = CInt(entity.Reader("TempJN"))
                                     End If
                                 Case Else

@@ -480,71 +480,71 @@ Public Property Betreff As String
                         For Each Feld As String In arrFelder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not retVal.Reader.IsDBNull(0) Then neueMeldung.Nummer = retVal.Reader("Nummer")
+                                    If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Nummer")) Then neueMeldung.Nummer = retVal.Reader("Nummer")
                                 Case "EMISNUMMER"
-                                    If Not retVal.Reader.IsDBNull(1) Then neueMeldung.ALTATECNummer = retVal.Reader("ALTATECNummer")
+                                    If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer")) Then neueMeldung.ALTATECNummer = retVal.Reader("ALTATECNummer")
                                 Case "BEMERKUNGEN"
-                                    If Not retVal.Reader.IsDBNull(2) Then neueMeldung.Bemerkungen = retVal.Reader("Bemerkungen").ToString
+                                    If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Bemerkungen")) Then neueMeldung.Bemerkungen = retVal.Reader("Bemerkungen").ToString
                                 Case "ANWENDER"
-                                    If Not retVal.Reader.IsDBNull(3) Then neueMeldung.Anwender = retVal.Reader("Anwender").ToString
+                                    If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Anwender")) Then neueMeldung.Anwender = retVal.Reader("Anwender").ToString
 					Case "BESUCHT_AM"
-						If Not retVal.Reader.IsDBNull(4) Then neueMeldung.Besucht_Am = retVal.Reader.GetDateTime("Besucht_Am")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Besucht_Am")) Then neueMeldung.Besucht_Am = retVal.Reader.GetDateTime("Besucht_Am")
 					Case "UHRZEIT"
-						If Not retVal.Reader.IsDBNull(5) Then neueMeldung.Uhrzeit = retVal.Reader.GetDateTime("Uhrzeit")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Uhrzeit")) Then neueMeldung.Uhrzeit = retVal.Reader.GetDateTime("Uhrzeit")
 					Case "ASP"
-						If Not retVal.Reader.IsDBNull(6) Then neueMeldung.ASP = retVal.Reader("ASP").ToString
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ASP")) Then neueMeldung.ASP = retVal.Reader("ASP").ToString
 					Case "ERSTBESUCH"
-						If Not retVal.Reader.IsDBNull(7) Then neueMeldung.Erstbesuch = retVal.Reader("Erstbesuch")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Erstbesuch")) Then neueMeldung.Erstbesuch = retVal.Reader("Erstbesuch")
 					Case "LAUFENDER_BESUCH"
-						If Not retVal.Reader.IsDBNull(8) Then neueMeldung.Laufender_Besuch = retVal.Reader("Laufender_Besuch")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Laufender_Besuch")) Then neueMeldung.Laufender_Besuch = retVal.Reader("Laufender_Besuch")
 					Case "ANFRAGE_ERHALTEN"
-						If Not retVal.Reader.IsDBNull(9) Then neueMeldung.Anfrage_erhalten = retVal.Reader("Anfrage_erhalten")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Anfrage_erhalten")) Then neueMeldung.Anfrage_erhalten = retVal.Reader("Anfrage_erhalten")
 					Case "AUFTRAG_ERHALTEN"
-						If Not retVal.Reader.IsDBNull(10) Then neueMeldung.Auftrag_erhalten = retVal.Reader("Auftrag_erhalten")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Auftrag_erhalten")) Then neueMeldung.Auftrag_erhalten = retVal.Reader("Auftrag_erhalten")
 					Case "ABTEILUNG"
-						If Not retVal.Reader.IsDBNull(11) Then neueMeldung.Abteilung = retVal.Reader("Abteilung").ToString
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Abteilung")) Then neueMeldung.Abteilung = retVal.Reader("Abteilung").ToString
 					Case "PROJEKTNUMMER"
-						If Not retVal.Reader.IsDBNull(12) Then neueMeldung.Projektnummer = retVal.Reader("Projektnummer").ToString
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Projektnummer")) Then neueMeldung.Projektnummer = retVal.Reader("Projektnummer").ToString
 					Case "SICHERHEITSSTUFE"
-						If Not retVal.Reader.IsDBNull(13) Then neueMeldung.SicherheitsStufe = retVal.Reader("SicherheitsStufe")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("SicherheitsStufe")) Then neueMeldung.SicherheitsStufe = retVal.Reader("SicherheitsStufe")
 					Case "UE48"
-						If Not retVal.Reader.IsDBNull(14) Then neueMeldung.Ue48 = retVal.Reader("Ue48")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Ue48")) Then neueMeldung.Ue48 = retVal.Reader("Ue48")
 					Case "UE49"
-						If Not retVal.Reader.IsDBNull(15) Then neueMeldung.Ue49 = retVal.Reader("Ue49")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Ue49")) Then neueMeldung.Ue49 = retVal.Reader("Ue49")
 					Case "UE50"
-						If Not retVal.Reader.IsDBNull(16) Then neueMeldung.Ue50 = retVal.Reader("Ue50")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Ue50")) Then neueMeldung.Ue50 = retVal.Reader("Ue50")
 					Case "SCANNDATEI"
-						If Not retVal.Reader.IsDBNull(17) Then neueMeldung.ScannDatei = retVal.Reader("ScannDatei").ToString
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ScannDatei")) Then neueMeldung.ScannDatei = retVal.Reader("ScannDatei").ToString
 					Case "ASPNUMMER"
-						If Not retVal.Reader.IsDBNull(18) Then neueMeldung.ASPNummer = retVal.Reader("ASPNummer")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ASPNummer")) Then neueMeldung.ASPNummer = retVal.Reader("ASPNummer")
 					Case "TSTAMP"
-						If Not retVal.Reader.IsDBNull(19) Then neueMeldung.TStamp = retVal.Reader.GetDateTime("TStamp")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("TStamp")) Then neueMeldung.TStamp = retVal.Reader.GetDateTime("TStamp")
 					Case "TKBNUMMER"
-						If Not retVal.Reader.IsDBNull(20) Then neueMeldung.TKBNummer = retVal.Reader("TKBNummer")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("TKBNummer")) Then neueMeldung.TKBNummer = retVal.Reader("TKBNummer")
 					Case "SONSTIGESTEXT01"
-						If Not retVal.Reader.IsDBNull(21) Then neueMeldung.SonstigesText01 = retVal.Reader("SonstigesText01").ToString
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("SonstigesText01")) Then neueMeldung.SonstigesText01 = retVal.Reader("SonstigesText01").ToString
 					Case "SONSTIGESTEXT02"
-						If Not retVal.Reader.IsDBNull(22) Then neueMeldung.SonstigesText02 = retVal.Reader("SonstigesText02").ToString
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("SonstigesText02")) Then neueMeldung.SonstigesText02 = retVal.Reader("SonstigesText02").ToString
 					Case "SONSTIGESTEXT03"
-						If Not retVal.Reader.IsDBNull(23) Then neueMeldung.SonstigesText03 = retVal.Reader("SonstigesText03").ToString
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("SonstigesText03")) Then neueMeldung.SonstigesText03 = retVal.Reader("SonstigesText03").ToString
 					Case "SONSTIGESTEXT04"
-						If Not retVal.Reader.IsDBNull(24) Then neueMeldung.SonstigesText04 = retVal.Reader("SonstigesText04").ToString
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("SonstigesText04")) Then neueMeldung.SonstigesText04 = retVal.Reader("SonstigesText04").ToString
 					Case "EMISNUMMER2"
-						If Not retVal.Reader.IsDBNull(25) Then neueMeldung.ALTATECNummer2 = retVal.Reader("ALTATECNummer2")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer2")) Then neueMeldung.ALTATECNummer2 = retVal.Reader("ALTATECNummer2")
 					Case "EMISNUMMER3"
-						If Not retVal.Reader.IsDBNull(26) Then neueMeldung.ALTATECNummer3 = retVal.Reader("ALTATECNummer3")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer3")) Then neueMeldung.ALTATECNummer3 = retVal.Reader("ALTATECNummer3")
 					Case "EMISNUMMER4"
-						If Not retVal.Reader.IsDBNull(27) Then neueMeldung.ALTATECNummer4 = retVal.Reader("ALTATECNummer4")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer4")) Then neueMeldung.ALTATECNummer4 = retVal.Reader("ALTATECNummer4")
 					Case "EMISNUMMER5"
-						If Not retVal.Reader.IsDBNull(28) Then neueMeldung.ALTATECNummer5 = retVal.Reader("ALTATECNummer5")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer5")) Then neueMeldung.ALTATECNummer5 = retVal.Reader("ALTATECNummer5")
 					Case "EMISNUMMER6"
-						If Not retVal.Reader.IsDBNull(29) Then neueMeldung.ALTATECNummer6 = retVal.Reader("ALTATECNummer6")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer6")) Then neueMeldung.ALTATECNummer6 = retVal.Reader("ALTATECNummer6")
 					Case "EMISNUMMER7"
-						If Not retVal.Reader.IsDBNull(30) Then neueMeldung.ALTATECNummer7 = retVal.Reader("ALTATECNummer7")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer7")) Then neueMeldung.ALTATECNummer7 = retVal.Reader("ALTATECNummer7")
 					Case "EMISNUMMER8"
-						If Not retVal.Reader.IsDBNull(31) Then neueMeldung.ALTATECNummer8 = retVal.Reader("ALTATECNummer8")
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer8")) Then neueMeldung.ALTATECNummer8 = retVal.Reader("ALTATECNummer8")
 					Case "BETREFF"
-						If Not retVal.Reader.IsDBNull(32) Then neueMeldung.Betreff = retVal.Reader("Betreff").ToString
+						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Betreff")) Then neueMeldung.Betreff = retVal.Reader("Betreff").ToString
                             End Select
                         Next
                     End If

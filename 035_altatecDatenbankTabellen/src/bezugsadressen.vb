@@ -138,13 +138,13 @@ Public Class bezugsadressen
                         For Each key As String In LeseFelder
                             Select Case key.Trim
                                 Case "NUMMER"
-                                    If Not SQLcontainer.Reader.IsDBNull(0) Then NeueBezugsadresse.Nummer = CLng(SQLcontainer.Reader.Item("Nummer"))
+                                    If Not SQLcontainer.Reader.IsDBNull(SQLcontainer.Reader.GetOrdinal("Nummer")) Then NeueBezugsadresse.Nummer = CLng(SQLcontainer.Reader.Item("Nummer"))
                                 Case "EMISNUMMERQUELLADRESSE"
-                                    If Not SQLcontainer.Reader.IsDBNull(1) Then NeueBezugsadresse.ALTATECNummerQuelladresse = CLng(SQLcontainer.Reader.Item("ALTATECNummerQuelladresse"))
+                                    If Not SQLcontainer.Reader.IsDBNull(SQLcontainer.Reader.GetOrdinal("ALTATECNummerQuelladresse")) Then NeueBezugsadresse.ALTATECNummerQuelladresse = CLng(SQLcontainer.Reader.Item("ALTATECNummerQuelladresse"))
                                 Case "EMISNUMMERBEZUGSADRESSE"
-                                    If Not SQLcontainer.Reader.IsDBNull(2) Then NeueBezugsadresse.ALTATECNummerBezugsadresse = CLng(SQLcontainer.Reader.Item("ALTATECNummerBezugsadresse"))
+                                    If Not SQLcontainer.Reader.IsDBNull(SQLcontainer.Reader.GetOrdinal("ALTATECNummerBezugsadresse")) Then NeueBezugsadresse.ALTATECNummerBezugsadresse = CLng(SQLcontainer.Reader.Item("ALTATECNummerBezugsadresse"))
                                 Case "TSTAMP"
-                                    If Not SQLcontainer.Reader.IsDBNull(3) Then NeueBezugsadresse.TStamp = SQLcontainer.Reader.GetDateTime("TStamp")
+                                    If Not SQLcontainer.Reader.IsDBNull(SQLcontainer.Reader.GetOrdinal("TStamp")) Then NeueBezugsadresse.TStamp = SQLcontainer.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

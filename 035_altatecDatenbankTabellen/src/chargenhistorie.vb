@@ -490,127 +490,127 @@ Public Class chargenhistorie
 							Select Case FeldName.Trim
 
 								Case "NUMMER"
-									If Not result.Reader.IsDBNull(0) Then '1
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("Nummer")) Then '1
 										chargenhistorie.Nummer = CLng(result.Reader("Nummer"))
 									End If
 
 
 								Case "IARTIKELNUMMER"
-									If Not result.Reader.IsDBNull(1) Then '2
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("iArtikelNummer")) Then '2
 										chargenhistorie.iArtikelNummer = CLng(result.Reader("iArtikelNummer"))
 									End If
 
 
 								Case "CHARGENNUMMER"
-									If Not result.Reader.IsDBNull(2) Then '3
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("Chargennummer")) Then '3
 										chargenhistorie.Chargennummer = (result.Reader("Chargennummer")).ToString
 									End If
 
 
 								Case "DATUM"
-									If Not result.Reader.IsDBNull(3) Then '4
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("Datum")) Then '4
 										chargenhistorie.Datum = result.Reader.GetDateTime("Datum")
 									End If
 
 
 								Case "USER"
-									If Not result.Reader.IsDBNull(4) Then '5
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("User")) Then '5
 										chargenhistorie.User = (result.Reader("User")).ToString
 									End If
 
 
 								Case "ZUGANG"
-									If Not result.Reader.IsDBNull(5) Then '6
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("Zugang")) Then '6
 										chargenhistorie.Zugang = CDbl(result.Reader("Zugang"))
 									End If
 
 
 								Case "MENGECHARGEN"
-									If Not result.Reader.IsDBNull(6) Then '7
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("MengeChargen")) Then '7
 										chargenhistorie.MengeChargen = CDbl(result.Reader("MengeChargen"))
 									End If
 
 
 								Case "MENGELAGER"
-									If Not result.Reader.IsDBNull(7) Then '8
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("MengeLager")) Then '8
 										chargenhistorie.MengeLager = CDbl(result.Reader("MengeLager"))
 									End If
 
 
 								Case "CHARGENDIFFJN"
-									If Not result.Reader.IsDBNull(8) Then '9
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("ChargenDiffJN")) Then '9
 										chargenhistorie.ChargenDiffJN = CInt(result.Reader("ChargenDiffJN"))
 									End If
 
 
 								Case "BEMERKUNG"
-									If Not result.Reader.IsDBNull(9) Then '10
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("Bemerkung")) Then '10
 										chargenhistorie.Bemerkung = (result.Reader("Bemerkung")).ToString
 									End If
 
 
 								Case "BESTELLNO"
-									If Not result.Reader.IsDBNull(10) Then '11
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("BestellNo")) Then '11
 										chargenhistorie.BestellNo = CLng(result.Reader("BestellNo"))
 									End If
 
 
 								Case "AUFTRAGSNO"
-									If Not result.Reader.IsDBNull(11) Then '12
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("AuftragsNo")) Then '12
 										chargenhistorie.AuftragsNo = CLng(result.Reader("AuftragsNo"))
 									End If
 
 
 								Case "PRODUKTIONNO"
-									If Not result.Reader.IsDBNull(12) Then '13
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("ProduktionNo")) Then '13
 										chargenhistorie.ProduktionNo = CLng(result.Reader("ProduktionNo"))
 									End If
 
 
 								Case "ARTIKELNRKUNDE"
-									If Not result.Reader.IsDBNull(13) Then '14
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("ArtikelNrKunde")) Then '14
 										chargenhistorie.ArtikelNrKunde = (result.Reader("ArtikelNrKunde")).ToString
 									End If
 
 
 								Case "ARTIKELBEZEICHNUNG"
-									If Not result.Reader.IsDBNull(14) Then '15
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("Artikelbezeichnung")) Then '15
 										chargenhistorie.Artikelbezeichnung = (result.Reader("Artikelbezeichnung")).ToString
 									End If
 
 
 								Case "MENGENEINHEIT"
-									If Not result.Reader.IsDBNull(15) Then '16
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("Mengeneinheit")) Then '16
 										chargenhistorie.Mengeneinheit = (result.Reader("Mengeneinheit")).ToString
 									End If
 
 
 								Case "TSTAMP"
-									If Not result.Reader.IsDBNull(16) Then '17
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("TStamp")) Then '17
 										chargenhistorie.TStamp = result.Reader.GetDateTime("TStamp")
 									End If
 
 
 								Case "LAGER"
-									If Not result.Reader.IsDBNull(17) Then '18
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("Lager")) Then '18
 										chargenhistorie.Lager = (result.Reader("Lager")).ToString
 									End If
 
 
 								Case "BESTELLNUMMERPOS"
-									If Not result.Reader.IsDBNull(18) Then '19
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("BestellnummerPOS")) Then '19
 										chargenhistorie.BestellnummerPOS = CLng(result.Reader("BestellnummerPOS"))
 									End If
 
 
 								Case "AUFTRAGSNUMMERPOS"
-									If Not result.Reader.IsDBNull(19) Then '20
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("AuftragsNummerPOS")) Then '20
 										chargenhistorie.AuftragsNummerPOS = CLng(result.Reader("AuftragsNummerPOS"))
 									End If
 
 
 								Case "PANUMMERPOS"
-									If Not result.Reader.IsDBNull(20) Then '21
+									If Not result.Reader.IsDBNull(result.Reader.GetOrdinal("PANummerPOS")) Then '21
 										chargenhistorie.PANummerPOS = CLng(result.Reader("PANummerPOS"))
 									End If
 

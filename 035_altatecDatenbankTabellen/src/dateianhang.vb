@@ -285,67 +285,67 @@ Public Class dateianhang
                         For Each strFeld In sFeld
                             Select Case strFeld.Trim
                                 Case "NUMMER"
-                                    If cn.Reader.IsDBNull(0) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Nummer")) = False Then
                                         tabelleEintrage.Nummer = cn.Reader("Nummer")
                                     End If
                                 Case "DSNUMMER"
-                                    If cn.Reader.IsDBNull(1) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("DSNummer")) = False Then
                                         tabelleEintrage.DSNummer = cn.Reader("DSNummer")
                                     End If
                                 Case "DATEI"
-                                    If cn.Reader.IsDBNull(2) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Datei")) = False Then
                                         tabelleEintrage.Datei = cn.Reader("Datei").ToString
                                     End If
                                 Case "BETREFF"
-                                    If cn.Reader.IsDBNull(3) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Betreff")) = False Then
                                         tabelleEintrage.Betreff = cn.Reader("Betreff").ToString
                                     End If
                                 Case "ANWENDER"
-                                    If cn.Reader.IsDBNull(4) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Anwender")) = False Then
                                         tabelleEintrage.Anwender = cn.Reader("Anwender").ToString
                                     End If
                                 Case "WAS"
-                                    If cn.Reader.IsDBNull(5) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("WAS")) = False Then
                                         tabelleEintrage.WAS = cn.Reader("WAS").ToString
                                     End If
                                 Case "DATUM"
-                                    If cn.Reader.IsDBNull(6) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Datum")) = False Then
                                         tabelleEintrage.Datum = cn.Reader.GetDateTime("Datum")
                                     End If
                                 Case "SORT"
-                                    If cn.Reader.IsDBNull(7) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Sort")) = False Then
                                         tabelleEintrage.Sort = cn.Reader("Sort")
                                     End If
                                 Case "DATEIPFAD"
-                                    If cn.Reader.IsDBNull(8) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("DateiPfad")) = False Then
                                         tabelleEintrage.DateiPfad = cn.Reader("DateiPfad").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If cn.Reader.IsDBNull(9) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("TStamp")) = False Then
                                         tabelleEintrage.TStamp = cn.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "KENNZEICHNUNG"
-                                    If cn.Reader.IsDBNull(10) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Kennzeichnung")) = False Then
                                         tabelleEintrage.Kennzeichnung = cn.Reader("Kennzeichnung").ToString
                                     End If
                                 Case "STATUS"
-                                    If cn.Reader.IsDBNull(11) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Status")) = False Then
                                         tabelleEintrage.Status = cn.Reader("Status").ToString
                                     End If
                                 Case "KATEGORIE"
-                                    If cn.Reader.IsDBNull(12) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Kategorie")) = False Then
                                         tabelleEintrage.Kategorie = cn.Reader("Kategorie").ToString
                                     End If
                                 Case "KORRESPONDENZID"
-                                    If cn.Reader.IsDBNull(13) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("KorrespondenzID")) = False Then
                                         tabelleEintrage.KorrespondenzID = cn.Reader("KorrespondenzID")
                                     End If
                                 Case "DRUCKJN"
-                                    If cn.Reader.IsDBNull(14) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("DruckJN")) = False Then
                                         tabelleEintrage.DruckJN = cn.Reader("DruckJN")
                                     End If
                                 Case "NICHTSENDENJN"
-                                    If cn.Reader.IsDBNull(15) = False Then
+                                    If cn.Reader.IsDBNull(cn.Reader.GetOrdinal("NichtSendenJN")) = False Then
                                         tabelleEintrage.NichtSendenJN = cn.Reader("NichtSendenJN")
                                     End If
                             End Select

@@ -178,56 +178,56 @@ Public Class dateianhang_ordner   ' TABLE
                             Select Case item.Trim
                                 Case "NUMMER"
 
-                                    If Reader.Reader.IsDBNull(0) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Nummer")) Then
                                     Else
                                         obj.Nummer = Reader.Reader("Nummer")
                                     End If
 
                                 Case "NAME"
 
-                                    If Reader.Reader.IsDBNull(1) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Name")) Then
                                     Else
                                         obj.Name = Reader.Reader("Name").ToString
                                     End If
 
                                 Case "PARENT"
 
-                                    If Reader.Reader.IsDBNull(2) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Parent")) Then
                                     Else
                                         obj.Parent = Reader.Reader("Parent")
                                     End If
 
                                 Case "KOMMENTAR"
 
-                                    If Reader.Reader.IsDBNull(3) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Kommentar")) Then
                                     Else
                                         obj.Kommentar = Reader.Reader("Kommentar").ToString
                                     End If
 
                                 Case "WAS"
 
-                                    If Reader.Reader.IsDBNull(4) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Was")) Then
                                     Else
                                         obj.Was = Reader.Reader("Was").ToString
                                     End If
 
                                 Case "DSNUMMER"
 
-                                    If Reader.Reader.IsDBNull(5) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("DSNummer")) Then
                                     Else
                                         obj.DSNummer = Reader.Reader("DSNummer")
                                     End If
 
                                 Case "SORT"
 
-                                    If Reader.Reader.IsDBNull(6) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Sort")) Then
                                     Else
                                         obj.Sort = Reader.Reader("Sort")
                                     End If
 
                                 Case "TSTAMP"
 
-                                    If Reader.Reader.IsDBNull(7) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TStamp")) Then
                                     Else
                                         obj.TStamp = Reader.Reader.GetDateTime("TStamp")
                                     End If

@@ -133,35 +133,35 @@ Public Class devices   ' TABLE
                             Select Case item.Trim
                                 Case "ID"
 
-                                    If Reader.Reader.IsDBNull(0) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ID")) Then
                                     Else
                                         obj.ID = Reader.Reader("ID")
                                     End If
 
                                 Case "NAME"
 
-                                    If Reader.Reader.IsDBNull(1) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Name")) Then
                                     Else
                                         obj.Name = Reader.Reader("Name").ToString
                                     End If
 
                                 Case "SERIENNUMMER"
 
-                                    If Reader.Reader.IsDBNull(2) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Seriennummer")) Then
                                     Else
                                         obj.Seriennummer = Reader.Reader("Seriennummer").ToString
                                     End If
 
                                 Case "HASH"
 
-                                    If Reader.Reader.IsDBNull(3) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Hash")) Then
                                     Else
                                         obj.Hash = Reader.Reader("Hash").ToString
                                     End If
 
                                 Case "TSTAMP"
 
-                                    If Reader.Reader.IsDBNull(4) Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TStamp")) Then
                                     Else
                                         obj.TStamp = Reader.Reader.GetDateTime("TStamp")
                                     End If

@@ -1488,245 +1488,245 @@ Public Class dpd_delisprint
                         For Each Feld As String In tmp
                             Select Case Feld.Trim
                                 Case "ID"
-                                    If Not c.Reader.IsDBNull(0) Then tmpAusgabe.ID = c.Reader.Item("ID")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ID")) Then tmpAusgabe.ID = c.Reader.Item("ID")
                                 Case "ABSENDERADRESSE1"
-                                    If Not c.Reader.IsDBNull(1) Then tmpAusgabe.AbsenderAdresse1 = c.Reader.Item("AbsenderAdresse1").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderAdresse1")) Then tmpAusgabe.AbsenderAdresse1 = c.Reader.Item("AbsenderAdresse1").ToString
                                 Case "ABSENDERADRESSE2"
-                                    If Not c.Reader.IsDBNull(2) Then tmpAusgabe.AbsenderAdresse2 = c.Reader.Item("AbsenderAdresse2").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderAdresse2")) Then tmpAusgabe.AbsenderAdresse2 = c.Reader.Item("AbsenderAdresse2").ToString
                                 Case "ABSENDERANREDE"
-                                    If Not c.Reader.IsDBNull(3) Then tmpAusgabe.AbsenderAnrede = c.Reader.Item("AbsenderAnrede").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderAnrede")) Then tmpAusgabe.AbsenderAnrede = c.Reader.Item("AbsenderAnrede").ToString
                                 Case "ABSENDEREMAIL"
-                                    If Not c.Reader.IsDBNull(4) Then tmpAusgabe.AbsenderEmail = c.Reader.Item("AbsenderEmail").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderEmail")) Then tmpAusgabe.AbsenderEmail = c.Reader.Item("AbsenderEmail").ToString
                                 Case "ABSENDERFAX"
-                                    If Not c.Reader.IsDBNull(5) Then tmpAusgabe.AbsenderFax = c.Reader.Item("AbsenderFax").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderFax")) Then tmpAusgabe.AbsenderFax = c.Reader.Item("AbsenderFax").ToString
                                 Case "ABSENDERFIRMA"
-                                    If Not c.Reader.IsDBNull(6) Then tmpAusgabe.AbsenderFirma = c.Reader.Item("AbsenderFirma").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderFirma")) Then tmpAusgabe.AbsenderFirma = c.Reader.Item("AbsenderFirma").ToString
                                 Case "ABSENDERLAND"
-                                    If Not c.Reader.IsDBNull(7) Then tmpAusgabe.AbsenderLand = c.Reader.Item("AbsenderLand").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderLand")) Then tmpAusgabe.AbsenderLand = c.Reader.Item("AbsenderLand").ToString
                                 Case "ABSENDERNAME"
-                                    If Not c.Reader.IsDBNull(8) Then tmpAusgabe.AbsenderName = c.Reader.Item("AbsenderName").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderName")) Then tmpAusgabe.AbsenderName = c.Reader.Item("AbsenderName").ToString
                                 Case "ABSENDERORT"
-                                    If Not c.Reader.IsDBNull(9) Then tmpAusgabe.AbsenderOrt = c.Reader.Item("AbsenderOrt").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderOrt")) Then tmpAusgabe.AbsenderOrt = c.Reader.Item("AbsenderOrt").ToString
                                 Case "ABSENDERPLZ"
-                                    If Not c.Reader.IsDBNull(10) Then tmpAusgabe.AbsenderPLZ = c.Reader.Item("AbsenderPLZ").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderPLZ")) Then tmpAusgabe.AbsenderPLZ = c.Reader.Item("AbsenderPLZ").ToString
                                 Case "ABSENDERREFERENZ"
-                                    If Not c.Reader.IsDBNull(11) Then tmpAusgabe.AbsenderReferenz = c.Reader.Item("AbsenderReferenz").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderReferenz")) Then tmpAusgabe.AbsenderReferenz = c.Reader.Item("AbsenderReferenz").ToString
                                 Case "ABSENDERREGION"
-                                    If Not c.Reader.IsDBNull(12) Then tmpAusgabe.AbsenderRegion = c.Reader.Item("AbsenderRegion").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderRegion")) Then tmpAusgabe.AbsenderRegion = c.Reader.Item("AbsenderRegion").ToString
                                 Case "ABSENDERTELEFON"
-                                    If Not c.Reader.IsDBNull(13) Then tmpAusgabe.AbsenderTelefon = c.Reader.Item("AbsenderTelefon").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AbsenderTelefon")) Then tmpAusgabe.AbsenderTelefon = c.Reader.Item("AbsenderTelefon").ToString
                                 Case "ABTABTEILUNG"
-                                    If Not c.Reader.IsDBNull(14) Then tmpAusgabe.ABTAbteilung = c.Reader.Item("ABTAbteilung").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ABTAbteilung")) Then tmpAusgabe.ABTAbteilung = c.Reader.Item("ABTAbteilung").ToString
                                 Case "ABTGEBÄUDE"
-                                    If Not c.Reader.IsDBNull(15) Then tmpAusgabe.ABTGebäude = c.Reader.Item("ABTGebäude").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ABTGebäude")) Then tmpAusgabe.ABTGebäude = c.Reader.Item("ABTGebäude").ToString
                                 Case "ABTSTOCKWERK"
-                                    If Not c.Reader.IsDBNull(16) Then tmpAusgabe.ABTStockwerk = c.Reader.Item("ABTStockwerk").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ABTStockwerk")) Then tmpAusgabe.ABTStockwerk = c.Reader.Item("ABTStockwerk").ToString
                                 Case "ADRESSE1"
-                                    If Not c.Reader.IsDBNull(17) Then tmpAusgabe.Adresse1 = c.Reader.Item("Adresse1").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Adresse1")) Then tmpAusgabe.Adresse1 = c.Reader.Item("Adresse1").ToString
                                 Case "ADRESSE2"
-                                    If Not c.Reader.IsDBNull(18) Then tmpAusgabe.Adresse2 = c.Reader.Item("Adresse2").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Adresse2")) Then tmpAusgabe.Adresse2 = c.Reader.Item("Adresse2").ToString
                                 Case "ANREDE"
-                                    If Not c.Reader.IsDBNull(19) Then tmpAusgabe.Anrede = c.Reader.Item("Anrede").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Anrede")) Then tmpAusgabe.Anrede = c.Reader.Item("Anrede").ToString
                                 Case "ANZAHLPAKETE"
-                                    If Not c.Reader.IsDBNull(20) Then tmpAusgabe.AnzahlPakete = c.Reader.Item("AnzahlPakete")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("AnzahlPakete")) Then tmpAusgabe.AnzahlPakete = c.Reader.Item("AnzahlPakete")
                                 Case "BANKBANKLEITZAHL"
-                                    If Not c.Reader.IsDBNull(21) Then tmpAusgabe.BankBankleitzahl = c.Reader.Item("BankBankleitzahl").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("BankBankleitzahl")) Then tmpAusgabe.BankBankleitzahl = c.Reader.Item("BankBankleitzahl").ToString
                                 Case "BANKGELDINSTITUT"
-                                    If Not c.Reader.IsDBNull(22) Then tmpAusgabe.BankGeldinstitut = c.Reader.Item("BankGeldinstitut").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("BankGeldinstitut")) Then tmpAusgabe.BankGeldinstitut = c.Reader.Item("BankGeldinstitut").ToString
                                 Case "BANKKONTOINHABER"
-                                    If Not c.Reader.IsDBNull(23) Then tmpAusgabe.BankKontoinhaber = c.Reader.Item("BankKontoinhaber").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("BankKontoinhaber")) Then tmpAusgabe.BankKontoinhaber = c.Reader.Item("BankKontoinhaber").ToString
                                 Case "BANKKONTONUMMER"
-                                    If Not c.Reader.IsDBNull(24) Then tmpAusgabe.BankKontonummer = c.Reader.Item("BankKontonummer").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("BankKontonummer")) Then tmpAusgabe.BankKontonummer = c.Reader.Item("BankKontonummer").ToString
                                 Case "BEMERKUNGADR"
-                                    If Not c.Reader.IsDBNull(25) Then tmpAusgabe.BemerkungAdr = c.Reader.Item("BemerkungAdr").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("BemerkungAdr")) Then tmpAusgabe.BemerkungAdr = c.Reader.Item("BemerkungAdr").ToString
                                 Case "BIC"
-                                    If Not c.Reader.IsDBNull(26) Then tmpAusgabe.BIC = c.Reader.Item("BIC").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("BIC")) Then tmpAusgabe.BIC = c.Reader.Item("BIC").ToString
                                 Case "EMAIL"
-                                    If Not c.Reader.IsDBNull(27) Then tmpAusgabe.Email = c.Reader.Item("Email").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Email")) Then tmpAusgabe.Email = c.Reader.Item("Email").ToString
                                 Case "EXPORTABWICKLUNGBEGLEITDOKUMENT"
-                                    If Not c.Reader.IsDBNull(28) Then tmpAusgabe.ExportabwicklungBegleitdokument = c.Reader.Item("ExportabwicklungBegleitdokument")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungBegleitdokument")) Then tmpAusgabe.ExportabwicklungBegleitdokument = c.Reader.Item("ExportabwicklungBegleitdokument")
                                 Case "EXPORTABWICKLUNGBEGLEITDOKUMENTE"
-                                    If Not c.Reader.IsDBNull(29) Then tmpAusgabe.ExportabwicklungBegleitdokumente = c.Reader.Item("ExportabwicklungBegleitdokumente").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungBegleitdokumente")) Then tmpAusgabe.ExportabwicklungBegleitdokumente = c.Reader.Item("ExportabwicklungBegleitdokumente").ToString
                                 Case "EXPORTABWICKLUNGBREITE"
-                                    If Not c.Reader.IsDBNull(30) Then tmpAusgabe.ExportabwicklungBreite = c.Reader.Item("ExportabwicklungBreite")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungBreite")) Then tmpAusgabe.ExportabwicklungBreite = c.Reader.Item("ExportabwicklungBreite")
                                 Case "EXPORTABWICKLUNGCCC1"
-                                    If Not c.Reader.IsDBNull(31) Then tmpAusgabe.ExportabwicklungCCC1 = c.Reader.Item("ExportabwicklungCCC1").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungCCC1")) Then tmpAusgabe.ExportabwicklungCCC1 = c.Reader.Item("ExportabwicklungCCC1").ToString
                                 Case "EXPORTABWICKLUNGCCC2"
-                                    If Not c.Reader.IsDBNull(32) Then tmpAusgabe.ExportabwicklungCCC2 = c.Reader.Item("ExportabwicklungCCC2").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungCCC2")) Then tmpAusgabe.ExportabwicklungCCC2 = c.Reader.Item("ExportabwicklungCCC2").ToString
                                 Case "EXPORTABWICKLUNGCCC3"
-                                    If Not c.Reader.IsDBNull(33) Then tmpAusgabe.ExportabwicklungCCC3 = c.Reader.Item("ExportabwicklungCCC3").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungCCC3")) Then tmpAusgabe.ExportabwicklungCCC3 = c.Reader.Item("ExportabwicklungCCC3").ToString
                                 Case "EXPORTABWICKLUNGCCC4"
-                                    If Not c.Reader.IsDBNull(34) Then tmpAusgabe.ExportabwicklungCCC4 = c.Reader.Item("ExportabwicklungCCC4").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungCCC4")) Then tmpAusgabe.ExportabwicklungCCC4 = c.Reader.Item("ExportabwicklungCCC4").ToString
                                 Case "EXPORTABWICKLUNGCCC5"
-                                    If Not c.Reader.IsDBNull(35) Then tmpAusgabe.ExportabwicklungCCC5 = c.Reader.Item("ExportabwicklungCCC5").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungCCC5")) Then tmpAusgabe.ExportabwicklungCCC5 = c.Reader.Item("ExportabwicklungCCC5").ToString
                                 Case "EXPORTABWICKLUNGFRANKATUR"
-                                    If Not c.Reader.IsDBNull(36) Then tmpAusgabe.ExportabwicklungFrankatur = c.Reader.Item("ExportabwicklungFrankatur").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungFrankatur")) Then tmpAusgabe.ExportabwicklungFrankatur = c.Reader.Item("ExportabwicklungFrankatur").ToString
                                 Case "EXPORTABWICKLUNGHOEHE"
-                                    If Not c.Reader.IsDBNull(37) Then tmpAusgabe.ExportabwicklungHoehe = c.Reader.Item("ExportabwicklungHoehe")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungHoehe")) Then tmpAusgabe.ExportabwicklungHoehe = c.Reader.Item("ExportabwicklungHoehe")
                                 Case "EXPORTABWICKLUNGINHALT"
-                                    If Not c.Reader.IsDBNull(38) Then tmpAusgabe.ExportabwicklungInhalt = c.Reader.Item("ExportabwicklungInhalt").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungInhalt")) Then tmpAusgabe.ExportabwicklungInhalt = c.Reader.Item("ExportabwicklungInhalt").ToString
                                 Case "EXPORTABWICKLUNGINHALTSBESCHREIBUNG1"
-                                    If Not c.Reader.IsDBNull(39) Then tmpAusgabe.ExportabwicklungInhaltsbeschreibung1 = c.Reader.Item("ExportabwicklungInhaltsbeschreibung1").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungInhaltsbeschreibung1")) Then tmpAusgabe.ExportabwicklungInhaltsbeschreibung1 = c.Reader.Item("ExportabwicklungInhaltsbeschreibung1").ToString
                                 Case "EXPORTABWICKLUNGINHALTSBESCHREIBUNG2"
-                                    If Not c.Reader.IsDBNull(40) Then tmpAusgabe.ExportabwicklungInhaltsbeschreibung2 = c.Reader.Item("ExportabwicklungInhaltsbeschreibung2").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungInhaltsbeschreibung2")) Then tmpAusgabe.ExportabwicklungInhaltsbeschreibung2 = c.Reader.Item("ExportabwicklungInhaltsbeschreibung2").ToString
                                 Case "EXPORTABWICKLUNGINHALTSBESCHREIBUNG3"
-                                    If Not c.Reader.IsDBNull(41) Then tmpAusgabe.ExportabwicklungInhaltsbeschreibung3 = c.Reader.Item("ExportabwicklungInhaltsbeschreibung3").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungInhaltsbeschreibung3")) Then tmpAusgabe.ExportabwicklungInhaltsbeschreibung3 = c.Reader.Item("ExportabwicklungInhaltsbeschreibung3").ToString
                                 Case "EXPORTABWICKLUNGINHALTSBESCHREIBUNG4"
-                                    If Not c.Reader.IsDBNull(42) Then tmpAusgabe.ExportabwicklungInhaltsbeschreibung4 = c.Reader.Item("ExportabwicklungInhaltsbeschreibung4").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungInhaltsbeschreibung4")) Then tmpAusgabe.ExportabwicklungInhaltsbeschreibung4 = c.Reader.Item("ExportabwicklungInhaltsbeschreibung4").ToString
                                 Case "EXPORTABWICKLUNGINHALTSBESCHREIBUNG5"
-                                    If Not c.Reader.IsDBNull(43) Then tmpAusgabe.ExportabwicklungInhaltsbeschreibung5 = c.Reader.Item("ExportabwicklungInhaltsbeschreibung5").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungInhaltsbeschreibung5")) Then tmpAusgabe.ExportabwicklungInhaltsbeschreibung5 = c.Reader.Item("ExportabwicklungInhaltsbeschreibung5").ToString
                                 Case "EXPORTABWICKLUNGKOMMENTAR"
-                                    If Not c.Reader.IsDBNull(44) Then tmpAusgabe.ExportabwicklungKommentar = c.Reader.Item("ExportabwicklungKommentar").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungKommentar")) Then tmpAusgabe.ExportabwicklungKommentar = c.Reader.Item("ExportabwicklungKommentar").ToString
                                 Case "EXPORTABWICKLUNGLAENGE"
-                                    If Not c.Reader.IsDBNull(45) Then tmpAusgabe.ExportabwicklungLaenge = c.Reader.Item("ExportabwicklungLaenge")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungLaenge")) Then tmpAusgabe.ExportabwicklungLaenge = c.Reader.Item("ExportabwicklungLaenge")
                                 Case "EXPORTABWICKLUNGPAKETTYP"
-                                    If Not c.Reader.IsDBNull(46) Then tmpAusgabe.ExportabwicklungPakettyp = c.Reader.Item("ExportabwicklungPakettyp").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungPakettyp")) Then tmpAusgabe.ExportabwicklungPakettyp = c.Reader.Item("ExportabwicklungPakettyp").ToString
                                 Case "EXPORTABWICKLUNGRECHNUNGADRESSE1"
-                                    If Not c.Reader.IsDBNull(47) Then tmpAusgabe.ExportabwicklungRechnungAdresse1 = c.Reader.Item("ExportabwicklungRechnungAdresse1").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungRechnungAdresse1")) Then tmpAusgabe.ExportabwicklungRechnungAdresse1 = c.Reader.Item("ExportabwicklungRechnungAdresse1").ToString
                                 Case "EXPORTABWICKLUNGRECHNUNGEMPFAENGER"
-                                    If Not c.Reader.IsDBNull(48) Then tmpAusgabe.ExportabwicklungRechnungEmpfaenger = c.Reader.Item("ExportabwicklungRechnungEmpfaenger").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungRechnungEmpfaenger")) Then tmpAusgabe.ExportabwicklungRechnungEmpfaenger = c.Reader.Item("ExportabwicklungRechnungEmpfaenger").ToString
                                 Case "EXPORTABWICKLUNGRECHNUNGSID"
-                                    If Not c.Reader.IsDBNull(49) Then tmpAusgabe.ExportabwicklungRechnungsID = c.Reader.Item("ExportabwicklungRechnungsID").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungRechnungsID")) Then tmpAusgabe.ExportabwicklungRechnungsID = c.Reader.Item("ExportabwicklungRechnungsID").ToString
                                 Case "EXPORTABWICKLUNGRECHNUNGLAND"
-                                    If Not c.Reader.IsDBNull(50) Then tmpAusgabe.ExportabwicklungRechnungLand = c.Reader.Item("ExportabwicklungRechnungLand").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungRechnungLand")) Then tmpAusgabe.ExportabwicklungRechnungLand = c.Reader.Item("ExportabwicklungRechnungLand").ToString
                                 Case "EXPORTABWICKLUNGRECHNUNGPLZ"
-                                    If Not c.Reader.IsDBNull(51) Then tmpAusgabe.ExportabwicklungRechnungPLZ = c.Reader.Item("ExportabwicklungRechnungPLZ").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungRechnungPLZ")) Then tmpAusgabe.ExportabwicklungRechnungPLZ = c.Reader.Item("ExportabwicklungRechnungPLZ").ToString
                                 Case "EXPORTABWICKLUNGRECHNUNGREGION"
-                                    If Not c.Reader.IsDBNull(52) Then tmpAusgabe.ExportabwicklungRechnungRegion = c.Reader.Item("ExportabwicklungRechnungRegion").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungRechnungRegion")) Then tmpAusgabe.ExportabwicklungRechnungRegion = c.Reader.Item("ExportabwicklungRechnungRegion").ToString
                                 Case "EXPORTABWICKLUNGRECHNUNGSTADT"
-                                    If Not c.Reader.IsDBNull(53) Then tmpAusgabe.ExportabwicklungRechnungStadt = c.Reader.Item("ExportabwicklungRechnungStadt").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungRechnungStadt")) Then tmpAusgabe.ExportabwicklungRechnungStadt = c.Reader.Item("ExportabwicklungRechnungStadt").ToString
                                 Case "EXPORTABWICKLUNGSTEUERNUMMER"
-                                    If Not c.Reader.IsDBNull(54) Then tmpAusgabe.ExportabwicklungSteuernummer = c.Reader.Item("ExportabwicklungSteuernummer").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungSteuernummer")) Then tmpAusgabe.ExportabwicklungSteuernummer = c.Reader.Item("ExportabwicklungSteuernummer").ToString
                                 Case "EXPORTABWICKLUNGWAEHRUNG"
-                                    If Not c.Reader.IsDBNull(55) Then tmpAusgabe.ExportabwicklungWaehrung = c.Reader.Item("ExportabwicklungWaehrung").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungWaehrung")) Then tmpAusgabe.ExportabwicklungWaehrung = c.Reader.Item("ExportabwicklungWaehrung").ToString
                                 Case "EXPORTABWICKLUNGWARENWERT"
-                                    If Not c.Reader.IsDBNull(56) Then tmpAusgabe.ExportabwicklungWarenwert = c.Reader.Item("ExportabwicklungWarenwert")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ExportabwicklungWarenwert")) Then tmpAusgabe.ExportabwicklungWarenwert = c.Reader.Item("ExportabwicklungWarenwert")
                                 Case "FAX"
-                                    If Not c.Reader.IsDBNull(57) Then tmpAusgabe.Fax = c.Reader.Item("Fax").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Fax")) Then tmpAusgabe.Fax = c.Reader.Item("Fax").ToString
                                 Case "FIRMA"
-                                    If Not c.Reader.IsDBNull(58) Then tmpAusgabe.Firma = c.Reader.Item("Firma").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Firma")) Then tmpAusgabe.Firma = c.Reader.Item("Firma").ToString
                                 Case "GEWICHT"
-                                    If Not c.Reader.IsDBNull(59) Then tmpAusgabe.Gewicht = c.Reader.Item("Gewicht")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Gewicht")) Then tmpAusgabe.Gewicht = c.Reader.Item("Gewicht")
                                 Case "HVBETRAG"
-                                    If Not c.Reader.IsDBNull(60) Then tmpAusgabe.HVBetrag = c.Reader.Item("HVBetrag")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("HVBetrag")) Then tmpAusgabe.HVBetrag = c.Reader.Item("HVBetrag")
                                 Case "HVWAEHRUNG"
-                                    If Not c.Reader.IsDBNull(61) Then tmpAusgabe.HVWaehrung = c.Reader.Item("HVWaehrung").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("HVWaehrung")) Then tmpAusgabe.HVWaehrung = c.Reader.Item("HVWaehrung").ToString
                                 Case "HVWARENINHALT"
-                                    If Not c.Reader.IsDBNull(62) Then tmpAusgabe.HVWareninhalt = c.Reader.Item("HVWareninhalt").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("HVWareninhalt")) Then tmpAusgabe.HVWareninhalt = c.Reader.Item("HVWareninhalt").ToString
                                 Case "IBAN"
-                                    If Not c.Reader.IsDBNull(63) Then tmpAusgabe.IBAN = c.Reader.Item("IBAN").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("IBAN")) Then tmpAusgabe.IBAN = c.Reader.Item("IBAN").ToString
                                 Case "IDCHECKNAME"
-                                    If Not c.Reader.IsDBNull(64) Then tmpAusgabe.IDCheckName = c.Reader.Item("IDCheckName").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("IDCheckName")) Then tmpAusgabe.IDCheckName = c.Reader.Item("IDCheckName").ToString
                                 Case "KUNDENID"
-                                    If Not c.Reader.IsDBNull(65) Then tmpAusgabe.KundenID = c.Reader.Item("KundenID").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("KundenID")) Then tmpAusgabe.KundenID = c.Reader.Item("KundenID").ToString
                                 Case "LAND"
-                                    If Not c.Reader.IsDBNull(66) Then tmpAusgabe.Land = c.Reader.Item("Land").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Land")) Then tmpAusgabe.Land = c.Reader.Item("Land").ToString
                                 Case "NACHNAHMEBETRAG"
-                                    If Not c.Reader.IsDBNull(67) Then tmpAusgabe.NachnahmeBetrag = c.Reader.Item("NachnahmeBetrag")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("NachnahmeBetrag")) Then tmpAusgabe.NachnahmeBetrag = c.Reader.Item("NachnahmeBetrag")
                                 Case "NACHNAHMEINKASSOART"
-                                    If Not c.Reader.IsDBNull(68) Then tmpAusgabe.NachnahmeInkassoArt = c.Reader.Item("NachnahmeInkassoArt").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("NachnahmeInkassoArt")) Then tmpAusgabe.NachnahmeInkassoArt = c.Reader.Item("NachnahmeInkassoArt").ToString
                                 Case "NACHNAHMEVERWENDUNGSZWECK"
-                                    If Not c.Reader.IsDBNull(69) Then tmpAusgabe.NachnahmeVerwendungszweck = c.Reader.Item("NachnahmeVerwendungszweck").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("NachnahmeVerwendungszweck")) Then tmpAusgabe.NachnahmeVerwendungszweck = c.Reader.Item("NachnahmeVerwendungszweck").ToString
                                 Case "NACHNAMEWAEHRUNG"
-                                    If Not c.Reader.IsDBNull(70) Then tmpAusgabe.NachnameWaehrung = c.Reader.Item("NachnameWaehrung").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("NachnameWaehrung")) Then tmpAusgabe.NachnameWaehrung = c.Reader.Item("NachnameWaehrung").ToString
                                 Case "NAME"
-                                    If Not c.Reader.IsDBNull(71) Then tmpAusgabe.Name = c.Reader.Item("Name").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Name")) Then tmpAusgabe.Name = c.Reader.Item("Name").ToString
                                 Case "PAKETSCHEINNUMMER"
-                                    If Not c.Reader.IsDBNull(72) Then tmpAusgabe.Paketscheinnummer = c.Reader.Item("Paketscheinnummer").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Paketscheinnummer")) Then tmpAusgabe.Paketscheinnummer = c.Reader.Item("Paketscheinnummer").ToString
                                 Case "PLZ"
-                                    If Not c.Reader.IsDBNull(73) Then tmpAusgabe.PLZ = c.Reader.Item("PLZ").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("PLZ")) Then tmpAusgabe.PLZ = c.Reader.Item("PLZ").ToString
                                 Case "RECHNUNGADRESSE1"
-                                    If Not c.Reader.IsDBNull(74) Then tmpAusgabe.RechnungAdresse1 = c.Reader.Item("RechnungAdresse1").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungAdresse1")) Then tmpAusgabe.RechnungAdresse1 = c.Reader.Item("RechnungAdresse1").ToString
                                 Case "RECHNUNGADRESSE2"
-                                    If Not c.Reader.IsDBNull(75) Then tmpAusgabe.RechnungAdresse2 = c.Reader.Item("RechnungAdresse2").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungAdresse2")) Then tmpAusgabe.RechnungAdresse2 = c.Reader.Item("RechnungAdresse2").ToString
                                 Case "RECHNUNGEMAIL"
-                                    If Not c.Reader.IsDBNull(76) Then tmpAusgabe.RechnungEmail = c.Reader.Item("RechnungEmail").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungEmail")) Then tmpAusgabe.RechnungEmail = c.Reader.Item("RechnungEmail").ToString
                                 Case "RECHNUNGFAX"
-                                    If Not c.Reader.IsDBNull(77) Then tmpAusgabe.RechnungFax = c.Reader.Item("RechnungFax").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungFax")) Then tmpAusgabe.RechnungFax = c.Reader.Item("RechnungFax").ToString
                                 Case "RECHNUNGFIRMA"
-                                    If Not c.Reader.IsDBNull(78) Then tmpAusgabe.RechnungFirma = c.Reader.Item("RechnungFirma").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungFirma")) Then tmpAusgabe.RechnungFirma = c.Reader.Item("RechnungFirma").ToString
                                 Case "RECHNUNGLAND"
-                                    If Not c.Reader.IsDBNull(79) Then tmpAusgabe.RechnungLand = c.Reader.Item("RechnungLand").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungLand")) Then tmpAusgabe.RechnungLand = c.Reader.Item("RechnungLand").ToString
                                 Case "RECHUNGNAME"
-                                    If Not c.Reader.IsDBNull(80) Then tmpAusgabe.RechungName = c.Reader.Item("RechungName").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechungName")) Then tmpAusgabe.RechungName = c.Reader.Item("RechungName").ToString
                                 Case "RECHNUNGPLZ"
-                                    If Not c.Reader.IsDBNull(81) Then tmpAusgabe.RechnungPLZ = c.Reader.Item("RechnungPLZ").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungPLZ")) Then tmpAusgabe.RechnungPLZ = c.Reader.Item("RechnungPLZ").ToString
                                 Case "RECHNUNGPOS"
-                                    If Not c.Reader.IsDBNull(82) Then tmpAusgabe.RechnungPos = c.Reader.Item("RechnungPos").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungPos")) Then tmpAusgabe.RechnungPos = c.Reader.Item("RechnungPos").ToString
                                 Case "RECHNUNGREF"
-                                    If Not c.Reader.IsDBNull(83) Then tmpAusgabe.RechnungRef = c.Reader.Item("RechnungRef").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungRef")) Then tmpAusgabe.RechnungRef = c.Reader.Item("RechnungRef").ToString
                                 Case "RECHNUNGSTADT"
-                                    If Not c.Reader.IsDBNull(84) Then tmpAusgabe.RechnungStadt = c.Reader.Item("RechnungStadt").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungStadt")) Then tmpAusgabe.RechnungStadt = c.Reader.Item("RechnungStadt").ToString
                                 Case "RECHNUNGTELEFON"
-                                    If Not c.Reader.IsDBNull(85) Then tmpAusgabe.RechnungTelefon = c.Reader.Item("RechnungTelefon").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungTelefon")) Then tmpAusgabe.RechnungTelefon = c.Reader.Item("RechnungTelefon").ToString
                                 Case "RECHNUNGREGION"
-                                    If Not c.Reader.IsDBNull(86) Then tmpAusgabe.RechnungRegion = c.Reader.Item("RechnungRegion").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RechnungRegion")) Then tmpAusgabe.RechnungRegion = c.Reader.Item("RechnungRegion").ToString
                                 Case "REFADRESSE"
-                                    If Not c.Reader.IsDBNull(87) Then tmpAusgabe.RefAdresse = c.Reader.Item("RefAdresse").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("RefAdresse")) Then tmpAusgabe.RefAdresse = c.Reader.Item("RefAdresse").ToString
                                 Case "REFERENZ1"
-                                    If Not c.Reader.IsDBNull(88) Then tmpAusgabe.Referenz1 = c.Reader.Item("Referenz1").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Referenz1")) Then tmpAusgabe.Referenz1 = c.Reader.Item("Referenz1").ToString
                                 Case "REFERENZ2"
-                                    If Not c.Reader.IsDBNull(89) Then tmpAusgabe.Referenz2 = c.Reader.Item("Referenz2").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Referenz2")) Then tmpAusgabe.Referenz2 = c.Reader.Item("Referenz2").ToString
                                 Case "REFERENZ3"
-                                    If Not c.Reader.IsDBNull(90) Then tmpAusgabe.Referenz3 = c.Reader.Item("Referenz3").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Referenz3")) Then tmpAusgabe.Referenz3 = c.Reader.Item("Referenz3").ToString
                                 Case "REFERENZ4"
-                                    If Not c.Reader.IsDBNull(91) Then tmpAusgabe.Referenz4 = c.Reader.Item("Referenz4").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Referenz4")) Then tmpAusgabe.Referenz4 = c.Reader.Item("Referenz4").ToString
                                 Case "REGION"
-                                    If Not c.Reader.IsDBNull(92) Then tmpAusgabe.Region = c.Reader.Item("Region").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Region")) Then tmpAusgabe.Region = c.Reader.Item("Region").ToString
                                 Case "SENDUNGSID"
-                                    If Not c.Reader.IsDBNull(93) Then tmpAusgabe.SendungsID = c.Reader.Item("SendungsID").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("SendungsID")) Then tmpAusgabe.SendungsID = c.Reader.Item("SendungsID").ToString
                                 Case "SHOPADRESSE1"
-                                    If Not c.Reader.IsDBNull(94) Then tmpAusgabe.ShopAdresse1 = c.Reader.Item("ShopAdresse1").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopAdresse1")) Then tmpAusgabe.ShopAdresse1 = c.Reader.Item("ShopAdresse1").ToString
                                 Case "SHOPADRESSE2"
-                                    If Not c.Reader.IsDBNull(95) Then tmpAusgabe.ShopAdresse2 = c.Reader.Item("ShopAdresse2").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopAdresse2")) Then tmpAusgabe.ShopAdresse2 = c.Reader.Item("ShopAdresse2").ToString
                                 Case "SHOPFIRMA"
-                                    If Not c.Reader.IsDBNull(96) Then tmpAusgabe.ShopFirma = c.Reader.Item("ShopFirma").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopFirma")) Then tmpAusgabe.ShopFirma = c.Reader.Item("ShopFirma").ToString
                                 Case "SHOPKUNDENNUMMER"
-                                    If Not c.Reader.IsDBNull(97) Then tmpAusgabe.ShopKundennummer = c.Reader.Item("ShopKundennummer").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopKundennummer")) Then tmpAusgabe.ShopKundennummer = c.Reader.Item("ShopKundennummer").ToString
                                 Case "SHOPLAND"
-                                    If Not c.Reader.IsDBNull(98) Then tmpAusgabe.ShopLand = c.Reader.Item("ShopLand").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopLand")) Then tmpAusgabe.ShopLand = c.Reader.Item("ShopLand").ToString
                                 Case "SHOPNAME"
-                                    If Not c.Reader.IsDBNull(99) Then tmpAusgabe.ShopName = c.Reader.Item("ShopName").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopName")) Then tmpAusgabe.ShopName = c.Reader.Item("ShopName").ToString
                                 Case "SHOPORT"
-                                    If Not c.Reader.IsDBNull(100) Then tmpAusgabe.ShopOrt = c.Reader.Item("ShopOrt").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopOrt")) Then tmpAusgabe.ShopOrt = c.Reader.Item("ShopOrt").ToString
                                 Case "SHOPPAKETID"
-                                    If Not c.Reader.IsDBNull(101) Then tmpAusgabe.ShopPaketID = c.Reader.Item("ShopPaketID").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopPaketID")) Then tmpAusgabe.ShopPaketID = c.Reader.Item("ShopPaketID").ToString
                                 Case "SHOPPLZ"
-                                    If Not c.Reader.IsDBNull(102) Then tmpAusgabe.ShopPLZ = c.Reader.Item("ShopPLZ").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopPLZ")) Then tmpAusgabe.ShopPLZ = c.Reader.Item("ShopPLZ").ToString
                                 Case "SHOPREGION"
-                                    If Not c.Reader.IsDBNull(103) Then tmpAusgabe.ShopRegion = c.Reader.Item("ShopRegion").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopRegion")) Then tmpAusgabe.ShopRegion = c.Reader.Item("ShopRegion").ToString
                                 Case "SHOPTELEFON"
-                                    If Not c.Reader.IsDBNull(104) Then tmpAusgabe.ShopTelefon = c.Reader.Item("ShopTelefon").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ShopTelefon")) Then tmpAusgabe.ShopTelefon = c.Reader.Item("ShopTelefon").ToString
                                 Case "SSCCNVE"
-                                    If Not c.Reader.IsDBNull(105) Then tmpAusgabe.SSCCNVE = c.Reader.Item("SSCCNVE").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("SSCCNVE")) Then tmpAusgabe.SSCCNVE = c.Reader.Item("SSCCNVE").ToString
                                 Case "STADT"
-                                    If Not c.Reader.IsDBNull(106) Then tmpAusgabe.Stadt = c.Reader.Item("Stadt").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Stadt")) Then tmpAusgabe.Stadt = c.Reader.Item("Stadt").ToString
                                 Case "TELEFON"
-                                    If Not c.Reader.IsDBNull(107) Then tmpAusgabe.Telefon = c.Reader.Item("Telefon").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Telefon")) Then tmpAusgabe.Telefon = c.Reader.Item("Telefon").ToString
                                 Case "TERMINZUSTELLUNG"
-                                    If Not c.Reader.IsDBNull(108) Then tmpAusgabe.Terminzustellung = c.Reader.GetDateTime("Terminzustellung")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Terminzustellung")) Then tmpAusgabe.Terminzustellung = c.Reader.GetDateTime("Terminzustellung")
                                 Case "VERSANDART"
-                                    If Not c.Reader.IsDBNull(109) Then tmpAusgabe.Versandart = c.Reader.Item("Versandart").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Versandart")) Then tmpAusgabe.Versandart = c.Reader.Item("Versandart").ToString
                                 Case "VERSANDDATUM"
-                                    If Not c.Reader.IsDBNull(110) Then tmpAusgabe.Versanddatum = c.Reader.GetDateTime("Versanddatum")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("Versanddatum")) Then tmpAusgabe.Versanddatum = c.Reader.GetDateTime("Versanddatum")
                                 Case "VERSENDERSCANID"
-                                    If Not c.Reader.IsDBNull(111) Then tmpAusgabe.VersenderScanID = c.Reader.Item("VersenderScanID").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("VersenderScanID")) Then tmpAusgabe.VersenderScanID = c.Reader.Item("VersenderScanID").ToString
                                 Case "ZUHAENDEN"
-                                    If Not c.Reader.IsDBNull(112) Then tmpAusgabe.ZuHaenden = c.Reader.Item("ZuHaenden").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ZuHaenden")) Then tmpAusgabe.ZuHaenden = c.Reader.Item("ZuHaenden").ToString
                                 Case "ODBCSTATUS"
-                                    If Not c.Reader.IsDBNull(113) Then tmpAusgabe.ODBCStatus = c.Reader.Item("ODBCStatus").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ODBCStatus")) Then tmpAusgabe.ODBCStatus = c.Reader.Item("ODBCStatus").ToString
                                 Case "ODBCVERKNUEPFUNG"
-                                    If Not c.Reader.IsDBNull(114) Then tmpAusgabe.ODBCVerknuepfung = c.Reader.Item("ODBCVerknuepfung").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ODBCVerknuepfung")) Then tmpAusgabe.ODBCVerknuepfung = c.Reader.Item("ODBCVerknuepfung").ToString
                                 Case "ODBCPAKETSCHEINNUMMER"
-                                    If Not c.Reader.IsDBNull(115) Then tmpAusgabe.ODBCPaketscheinnummer = c.Reader.Item("ODBCPaketscheinnummer").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ODBCPaketscheinnummer")) Then tmpAusgabe.ODBCPaketscheinnummer = c.Reader.Item("ODBCPaketscheinnummer").ToString
                                 Case "DUMMY"
-                                    If Not c.Reader.IsDBNull(116) Then tmpAusgabe.dummy = c.Reader.Item("dummy").ToString
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("dummy")) Then tmpAusgabe.dummy = c.Reader.Item("dummy").ToString
                                 Case "IAUFTRAGNO"
-                                    If Not c.Reader.IsDBNull(117) Then tmpAusgabe.iAuftragNo = c.Reader.Item("iAuftragNo")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("iAuftragNo")) Then tmpAusgabe.iAuftragNo = c.Reader.Item("iAuftragNo")
                                 Case "TSTAMP"
-                                    If Not c.Reader.IsDBNull(118) Then tmpAusgabe.TStamp = c.Reader.GetDateTime("TStamp")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("TStamp")) Then tmpAusgabe.TStamp = c.Reader.GetDateTime("TStamp")
                                 Case "IMPORTIERTJN"
-                                    If Not c.Reader.IsDBNull(119) Then tmpAusgabe.ImportiertJN = c.Reader.Item("ImportiertJN")
+                                    If Not c.Reader.IsDBNull(c.Reader.GetOrdinal("ImportiertJN")) Then tmpAusgabe.ImportiertJN = c.Reader.Item("ImportiertJN")
                             End Select
                         Next
                     End If

@@ -293,59 +293,59 @@ ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As alt
                         For Each Feld As String In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not DB.Reader.IsDBNull(0) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) Then
                                         neu.Nummer = CType(DB.Reader("Nummer"), Long)
                                     End If
                                 Case "AUFTRAGSNUMMER"
-                                    If Not DB.Reader.IsDBNull(1) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Auftragsnummer")) Then
                                         neu.Auftragsnummer = CType(DB.Reader("Auftragsnummer"), Long)
                                     End If
                                 Case "PAKETNUMMER"
-                                    If Not DB.Reader.IsDBNull(2) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Paketnummer")) Then
                                         neu.Paketnummer = DB.Reader("Paketnummer").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not DB.Reader.IsDBNull(3) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) Then
                                         neu.TStamp = DB.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "URL"
-                                    If Not DB.Reader.IsDBNull(4) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("URL")) Then
                                         neu.URL = DB.Reader("URL").ToString
                                     End If
                                 Case "ART"
-                                    If Not DB.Reader.IsDBNull(5) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("art")) Then
                                         neu.art = DB.Reader("art").ToString
                                     End If
                                 Case "BESTAETIGUNGSMAILJN"
-                                    If Not DB.Reader.IsDBNull(6) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("BestaetigungsMailJN")) Then
                                         neu.BestaetigungsMailJN = CType(DB.Reader("BestaetigungsMailJN"), Integer)
                                     End If
                                 Case "PREIS"
-                                    If Not DB.Reader.IsDBNull(7) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Preis")) Then
                                         neu.Preis = DB.Reader("Preis").ToString
                                     End If
                                 Case "UPSLINKAUFTRAGSNR1"
-                                    If Not DB.Reader.IsDBNull(8) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("UPSLinkAuftragsNr1")) Then
                                         neu.UPSLinkAuftragsNr1 = CType(DB.Reader("UPSLinkAuftragsNr1"), Long)
                                     End If
                                 Case "UPSLINKAUFTRAGSNR2"
-                                    If Not DB.Reader.IsDBNull(9) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("UPSLinkAuftragsNr2")) Then
                                         neu.UPSLinkAuftragsNr2 = CType(DB.Reader("UPSLinkAuftragsNr2"), Long)
                                     End If
                                 Case "UPSLINKAUFTRAGSNR3"
-                                    If Not DB.Reader.IsDBNull(10) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("UPSLinkAuftragsNr3")) Then
                                         neu.UPSLinkAuftragsNr3 = CType(DB.Reader("UPSLinkAuftragsNr3"), Long)
                                     End If
                                 Case "UPSLINKAUFTRAGSNR4"
-                                    If Not DB.Reader.IsDBNull(11) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("UPSLinkAuftragsNr4")) Then
                                         neu.UPSLinkAuftragsNr4 = CType(DB.Reader("UPSLinkAuftragsNr4"), Long)
                                     End If
                                 Case "UPSLINKAUFTRAGSNR5"
-                                    If Not DB.Reader.IsDBNull(12) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("UPSLinkAuftragsNr5")) Then
                                         neu.UPSLinkAuftragsNr5 = CType(DB.Reader("UPSLinkAuftragsNr5"), Long)
                                     End If
                                 Case "UPSLINKAUFTRAGSNR6"
-                                    If Not DB.Reader.IsDBNull(13) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("UPSLinkAuftragsNr6")) Then
                                         neu.UPSLinkAuftragsNr6 = CType(DB.Reader("UPSLinkAuftragsNr6"), Long)
                                     End If
                             End Select

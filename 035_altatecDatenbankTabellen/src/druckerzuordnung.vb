@@ -261,59 +261,59 @@ Public Class druckerzuordnung
 
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If MyContainer.Reader.IsDBNull(0) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Nummer")) = False Then
                                         newdruckerzuordnung.Nummer = MyContainer.Reader.Item("Nummer")
                                     End If
                                 Case "REPORTNAME"
-                                    If MyContainer.Reader.IsDBNull(1) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("ReportName")) = False Then
                                         newdruckerzuordnung.ReportName = MyContainer.Reader.Item("ReportName").ToString
                                     End If
                                 Case "DRUCKERNAME"
-                                    If MyContainer.Reader.IsDBNull(2) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("DruckerName")) = False Then
                                         newdruckerzuordnung.DruckerName = MyContainer.Reader.Item("DruckerName").ToString
                                     End If
                                 Case "DRUCKERNAMELANG"
-                                    If MyContainer.Reader.IsDBNull(3) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("DruckerNameLang")) = False Then
                                         newdruckerzuordnung.DruckerNameLang = MyContainer.Reader.Item("DruckerNameLang").ToString
                                     End If
                                 Case "COMPUTERNAME"
-                                    If MyContainer.Reader.IsDBNull(4) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Computername")) = False Then
                                         newdruckerzuordnung.Computername = MyContainer.Reader.Item("Computername").ToString
                                     End If
                                 Case "ANZAHLSEITEN"
-                                    If MyContainer.Reader.IsDBNull(5) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("AnzahlSeiten")) = False Then
                                         newdruckerzuordnung.AnzahlSeiten = MyContainer.Reader.Item("AnzahlSeiten")
                                     End If
                                 Case "DRUCKVORSCHAU"
-                                    If MyContainer.Reader.IsDBNull(6) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Druckvorschau")) = False Then
                                         newdruckerzuordnung.Druckvorschau = MyContainer.Reader.Item("Druckvorschau")
                                     End If
                                 Case "LEFT"
-                                    If MyContainer.Reader.IsDBNull(7) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Left")) = False Then
                                         newdruckerzuordnung.Left = MyContainer.Reader.Item("Left")
                                     End If
                                 Case "TOP"
-                                    If MyContainer.Reader.IsDBNull(8) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Top")) = False Then
                                         newdruckerzuordnung.Top = MyContainer.Reader.Item("Top")
                                     End If
                                 Case "BOTTOM"
-                                    If MyContainer.Reader.IsDBNull(9) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Bottom")) = False Then
                                         newdruckerzuordnung.Bottom = MyContainer.Reader.Item("Bottom")
                                     End If
                                 Case "RIGHT"
-                                    If MyContainer.Reader.IsDBNull(10) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Right")) = False Then
                                         newdruckerzuordnung.Right = MyContainer.Reader.Item("Right")
                                     End If
                                 Case "MANDANT"
-                                    If MyContainer.Reader.IsDBNull(11) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("Mandant")) = False Then
                                         newdruckerzuordnung.Mandant = MyContainer.Reader.Item("Mandant").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If MyContainer.Reader.IsDBNull(12) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("TStamp")) = False Then
                                         newdruckerzuordnung.TStamp = MyContainer.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "LST"
-                                    If MyContainer.Reader.IsDBNull(13) = False Then
+                                    If MyContainer.Reader.IsDBNull(MyContainer.Reader.GetOrdinal("LST")) = False Then
                                         newdruckerzuordnung.LST = MyContainer.Reader.Item("LST")
                                     End If
 

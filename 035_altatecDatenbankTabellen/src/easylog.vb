@@ -955,235 +955,235 @@ Public Class easylog
                         For Each Feld As String In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not container.Reader.IsDBNull(0) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
                                         neueeasylog.Nummer = container.Reader("Nummer")
                                     End If
                                 Case "SENDUNGSREFNR"
-                                    If Not container.Reader.IsDBNull(1) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("SendungsRefNr")) Then
                                         neueeasylog.SendungsRefNr = container.Reader("SendungsRefNr").ToString
                                     End If
                                 Case "ABSREFNR"
-                                    If Not container.Reader.IsDBNull(2) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AbsRefNr")) Then
                                         neueeasylog.AbsRefNr = container.Reader("AbsRefNr").ToString
                                     End If
                                 Case "ABSBEMERKUNG"
-                                    If Not container.Reader.IsDBNull(3) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AbsBemerkung")) Then
                                         neueeasylog.AbsBemerkung = container.Reader("AbsBemerkung").ToString
                                     End If
                                 Case "MANDREFNR"
-                                    If Not container.Reader.IsDBNull(4) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("MandRefNr")) Then
                                         neueeasylog.MandRefNr = container.Reader("MandRefNr").ToString
                                     End If
                                 Case "VERFAHREN"
-                                    If Not container.Reader.IsDBNull(5) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Verfahren")) Then
                                         neueeasylog.Verfahren = container.Reader("Verfahren").ToString
                                     End If
                                 Case "TEILNAHME"
-                                    If Not container.Reader.IsDBNull(6) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Teilnahme")) Then
                                         neueeasylog.Teilnahme = container.Reader("Teilnahme").ToString
                                     End If
                                 Case "KOSTENSTELLE"
-                                    If Not container.Reader.IsDBNull(7) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kostenstelle")) Then
                                         neueeasylog.Kostenstelle = container.Reader("Kostenstelle").ToString
                                     End If
                                 Case "PRODUKT"
-                                    If Not container.Reader.IsDBNull(8) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Produkt")) Then
                                         neueeasylog.Produkt = container.Reader("Produkt")
                                     End If
                                 Case "SERVICELISTE"
-                                    If Not container.Reader.IsDBNull(9) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Serviceliste")) Then
                                         neueeasylog.Serviceliste = container.Reader("Serviceliste").ToString
                                     End If
                                 Case "NNWAEHRUNG"
-                                    If Not container.Reader.IsDBNull(10) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("NNWaehrung")) Then
                                         neueeasylog.NNWaehrung = container.Reader("NNWaehrung").ToString
                                     End If
                                 Case "TVWAEHRUNG"
-                                    If Not container.Reader.IsDBNull(11) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TVWaehrung")) Then
                                         neueeasylog.TVWaehrung = container.Reader("TVWaehrung").ToString
                                     End If
                                 Case "EMPFREFNR"
-                                    If Not container.Reader.IsDBNull(12) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfRefNr")) Then
                                         neueeasylog.EmpfRefNr = container.Reader("EmpfRefNr").ToString
                                     End If
                                 Case "EMPFNAME1"
-                                    If Not container.Reader.IsDBNull(13) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfName1")) Then
                                         neueeasylog.EmpfName1 = container.Reader("EmpfName1").ToString
                                     End If
                                 Case "EMPFNAME2"
-                                    If Not container.Reader.IsDBNull(14) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfName2")) Then
                                         neueeasylog.EmpfName2 = container.Reader("EmpfName2").ToString
                                     End If
                                 Case "EMPFNAME3"
-                                    If Not container.Reader.IsDBNull(15) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfName3")) Then
                                         neueeasylog.EmpfName3 = container.Reader("EmpfName3").ToString
                                     End If
                                 Case "EMPFPLZ"
-                                    If Not container.Reader.IsDBNull(16) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfPLZ")) Then
                                         neueeasylog.EmpfPLZ = container.Reader("EmpfPLZ").ToString
                                     End If
                                 Case "EMPFORT"
-                                    If Not container.Reader.IsDBNull(17) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfOrt")) Then
                                         neueeasylog.EmpfOrt = container.Reader("EmpfOrt").ToString
                                     End If
                                 Case "EMPFORTSTEIL"
-                                    If Not container.Reader.IsDBNull(18) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfOrtsteil")) Then
                                         neueeasylog.EmpfOrtsteil = container.Reader("EmpfOrtsteil").ToString
                                     End If
                                 Case "EMPFSTRASSE"
-                                    If Not container.Reader.IsDBNull(19) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfStrasse")) Then
                                         neueeasylog.EmpfStrasse = container.Reader("EmpfStrasse").ToString
                                     End If
                                 Case "EMPFHAUSNR"
-                                    If Not container.Reader.IsDBNull(20) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfHausNr")) Then
                                         neueeasylog.EmpfHausNr = container.Reader("EmpfHausNr").ToString
                                     End If
                                 Case "EMPFTEL"
-                                    If Not container.Reader.IsDBNull(21) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfTel")) Then
                                         neueeasylog.EmpfTel = container.Reader("EmpfTel").ToString
                                     End If
                                 Case "EMPFFAX"
-                                    If Not container.Reader.IsDBNull(22) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfFax")) Then
                                         neueeasylog.EmpfFax = container.Reader("EmpfFax").ToString
                                     End If
                                 Case "EMPFANPARTNER"
-                                    If Not container.Reader.IsDBNull(23) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfAnPartner")) Then
                                         neueeasylog.EmpfAnPartner = container.Reader("EmpfAnPartner").ToString
                                     End If
                                 Case "EMPFBEMERKUNG"
-                                    If Not container.Reader.IsDBNull(24) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfBemerkung")) Then
                                         neueeasylog.EmpfBemerkung = container.Reader("EmpfBemerkung").ToString
                                     End If
                                 Case "USTUDNR"
-                                    If Not container.Reader.IsDBNull(25) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("UStUdNr")) Then
                                         neueeasylog.UStUdNr = container.Reader("UStUdNr").ToString
                                     End If
                                 Case "EMPFLAND"
-                                    If Not container.Reader.IsDBNull(26) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("EmpfLand")) Then
                                         neueeasylog.EmpfLand = container.Reader("EmpfLand").ToString
                                     End If
                                 Case "GEWICHT"
-                                    If Not container.Reader.IsDBNull(27) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Gewicht")) Then
                                         neueeasylog.Gewicht = container.Reader("Gewicht").ToString
                                     End If
                                 Case "SENDUNGSANZAHL"
-                                    If Not container.Reader.IsDBNull(28) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Sendungsanzahl")) Then
                                         neueeasylog.Sendungsanzahl = container.Reader("Sendungsanzahl")
                                     End If
                                 Case "ZOLLWARENART"
-                                    If Not container.Reader.IsDBNull(29) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Zollwarenart")) Then
                                         neueeasylog.Zollwarenart = container.Reader("Zollwarenart")
                                     End If
                                 Case "ZOLLINHALTSERKLÄRUNG"
-                                    If Not container.Reader.IsDBNull(30) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Zollinhaltserklärung")) Then
                                         neueeasylog.Zollinhaltserklärung = container.Reader("Zollinhaltserklärung").ToString
                                     End If
                                 Case "VORAUSVERFNAT"
-                                    If Not container.Reader.IsDBNull(31) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VorausverfNat")) Then
                                         neueeasylog.VorausverfNat = container.Reader("VorausverfNat")
                                     End If
                                 Case "UNZUSTELLBARKEITSANZEIGE"
-                                    If Not container.Reader.IsDBNull(32) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Unzustellbarkeitsanzeige")) Then
                                         neueeasylog.Unzustellbarkeitsanzeige = container.Reader("Unzustellbarkeitsanzeige")
                                     End If
                                 Case "VORAUSVERFINT"
-                                    If Not container.Reader.IsDBNull(33) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VorausverfInt")) Then
                                         neueeasylog.VorausverfInt = container.Reader("VorausverfInt")
                                     End If
                                 Case "LAGERFRIST"
-                                    If Not container.Reader.IsDBNull(34) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Lagerfrist")) Then
                                         neueeasylog.Lagerfrist = container.Reader("Lagerfrist").ToString
                                     End If
                                 Case "RÜCKTRANSPORTART"
-                                    If Not container.Reader.IsDBNull(35) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Rücktransportart")) Then
                                         neueeasylog.Rücktransportart = container.Reader("Rücktransportart").ToString
                                     End If
                                 Case "VORAUSVERFEUROPRE"
-                                    If Not container.Reader.IsDBNull(36) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VorausverfEUROPRE")) Then
                                         neueeasylog.VorausverfEUROPRE = container.Reader("VorausverfEUROPRE")
                                     End If
                                 Case "VORAUSVERFDHLEUROPACK"
-                                    If Not container.Reader.IsDBNull(37) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("VorausverfDHLEUROPACK")) Then
                                         neueeasylog.VorausverfDHLEUROPACK = container.Reader("VorausverfDHLEUROPACK")
                                     End If
                                 Case "IDENTITAETSPRUEFUNGEMPF"
-                                    If Not container.Reader.IsDBNull(38) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("IdentitaetspruefungEmpf")) Then
                                         neueeasylog.IdentitaetspruefungEmpf = container.Reader("IdentitaetspruefungEmpf").ToString
                                     End If
                                 Case "ABWSENDUNGEN"
-                                    If Not container.Reader.IsDBNull(39) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AbWSendungen")) Then
                                         neueeasylog.AbWSendungen = container.Reader("AbWSendungen").ToString
                                     End If
                                 Case "ABWAUFTRAGSNR"
-                                    If Not container.Reader.IsDBNull(40) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AbWAuftragsnr")) Then
                                         neueeasylog.AbWAuftragsnr = container.Reader("AbWAuftragsnr").ToString
                                     End If
                                 Case "ABWAUFTRAGSDAT"
-                                    If Not container.Reader.IsDBNull(41) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AbWAuftragsdat")) Then
                                         neueeasylog.AbWAuftragsdat = container.Reader("AbWAuftragsdat").ToString
                                     End If
                                 Case "ABWBBNNUMMER"
-                                    If Not container.Reader.IsDBNull(42) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AbWbbnNummer")) Then
                                         neueeasylog.AbWbbnNummer = container.Reader("AbWbbnNummer").ToString
                                     End If
                                 Case "IFFUERKOLLI"
-                                    If Not container.Reader.IsDBNull(43) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("IFfuerKolli")) Then
                                         neueeasylog.IFfuerKolli = container.Reader("IFfuerKolli")
                                     End If
                                 Case "ZUGANGSNUMMER"
-                                    If Not container.Reader.IsDBNull(44) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Zugangsnummer")) Then
                                         neueeasylog.Zugangsnummer = container.Reader("Zugangsnummer").ToString
                                     End If
                                 Case "INHALT"
-                                    If Not container.Reader.IsDBNull(45) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Inhalt")) Then
                                         neueeasylog.Inhalt = container.Reader("Inhalt").ToString
                                     End If
                                 Case "VERWENDUNGSZWECK"
-                                    If Not container.Reader.IsDBNull(46) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Verwendungszweck")) Then
                                         neueeasylog.Verwendungszweck = container.Reader("Verwendungszweck").ToString
                                     End If
                                 Case "SENDUNGSINHALTINTEXP"
-                                    If Not container.Reader.IsDBNull(47) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("SendungsinhaltIntExp")) Then
                                         neueeasylog.SendungsinhaltIntExp = container.Reader("SendungsinhaltIntExp").ToString
                                     End If
                                 Case "RECHNUNGSARTINTEXP"
-                                    If Not container.Reader.IsDBNull(48) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RechnungsartIntExp")) Then
                                         neueeasylog.RechnungsartIntExp = container.Reader("RechnungsartIntExp")
                                     End If
                                 Case "RECHNUNGSNRINTEXP"
-                                    If Not container.Reader.IsDBNull(49) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RechnungsnrIntExp")) Then
                                         neueeasylog.RechnungsnrIntExp = container.Reader("RechnungsnrIntExp").ToString
                                     End If
                                 Case "RECHNUNGSDATUMINTEXP"
-                                    If Not container.Reader.IsDBNull(50) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RechnungsdatumIntExp")) Then
                                         neueeasylog.RechnungsdatumIntExp = container.Reader.GetDateTime("RechnungsdatumIntExp")
                                     End If
                                 Case "UNTERZEICHNERINTEXP"
-                                    If Not container.Reader.IsDBNull(51) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("UnterzeichnerIntExp")) Then
                                         neueeasylog.UnterzeichnerIntExp = container.Reader("UnterzeichnerIntExp").ToString
                                     End If
                                 Case "ZOLLTARIFNRINTEXP"
-                                    If Not container.Reader.IsDBNull(52) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ZolltarifnrIntExp")) Then
                                         neueeasylog.ZolltarifnrIntExp = container.Reader("ZolltarifnrIntExp").ToString
                                     End If
                                 Case "BEMERKUNGENINTEXP"
-                                    If Not container.Reader.IsDBNull(53) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("BemerkungenIntExp")) Then
                                         neueeasylog.BemerkungenIntExp = container.Reader("BemerkungenIntExp").ToString
                                     End If
                                 Case "EXPORTARTINTEXP"
-                                    If Not container.Reader.IsDBNull(54) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ExportartIntExp")) Then
                                         neueeasylog.ExportartIntExp = container.Reader("ExportartIntExp")
                                     End If
                                 Case "EXPORTGRUNDINTEXP"
-                                    If Not container.Reader.IsDBNull(55) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ExportgrundIntExp")) Then
                                         neueeasylog.ExportgrundIntExp = container.Reader("ExportgrundIntExp").ToString
                                     End If
                                 Case "RECHNUNGSPOSINTEXP"
-                                    If Not container.Reader.IsDBNull(56) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RechnungsposIntExp")) Then
                                         neueeasylog.RechnungsposIntExp = container.Reader("RechnungsposIntExp").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not container.Reader.IsDBNull(57) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
                                         neueeasylog.TStamp = container.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

@@ -360,87 +360,87 @@ Public Class egeko_kopf
 						For Each sFeld In Felder
 							Select Case sFeld.Trim
 								Case "NUMMER"
-									If Container.Reader.IsDBNull(0) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) = False Then
 										zTmp.Nummer = CLng(Container.Reader("Nummer"))
 									End If
 								Case "EMISANGEBOTNUMMER"
-									If Container.Reader.IsDBNull(1) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECAngebotNummer")) = False Then
 										zTmp.ALTATECAngebotNummer = CLng(Container.Reader("ALTATECAngebotNummer"))
 									End If
 								Case "EGEKOSANNUMMER"
-									If Container.Reader.IsDBNull(2) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("EgekoSanNummer")) = False Then
 										zTmp.EgekoSanNummer = CLng(Container.Reader("EgekoSanNummer"))
 									End If
 								Case "LEISTUNGSBESCHREIBUNG"
-									If Container.Reader.IsDBNull(3) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Leistungsbeschreibung")) = False Then
 										zTmp.Leistungsbeschreibung = Container.Reader("Leistungsbeschreibung").ToString
 									End If
 								Case "STATUS"
-									If Container.Reader.IsDBNull(4) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Status")) = False Then
 										zTmp.Status = CLng(Container.Reader("Status"))
 									End If
 								Case "FORMULARPFAD"
-									If Container.Reader.IsDBNull(5) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("FormularPfad")) = False Then
 										zTmp.FormularPfad = Container.Reader("FormularPfad").ToString
 									End If
 								Case "ANTWORTSCHREIBENPFAD"
-									If Container.Reader.IsDBNull(6) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AntwortschreibenPfad")) = False Then
 										zTmp.AntwortschreibenPfad = Container.Reader("AntwortschreibenPfad").ToString
 									End If
 								Case "KOSTENTRAEGER"
-									If Container.Reader.IsDBNull(7) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kostentraeger")) = False Then
 										zTmp.Kostentraeger = Container.Reader("Kostentraeger").ToString
 									End If
 								Case "VERSICHERTENNUMMER"
-									If Container.Reader.IsDBNull(8) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Versichertennummer")) = False Then
 										zTmp.Versichertennummer = Container.Reader("Versichertennummer").ToString
 									End If
 								Case "VERSICHERTENSTATUS"
-									If Container.Reader.IsDBNull(9) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Versichertenstatus")) = False Then
 										zTmp.Versichertenstatus = Container.Reader("Versichertenstatus").ToString
 									End If
 								Case "TSTAMP"
-									If Container.Reader.IsDBNull(10) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) = False Then
 										zTmp.TStamp = Container.Reader.GetDateTime("TStamp")
 									End If
 								Case "LEGS"
-									If Container.Reader.IsDBNull(11) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Legs")) = False Then
 										zTmp.Legs = Container.Reader("Legs").ToString
 									End If
 								Case "EMISNUMMER"
-									If Container.Reader.IsDBNull(12) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) = False Then
 										zTmp.ALTATECNummer = CLng(Container.Reader("ALTATECNummer"))
 									End If
 								Case "ASPNUMMER"
-									If Container.Reader.IsDBNull(13) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ASPNummer")) = False Then
 										zTmp.ASPNummer = CLng(Container.Reader("ASPNummer"))
 									End If
 								Case "VERORDNUNGSDATUM"
-									If Container.Reader.IsDBNull(14) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Verordnungsdatum")) = False Then
 										zTmp.Verordnungsdatum = Container.Reader.GetDateTime("Verordnungsdatum")
 									End If
 								Case "ZUZAHLUNGSBEFREIT"
-									If Container.Reader.IsDBNull(15) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Zuzahlungsbefreit")) = False Then
 										zTmp.Zuzahlungsbefreit = CInt(Container.Reader("Zuzahlungsbefreit"))
 									End If
 								Case "MEDICONUMBER"
-									If Container.Reader.IsDBNull(16) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MedicoNumber")) = False Then
 										zTmp.MedicoNumber = Container.Reader("MedicoNumber").ToString
 									End If
 								Case "MEDICOFACILTYNUMBER"
-									If Container.Reader.IsDBNull(17) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MedicoFaciltyNumber")) = False Then
 										zTmp.MedicoFaciltyNumber = Container.Reader("MedicoFaciltyNumber").ToString
 									End If
 								Case "KOPFTEXT"
-									If Container.Reader.IsDBNull(18) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kopftext")) = False Then
 										zTmp.Kopftext = Container.Reader("Kopftext").ToString
 									End If
 								Case "ZUZAHLUNGSBEFREITVON"
-									If Container.Reader.IsDBNull(19) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ZuzahlungsbefreitVon")) = False Then
 										zTmp.ZuzahlungsbefreitVon = Container.Reader.GetDateTime("ZuzahlungsbefreitVon")
 									End If
 								Case "ZUZAHLUNGSBEFREITBIS"
-									If Container.Reader.IsDBNull(20) = False Then
+									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ZuzahlungsbefreitBis")) = False Then
 										zTmp.ZuzahlungsbefreitBis = Container.Reader.GetDateTime("ZuzahlungsbefreitBis")
 									End If
 

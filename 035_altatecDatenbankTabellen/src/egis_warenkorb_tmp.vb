@@ -372,41 +372,41 @@ NotifyPropertyChanged("ArtikelNummerIntern")
                            sFeldName = sFeldName.Trim
                               Select case sFeldName      'Feldnamen mit Großbuchstaben vergleichen
                                  Case "NUMMER"
-                                    If Not Verb.Reader.IsDBNull(0) Then Eintrag.Nummer = CType(Verb.Reader("Nummer"), Long)
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("Nummer")) Then Eintrag.Nummer = CType(Verb.Reader("Nummer"), Long)
                                  Case "EMISNUMMER"
-                                    If Not Verb.Reader.IsDBNull(1) Then Eintrag.ALTATECNummer = CType(Verb.Reader("ALTATECNummer"), Long)
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("ALTATECNummer")) Then Eintrag.ALTATECNummer = CType(Verb.Reader("ALTATECNummer"), Long)
                                  Case "WARENKORBNAME"
-                                    If Not Verb.Reader.IsDBNull(2) Then Eintrag.WarenkorbName = Verb.Reader("WarenkorbName").ToString
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("WarenkorbName")) Then Eintrag.WarenkorbName = Verb.Reader("WarenkorbName").ToString
                                  Case "DISTRIBUTORNAME"
-                                    If Not Verb.Reader.IsDBNull(3) Then Eintrag.DistributorName = Verb.Reader("DistributorName").ToString
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("DistributorName")) Then Eintrag.DistributorName = Verb.Reader("DistributorName").ToString
                                  Case "DISTRIBUTORNUMMER"
-                                    If Not Verb.Reader.IsDBNull(4) Then Eintrag.DistributorNummer = Verb.Reader("DistributorNummer").ToString
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("DistributorNummer")) Then Eintrag.DistributorNummer = Verb.Reader("DistributorNummer").ToString
                                  Case "PCSNUMMER"
-                                    If Not Verb.Reader.IsDBNull(5) Then Eintrag.PCSNummer = Verb.Reader("PCSNummer").ToString
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("PCSNummer")) Then Eintrag.PCSNummer = Verb.Reader("PCSNummer").ToString
                                  Case "DISTRIBUTORARTIKELNUMMER"
-                                    If Not Verb.Reader.IsDBNull(6) Then Eintrag.DistributorArtikelNummer = Verb.Reader("DistributorArtikelNummer").ToString
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("DistributorArtikelNummer")) Then Eintrag.DistributorArtikelNummer = Verb.Reader("DistributorArtikelNummer").ToString
                                  Case "HERSTELLERARTIKELNUMMER"
-                                    If Not Verb.Reader.IsDBNull(7) Then Eintrag.HerstellerArtikelNummer = Verb.Reader("HerstellerArtikelNummer").ToString
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("HerstellerArtikelNummer")) Then Eintrag.HerstellerArtikelNummer = Verb.Reader("HerstellerArtikelNummer").ToString
                                  Case "EANCODE"
-                                    If Not Verb.Reader.IsDBNull(8) Then Eintrag.EANCode = Verb.Reader("EANCode").ToString
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("EANCode")) Then Eintrag.EANCode = Verb.Reader("EANCode").ToString
                                  Case "MENGE"
-                                    If Not Verb.Reader.IsDBNull(9) Then Eintrag.Menge = CType(Verb.Reader("Menge"), Double)
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("Menge")) Then Eintrag.Menge = CType(Verb.Reader("Menge"), Double)
                                  Case "MENGEDATETIME"
-                                    If Not Verb.Reader.IsDBNull(10) Then Eintrag.MengeDateTime = Verb.Reader.GetDateTime("MengeDateTime")
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("MengeDateTime")) Then Eintrag.MengeDateTime = Verb.Reader.GetDateTime("MengeDateTime")
                                  Case "PREIS"
-                                    If Not Verb.Reader.IsDBNull(11) Then Eintrag.Preis = CType(Verb.Reader("Preis"), Double)
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("Preis")) Then Eintrag.Preis = CType(Verb.Reader("Preis"), Double)
                                  Case "PREISRSP"
-                                    If Not Verb.Reader.IsDBNull(12) Then Eintrag.PreisRSP = CType(Verb.Reader("PreisRSP"), Double)
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("PreisRSP")) Then Eintrag.PreisRSP = CType(Verb.Reader("PreisRSP"), Double)
                                  Case "PREISCURRENCY"
-                                    If Not Verb.Reader.IsDBNull(13) Then Eintrag.PreisCurrency = Verb.Reader("PreisCurrency").ToString
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("PreisCurrency")) Then Eintrag.PreisCurrency = Verb.Reader("PreisCurrency").ToString
                                  Case "PREISDATETIME"
-                                    If Not Verb.Reader.IsDBNull(14) Then Eintrag.PreisDateTime = Verb.Reader.GetDateTime("PreisDateTime")
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("PreisDateTime")) Then Eintrag.PreisDateTime = Verb.Reader.GetDateTime("PreisDateTime")
                                  Case "KOMMENTAR"
-                                    If Not Verb.Reader.IsDBNull(15) Then Eintrag.Kommentar = Verb.Reader("Kommentar").ToString
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("Kommentar")) Then Eintrag.Kommentar = Verb.Reader("Kommentar").ToString
                                  Case "TSTAMP"
-                                    If Not Verb.Reader.IsDBNull(16) Then Eintrag.TStamp = Verb.Reader.GetDateTime("TStamp")
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("TStamp")) Then Eintrag.TStamp = Verb.Reader.GetDateTime("TStamp")
                                  Case "ARTIKELNUMMERINTERN"
-                                    If Not Verb.Reader.IsDBNull(17) Then Eintrag.ArtikelNummerIntern = CType(Verb.Reader("ArtikelNummerIntern"), Long)
+                                    If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("ArtikelNummerIntern")) Then Eintrag.ArtikelNummerIntern = CType(Verb.Reader("ArtikelNummerIntern"), Long)
                           End Select
                        Next
                     End If

@@ -250,21 +250,21 @@ Public Class eigenekonten : Inherits altatec.MVVM.EntitieBase
                     Else
                         For Each sFeld As String In SpaltenDefinition
                             Select Case sFeld.Trim
-                                Case "NUMMER" : If Not rst.Reader.IsDBNull(0) Then tmp.Nummer = rst.Reader.Item("Nummer")
-                                Case "BANK" : If Not rst.Reader.IsDBNull(1) Then tmp.Bank = rst.Reader.Item("Bank").ToString
-                                Case "BLZ" : If Not rst.Reader.IsDBNull(2) Then tmp.BLZ = rst.Reader.Item("BLZ").ToString
-                                Case "KONTONUMMER" : If Not rst.Reader.IsDBNull(3) Then tmp.Kontonummer = rst.Reader.Item("Kontonummer").ToString
-                                Case "BEMERKUNG" : If Not rst.Reader.IsDBNull(4) Then tmp.Bemerkung = rst.Reader.Item("Bemerkung").ToString
-                                Case "MANDANT" : If Not rst.Reader.IsDBNull(5) Then tmp.Mandant = rst.Reader.Item("Mandant")
-                                Case "INHABER" : If Not rst.Reader.IsDBNull(6) Then tmp.Inhaber = rst.Reader.Item("Inhaber").ToString
-                                Case "FB" : If Not rst.Reader.IsDBNull(7) Then tmp.FB = rst.Reader.Item("FB").ToString
-                                Case "STRASSE" : If Not rst.Reader.IsDBNull(8) Then tmp.Strasse = rst.Reader.Item("Strasse").ToString
-                                Case "ORT" : If Not rst.Reader.IsDBNull(9) Then tmp.Ort = rst.Reader.Item("Ort").ToString
-                                Case "TSTAMP" : If Not rst.Reader.IsDBNull(10) Then tmp.TStamp = rst.Reader.GetDateTime("TStamp")
-                                Case "DBLKONTOSTAND" : If Not rst.Reader.IsDBNull(11) Then tmp.dblKontostand = rst.Reader.Item("dblKontostand")
-                                Case "DBLKREDITLINIE" : If Not rst.Reader.IsDBNull(12) Then tmp.dblKreditlinie = rst.Reader.Item("dblKreditlinie")
-                                Case "LIQUIJN" : If Not rst.Reader.IsDBNull(13) Then tmp.LiquiJN = rst.Reader.Item("LiquiJN")
-                                Case "LETZTEAKTUALISIERUNG" : If Not rst.Reader.IsDBNull(14) Then tmp.LetzteAktualisierung = rst.Reader.Item("LetzteAktualisierung").ToString
+                                Case "NUMMER" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("Nummer")) Then tmp.Nummer = rst.Reader.Item("Nummer")
+                                Case "BANK" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("Bank")) Then tmp.Bank = rst.Reader.Item("Bank").ToString
+                                Case "BLZ" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("BLZ")) Then tmp.BLZ = rst.Reader.Item("BLZ").ToString
+                                Case "KONTONUMMER" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("Kontonummer")) Then tmp.Kontonummer = rst.Reader.Item("Kontonummer").ToString
+                                Case "BEMERKUNG" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("Bemerkung")) Then tmp.Bemerkung = rst.Reader.Item("Bemerkung").ToString
+                                Case "MANDANT" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("Mandant")) Then tmp.Mandant = rst.Reader.Item("Mandant")
+                                Case "INHABER" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("Inhaber")) Then tmp.Inhaber = rst.Reader.Item("Inhaber").ToString
+                                Case "FB" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("FB")) Then tmp.FB = rst.Reader.Item("FB").ToString
+                                Case "STRASSE" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("Strasse")) Then tmp.Strasse = rst.Reader.Item("Strasse").ToString
+                                Case "ORT" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("Ort")) Then tmp.Ort = rst.Reader.Item("Ort").ToString
+                                Case "TSTAMP" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("TStamp")) Then tmp.TStamp = rst.Reader.GetDateTime("TStamp")
+                                Case "DBLKONTOSTAND" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("dblKontostand")) Then tmp.dblKontostand = rst.Reader.Item("dblKontostand")
+                                Case "DBLKREDITLINIE" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("dblKreditlinie")) Then tmp.dblKreditlinie = rst.Reader.Item("dblKreditlinie")
+                                Case "LIQUIJN" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("LiquiJN")) Then tmp.LiquiJN = rst.Reader.Item("LiquiJN")
+                                Case "LETZTEAKTUALISIERUNG" : If Not rst.Reader.IsDBNull(rst.Reader.GetOrdinal("LetzteAktualisierung")) Then tmp.LetzteAktualisierung = rst.Reader.Item("LetzteAktualisierung").ToString
 
                             End Select
 

@@ -228,40 +228,40 @@ Public Function Geteingangsbelegpos( ByVal sFelder as String, ByVal WhereBedieng
     Select Case FeldLoop.Trim
         
         Case "NUMMER" 
-      If Not Reader.IsDBNull(0) Then eingangsbelegposTemp.Nummer = Reader.Item("Nummer")
+      If Not Reader.IsDBNull(Reader.GetOrdinal("Nummer")) Then eingangsbelegposTemp.Nummer = Reader.Item("Nummer")
         
         Case "KOPFNUMMER" 
-      If Not Reader.IsDBNull(1) Then eingangsbelegposTemp.KopfNummer = Reader.Item("KopfNummer")
+      If Not Reader.IsDBNull(Reader.GetOrdinal("KopfNummer")) Then eingangsbelegposTemp.KopfNummer = Reader.Item("KopfNummer")
         
         Case "ARTIKELNRI" 
-      If Not Reader.IsDBNull(2) Then eingangsbelegposTemp.ArtikelNrI = Reader.Item("ArtikelNrI")
+      If Not Reader.IsDBNull(Reader.GetOrdinal("ArtikelNrI")) Then eingangsbelegposTemp.ArtikelNrI = Reader.Item("ArtikelNrI")
         
         Case "ARTIKELNRK" 
-      If Not Reader.IsDBNull(3) Then eingangsbelegposTemp.ArtikelNrK = Reader.Item("ArtikelNrK").ToString
+      If Not Reader.IsDBNull(Reader.GetOrdinal("ArtikelNrK")) Then eingangsbelegposTemp.ArtikelNrK = Reader.Item("ArtikelNrK").ToString
         
         Case "ARTIKELBEZEICHNUNG" 
-      If Not Reader.IsDBNull(4) Then eingangsbelegposTemp.Artikelbezeichnung = Reader.Item("Artikelbezeichnung").ToString
+      If Not Reader.IsDBNull(Reader.GetOrdinal("Artikelbezeichnung")) Then eingangsbelegposTemp.Artikelbezeichnung = Reader.Item("Artikelbezeichnung").ToString
         
         Case "MENGE" 
-      If Not Reader.IsDBNull(5) Then eingangsbelegposTemp.Menge = Reader.Item("Menge")
+      If Not Reader.IsDBNull(Reader.GetOrdinal("Menge")) Then eingangsbelegposTemp.Menge = Reader.Item("Menge")
         
         Case "EINZELPREIS" 
-      If Not Reader.IsDBNull(6) Then eingangsbelegposTemp.EinzelPreis = Reader.Item("EinzelPreis")
+      If Not Reader.IsDBNull(Reader.GetOrdinal("EinzelPreis")) Then eingangsbelegposTemp.EinzelPreis = Reader.Item("EinzelPreis")
         
         Case "GESAMTPREIS" 
-      If Not Reader.IsDBNull(7) Then eingangsbelegposTemp.GesamtPreis = Reader.Item("GesamtPreis")
+      If Not Reader.IsDBNull(Reader.GetOrdinal("GesamtPreis")) Then eingangsbelegposTemp.GesamtPreis = Reader.Item("GesamtPreis")
         
         Case "MENGEVPE" 
-      If Not Reader.IsDBNull(8) Then eingangsbelegposTemp.MengeVPE = Reader.Item("MengeVPE")
+      If Not Reader.IsDBNull(Reader.GetOrdinal("MengeVPE")) Then eingangsbelegposTemp.MengeVPE = Reader.Item("MengeVPE")
         
         Case "TSTAMP" 
-      If Not Reader.IsDBNull(9) Then eingangsbelegposTemp.TStamp = Reader.GetDateTime("TStamp")
+      If Not Reader.IsDBNull(Reader.GetOrdinal("TStamp")) Then eingangsbelegposTemp.TStamp = Reader.GetDateTime("TStamp")
         
         Case "RABATT" 
-      If Not Reader.IsDBNull(10) Then eingangsbelegposTemp.Rabatt = Reader.Item("Rabatt")
+      If Not Reader.IsDBNull(Reader.GetOrdinal("Rabatt")) Then eingangsbelegposTemp.Rabatt = Reader.Item("Rabatt")
         
         Case "IBESTELLNO" 
-      If Not Reader.IsDBNull(11) Then eingangsbelegposTemp.IBestellNo = Reader.Item("IBestellNo")
+      If Not Reader.IsDBNull(Reader.GetOrdinal("IBestellNo")) Then eingangsbelegposTemp.IBestellNo = Reader.Item("IBestellNo")
         
       End Select
 

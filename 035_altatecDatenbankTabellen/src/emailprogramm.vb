@@ -534,77 +534,77 @@ Public Class emailprogramm
                         For Each sFeld In Fields
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If daten.Reader.IsDBNull(0) = False Then objekt.Nummer = CLng(daten.Reader.Item("Nummer"))
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Nummer")) = False Then objekt.Nummer = CLng(daten.Reader.Item("Nummer"))
                                 Case "EMAILPROGRAMM"
-                                    If daten.Reader.IsDBNull(1) = False Then objekt.EMailProgramm = (daten.Reader.Item("EMailProgramm")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("EMailProgramm")) = False Then objekt.EMailProgramm = (daten.Reader.Item("EMailProgramm")).ToString
                                 Case "EMAILPROGRAMMPFAD"
-                                    If daten.Reader.IsDBNull(2) = False Then objekt.EMailProgrammPfad = (daten.Reader.Item("EMailProgrammPfad")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("EMailProgrammPfad")) = False Then objekt.EMailProgrammPfad = (daten.Reader.Item("EMailProgrammPfad")).ToString
                                 Case "FENSTERTITEL"
-                                    If daten.Reader.IsDBNull(3) = False Then objekt.FensterTitel = (daten.Reader.Item("FensterTitel")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("FensterTitel")) = False Then objekt.FensterTitel = (daten.Reader.Item("FensterTitel")).ToString
                                 Case "SEND01"
-                                    If daten.Reader.IsDBNull(4) = False Then objekt.Send01 = (daten.Reader.Item("Send01")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send01")) = False Then objekt.Send01 = (daten.Reader.Item("Send01")).ToString
                                 Case "SEND02"
-                                    If daten.Reader.IsDBNull(5) = False Then objekt.Send02 = (daten.Reader.Item("Send02")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send02")) = False Then objekt.Send02 = (daten.Reader.Item("Send02")).ToString
                                 Case "SEND03"
-                                    If daten.Reader.IsDBNull(6) = False Then objekt.Send03 = (daten.Reader.Item("Send03")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send03")) = False Then objekt.Send03 = (daten.Reader.Item("Send03")).ToString
                                 Case "SEND04"
-                                    If daten.Reader.IsDBNull(7) = False Then objekt.Send04 = (daten.Reader.Item("Send04")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send04")) = False Then objekt.Send04 = (daten.Reader.Item("Send04")).ToString
                                 Case "SEND05"
-                                    If daten.Reader.IsDBNull(8) = False Then objekt.Send05 = (daten.Reader.Item("Send05")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send05")) = False Then objekt.Send05 = (daten.Reader.Item("Send05")).ToString
                                 Case "SEND06"
-                                    If daten.Reader.IsDBNull(9) = False Then objekt.Send06 = (daten.Reader.Item("Send06")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send06")) = False Then objekt.Send06 = (daten.Reader.Item("Send06")).ToString
                                 Case "SEND07"
-                                    If daten.Reader.IsDBNull(10) = False Then objekt.Send07 = (daten.Reader.Item("Send07")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send07")) = False Then objekt.Send07 = (daten.Reader.Item("Send07")).ToString
                                 Case "SEND08"
-                                    If daten.Reader.IsDBNull(11) = False Then objekt.Send08 = (daten.Reader.Item("Send08")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send08")) = False Then objekt.Send08 = (daten.Reader.Item("Send08")).ToString
                                 Case "SEND09"
-                                    If daten.Reader.IsDBNull(12) = False Then objekt.Send09 = (daten.Reader.Item("Send09")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send09")) = False Then objekt.Send09 = (daten.Reader.Item("Send09")).ToString
                                 Case "SEND10"
-                                    If daten.Reader.IsDBNull(13) = False Then objekt.Send10 = (daten.Reader.Item("Send10")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send10")) = False Then objekt.Send10 = (daten.Reader.Item("Send10")).ToString
                                 Case "SEND11"
-                                    If daten.Reader.IsDBNull(14) = False Then objekt.Send11 = (daten.Reader.Item("Send11")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send11")) = False Then objekt.Send11 = (daten.Reader.Item("Send11")).ToString
                                 Case "SEND12"
-                                    If daten.Reader.IsDBNull(15) = False Then objekt.Send12 = (daten.Reader.Item("Send12")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send12")) = False Then objekt.Send12 = (daten.Reader.Item("Send12")).ToString
                                 Case "SEND13"
-                                    If daten.Reader.IsDBNull(16) = False Then objekt.Send13 = (daten.Reader.Item("Send13")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send13")) = False Then objekt.Send13 = (daten.Reader.Item("Send13")).ToString
                                 Case "SEND14"
-                                    If daten.Reader.IsDBNull(17) = False Then objekt.Send14 = (daten.Reader.Item("Send14")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send14")) = False Then objekt.Send14 = (daten.Reader.Item("Send14")).ToString
                                 Case "SEND15"
-                                    If daten.Reader.IsDBNull(18) = False Then objekt.Send15 = (daten.Reader.Item("Send15")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send15")) = False Then objekt.Send15 = (daten.Reader.Item("Send15")).ToString
                                 Case "SEND16"
-                                    If daten.Reader.IsDBNull(19) = False Then objekt.Send16 = (daten.Reader.Item("Send16")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send16")) = False Then objekt.Send16 = (daten.Reader.Item("Send16")).ToString
                                 Case "SEND17"
-                                    If daten.Reader.IsDBNull(20) = False Then objekt.Send17 = (daten.Reader.Item("Send17")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send17")) = False Then objekt.Send17 = (daten.Reader.Item("Send17")).ToString
                                 Case "SEND18"
-                                    If daten.Reader.IsDBNull(21) = False Then objekt.Send18 = (daten.Reader.Item("Send18")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send18")) = False Then objekt.Send18 = (daten.Reader.Item("Send18")).ToString
                                 Case "SEND19"
-                                    If daten.Reader.IsDBNull(22) = False Then objekt.Send19 = (daten.Reader.Item("Send19")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send19")) = False Then objekt.Send19 = (daten.Reader.Item("Send19")).ToString
                                 Case "SEND20"
-                                    If daten.Reader.IsDBNull(23) = False Then objekt.Send20 = (daten.Reader.Item("Send20")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Send20")) = False Then objekt.Send20 = (daten.Reader.Item("Send20")).ToString
                                 Case "DATEI01"
-                                    If daten.Reader.IsDBNull(24) = False Then objekt.Datei01 = (daten.Reader.Item("Datei01")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Datei01")) = False Then objekt.Datei01 = (daten.Reader.Item("Datei01")).ToString
                                 Case "DATEI02"
-                                    If daten.Reader.IsDBNull(25) = False Then objekt.Datei02 = (daten.Reader.Item("Datei02")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Datei02")) = False Then objekt.Datei02 = (daten.Reader.Item("Datei02")).ToString
                                 Case "DATEI03"
-                                    If daten.Reader.IsDBNull(26) = False Then objekt.Datei03 = (daten.Reader.Item("Datei03")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Datei03")) = False Then objekt.Datei03 = (daten.Reader.Item("Datei03")).ToString
                                 Case "DATEI04"
-                                    If daten.Reader.IsDBNull(27) = False Then objekt.Datei04 = (daten.Reader.Item("Datei04")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Datei04")) = False Then objekt.Datei04 = (daten.Reader.Item("Datei04")).ToString
                                 Case "DATEI05"
-                                    If daten.Reader.IsDBNull(28) = False Then objekt.Datei05 = (daten.Reader.Item("Datei05")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Datei05")) = False Then objekt.Datei05 = (daten.Reader.Item("Datei05")).ToString
                                 Case "DATEI06"
-                                    If daten.Reader.IsDBNull(29) = False Then objekt.Datei06 = (daten.Reader.Item("Datei06")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Datei06")) = False Then objekt.Datei06 = (daten.Reader.Item("Datei06")).ToString
                                 Case "DATEI07"
-                                    If daten.Reader.IsDBNull(30) = False Then objekt.Datei07 = (daten.Reader.Item("Datei07")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Datei07")) = False Then objekt.Datei07 = (daten.Reader.Item("Datei07")).ToString
                                 Case "DATEI08"
-                                    If daten.Reader.IsDBNull(31) = False Then objekt.Datei08 = (daten.Reader.Item("Datei08")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Datei08")) = False Then objekt.Datei08 = (daten.Reader.Item("Datei08")).ToString
                                 Case "DATEI09"
-                                    If daten.Reader.IsDBNull(32) = False Then objekt.Datei09 = (daten.Reader.Item("Datei09")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Datei09")) = False Then objekt.Datei09 = (daten.Reader.Item("Datei09")).ToString
                                 Case "DATEI10"
-                                    If daten.Reader.IsDBNull(33) = False Then objekt.Datei10 = (daten.Reader.Item("Datei10")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("Datei10")) = False Then objekt.Datei10 = (daten.Reader.Item("Datei10")).ToString
                                 Case "EMAILPRGNUMMER"
-                                    If daten.Reader.IsDBNull(34) = False Then objekt.EMailPrgNummer = (daten.Reader.Item("EMailPrgNummer")).ToString
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("EMailPrgNummer")) = False Then objekt.EMailPrgNummer = (daten.Reader.Item("EMailPrgNummer")).ToString
                                 Case "TSTAMP"
-                                    If daten.Reader.IsDBNull(35) = False Then objekt.TStamp = daten.Reader.GetDateTime("TStamp")
+                                    If daten.Reader.IsDBNull(daten.Reader.GetOrdinal("TStamp")) = False Then objekt.TStamp = daten.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

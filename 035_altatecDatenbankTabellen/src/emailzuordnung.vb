@@ -139,19 +139,19 @@ Public Class emailzuordnung
                         For Each Feld As String In Feldliste
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If DB.Reader.IsDBNull(0) = False Then newemailzuordnung.Nummer = DB.Reader("Nummer")
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) = False Then newemailzuordnung.Nummer = DB.Reader("Nummer")
                                 Case "EMISNUMMER"
-                                    If DB.Reader.IsDBNull(1) = False Then newemailzuordnung.ALTATECNummer = DB.Reader("ALTATECNummer")
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ALTATECNummer")) = False Then newemailzuordnung.ALTATECNummer = DB.Reader("ALTATECNummer")
                                 Case "EMAIL"
-                                    If DB.Reader.IsDBNull(2) = False Then newemailzuordnung.EMail = DB.Reader("EMail").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EMail")) = False Then newemailzuordnung.EMail = DB.Reader("EMail").ToString
                                 Case "KZ"
-                                    If DB.Reader.IsDBNull(3) = False Then newemailzuordnung.KZ = DB.Reader("KZ").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KZ")) = False Then newemailzuordnung.KZ = DB.Reader("KZ").ToString
                                 Case "ASP"
-                                    If DB.Reader.IsDBNull(4) = False Then newemailzuordnung.ASP = DB.Reader("ASP").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ASP")) = False Then newemailzuordnung.ASP = DB.Reader("ASP").ToString
                                 Case "ASPNUMMER"
-                                    If DB.Reader.IsDBNull(5) = False Then newemailzuordnung.ASPNummer = DB.Reader("ASPNummer")
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ASPNummer")) = False Then newemailzuordnung.ASPNummer = DB.Reader("ASPNummer")
                                 Case "TSTAMP"
-                                    If DB.Reader.IsDBNull(6) = False Then newemailzuordnung.TStamp = DB.Reader.GetDateTime("TStamp")
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) = False Then newemailzuordnung.TStamp = DB.Reader.GetDateTime("TStamp")
 
                             End Select
                         Next

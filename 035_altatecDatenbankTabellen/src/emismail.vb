@@ -237,33 +237,33 @@ Public Class emismail
                         For Each Feld As String In Feldliste
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If DB.Reader.IsDBNull(0) = False Then newemismail.Nummer = DB.Reader("Nummer")
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) = False Then newemismail.Nummer = DB.Reader("Nummer")
                                 Case "USERNAME"
-                                    If DB.Reader.IsDBNull(1) = False Then newemismail.Username = DB.Reader("Username").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Username")) = False Then newemismail.Username = DB.Reader("Username").ToString
                                 Case "SMTPSERVERNAME"
-                                    If DB.Reader.IsDBNull(2) = False Then newemismail.SMTPServername = DB.Reader("SMTPServername").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SMTPServername")) = False Then newemismail.SMTPServername = DB.Reader("SMTPServername").ToString
                                 Case "SMTPUSERNAME"
-                                    If DB.Reader.IsDBNull(3) = False Then newemismail.SMTPUsername = DB.Reader("SMTPUsername").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SMTPUsername")) = False Then newemismail.SMTPUsername = DB.Reader("SMTPUsername").ToString
                                 Case "SMTPKENNWORT"
-                                    If DB.Reader.IsDBNull(4) = False Then newemismail.SMTPKennwort = DB.Reader("SMTPKennwort").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SMTPKennwort")) = False Then newemismail.SMTPKennwort = DB.Reader("SMTPKennwort").ToString
                                 Case "SMTPANTWORTADRESSE"
-                                    If DB.Reader.IsDBNull(5) = False Then newemismail.SMTPAntwortAdresse = DB.Reader("SMTPAntwortAdresse").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SMTPAntwortAdresse")) = False Then newemismail.SMTPAntwortAdresse = DB.Reader("SMTPAntwortAdresse").ToString
                                 Case "POP3SERVERNAME"
-                                    If DB.Reader.IsDBNull(6) = False Then newemismail.POP3Servername = DB.Reader("POP3Servername").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("POP3Servername")) = False Then newemismail.POP3Servername = DB.Reader("POP3Servername").ToString
                                 Case "POP3USERNAME"
-                                    If DB.Reader.IsDBNull(7) = False Then newemismail.POP3Username = DB.Reader("POP3Username").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("POP3Username")) = False Then newemismail.POP3Username = DB.Reader("POP3Username").ToString
                                 Case "POP3KENNWORT"
-                                    If DB.Reader.IsDBNull(8) = False Then newemismail.POP3Kennwort = DB.Reader("POP3Kennwort").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("POP3Kennwort")) = False Then newemismail.POP3Kennwort = DB.Reader("POP3Kennwort").ToString
                                 Case "POP3COMPUTER"
-                                    If DB.Reader.IsDBNull(9) = False Then newemismail.POP3Computer = DB.Reader("POP3Computer").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("POP3Computer")) = False Then newemismail.POP3Computer = DB.Reader("POP3Computer").ToString
                                 Case "KONTONAME"
-                                    If DB.Reader.IsDBNull(10) = False Then newemismail.KontoName = DB.Reader("KontoName").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KontoName")) = False Then newemismail.KontoName = DB.Reader("KontoName").ToString
                                 Case "AKTIVJN"
-                                    If DB.Reader.IsDBNull(11) = False Then newemismail.AktivJN = DB.Reader("AktivJN")
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AktivJN")) = False Then newemismail.AktivJN = DB.Reader("AktivJN")
                                 Case "AUFSERVERLOESCHENJN"
-                                    If DB.Reader.IsDBNull(12) = False Then newemismail.AufServerLoeschenJN = DB.Reader("AufServerLoeschenJN")
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AufServerLoeschenJN")) = False Then newemismail.AufServerLoeschenJN = DB.Reader("AufServerLoeschenJN")
                                 Case "TSTAMP"
-                                    If DB.Reader.IsDBNull(13) = False Then newemismail.TStamp = DB.Reader.GetDateTime("TStamp")
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) = False Then newemismail.TStamp = DB.Reader.GetDateTime("TStamp")
 
                             End Select
                         Next

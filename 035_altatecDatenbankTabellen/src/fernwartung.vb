@@ -280,37 +280,37 @@ Public Class fernwartung
                         Select Case eintrag.Trim
 
                             Case "NUMMER"
-                                If Not dis.Reader.IsDBNull(0) Then recfernwartung.Nummer = CType(dis.Reader("Nummer"), Long)
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("Nummer")) Then recfernwartung.Nummer = CType(dis.Reader("Nummer"), Long)
 
                             Case "EMISNUMMER"
-                                If Not dis.Reader.IsDBNull(1) Then recfernwartung.ALTATECNummer = CType(dis.Reader("ALTATECNummer"), Long)
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("ALTATECNummer")) Then recfernwartung.ALTATECNummer = CType(dis.Reader("ALTATECNummer"), Long)
 
                             Case "FEWAART"
-                                If Not dis.Reader.IsDBNull(2) Then recfernwartung.FEWAArt = dis.Reader("FEWAArt").ToString
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("FEWAArt")) Then recfernwartung.FEWAArt = dis.Reader("FEWAArt").ToString
 
                             Case "IPADRESSE"
-                                If Not dis.Reader.IsDBNull(3) Then recfernwartung.IPAdresse = dis.Reader("IPAdresse").ToString
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("IPAdresse")) Then recfernwartung.IPAdresse = dis.Reader("IPAdresse").ToString
 
                             Case "SORT"
-                                If Not dis.Reader.IsDBNull(4) Then recfernwartung.Sort = CType(dis.Reader("Sort"), Long)
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("Sort")) Then recfernwartung.Sort = CType(dis.Reader("Sort"), Long)
 
                             Case "BEMERKUNG"
-                                If Not dis.Reader.IsDBNull(5) Then recfernwartung.Bemerkung = dis.Reader("Bemerkung").ToString
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("Bemerkung")) Then recfernwartung.Bemerkung = dis.Reader("Bemerkung").ToString
 
                             Case "BEZEICHNUNG"
-                                If Not dis.Reader.IsDBNull(6) Then recfernwartung.Bezeichnung = dis.Reader("Bezeichnung").ToString
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("Bezeichnung")) Then recfernwartung.Bezeichnung = dis.Reader("Bezeichnung").ToString
 
                             Case "KENNWORT"
-                                If Not dis.Reader.IsDBNull(7) Then recfernwartung.Kennwort = dis.Reader("Kennwort").ToString
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("Kennwort")) Then recfernwartung.Kennwort = dis.Reader("Kennwort").ToString
 
                             Case "TSTAMP"
-                                If Not dis.Reader.IsDBNull(8) Then recfernwartung.TStamp = dis.Reader.GetDateTime("TStamp")
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("TStamp")) Then recfernwartung.TStamp = dis.Reader.GetDateTime("TStamp")
 
                             Case "USERNAME"
-                                If Not dis.Reader.IsDBNull(9) Then recfernwartung.Username = dis.Reader("Username").ToString
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("Username")) Then recfernwartung.Username = dis.Reader("Username").ToString
 
                             Case "CONSOLEJN"
-                                If Not dis.Reader.IsDBNull(10) Then recfernwartung.ConsoleJN = CType(dis.Reader("ConsoleJN"), Integer)
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("ConsoleJN")) Then recfernwartung.ConsoleJN = CType(dis.Reader("ConsoleJN"), Integer)
 
                         End Select
                     Next

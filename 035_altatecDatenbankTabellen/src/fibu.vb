@@ -128,13 +128,13 @@ Public Class fibu
                         Select Case eintrag.Trim
 
                             Case "NUMMER"
-                                If Not dis.Reader.IsDBNull(0) Then recfibu.Nummer = CType(dis.Reader("Nummer"), Long)
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("Nummer")) Then recfibu.Nummer = CType(dis.Reader("Nummer"), Long)
 
                             Case "DATUM"
-                                If Not dis.Reader.IsDBNull(1) Then recfibu.Datum = dis.Reader.GetDateTime("Datum")
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("Datum")) Then recfibu.Datum = dis.Reader.GetDateTime("Datum")
 
                             Case "TSTAMP"
-                                If Not dis.Reader.IsDBNull(2) Then recfibu.TStamp = dis.Reader.GetDateTime("TStamp")
+                                If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("TStamp")) Then recfibu.TStamp = dis.Reader.GetDateTime("TStamp")
 
                         End Select
                     Next

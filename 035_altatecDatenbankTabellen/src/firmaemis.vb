@@ -1983,301 +1983,301 @@ Public Class firmaemis
 					For Each sF As String In sField
 						Select Case sF.Trim()
 							Case "NUMMER"
-								If DB.Reader.IsDBNull(0) = False Then objRecord.Nummer = CType(DB.Reader.Item("Nummer"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) = False Then objRecord.Nummer = CType(DB.Reader.Item("Nummer"), Long)
 							Case "FB1"
-								If DB.Reader.IsDBNull(1) = False Then objRecord.FB1 = DB.Reader.Item("FB1").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FB1")) = False Then objRecord.FB1 = DB.Reader.Item("FB1").ToString
 							Case "FB2"
-								If DB.Reader.IsDBNull(2) = False Then objRecord.FB2 = DB.Reader.Item("FB2").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FB2")) = False Then objRecord.FB2 = DB.Reader.Item("FB2").ToString
 							Case "STRASSE"
-								If DB.Reader.IsDBNull(3) = False Then objRecord.Strasse = DB.Reader.Item("Strasse").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Strasse")) = False Then objRecord.Strasse = DB.Reader.Item("Strasse").ToString
 							Case "PLZ"
-								If DB.Reader.IsDBNull(4) = False Then objRecord.PLZ = DB.Reader.Item("PLZ").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("PLZ")) = False Then objRecord.PLZ = DB.Reader.Item("PLZ").ToString
 							Case "ORT"
-								If DB.Reader.IsDBNull(5) = False Then objRecord.Ort = DB.Reader.Item("Ort").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Ort")) = False Then objRecord.Ort = DB.Reader.Item("Ort").ToString
 							Case "TELEFON"
-								If DB.Reader.IsDBNull(6) = False Then objRecord.Telefon = DB.Reader.Item("Telefon").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Telefon")) = False Then objRecord.Telefon = DB.Reader.Item("Telefon").ToString
 							Case "TELEFAX"
-								If DB.Reader.IsDBNull(7) = False Then objRecord.Telefax = DB.Reader.Item("Telefax").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Telefax")) = False Then objRecord.Telefax = DB.Reader.Item("Telefax").ToString
 							Case "EMAIL"
-								If DB.Reader.IsDBNull(8) = False Then objRecord.EMail = DB.Reader.Item("EMail").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EMail")) = False Then objRecord.EMail = DB.Reader.Item("EMail").ToString
 							Case "URL"
-								If DB.Reader.IsDBNull(9) = False Then objRecord.URL = DB.Reader.Item("URL").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("URL")) = False Then objRecord.URL = DB.Reader.Item("URL").ToString
 							Case "RECHNUNGSNUMMER0"
-								If DB.Reader.IsDBNull(10) = False Then objRecord.Rechnungsnummer0 = CType(DB.Reader.Item("Rechnungsnummer0"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer0")) = False Then objRecord.Rechnungsnummer0 = CType(DB.Reader.Item("Rechnungsnummer0"), Long)
 							Case "RECHNUNGSNUMMER1"
-								If DB.Reader.IsDBNull(11) = False Then objRecord.Rechnungsnummer1 = CType(DB.Reader.Item("Rechnungsnummer1"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer1")) = False Then objRecord.Rechnungsnummer1 = CType(DB.Reader.Item("Rechnungsnummer1"), Long)
 							Case "RECHNUNGSNUMMER2"
-								If DB.Reader.IsDBNull(12) = False Then objRecord.Rechnungsnummer2 = CType(DB.Reader.Item("Rechnungsnummer2"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer2")) = False Then objRecord.Rechnungsnummer2 = CType(DB.Reader.Item("Rechnungsnummer2"), Long)
 							Case "RECHNUNGSNUMMER3"
-								If DB.Reader.IsDBNull(13) = False Then objRecord.Rechnungsnummer3 = CType(DB.Reader.Item("Rechnungsnummer3"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer3")) = False Then objRecord.Rechnungsnummer3 = CType(DB.Reader.Item("Rechnungsnummer3"), Long)
 							Case "RECHNUNGSNUMMER4"
-								If DB.Reader.IsDBNull(14) = False Then objRecord.Rechnungsnummer4 = CType(DB.Reader.Item("Rechnungsnummer4"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer4")) = False Then objRecord.Rechnungsnummer4 = CType(DB.Reader.Item("Rechnungsnummer4"), Long)
 							Case "RECHNUNGSNUMMER5"
-								If DB.Reader.IsDBNull(15) = False Then objRecord.Rechnungsnummer5 = CType(DB.Reader.Item("Rechnungsnummer5"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer5")) = False Then objRecord.Rechnungsnummer5 = CType(DB.Reader.Item("Rechnungsnummer5"), Long)
 							Case "RECHNUNGSNUMMER6"
-								If DB.Reader.IsDBNull(16) = False Then objRecord.Rechnungsnummer6 = CType(DB.Reader.Item("Rechnungsnummer6"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer6")) = False Then objRecord.Rechnungsnummer6 = CType(DB.Reader.Item("Rechnungsnummer6"), Long)
 							Case "RECHNUNGSNUMMER7"
-								If DB.Reader.IsDBNull(17) = False Then objRecord.Rechnungsnummer7 = CType(DB.Reader.Item("Rechnungsnummer7"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer7")) = False Then objRecord.Rechnungsnummer7 = CType(DB.Reader.Item("Rechnungsnummer7"), Long)
 							Case "RECHNUNGSNUMMER8"
-								If DB.Reader.IsDBNull(18) = False Then objRecord.Rechnungsnummer8 = CType(DB.Reader.Item("Rechnungsnummer8"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer8")) = False Then objRecord.Rechnungsnummer8 = CType(DB.Reader.Item("Rechnungsnummer8"), Long)
 							Case "RECHNUNGSNUMMER9"
-								If DB.Reader.IsDBNull(19) = False Then objRecord.Rechnungsnummer9 = CType(DB.Reader.Item("Rechnungsnummer9"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer9")) = False Then objRecord.Rechnungsnummer9 = CType(DB.Reader.Item("Rechnungsnummer9"), Long)
 							Case "PINBOARD"
-								If DB.Reader.IsDBNull(20) = False Then objRecord.PinBoard = DB.Reader.Item("PinBoard").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("PinBoard")) = False Then objRecord.PinBoard = DB.Reader.Item("PinBoard").ToString
 							Case "USTID"
-								If DB.Reader.IsDBNull(21) = False Then objRecord.USTID = DB.Reader.Item("USTID").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("USTID")) = False Then objRecord.USTID = DB.Reader.Item("USTID").ToString
 							Case "VERSION"
-								If DB.Reader.IsDBNull(22) = False Then objRecord.Version = DB.Reader.Item("Version").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Version")) = False Then objRecord.Version = DB.Reader.Item("Version").ToString
 							Case "SICHERHEITSSTUFEAUFTRAG"
-								If DB.Reader.IsDBNull(23) = False Then objRecord.SicherheitsStufeAuftrag = CType(DB.Reader.Item("SicherheitsStufeAuftrag"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SicherheitsStufeAuftrag")) = False Then objRecord.SicherheitsStufeAuftrag = CType(DB.Reader.Item("SicherheitsStufeAuftrag"), Integer)
 							Case "SICHERHEITSSTUFEBESTELL"
-								If DB.Reader.IsDBNull(24) = False Then objRecord.SicherheitsStufeBestell = CType(DB.Reader.Item("SicherheitsStufeBestell"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SicherheitsStufeBestell")) = False Then objRecord.SicherheitsStufeBestell = CType(DB.Reader.Item("SicherheitsStufeBestell"), Integer)
 							Case "SICHERHEITSSTUFEANGEBOT"
-								If DB.Reader.IsDBNull(25) = False Then objRecord.SicherheitsStufeAngebot = CType(DB.Reader.Item("SicherheitsStufeAngebot"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("SicherheitsStufeAngebot")) = False Then objRecord.SicherheitsStufeAngebot = CType(DB.Reader.Item("SicherheitsStufeAngebot"), Integer)
 							Case "FIBUBELEGNUMMER"
-								If DB.Reader.IsDBNull(26) = False Then objRecord.FIBUBelegnummer = CType(DB.Reader.Item("FIBUBelegnummer"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBUBelegnummer")) = False Then objRecord.FIBUBelegnummer = CType(DB.Reader.Item("FIBUBelegnummer"), Long)
 							Case "FIBUSOLLKONTONUMMER"
-								If DB.Reader.IsDBNull(27) = False Then objRecord.FIBUSollKontoNummer = CType(DB.Reader.Item("FIBUSollKontoNummer"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBUSollKontoNummer")) = False Then objRecord.FIBUSollKontoNummer = CType(DB.Reader.Item("FIBUSollKontoNummer"), Long)
 							Case "FIBUHABENKONTONUMMER"
-								If DB.Reader.IsDBNull(28) = False Then objRecord.FIBUHabenKontoNummer = CType(DB.Reader.Item("FIBUHabenKontoNummer"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBUHabenKontoNummer")) = False Then objRecord.FIBUHabenKontoNummer = CType(DB.Reader.Item("FIBUHabenKontoNummer"), Long)
 							Case "PROFORMARNGNR"
-								If DB.Reader.IsDBNull(29) = False Then objRecord.ProformaRngNr = CType(DB.Reader.Item("ProformaRngNr"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ProformaRngNr")) = False Then objRecord.ProformaRngNr = CType(DB.Reader.Item("ProformaRngNr"), Long)
 							Case "EMAILZUSATZ"
-								If DB.Reader.IsDBNull(30) = False Then objRecord.EmailZusatz = DB.Reader.Item("EmailZusatz").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EmailZusatz")) = False Then objRecord.EmailZusatz = DB.Reader.Item("EmailZusatz").ToString
 							Case "EUC"
-								If DB.Reader.IsDBNull(31) = False Then objRecord.EUC = DB.Reader.Item("EUC").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EUC")) = False Then objRecord.EUC = DB.Reader.Item("EUC").ToString
 							Case "STEUERNUMMER"
-								If DB.Reader.IsDBNull(32) = False Then objRecord.Steuernummer = DB.Reader.Item("Steuernummer").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Steuernummer")) = False Then objRecord.Steuernummer = DB.Reader.Item("Steuernummer").ToString
 							Case "BANK"
-								If DB.Reader.IsDBNull(33) = False Then objRecord.Bank = DB.Reader.Item("Bank").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bank")) = False Then objRecord.Bank = DB.Reader.Item("Bank").ToString
 							Case "LOGO"
-								If DB.Reader.IsDBNull(34) = False Then objRecord.Logo = CType(DB.Reader.Item("Logo"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Logo")) = False Then objRecord.Logo = CType(DB.Reader.Item("Logo"), Integer)
 							Case "LAND"
-								If DB.Reader.IsDBNull(35) = False Then objRecord.Land = DB.Reader.Item("Land").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Land")) = False Then objRecord.Land = DB.Reader.Item("Land").ToString
 							Case "RABATTJN"
-								If DB.Reader.IsDBNull(36) = False Then objRecord.RabattJN = CType(DB.Reader.Item("RabattJN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RabattJN")) = False Then objRecord.RabattJN = CType(DB.Reader.Item("RabattJN"), Integer)
 							Case "SPRACHE1"
-								If DB.Reader.IsDBNull(37) = False Then objRecord.Sprache1 = DB.Reader.Item("Sprache1").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sprache1")) = False Then objRecord.Sprache1 = DB.Reader.Item("Sprache1").ToString
 							Case "SPRACHE2"
-								If DB.Reader.IsDBNull(38) = False Then objRecord.Sprache2 = DB.Reader.Item("Sprache2").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sprache2")) = False Then objRecord.Sprache2 = DB.Reader.Item("Sprache2").ToString
 							Case "SPRACHE3"
-								If DB.Reader.IsDBNull(39) = False Then objRecord.Sprache3 = DB.Reader.Item("Sprache3").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sprache3")) = False Then objRecord.Sprache3 = DB.Reader.Item("Sprache3").ToString
 							Case "SPRACHE4"
-								If DB.Reader.IsDBNull(40) = False Then objRecord.Sprache4 = DB.Reader.Item("Sprache4").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Sprache4")) = False Then objRecord.Sprache4 = DB.Reader.Item("Sprache4").ToString
 							Case "IMAGEROOT"
-								If DB.Reader.IsDBNull(41) = False Then objRecord.ImageROOT = DB.Reader.Item("ImageROOT").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ImageROOT")) = False Then objRecord.ImageROOT = DB.Reader.Item("ImageROOT").ToString
 							Case "OSC"
-								If DB.Reader.IsDBNull(42) = False Then objRecord.OSC = CType(DB.Reader.Item("OSC"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("OSC")) = False Then objRecord.OSC = CType(DB.Reader.Item("OSC"), Integer)
 							Case "DEBIAUTO"
-								If DB.Reader.IsDBNull(43) = False Then objRecord.DebiAuto = CType(DB.Reader.Item("DebiAuto"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("DebiAuto")) = False Then objRecord.DebiAuto = CType(DB.Reader.Item("DebiAuto"), Integer)
 							Case "IPMANUELL"
-								If DB.Reader.IsDBNull(44) = False Then objRecord.IPManuell = CType(DB.Reader.Item("IPManuell"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("IPManuell")) = False Then objRecord.IPManuell = CType(DB.Reader.Item("IPManuell"), Integer)
 							Case "EXPOVIT"
-								If DB.Reader.IsDBNull(45) = False Then objRecord.ExpoVit = CType(DB.Reader.Item("ExpoVit"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ExpoVit")) = False Then objRecord.ExpoVit = CType(DB.Reader.Item("ExpoVit"), Long)
 							Case "PWDTEMP"
-								If DB.Reader.IsDBNull(46) = False Then objRecord.PWDTemp = DB.Reader.Item("PWDTemp").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("PWDTemp")) = False Then objRecord.PWDTemp = DB.Reader.Item("PWDTemp").ToString
 							Case "PREISGRUPPENJN"
-								If DB.Reader.IsDBNull(47) = False Then objRecord.PreisgruppenJN = CType(DB.Reader.Item("PreisgruppenJN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("PreisgruppenJN")) = False Then objRecord.PreisgruppenJN = CType(DB.Reader.Item("PreisgruppenJN"), Integer)
 							Case "PREISLISTEJN"
-								If DB.Reader.IsDBNull(48) = False Then objRecord.PreislisteJN = CType(DB.Reader.Item("PreislisteJN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("PreislisteJN")) = False Then objRecord.PreislisteJN = CType(DB.Reader.Item("PreislisteJN"), Integer)
 							Case "LOGISTIKJN"
-								If DB.Reader.IsDBNull(49) = False Then objRecord.LogistikJN = CType(DB.Reader.Item("LogistikJN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("LogistikJN")) = False Then objRecord.LogistikJN = CType(DB.Reader.Item("LogistikJN"), Integer)
 							Case "CHARGENJN"
-								If DB.Reader.IsDBNull(50) = False Then objRecord.ChargenJN = CType(DB.Reader.Item("ChargenJN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ChargenJN")) = False Then objRecord.ChargenJN = CType(DB.Reader.Item("ChargenJN"), Integer)
 							Case "BELEG1ZUSATZ"
-								If DB.Reader.IsDBNull(51) = False Then objRecord.Beleg1Zusatz = DB.Reader.Item("Beleg1Zusatz").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Beleg1Zusatz")) = False Then objRecord.Beleg1Zusatz = DB.Reader.Item("Beleg1Zusatz").ToString
 							Case "PREISMATRIXJN"
-								If DB.Reader.IsDBNull(52) = False Then objRecord.PreismatrixJN = CType(DB.Reader.Item("PreismatrixJN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("PreismatrixJN")) = False Then objRecord.PreismatrixJN = CType(DB.Reader.Item("PreismatrixJN"), Integer)
 							Case "OPT1JN"
-								If DB.Reader.IsDBNull(53) = False Then objRecord.Opt1JN = CType(DB.Reader.Item("Opt1JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt1JN")) = False Then objRecord.Opt1JN = CType(DB.Reader.Item("Opt1JN"), Integer)
 							Case "OPT2JN"
-								If DB.Reader.IsDBNull(54) = False Then objRecord.Opt2JN = CType(DB.Reader.Item("Opt2JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt2JN")) = False Then objRecord.Opt2JN = CType(DB.Reader.Item("Opt2JN"), Integer)
 							Case "OPT3JN"
-								If DB.Reader.IsDBNull(55) = False Then objRecord.Opt3JN = CType(DB.Reader.Item("Opt3JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt3JN")) = False Then objRecord.Opt3JN = CType(DB.Reader.Item("Opt3JN"), Integer)
 							Case "OPT4JN"
-								If DB.Reader.IsDBNull(56) = False Then objRecord.Opt4JN = CType(DB.Reader.Item("Opt4JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt4JN")) = False Then objRecord.Opt4JN = CType(DB.Reader.Item("Opt4JN"), Integer)
 							Case "PROVISIONSNUMMER"
-								If DB.Reader.IsDBNull(57) = False Then objRecord.Provisionsnummer = CType(DB.Reader.Item("Provisionsnummer"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Provisionsnummer")) = False Then objRecord.Provisionsnummer = CType(DB.Reader.Item("Provisionsnummer"), Long)
 							Case "OPT5JN"
-								If DB.Reader.IsDBNull(58) = False Then objRecord.Opt5JN = CType(DB.Reader.Item("Opt5JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt5JN")) = False Then objRecord.Opt5JN = CType(DB.Reader.Item("Opt5JN"), Integer)
 							Case "OPT6JN"
-								If DB.Reader.IsDBNull(59) = False Then objRecord.Opt6JN = CType(DB.Reader.Item("Opt6JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt6JN")) = False Then objRecord.Opt6JN = CType(DB.Reader.Item("Opt6JN"), Integer)
 							Case "OPT7JN"
-								If DB.Reader.IsDBNull(60) = False Then objRecord.Opt7JN = CType(DB.Reader.Item("Opt7JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt7JN")) = False Then objRecord.Opt7JN = CType(DB.Reader.Item("Opt7JN"), Integer)
 							Case "OPT8JN"
-								If DB.Reader.IsDBNull(61) = False Then objRecord.Opt8JN = CType(DB.Reader.Item("Opt8JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt8JN")) = False Then objRecord.Opt8JN = CType(DB.Reader.Item("Opt8JN"), Integer)
 							Case "OPT9JN"
-								If DB.Reader.IsDBNull(62) = False Then objRecord.Opt9JN = CType(DB.Reader.Item("Opt9JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt9JN")) = False Then objRecord.Opt9JN = CType(DB.Reader.Item("Opt9JN"), Integer)
 							Case "OPT10JN"
-								If DB.Reader.IsDBNull(63) = False Then objRecord.Opt10JN = CType(DB.Reader.Item("Opt10JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt10JN")) = False Then objRecord.Opt10JN = CType(DB.Reader.Item("Opt10JN"), Integer)
 							Case "KDNART1"
-								If DB.Reader.IsDBNull(64) = False Then objRecord.KdnArt1 = DB.Reader.Item("KdnArt1").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KdnArt1")) = False Then objRecord.KdnArt1 = DB.Reader.Item("KdnArt1").ToString
 							Case "KDNART2"
-								If DB.Reader.IsDBNull(65) = False Then objRecord.KdnArt2 = DB.Reader.Item("KdnArt2").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KdnArt2")) = False Then objRecord.KdnArt2 = DB.Reader.Item("KdnArt2").ToString
 							Case "KDNART3"
-								If DB.Reader.IsDBNull(66) = False Then objRecord.KdnArt3 = DB.Reader.Item("KdnArt3").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KdnArt3")) = False Then objRecord.KdnArt3 = DB.Reader.Item("KdnArt3").ToString
 							Case "KTELSERVER"
-								If DB.Reader.IsDBNull(67) = False Then objRecord.KTelServer = DB.Reader.Item("KTelServer").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KTelServer")) = False Then objRecord.KTelServer = DB.Reader.Item("KTelServer").ToString
 							Case "KTELSERVERPORT"
-								If DB.Reader.IsDBNull(68) = False Then objRecord.KTelServerPort = DB.Reader.Item("KTelServerPort").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KTelServerPort")) = False Then objRecord.KTelServerPort = DB.Reader.Item("KTelServerPort").ToString
 							Case "ZAHLUNGSBEDINGUNGEN"
-								If DB.Reader.IsDBNull(69) = False Then objRecord.Zahlungsbedingungen = DB.Reader.Item("Zahlungsbedingungen").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Zahlungsbedingungen")) = False Then objRecord.Zahlungsbedingungen = DB.Reader.Item("Zahlungsbedingungen").ToString
 							Case "LIEFERBEDINGUNGEN"
-								If DB.Reader.IsDBNull(70) = False Then objRecord.Lieferbedingungen = DB.Reader.Item("Lieferbedingungen").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Lieferbedingungen")) = False Then objRecord.Lieferbedingungen = DB.Reader.Item("Lieferbedingungen").ToString
 							Case "LIEFERART"
-								If DB.Reader.IsDBNull(71) = False Then objRecord.Lieferart = DB.Reader.Item("Lieferart").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Lieferart")) = False Then objRecord.Lieferart = DB.Reader.Item("Lieferart").ToString
 							Case "STARTGESCHÄFTSJAHR"
-								If DB.Reader.IsDBNull(72) = False Then objRecord.StartGeschäftsJahr = DB.Reader.Item("StartGeschäftsJahr").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("StartGeschäftsJahr")) = False Then objRecord.StartGeschäftsJahr = DB.Reader.Item("StartGeschäftsJahr").ToString
 							Case "LAGERFLAGJN"
-								If DB.Reader.IsDBNull(73) = False Then objRecord.LagerFlagJN = DB.Reader.Item("LagerFlagJN").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("LagerFlagJN")) = False Then objRecord.LagerFlagJN = DB.Reader.Item("LagerFlagJN").ToString
 							Case "LETZTEMONATSSICH"
-								If DB.Reader.IsDBNull(74) = False Then objRecord.LetzteMonatsSich = DB.Reader.Item("LetzteMonatsSich").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("LetzteMonatsSich")) = False Then objRecord.LetzteMonatsSich = DB.Reader.Item("LetzteMonatsSich").ToString
 							Case "TEILORTJN"
-								If DB.Reader.IsDBNull(75) = False Then objRecord.TeilOrtJN = CType(DB.Reader.Item("TeilOrtJN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TeilOrtJN")) = False Then objRecord.TeilOrtJN = CType(DB.Reader.Item("TeilOrtJN"), Integer)
 							Case "PROJEKTNOAUTOJN"
-								If DB.Reader.IsDBNull(76) = False Then objRecord.ProjektNoAutoJN = CType(DB.Reader.Item("ProjektNoAutoJN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ProjektNoAutoJN")) = False Then objRecord.ProjektNoAutoJN = CType(DB.Reader.Item("ProjektNoAutoJN"), Integer)
 							Case "DELNOTIZ"
-								If DB.Reader.IsDBNull(77) = False Then objRecord.DELNotiz = CType(DB.Reader.Item("DELNotiz"), Double)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("DELNotiz")) = False Then objRecord.DELNotiz = CType(DB.Reader.Item("DELNotiz"), Double)
 							Case "KDNART4"
-								If DB.Reader.IsDBNull(78) = False Then objRecord.KdnArt4 = DB.Reader.Item("KdnArt4").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KdnArt4")) = False Then objRecord.KdnArt4 = DB.Reader.Item("KdnArt4").ToString
 							Case "KDNART5"
-								If DB.Reader.IsDBNull(79) = False Then objRecord.KdnArt5 = DB.Reader.Item("KdnArt5").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KdnArt5")) = False Then objRecord.KdnArt5 = DB.Reader.Item("KdnArt5").ToString
 							Case "KDNART6"
-								If DB.Reader.IsDBNull(80) = False Then objRecord.KdnArt6 = DB.Reader.Item("KdnArt6").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("KdnArt6")) = False Then objRecord.KdnArt6 = DB.Reader.Item("KdnArt6").ToString
 							Case "OPT11JN"
-								If DB.Reader.IsDBNull(81) = False Then objRecord.Opt11JN = CType(DB.Reader.Item("Opt11JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt11JN")) = False Then objRecord.Opt11JN = CType(DB.Reader.Item("Opt11JN"), Integer)
 							Case "OPT12JN"
-								If DB.Reader.IsDBNull(82) = False Then objRecord.Opt12JN = CType(DB.Reader.Item("Opt12JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt12JN")) = False Then objRecord.Opt12JN = CType(DB.Reader.Item("Opt12JN"), Integer)
 							Case "OPT13JN"
-								If DB.Reader.IsDBNull(83) = False Then objRecord.Opt13JN = CType(DB.Reader.Item("Opt13JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt13JN")) = False Then objRecord.Opt13JN = CType(DB.Reader.Item("Opt13JN"), Integer)
 							Case "OPT14JN"
-								If DB.Reader.IsDBNull(84) = False Then objRecord.Opt14JN = CType(DB.Reader.Item("Opt14JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt14JN")) = False Then objRecord.Opt14JN = CType(DB.Reader.Item("Opt14JN"), Integer)
 							Case "OPT15JN"
-								If DB.Reader.IsDBNull(85) = False Then objRecord.Opt15JN = CType(DB.Reader.Item("Opt15JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt15JN")) = False Then objRecord.Opt15JN = CType(DB.Reader.Item("Opt15JN"), Integer)
 							Case "OPT16JN"
-								If DB.Reader.IsDBNull(86) = False Then objRecord.Opt16JN = CType(DB.Reader.Item("Opt16JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt16JN")) = False Then objRecord.Opt16JN = CType(DB.Reader.Item("Opt16JN"), Integer)
 							Case "OPT17JN"
-								If DB.Reader.IsDBNull(87) = False Then objRecord.Opt17JN = CType(DB.Reader.Item("Opt17JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt17JN")) = False Then objRecord.Opt17JN = CType(DB.Reader.Item("Opt17JN"), Integer)
 							Case "OPT18JN"
-								If DB.Reader.IsDBNull(88) = False Then objRecord.Opt18JN = CType(DB.Reader.Item("Opt18JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt18JN")) = False Then objRecord.Opt18JN = CType(DB.Reader.Item("Opt18JN"), Integer)
 							Case "OPT19JN"
-								If DB.Reader.IsDBNull(89) = False Then objRecord.Opt19JN = CType(DB.Reader.Item("Opt19JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt19JN")) = False Then objRecord.Opt19JN = CType(DB.Reader.Item("Opt19JN"), Integer)
 							Case "OPT20JN"
-								If DB.Reader.IsDBNull(90) = False Then objRecord.Opt20JN = CType(DB.Reader.Item("Opt20JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt20JN")) = False Then objRecord.Opt20JN = CType(DB.Reader.Item("Opt20JN"), Integer)
 							Case "AGGÜLTIGBIS"
-								If DB.Reader.IsDBNull(91) = False Then objRecord.AGGültigBis = CType(DB.Reader.Item("AGGültigBis"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AGGültigBis")) = False Then objRecord.AGGültigBis = CType(DB.Reader.Item("AGGültigBis"), Long)
 							Case "EMAILDATEIEM"
-								If DB.Reader.IsDBNull(92) = False Then objRecord.EmailDateiEM = DB.Reader.Item("EmailDateiEM").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EmailDateiEM")) = False Then objRecord.EmailDateiEM = DB.Reader.Item("EmailDateiEM").ToString
 							Case "EMAILDATEIAB"
-								If DB.Reader.IsDBNull(93) = False Then objRecord.EmailDateiAB = DB.Reader.Item("EmailDateiAB").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EmailDateiAB")) = False Then objRecord.EmailDateiAB = DB.Reader.Item("EmailDateiAB").ToString
 							Case "EMAILDATEILS"
-								If DB.Reader.IsDBNull(94) = False Then objRecord.EmailDateiLS = DB.Reader.Item("EmailDateiLS").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EmailDateiLS")) = False Then objRecord.EmailDateiLS = DB.Reader.Item("EmailDateiLS").ToString
 							Case "EMAILDATEIMA"
-								If DB.Reader.IsDBNull(95) = False Then objRecord.EmailDateiMA = DB.Reader.Item("EmailDateiMA").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EmailDateiMA")) = False Then objRecord.EmailDateiMA = DB.Reader.Item("EmailDateiMA").ToString
 							Case "EMAILDATEIAN"
-								If DB.Reader.IsDBNull(96) = False Then objRecord.EmailDateiAN = DB.Reader.Item("EmailDateiAN").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EmailDateiAN")) = False Then objRecord.EmailDateiAN = DB.Reader.Item("EmailDateiAN").ToString
 							Case "EMAILDATEIRE"
-								If DB.Reader.IsDBNull(97) = False Then objRecord.EmailDateiRE = DB.Reader.Item("EmailDateiRE").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EmailDateiRE")) = False Then objRecord.EmailDateiRE = DB.Reader.Item("EmailDateiRE").ToString
 							Case "EMAILDATEIBE"
-								If DB.Reader.IsDBNull(98) = False Then objRecord.EmailDateiBE = DB.Reader.Item("EmailDateiBE").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EmailDateiBE")) = False Then objRecord.EmailDateiBE = DB.Reader.Item("EmailDateiBE").ToString
 							Case "EMAILDATEIGS"
-								If DB.Reader.IsDBNull(99) = False Then objRecord.EmailDateiGS = DB.Reader.Item("EmailDateiGS").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EmailDateiGS")) = False Then objRecord.EmailDateiGS = DB.Reader.Item("EmailDateiGS").ToString
 							Case "TEMPLATE1"
-								If DB.Reader.IsDBNull(100) = False Then objRecord.Template1 = DB.Reader.Item("Template1").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Template1")) = False Then objRecord.Template1 = DB.Reader.Item("Template1").ToString
 							Case "TEMPLATE2"
-								If DB.Reader.IsDBNull(101) = False Then objRecord.Template2 = DB.Reader.Item("Template2").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Template2")) = False Then objRecord.Template2 = DB.Reader.Item("Template2").ToString
 							Case "FIBUSOLLKONTONUMMER2"
-								If DB.Reader.IsDBNull(102) = False Then objRecord.FIBUSollKontoNummer2 = CType(DB.Reader.Item("FIBUSollKontoNummer2"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBUSollKontoNummer2")) = False Then objRecord.FIBUSollKontoNummer2 = CType(DB.Reader.Item("FIBUSollKontoNummer2"), Long)
 							Case "FIBUSOLLKONTONUMMER3"
-								If DB.Reader.IsDBNull(103) = False Then objRecord.FIBUSollKontoNummer3 = CType(DB.Reader.Item("FIBUSollKontoNummer3"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBUSollKontoNummer3")) = False Then objRecord.FIBUSollKontoNummer3 = CType(DB.Reader.Item("FIBUSollKontoNummer3"), Long)
 							Case "EMAILZUSATZE"
-								If DB.Reader.IsDBNull(104) = False Then objRecord.EmailZusatzE = DB.Reader.Item("EmailZusatzE").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EmailZusatzE")) = False Then objRecord.EmailZusatzE = DB.Reader.Item("EmailZusatzE").ToString
 							Case "ABMAHNSTUFE"
-								If DB.Reader.IsDBNull(105) = False Then objRecord.AbMahnStufe = DB.Reader.Item("AbMahnStufe").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AbMahnStufe")) = False Then objRecord.AbMahnStufe = DB.Reader.Item("AbMahnStufe").ToString
 							Case "AKONTORNGNR"
-								If DB.Reader.IsDBNull(106) = False Then objRecord.AkontoRngNr = CType(DB.Reader.Item("AkontoRngNr"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr")) = False Then objRecord.AkontoRngNr = CType(DB.Reader.Item("AkontoRngNr"), Long)
 							Case "TSTAMP"
-								If DB.Reader.IsDBNull(107) = False Then objRecord.TStamp = DB.Reader.GetDateTime("TStamp")
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) = False Then objRecord.TStamp = DB.Reader.GetDateTime("TStamp")
 							Case "OPT21JN"
-								If DB.Reader.IsDBNull(108) = False Then objRecord.Opt21JN = CType(DB.Reader.Item("Opt21JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt21JN")) = False Then objRecord.Opt21JN = CType(DB.Reader.Item("Opt21JN"), Integer)
 							Case "OPT22JN"
-								If DB.Reader.IsDBNull(109) = False Then objRecord.Opt22JN = CType(DB.Reader.Item("Opt22JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt22JN")) = False Then objRecord.Opt22JN = CType(DB.Reader.Item("Opt22JN"), Integer)
 							Case "OPT23JN"
-								If DB.Reader.IsDBNull(110) = False Then objRecord.Opt23JN = CType(DB.Reader.Item("Opt23JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt23JN")) = False Then objRecord.Opt23JN = CType(DB.Reader.Item("Opt23JN"), Integer)
 							Case "OPT24JN"
-								If DB.Reader.IsDBNull(111) = False Then objRecord.Opt24JN = CType(DB.Reader.Item("Opt24JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt24JN")) = False Then objRecord.Opt24JN = CType(DB.Reader.Item("Opt24JN"), Integer)
 							Case "OPT25JN"
-								If DB.Reader.IsDBNull(112) = False Then objRecord.Opt25JN = CType(DB.Reader.Item("Opt25JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt25JN")) = False Then objRecord.Opt25JN = CType(DB.Reader.Item("Opt25JN"), Integer)
 							Case "OPT26JN"
-								If DB.Reader.IsDBNull(113) = False Then objRecord.Opt26JN = CType(DB.Reader.Item("Opt26JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt26JN")) = False Then objRecord.Opt26JN = CType(DB.Reader.Item("Opt26JN"), Integer)
 							Case "OPT27JN"
-								If DB.Reader.IsDBNull(114) = False Then objRecord.Opt27JN = CType(DB.Reader.Item("Opt27JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt27JN")) = False Then objRecord.Opt27JN = CType(DB.Reader.Item("Opt27JN"), Integer)
 							Case "OPT28JN"
-								If DB.Reader.IsDBNull(115) = False Then objRecord.Opt28JN = CType(DB.Reader.Item("Opt28JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt28JN")) = False Then objRecord.Opt28JN = CType(DB.Reader.Item("Opt28JN"), Integer)
 							Case "OPT29JN"
-								If DB.Reader.IsDBNull(116) = False Then objRecord.Opt29JN = CType(DB.Reader.Item("Opt29JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt29JN")) = False Then objRecord.Opt29JN = CType(DB.Reader.Item("Opt29JN"), Integer)
 							Case "OPT30JN"
-								If DB.Reader.IsDBNull(117) = False Then objRecord.Opt30JN = CType(DB.Reader.Item("Opt30JN"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Opt30JN")) = False Then objRecord.Opt30JN = CType(DB.Reader.Item("Opt30JN"), Integer)
 							Case "CHARGENJN2"
-								If DB.Reader.IsDBNull(118) = False Then objRecord.ChargenJN2 = CType(DB.Reader.Item("ChargenJN2"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ChargenJN2")) = False Then objRecord.ChargenJN2 = CType(DB.Reader.Item("ChargenJN2"), Integer)
 							Case "AKONTORNGNR0"
-								If DB.Reader.IsDBNull(119) = False Then objRecord.AkontoRngNr0 = CType(DB.Reader.Item("AkontoRngNr0"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr0")) = False Then objRecord.AkontoRngNr0 = CType(DB.Reader.Item("AkontoRngNr0"), Long)
 							Case "AKONTORNGNR1"
-								If DB.Reader.IsDBNull(120) = False Then objRecord.AkontoRngNr1 = CType(DB.Reader.Item("AkontoRngNr1"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr1")) = False Then objRecord.AkontoRngNr1 = CType(DB.Reader.Item("AkontoRngNr1"), Long)
 							Case "AKONTORNGNR2"
-								If DB.Reader.IsDBNull(121) = False Then objRecord.AkontoRngNr2 = CType(DB.Reader.Item("AkontoRngNr2"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr2")) = False Then objRecord.AkontoRngNr2 = CType(DB.Reader.Item("AkontoRngNr2"), Long)
 							Case "AKONTORNGNR3"
-								If DB.Reader.IsDBNull(122) = False Then objRecord.AkontoRngNr3 = CType(DB.Reader.Item("AkontoRngNr3"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr3")) = False Then objRecord.AkontoRngNr3 = CType(DB.Reader.Item("AkontoRngNr3"), Long)
 							Case "AKONTORNGNR4"
-								If DB.Reader.IsDBNull(123) = False Then objRecord.AkontoRngNr4 = CType(DB.Reader.Item("AkontoRngNr4"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr4")) = False Then objRecord.AkontoRngNr4 = CType(DB.Reader.Item("AkontoRngNr4"), Long)
 							Case "AKONTORNGNR5"
-								If DB.Reader.IsDBNull(124) = False Then objRecord.AkontoRngNr5 = CType(DB.Reader.Item("AkontoRngNr5"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr5")) = False Then objRecord.AkontoRngNr5 = CType(DB.Reader.Item("AkontoRngNr5"), Long)
 							Case "AKONTORNGNR6"
-								If DB.Reader.IsDBNull(125) = False Then objRecord.AkontoRngNr6 = CType(DB.Reader.Item("AkontoRngNr6"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr6")) = False Then objRecord.AkontoRngNr6 = CType(DB.Reader.Item("AkontoRngNr6"), Long)
 							Case "AKONTORNGNR7"
-								If DB.Reader.IsDBNull(126) = False Then objRecord.AkontoRngNr7 = CType(DB.Reader.Item("AkontoRngNr7"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr7")) = False Then objRecord.AkontoRngNr7 = CType(DB.Reader.Item("AkontoRngNr7"), Long)
 							Case "AKONTORNGNR8"
-								If DB.Reader.IsDBNull(127) = False Then objRecord.AkontoRngNr8 = CType(DB.Reader.Item("AkontoRngNr8"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr8")) = False Then objRecord.AkontoRngNr8 = CType(DB.Reader.Item("AkontoRngNr8"), Long)
 							Case "AKONTORNGNR9"
-								If DB.Reader.IsDBNull(128) = False Then objRecord.AkontoRngNr9 = CType(DB.Reader.Item("AkontoRngNr9"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("AkontoRngNr9")) = False Then objRecord.AkontoRngNr9 = CType(DB.Reader.Item("AkontoRngNr9"), Long)
 							Case "RNGNRLADENKASSE0"
-								If DB.Reader.IsDBNull(129) = False Then objRecord.RngNrLadenkasse0 = CType(DB.Reader.Item("RngNrLadenkasse0"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RngNrLadenkasse0")) = False Then objRecord.RngNrLadenkasse0 = CType(DB.Reader.Item("RngNrLadenkasse0"), Long)
 							Case "RNGNRLADENKASSE1"
-								If DB.Reader.IsDBNull(130) = False Then objRecord.RngNrLadenkasse1 = CType(DB.Reader.Item("RngNrLadenkasse1"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RngNrLadenkasse1")) = False Then objRecord.RngNrLadenkasse1 = CType(DB.Reader.Item("RngNrLadenkasse1"), Long)
 							Case "RNGNRLADENKASSE2"
-								If DB.Reader.IsDBNull(131) = False Then objRecord.RngNrLadenkasse2 = CType(DB.Reader.Item("RngNrLadenkasse2"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RngNrLadenkasse2")) = False Then objRecord.RngNrLadenkasse2 = CType(DB.Reader.Item("RngNrLadenkasse2"), Long)
 							Case "RNGNRLADENKASSE3"
-								If DB.Reader.IsDBNull(132) = False Then objRecord.RngNrLadenkasse3 = CType(DB.Reader.Item("RngNrLadenkasse3"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RngNrLadenkasse3")) = False Then objRecord.RngNrLadenkasse3 = CType(DB.Reader.Item("RngNrLadenkasse3"), Long)
 							Case "RNGNRLADENKASSE4"
-								If DB.Reader.IsDBNull(133) = False Then objRecord.RngNrLadenkasse4 = CType(DB.Reader.Item("RngNrLadenkasse4"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RngNrLadenkasse4")) = False Then objRecord.RngNrLadenkasse4 = CType(DB.Reader.Item("RngNrLadenkasse4"), Long)
 							Case "RNGNRLADENKASSE5"
-								If DB.Reader.IsDBNull(134) = False Then objRecord.RngNrLadenkasse5 = CType(DB.Reader.Item("RngNrLadenkasse5"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RngNrLadenkasse5")) = False Then objRecord.RngNrLadenkasse5 = CType(DB.Reader.Item("RngNrLadenkasse5"), Long)
 							Case "RNGNRLADENKASSE6"
-								If DB.Reader.IsDBNull(135) = False Then objRecord.RngNrLadenkasse6 = CType(DB.Reader.Item("RngNrLadenkasse6"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RngNrLadenkasse6")) = False Then objRecord.RngNrLadenkasse6 = CType(DB.Reader.Item("RngNrLadenkasse6"), Long)
 							Case "RNGNRLADENKASSE7"
-								If DB.Reader.IsDBNull(136) = False Then objRecord.RngNrLadenkasse7 = CType(DB.Reader.Item("RngNrLadenkasse7"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RngNrLadenkasse7")) = False Then objRecord.RngNrLadenkasse7 = CType(DB.Reader.Item("RngNrLadenkasse7"), Long)
 							Case "RNGNRLADENKASSE8"
-								If DB.Reader.IsDBNull(137) = False Then objRecord.RngNrLadenkasse8 = CType(DB.Reader.Item("RngNrLadenkasse8"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RngNrLadenkasse8")) = False Then objRecord.RngNrLadenkasse8 = CType(DB.Reader.Item("RngNrLadenkasse8"), Long)
 							Case "RNGNRLADENKASSE9"
-								If DB.Reader.IsDBNull(138) = False Then objRecord.RngNrLadenkasse9 = CType(DB.Reader.Item("RngNrLadenkasse9"), Long)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RngNrLadenkasse9")) = False Then objRecord.RngNrLadenkasse9 = CType(DB.Reader.Item("RngNrLadenkasse9"), Long)
 							Case "ANPASSUNGSNUMMER"
-								If DB.Reader.IsDBNull(139) = False Then objRecord.Anpassungsnummer = DB.Reader.Item("Anpassungsnummer").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Anpassungsnummer")) = False Then objRecord.Anpassungsnummer = DB.Reader.Item("Anpassungsnummer").ToString
 							Case "REORGFELD1"
-								If DB.Reader.IsDBNull(140) = False Then objRecord.ReOrgFeld1 = CType(DB.Reader.Item("ReOrgFeld1"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ReOrgFeld1")) = False Then objRecord.ReOrgFeld1 = CType(DB.Reader.Item("ReOrgFeld1"), Integer)
 							Case "UTF8"
-								If DB.Reader.IsDBNull(141) = False Then objRecord.utf8 = CType(DB.Reader.Item("utf8"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("utf8")) = False Then objRecord.utf8 = CType(DB.Reader.Item("utf8"), Integer)
 							Case "ZAEHLERIDINUSE"
-								If DB.Reader.IsDBNull(142) = False Then objRecord.ZaehlerIDInUse = CType(DB.Reader.Item("ZaehlerIDInUse"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ZaehlerIDInUse")) = False Then objRecord.ZaehlerIDInUse = CType(DB.Reader.Item("ZaehlerIDInUse"), Integer)
 							Case "OP1"
-								If DB.Reader.IsDBNull(143) = False Then objRecord.OP1 = DB.Reader.Item("OP1").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("OP1")) = False Then objRecord.OP1 = DB.Reader.Item("OP1").ToString
 							Case "OP2"
-								If DB.Reader.IsDBNull(144) = False Then objRecord.OP2 = DB.Reader.Item("OP2").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("OP2")) = False Then objRecord.OP2 = DB.Reader.Item("OP2").ToString
 							Case "TEMPBESTAND"
-								If DB.Reader.IsDBNull(145) = False Then objRecord.tempbestand = CType(DB.Reader.Item("tempbestand"), Integer)
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("tempbestand")) = False Then objRecord.tempbestand = CType(DB.Reader.Item("tempbestand"), Integer)
 							Case "LIZENZ"
-								If DB.Reader.IsDBNull(146) = False Then objRecord.Lizenz = DB.Reader.Item("Lizenz").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Lizenz")) = False Then objRecord.Lizenz = DB.Reader.Item("Lizenz").ToString
 							Case "VALIDATE"
-								If DB.Reader.IsDBNull(147) = False Then objRecord.Validate = DB.Reader.Item("Validate").ToString
+								If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Validate")) = False Then objRecord.Validate = DB.Reader.Item("Validate").ToString
 						End Select
 					Next
 				End If

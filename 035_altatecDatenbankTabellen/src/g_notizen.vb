@@ -492,59 +492,59 @@ Else
 For Each feld As String In aFelder
 Select Case feld.Trim
 Case "NUMMER"
-If db.Reader.IsDBNull(0) = False Then g_notizenObj.Nummer = db.Reader("Nummer")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("Nummer")) = False Then g_notizenObj.Nummer = db.Reader("Nummer")
 Case "EMISNUMMER"
-If db.Reader.IsDBNull(1) = False Then g_notizenObj.ALTATECNummer = db.Reader("ALTATECNummer")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer")) = False Then g_notizenObj.ALTATECNummer = db.Reader("ALTATECNummer")
 Case "BEMERKUNGEN"
-If db.Reader.IsDBNull(2) = False Then g_notizenObj.Bemerkungen = db.Reader("Bemerkungen").ToString()
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("Bemerkungen")) = False Then g_notizenObj.Bemerkungen = db.Reader("Bemerkungen").ToString()
 Case "ANWENDER"
-If db.Reader.IsDBNull(3) = False Then g_notizenObj.Anwender = db.Reader("Anwender").ToString()
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("Anwender")) = False Then g_notizenObj.Anwender = db.Reader("Anwender").ToString()
 Case "UHRZEIT"
-If db.Reader.IsDBNull(4) = False Then g_notizenObj.Uhrzeit = db.Reader.GetDateTime("Uhrzeit")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("Uhrzeit")) = False Then g_notizenObj.Uhrzeit = db.Reader.GetDateTime("Uhrzeit")
 Case "WAV"
-If db.Reader.IsDBNull(5) = False Then g_notizenObj.WAV = db.Reader("WAV").ToString()
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("WAV")) = False Then g_notizenObj.WAV = db.Reader("WAV").ToString()
 Case "PRIVAT"
-If db.Reader.IsDBNull(6) = False Then g_notizenObj.Privat = db.Reader("Privat")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("Privat")) = False Then g_notizenObj.Privat = db.Reader("Privat")
 Case "BETREFF"
-If db.Reader.IsDBNull(7) = False Then g_notizenObj.Betreff = db.Reader("Betreff").ToString()
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("Betreff")) = False Then g_notizenObj.Betreff = db.Reader("Betreff").ToString()
 Case "PROJEKTNUMMER"
-If db.Reader.IsDBNull(8) = False Then g_notizenObj.Projektnummer = db.Reader("Projektnummer").ToString()
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("Projektnummer")) = False Then g_notizenObj.Projektnummer = db.Reader("Projektnummer").ToString()
 Case "PROJEKTSTATUS"
-If db.Reader.IsDBNull(9) = False Then g_notizenObj.ProjektStatus = db.Reader("ProjektStatus").ToString()
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ProjektStatus")) = False Then g_notizenObj.ProjektStatus = db.Reader("ProjektStatus").ToString()
 Case "PROJEKTNAECHSTEAKTIONDURCH"
-If db.Reader.IsDBNull(10) = False Then g_notizenObj.ProjektNaechsteAktionDurch = db.Reader("ProjektNaechsteAktionDurch").ToString()
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ProjektNaechsteAktionDurch")) = False Then g_notizenObj.ProjektNaechsteAktionDurch = db.Reader("ProjektNaechsteAktionDurch").ToString()
 Case "ARTDESANRUFS"
-If db.Reader.IsDBNull(11) = False Then g_notizenObj.ArtDesAnrufs = db.Reader("ArtDesAnrufs").ToString()
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ArtDesAnrufs")) = False Then g_notizenObj.ArtDesAnrufs = db.Reader("ArtDesAnrufs").ToString()
 Case "SICHERHEITSSTUFE"
-If db.Reader.IsDBNull(12) = False Then g_notizenObj.SicherheitsStufe = db.Reader("SicherheitsStufe")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("SicherheitsStufe")) = False Then g_notizenObj.SicherheitsStufe = db.Reader("SicherheitsStufe")
 Case "UE48"
-If db.Reader.IsDBNull(13) = False Then g_notizenObj.Ue48 = db.Reader("Ue48")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("Ue48")) = False Then g_notizenObj.Ue48 = db.Reader("Ue48")
 Case "UE49"
-If db.Reader.IsDBNull(14) = False Then g_notizenObj.Ue49 = db.Reader("Ue49")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("Ue49")) = False Then g_notizenObj.Ue49 = db.Reader("Ue49")
 Case "UE50"
-If db.Reader.IsDBNull(15) = False Then g_notizenObj.Ue50 = db.Reader("Ue50")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("Ue50")) = False Then g_notizenObj.Ue50 = db.Reader("Ue50")
 Case "ASP"
-If db.Reader.IsDBNull(16) = False Then g_notizenObj.ASP = db.Reader("ASP").ToString()
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ASP")) = False Then g_notizenObj.ASP = db.Reader("ASP").ToString()
 Case "SCANNDATEI"
-If db.Reader.IsDBNull(17) = False Then g_notizenObj.ScannDatei = db.Reader("ScannDatei").ToString()
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ScannDatei")) = False Then g_notizenObj.ScannDatei = db.Reader("ScannDatei").ToString()
 Case "ASPNUMMER"
-If db.Reader.IsDBNull(18) = False Then g_notizenObj.ASPNummer = db.Reader("ASPNummer")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ASPNummer")) = False Then g_notizenObj.ASPNummer = db.Reader("ASPNummer")
 Case "TSTAMP"
-If db.Reader.IsDBNull(19) = False Then g_notizenObj.TStamp = db.Reader.GetDateTime("TStamp")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("TStamp")) = False Then g_notizenObj.TStamp = db.Reader.GetDateTime("TStamp")
 Case "EMISNUMMER2"
-If db.Reader.IsDBNull(20) = False Then g_notizenObj.ALTATECNummer2 = db.Reader("ALTATECNummer2")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer2")) = False Then g_notizenObj.ALTATECNummer2 = db.Reader("ALTATECNummer2")
 Case "EMISNUMMER3"
-If db.Reader.IsDBNull(21) = False Then g_notizenObj.ALTATECNummer3 = db.Reader("ALTATECNummer3")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer3")) = False Then g_notizenObj.ALTATECNummer3 = db.Reader("ALTATECNummer3")
 Case "EMISNUMMER4"
-If db.Reader.IsDBNull(22) = False Then g_notizenObj.ALTATECNummer4 = db.Reader("ALTATECNummer4")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer4")) = False Then g_notizenObj.ALTATECNummer4 = db.Reader("ALTATECNummer4")
 Case "EMISNUMMER5"
-If db.Reader.IsDBNull(23) = False Then g_notizenObj.ALTATECNummer5 = db.Reader("ALTATECNummer5")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer5")) = False Then g_notizenObj.ALTATECNummer5 = db.Reader("ALTATECNummer5")
 Case "EMISNUMMER6"
-If db.Reader.IsDBNull(24) = False Then g_notizenObj.ALTATECNummer6 = db.Reader("ALTATECNummer6")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer6")) = False Then g_notizenObj.ALTATECNummer6 = db.Reader("ALTATECNummer6")
 Case "EMISNUMMER7"
-If db.Reader.IsDBNull(25) = False Then g_notizenObj.ALTATECNummer7 = db.Reader("ALTATECNummer7")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer7")) = False Then g_notizenObj.ALTATECNummer7 = db.Reader("ALTATECNummer7")
 Case "EMISNUMMER8"
-If db.Reader.IsDBNull(26) = False Then g_notizenObj.ALTATECNummer8 = db.Reader("ALTATECNummer8")
+If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer8")) = False Then g_notizenObj.ALTATECNummer8 = db.Reader("ALTATECNummer8")
 End Select
 Next
 End If

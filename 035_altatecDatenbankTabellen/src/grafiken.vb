@@ -127,15 +127,15 @@ Public Class grafiken
 						For Each Feld As String In aFelder
 							Select Case Feld.Trim
 								Case "ID"
-									If Reader.Reader.IsDBNull(0) = False Then newgrafiken.ID = CLng(Reader.Reader.Item("ID"))
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ID")) = False Then newgrafiken.ID = CLng(Reader.Reader.Item("ID"))
 								Case "MODUL"
-									If Reader.Reader.IsDBNull(1) = False Then newgrafiken.Modul = Reader.Reader.Item("Modul").ToString
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Modul")) = False Then newgrafiken.Modul = Reader.Reader.Item("Modul").ToString
 								Case "MODULNUMMER"
-									If Reader.Reader.IsDBNull(2) = False Then newgrafiken.ModulNummer = CLng(Reader.Reader.Item("ModulNummer"))
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ModulNummer")) = False Then newgrafiken.ModulNummer = CLng(Reader.Reader.Item("ModulNummer"))
 								Case "DATEI"
-									If Reader.Reader.IsDBNull(3) = False Then newgrafiken.Datei = Reader.Reader.Item("Datei").ToString
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Datei")) = False Then newgrafiken.Datei = Reader.Reader.Item("Datei").ToString
 								Case "TSTAMP"
-									If Reader.Reader.IsDBNull(4) = False Then newgrafiken.TStamp = Reader.Reader.GetDateTime("TStamp")
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TStamp")) = False Then newgrafiken.TStamp = Reader.Reader.GetDateTime("TStamp")
 							End Select
 						Next
 					End If

@@ -767,115 +767,115 @@ Public Class gruppen
                         For Each ArrStr As String In Arr
                             Select Case ArrStr.Trim
                                 Case "NUMMER"
-                                    If Not Container.Reader.IsDBNull(0) Then gruppen.Nummer = Container.Reader("Nummer")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then gruppen.Nummer = Container.Reader("Nummer")
                                 Case "GRUPPENNUMMER"
-                                    If Not Container.Reader.IsDBNull(1) Then gruppen.Gruppennummer = Container.Reader("Gruppennummer")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppennummer")) Then gruppen.Gruppennummer = Container.Reader("Gruppennummer")
                                 Case "GRUPPENNAME"
-                                    If Not Container.Reader.IsDBNull(2) Then gruppen.Gruppenname = Container.Reader("Gruppenname").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppenname")) Then gruppen.Gruppenname = Container.Reader("Gruppenname").ToString()
                                 Case "GRUPPE"
-                                    If Not Container.Reader.IsDBNull(3) Then gruppen.Gruppe = Container.Reader("Gruppe").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppe")) Then gruppen.Gruppe = Container.Reader("Gruppe").ToString()
                                 Case "GRUPPENNAMEE"
-                                    If Not Container.Reader.IsDBNull(4) Then gruppen.GruppennameE = Container.Reader("GruppennameE").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("GruppennameE")) Then gruppen.GruppennameE = Container.Reader("GruppennameE").ToString()
                                 Case "TEMP"
-                                    If Not Container.Reader.IsDBNull(5) Then gruppen.TEMP = Container.Reader("TEMP").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TEMP")) Then gruppen.TEMP = Container.Reader("TEMP").ToString()
                                 Case "GRUPPENNUMMER2"
-                                    If Not Container.Reader.IsDBNull(6) Then gruppen.Gruppennummer2 = Container.Reader("Gruppennummer2")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppennummer2")) Then gruppen.Gruppennummer2 = Container.Reader("Gruppennummer2")
                                 Case "GRUPPENNUMMER3"
-                                    If Not Container.Reader.IsDBNull(7) Then gruppen.Gruppennummer3 = Container.Reader("Gruppennummer3")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppennummer3")) Then gruppen.Gruppennummer3 = Container.Reader("Gruppennummer3")
                                 Case "GRUPPENNUMMER4"
-                                    If Not Container.Reader.IsDBNull(8) Then gruppen.Gruppennummer4 = Container.Reader("Gruppennummer4")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppennummer4")) Then gruppen.Gruppennummer4 = Container.Reader("Gruppennummer4")
                                 Case "URL"
-                                    If Not Container.Reader.IsDBNull(9) Then gruppen.URL = Container.Reader("URL").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("URL")) Then gruppen.URL = Container.Reader("URL").ToString()
                                 Case "GEWICHT"
-                                    If Not Container.Reader.IsDBNull(10) Then gruppen.Gewicht = Container.Reader("Gewicht")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gewicht")) Then gruppen.Gewicht = Container.Reader("Gewicht")
                                 Case "DATUM"
-                                    If Not Container.Reader.IsDBNull(11) Then gruppen.Datum = Container.Reader.GetDateTime("Datum")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Datum")) Then gruppen.Datum = Container.Reader.GetDateTime("Datum")
                                 Case "BESCHREIBUNG"
-                                    If Not Container.Reader.IsDBNull(12) Then gruppen.Beschreibung = Container.Reader("Beschreibung").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Beschreibung")) Then gruppen.Beschreibung = Container.Reader("Beschreibung").ToString()
                                 Case "NAME1"
-                                    If Not Container.Reader.IsDBNull(13) Then gruppen.Name1 = Container.Reader("Name1").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Name1")) Then gruppen.Name1 = Container.Reader("Name1").ToString()
                                 Case "NAME2"
-                                    If Not Container.Reader.IsDBNull(14) Then gruppen.Name2 = Container.Reader("Name2").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Name2")) Then gruppen.Name2 = Container.Reader("Name2").ToString()
                                 Case "NAME3"
-                                    If Not Container.Reader.IsDBNull(15) Then gruppen.Name3 = Container.Reader("Name3").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Name3")) Then gruppen.Name3 = Container.Reader("Name3").ToString()
                                 Case "STRASSE"
-                                    If Not Container.Reader.IsDBNull(16) Then gruppen.Strasse = Container.Reader("Strasse").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Strasse")) Then gruppen.Strasse = Container.Reader("Strasse").ToString()
                                 Case "LAND"
-                                    If Not Container.Reader.IsDBNull(17) Then gruppen.Land = Container.Reader("Land").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Land")) Then gruppen.Land = Container.Reader("Land").ToString()
                                 Case "PLZ"
-                                    If Not Container.Reader.IsDBNull(18) Then gruppen.PLZ = Container.Reader("PLZ").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("PLZ")) Then gruppen.PLZ = Container.Reader("PLZ").ToString()
                                 Case "ORT"
-                                    If Not Container.Reader.IsDBNull(19) Then gruppen.Ort = Container.Reader("Ort").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ort")) Then gruppen.Ort = Container.Reader("Ort").ToString()
                                 Case "HOMEPAGE"
-                                    If Not Container.Reader.IsDBNull(20) Then gruppen.Homepage = Container.Reader("Homepage").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Homepage")) Then gruppen.Homepage = Container.Reader("Homepage").ToString()
                                 Case "HOMEPAGEDOWNLOAD"
-                                    If Not Container.Reader.IsDBNull(21) Then gruppen.HomepageDownload = Container.Reader("HomepageDownload").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("HomepageDownload")) Then gruppen.HomepageDownload = Container.Reader("HomepageDownload").ToString()
                                 Case "GRUPPENNUMMER5"
-                                    If Not Container.Reader.IsDBNull(22) Then gruppen.Gruppennummer5 = Container.Reader("Gruppennummer5")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppennummer5")) Then gruppen.Gruppennummer5 = Container.Reader("Gruppennummer5")
                                 Case "GRUPPENNUMMER6"
-                                    If Not Container.Reader.IsDBNull(23) Then gruppen.Gruppennummer6 = Container.Reader("Gruppennummer6")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppennummer6")) Then gruppen.Gruppennummer6 = Container.Reader("Gruppennummer6")
                                 Case "GRUPPENNUMMER7"
-                                    If Not Container.Reader.IsDBNull(24) Then gruppen.Gruppennummer7 = Container.Reader("Gruppennummer7")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppennummer7")) Then gruppen.Gruppennummer7 = Container.Reader("Gruppennummer7")
                                 Case "GRUPPENNUMMER8"
-                                    If Not Container.Reader.IsDBNull(25) Then gruppen.Gruppennummer8 = Container.Reader("Gruppennummer8")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppennummer8")) Then gruppen.Gruppennummer8 = Container.Reader("Gruppennummer8")
                                 Case "GRUPPENNUMMER9"
-                                    If Not Container.Reader.IsDBNull(26) Then gruppen.Gruppennummer9 = Container.Reader("Gruppennummer9")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppennummer9")) Then gruppen.Gruppennummer9 = Container.Reader("Gruppennummer9")
                                 Case "GRUPPENNUMMER10"
-                                    If Not Container.Reader.IsDBNull(27) Then gruppen.Gruppennummer10 = Container.Reader("Gruppennummer10")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppennummer10")) Then gruppen.Gruppennummer10 = Container.Reader("Gruppennummer10")
                                 Case "SMTPUSERNAME"
-                                    If Not Container.Reader.IsDBNull(28) Then gruppen.SMTPUsername = Container.Reader("SMTPUsername").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SMTPUsername")) Then gruppen.SMTPUsername = Container.Reader("SMTPUsername").ToString()
                                 Case "SMTPKENNWORT"
-                                    If Not Container.Reader.IsDBNull(29) Then gruppen.SMTPKennwort = Container.Reader("SMTPKennwort").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SMTPKennwort")) Then gruppen.SMTPKennwort = Container.Reader("SMTPKennwort").ToString()
                                 Case "TSTAMP"
-                                    If Not Container.Reader.IsDBNull(30) Then gruppen.TStamp = Container.Reader.GetDateTime("TStamp")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then gruppen.TStamp = Container.Reader.GetDateTime("TStamp")
                                 Case "EMAILNAME"
-                                    If Not Container.Reader.IsDBNull(31) Then gruppen.EmailName = Container.Reader("EmailName").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("EmailName")) Then gruppen.EmailName = Container.Reader("EmailName").ToString()
                                 Case "SMTPCOMPUTER"
-                                    If Not Container.Reader.IsDBNull(32) Then gruppen.SMTPComputer = Container.Reader("SMTPComputer").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SMTPComputer")) Then gruppen.SMTPComputer = Container.Reader("SMTPComputer").ToString()
                                 Case "WEITERLEITEN"
-                                    If Not Container.Reader.IsDBNull(33) Then gruppen.Weiterleiten = Container.Reader("Weiterleiten").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Weiterleiten")) Then gruppen.Weiterleiten = Container.Reader("Weiterleiten").ToString()
                                 Case "DBLSONSTIGES01"
-                                    If Not Container.Reader.IsDBNull(34) Then gruppen.dblSonstiges01 = Container.Reader("dblSonstiges01")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstiges01")) Then gruppen.dblSonstiges01 = Container.Reader("dblSonstiges01")
                                 Case "DBLSONSTIGES02"
-                                    If Not Container.Reader.IsDBNull(35) Then gruppen.dblSonstiges02 = Container.Reader("dblSonstiges02")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstiges02")) Then gruppen.dblSonstiges02 = Container.Reader("dblSonstiges02")
                                 Case "BSTUFE"
-                                    If Not Container.Reader.IsDBNull(36) Then gruppen.BStufe = Container.Reader("BStufe")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("BStufe")) Then gruppen.BStufe = Container.Reader("BStufe")
                                 Case "DBLSONSTIGES03"
-                                    If Not Container.Reader.IsDBNull(37) Then gruppen.dblSonstiges03 = Container.Reader("dblSonstiges03")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstiges03")) Then gruppen.dblSonstiges03 = Container.Reader("dblSonstiges03")
                                 Case "DBLSONSTIGES04"
-                                    If Not Container.Reader.IsDBNull(38) Then gruppen.dblSonstiges04 = Container.Reader("dblSonstiges04")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstiges04")) Then gruppen.dblSonstiges04 = Container.Reader("dblSonstiges04")
                                 Case "DBLSONSTIGESM01"
-                                    If Not Container.Reader.IsDBNull(39) Then gruppen.dblSonstigesM01 = Container.Reader("dblSonstigesM01")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstigesM01")) Then gruppen.dblSonstigesM01 = Container.Reader("dblSonstigesM01")
                                 Case "DBLSONSTIGESM02"
-                                    If Not Container.Reader.IsDBNull(40) Then gruppen.dblSonstigesM02 = Container.Reader("dblSonstigesM02")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstigesM02")) Then gruppen.dblSonstigesM02 = Container.Reader("dblSonstigesM02")
                                 Case "DBLSONSTIGESM03"
-                                    If Not Container.Reader.IsDBNull(41) Then gruppen.dblSonstigesM03 = Container.Reader("dblSonstigesM03")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstigesM03")) Then gruppen.dblSonstigesM03 = Container.Reader("dblSonstigesM03")
                                 Case "DBLSONSTIGESM04"
-                                    If Not Container.Reader.IsDBNull(42) Then gruppen.dblSonstigesM04 = Container.Reader("dblSonstigesM04")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstigesM04")) Then gruppen.dblSonstigesM04 = Container.Reader("dblSonstigesM04")
                                 Case "DBLSONSTIGESM05"
-                                    If Not Container.Reader.IsDBNull(43) Then gruppen.dblSonstigesM05 = Container.Reader("dblSonstigesM05")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstigesM05")) Then gruppen.dblSonstigesM05 = Container.Reader("dblSonstigesM05")
                                 Case "DBLSONSTIGESP01"
-                                    If Not Container.Reader.IsDBNull(44) Then gruppen.dblSonstigesP01 = Container.Reader("dblSonstigesP01")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstigesP01")) Then gruppen.dblSonstigesP01 = Container.Reader("dblSonstigesP01")
                                 Case "DBLSONSTIGESP02"
-                                    If Not Container.Reader.IsDBNull(45) Then gruppen.dblSonstigesP02 = Container.Reader("dblSonstigesP02")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstigesP02")) Then gruppen.dblSonstigesP02 = Container.Reader("dblSonstigesP02")
                                 Case "DBLSONSTIGESP03"
-                                    If Not Container.Reader.IsDBNull(46) Then gruppen.dblSonstigesP03 = Container.Reader("dblSonstigesP03")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstigesP03")) Then gruppen.dblSonstigesP03 = Container.Reader("dblSonstigesP03")
                                 Case "DBLSONSTIGESP04"
-                                    If Not Container.Reader.IsDBNull(47) Then gruppen.dblSonstigesP04 = Container.Reader("dblSonstigesP04")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstigesP04")) Then gruppen.dblSonstigesP04 = Container.Reader("dblSonstigesP04")
                                 Case "DBLSONSTIGESP05"
-                                    If Not Container.Reader.IsDBNull(48) Then gruppen.dblSonstigesP05 = Container.Reader("dblSonstigesP05")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblSonstigesP05")) Then gruppen.dblSonstigesP05 = Container.Reader("dblSonstigesP05")
                                 Case "SONSTIGESMEMO01"
-                                    If Not Container.Reader.IsDBNull(49) Then gruppen.SonstigesMemo01 = Container.Reader("SonstigesMemo01").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo01")) Then gruppen.SonstigesMemo01 = Container.Reader("SonstigesMemo01").ToString()
                                 Case "SONSTIGESMEMO02"
-                                    If Not Container.Reader.IsDBNull(50) Then gruppen.SonstigesMemo02 = Container.Reader("SonstigesMemo02").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo02")) Then gruppen.SonstigesMemo02 = Container.Reader("SonstigesMemo02").ToString()
                                 Case "SONSTIGESMEMO03"
-                                    If Not Container.Reader.IsDBNull(51) Then gruppen.SonstigesMemo03 = Container.Reader("SonstigesMemo03").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo03")) Then gruppen.SonstigesMemo03 = Container.Reader("SonstigesMemo03").ToString()
                                 Case "SONSTIGESMEMO04"
-                                    If Not Container.Reader.IsDBNull(52) Then gruppen.SonstigesMemo04 = Container.Reader("SonstigesMemo04").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo04")) Then gruppen.SonstigesMemo04 = Container.Reader("SonstigesMemo04").ToString()
                                 Case "SONSTIGESMEMO05"
-                                    If Not Container.Reader.IsDBNull(53) Then gruppen.SonstigesMemo05 = Container.Reader("SonstigesMemo05").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo05")) Then gruppen.SonstigesMemo05 = Container.Reader("SonstigesMemo05").ToString()
                                 Case "SONSTIGESMEMO06"
-                                    If Not Container.Reader.IsDBNull(54) Then gruppen.SonstigesMemo06 = Container.Reader("SonstigesMemo06").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesMemo06")) Then gruppen.SonstigesMemo06 = Container.Reader("SonstigesMemo06").ToString()
                             End Select
                         Next
                     End If

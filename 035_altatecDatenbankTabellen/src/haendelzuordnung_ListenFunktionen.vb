@@ -68,35 +68,35 @@ Partial Public Class haendelzuordnung
                         For Each Spalte As String In SelektierteFelder
                             Select Case Spalte.Trim
                                 Case "NUMMER"
-                                    If Not readerTable.Reader.IsDBNull(0) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("Nummer")) Then
                                         Eintrag.Nummer = CLng(readerTable.Reader("Nummer"))
                                     End If
                                 Case "EMISNUMMER"
-                                    If Not readerTable.Reader.IsDBNull(1) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("ALTATECNummer")) Then
                                         Eintrag.ALTATECNummer = CLng(readerTable.Reader("ALTATECNummer"))
                                     End If
                                 Case "KUNDE"
-                                    If Not readerTable.Reader.IsDBNull(2) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("Kunde")) Then
                                         Eintrag.Kunde = readerTable.Reader("Kunde").ToString
                                     End If
                                 Case "HAENDLERNUMMER"
-                                    If Not readerTable.Reader.IsDBNull(3) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("HaendlerNummer")) Then
                                         Eintrag.HaendlerNummer = CLng(readerTable.Reader("HaendlerNummer"))
                                     End If
                                 Case "HAENDLER"
-                                    If Not readerTable.Reader.IsDBNull(4) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("Haendler")) Then
                                         Eintrag.Haendler = readerTable.Reader("Haendler").ToString
                                     End If
                                 Case "SERIENNUMMER"
-                                    If Not readerTable.Reader.IsDBNull(5) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("Seriennummer")) Then
                                         Eintrag.Seriennummer = readerTable.Reader("Seriennummer").ToString
                                     End If
                                 Case "DATUM"
-                                    If Not readerTable.Reader.IsDBNull(6) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("Datum")) Then
                                         Eintrag.Datum = readerTable.Reader.GetDateTime("Datum")
                                     End If
                                 Case "TSTAMP"
-                                    If Not readerTable.Reader.IsDBNull(7) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("TStamp")) Then
                                         Eintrag.TStamp = readerTable.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

@@ -65,31 +65,31 @@ Partial Public Class he
                         For Each Spalte As String In SelektierteFelder
                             Select Case Spalte.Trim
                                 Case "NUMMER"
-                                    If Not readerTable.Reader.IsDBNull(0) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("Nummer")) Then
                                         Eintrag.Nummer = CLng(readerTable.Reader("Nummer"))
                                     End If
                                 Case "IAUFTRAGSNUMMER"
-                                    If Not readerTable.Reader.IsDBNull(1) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("iAuftragsnummer")) Then
                                         Eintrag.iAuftragsnummer = CLng(readerTable.Reader("iAuftragsnummer"))
                                     End If
                                 Case "IARTIKELNUMMER"
-                                    If Not readerTable.Reader.IsDBNull(2) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("iArtikelnummer")) Then
                                         Eintrag.iArtikelnummer = CLng(readerTable.Reader("iArtikelnummer"))
                                     End If
                                 Case "MENGE"
-                                    If Not readerTable.Reader.IsDBNull(3) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("Menge")) Then
                                         Eintrag.Menge = CDbl(readerTable.Reader("Menge"))
                                     End If
                                 Case "DATUM"
-                                    If Not readerTable.Reader.IsDBNull(4) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("Datum")) Then
                                         Eintrag.Datum = readerTable.Reader.GetDateTime("Datum")
                                     End If
                                 Case "USER"
-                                    If Not readerTable.Reader.IsDBNull(5) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("User")) Then
                                         Eintrag.User = readerTable.Reader("User").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not readerTable.Reader.IsDBNull(6) Then
+                                    If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("TStamp")) Then
                                         Eintrag.TStamp = readerTable.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

@@ -159,27 +159,27 @@ Public Class infodbdatei
                         For Each sFeldName As String In Felder
                             Select Case sFeldName.Trim
                                 Case "NUMMER"
-                                    If Not oReader.IsDBNull(0) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("Nummer")) Then
                                         thisGlobalListe.Nummer = CLng(oReader("Nummer"))
                                     End If
                                 Case "INFODBNUMMER"
-                                    If Not oReader.IsDBNull(1) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("InfoDBNummer")) Then
                                         thisGlobalListe.InfoDBNummer = CLng(oReader("InfoDBNummer"))
                                     End If
                                 Case "DATEI"
-                                    If Not oReader.IsDBNull(2) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("Datei")) Then
                                         thisGlobalListe.Datei = oReader("Datei").ToString
                                     End If
                                 Case "ISTIMWAVVERZEICHNIS"
-                                    If Not oReader.IsDBNull(3) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("IstImWAVVerzeichnis")) Then
                                         thisGlobalListe.IstImWAVVerzeichnis = CInt(oReader("IstImWAVVerzeichnis"))
                                     End If
                                 Case "ISTIMSCANNVERZEICHNIS"
-                                    If Not oReader.IsDBNull(4) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("IstImSCANNVerzeichnis")) Then
                                         thisGlobalListe.IstImSCANNVerzeichnis = CInt(oReader("IstImSCANNVerzeichnis"))
                                     End If
                                 Case "TSTAMP"
-                                    If Not oReader.IsDBNull(5) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("TStamp")) Then
                                         thisGlobalListe.TStamp = oReader.GetDateTime("TStamp")
                                     End If
                             End Select

@@ -204,39 +204,39 @@ Public Class internetdb
                         For Each sFeldName As String In Felder
                             Select Case sFeldName.Trim
                                 Case "NUMMER"
-                                    If Not oReader.IsDBNull(0) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("Nummer")) Then
                                         thisGlobalListe.Nummer = CLng(oReader("Nummer"))
                                     End If
                                 Case "KURZBESCHREIBUNG"
-                                    If Not oReader.IsDBNull(1) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("Kurzbeschreibung")) Then
                                         thisGlobalListe.Kurzbeschreibung = oReader("Kurzbeschreibung").ToString
                                     End If
                                 Case "INTERNETADRESSE"
-                                    If Not oReader.IsDBNull(2) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("Internetadresse")) Then
                                         thisGlobalListe.Internetadresse = oReader("Internetadresse").ToString
                                     End If
                                 Case "BESCHREIBUNG"
-                                    If Not oReader.IsDBNull(3) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("Beschreibung")) Then
                                         thisGlobalListe.Beschreibung = oReader("Beschreibung").ToString
                                     End If
                                 Case "USERNAME"
-                                    If Not oReader.IsDBNull(4) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("Username")) Then
                                         thisGlobalListe.Username = oReader("Username").ToString
                                     End If
                                 Case "COMPUTERNAME"
-                                    If Not oReader.IsDBNull(5) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("Computername")) Then
                                         thisGlobalListe.Computername = oReader("Computername").ToString
                                     End If
                                 Case "DATUM"
-                                    If Not oReader.IsDBNull(6) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("Datum")) Then
                                         thisGlobalListe.Datum = oReader.GetDateTime("Datum")
                                     End If
                                 Case "KATEGORIE"
-                                    If Not oReader.IsDBNull(7) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("Kategorie")) Then
                                         thisGlobalListe.Kategorie = oReader("Kategorie").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not oReader.IsDBNull(8) Then
+                                    If Not oReader.IsDBNull(oReader.GetOrdinal("TStamp")) Then
                                         thisGlobalListe.TStamp = oReader.GetDateTime("TStamp")
                                     End If
                             End Select

@@ -204,27 +204,27 @@ Public Class inventurlog
                         For Each Feldname In Selektierteffelder
                             Select Case Feldname.Trim
                                 Case "NUMMER"
-                                        If tmp.Reader.IsDBNull(0) = False Then em.Nummer = tmp.Reader("Nummer")
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("Nummer")) = False Then em.Nummer = tmp.Reader("Nummer")
                                 Case "COMPUTERNAME"
-                                        If tmp.Reader.IsDBNull(1) = False Then em.Computername = tmp.Reader("Computername").ToString
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("Computername")) = False Then em.Computername = tmp.Reader("Computername").ToString
                                 Case "ANGELEGT_VON"
-                                        If tmp.Reader.IsDBNull(2) = False Then em.Angelegt_VON = tmp.Reader("Angelegt_VON").ToString
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("Angelegt_VON")) = False Then em.Angelegt_VON = tmp.Reader("Angelegt_VON").ToString
                                 Case "ANGELEGT_AM"
-                                        If tmp.Reader.IsDBNull(3) = False Then em.Angelegt_AM = tmp.Reader.GetDateTime("Angelegt_AM")
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("Angelegt_AM")) = False Then em.Angelegt_AM = tmp.Reader.GetDateTime("Angelegt_AM")
                                 Case "ARTIKELNUMMERKUNDE"
-                                        If tmp.Reader.IsDBNull(4) = False Then em.ArtikelnummerKunde = tmp.Reader("ArtikelnummerKunde").ToString
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("ArtikelnummerKunde")) = False Then em.ArtikelnummerKunde = tmp.Reader("ArtikelnummerKunde").ToString
                                 Case "ARTIKELNUMMER"
-                                        If tmp.Reader.IsDBNull(5) = False Then em.Artikelnummer = tmp.Reader("Artikelnummer")
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("Artikelnummer")) = False Then em.Artikelnummer = tmp.Reader("Artikelnummer")
                                 Case "BEWEGUNG"
-                                        If tmp.Reader.IsDBNull(6) = False Then em.Bewegung = tmp.Reader("Bewegung")
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("Bewegung")) = False Then em.Bewegung = tmp.Reader("Bewegung")
                                 Case "TSTAMP"
-                                        If tmp.Reader.IsDBNull(7) = False Then em.TStamp = tmp.Reader.GetDateTime("TStamp")
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("TStamp")) = False Then em.TStamp = tmp.Reader.GetDateTime("TStamp")
                                 Case "STELLPLATZ"
-                                        If tmp.Reader.IsDBNull(8) = False Then em.Stellplatz = tmp.Reader("Stellplatz").ToString
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("Stellplatz")) = False Then em.Stellplatz = tmp.Reader("Stellplatz").ToString
                                 Case "BESTANDNEU"
-                                        If tmp.Reader.IsDBNull(9) = False Then em.BestandNeu = tmp.Reader("BestandNeu")
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("BestandNeu")) = False Then em.BestandNeu = tmp.Reader("BestandNeu")
                                 Case "BESTANDALT"
-                                        If tmp.Reader.IsDBNull(10) = False Then em.BestandAlt = tmp.Reader("BestandAlt")
+                                        If tmp.Reader.IsDBNull(tmp.Reader.GetOrdinal("BestandAlt")) = False Then em.BestandAlt = tmp.Reader("BestandAlt")
                             End Select
                         Next
                     End If

@@ -863,121 +863,121 @@ Public Class kasse
                         For Each Feld As String In sFelderArr
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If container.Reader.IsDBNull(0) = False Then kasse1.Nummer = container.Reader.Item("Nummer")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) = False Then kasse1.Nummer = container.Reader.Item("Nummer")
                                 Case "EMISNUMMER"
-                                    If container.Reader.IsDBNull(1) = False Then kasse1.ALTATECNummer = container.Reader.Item("ALTATECNummer")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) = False Then kasse1.ALTATECNummer = container.Reader.Item("ALTATECNummer")
                                 Case "LIEFERANT"
-                                    If container.Reader.IsDBNull(2) = False Then kasse1.Lieferant = container.Reader.Item("Lieferant").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Lieferant")) = False Then kasse1.Lieferant = container.Reader.Item("Lieferant").ToString
                                 Case "BEMERKUNG"
-                                    If container.Reader.IsDBNull(3) = False Then kasse1.Bemerkung = container.Reader.Item("Bemerkung").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Bemerkung")) = False Then kasse1.Bemerkung = container.Reader.Item("Bemerkung").ToString
                                 Case "BANK"
-                                    If container.Reader.IsDBNull(4) = False Then kasse1.Bank = container.Reader.Item("Bank").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Bank")) = False Then kasse1.Bank = container.Reader.Item("Bank").ToString
                                 Case "BLZ"
-                                    If container.Reader.IsDBNull(5) = False Then kasse1.BLZ = container.Reader.Item("BLZ").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BLZ")) = False Then kasse1.BLZ = container.Reader.Item("BLZ").ToString
                                 Case "KONTONUMMER"
-                                    If container.Reader.IsDBNull(6) = False Then kasse1.Kontonummer = container.Reader.Item("Kontonummer").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Kontonummer")) = False Then kasse1.Kontonummer = container.Reader.Item("Kontonummer").ToString
                                 Case "VERWENDUNGSZWECK"
-                                    If container.Reader.IsDBNull(7) = False Then kasse1.Verwendungszweck = container.Reader.Item("Verwendungszweck").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Verwendungszweck")) = False Then kasse1.Verwendungszweck = container.Reader.Item("Verwendungszweck").ToString
                                 Case "BETRAGDM"
-                                    If container.Reader.IsDBNull(8) = False Then kasse1.BetragDM = container.Reader.Item("BetragDM").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BetragDM")) = False Then kasse1.BetragDM = container.Reader.Item("BetragDM").ToString
                                 Case "BETRAGEURO"
-                                    If container.Reader.IsDBNull(9) = False Then kasse1.BetragEuro = container.Reader.Item("BetragEuro").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BetragEuro")) = False Then kasse1.BetragEuro = container.Reader.Item("BetragEuro").ToString
                                 Case "DBLBETRAGDM"
-                                    If container.Reader.IsDBNull(10) = False Then kasse1.dblBetragDM = container.Reader.Item("dblBetragDM")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblBetragDM")) = False Then kasse1.dblBetragDM = container.Reader.Item("dblBetragDM")
                                 Case "DBLBETRAGEURO"
-                                    If container.Reader.IsDBNull(11) = False Then kasse1.dblBetragEuro = container.Reader.Item("dblBetragEuro")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblBetragEuro")) = False Then kasse1.dblBetragEuro = container.Reader.Item("dblBetragEuro")
                                 Case "BEZAHLTDM"
-                                    If container.Reader.IsDBNull(12) = False Then kasse1.BezahltDM = container.Reader.Item("BezahltDM").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BezahltDM")) = False Then kasse1.BezahltDM = container.Reader.Item("BezahltDM").ToString
                                 Case "BEZAHLTEURO"
-                                    If container.Reader.IsDBNull(13) = False Then kasse1.BezahltEuro = container.Reader.Item("BezahltEuro").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BezahltEuro")) = False Then kasse1.BezahltEuro = container.Reader.Item("BezahltEuro").ToString
                                 Case "DBLBEZAHLTDM"
-                                    If container.Reader.IsDBNull(14) = False Then kasse1.dblBezahltDM = container.Reader.Item("dblBezahltDM")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblBezahltDM")) = False Then kasse1.dblBezahltDM = container.Reader.Item("dblBezahltDM")
                                 Case "DBLBEZAHLTEURO"
-                                    If container.Reader.IsDBNull(15) = False Then kasse1.dblBezahltEuro = container.Reader.Item("dblBezahltEuro")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblBezahltEuro")) = False Then kasse1.dblBezahltEuro = container.Reader.Item("dblBezahltEuro")
                                 Case "ZAHLUNGJN"
-                                    If container.Reader.IsDBNull(16) = False Then kasse1.ZahlungJN = container.Reader.Item("ZahlungJN")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ZahlungJN")) = False Then kasse1.ZahlungJN = container.Reader.Item("ZahlungJN")
                                 Case "ZAHLUNGAM"
-                                    If container.Reader.IsDBNull(17) = False Then kasse1.ZahlungAm = container.Reader.GetDateTime("ZahlungAm")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ZahlungAm")) = False Then kasse1.ZahlungAm = container.Reader.GetDateTime("ZahlungAm")
                                 Case "ANGELEGTAM"
-                                    If container.Reader.IsDBNull(18) = False Then kasse1.AngelegtAm = container.Reader.GetDateTime("AngelegtAm")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("AngelegtAm")) = False Then kasse1.AngelegtAm = container.Reader.GetDateTime("AngelegtAm")
                                 Case "MANDANT"
-                                    If container.Reader.IsDBNull(19) = False Then kasse1.Mandant = container.Reader.Item("Mandant")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Mandant")) = False Then kasse1.Mandant = container.Reader.Item("Mandant")
                                 Case "USERNAME"
-                                    If container.Reader.IsDBNull(20) = False Then kasse1.Username = container.Reader.Item("Username").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Username")) = False Then kasse1.Username = container.Reader.Item("Username").ToString
                                 Case "COMPUTERNAME"
-                                    If container.Reader.IsDBNull(21) = False Then kasse1.Computername = container.Reader.Item("Computername").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Computername")) = False Then kasse1.Computername = container.Reader.Item("Computername").ToString
                                 Case "EIGENESKONTO"
-                                    If container.Reader.IsDBNull(22) = False Then kasse1.EigenesKonto = container.Reader.Item("EigenesKonto")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("EigenesKonto")) = False Then kasse1.EigenesKonto = container.Reader.Item("EigenesKonto")
                                 Case "SKONTO"
-                                    If container.Reader.IsDBNull(23) = False Then kasse1.Skonto = container.Reader.Item("Skonto")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Skonto")) = False Then kasse1.Skonto = container.Reader.Item("Skonto")
                                 Case "BEZAHLTJN"
-                                    If container.Reader.IsDBNull(24) = False Then kasse1.BezahltJN = container.Reader.Item("BezahltJN")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BezahltJN")) = False Then kasse1.BezahltJN = container.Reader.Item("BezahltJN")
                                 Case "FORMULAR"
-                                    If container.Reader.IsDBNull(25) = False Then kasse1.Formular = container.Reader.Item("Formular").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Formular")) = False Then kasse1.Formular = container.Reader.Item("Formular").ToString
                                 Case "VERWENDUNGSZWECK2"
-                                    If container.Reader.IsDBNull(26) = False Then kasse1.Verwendungszweck2 = container.Reader.Item("Verwendungszweck2").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Verwendungszweck2")) = False Then kasse1.Verwendungszweck2 = container.Reader.Item("Verwendungszweck2").ToString
                                 Case "ADRESSE"
-                                    If container.Reader.IsDBNull(27) = False Then kasse1.Adresse = container.Reader.Item("Adresse").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Adresse")) = False Then kasse1.Adresse = container.Reader.Item("Adresse").ToString
                                 Case "SCHECKNUMMER"
-                                    If container.Reader.IsDBNull(28) = False Then kasse1.Schecknummer = container.Reader.Item("Schecknummer").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Schecknummer")) = False Then kasse1.Schecknummer = container.Reader.Item("Schecknummer").ToString
                                 Case "BETRAGINWORTENDM"
-                                    If container.Reader.IsDBNull(29) = False Then kasse1.BetragInWortenDM = container.Reader.Item("BetragInWortenDM").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BetragInWortenDM")) = False Then kasse1.BetragInWortenDM = container.Reader.Item("BetragInWortenDM").ToString
                                 Case "BETRAGINWORTENEURO"
-                                    If container.Reader.IsDBNull(30) = False Then kasse1.BetragInWortenEURO = container.Reader.Item("BetragInWortenEURO").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BetragInWortenEURO")) = False Then kasse1.BetragInWortenEURO = container.Reader.Item("BetragInWortenEURO").ToString
                                 Case "BETRAGNURZAHLENDM"
-                                    If container.Reader.IsDBNull(31) = False Then kasse1.BetragNurZahlenDM = container.Reader.Item("BetragNurZahlenDM").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BetragNurZahlenDM")) = False Then kasse1.BetragNurZahlenDM = container.Reader.Item("BetragNurZahlenDM").ToString
                                 Case "BETRAGNURZAHLENEURO"
-                                    If container.Reader.IsDBNull(32) = False Then kasse1.BetragNurZahlenEURO = container.Reader.Item("BetragNurZahlenEURO").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BetragNurZahlenEURO")) = False Then kasse1.BetragNurZahlenEURO = container.Reader.Item("BetragNurZahlenEURO").ToString
                                 Case "IBAN"
-                                    If container.Reader.IsDBNull(33) = False Then kasse1.IBAN = container.Reader.Item("IBAN").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("IBAN")) = False Then kasse1.IBAN = container.Reader.Item("IBAN").ToString
                                 Case "BIC"
-                                    If container.Reader.IsDBNull(34) = False Then kasse1.BIC = container.Reader.Item("BIC").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BIC")) = False Then kasse1.BIC = container.Reader.Item("BIC").ToString
                                 Case "ZAHLART"
-                                    If container.Reader.IsDBNull(35) = False Then kasse1.Zahlart = container.Reader.Item("Zahlart").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Zahlart")) = False Then kasse1.Zahlart = container.Reader.Item("Zahlart").ToString
                                 Case "GEGENKONTO"
-                                    If container.Reader.IsDBNull(36) = False Then kasse1.Gegenkonto = container.Reader.Item("Gegenkonto").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Gegenkonto")) = False Then kasse1.Gegenkonto = container.Reader.Item("Gegenkonto").ToString
                                 Case "MWST"
-                                    If container.Reader.IsDBNull(37) = False Then kasse1.MwSt = container.Reader.Item("MwSt").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("MwSt")) = False Then kasse1.MwSt = container.Reader.Item("MwSt").ToString
                                 Case "TSTAMP"
-                                    If container.Reader.IsDBNull(38) = False Then kasse1.TStamp = container.Reader.GetDateTime("TStamp")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) = False Then kasse1.TStamp = container.Reader.GetDateTime("TStamp")
                                 Case "DBLSKONTOTAGE"
-                                    If container.Reader.IsDBNull(39) = False Then kasse1.dblSkontoTage = container.Reader.Item("dblSkontoTage")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblSkontoTage")) = False Then kasse1.dblSkontoTage = container.Reader.Item("dblSkontoTage")
                                 Case "DBLSKONTOPROZENT"
-                                    If container.Reader.IsDBNull(40) = False Then kasse1.dblSkontoProzent = container.Reader.Item("dblSkontoProzent")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblSkontoProzent")) = False Then kasse1.dblSkontoProzent = container.Reader.Item("dblSkontoProzent")
                                 Case "DBLNETTOTAGE"
-                                    If container.Reader.IsDBNull(41) = False Then kasse1.dblNettoTage = container.Reader.Item("dblNettoTage")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblNettoTage")) = False Then kasse1.dblNettoTage = container.Reader.Item("dblNettoTage")
                                 Case "SKONTONETTO"
-                                    If container.Reader.IsDBNull(42) = False Then kasse1.SkontoNetto = container.Reader.Item("SkontoNetto")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("SkontoNetto")) = False Then kasse1.SkontoNetto = container.Reader.Item("SkontoNetto")
                                 Case "BELEGDATUM"
-                                    If container.Reader.IsDBNull(43) = False Then kasse1.Belegdatum = container.Reader.GetDateTime("Belegdatum")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Belegdatum")) = False Then kasse1.Belegdatum = container.Reader.GetDateTime("Belegdatum")
                                 Case "PROJEKTNUMMER"
-                                    If container.Reader.IsDBNull(44) = False Then kasse1.ProjektNummer = container.Reader.Item("ProjektNummer").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ProjektNummer")) = False Then kasse1.ProjektNummer = container.Reader.Item("ProjektNummer").ToString
                                 Case "WAEHRUNG"
-                                    If container.Reader.IsDBNull(45) = False Then kasse1.Waehrung = container.Reader.Item("Waehrung").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Waehrung")) = False Then kasse1.Waehrung = container.Reader.Item("Waehrung").ToString
                                 Case "KURS"
-                                    If container.Reader.IsDBNull(46) = False Then kasse1.Kurs = container.Reader.Item("Kurs")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Kurs")) = False Then kasse1.Kurs = container.Reader.Item("Kurs")
                                 Case "FREMDWAEHRUNGRECHBETRAG"
-                                    If container.Reader.IsDBNull(47) = False Then kasse1.FremdWaehrungRechBetrag = container.Reader.Item("FremdWaehrungRechBetrag")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("FremdWaehrungRechBetrag")) = False Then kasse1.FremdWaehrungRechBetrag = container.Reader.Item("FremdWaehrungRechBetrag")
                                 Case "FREMDWAEHRUNGZAHLBETRAG"
-                                    If container.Reader.IsDBNull(48) = False Then kasse1.FremdWaehrungZahlBetrag = container.Reader.Item("FremdWaehrungZahlBetrag")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("FremdWaehrungZahlBetrag")) = False Then kasse1.FremdWaehrungZahlBetrag = container.Reader.Item("FremdWaehrungZahlBetrag")
                                 Case "NAME1"
-                                    If container.Reader.IsDBNull(49) = False Then kasse1.Name1 = container.Reader.Item("Name1").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Name1")) = False Then kasse1.Name1 = container.Reader.Item("Name1").ToString
                                 Case "NAME2"
-                                    If container.Reader.IsDBNull(50) = False Then kasse1.Name2 = container.Reader.Item("Name2").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Name2")) = False Then kasse1.Name2 = container.Reader.Item("Name2").ToString
                                 Case "STRASSE"
-                                    If container.Reader.IsDBNull(51) = False Then kasse1.Strasse = container.Reader.Item("Strasse").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Strasse")) = False Then kasse1.Strasse = container.Reader.Item("Strasse").ToString
                                 Case "ORT"
-                                    If container.Reader.IsDBNull(52) = False Then kasse1.Ort = container.Reader.Item("Ort").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Ort")) = False Then kasse1.Ort = container.Reader.Item("Ort").ToString
                                 Case "LAND"
-                                    If container.Reader.IsDBNull(53) = False Then kasse1.Land = container.Reader.Item("Land").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Land")) = False Then kasse1.Land = container.Reader.Item("Land").ToString
                                 Case "BESTELLNUMMER"
-                                    If container.Reader.IsDBNull(54) = False Then kasse1.Bestellnummer = container.Reader.Item("Bestellnummer")
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellnummer")) = False Then kasse1.Bestellnummer = container.Reader.Item("Bestellnummer")
                                 Case "KOST1"
-                                    If container.Reader.IsDBNull(55) = False Then kasse1.Kost1 = container.Reader.Item("Kost1").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Kost1")) = False Then kasse1.Kost1 = container.Reader.Item("Kost1").ToString
                                 Case "KOST2"
-                                    If container.Reader.IsDBNull(56) = False Then kasse1.Kost2 = container.Reader.Item("Kost2").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Kost2")) = False Then kasse1.Kost2 = container.Reader.Item("Kost2").ToString
                                 Case "ZUSATZ"
-                                    If container.Reader.IsDBNull(57) = False Then kasse1.Zusatz = container.Reader.Item("Zusatz").ToString
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Zusatz")) = False Then kasse1.Zusatz = container.Reader.Item("Zusatz").ToString
                             End Select
 
                         Next

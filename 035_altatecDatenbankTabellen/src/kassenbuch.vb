@@ -422,95 +422,95 @@ Public Class kassenbuch : Inherits EntitieBase
                         For Each sFeld As String In sF
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If DB.Reader.IsDBNull(0) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) = False Then
                                         Obj.Nummer = DB.Reader.Item("Nummer")
                                     End If
                                 Case "DATUM"
-                                    If DB.Reader.IsDBNull(1) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Datum")) = False Then
                                         Obj.Datum = DB.Reader.GetDateTime("Datum")
                                     End If
                                 Case "DBLEINNAHMENDM"
-                                    If DB.Reader.IsDBNull(2) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblEinnahmenDM")) = False Then
                                         Obj.dblEinnahmenDM = DB.Reader.Item("dblEinnahmenDM")
                                     End If
                                 Case "DBLAUSGABENDM"
-                                    If DB.Reader.IsDBNull(3) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblAusgabenDM")) = False Then
                                         Obj.dblAusgabenDM = DB.Reader.Item("dblAusgabenDM")
                                     End If
                                 Case "DBLBESTANDDM"
-                                    If DB.Reader.IsDBNull(4) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblBestandDM")) = False Then
                                         Obj.dblBestandDM = DB.Reader.Item("dblBestandDM")
                                     End If
                                 Case "DBLEINNAHMENEURO"
-                                    If DB.Reader.IsDBNull(5) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblEinnahmenEuro")) = False Then
                                         Obj.dblEinnahmenEuro = DB.Reader.Item("dblEinnahmenEuro")
                                     End If
                                 Case "DBLAUSGABENEURO"
-                                    If DB.Reader.IsDBNull(6) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblAusgabenEuro")) = False Then
                                         Obj.dblAusgabenEuro = DB.Reader.Item("dblAusgabenEuro")
                                     End If
                                 Case "DBLBESTANDEURO"
-                                    If DB.Reader.IsDBNull(7) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("dblBestandEuro")) = False Then
                                         Obj.dblBestandEuro = DB.Reader.Item("dblBestandEuro")
                                     End If
                                 Case "RECHNUNGSNUMMER"
-                                    If DB.Reader.IsDBNull(8) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer")) = False Then
                                         Obj.Rechnungsnummer = DB.Reader.Item("Rechnungsnummer").ToString
                                     End If
                                 Case "BELEGNUMMER"
-                                    If DB.Reader.IsDBNull(9) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("BelegNummer")) = False Then
                                         Obj.BelegNummer = DB.Reader.Item("BelegNummer")
                                     End If
                                 Case "BELEGDATUM"
-                                    If DB.Reader.IsDBNull(10) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("BelegDatum")) = False Then
                                         Obj.BelegDatum = DB.Reader.GetDateTime("BelegDatum")
                                     End If
                                 Case "BELEGART"
-                                    If DB.Reader.IsDBNull(11) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Belegart")) = False Then
                                         Obj.Belegart = DB.Reader.Item("Belegart").ToString
                                     End If
                                 Case "MANDANT"
-                                    If DB.Reader.IsDBNull(12) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Mandant")) = False Then
                                         Obj.Mandant = DB.Reader.Item("Mandant")
                                     End If
                                 Case "BEMERKUNG"
-                                    If DB.Reader.IsDBNull(13) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bemerkung")) = False Then
                                         Obj.Bemerkung = DB.Reader.Item("Bemerkung").ToString
                                     End If
                                 Case "GEGENKONTO"
-                                    If DB.Reader.IsDBNull(14) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Gegenkonto")) = False Then
                                         Obj.Gegenkonto = DB.Reader.Item("Gegenkonto").ToString
                                     End If
                                 Case "MWST"
-                                    If DB.Reader.IsDBNull(15) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("MwSt")) = False Then
                                         Obj.MwSt = DB.Reader.Item("MwSt").ToString
                                     End If
                                 Case "HABENKONTO"
-                                    If DB.Reader.IsDBNull(16) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Habenkonto")) = False Then
                                         Obj.Habenkonto = DB.Reader.Item("Habenkonto").ToString
                                     End If
                                 Case "AUSBARVERKAUF"
-                                    If DB.Reader.IsDBNull(17) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Ausbarverkauf")) = False Then
                                         Obj.Ausbarverkauf = DB.Reader.Item("Ausbarverkauf").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If DB.Reader.IsDBNull(18) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) = False Then
                                         Obj.TStamp = DB.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "PROJEKTNUMMER"
-                                    If DB.Reader.IsDBNull(19) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ProjektNummer")) = False Then
                                         Obj.ProjektNummer = DB.Reader.Item("ProjektNummer").ToString
                                     End If
                                 Case "FIBU"
-                                    If DB.Reader.IsDBNull(20) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU")) = False Then
                                         Obj.FIBU = DB.Reader.Item("FIBU")
                                     End If
                                 Case "KOSTENSTELLE"
-                                    If DB.Reader.IsDBNull(21) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kostenstelle")) = False Then
                                         Obj.Kostenstelle = DB.Reader.Item("Kostenstelle").ToString
                                     End If
                                 Case "KOSTENTRÄGER"
-                                    If DB.Reader.IsDBNull(22) = False Then
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kostenträger")) = False Then
                                         Obj.Kostenträger = DB.Reader.Item("Kostenträger").ToString
                                     End If
                             End Select

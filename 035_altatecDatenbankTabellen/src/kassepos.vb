@@ -368,71 +368,71 @@ Public Class kassepos
 						For Each Spalte As String In sFelderListe
 							Select Case Spalte.Trim
 								Case "NUMMER"
-									If Not oContainer.Reader.IsDBNull(0) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Nummer")) Then
 										oNew.Nummer = CLng(oContainer.Reader.Item("Nummer"))
 									End If
 								Case "KASSENNUMMER"
-									If Not oContainer.Reader.IsDBNull(1) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("KassenNummer")) Then
 										oNew.KassenNummer = CLng(oContainer.Reader.Item("KassenNummer"))
 									End If
 								Case "BEMERKUNG"
-									If Not oContainer.Reader.IsDBNull(2) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Bemerkung")) Then
 										oNew.Bemerkung = oContainer.Reader.Item("Bemerkung").ToString
 									End If
 								Case "GEGENKONTO"
-									If Not oContainer.Reader.IsDBNull(3) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Gegenkonto")) Then
 										oNew.Gegenkonto = oContainer.Reader.Item("Gegenkonto").ToString
 									End If
 								Case "MWST"
-									If Not oContainer.Reader.IsDBNull(4) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("MwSt")) Then
 										oNew.MwSt = oContainer.Reader.Item("MwSt").ToString
 									End If
 								Case "PROJEKTNUMMER"
-									If Not oContainer.Reader.IsDBNull(5) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Projektnummer")) Then
 										oNew.Projektnummer = oContainer.Reader.Item("Projektnummer").ToString
 									End If
 								Case "KOST1"
-									If Not oContainer.Reader.IsDBNull(6) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Kost1")) Then
 										oNew.Kost1 = oContainer.Reader.Item("Kost1").ToString
 									End If
 								Case "KOST2"
-									If Not oContainer.Reader.IsDBNull(7) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Kost2")) Then
 										oNew.Kost2 = oContainer.Reader.Item("Kost2").ToString
 									End If
 								Case "ZAHLART"
-									If Not oContainer.Reader.IsDBNull(8) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Zahlart")) Then
 										oNew.Zahlart = oContainer.Reader.Item("Zahlart").ToString
 									End If
 								Case "COMPUTERNAME"
-									If Not oContainer.Reader.IsDBNull(9) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Computername")) Then
 										oNew.Computername = oContainer.Reader.Item("Computername").ToString
 									End If
 								Case "ANGELEGT_VON"
-									If Not oContainer.Reader.IsDBNull(10) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Angelegt_VON")) Then
 										oNew.Angelegt_VON = oContainer.Reader.Item("Angelegt_VON").ToString
 									End If
 								Case "ANGELEGT_AM"
-									If Not oContainer.Reader.IsDBNull(11) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Angelegt_AM")) Then
 										oNew.Angelegt_AM = oContainer.Reader.GetDateTime("Angelegt_AM")
 									End If
 								Case "NETTO"
-									If Not oContainer.Reader.IsDBNull(12) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Netto")) Then
 										oNew.Netto = CDbl(oContainer.Reader.Item("Netto"))
 									End If
 								Case "BRUTTO"
-									If Not oContainer.Reader.IsDBNull(13) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Brutto")) Then
 										oNew.Brutto = CDbl(oContainer.Reader.Item("Brutto"))
 									End If
 								Case "NETTOFW"
-									If Not oContainer.Reader.IsDBNull(14) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("NettoFW")) Then
 										oNew.NettoFW = CDbl(oContainer.Reader.Item("NettoFW"))
 									End If
 								Case "BRUTTOFW"
-									If Not oContainer.Reader.IsDBNull(15) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("BruttoFW")) Then
 										oNew.BruttoFW = CDbl(oContainer.Reader.Item("BruttoFW"))
 									End If
 								Case "TSTAMP"
-									If Not oContainer.Reader.IsDBNull(16) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("TStamp")) Then
 										oNew.TStamp = oContainer.Reader.GetDateTime("TStamp")
 									End If
 								End Select

@@ -113,11 +113,11 @@ Public Class kasseschecknummer
 						For Each Spalte As String In sFelderListe
 							Select Case Spalte.Trim
 								Case "NUMMER"
-									If Not oContainer.Reader.IsDBNull(0) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("Nummer")) Then
 										oNew.Nummer = CLng(oContainer.Reader.Item("Nummer"))
 									End If
 								Case "TSTAMP"
-									If Not oContainer.Reader.IsDBNull(1) Then
+									If Not oContainer.Reader.IsDBNull(oContainer.Reader.GetOrdinal("TStamp")) Then
 										oNew.TStamp = oContainer.Reader.GetDateTime("TStamp")
 									End If
 								End Select

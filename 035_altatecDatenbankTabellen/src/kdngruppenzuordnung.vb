@@ -211,31 +211,31 @@ Public Class kdngruppenzuordnung
                         For Each sFeld As String In aFelder
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If Not con.Reader.IsDBNull(0) Then neueigene.Nummer = CType(con.Reader.Item("Nummer"), Long)
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Nummer")) Then neueigene.Nummer = CType(con.Reader.Item("Nummer"), Long)
                                 Case "EMISNUMMER"
-                                    If Not con.Reader.IsDBNull(1) Then neueigene.ALTATECNummer = CType(con.Reader.Item("ALTATECNummer"), Long)
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("ALTATECNummer")) Then neueigene.ALTATECNummer = CType(con.Reader.Item("ALTATECNummer"), Long)
                                 Case "GRUPPE"
-                                    If Not con.Reader.IsDBNull(2) Then neueigene.Gruppe = con.Reader.Item("Gruppe").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Gruppe")) Then neueigene.Gruppe = con.Reader.Item("Gruppe").ToString
                                 Case "FELD1"
-                                    If Not con.Reader.IsDBNull(3) Then neueigene.Feld1 = con.Reader.Item("Feld1").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Feld1")) Then neueigene.Feld1 = con.Reader.Item("Feld1").ToString
                                 Case "FELD2"
-                                    If Not con.Reader.IsDBNull(4) Then neueigene.Feld2 = con.Reader.Item("Feld2").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Feld2")) Then neueigene.Feld2 = con.Reader.Item("Feld2").ToString
                                 Case "FELD3"
-                                    If Not con.Reader.IsDBNull(5) Then neueigene.Feld3 = con.Reader.Item("Feld3").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Feld3")) Then neueigene.Feld3 = con.Reader.Item("Feld3").ToString
                                 Case "FELD4"
-                                    If Not con.Reader.IsDBNull(6) Then neueigene.Feld4 = con.Reader.Item("Feld4").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Feld4")) Then neueigene.Feld4 = con.Reader.Item("Feld4").ToString
                                 Case "FELD5"
-                                    If Not con.Reader.IsDBNull(7) Then neueigene.Feld5 = con.Reader.Item("Feld5").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Feld5")) Then neueigene.Feld5 = con.Reader.Item("Feld5").ToString
                                 Case "ANGELEGT_VON"
-                                    If Not con.Reader.IsDBNull(8) Then neueigene.Angelegt_Von = con.Reader.Item("Angelegt_Von").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Angelegt_Von")) Then neueigene.Angelegt_Von = con.Reader.Item("Angelegt_Von").ToString
                                 Case "ANGELEGT_AM"
-                                    If Not con.Reader.IsDBNull(9) Then neueigene.Angelegt_Am = con.Reader.GetDateTime("Angelegt_Am")
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Angelegt_Am")) Then neueigene.Angelegt_Am = con.Reader.GetDateTime("Angelegt_Am")
                                 Case "GEAENDERT_VON"
-                                    If Not con.Reader.IsDBNull(10) Then neueigene.Geaendert_Von = con.Reader.Item("Geaendert_Von").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Geaendert_Von")) Then neueigene.Geaendert_Von = con.Reader.Item("Geaendert_Von").ToString
                                 Case "GEAENDERT_AM"
-                                    If Not con.Reader.IsDBNull(11) Then neueigene.Geaendert_Am = con.Reader.GetDateTime("Geaendert_Am")
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Geaendert_Am")) Then neueigene.Geaendert_Am = con.Reader.GetDateTime("Geaendert_Am")
                                 Case "TSTAMP"
-                                    If Not con.Reader.IsDBNull(12) Then neueigene.TStamp = con.Reader.GetDateTime("TStamp")
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("TStamp")) Then neueigene.TStamp = con.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -314,47 +314,47 @@ Public Class klickteltemp
                         For Each s As String In felder
                             Select Case s.Trim
                                 Case "NUMMER"
-                                    If Not Container.Reader.IsDBNull(0) Then tmp.Nummer = CLng(Container.Reader("Nummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then tmp.Nummer = CLng(Container.Reader("Nummer"))
                                 Case "TITEL"
-                                    If Not Container.Reader.IsDBNull(1) Then tmp.Titel = Container.Reader("Titel").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Titel")) Then tmp.Titel = Container.Reader("Titel").ToString
                                 Case "ADEL"
-                                    If Not Container.Reader.IsDBNull(2) Then tmp.Adel = Container.Reader("Adel").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Adel")) Then tmp.Adel = Container.Reader("Adel").ToString
                                 Case "NAMEVORSATZ"
-                                    If Not Container.Reader.IsDBNull(3) Then tmp.NameVorsatz = Container.Reader("NameVorsatz").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("NameVorsatz")) Then tmp.NameVorsatz = Container.Reader("NameVorsatz").ToString
                                 Case "NAMEZUSATZ"
-                                    If Not Container.Reader.IsDBNull(4) Then tmp.NameZusatz = Container.Reader("NameZusatz").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("NameZusatz")) Then tmp.NameZusatz = Container.Reader("NameZusatz").ToString
                                 Case "ANREDE"
-                                    If Not Container.Reader.IsDBNull(5) Then tmp.Anrede = Container.Reader("Anrede").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Anrede")) Then tmp.Anrede = Container.Reader("Anrede").ToString
                                 Case "VORNAME"
-                                    If Not Container.Reader.IsDBNull(6) Then tmp.Vorname = Container.Reader("Vorname").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vorname")) Then tmp.Vorname = Container.Reader("Vorname").ToString
                                 Case "NAME"
-                                    If Not Container.Reader.IsDBNull(7) Then tmp.Name = Container.Reader("Name").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Name")) Then tmp.Name = Container.Reader("Name").ToString
                                 Case "ORTSTEIL"
-                                    If Not Container.Reader.IsDBNull(8) Then tmp.Ortsteil = Container.Reader("Ortsteil").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ortsteil")) Then tmp.Ortsteil = Container.Reader("Ortsteil").ToString
                                 Case "STRASSE"
-                                    If Not Container.Reader.IsDBNull(9) Then tmp.Strasse = Container.Reader("Strasse").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Strasse")) Then tmp.Strasse = Container.Reader("Strasse").ToString
                                 Case "HAUSNUMMER"
-                                    If Not Container.Reader.IsDBNull(10) Then tmp.Hausnummer = Container.Reader("Hausnummer").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Hausnummer")) Then tmp.Hausnummer = Container.Reader("Hausnummer").ToString
                                 Case "PLZ"
-                                    If Not Container.Reader.IsDBNull(11) Then tmp.PLZ = Container.Reader("PLZ").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("PLZ")) Then tmp.PLZ = Container.Reader("PLZ").ToString
                                 Case "ORT"
-                                    If Not Container.Reader.IsDBNull(12) Then tmp.Ort = Container.Reader("Ort").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ort")) Then tmp.Ort = Container.Reader("Ort").ToString
                                 Case "VORWAHL"
-                                    If Not Container.Reader.IsDBNull(13) Then tmp.Vorwahl = Container.Reader("Vorwahl").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vorwahl")) Then tmp.Vorwahl = Container.Reader("Vorwahl").ToString
                                 Case "TELZUSATZ"
-                                    If Not Container.Reader.IsDBNull(14) Then tmp.TelZusatz = Container.Reader("TelZusatz").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TelZusatz")) Then tmp.TelZusatz = Container.Reader("TelZusatz").ToString
                                 Case "TELEFON"
-                                    If Not Container.Reader.IsDBNull(15) Then tmp.Telefon = Container.Reader("Telefon").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Telefon")) Then tmp.Telefon = Container.Reader("Telefon").ToString
                                 Case "TELLONG"
-                                    If Not Container.Reader.IsDBNull(16) Then tmp.TelLong = Container.Reader("TelLong").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TelLong")) Then tmp.TelLong = Container.Reader("TelLong").ToString
                                 Case "BRANCHEN"
-                                    If Not Container.Reader.IsDBNull(17) Then tmp.Branchen = Container.Reader("Branchen").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Branchen")) Then tmp.Branchen = Container.Reader("Branchen").ToString
                                 Case "ZUSATZ"
-                                    If Not Container.Reader.IsDBNull(18) Then tmp.Zusatz = Container.Reader("Zusatz").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Zusatz")) Then tmp.Zusatz = Container.Reader("Zusatz").ToString
                                 Case "COMPUTERNAME"
-                                    If Not Container.Reader.IsDBNull(19) Then tmp.Computername = Container.Reader("Computername").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Computername")) Then tmp.Computername = Container.Reader("Computername").ToString
                                 Case "TSTAMP"
-                                    If Not Container.Reader.IsDBNull(20) Then tmp.TStamp = Container.Reader.GetDateTime("TStamp")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then tmp.TStamp = Container.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -184,14 +184,14 @@ Public Class klickteltemp2
                     Else
                         For Each Feld As String In Felder
                         Select Case Feld.Trim
-                            Case "NUMMER" : If Not reader.IsDBNull(0) Then tempklickteltemp2.Nummer = CType(reader.Item("Nummer"), Long)
-                            Case "COMPUTERNAME" : If Not reader.IsDBNull(1) Then tempklickteltemp2.Computername = reader.Item("Computername").ToString()
-                            Case "NAME" : If Not reader.IsDBNull(2) Then tempklickteltemp2.Name = reader.Item("Name").ToString()
-                            Case "STRASSE" : If Not reader.IsDBNull(3) Then tempklickteltemp2.Strasse = reader.Item("Strasse").ToString()
-                            Case "PLZ" : If Not reader.IsDBNull(4) Then tempklickteltemp2.PLZ = reader.Item("PLZ").ToString()
-                            Case "ORT" : If Not reader.IsDBNull(5) Then tempklickteltemp2.Ort = reader.Item("Ort").ToString()
-                            Case "TELEFON" : If Not reader.IsDBNull(6) Then tempklickteltemp2.Telefon = reader.Item("Telefon").ToString()
-                            Case "TSTAMP" : If Not reader.IsDBNull(7) Then tempklickteltemp2.TStamp = reader.GetDateTime("TStamp")
+                            Case "NUMMER" : If Not reader.IsDBNull(reader.GetOrdinal("Nummer")) Then tempklickteltemp2.Nummer = CType(reader.Item("Nummer"), Long)
+                            Case "COMPUTERNAME" : If Not reader.IsDBNull(reader.GetOrdinal("Computername")) Then tempklickteltemp2.Computername = reader.Item("Computername").ToString()
+                            Case "NAME" : If Not reader.IsDBNull(reader.GetOrdinal("Name")) Then tempklickteltemp2.Name = reader.Item("Name").ToString()
+                            Case "STRASSE" : If Not reader.IsDBNull(reader.GetOrdinal("Strasse")) Then tempklickteltemp2.Strasse = reader.Item("Strasse").ToString()
+                            Case "PLZ" : If Not reader.IsDBNull(reader.GetOrdinal("PLZ")) Then tempklickteltemp2.PLZ = reader.Item("PLZ").ToString()
+                            Case "ORT" : If Not reader.IsDBNull(reader.GetOrdinal("Ort")) Then tempklickteltemp2.Ort = reader.Item("Ort").ToString()
+                            Case "TELEFON" : If Not reader.IsDBNull(reader.GetOrdinal("Telefon")) Then tempklickteltemp2.Telefon = reader.Item("Telefon").ToString()
+                            Case "TSTAMP" : If Not reader.IsDBNull(reader.GetOrdinal("TStamp")) Then tempklickteltemp2.TStamp = reader.GetDateTime("TStamp")
                         End Select
                     Next
                     End If

@@ -466,127 +466,127 @@ Public Class kundenumfrage
                             Select Case sFeld.Trim
 
                                 Case "NUMMER"
-                                    If Reader.Reader.IsDBNull(0) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Nummer")) = False Then
                                         tempValuemComponent.Nummer = CLng(Reader.Reader("Nummer"))
                                     End If
 
                                 Case "NOTIZ"
-                                    If Reader.Reader.IsDBNull(1) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Notiz")) = False Then
                                         tempValuemComponent.Notiz = Reader.Reader("Notiz").ToString
                                     End If
 
                                 Case "EMISNUMMER"
-                                    If Reader.Reader.IsDBNull(2) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ALTATECNummer")) = False Then
                                         tempValuemComponent.ALTATECNummer = CLng(Reader.Reader("ALTATECNummer"))
                                     End If
 
                                 Case "ASPNUMMER"
-                                    If Reader.Reader.IsDBNull(3) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ASPNummer")) = False Then
                                         tempValuemComponent.ASPNummer = CLng(Reader.Reader("ASPNummer"))
                                     End If
 
                                 Case "ASPNAME"
-                                    If Reader.Reader.IsDBNull(4) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ASPName")) = False Then
                                         tempValuemComponent.ASPName = Reader.Reader("ASPName").ToString
                                     End If
 
                                 Case "ZUFRIEDENHEITHASP"
-                                    If Reader.Reader.IsDBNull(5) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ZufriedenheitHASP")) = False Then
                                         tempValuemComponent.ZufriedenheitHASP = CLng(Reader.Reader("ZufriedenheitHASP"))
                                     End If
 
                                 Case "ZUFRIEDENHEITALLE"
-                                    If Reader.Reader.IsDBNull(6) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ZufriedenheitAlle")) = False Then
                                         tempValuemComponent.ZufriedenheitAlle = CLng(Reader.Reader("ZufriedenheitAlle"))
                                     End If
 
                                 Case "ANZAHLUSER"
-                                    If Reader.Reader.IsDBNull(7) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("AnzahlUser")) = False Then
                                         tempValuemComponent.AnzahlUser = CLng(Reader.Reader("AnzahlUser"))
                                     End If
 
                                 Case "NLANGEKOMMENJN"
-                                    If Reader.Reader.IsDBNull(8) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("NLAngekommenJN")) = False Then
                                         tempValuemComponent.NLAngekommenJN = CInt(Reader.Reader("NLAngekommenJN"))
                                     End If
 
                                 Case "NLGELESENJN"
-                                    If Reader.Reader.IsDBNull(9) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("NLGelesenJN")) = False Then
                                         tempValuemComponent.NLGelesenJN = CInt(Reader.Reader("NLGelesenJN"))
                                     End If
 
                                 Case "PROBLEM_TICKETJN"
-                                    If Reader.Reader.IsDBNull(10) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Problem_TicketJN")) = False Then
                                         tempValuemComponent.Problem_TicketJN = CInt(Reader.Reader("Problem_TicketJN"))
                                     End If
 
                                 Case "REFERENZJN"
-                                    If Reader.Reader.IsDBNull(11) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ReferenzJN")) = False Then
                                         tempValuemComponent.ReferenzJN = CInt(Reader.Reader("ReferenzJN"))
                                     End If
 
                                 Case "INTERVIEWJN"
-                                    If Reader.Reader.IsDBNull(12) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("InterviewJN")) = False Then
                                         tempValuemComponent.InterviewJN = CInt(Reader.Reader("InterviewJN"))
                                     End If
 
                                 Case "WEITEREMPFEHLENJN"
-                                    If Reader.Reader.IsDBNull(13) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("WeiterempfehlenJN")) = False Then
                                         tempValuemComponent.WeiterempfehlenJN = CInt(Reader.Reader("WeiterempfehlenJN"))
                                     End If
 
                                 Case "NLNOTIZ"
-                                    If Reader.Reader.IsDBNull(14) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("NLNotiz")) = False Then
                                         tempValuemComponent.NLNotiz = Reader.Reader("NLNotiz").ToString
                                     End If
 
                                 Case "TICKETNOTIZ"
-                                    If Reader.Reader.IsDBNull(15) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TicketNotiz")) = False Then
                                         tempValuemComponent.TicketNotiz = Reader.Reader("TicketNotiz").ToString
                                     End If
 
                                 Case "VERBESSERUNGEN"
-                                    If Reader.Reader.IsDBNull(16) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Verbesserungen")) = False Then
                                         tempValuemComponent.Verbesserungen = Reader.Reader("Verbesserungen").ToString
                                     End If
 
                                 Case "PROBLEME"
-                                    If Reader.Reader.IsDBNull(17) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Probleme")) = False Then
                                         tempValuemComponent.Probleme = Reader.Reader("Probleme").ToString
                                     End If
 
                                 Case "ANWENDER"
-                                    If Reader.Reader.IsDBNull(18) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Anwender")) = False Then
                                         tempValuemComponent.Anwender = Reader.Reader("Anwender").ToString
                                     End If
 
                                 Case "COMPUTER"
-                                    If Reader.Reader.IsDBNull(19) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Computer")) = False Then
                                         tempValuemComponent.Computer = Reader.Reader("Computer").ToString
                                     End If
 
                                 Case "DATUM"
-                                    If Reader.Reader.IsDBNull(20) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Datum")) = False Then
                                         tempValuemComponent.Datum = Reader.Reader.GetDateTime("Datum")
                                     End If
 
                                 Case "TSTAMP"
-                                    If Reader.Reader.IsDBNull(21) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TStamp")) = False Then
                                         tempValuemComponent.TStamp = Reader.Reader.GetDateTime("TStamp")
                                     End If
 
                                 Case "SCHULUNGJN"
-                                    If Reader.Reader.IsDBNull(22) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("SchulungJN")) = False Then
                                         tempValuemComponent.SchulungJN = CInt(Reader.Reader("SchulungJN"))
                                     End If
 
                                 Case "REAKTIONSZEIT"
-                                    If Reader.Reader.IsDBNull(23) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Reaktionszeit")) = False Then
                                         tempValuemComponent.Reaktionszeit = CInt(Reader.Reader("Reaktionszeit"))
                                     End If
 
                                 Case "QUALITÄT"
-                                    If Reader.Reader.IsDBNull(24) = False Then
+                                    If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Qualität")) = False Then
                                         tempValuemComponent.Qualität = CInt(Reader.Reader("Qualität"))
                                     End If
 

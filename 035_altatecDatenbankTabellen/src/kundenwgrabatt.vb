@@ -191,23 +191,23 @@ Public Class kundenwgrabatt
                         For Each sFeld As String In feldList
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If Not AktuellerContainer.Reader.IsDBNull(0) Then AktuellerDatensatz.Nummer = CLng(AktuellerContainer.Reader("Nummer"))
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("Nummer")) Then AktuellerDatensatz.Nummer = CLng(AktuellerContainer.Reader("Nummer"))
                                 Case "EMISNUMMER"
-                                    If Not AktuellerContainer.Reader.IsDBNull(1) Then AktuellerDatensatz.ALTATECNummer = CLng(AktuellerContainer.Reader("ALTATECNummer"))
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("ALTATECNummer")) Then AktuellerDatensatz.ALTATECNummer = CLng(AktuellerContainer.Reader("ALTATECNummer"))
                                 Case "RABATT"
-                                    If Not AktuellerContainer.Reader.IsDBNull(2) Then AktuellerDatensatz.Rabatt = CDbl(AktuellerContainer.Reader("Rabatt"))
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("Rabatt")) Then AktuellerDatensatz.Rabatt = CDbl(AktuellerContainer.Reader("Rabatt"))
                                 Case "WARENGRUPPE"
-                                    If Not AktuellerContainer.Reader.IsDBNull(3) Then AktuellerDatensatz.Warengruppe = (AktuellerContainer.Reader("Warengruppe")).ToString()
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("Warengruppe")) Then AktuellerDatensatz.Warengruppe = (AktuellerContainer.Reader("Warengruppe")).ToString()
                                 Case "TSTAMP"
-                                    If Not AktuellerContainer.Reader.IsDBNull(4) Then AktuellerDatensatz.TStamp = AktuellerContainer.Reader.GetDateTime("TStamp")
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("TStamp")) Then AktuellerDatensatz.TStamp = AktuellerContainer.Reader.GetDateTime("TStamp")
                                 Case "WARENGRUPPE2"
-                                    If Not AktuellerContainer.Reader.IsDBNull(5) Then AktuellerDatensatz.Warengruppe2 = (AktuellerContainer.Reader("Warengruppe2")).ToString()
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("Warengruppe2")) Then AktuellerDatensatz.Warengruppe2 = (AktuellerContainer.Reader("Warengruppe2")).ToString()
                                 Case "WARENGRUPPE3"
-                                    If Not AktuellerContainer.Reader.IsDBNull(6) Then AktuellerDatensatz.Warengruppe3 = (AktuellerContainer.Reader("Warengruppe3")).ToString()
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("Warengruppe3")) Then AktuellerDatensatz.Warengruppe3 = (AktuellerContainer.Reader("Warengruppe3")).ToString()
                                 Case "WARENGRUPPE4"
-                                    If Not AktuellerContainer.Reader.IsDBNull(7) Then AktuellerDatensatz.Warengruppe4 = (AktuellerContainer.Reader("Warengruppe4")).ToString()
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("Warengruppe4")) Then AktuellerDatensatz.Warengruppe4 = (AktuellerContainer.Reader("Warengruppe4")).ToString()
                                 Case "WARENGRUPPE5"
-                                    If Not AktuellerContainer.Reader.IsDBNull(8) Then AktuellerDatensatz.Warengruppe5 = (AktuellerContainer.Reader("Warengruppe5")).ToString()
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("Warengruppe5")) Then AktuellerDatensatz.Warengruppe5 = (AktuellerContainer.Reader("Warengruppe5")).ToString()
                             End Select
                         Next
                     End If

@@ -137,17 +137,17 @@ Public Class laender
                         For Each sFeld As String In feldList
                             Select Case sFeld.Trim
                                 Case "ID"
-                                    If Not AktuellerContainer.Reader.IsDBNull(0) Then AktuellerDatensatz.id = CLng(AktuellerContainer.Reader("id"))
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("id")) Then AktuellerDatensatz.id = CLng(AktuellerContainer.Reader("id"))
                                 Case "ISO_NUM"
-                                    If Not AktuellerContainer.Reader.IsDBNull(1) Then AktuellerDatensatz.ISO_Num = (AktuellerContainer.Reader("ISO_Num")).ToString()
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("ISO_Num")) Then AktuellerDatensatz.ISO_Num = (AktuellerContainer.Reader("ISO_Num")).ToString()
                                 Case "ISO_LONG"
-                                    If Not AktuellerContainer.Reader.IsDBNull(2) Then AktuellerDatensatz.ISO_Long = (AktuellerContainer.Reader("ISO_Long")).ToString()
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("ISO_Long")) Then AktuellerDatensatz.ISO_Long = (AktuellerContainer.Reader("ISO_Long")).ToString()
                                 Case "ISO_2"
-                                    If Not AktuellerContainer.Reader.IsDBNull(3) Then AktuellerDatensatz.ISO_2 = (AktuellerContainer.Reader("ISO_2")).ToString()
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("ISO_2")) Then AktuellerDatensatz.ISO_2 = (AktuellerContainer.Reader("ISO_2")).ToString()
                                 Case "ISO_3"
-                                    If Not AktuellerContainer.Reader.IsDBNull(4) Then AktuellerDatensatz.ISO_3 = (AktuellerContainer.Reader("ISO_3")).ToString()
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("ISO_3")) Then AktuellerDatensatz.ISO_3 = (AktuellerContainer.Reader("ISO_3")).ToString()
                                 Case "TSTAMP"
-                                    If Not AktuellerContainer.Reader.IsDBNull(5) Then AktuellerDatensatz.TStamp = AktuellerContainer.Reader.GetDateTime("TStamp")
+                                    If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("TStamp")) Then AktuellerDatensatz.TStamp = AktuellerContainer.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

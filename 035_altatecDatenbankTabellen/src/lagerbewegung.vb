@@ -587,87 +587,87 @@ Inherits altatec.MVVM.EntitieBase
                         For Each Element In aFelder
                             Select Case Element.Trim
                                 Case "NUMMER"
-                                    If Not dr.Reader.IsDBNull(0) Then Objekt.Nummer = dr.Reader("Nummer")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Nummer")) Then Objekt.Nummer = dr.Reader("Nummer")
                                 Case "ARTIKELNUMMER"
-                                    If Not dr.Reader.IsDBNull(1) Then Objekt.Artikelnummer = dr.Reader("Artikelnummer")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Artikelnummer")) Then Objekt.Artikelnummer = dr.Reader("Artikelnummer")
                                 Case "DATUM"
-                                    If Not dr.Reader.IsDBNull(2) Then Objekt.Datum = dr.Reader.GetDateTime("Datum")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Datum")) Then Objekt.Datum = dr.Reader.GetDateTime("Datum")
                                 Case "USER"
-                                    If Not dr.Reader.IsDBNull(3) Then Objekt.User = dr.Reader("User").ToString
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("User")) Then Objekt.User = dr.Reader("User").ToString
                                 Case "AUFTRAG"
-                                    If Not dr.Reader.IsDBNull(4) Then Objekt.Auftrag = dr.Reader("Auftrag").ToString
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Auftrag")) Then Objekt.Auftrag = dr.Reader("Auftrag").ToString
                                 Case "BEWEGUNG"
-                                    If Not dr.Reader.IsDBNull(5) Then Objekt.Bewegung = dr.Reader("Bewegung")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Bewegung")) Then Objekt.Bewegung = dr.Reader("Bewegung")
                                 Case "LAUFTRAG"
-                                    If Not dr.Reader.IsDBNull(6) Then Objekt.LAuftrag = dr.Reader("LAuftrag")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("LAuftrag")) Then Objekt.LAuftrag = dr.Reader("LAuftrag")
                                 Case "BESTELLNR"
-                                    If Not dr.Reader.IsDBNull(7) Then Objekt.BestellNr = dr.Reader("BestellNr")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("BestellNr")) Then Objekt.BestellNr = dr.Reader("BestellNr")
                                 Case "EK"
-                                    If Not dr.Reader.IsDBNull(8) Then Objekt.EK = dr.Reader("EK")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("EK")) Then Objekt.EK = dr.Reader("EK")
                                 Case "EKGESAMT"
-                                    If Not dr.Reader.IsDBNull(9) Then Objekt.EKGesamt = dr.Reader("EKGesamt")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("EKGesamt")) Then Objekt.EKGesamt = dr.Reader("EKGesamt")
                                 Case "VK"
-                                    If Not dr.Reader.IsDBNull(10) Then Objekt.VK = dr.Reader("VK")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("VK")) Then Objekt.VK = dr.Reader("VK")
                                 Case "VKGESAMT"
-                                    If Not dr.Reader.IsDBNull(11) Then Objekt.VKGesamt = dr.Reader("VKGesamt")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("VKGesamt")) Then Objekt.VKGesamt = dr.Reader("VKGesamt")
                                 Case "BESTAND"
-                                    If Not dr.Reader.IsDBNull(12) Then Objekt.Bestand = dr.Reader("Bestand")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Bestand")) Then Objekt.Bestand = dr.Reader("Bestand")
                                 Case "BESTANDVOR"
-                                    If Not dr.Reader.IsDBNull(13) Then Objekt.BestandVor = dr.Reader("BestandVor")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("BestandVor")) Then Objekt.BestandVor = dr.Reader("BestandVor")
                                 Case "ARTIKELNRKUNDE"
-                                    If Not dr.Reader.IsDBNull(14) Then Objekt.ArtikelNrKunde = dr.Reader("ArtikelNrKunde").ToString
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("ArtikelNrKunde")) Then Objekt.ArtikelNrKunde = dr.Reader("ArtikelNrKunde").ToString
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not dr.Reader.IsDBNull(15) Then Objekt.Artikelbezeichnung = dr.Reader("Artikelbezeichnung").ToString
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Artikelbezeichnung")) Then Objekt.Artikelbezeichnung = dr.Reader("Artikelbezeichnung").ToString
                                 Case "MENGENEINHEIT"
-                                    If Not dr.Reader.IsDBNull(16) Then Objekt.Mengeneinheit = dr.Reader("Mengeneinheit").ToString
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Mengeneinheit")) Then Objekt.Mengeneinheit = dr.Reader("Mengeneinheit").ToString
                                 Case "ARTIKELGELOESCHT"
-                                    If Not dr.Reader.IsDBNull(17) Then Objekt.ArtikelGeloescht = dr.Reader("ArtikelGeloescht")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("ArtikelGeloescht")) Then Objekt.ArtikelGeloescht = dr.Reader("ArtikelGeloescht")
                                 Case "BELEGART"
-                                    If Not dr.Reader.IsDBNull(18) Then Objekt.Belegart = dr.Reader("Belegart").ToString
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Belegart")) Then Objekt.Belegart = dr.Reader("Belegart").ToString
                                 Case "ARTIKELGRUPPE"
-                                    If Not dr.Reader.IsDBNull(19) Then Objekt.Artikelgruppe = dr.Reader("Artikelgruppe").ToString
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Artikelgruppe")) Then Objekt.Artikelgruppe = dr.Reader("Artikelgruppe").ToString
                                 Case "AUFTRAGSNO"
-                                    If Not dr.Reader.IsDBNull(20) Then Objekt.AuftragsNo = dr.Reader("AuftragsNo")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("AuftragsNo")) Then Objekt.AuftragsNo = dr.Reader("AuftragsNo")
                                 Case "BESTELLNO"
-                                    If Not dr.Reader.IsDBNull(21) Then Objekt.BestellNo = dr.Reader("BestellNo")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("BestellNo")) Then Objekt.BestellNo = dr.Reader("BestellNo")
                                 Case "PRODUKTIONNO"
-                                    If Not dr.Reader.IsDBNull(22) Then Objekt.ProduktionNo = dr.Reader("ProduktionNo")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("ProduktionNo")) Then Objekt.ProduktionNo = dr.Reader("ProduktionNo")
                                 Case "STELLPLATZNO"
-                                    If Not dr.Reader.IsDBNull(23) Then Objekt.StellplatzNo = dr.Reader("StellplatzNo")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("StellplatzNo")) Then Objekt.StellplatzNo = dr.Reader("StellplatzNo")
                                 Case "INVENTURPREISNEU"
-                                    If Not dr.Reader.IsDBNull(24) Then Objekt.InventurPreisNeu = dr.Reader("InventurPreisNeu")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("InventurPreisNeu")) Then Objekt.InventurPreisNeu = dr.Reader("InventurPreisNeu")
                                 Case "INVENTURPREISALT"
-                                    If Not dr.Reader.IsDBNull(25) Then Objekt.InventurPreisAlt = dr.Reader("InventurPreisAlt")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("InventurPreisAlt")) Then Objekt.InventurPreisAlt = dr.Reader("InventurPreisAlt")
                                 Case "EINKAUFSPREIS"
-                                    If Not dr.Reader.IsDBNull(26) Then Objekt.EinkaufsPreis = dr.Reader("EinkaufsPreis")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("EinkaufsPreis")) Then Objekt.EinkaufsPreis = dr.Reader("EinkaufsPreis")
                                 Case "REORGJN"
-                                    If Not dr.Reader.IsDBNull(27) Then Objekt.ReorgJN = dr.Reader("ReorgJN")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("ReorgJN")) Then Objekt.ReorgJN = dr.Reader("ReorgJN")
                                 Case "BEMERKUNG"
-                                    If Not dr.Reader.IsDBNull(28) Then Objekt.Bemerkung = dr.Reader("Bemerkung").ToString
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("Bemerkung")) Then Objekt.Bemerkung = dr.Reader("Bemerkung").ToString
                                 Case "GEZAEHLTERBESTAND"
-                                    If Not dr.Reader.IsDBNull(29) Then Objekt.GezaehlterBestand = dr.Reader("GezaehlterBestand")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("GezaehlterBestand")) Then Objekt.GezaehlterBestand = dr.Reader("GezaehlterBestand")
                                 Case "SOLLEDVBESTAND"
-                                    If Not dr.Reader.IsDBNull(30) Then Objekt.SollEDVBestand = dr.Reader("SollEDVBestand")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("SollEDVBestand")) Then Objekt.SollEDVBestand = dr.Reader("SollEDVBestand")
                                 Case "DURCHSCHNITTEK"
-                                    If Not dr.Reader.IsDBNull(31) Then Objekt.DurchschnittEK = dr.Reader("DurchschnittEK")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("DurchschnittEK")) Then Objekt.DurchschnittEK = dr.Reader("DurchschnittEK")
                                 Case "SDATUM"
-                                    If Not dr.Reader.IsDBNull(32) Then Objekt.sDatum = dr.Reader("sDatum").ToString
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("sDatum")) Then Objekt.sDatum = dr.Reader("sDatum").ToString
                                 Case "TSTAMP"
-                                    If Not dr.Reader.IsDBNull(33) Then Objekt.TStamp = dr.Reader.GetDateTime("TStamp")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("TStamp")) Then Objekt.TStamp = dr.Reader.GetDateTime("TStamp")
                                 Case "DBLLAGERBESTAND"
-                                    If Not dr.Reader.IsDBNull(34) Then Objekt.dblLagerBestand = dr.Reader("dblLagerBestand")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("dblLagerBestand")) Then Objekt.dblLagerBestand = dr.Reader("dblLagerBestand")
                                 Case "MENGECHARGEN"
-                                    If Not dr.Reader.IsDBNull(35) Then Objekt.MengeChargen = dr.Reader("MengeChargen")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("MengeChargen")) Then Objekt.MengeChargen = dr.Reader("MengeChargen")
                                 Case "CHARGENJN"
-                                    If Not dr.Reader.IsDBNull(36) Then Objekt.ChargenJN = dr.Reader("ChargenJN")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("ChargenJN")) Then Objekt.ChargenJN = dr.Reader("ChargenJN")
                                 Case "CHARGENDIFFJN"
-                                    If Not dr.Reader.IsDBNull(37) Then Objekt.ChargenDiffJN = dr.Reader("ChargenDiffJN")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("ChargenDiffJN")) Then Objekt.ChargenDiffJN = dr.Reader("ChargenDiffJN")
                                 Case "MENGESN"
-                                    If Not dr.Reader.IsDBNull(38) Then Objekt.MengeSN = dr.Reader("MengeSN")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("MengeSN")) Then Objekt.MengeSN = dr.Reader("MengeSN")
                                 Case "SNJN"
-                                    If Not dr.Reader.IsDBNull(39) Then Objekt.SNJN = dr.Reader("SNJN")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("SNJN")) Then Objekt.SNJN = dr.Reader("SNJN")
                                 Case "SNDIFFJN"
-                                    If Not dr.Reader.IsDBNull(40) Then Objekt.SNDiffJN = dr.Reader("SNDiffJN")
+                                    If Not dr.Reader.IsDBNull(dr.Reader.GetOrdinal("SNDiffJN")) Then Objekt.SNDiffJN = dr.Reader("SNDiffJN")
 
                             End Select
                         Next

@@ -266,72 +266,72 @@ Public Class lagerbewertung
                             Select Case z.Trim
 
                                 Case "NUMMER"
-                                    If Not cont.Reader.IsDBNull(0) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Nummer")) Then
                                         tempClass.Nummer = CLng(cont.Reader("Nummer"))
                                     End If
 
                                 Case "ARTIKELNUMMER"
-                                    If Not cont.Reader.IsDBNull(1) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Artikelnummer")) Then
                                         tempClass.Artikelnummer = CLng(cont.Reader("Artikelnummer"))
                                     End If
 
                                 Case "DATUM"
-                                    If Not cont.Reader.IsDBNull(2) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Datum")) Then
                                         tempClass.Datum = cont.Reader.GetDateTime("Datum")
                                     End If
 
                                 Case "MINUS"
-                                    If Not cont.Reader.IsDBNull(3) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Minus")) Then
                                         tempClass.Minus = CLng(cont.Reader("Minus"))
                                     End If
 
                                 Case "JAHR"
-                                    If Not cont.Reader.IsDBNull(4) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Jahr")) Then
                                         tempClass.Jahr = CLng(cont.Reader("Jahr"))
                                     End If
 
                                 Case "WERT"
-                                    If Not cont.Reader.IsDBNull(5) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Wert")) Then
                                         tempClass.Wert = CDbl(cont.Reader("Wert"))
                                     End If
 
                                 Case "EK"
-                                    If Not cont.Reader.IsDBNull(6) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("EK")) Then
                                         tempClass.EK = CDbl(cont.Reader("EK"))
                                     End If
 
                                 Case "BEWERTUNG"
-                                    If Not cont.Reader.IsDBNull(7) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Bewertung")) Then
                                         tempClass.Bewertung = CLng(cont.Reader("Bewertung"))
                                     End If
 
                                 Case "INVENTURPREISNEU"
-                                    If Not cont.Reader.IsDBNull(8) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("InventurPreisNeu")) Then
                                         tempClass.InventurPreisNeu = CDbl(cont.Reader("InventurPreisNeu"))
                                     End If
 
                                 Case "INVENTURPREISALT"
-                                    If Not cont.Reader.IsDBNull(9) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("InventurPreisAlt")) Then
                                         tempClass.InventurPreisAlt = CDbl(cont.Reader("InventurPreisAlt"))
                                     End If
 
                                 Case "EINKAUFSPREIS"
-                                    If Not cont.Reader.IsDBNull(10) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("EinkaufsPreis")) Then
                                         tempClass.EinkaufsPreis = CDbl(cont.Reader("EinkaufsPreis"))
                                     End If
 
                                 Case "REORGJN"
-                                    If Not cont.Reader.IsDBNull(11) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("ReorgJN")) Then
                                         tempClass.ReorgJN = CInt(cont.Reader("ReorgJN"))
                                     End If
 
                                 Case "LETZTERZUGANG"
-                                    If Not cont.Reader.IsDBNull(12) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("LetzterZugang")) Then
                                         tempClass.LetzterZugang = cont.Reader.GetDateTime("LetzterZugang")
                                     End If
 
                                 Case "TSTAMP"
-                                    If Not cont.Reader.IsDBNull(13) Then
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("TStamp")) Then
                                         tempClass.TStamp = cont.Reader.GetDateTime("TStamp")
                                     End If
 

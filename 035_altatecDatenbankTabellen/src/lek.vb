@@ -146,19 +146,19 @@ Public Class lek
             For Each Value As String In Values
               Select Case Value.Trim
                 Case "NUMMER"
-                  If Not container.Reader.IsDBNull(0) Then daten_lek.Nummer = container.Reader("Nummer")
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then daten_lek.Nummer = container.Reader("Nummer")
                 Case "IARTNUMMER"
-                  If Not container.Reader.IsDBNull(1) Then daten_lek.iArtNummer = container.Reader("iArtNummer")
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("iArtNummer")) Then daten_lek.iArtNummer = container.Reader("iArtNummer")
                 Case "DATUM"
-                  If Not container.Reader.IsDBNull(2) Then daten_lek.Datum = container.Reader.GetDateTime("Datum")
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Datum")) Then daten_lek.Datum = container.Reader.GetDateTime("Datum")
                 Case "DBLMENGE"
-                  If Not container.Reader.IsDBNull(3) Then daten_lek.dblMenge = container.Reader("dblMenge")
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblMenge")) Then daten_lek.dblMenge = container.Reader("dblMenge")
                 Case "DBLEK"
-                  If Not container.Reader.IsDBNull(4) Then daten_lek.dblEK = container.Reader("dblEK")
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblEK")) Then daten_lek.dblEK = container.Reader("dblEK")
                 Case "ANWENDER"
-                  If Not container.Reader.IsDBNull(5) Then daten_lek.Anwender = container.Reader("Anwender").ToString()
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Anwender")) Then daten_lek.Anwender = container.Reader("Anwender").ToString()
                 Case "TSTAMP"
-                  If Not container.Reader.IsDBNull(6) Then daten_lek.TStamp = container.Reader.GetDateTime("TStamp")
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then daten_lek.TStamp = container.Reader.GetDateTime("TStamp")
 
               End Select
             Next

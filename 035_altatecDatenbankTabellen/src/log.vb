@@ -159,21 +159,21 @@ Public Class log
             For Each Value As String In Values
               Select Case Value.Trim
                 Case "NUMMER"
-                  If Not container.Reader.IsDBNull(0) Then daten_log.Nummer = container.Reader("Nummer")
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then daten_log.Nummer = container.Reader("Nummer")
                 Case "EMISNUMMER"
-                  If Not container.Reader.IsDBNull(1) Then daten_log.ALTATECNummer = container.Reader("ALTATECNummer")
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then daten_log.ALTATECNummer = container.Reader("ALTATECNummer")
                 Case "DSNUMMER"
-                  If Not container.Reader.IsDBNull(2) Then daten_log.DSNummer = container.Reader("DSNummer")
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("DSNummer")) Then daten_log.DSNummer = container.Reader("DSNummer")
                 Case "TABELLE"
-                  If Not container.Reader.IsDBNull(3) Then daten_log.Tabelle = container.Reader("Tabelle").ToString()
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Tabelle")) Then daten_log.Tabelle = container.Reader("Tabelle").ToString()
                 Case "USER_COMPUTER"
-                  If Not container.Reader.IsDBNull(4) Then daten_log.User_Computer = container.Reader("User_Computer").ToString()
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("User_Computer")) Then daten_log.User_Computer = container.Reader("User_Computer").ToString()
                 Case "BESCHREIBUNG"
-                  If Not container.Reader.IsDBNull(5) Then daten_log.Beschreibung = container.Reader("Beschreibung").ToString()
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Beschreibung")) Then daten_log.Beschreibung = container.Reader("Beschreibung").ToString()
                 Case "INFO"
-                  If Not container.Reader.IsDBNull(6) Then daten_log.Info = container.Reader("Info").ToString()
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Info")) Then daten_log.Info = container.Reader("Info").ToString()
                 Case "TSTAMP"
-                  If Not container.Reader.IsDBNull(7) Then daten_log.TStamp = container.Reader.GetDateTime("TStamp")
+                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then daten_log.TStamp = container.Reader.GetDateTime("TStamp")
 
               End Select
             Next

@@ -204,25 +204,25 @@ Public Class manarthist
                         For Each Spaltenname As String In SpaltenNamen
                             Select Case Spaltenname.Trim
                                 Case "NUMMER"
-                                    If Not Container.Reader.IsDBNull(0) Then Zeile.Nummer = CLng(Container.Reader("Nummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then Zeile.Nummer = CLng(Container.Reader("Nummer"))
                                 Case "EMISNUMMER"
-                                    If Not Container.Reader.IsDBNull(1) Then Zeile.ALTATECNummer = CLng(Container.Reader("ALTATECNummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) Then Zeile.ALTATECNummer = CLng(Container.Reader("ALTATECNummer"))
                                 Case "ARTIKELNR"
-                                    If Not Container.Reader.IsDBNull(2) Then Zeile.Artikelnr = Container.Reader("Artikelnr").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Artikelnr")) Then Zeile.Artikelnr = Container.Reader("Artikelnr").ToString()
                                 Case "ARTIKELBEZ"
-                                    If Not Container.Reader.IsDBNull(3) Then Zeile.Artikelbez = Container.Reader("Artikelbez").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Artikelbez")) Then Zeile.Artikelbez = Container.Reader("Artikelbez").ToString()
                                 Case "MENGENEINHEIT"
-                                    If Not Container.Reader.IsDBNull(4) Then Zeile.Mengeneinheit = Container.Reader("Mengeneinheit").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Mengeneinheit")) Then Zeile.Mengeneinheit = Container.Reader("Mengeneinheit").ToString()
                                 Case "RECHNUNGSNR"
-                                    If Not Container.Reader.IsDBNull(5) Then Zeile.RechnungsNr = Container.Reader("RechnungsNr").ToString()
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("RechnungsNr")) Then Zeile.RechnungsNr = Container.Reader("RechnungsNr").ToString()
                                 Case "EK"
-                                    If Not Container.Reader.IsDBNull(6) Then Zeile.EK = CDbl(Container.Reader("EK"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("EK")) Then Zeile.EK = CDbl(Container.Reader("EK"))
                                 Case "VK"
-                                    If Not Container.Reader.IsDBNull(7) Then Zeile.VK = CDbl(Container.Reader("VK"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("VK")) Then Zeile.VK = CDbl(Container.Reader("VK"))
                                 Case "MENGE"
-                                    If Not Container.Reader.IsDBNull(8) Then Zeile.Menge = CDbl(Container.Reader("Menge"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Menge")) Then Zeile.Menge = CDbl(Container.Reader("Menge"))
                                 Case "TSTAMP"
-                                    If Not Container.Reader.IsDBNull(9) Then Zeile.TStamp = Container.Reader.GetDateTime("TStamp")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then Zeile.TStamp = Container.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

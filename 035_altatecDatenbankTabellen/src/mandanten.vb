@@ -857,113 +857,113 @@ Partial Public Class mandanten
                         For Each feld In felder
                             Select Case feld.Trim
                                 Case "NUMMER"
-                                    If Not tmpContainer.Reader.IsDBNull(0) Then tmp.Nummer = tmpContainer.Reader("Nummer")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Nummer")) Then tmp.Nummer = tmpContainer.Reader("Nummer")
                                 Case "MANDANTENNUMMER"
-                                    If Not tmpContainer.Reader.IsDBNull(1) Then tmp.MandantenNummer = tmpContainer.Reader("MandantenNummer").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("MandantenNummer")) Then tmp.MandantenNummer = tmpContainer.Reader("MandantenNummer").ToString
                                 Case "MANDANTEN"
-                                    If Not tmpContainer.Reader.IsDBNull(2) Then tmp.Mandanten = tmpContainer.Reader("Mandanten").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Mandanten")) Then tmp.Mandanten = tmpContainer.Reader("Mandanten").ToString
                                 Case "EASYLOGMANDANT"
-                                    If Not tmpContainer.Reader.IsDBNull(3) Then tmp.EasyLogMandant = tmpContainer.Reader("EasyLogMandant").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("EasyLogMandant")) Then tmp.EasyLogMandant = tmpContainer.Reader("EasyLogMandant").ToString
                                 Case "EASYTEILNAHME"
-                                    If Not tmpContainer.Reader.IsDBNull(4) Then tmp.EasyTeilnahme = tmpContainer.Reader("EasyTeilnahme").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("EasyTeilnahme")) Then tmp.EasyTeilnahme = tmpContainer.Reader("EasyTeilnahme").ToString
                                 Case "EASYKOSTENSTELLE"
-                                    If Not tmpContainer.Reader.IsDBNull(5) Then tmp.EasyKostenstelle = tmpContainer.Reader("EasyKostenstelle").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("EasyKostenstelle")) Then tmp.EasyKostenstelle = tmpContainer.Reader("EasyKostenstelle").ToString
                                 Case "EASYABSENDER"
-                                    If Not tmpContainer.Reader.IsDBNull(6) Then tmp.EasyAbsender = tmpContainer.Reader("EasyAbsender").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("EasyAbsender")) Then tmp.EasyAbsender = tmpContainer.Reader("EasyAbsender").ToString
                                 Case "AUSBLENDENJN"
-                                    If Not tmpContainer.Reader.IsDBNull(7) Then tmp.AusblendenJN = tmpContainer.Reader("AusblendenJN")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("AusblendenJN")) Then tmp.AusblendenJN = tmpContainer.Reader("AusblendenJN")
                                 Case "TSTAMP"
-                                    If Not tmpContainer.Reader.IsDBNull(8) Then tmp.TStamp = tmpContainer.Reader.GetDateTime("TStamp")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("TStamp")) Then tmp.TStamp = tmpContainer.Reader.GetDateTime("TStamp")
                                 Case "DRUCKVORLAGE"
-                                    If Not tmpContainer.Reader.IsDBNull(9) Then tmp.DruckVorlage = tmpContainer.Reader("DruckVorlage").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("DruckVorlage")) Then tmp.DruckVorlage = tmpContainer.Reader("DruckVorlage").ToString
                                 Case "DRUCKVORLAGEFAX"
-                                    If Not tmpContainer.Reader.IsDBNull(10) Then tmp.DruckVorlageFax = tmpContainer.Reader("DruckVorlageFax").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("DruckVorlageFax")) Then tmp.DruckVorlageFax = tmpContainer.Reader("DruckVorlageFax").ToString
                                 Case "DRUCKVORLAGEEMAIL"
-                                    If Not tmpContainer.Reader.IsDBNull(11) Then tmp.DruckVorlageEmail = tmpContainer.Reader("DruckVorlageEmail").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("DruckVorlageEmail")) Then tmp.DruckVorlageEmail = tmpContainer.Reader("DruckVorlageEmail").ToString
                                 Case "INDIVIDUELLENRAN"
-                                    If Not tmpContainer.Reader.IsDBNull(12) Then tmp.IndividuelleNrAN = tmpContainer.Reader("IndividuelleNrAN").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrAN")) Then tmp.IndividuelleNrAN = tmpContainer.Reader("IndividuelleNrAN").ToString
                                 Case "INDIVIDUELLENRANJN"
-                                    If Not tmpContainer.Reader.IsDBNull(13) Then tmp.IndividuelleNrANJN = tmpContainer.Reader("IndividuelleNrANJN")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrANJN")) Then tmp.IndividuelleNrANJN = tmpContainer.Reader("IndividuelleNrANJN")
                                 Case "INDIVIDUELLENRANZAEHLER"
-                                    If Not tmpContainer.Reader.IsDBNull(14) Then tmp.IndividuelleNrANZaehler = tmpContainer.Reader("IndividuelleNrANZaehler")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrANZaehler")) Then tmp.IndividuelleNrANZaehler = tmpContainer.Reader("IndividuelleNrANZaehler")
                                 Case "INDIVIDUELLENRAU"
-                                    If Not tmpContainer.Reader.IsDBNull(15) Then tmp.IndividuelleNrAU = tmpContainer.Reader("IndividuelleNrAU").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrAU")) Then tmp.IndividuelleNrAU = tmpContainer.Reader("IndividuelleNrAU").ToString
                                 Case "INDIVIDUELLENRAUJN"
-                                    If Not tmpContainer.Reader.IsDBNull(16) Then tmp.IndividuelleNrAUJN = tmpContainer.Reader("IndividuelleNrAUJN")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrAUJN")) Then tmp.IndividuelleNrAUJN = tmpContainer.Reader("IndividuelleNrAUJN")
                                 Case "INDIVIDUELLENRAUZAEHLER"
-                                    If Not tmpContainer.Reader.IsDBNull(17) Then tmp.IndividuelleNrAUZaehler = tmpContainer.Reader("IndividuelleNrAUZaehler")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrAUZaehler")) Then tmp.IndividuelleNrAUZaehler = tmpContainer.Reader("IndividuelleNrAUZaehler")
                                 Case "INDIVIDUELLENRLI"
-                                    If Not tmpContainer.Reader.IsDBNull(18) Then tmp.IndividuelleNrLI = tmpContainer.Reader("IndividuelleNrLI").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrLI")) Then tmp.IndividuelleNrLI = tmpContainer.Reader("IndividuelleNrLI").ToString
                                 Case "INDIVIDUELLENRLIJN"
-                                    If Not tmpContainer.Reader.IsDBNull(19) Then tmp.IndividuelleNrLIJN = tmpContainer.Reader("IndividuelleNrLIJN")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrLIJN")) Then tmp.IndividuelleNrLIJN = tmpContainer.Reader("IndividuelleNrLIJN")
                                 Case "INDIVIDUELLENRLIZAEHLER"
-                                    If Not tmpContainer.Reader.IsDBNull(20) Then tmp.IndividuelleNrLIZaehler = tmpContainer.Reader("IndividuelleNrLIZaehler")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrLIZaehler")) Then tmp.IndividuelleNrLIZaehler = tmpContainer.Reader("IndividuelleNrLIZaehler")
                                 Case "INDIVIDUELLENRRE"
-                                    If Not tmpContainer.Reader.IsDBNull(21) Then tmp.IndividuelleNrRE = tmpContainer.Reader("IndividuelleNrRE").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrRE")) Then tmp.IndividuelleNrRE = tmpContainer.Reader("IndividuelleNrRE").ToString
                                 Case "INDIVIDUELLENRREJN"
-                                    If Not tmpContainer.Reader.IsDBNull(22) Then tmp.IndividuelleNrREJN = tmpContainer.Reader("IndividuelleNrREJN")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrREJN")) Then tmp.IndividuelleNrREJN = tmpContainer.Reader("IndividuelleNrREJN")
                                 Case "INDIVIDUELLENRREZAEHLER"
-                                    If Not tmpContainer.Reader.IsDBNull(23) Then tmp.IndividuelleNrREZaehler = tmpContainer.Reader("IndividuelleNrREZaehler")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrREZaehler")) Then tmp.IndividuelleNrREZaehler = tmpContainer.Reader("IndividuelleNrREZaehler")
                                 Case "INDIVIDUELLENRBE"
-                                    If Not tmpContainer.Reader.IsDBNull(24) Then tmp.IndividuelleNrBE = tmpContainer.Reader("IndividuelleNrBE").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrBE")) Then tmp.IndividuelleNrBE = tmpContainer.Reader("IndividuelleNrBE").ToString
                                 Case "INDIVIDUELLENRBEJN"
-                                    If Not tmpContainer.Reader.IsDBNull(25) Then tmp.IndividuelleNrBEJN = tmpContainer.Reader("IndividuelleNrBEJN")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrBEJN")) Then tmp.IndividuelleNrBEJN = tmpContainer.Reader("IndividuelleNrBEJN")
                                 Case "INDIVIDUELLENRBEZAEHLER"
-                                    If Not tmpContainer.Reader.IsDBNull(26) Then tmp.IndividuelleNrBEZaehler = tmpContainer.Reader("IndividuelleNrBEZaehler")
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IndividuelleNrBEZaehler")) Then tmp.IndividuelleNrBEZaehler = tmpContainer.Reader("IndividuelleNrBEZaehler")
                                 Case "GESCHAEFTSJAHRVON"
-                                    If Not tmpContainer.Reader.IsDBNull(27) Then tmp.GeschaeftsJahrVon = tmpContainer.Reader("GeschaeftsJahrVon").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("GeschaeftsJahrVon")) Then tmp.GeschaeftsJahrVon = tmpContainer.Reader("GeschaeftsJahrVon").ToString
                                 Case "GESCHAEFTSJAHRBIS"
-                                    If Not tmpContainer.Reader.IsDBNull(28) Then tmp.GeschaeftsJahrBis = tmpContainer.Reader("GeschaeftsJahrBis").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("GeschaeftsJahrBis")) Then tmp.GeschaeftsJahrBis = tmpContainer.Reader("GeschaeftsJahrBis").ToString
                                 Case "LETZTESGESCHAEFTSJAHRAN"
-                                    If Not tmpContainer.Reader.IsDBNull(29) Then tmp.LetztesGeschaeftsJahrAN = tmpContainer.Reader("LetztesGeschaeftsJahrAN").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("LetztesGeschaeftsJahrAN")) Then tmp.LetztesGeschaeftsJahrAN = tmpContainer.Reader("LetztesGeschaeftsJahrAN").ToString
                                 Case "LETZTESGESCHAEFTSJAHRAU"
-                                    If Not tmpContainer.Reader.IsDBNull(30) Then tmp.LetztesGeschaeftsJahrAU = tmpContainer.Reader("LetztesGeschaeftsJahrAU").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("LetztesGeschaeftsJahrAU")) Then tmp.LetztesGeschaeftsJahrAU = tmpContainer.Reader("LetztesGeschaeftsJahrAU").ToString
                                 Case "LETZTESGESCHAEFTSJAHRLI"
-                                    If Not tmpContainer.Reader.IsDBNull(31) Then tmp.LetztesGeschaeftsJahrLI = tmpContainer.Reader("LetztesGeschaeftsJahrLI").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("LetztesGeschaeftsJahrLI")) Then tmp.LetztesGeschaeftsJahrLI = tmpContainer.Reader("LetztesGeschaeftsJahrLI").ToString
                                 Case "LETZTESGESCHAEFTSJAHRRE"
-                                    If Not tmpContainer.Reader.IsDBNull(32) Then tmp.LetztesGeschaeftsJahrRE = tmpContainer.Reader("LetztesGeschaeftsJahrRE").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("LetztesGeschaeftsJahrRE")) Then tmp.LetztesGeschaeftsJahrRE = tmpContainer.Reader("LetztesGeschaeftsJahrRE").ToString
                                 Case "LETZTESGESCHAEFTSJAHRBE"
-                                    If Not tmpContainer.Reader.IsDBNull(33) Then tmp.LetztesGeschaeftsJahrBE = tmpContainer.Reader("LetztesGeschaeftsJahrBE").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("LetztesGeschaeftsJahrBE")) Then tmp.LetztesGeschaeftsJahrBE = tmpContainer.Reader("LetztesGeschaeftsJahrBE").ToString
                                 Case "UPDKDNR"
-                                    If Not tmpContainer.Reader.IsDBNull(34) Then tmp.UPDKdNr = tmpContainer.Reader("UPDKdNr").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("UPDKdNr")) Then tmp.UPDKdNr = tmpContainer.Reader("UPDKdNr").ToString
                                 Case "IBAN"
-                                    If Not tmpContainer.Reader.IsDBNull(35) Then tmp.IBAN = tmpContainer.Reader("IBAN").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("IBAN")) Then tmp.IBAN = tmpContainer.Reader("IBAN").ToString
                                 Case "BIC"
-                                    If Not tmpContainer.Reader.IsDBNull(36) Then tmp.BIC = tmpContainer.Reader("BIC").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("BIC")) Then tmp.BIC = tmpContainer.Reader("BIC").ToString
                                 Case "BANKNAME"
-                                    If Not tmpContainer.Reader.IsDBNull(37) Then tmp.Bankname = tmpContainer.Reader("Bankname").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Bankname")) Then tmp.Bankname = tmpContainer.Reader("Bankname").ToString
                                 Case "BLZ"
-                                    If Not tmpContainer.Reader.IsDBNull(38) Then tmp.BLZ = tmpContainer.Reader("BLZ").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("BLZ")) Then tmp.BLZ = tmpContainer.Reader("BLZ").ToString
                                 Case "KONTONUMMER"
-                                    If Not tmpContainer.Reader.IsDBNull(39) Then tmp.Kontonummer = tmpContainer.Reader("Kontonummer").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Kontonummer")) Then tmp.Kontonummer = tmpContainer.Reader("Kontonummer").ToString
                                 Case "FB1"
-                                    If Not tmpContainer.Reader.IsDBNull(40) Then tmp.FB1 = tmpContainer.Reader("FB1").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("FB1")) Then tmp.FB1 = tmpContainer.Reader("FB1").ToString
                                 Case "FB2"
-                                    If Not tmpContainer.Reader.IsDBNull(41) Then tmp.FB2 = tmpContainer.Reader("FB2").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("FB2")) Then tmp.FB2 = tmpContainer.Reader("FB2").ToString
                                 Case "STRASSE"
-                                    If Not tmpContainer.Reader.IsDBNull(42) Then tmp.Strasse = tmpContainer.Reader("Strasse").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Strasse")) Then tmp.Strasse = tmpContainer.Reader("Strasse").ToString
                                 Case "LAND"
-                                    If Not tmpContainer.Reader.IsDBNull(43) Then tmp.Land = tmpContainer.Reader("Land").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Land")) Then tmp.Land = tmpContainer.Reader("Land").ToString
                                 Case "PLZ"
-                                    If Not tmpContainer.Reader.IsDBNull(44) Then tmp.PLZ = tmpContainer.Reader("PLZ").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("PLZ")) Then tmp.PLZ = tmpContainer.Reader("PLZ").ToString
                                 Case "ORT"
-                                    If Not tmpContainer.Reader.IsDBNull(45) Then tmp.Ort = tmpContainer.Reader("Ort").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Ort")) Then tmp.Ort = tmpContainer.Reader("Ort").ToString
                                 Case "TELEFON"
-                                    If Not tmpContainer.Reader.IsDBNull(46) Then tmp.Telefon = tmpContainer.Reader("Telefon").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Telefon")) Then tmp.Telefon = tmpContainer.Reader("Telefon").ToString
                                 Case "TELEFAX"
-                                    If Not tmpContainer.Reader.IsDBNull(47) Then tmp.Telefax = tmpContainer.Reader("Telefax").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Telefax")) Then tmp.Telefax = tmpContainer.Reader("Telefax").ToString
                                 Case "EMAIL"
-                                    If Not tmpContainer.Reader.IsDBNull(48) Then tmp.EMail = tmpContainer.Reader("EMail").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("EMail")) Then tmp.EMail = tmpContainer.Reader("EMail").ToString
                                 Case "USTIDNO"
-                                    If Not tmpContainer.Reader.IsDBNull(49) Then tmp.UStIdNo = tmpContainer.Reader("UStIdNo").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("UStIdNo")) Then tmp.UStIdNo = tmpContainer.Reader("UStIdNo").ToString
                                 Case "EORINUMMER"
-                                    If Not tmpContainer.Reader.IsDBNull(50) Then tmp.EORINummer = tmpContainer.Reader("EORINummer").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("EORINummer")) Then tmp.EORINummer = tmpContainer.Reader("EORINummer").ToString
                                 Case "STEUERNUMMER"
-                                    If Not tmpContainer.Reader.IsDBNull(51) Then tmp.SteuerNummer = tmpContainer.Reader("SteuerNummer").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("SteuerNummer")) Then tmp.SteuerNummer = tmpContainer.Reader("SteuerNummer").ToString
                                 Case "DRUCKSERVERWASSERZEICHENE"
-                                    If Not tmpContainer.Reader.IsDBNull(52) Then tmp.DruckServerWasserzeichenE = tmpContainer.Reader("DruckServerWasserzeichenE").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("DruckServerWasserzeichenE")) Then tmp.DruckServerWasserzeichenE = tmpContainer.Reader("DruckServerWasserzeichenE").ToString
                                 Case "DRUCKSERVERWASSERZEICHENF"
-                                    If Not tmpContainer.Reader.IsDBNull(53) Then tmp.DruckServerWasserzeichenF = tmpContainer.Reader("DruckServerWasserzeichenF").ToString
+                                    If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("DruckServerWasserzeichenF")) Then tmp.DruckServerWasserzeichenF = tmpContainer.Reader("DruckServerWasserzeichenF").ToString
 
                             End Select
                         Next

@@ -376,29 +376,29 @@ Public Class montageberichte
                         For Each e As String In tmpfelder
                             e = e.Trim
                             Select Case e
-                                Case "NUMMER" : If Not z_Result.Reader.IsDBNull(0) Then tmp.Nummer = z_Result.Reader("Nummer")
-                                Case "ANWENDER" : If Not z_Result.Reader.IsDBNull(1) Then tmp.Anwender = z_Result.Reader("Anwender").ToString
-                                Case "ARBEITSTAG" : If Not z_Result.Reader.IsDBNull(2) Then tmp.Arbeitstag = z_Result.Reader.GetDateTime("Arbeitstag")
-                                Case "FAHRZEUG" : If Not z_Result.Reader.IsDBNull(3) Then tmp.Fahrzeug = z_Result.Reader("Fahrzeug").ToString
-                                Case "AUFTRAGSNUMMER" : If Not z_Result.Reader.IsDBNull(4) Then tmp.AuftragsNummer = z_Result.Reader("AuftragsNummer")
-                                Case "MITARBEITERNUMMER" : If Not z_Result.Reader.IsDBNull(5) Then tmp.MitarbeiterNummer = z_Result.Reader("MitarbeiterNummer")
-                                Case "MITARBEITER" : If Not z_Result.Reader.IsDBNull(6) Then tmp.Mitarbeiter = z_Result.Reader("Mitarbeiter").ToString
-                                Case "ZEITVON" : If Not z_Result.Reader.IsDBNull(7) Then tmp.ZeitVon = z_Result.Reader.GetDateTime("ZeitVon")
-                                Case "ZEITBIS" : If Not z_Result.Reader.IsDBNull(8) Then tmp.ZeitBis = z_Result.Reader.GetDateTime("ZeitBis")
-                                Case "ARBEITSZEITERFASSER" : If Not z_Result.Reader.IsDBNull(9) Then tmp.ArbeitszeitErfasser = z_Result.Reader("ArbeitszeitErfasser")
-                                Case "GESAMTSTUNDEN" : If Not z_Result.Reader.IsDBNull(10) Then tmp.GesamtStunden = z_Result.Reader("GesamtStunden")
-                                Case "ASPNAMEFUNKTION" : If Not z_Result.Reader.IsDBNull(11) Then tmp.AspNameFunktion = z_Result.Reader("AspNameFunktion").ToString
-                                Case "FAHRZEIT" : If Not z_Result.Reader.IsDBNull(12) Then tmp.Fahrzeit = z_Result.Reader("Fahrzeit")
-                                Case "KILOMETER" : If Not z_Result.Reader.IsDBNull(13) Then tmp.Kilometer = z_Result.Reader("Kilometer")
-                                Case "MEHRSTUNDEN" : If Not z_Result.Reader.IsDBNull(14) Then tmp.Mehrstunden = z_Result.Reader("Mehrstunden")
-                                Case "HINDERUNGSGRUND" : If Not z_Result.Reader.IsDBNull(15) Then tmp.Hinderungsgrund = z_Result.Reader("Hinderungsgrund").ToString
-                                Case "MONTAGEBERICHTSNR" : If Not z_Result.Reader.IsDBNull(16) Then tmp.MontageBerichtsNr = z_Result.Reader("MontageBerichtsNr").ToString
-                                Case "AUFTRAGABGESCHLOSSENJN" : If Not z_Result.Reader.IsDBNull(17) Then tmp.AuftragAbgeschlossenJN = z_Result.Reader("AuftragAbgeschlossenJN")
-                                Case "ABRECHNUNGSART" : If Not z_Result.Reader.IsDBNull(18) Then tmp.Abrechnungsart = z_Result.Reader("Abrechnungsart").ToString
-                                Case "TSTAMP" : If Not z_Result.Reader.IsDBNull(19) Then tmp.TStamp = z_Result.Reader.GetDateTime("TStamp")
-                                Case "ARBEITSBERICHT" : If Not z_Result.Reader.IsDBNull(20) Then tmp.Arbeitsbericht = z_Result.Reader("Arbeitsbericht").ToString
-                                Case "MONTAGETERMIN" : If Not z_Result.Reader.IsDBNull(21) Then tmp.MontageTermin = z_Result.Reader("MontageTermin")
-                                Case "FEHLENDESTUNDEN" : If Not z_Result.Reader.IsDBNull(22) Then tmp.FehlendeStunden = z_Result.Reader("FehlendeStunden")
+                                Case "NUMMER" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Nummer")) Then tmp.Nummer = z_Result.Reader("Nummer")
+                                Case "ANWENDER" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Anwender")) Then tmp.Anwender = z_Result.Reader("Anwender").ToString
+                                Case "ARBEITSTAG" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Arbeitstag")) Then tmp.Arbeitstag = z_Result.Reader.GetDateTime("Arbeitstag")
+                                Case "FAHRZEUG" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Fahrzeug")) Then tmp.Fahrzeug = z_Result.Reader("Fahrzeug").ToString
+                                Case "AUFTRAGSNUMMER" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("AuftragsNummer")) Then tmp.AuftragsNummer = z_Result.Reader("AuftragsNummer")
+                                Case "MITARBEITERNUMMER" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("MitarbeiterNummer")) Then tmp.MitarbeiterNummer = z_Result.Reader("MitarbeiterNummer")
+                                Case "MITARBEITER" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Mitarbeiter")) Then tmp.Mitarbeiter = z_Result.Reader("Mitarbeiter").ToString
+                                Case "ZEITVON" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("ZeitVon")) Then tmp.ZeitVon = z_Result.Reader.GetDateTime("ZeitVon")
+                                Case "ZEITBIS" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("ZeitBis")) Then tmp.ZeitBis = z_Result.Reader.GetDateTime("ZeitBis")
+                                Case "ARBEITSZEITERFASSER" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("ArbeitszeitErfasser")) Then tmp.ArbeitszeitErfasser = z_Result.Reader("ArbeitszeitErfasser")
+                                Case "GESAMTSTUNDEN" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("GesamtStunden")) Then tmp.GesamtStunden = z_Result.Reader("GesamtStunden")
+                                Case "ASPNAMEFUNKTION" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("AspNameFunktion")) Then tmp.AspNameFunktion = z_Result.Reader("AspNameFunktion").ToString
+                                Case "FAHRZEIT" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Fahrzeit")) Then tmp.Fahrzeit = z_Result.Reader("Fahrzeit")
+                                Case "KILOMETER" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Kilometer")) Then tmp.Kilometer = z_Result.Reader("Kilometer")
+                                Case "MEHRSTUNDEN" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Mehrstunden")) Then tmp.Mehrstunden = z_Result.Reader("Mehrstunden")
+                                Case "HINDERUNGSGRUND" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Hinderungsgrund")) Then tmp.Hinderungsgrund = z_Result.Reader("Hinderungsgrund").ToString
+                                Case "MONTAGEBERICHTSNR" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("MontageBerichtsNr")) Then tmp.MontageBerichtsNr = z_Result.Reader("MontageBerichtsNr").ToString
+                                Case "AUFTRAGABGESCHLOSSENJN" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("AuftragAbgeschlossenJN")) Then tmp.AuftragAbgeschlossenJN = z_Result.Reader("AuftragAbgeschlossenJN")
+                                Case "ABRECHNUNGSART" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Abrechnungsart")) Then tmp.Abrechnungsart = z_Result.Reader("Abrechnungsart").ToString
+                                Case "TSTAMP" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("TStamp")) Then tmp.TStamp = z_Result.Reader.GetDateTime("TStamp")
+                                Case "ARBEITSBERICHT" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("Arbeitsbericht")) Then tmp.Arbeitsbericht = z_Result.Reader("Arbeitsbericht").ToString
+                                Case "MONTAGETERMIN" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("MontageTermin")) Then tmp.MontageTermin = z_Result.Reader("MontageTermin")
+                                Case "FEHLENDESTUNDEN" : If Not z_Result.Reader.IsDBNull(z_Result.Reader.GetOrdinal("FehlendeStunden")) Then tmp.FehlendeStunden = z_Result.Reader("FehlendeStunden")
                             End Select
                         Next e
                     End If

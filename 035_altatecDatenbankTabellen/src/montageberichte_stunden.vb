@@ -105,13 +105,13 @@ If db.Reader.HasRows Then
 			For Each sFeld As String In aSplit
 				Select Case sFeld.Trim
 					Case "INTERNENUMMER"
-						If db.Reader.IsDBNull(0) = False Then aitem.InterneNummer = CType(db.Reader("InterneNummer"), Long)
+						If db.Reader.IsDBNull(db.Reader.GetOrdinal("InterneNummer")) = False Then aitem.InterneNummer = CType(db.Reader("InterneNummer"), Long)
 					Case "FEHLENDESTUNDEN"
-						If db.Reader.IsDBNull(1) = False Then aitem.FehlendeStunden = CType(db.Reader("FehlendeStunden"), Double)
+						If db.Reader.IsDBNull(db.Reader.GetOrdinal("FehlendeStunden")) = False Then aitem.FehlendeStunden = CType(db.Reader("FehlendeStunden"), Double)
 					Case "EINGETRAGENESTUNDEN"
-						If db.Reader.IsDBNull(2) = False Then aitem.EingetrageneStunden = CType(db.Reader("EingetrageneStunden"), Double)
+						If db.Reader.IsDBNull(db.Reader.GetOrdinal("EingetrageneStunden")) = False Then aitem.EingetrageneStunden = CType(db.Reader("EingetrageneStunden"), Double)
 					Case "TSTAMP"
-						If db.Reader.IsDBNull(3) = False Then aitem.TStamp = db.Reader.GetDateTime("TStamp")
+						If db.Reader.IsDBNull(db.Reader.GetOrdinal("TStamp")) = False Then aitem.TStamp = db.Reader.GetDateTime("TStamp")
 				End Select
 			Next
 		End If

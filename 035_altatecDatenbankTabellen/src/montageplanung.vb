@@ -339,27 +339,27 @@ Public Class montageplanung
                     Else
                         For Each sFeld As String In felderArray
                             Select Case sFeld.Trim
-                                Case "NUMMER" : If Not Container.Reader.IsDBNull(0) Then recmontageplanung.Nummer = Container.Reader("Nummer")
-                                Case "DATUM" : If Not Container.Reader.IsDBNull(1) Then recmontageplanung.Datum = Container.Reader.GetDateTime("Datum")
-                                Case "ZEITVON" : If Not Container.Reader.IsDBNull(2) Then recmontageplanung.ZeitVon = Container.Reader("ZeitVon").ToString
-                                Case "ZEITBIS" : If Not Container.Reader.IsDBNull(3) Then recmontageplanung.ZeitBis = Container.Reader("ZeitBis").ToString
-                                Case "ANWENDER" : If Not Container.Reader.IsDBNull(4) Then recmontageplanung.Anwender = Container.Reader("Anwender").ToString
-                                Case "KATEGORIE" : If Not Container.Reader.IsDBNull(5) Then recmontageplanung.Kategorie = Container.Reader("Kategorie").ToString
-                                Case "BETREFF" : If Not Container.Reader.IsDBNull(6) Then recmontageplanung.Betreff = Container.Reader("Betreff").ToString
-                                Case "BEMERKUNG" : If Not Container.Reader.IsDBNull(7) Then recmontageplanung.Bemerkung = Container.Reader("Bemerkung").ToString
-                                Case "AUFTRAG" : If Not Container.Reader.IsDBNull(8) Then recmontageplanung.Auftrag = Container.Reader("Auftrag")
-                                Case "FB1" : If Not Container.Reader.IsDBNull(9) Then recmontageplanung.FB1 = Container.Reader("FB1").ToString
-                                Case "STRASSE" : If Not Container.Reader.IsDBNull(10) Then recmontageplanung.Strasse = Container.Reader("Strasse").ToString
-                                Case "LAND" : If Not Container.Reader.IsDBNull(11) Then recmontageplanung.Land = Container.Reader("Land").ToString
-                                Case "PLZ" : If Not Container.Reader.IsDBNull(12) Then recmontageplanung.PLZ = Container.Reader("PLZ").ToString
-                                Case "ORT" : If Not Container.Reader.IsDBNull(13) Then recmontageplanung.Ort = Container.Reader("Ort").ToString
-                                Case "KILOMETER" : If Not Container.Reader.IsDBNull(14) Then recmontageplanung.Kilometer = Container.Reader("Kilometer")
-                                Case "FAHRZEIT" : If Not Container.Reader.IsDBNull(15) Then recmontageplanung.Fahrzeit = Container.Reader("Fahrzeit")
-                                Case "PARENTID" : If Not Container.Reader.IsDBNull(16) Then recmontageplanung.Parentid = Container.Reader("Parentid")
-                                Case "STARTTERMIN" : If Not Container.Reader.IsDBNull(17) Then recmontageplanung.StartTermin = Container.Reader("StartTermin")
-                                Case "ZIELTERMIN" : If Not Container.Reader.IsDBNull(18) Then recmontageplanung.ZielTermin = Container.Reader("ZielTermin")
-                                Case "TSTAMP" : If Not Container.Reader.IsDBNull(19) Then recmontageplanung.TStamp = Container.Reader.GetDateTime("TStamp")
-                                Case "ERLEDIGTJN" : If Not Container.Reader.IsDBNull(20) Then recmontageplanung.ErledigtJN = Container.Reader("ErledigtJN")
+                                Case "NUMMER" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then recmontageplanung.Nummer = Container.Reader("Nummer")
+                                Case "DATUM" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Datum")) Then recmontageplanung.Datum = Container.Reader.GetDateTime("Datum")
+                                Case "ZEITVON" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ZeitVon")) Then recmontageplanung.ZeitVon = Container.Reader("ZeitVon").ToString
+                                Case "ZEITBIS" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ZeitBis")) Then recmontageplanung.ZeitBis = Container.Reader("ZeitBis").ToString
+                                Case "ANWENDER" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Anwender")) Then recmontageplanung.Anwender = Container.Reader("Anwender").ToString
+                                Case "KATEGORIE" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kategorie")) Then recmontageplanung.Kategorie = Container.Reader("Kategorie").ToString
+                                Case "BETREFF" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Betreff")) Then recmontageplanung.Betreff = Container.Reader("Betreff").ToString
+                                Case "BEMERKUNG" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Bemerkung")) Then recmontageplanung.Bemerkung = Container.Reader("Bemerkung").ToString
+                                Case "AUFTRAG" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Auftrag")) Then recmontageplanung.Auftrag = Container.Reader("Auftrag")
+                                Case "FB1" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("FB1")) Then recmontageplanung.FB1 = Container.Reader("FB1").ToString
+                                Case "STRASSE" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Strasse")) Then recmontageplanung.Strasse = Container.Reader("Strasse").ToString
+                                Case "LAND" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Land")) Then recmontageplanung.Land = Container.Reader("Land").ToString
+                                Case "PLZ" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("PLZ")) Then recmontageplanung.PLZ = Container.Reader("PLZ").ToString
+                                Case "ORT" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ort")) Then recmontageplanung.Ort = Container.Reader("Ort").ToString
+                                Case "KILOMETER" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kilometer")) Then recmontageplanung.Kilometer = Container.Reader("Kilometer")
+                                Case "FAHRZEIT" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Fahrzeit")) Then recmontageplanung.Fahrzeit = Container.Reader("Fahrzeit")
+                                Case "PARENTID" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Parentid")) Then recmontageplanung.Parentid = Container.Reader("Parentid")
+                                Case "STARTTERMIN" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("StartTermin")) Then recmontageplanung.StartTermin = Container.Reader("StartTermin")
+                                Case "ZIELTERMIN" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ZielTermin")) Then recmontageplanung.ZielTermin = Container.Reader("ZielTermin")
+                                Case "TSTAMP" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then recmontageplanung.TStamp = Container.Reader.GetDateTime("TStamp")
+                                Case "ERLEDIGTJN" : If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ErledigtJN")) Then recmontageplanung.ErledigtJN = Container.Reader("ErledigtJN")
 
                             End Select
                         Next

@@ -125,19 +125,19 @@ Inherits altatec.MVVM.EntitieBase
                             Select Case sFeld.Trim
 
                                 Case "NUMMER"
-                                    If DB.Reader.IsDBNull(0) = False Then zeile.Nummer = CLng(DB.Reader.Item("Nummer"))
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) = False Then zeile.Nummer = CLng(DB.Reader.Item("Nummer"))
 
                                 Case "USER"
-                                    If DB.Reader.IsDBNull(1) = False Then zeile.User = DB.Reader.Item("User").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("User")) = False Then zeile.User = DB.Reader.Item("User").ToString
 
                                 Case "MONTAGETERMIN"
-                                    If DB.Reader.IsDBNull(2) = False Then zeile.MontageTermin = CLng(DB.Reader.Item("MontageTermin"))
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("MontageTermin")) = False Then zeile.MontageTermin = CLng(DB.Reader.Item("MontageTermin"))
 
                                 Case "CHECKJN"
-                                    If DB.Reader.IsDBNull(3) = False Then zeile.CheckJN = CInt(DB.Reader.Item("CheckJN"))
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("CheckJN")) = False Then zeile.CheckJN = CInt(DB.Reader.Item("CheckJN"))
 
                                 Case "TSTAMP"
-                                    If DB.Reader.IsDBNull(4) = False Then zeile.TStamp = DB.Reader.GetDateTime("TStamp")
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) = False Then zeile.TStamp = DB.Reader.GetDateTime("TStamp")
 
                             End Select
                         Next

@@ -139,22 +139,22 @@ Inherits altatec.MVVM.EntitieBase
                             Select Case sFeld.Trim
 
                                 Case "NUMMER"
-                                    If DB.Reader.IsDBNull(0) = False Then zeile.Nummer = CLng(DB.Reader.Item("Nummer"))
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) = False Then zeile.Nummer = CLng(DB.Reader.Item("Nummer"))
 
                                 Case "MSN"
-                                    If DB.Reader.IsDBNull(1) = False Then zeile.MSN = DB.Reader.Item("MSN").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("MSN")) = False Then zeile.MSN = DB.Reader.Item("MSN").ToString
 
                                 Case "MSNEMISNUMMER"
-                                    If DB.Reader.IsDBNull(2) = False Then zeile.MSNEMISNummer = CLng(DB.Reader.Item("MSNEMISNummer"))
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("MSNEMISNummer")) = False Then zeile.MSNEMISNummer = CLng(DB.Reader.Item("MSNEMISNummer"))
 
                                 Case "MSNNAME"
-                                    If DB.Reader.IsDBNull(3) = False Then zeile.MSNName = DB.Reader.Item("MSNName").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("MSNName")) = False Then zeile.MSNName = DB.Reader.Item("MSNName").ToString
 
                                 Case "COMPUTER"
-                                    If DB.Reader.IsDBNull(4) = False Then zeile.Computer = DB.Reader.Item("Computer").ToString
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Computer")) = False Then zeile.Computer = DB.Reader.Item("Computer").ToString
 
                                 Case "TSTAMP"
-                                    If DB.Reader.IsDBNull(5) = False Then zeile.TStamp = DB.Reader.GetDateTime("TStamp")
+                                    If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) = False Then zeile.TStamp = DB.Reader.GetDateTime("TStamp")
 
                             End Select
                         Next

@@ -277,33 +277,33 @@ Public Class multishop
                         For Each sFeld As String In Felder
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If Not Rec.Reader.IsDBNull(0) Then ClassMultishop.Nummer = CType(Rec.Reader("Nummer"), Int64)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Nummer")) Then ClassMultishop.Nummer = CType(Rec.Reader("Nummer"), Int64)
                                 Case "TABELLENID"
-                                    If Not Rec.Reader.IsDBNull(1) Then ClassMultishop.TabellenID = CType(Rec.Reader("TabellenID"), Int64)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("TabellenID")) Then ClassMultishop.TabellenID = CType(Rec.Reader("TabellenID"), Int64)
                                 Case "TABELLENNAME"
-                                    If Not Rec.Reader.IsDBNull(2) Then ClassMultishop.TabellenName = Rec.Reader("TabellenName").ToString
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("TabellenName")) Then ClassMultishop.TabellenName = Rec.Reader("TabellenName").ToString
                                 Case "SHOP1"
-                                    If Not Rec.Reader.IsDBNull(3) Then ClassMultishop.Shop1 = CType(Rec.Reader("Shop1"), Int32)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Shop1")) Then ClassMultishop.Shop1 = CType(Rec.Reader("Shop1"), Int32)
                                 Case "SHOP2"
-                                    If Not Rec.Reader.IsDBNull(4) Then ClassMultishop.Shop2 = CType(Rec.Reader("Shop2"), Int32)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Shop2")) Then ClassMultishop.Shop2 = CType(Rec.Reader("Shop2"), Int32)
                                 Case "SHOP3"
-                                    If Not Rec.Reader.IsDBNull(5) Then ClassMultishop.Shop3 = CType(Rec.Reader("Shop3"), Int32)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Shop3")) Then ClassMultishop.Shop3 = CType(Rec.Reader("Shop3"), Int32)
                                 Case "SHOP4"
-                                    If Not Rec.Reader.IsDBNull(6) Then ClassMultishop.Shop4 = CType(Rec.Reader("Shop4"), Int32)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Shop4")) Then ClassMultishop.Shop4 = CType(Rec.Reader("Shop4"), Int32)
                                 Case "SHOP5"
-                                    If Not Rec.Reader.IsDBNull(7) Then ClassMultishop.Shop5 = CType(Rec.Reader("Shop5"), Int32)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Shop5")) Then ClassMultishop.Shop5 = CType(Rec.Reader("Shop5"), Int32)
                                 Case "SHOP6"
-                                    If Not Rec.Reader.IsDBNull(8) Then ClassMultishop.Shop6 = CType(Rec.Reader("Shop6"), Int32)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Shop6")) Then ClassMultishop.Shop6 = CType(Rec.Reader("Shop6"), Int32)
                                 Case "SHOP7"
-                                    If Not Rec.Reader.IsDBNull(9) Then ClassMultishop.Shop7 = CType(Rec.Reader("Shop7"), Int32)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Shop7")) Then ClassMultishop.Shop7 = CType(Rec.Reader("Shop7"), Int32)
                                 Case "SHOP8"
-                                    If Not Rec.Reader.IsDBNull(10) Then ClassMultishop.Shop8 = CType(Rec.Reader("Shop8"), Int32)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Shop8")) Then ClassMultishop.Shop8 = CType(Rec.Reader("Shop8"), Int32)
                                 Case "SHOP9"
-                                    If Not Rec.Reader.IsDBNull(11) Then ClassMultishop.Shop9 = CType(Rec.Reader("Shop9"), Int32)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Shop9")) Then ClassMultishop.Shop9 = CType(Rec.Reader("Shop9"), Int32)
                                 Case "SHOP10"
-                                    If Not Rec.Reader.IsDBNull(12) Then ClassMultishop.Shop10 = CType(Rec.Reader("Shop10"), Int32)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Shop10")) Then ClassMultishop.Shop10 = CType(Rec.Reader("Shop10"), Int32)
                                 Case "TIMESTAMP"
-                                    If Not Rec.Reader.IsDBNull(13) Then ClassMultishop.TimeStamp = Rec.Reader.GetDateTime("TimeStamp")
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("TimeStamp")) Then ClassMultishop.TimeStamp = Rec.Reader.GetDateTime("TimeStamp")
                             End Select
                         Next
                     End If

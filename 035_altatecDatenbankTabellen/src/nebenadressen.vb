@@ -172,19 +172,19 @@ Public Class nebenadressen
                         For Each sFeld As String In Felder
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If Not Rec.Reader.IsDBNull(0) Then Classnebenadressen.Nummer = CType(Rec.Reader("Nummer"), Int64)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Nummer")) Then Classnebenadressen.Nummer = CType(Rec.Reader("Nummer"), Int64)
                                 Case "EMISNUMMER"
-                                    If Not Rec.Reader.IsDBNull(1) Then Classnebenadressen.ALTATECNummer = CType(Rec.Reader("ALTATECNummer"), Int64)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("ALTATECNummer")) Then Classnebenadressen.ALTATECNummer = CType(Rec.Reader("ALTATECNummer"), Int64)
                                 Case "EMISNUMMERNADR"
-                                    If Not Rec.Reader.IsDBNull(2) Then Classnebenadressen.ALTATECNummerNAdr = CType(Rec.Reader("ALTATECNummerNAdr"), Int64)
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("ALTATECNummerNAdr")) Then Classnebenadressen.ALTATECNummerNAdr = CType(Rec.Reader("ALTATECNummerNAdr"), Int64)
                                 Case "BEZEICHNUNG"
-                                    If Not Rec.Reader.IsDBNull(3) Then Classnebenadressen.Bezeichnung = Rec.Reader("Bezeichnung").ToString
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Bezeichnung")) Then Classnebenadressen.Bezeichnung = Rec.Reader("Bezeichnung").ToString
                                 Case "BEZEICHNUNGHOCH"
-                                    If Not Rec.Reader.IsDBNull(4) Then Classnebenadressen.BezeichnungHoch = Rec.Reader("BezeichnungHoch").ToString
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("BezeichnungHoch")) Then Classnebenadressen.BezeichnungHoch = Rec.Reader("BezeichnungHoch").ToString
                                 Case "BEMERKUNG"
-                                    If Not Rec.Reader.IsDBNull(5) Then Classnebenadressen.Bemerkung = Rec.Reader("Bemerkung").ToString
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Bemerkung")) Then Classnebenadressen.Bemerkung = Rec.Reader("Bemerkung").ToString
                                 Case "TSTAMP"
-                                    If Not Rec.Reader.IsDBNull(6) Then Classnebenadressen.TStamp = Rec.Reader.GetDateTime("TStamp")
+                                    If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("TStamp")) Then Classnebenadressen.TStamp = Rec.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -227,33 +227,33 @@ Public Class nebenadressen2
                         For Each sFeldname In aFelder
                             Select Case sFeldname.Trim
                                 Case "NUMMER"
-                                    If Not container.Reader.IsDBNull(0) Then newEntity.Nummer = container.Reader.Item("Nummer")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then newEntity.Nummer = container.Reader.Item("Nummer")
                                 Case "EMISNUMMER"
-                                    If Not container.Reader.IsDBNull(1) Then newEntity.ALTATECNummer = container.Reader.Item("ALTATECNummer")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then newEntity.ALTATECNummer = container.Reader.Item("ALTATECNummer")
                                 Case "EMISNUMMERNADR"
-                                    If Not container.Reader.IsDBNull(2) Then newEntity.ALTATECNummerNAdr = container.Reader.Item("ALTATECNummerNAdr")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummerNAdr")) Then newEntity.ALTATECNummerNAdr = container.Reader.Item("ALTATECNummerNAdr")
                                 Case "WARENGRUPPE1"
-                                    If Not container.Reader.IsDBNull(3) Then newEntity.Warengruppe1 = container.Reader.Item("Warengruppe1").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe1")) Then newEntity.Warengruppe1 = container.Reader.Item("Warengruppe1").ToString()
                                 Case "WARENGRUPPE2"
-                                    If Not container.Reader.IsDBNull(4) Then newEntity.Warengruppe2 = container.Reader.Item("Warengruppe2").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe2")) Then newEntity.Warengruppe2 = container.Reader.Item("Warengruppe2").ToString()
                                 Case "WARENGRUPPE3"
-                                    If Not container.Reader.IsDBNull(5) Then newEntity.Warengruppe3 = container.Reader.Item("Warengruppe3").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe3")) Then newEntity.Warengruppe3 = container.Reader.Item("Warengruppe3").ToString()
                                 Case "WARENGRUPPE4"
-                                    If Not container.Reader.IsDBNull(6) Then newEntity.Warengruppe4 = container.Reader.Item("Warengruppe4").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe4")) Then newEntity.Warengruppe4 = container.Reader.Item("Warengruppe4").ToString()
                                 Case "WARENGRUPPE5"
-                                    If Not container.Reader.IsDBNull(7) Then newEntity.Warengruppe5 = container.Reader.Item("Warengruppe5").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe5")) Then newEntity.Warengruppe5 = container.Reader.Item("Warengruppe5").ToString()
                                 Case "VERTRAGSNUMMER"
-                                    If Not container.Reader.IsDBNull(8) Then newEntity.Vertragsnummer = container.Reader.Item("Vertragsnummer").ToString()
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Vertragsnummer")) Then newEntity.Vertragsnummer = container.Reader.Item("Vertragsnummer").ToString()
                                 Case "ANFANGSDATUM"
-                                    If Not container.Reader.IsDBNull(9) Then newEntity.Anfangsdatum = container.Reader.GetDateTime("Anfangsdatum")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Anfangsdatum")) Then newEntity.Anfangsdatum = container.Reader.GetDateTime("Anfangsdatum")
                                 Case "ENDDATUM"
-                                    If Not container.Reader.IsDBNull(10) Then newEntity.Enddatum = container.Reader.GetDateTime("Enddatum")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Enddatum")) Then newEntity.Enddatum = container.Reader.GetDateTime("Enddatum")
                                 Case "TAGE"
-                                    If Not container.Reader.IsDBNull(11) Then newEntity.Tage = container.Reader.Item("Tage")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Tage")) Then newEntity.Tage = container.Reader.Item("Tage")
                                 Case "ABGELAUFENJN"
-                                    If Not container.Reader.IsDBNull(12) Then newEntity.AbgelaufenJN = container.Reader.Item("AbgelaufenJN")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AbgelaufenJN")) Then newEntity.AbgelaufenJN = container.Reader.Item("AbgelaufenJN")
                                 Case "TSTAMP"
-                                    If Not container.Reader.IsDBNull(13) Then newEntity.TStamp = container.Reader.GetDateTime("TStamp")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then newEntity.TStamp = container.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -181,23 +181,23 @@ Public Class packlistestruktur
 
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not cont.Reader.IsDBNull(0) Then OBj.Nummer = cont.Reader("Nummer")
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Nummer")) Then OBj.Nummer = cont.Reader("Nummer")
                                 Case "IAUFTRAGSNUMMER"
-                                    If Not cont.Reader.IsDBNull(1) Then OBj.iAuftragsnummer = cont.Reader("iAuftragsnummer")
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("iAuftragsnummer")) Then OBj.iAuftragsnummer = cont.Reader("iAuftragsnummer")
                                 Case "IARTIKELNUMMER"
-                                    If Not cont.Reader.IsDBNull(2) Then OBj.iArtikelnummer = cont.Reader("iArtikelnummer")
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("iArtikelnummer")) Then OBj.iArtikelnummer = cont.Reader("iArtikelnummer")
                                 Case "MENGE"
-                                    If Not cont.Reader.IsDBNull(3) Then OBj.Menge = cont.Reader("Menge")
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Menge")) Then OBj.Menge = cont.Reader("Menge")
                                 Case "COMPUTERNAME"
-                                    If Not cont.Reader.IsDBNull(4) Then OBj.Computername = cont.Reader("Computername").ToString
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Computername")) Then OBj.Computername = cont.Reader("Computername").ToString
                                 Case "ARTIKELNUMMERDRUCK"
-                                    If Not cont.Reader.IsDBNull(5) Then OBj.ArtikelNummerDruck = cont.Reader("ArtikelNummerDruck").ToString
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("ArtikelNummerDruck")) Then OBj.ArtikelNummerDruck = cont.Reader("ArtikelNummerDruck").ToString
                                 Case "SONSTIGESTEXT1"
-                                    If Not cont.Reader.IsDBNull(6) Then OBj.SonstigesText1 = cont.Reader("SonstigesText1").ToString
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("SonstigesText1")) Then OBj.SonstigesText1 = cont.Reader("SonstigesText1").ToString
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not cont.Reader.IsDBNull(7) Then OBj.Artikelbezeichnung = cont.Reader("Artikelbezeichnung").ToString
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("Artikelbezeichnung")) Then OBj.Artikelbezeichnung = cont.Reader("Artikelbezeichnung").ToString
                                 Case "TSTAMP"
-                                    If Not cont.Reader.IsDBNull(8) Then OBj.TStamp = cont.Reader.GetDateTime("TStamp")
+                                    If Not cont.Reader.IsDBNull(cont.Reader.GetOrdinal("TStamp")) Then OBj.TStamp = cont.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

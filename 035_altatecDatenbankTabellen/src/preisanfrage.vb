@@ -224,47 +224,47 @@ Public Class preisanfrage
 							For Each sFeld As String In sSplit
 								Select Case sFeld.Trim
 									Case "NUMMER"
-										If Not Conn.Reader.IsDBNull(0) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("Nummer")) Then
 											preisanfrageEntry.Nummer = Conn.Reader.Item("Nummer")
 										End If
 									Case "BESCHREIBUNG"
-										If Not Conn.Reader.IsDBNull(1) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("Beschreibung")) Then
 											preisanfrageEntry.Beschreibung = Conn.Reader.Item("Beschreibung").ToString
 										End If
 									Case "ANGELEGTAM"
-										If Not Conn.Reader.IsDBNull(2) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("AngelegtAm")) Then
 											preisanfrageEntry.AngelegtAm = Conn.Reader.Item("AngelegtAm").ToString
 										End If
 									Case "ANGELEGTVON"
-										If Not Conn.Reader.IsDBNull(3) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("AngelegtVon")) Then
 											preisanfrageEntry.AngelegtVon = Conn.Reader.Item("AngelegtVon").ToString
 										End If
 									Case "GEAENDERTAM"
-										If Not Conn.Reader.IsDBNull(4) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("GeaendertAm")) Then
 											preisanfrageEntry.GeaendertAm = Conn.Reader.Item("GeaendertAm").ToString
 										End If
 									Case "GEAENDERTVON"
-										If Not Conn.Reader.IsDBNull(5) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("GeaendertVon")) Then
 											preisanfrageEntry.GeaendertVon = Conn.Reader.Item("GeaendertVon").ToString
 										End If
 									Case "ABGESCHLOSSENJN"
-										If Not Conn.Reader.IsDBNull(6) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("AbgeschlossenJN")) Then
 											preisanfrageEntry.AbgeschlossenJN = Conn.Reader.Item("AbgeschlossenJN")
 										End If
 									Case "TSTAMP"
-										If Not Conn.Reader.IsDBNull(7) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("TStamp")) Then
 											preisanfrageEntry.TStamp = Conn.Reader.GetDateTime("TStamp")
 										End If
 									Case "TEXTVOR"
-										If Not Conn.Reader.IsDBNull(8) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("TextVor")) Then
 											preisanfrageEntry.TextVor = Conn.Reader.Item("TextVor").ToString
 										End If
 									Case "TEXTNACH"
-										If Not Conn.Reader.IsDBNull(9) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("TextNach")) Then
 											preisanfrageEntry.TextNach = Conn.Reader.Item("TextNach").ToString
 										End If
 									Case "PROJEKTNUMMER"
-										If Not Conn.Reader.IsDBNull(10) Then
+										If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("ProjektNummer")) Then
 											preisanfrageEntry.ProjektNummer = Conn.Reader.Item("ProjektNummer").ToString
 										End If
 

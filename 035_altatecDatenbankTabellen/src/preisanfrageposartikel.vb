@@ -299,67 +299,67 @@ Public Class preisanfrageposartikel
                             'Nur bestimmte Spalten lesen
                             Select Case item.Trim
                                 Case "NUMMER"
-                                    If reader.Reader.IsDBNull(0) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("Nummer")) = False Then
                                         preisanfrageposartikel.Nummer = CLng(reader.Reader.Item("Nummer"))
                                     End If
                                 Case "PREISANFRAGENUMMER"
-                                    If reader.Reader.IsDBNull(1) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("PreisanfrageNummer")) = False Then
                                         preisanfrageposartikel.PreisanfrageNummer = CLng(reader.Reader.Item("PreisanfrageNummer"))
                                     End If
                                 Case "ARTIKELNUMMERINTERN"
-                                    If reader.Reader.IsDBNull(2) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("ArtikelNummerIntern")) = False Then
                                         preisanfrageposartikel.ArtikelNummerIntern = CLng(reader.Reader.Item("ArtikelNummerIntern"))
                                     End If
                                 Case "ARTIKELNUMMERKUNDE"
-                                    If reader.Reader.IsDBNull(3) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("ArtikelNummerKunde")) = False Then
                                         preisanfrageposartikel.ArtikelNummerKunde = reader.Reader.Item("ArtikelNummerKunde").ToString()
                                     End If
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If reader.Reader.IsDBNull(4) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("ArtikelBezeichnung")) = False Then
                                         preisanfrageposartikel.ArtikelBezeichnung = reader.Reader.Item("ArtikelBezeichnung").ToString()
                                     End If
                                 Case "MENGE"
-                                    If reader.Reader.IsDBNull(5) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("Menge")) = False Then
                                         preisanfrageposartikel.Menge = reader.Reader.Item("Menge").ToString()
                                     End If
                                 Case "MENGENEINHEIT"
-                                    If reader.Reader.IsDBNull(6) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("Mengeneinheit")) = False Then
                                         preisanfrageposartikel.Mengeneinheit = reader.Reader.Item("Mengeneinheit").ToString()
                                     End If
                                 Case "ANGELEGTAM"
-                                    If reader.Reader.IsDBNull(7) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("AngelegtAm")) = False Then
                                         preisanfrageposartikel.AngelegtAm = reader.Reader.Item("AngelegtAm").ToString()
                                     End If
                                 Case "ANGELEGTVON"
-                                    If reader.Reader.IsDBNull(8) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("AngelegtVon")) = False Then
                                         preisanfrageposartikel.AngelegtVon = reader.Reader.Item("AngelegtVon").ToString()
                                     End If
                                 Case "TSTAMP"
-                                    If reader.Reader.IsDBNull(9) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("TStamp")) = False Then
                                         preisanfrageposartikel.TStamp = reader.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "ANGEBOTSKOPFNUMMER"
-                                    If reader.Reader.IsDBNull(10) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("AngebotsKopfnummer")) = False Then
                                         preisanfrageposartikel.AngebotsKopfnummer = CLng(reader.Reader.Item("AngebotsKopfnummer"))
                                     End If
                                 Case "ANGEBOTSPOSNUMMER"
-                                    If reader.Reader.IsDBNull(11) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("AngebotsPOSnummer")) = False Then
                                         preisanfrageposartikel.AngebotsPOSnummer = CLng(reader.Reader.Item("AngebotsPOSnummer"))
                                     End If
                                 Case "BESTELLKOPFNUMMER"
-                                    If reader.Reader.IsDBNull(12) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("BestellKopfNummer")) = False Then
                                         preisanfrageposartikel.BestellKopfNummer = CLng(reader.Reader.Item("BestellKopfNummer"))
                                     End If
                                 Case "BESTELLPOSNUMMER"
-                                    If reader.Reader.IsDBNull(13) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("BestellPOSNummer")) = False Then
                                         preisanfrageposartikel.BestellPOSNummer = CLng(reader.Reader.Item("BestellPOSNummer"))
                                     End If
                                 Case "EKPREIS"
-                                    If reader.Reader.IsDBNull(14) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("EKPreis")) = False Then
                                         preisanfrageposartikel.EKPreis = reader.Reader.Item("EKPreis").ToString()
                                     End If
                                 Case "ARTIKELNUMMERLIEFERANT"
-                                    If reader.Reader.IsDBNull(15) = False Then
+                                    If reader.Reader.IsDBNull(reader.Reader.GetOrdinal("ArtikelnummerLieferant")) = False Then
                                         preisanfrageposartikel.ArtikelnummerLieferant = reader.Reader.Item("ArtikelnummerLieferant").ToString()
                                     End If
                             End Select

@@ -302,72 +302,72 @@ Public Class preisanfrageposlieferant
                             Select Case field.Trim
 
                                 Case "NUMMER"
-                                    If Not DBC.Reader.IsDBNull(0) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("Nummer")) Then
                                         preisanfrageposlieferant.Nummer = DBC.Reader.Item("Nummer")
                                     End If
 
                                 Case "PREISANFRAGENUMMER"
-                                    If Not DBC.Reader.IsDBNull(1) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("PreisanfrageNummer")) Then
                                         preisanfrageposlieferant.PreisanfrageNummer = DBC.Reader.Item("PreisanfrageNummer")
                                     End If
 
                                 Case "EMISNUMMER"
-                                    If Not DBC.Reader.IsDBNull(2) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("ALTATECNummer")) Then
                                         preisanfrageposlieferant.ALTATECNummer = DBC.Reader.Item("ALTATECNummer")
                                     End If
 
                                 Case "ANREDE"
-                                    If Not DBC.Reader.IsDBNull(3) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("Anrede")) Then
                                         preisanfrageposlieferant.Anrede = DBC.Reader.Item("Anrede").ToString()
                                     End If
 
                                 Case "ADRESSE"
-                                    If Not DBC.Reader.IsDBNull(4) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("Adresse")) Then
                                         preisanfrageposlieferant.Adresse = DBC.Reader.Item("Adresse").ToString()
                                     End If
 
                                 Case "EMAIL"
-                                    If Not DBC.Reader.IsDBNull(5) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("Email")) Then
                                         preisanfrageposlieferant.Email = DBC.Reader.Item("Email").ToString()
                                     End If
 
                                 Case "TELEFAX"
-                                    If Not DBC.Reader.IsDBNull(6) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("Telefax")) Then
                                         preisanfrageposlieferant.Telefax = DBC.Reader.Item("Telefax").ToString()
                                     End If
 
                                 Case "ANGELEGTAM"
-                                    If Not DBC.Reader.IsDBNull(7) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("AngelegtAm")) Then
                                         preisanfrageposlieferant.AngelegtAm = DBC.Reader.Item("AngelegtAm").ToString()
                                     End If
 
                                 Case "ANGELEGTVON"
-                                    If Not DBC.Reader.IsDBNull(8) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("AngelegtVon")) Then
                                         preisanfrageposlieferant.AngelegtVon = DBC.Reader.Item("AngelegtVon").ToString()
                                     End If
 
                                 Case "TSTAMP"
-                                    If Not DBC.Reader.IsDBNull(9) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("TStamp")) Then
                                         preisanfrageposlieferant.TStamp = DBC.Reader.GetDateTime("TStamp")
                                     End If
 
                                 Case "BESTELLKOPFNUMMER"
-                                    If Not DBC.Reader.IsDBNull(10) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("BestellKopfNummer")) Then
                                         preisanfrageposlieferant.BestellKopfNummer = DBC.Reader.Item("BestellKopfNummer")
                                     End If
 
                                 Case "BESTELLPOSNUMMER"
-                                    If Not DBC.Reader.IsDBNull(11) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("BestellPOSNummer")) Then
                                         preisanfrageposlieferant.BestellPOSNummer = DBC.Reader.Item("BestellPOSNummer")
                                     End If
 
                                 Case "TELEFON"
-                                    If Not DBC.Reader.IsDBNull(12) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("Telefon")) Then
                                         preisanfrageposlieferant.Telefon = DBC.Reader.Item("Telefon").ToString()
                                     End If
 
                                 Case "ASPNUMMER"
-                                    If Not DBC.Reader.IsDBNull(13) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("ASPNummer")) Then
                                         preisanfrageposlieferant.ASPNummer = DBC.Reader.Item("ASPNummer")
                                     End If
 

@@ -190,37 +190,37 @@ Public Class preisanfragezusatztext
                             Select Case field.Trim
 
                                 Case "NUMMER"
-                                    If Not DBC.Reader.IsDBNull(0) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("Nummer")) Then
                                         preisanfragezusatztext.Nummer = DBC.Reader.Item("Nummer")
                                     End If
 
                                 Case "IPOSNR"
-                                    If Not DBC.Reader.IsDBNull(1) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("IPosNr")) Then
                                         preisanfragezusatztext.IPosNr = DBC.Reader.Item("IPosNr")
                                     End If
 
                                 Case "ZTEXT1"
-                                    If Not DBC.Reader.IsDBNull(2) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("ZText1")) Then
                                         preisanfragezusatztext.ZText1 = DBC.Reader.Item("ZText1").ToString()
                                     End If
 
                                 Case "ZTEXT2"
-                                    If Not DBC.Reader.IsDBNull(3) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("ZText2")) Then
                                         preisanfragezusatztext.ZText2 = DBC.Reader.Item("ZText2").ToString()
                                     End If
 
                                 Case "ZTEXT3"
-                                    If Not DBC.Reader.IsDBNull(4) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("ZText3")) Then
                                         preisanfragezusatztext.ZText3 = DBC.Reader.Item("ZText3").ToString()
                                     End If
 
                                 Case "ZTEXT4"
-                                    If Not DBC.Reader.IsDBNull(5) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("ZText4")) Then
                                         preisanfragezusatztext.ZText4 = DBC.Reader.Item("ZText4").ToString()
                                     End If
 
                                 Case "TSTAMP"
-                                    If Not DBC.Reader.IsDBNull(6) Then
+                                    If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("TStamp")) Then
                                         preisanfragezusatztext.TStamp = DBC.Reader.GetDateTime("TStamp")
                                     End If
 

@@ -115,19 +115,19 @@ Public Class programmzuordnung
 											For Each Feld As String In languages
 												Select Case Feld.Trim
 													Case "NUMMER"
-														If mgr.Reader.IsDBNull(0) Then Continue For
+														If mgr.Reader.IsDBNull(mgr.Reader.GetOrdinal("Nummer")) Then Continue For
 														Tmp.Nummer = CType(mgr.Reader("Nummer"), Int64)
 													Case "PROGRAMMNAME"
-														If mgr.Reader.IsDBNull(1) Then Continue For
+														If mgr.Reader.IsDBNull(mgr.Reader.GetOrdinal("ProgrammName")) Then Continue For
 														Tmp.ProgrammName = mgr.Reader("ProgrammName").ToString
 													Case "PROGRAMMENDUNG"
-														If mgr.Reader.IsDBNull(2) Then Continue For
+														If mgr.Reader.IsDBNull(mgr.Reader.GetOrdinal("Programmendung")) Then Continue For
 														Tmp.Programmendung = mgr.Reader("Programmendung").ToString
 													Case "COMPUTERNAME"
-														If mgr.Reader.IsDBNull(3) Then Continue For
+														If mgr.Reader.IsDBNull(mgr.Reader.GetOrdinal("ComputerName")) Then Continue For
 														Tmp.ComputerName = mgr.Reader("ComputerName").ToString
 													Case "TSTAMP"
-														If Not mgr.Reader.IsDBNull(4) Then Tmp.TStamp = mgr.Reader.GetDateTime("TStamp")
+														If Not mgr.Reader.IsDBNull(mgr.Reader.GetOrdinal("TStamp")) Then Tmp.TStamp = mgr.Reader.GetDateTime("TStamp")
 												End Select
 											Next
 									End If

@@ -924,219 +924,219 @@ Public Class projektgruppen
 						For Each feld As String In felder
 							Select Case feld.Trim
 								Case "NUMMER"
-									If Not container.Reader.IsDBNull(0) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
 										tmpprojektgruppen.Nummer = container.Reader("Nummer")
 									End If
 								Case "PROJEKTNUMMER"
-									If Not container.Reader.IsDBNull(1) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Projektnummer")) Then
 										tmpprojektgruppen.Projektnummer = container.Reader("Projektnummer").ToString()
 									End If
 								Case "PROJEKTBESCHREIBUNG"
-									If Not container.Reader.IsDBNull(2) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Projektbeschreibung")) Then
 										tmpprojektgruppen.Projektbeschreibung = container.Reader("Projektbeschreibung").ToString()
 									End If
 								Case "PROJEKTKUNDE"
-									If Not container.Reader.IsDBNull(3) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ProjektKunde")) Then
 										tmpprojektgruppen.ProjektKunde = container.Reader("ProjektKunde")
 									End If
 								Case "ABGESCHLOSSENJN"
-									If Not container.Reader.IsDBNull(4) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AbgeschlossenJN")) Then
 										tmpprojektgruppen.AbgeschlossenJN = container.Reader("AbgeschlossenJN")
 									End If
 								Case "TEMP"
-									If Not container.Reader.IsDBNull(5) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TEMP")) Then
 										tmpprojektgruppen.TEMP = container.Reader("TEMP")
 									End If
 								Case "BESCHREIBUNG"
-									If Not container.Reader.IsDBNull(6) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Beschreibung")) Then
 										tmpprojektgruppen.Beschreibung = container.Reader("Beschreibung").ToString()
 									End If
 								Case "START"
-									If Not container.Reader.IsDBNull(7) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Start")) Then
 										tmpprojektgruppen.Start = container.Reader("Start").ToString()
 									End If
 								Case "ENDE"
-									If Not container.Reader.IsDBNull(8) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Ende")) Then
 										tmpprojektgruppen.Ende = container.Reader("Ende").ToString()
 									End If
 								Case "LEITER"
-									If Not container.Reader.IsDBNull(9) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Leiter")) Then
 										tmpprojektgruppen.Leiter = container.Reader("Leiter").ToString()
 									End If
 								Case "HOME"
-									If Not container.Reader.IsDBNull(10) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Home")) Then
 										tmpprojektgruppen.Home = container.Reader("Home").ToString()
 									End If
 								Case "SONSTIGES1"
-									If Not container.Reader.IsDBNull(11) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Sonstiges1")) Then
 										tmpprojektgruppen.Sonstiges1 = container.Reader("Sonstiges1").ToString()
 									End If
 								Case "SONSTIGES2"
-									If Not container.Reader.IsDBNull(12) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Sonstiges2")) Then
 										tmpprojektgruppen.Sonstiges2 = container.Reader("Sonstiges2").ToString()
 									End If
 								Case "SONSTIGES3"
-									If Not container.Reader.IsDBNull(13) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Sonstiges3")) Then
 										tmpprojektgruppen.Sonstiges3 = container.Reader("Sonstiges3").ToString()
 									End If
 								Case "STATUS"
-									If Not container.Reader.IsDBNull(14) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Status")) Then
 										tmpprojektgruppen.Status = container.Reader("Status").ToString()
 									End If
 								Case "AUSGABE1"
-									If Not container.Reader.IsDBNull(15) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Ausgabe1")) Then
 										tmpprojektgruppen.Ausgabe1 = container.Reader("Ausgabe1").ToString()
 									End If
 								Case "AUSGABE2"
-									If Not container.Reader.IsDBNull(16) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Ausgabe2")) Then
 										tmpprojektgruppen.Ausgabe2 = container.Reader("Ausgabe2").ToString()
 									End If
 								Case "AUSGABE3"
-									If Not container.Reader.IsDBNull(17) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Ausgabe3")) Then
 										tmpprojektgruppen.Ausgabe3 = container.Reader("Ausgabe3").ToString()
 									End If
 								Case "AUSGABEBEM1"
-									If Not container.Reader.IsDBNull(18) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AusgabeBem1")) Then
 										tmpprojektgruppen.AusgabeBem1 = container.Reader("AusgabeBem1").ToString()
 									End If
 								Case "AUSGABEBEM2"
-									If Not container.Reader.IsDBNull(19) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AusgabeBem2")) Then
 										tmpprojektgruppen.AusgabeBem2 = container.Reader("AusgabeBem2").ToString()
 									End If
 								Case "AUSGABEBEM3"
-									If Not container.Reader.IsDBNull(20) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AusgabeBem3")) Then
 										tmpprojektgruppen.AusgabeBem3 = container.Reader("AusgabeBem3").ToString()
 									End If
 								Case "ANGELEGT_VON"
-									If Not container.Reader.IsDBNull(21) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Angelegt_Von")) Then
 										tmpprojektgruppen.Angelegt_Von = container.Reader("Angelegt_Von").ToString()
 									End If
 								Case "ANGELEGT_AM"
-									If Not container.Reader.IsDBNull(22) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Angelegt_Am")) Then
 										tmpprojektgruppen.Angelegt_Am = container.Reader.GetDateTime("Angelegt_Am")
 									End If
 								Case "GEAENDERT_VON"
-									If Not container.Reader.IsDBNull(23) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Geaendert_Von")) Then
 										tmpprojektgruppen.Geaendert_Von = container.Reader("Geaendert_Von").ToString()
 									End If
 								Case "GEAENDERT_AM"
-									If Not container.Reader.IsDBNull(24) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Geaendert_Am")) Then
 										tmpprojektgruppen.Geaendert_Am = container.Reader.GetDateTime("Geaendert_Am")
 									End If
 								Case "TSTAMP"
-									If Not container.Reader.IsDBNull(25) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
 										tmpprojektgruppen.TStamp = container.Reader.GetDateTime("TStamp")
 									End If
 								Case "DRUCKJN"
-									If Not container.Reader.IsDBNull(26) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("DruckJN")) Then
 										tmpprojektgruppen.DruckJN = container.Reader("DruckJN")
 									End If
 								Case "KUNDENBUDGET"
-									If Not container.Reader.IsDBNull(27) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kundenbudget")) Then
 										tmpprojektgruppen.Kundenbudget = container.Reader("Kundenbudget").ToString()
 									End If
 								Case "KUNDENBUDGETEK"
-									If Not container.Reader.IsDBNull(28) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KundenbudgetEK")) Then
 										tmpprojektgruppen.KundenbudgetEK = container.Reader("KundenbudgetEK").ToString()
 									End If
 								Case "DBLERGEBNIS"
-									If Not container.Reader.IsDBNull(29) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblErgebnis")) Then
 										tmpprojektgruppen.dblErgebnis = container.Reader("dblErgebnis")
 									End If
 								Case "DBLBEZAHLTEBESTELLUNGEN"
-									If Not container.Reader.IsDBNull(30) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblBezahlteBestellungen")) Then
 										tmpprojektgruppen.dblBezahlteBestellungen = container.Reader("dblBezahlteBestellungen")
 									End If
 								Case "DBLERFASSTEUNDNICHTBEZBEST"
-									If Not container.Reader.IsDBNull(31) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblErfassteUndNichtBezBest")) Then
 										tmpprojektgruppen.dblErfassteUndNichtBezBest = container.Reader("dblErfassteUndNichtBezBest")
 									End If
 								Case "DBLALLENICHTBEZBESTELLUNGEN"
-									If Not container.Reader.IsDBNull(32) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblAlleNichtBezBestellungen")) Then
 										tmpprojektgruppen.dblAlleNichtBezBestellungen = container.Reader("dblAlleNichtBezBestellungen")
 									End If
 								Case "DBLUMSATZAUFTRAEGE"
-									If Not container.Reader.IsDBNull(33) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblUmsatzAuftraege")) Then
 										tmpprojektgruppen.dblUmsatzAuftraege = container.Reader("dblUmsatzAuftraege")
 									End If
 								Case "DBLBEZAHLTENETTOBETRAEGE"
-									If Not container.Reader.IsDBNull(34) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblBezahlteNettoBetraege")) Then
 										tmpprojektgruppen.dblBezahlteNettoBetraege = container.Reader("dblBezahlteNettoBetraege")
 									End If
 								Case "DBLUMSATZALLERAUFTRAEGE"
-									If Not container.Reader.IsDBNull(35) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblUmsatzAllerAuftraege")) Then
 										tmpprojektgruppen.dblUmsatzAllerAuftraege = container.Reader("dblUmsatzAllerAuftraege")
 									End If
 								Case "DBLWARENBESTELLUNGEN"
-									If Not container.Reader.IsDBNull(36) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblWarenbestellungen")) Then
 										tmpprojektgruppen.dblWarenbestellungen = container.Reader("dblWarenbestellungen")
 									End If
 								Case "DBLALLEERFASSTENBEST"
-									If Not container.Reader.IsDBNull(37) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblAlleErfasstenBest")) Then
 										tmpprojektgruppen.dblAlleErfasstenBest = container.Reader("dblAlleErfasstenBest")
 									End If
 								Case "DBLNICHTBEZAHLTEBEST"
-									If Not container.Reader.IsDBNull(38) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblNichtBezahlteBest")) Then
 										tmpprojektgruppen.dblNichtBezahlteBest = container.Reader("dblNichtBezahlteBest")
 									End If
 								Case "DBLAUSGPROJEKTZEITERFASSUNG"
-									If Not container.Reader.IsDBNull(39) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblAusgProjektZeiterfassung")) Then
 										tmpprojektgruppen.dblAusgProjektZeiterfassung = container.Reader("dblAusgProjektZeiterfassung")
 									End If
 								Case "DBLAUSGAUSKILOMETERABRECHNUNG"
-									If Not container.Reader.IsDBNull(40) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblAusgAusKilometerabrechnung")) Then
 										tmpprojektgruppen.dblAusgAusKilometerabrechnung = container.Reader("dblAusgAusKilometerabrechnung")
 									End If
 								Case "DBLAUSGAUSSPESEN"
-									If Not container.Reader.IsDBNull(41) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblAusgAusSpesen")) Then
 										tmpprojektgruppen.dblAusgAusSpesen = container.Reader("dblAusgAusSpesen")
 									End If
 								Case "DBLAUSGKASSENBUCH"
-									If Not container.Reader.IsDBNull(42) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblAusgKassenbuch")) Then
 										tmpprojektgruppen.dblAusgKassenbuch = container.Reader("dblAusgKassenbuch")
 									End If
 								Case "DBLAUSGZAHLUNGSVERKEHR"
-									If Not container.Reader.IsDBNull(43) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblAusgZahlungsverkehr")) Then
 										tmpprojektgruppen.dblAusgZahlungsverkehr = container.Reader("dblAusgZahlungsverkehr")
 									End If
 								Case "DBLMARGEINPROZENT"
-									If Not container.Reader.IsDBNull(44) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblMargeInProzent")) Then
 										tmpprojektgruppen.dblMargeInProzent = container.Reader("dblMargeInProzent")
 									End If
 								Case "DBLAUSGANGSRECHNUNGENGESAMT"
-									If Not container.Reader.IsDBNull(45) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblAusgangsrechnungenGesamt")) Then
 										tmpprojektgruppen.dblAusgangsrechnungenGesamt = container.Reader("dblAusgangsrechnungenGesamt")
 									End If
 								Case "DBLGEBUCHTEEINGANGSRECHNUNGENGESAMT"
-									If Not container.Reader.IsDBNull(46) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblGebuchteEingangsrechnungenGesamt")) Then
 										tmpprojektgruppen.dblGebuchteEingangsrechnungenGesamt = container.Reader("dblGebuchteEingangsrechnungenGesamt")
 									End If
 								Case "DBLGESAMTERGEBNIS"
-									If Not container.Reader.IsDBNull(47) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblGesamtergebnis")) Then
 										tmpprojektgruppen.dblGesamtergebnis = container.Reader("dblGesamtergebnis")
 									End If
 								Case "DBLGESAMTERGEBNISPROZENT"
-									If Not container.Reader.IsDBNull(48) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblGesamtergebnisProzent")) Then
 										tmpprojektgruppen.dblGesamtergebnisProzent = container.Reader("dblGesamtergebnisProzent")
 									End If
 								Case "DBLKUNDENBUDGET"
-									If Not container.Reader.IsDBNull(49) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblKundenbudget")) Then
 										tmpprojektgruppen.dblKundenbudget = container.Reader("dblKundenbudget")
 									End If
 								Case "DBLKUNDENBUDGETEK"
-									If Not container.Reader.IsDBNull(50) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblKundenbudgetEK")) Then
 										tmpprojektgruppen.dblKundenbudgetEK = container.Reader("dblKundenbudgetEK")
 									End If
 								Case "DBLGESAMTPLANERGEBNIS"
-									If Not container.Reader.IsDBNull(51) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblGesamtPlanErgebnis")) Then
 										tmpprojektgruppen.dblGesamtPlanErgebnis = container.Reader("dblGesamtPlanErgebnis")
 									End If
 								Case "DBLGESAMTPLANERGEBNISPROZENT"
-									If Not container.Reader.IsDBNull(52) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dblGesamtPlanErgebnisProzent")) Then
 										tmpprojektgruppen.dblGesamtPlanErgebnisProzent = container.Reader("dblGesamtPlanErgebnisProzent")
 									End If
 								Case "PROJEKTFIRMENBEZEICHNUNG"
-									If Not container.Reader.IsDBNull(53) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ProjektFirmenbezeichnung")) Then
 										tmpprojektgruppen.ProjektFirmenbezeichnung = container.Reader("ProjektFirmenbezeichnung").ToString()
 									End If
 							End Select

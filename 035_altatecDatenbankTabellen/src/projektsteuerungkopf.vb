@@ -359,47 +359,47 @@ Public Class projektsteuerungkopf
                         For Each tempstring In einzelFelder
                             Select Case tempstring.Trim
                                 Case "NUMMER"
-                                    If Not Container.Reader.IsDBNull(0) Then oNeueEntitie.Nummer = CType(Container.Reader("Nummer"), Long)
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then oNeueEntitie.Nummer = CType(Container.Reader("Nummer"), Long)
                                 Case "PROJEKTNUMMER"
-                                    If Not Container.Reader.IsDBNull(1) Then oNeueEntitie.Projektnummer = Container.Reader("Projektnummer").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Projektnummer")) Then oNeueEntitie.Projektnummer = Container.Reader("Projektnummer").ToString
                                 Case "BESCHREIBUNG"
-                                    If Not Container.Reader.IsDBNull(2) Then oNeueEntitie.Beschreibung = Container.Reader("Beschreibung").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Beschreibung")) Then oNeueEntitie.Beschreibung = Container.Reader("Beschreibung").ToString
                                 Case "BEMERKUNGEN"
-                                    If Not Container.Reader.IsDBNull(3) Then oNeueEntitie.Bemerkungen = Container.Reader("Bemerkungen").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Bemerkungen")) Then oNeueEntitie.Bemerkungen = Container.Reader("Bemerkungen").ToString
                                 Case "ABGESCHLOSSEN"
-                                    If Not Container.Reader.IsDBNull(4) Then oNeueEntitie.Abgeschlossen = CType(Container.Reader("Abgeschlossen"), Integer)
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Abgeschlossen")) Then oNeueEntitie.Abgeschlossen = CType(Container.Reader("Abgeschlossen"), Integer)
                                 Case "ANGELEGTAM"
-                                    If Not Container.Reader.IsDBNull(5) Then oNeueEntitie.Angelegtam = Container.Reader.GetDateTime("Angelegtam")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Angelegtam")) Then oNeueEntitie.Angelegtam = Container.Reader.GetDateTime("Angelegtam")
                                 Case "ANGELEGTVON"
-                                    If Not Container.Reader.IsDBNull(6) Then oNeueEntitie.Angelegtvon = Container.Reader("Angelegtvon").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Angelegtvon")) Then oNeueEntitie.Angelegtvon = Container.Reader("Angelegtvon").ToString
                                 Case "GEÄNDERTAM"
-                                    If Not Container.Reader.IsDBNull(7) Then oNeueEntitie.Geändertam = Container.Reader.GetDateTime("Geändertam")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Geändertam")) Then oNeueEntitie.Geändertam = Container.Reader.GetDateTime("Geändertam")
                                 Case "GEÄNDERTVON"
-                                    If Not Container.Reader.IsDBNull(8) Then oNeueEntitie.Geändertvon = Container.Reader("Geändertvon").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Geändertvon")) Then oNeueEntitie.Geändertvon = Container.Reader("Geändertvon").ToString
                                 Case "TSTAMP"
-                                    If Not Container.Reader.IsDBNull(9) Then oNeueEntitie.TStamp = Container.Reader.GetDateTime("TStamp")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then oNeueEntitie.TStamp = Container.Reader.GetDateTime("TStamp")
                                 Case "ART"
-                                    If Not Container.Reader.IsDBNull(10) Then oNeueEntitie.Art = Container.Reader("Art").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Art")) Then oNeueEntitie.Art = Container.Reader("Art").ToString
                                 Case "EMISNUMMER"
-                                    If Not Container.Reader.IsDBNull(11) Then oNeueEntitie.ALTATECNummer = CType(Container.Reader("ALTATECNummer"), Long)
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) Then oNeueEntitie.ALTATECNummer = CType(Container.Reader("ALTATECNummer"), Long)
                                 Case "BESPRECHUNGSTAG"
-                                    If Not Container.Reader.IsDBNull(12) Then oNeueEntitie.Besprechungstag = Container.Reader.GetDateTime("Besprechungstag")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Besprechungstag")) Then oNeueEntitie.Besprechungstag = Container.Reader.GetDateTime("Besprechungstag")
                                 Case "PROJEKTLEITER"
-                                    If Not Container.Reader.IsDBNull(13) Then oNeueEntitie.Projektleiter = Container.Reader("Projektleiter").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Projektleiter")) Then oNeueEntitie.Projektleiter = Container.Reader("Projektleiter").ToString
                                 Case "EINGANGSDATUM"
-                                    If Not Container.Reader.IsDBNull(14) Then oNeueEntitie.Eingangsdatum = Container.Reader.GetDateTime("Eingangsdatum")
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Eingangsdatum")) Then oNeueEntitie.Eingangsdatum = Container.Reader.GetDateTime("Eingangsdatum")
                                 Case "GESCHAETZTERUMSATZ"
-                                    If Not Container.Reader.IsDBNull(15) Then oNeueEntitie.GeschaetzterUmsatz = CType(Container.Reader("GeschaetzterUmsatz"), Double)
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("GeschaetzterUmsatz")) Then oNeueEntitie.GeschaetzterUmsatz = CType(Container.Reader("GeschaetzterUmsatz"), Double)
                                 Case "WAHRSCHEINLICHKEIT"
-                                    If Not Container.Reader.IsDBNull(16) Then oNeueEntitie.Wahrscheinlichkeit = Container.Reader("Wahrscheinlichkeit").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Wahrscheinlichkeit")) Then oNeueEntitie.Wahrscheinlichkeit = Container.Reader("Wahrscheinlichkeit").ToString
                                 Case "PRIORITÄT"
-                                    If Not Container.Reader.IsDBNull(17) Then oNeueEntitie.Priorität = Container.Reader("Priorität").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Priorität")) Then oNeueEntitie.Priorität = Container.Reader("Priorität").ToString
                                 Case "GRUPPE"
-                                    If Not Container.Reader.IsDBNull(18) Then oNeueEntitie.Gruppe = Container.Reader("Gruppe").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gruppe")) Then oNeueEntitie.Gruppe = Container.Reader("Gruppe").ToString
                                 Case "ANGEBOTSNUMMER"
-                                    If Not Container.Reader.IsDBNull(19) Then oNeueEntitie.Angebotsnummer = CType(Container.Reader("Angebotsnummer"), Long)
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Angebotsnummer")) Then oNeueEntitie.Angebotsnummer = CType(Container.Reader("Angebotsnummer"), Long)
                                 Case "AUFTRAGSNUMMER"
-                                    If Not Container.Reader.IsDBNull(20) Then oNeueEntitie.Auftragsnummer = CType(Container.Reader("Auftragsnummer"), Long)
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Auftragsnummer")) Then oNeueEntitie.Auftragsnummer = CType(Container.Reader("Auftragsnummer"), Long)
                             End Select
                         Next
                     End If

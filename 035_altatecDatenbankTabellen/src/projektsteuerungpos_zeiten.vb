@@ -157,19 +157,19 @@ Else
 For Each e As String In asFelder
 Select Case e.Trim()
 Case "ID"
-If Not dbc.Reader.IsDBNull(0) Then proj.ID = dbc.Reader("ID")
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("ID")) Then proj.ID = dbc.Reader("ID")
 Case "PSKOPF"
-If Not dbc.Reader.IsDBNull(1) Then proj.PSKopf = dbc.Reader("PSKopf")
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("PSKopf")) Then proj.PSKopf = dbc.Reader("PSKopf")
 Case "PSPOS"
-If Not dbc.Reader.IsDBNull(2) Then proj.PSPos = dbc.Reader("PSPos")
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("PSPos")) Then proj.PSPos = dbc.Reader("PSPos")
 Case "PHASE"
-If Not dbc.Reader.IsDBNull(3) Then proj.Phase = dbc.Reader("Phase").ToString()
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("Phase")) Then proj.Phase = dbc.Reader("Phase").ToString()
 Case "TSTAMP"
-If Not dbc.Reader.IsDBNull(4) Then proj.TStamp = dbc.Reader.GetDateTime("TStamp")
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("TStamp")) Then proj.TStamp = dbc.Reader.GetDateTime("TStamp")
 Case "BEGINN"
-If Not dbc.Reader.IsDBNull(5) Then proj.Beginn = dbc.Reader.GetDateTime("Beginn")
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("Beginn")) Then proj.Beginn = dbc.Reader.GetDateTime("Beginn")
 Case "ENDE"
-If Not dbc.Reader.IsDBNull(6) Then proj.Ende = dbc.Reader.GetDateTime("Ende")
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("Ende")) Then proj.Ende = dbc.Reader.GetDateTime("Ende")
 End Select
 Next
 End If

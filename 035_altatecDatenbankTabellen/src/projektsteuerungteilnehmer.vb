@@ -127,15 +127,15 @@ Else
 For Each e As String In asFelder
 Select Case e.Trim()
 Case "NUMMER"
-If Not dbc.Reader.IsDBNull(0) Then proj.Nummer = dbc.Reader("Nummer")
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("Nummer")) Then proj.Nummer = dbc.Reader("Nummer")
 Case "KOPFNUMMER"
-If Not dbc.Reader.IsDBNull(1) Then proj.KopfNummer = dbc.Reader("KopfNummer")
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("KopfNummer")) Then proj.KopfNummer = dbc.Reader("KopfNummer")
 Case "ANWENDER"
-If Not dbc.Reader.IsDBNull(2) Then proj.Anwender = dbc.Reader("Anwender").ToString()
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("Anwender")) Then proj.Anwender = dbc.Reader("Anwender").ToString()
 Case "JANEIN"
-If Not dbc.Reader.IsDBNull(3) Then proj.JaNein = CInt(dbc.Reader("JaNein"))
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("JaNein")) Then proj.JaNein = CInt(dbc.Reader("JaNein"))
 Case "TSTAMP"
-If Not dbc.Reader.IsDBNull(4) Then proj.TStamp = dbc.Reader.GetDateTime("TStamp")
+If Not dbc.Reader.IsDBNull(dbc.Reader.GetOrdinal("TStamp")) Then proj.TStamp = dbc.Reader.GetDateTime("TStamp")
 End Select
 Next
 End If

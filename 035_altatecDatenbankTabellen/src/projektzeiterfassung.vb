@@ -620,103 +620,103 @@ Public Class projektzeiterfassung
             For Each Feld As String In sOneFeld
               Select Case Feld.Trim
                 Case "NUMMER"
-                  If Not Data.Reader.IsDBNull(0) Then projektzeiterfassung.Nummer = Data.Reader("Nummer")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Nummer")) Then projektzeiterfassung.Nummer = Data.Reader("Nummer")
 
                 Case "DATUM"
-                  If Not Data.Reader.IsDBNull(1) Then projektzeiterfassung.Datum = Data.Reader.GetDateTime("Datum")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Datum")) Then projektzeiterfassung.Datum = Data.Reader.GetDateTime("Datum")
 
                 Case "VON"
-                  If Not Data.Reader.IsDBNull(2) Then projektzeiterfassung.Von = Data.Reader("Von").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Von")) Then projektzeiterfassung.Von = Data.Reader("Von").ToString
 
                 Case "BIS"
-                  If Not Data.Reader.IsDBNull(3) Then projektzeiterfassung.Bis = Data.Reader("Bis").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Bis")) Then projektzeiterfassung.Bis = Data.Reader("Bis").ToString
 
                 Case "MINUTEN"
-                  If Not Data.Reader.IsDBNull(4) Then projektzeiterfassung.Minuten = Data.Reader("Minuten")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Minuten")) Then projektzeiterfassung.Minuten = Data.Reader("Minuten")
 
                 Case "ANWENDER"
-                  If Not Data.Reader.IsDBNull(5) Then projektzeiterfassung.Anwender = Data.Reader("Anwender").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Anwender")) Then projektzeiterfassung.Anwender = Data.Reader("Anwender").ToString
 
                 Case "PROJEKTNUMMER"
-                  If Not Data.Reader.IsDBNull(6) Then projektzeiterfassung.Projektnummer = Data.Reader("Projektnummer").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Projektnummer")) Then projektzeiterfassung.Projektnummer = Data.Reader("Projektnummer").ToString
 
                 Case "PROJEKT"
-                  If Not Data.Reader.IsDBNull(7) Then projektzeiterfassung.Projekt = Data.Reader("Projekt").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Projekt")) Then projektzeiterfassung.Projekt = Data.Reader("Projekt").ToString
 
                 Case "TÄTIGKEIT"
-                  If Not Data.Reader.IsDBNull(8) Then projektzeiterfassung.Tätigkeit = Data.Reader("Tätigkeit").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Tätigkeit")) Then projektzeiterfassung.Tätigkeit = Data.Reader("Tätigkeit").ToString
 
                 Case "KATEGORIE"
-                  If Not Data.Reader.IsDBNull(9) Then projektzeiterfassung.Kategorie = Data.Reader("Kategorie").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Kategorie")) Then projektzeiterfassung.Kategorie = Data.Reader("Kategorie").ToString
 
                 Case "BEMERKUNG"
-                  If Not Data.Reader.IsDBNull(10) Then projektzeiterfassung.Bemerkung = Data.Reader("Bemerkung").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Bemerkung")) Then projektzeiterfassung.Bemerkung = Data.Reader("Bemerkung").ToString
 
                 Case "BERECHNENJN"
-                  If Not Data.Reader.IsDBNull(11) Then projektzeiterfassung.BerechnenJN = Data.Reader("BerechnenJN")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("BerechnenJN")) Then projektzeiterfassung.BerechnenJN = Data.Reader("BerechnenJN")
 
                 Case "UE47"
-                  If Not Data.Reader.IsDBNull(12) Then projektzeiterfassung.Ue47 = Data.Reader("Ue47")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Ue47")) Then projektzeiterfassung.Ue47 = Data.Reader("Ue47")
 
                 Case "UE48"
-                  If Not Data.Reader.IsDBNull(13) Then projektzeiterfassung.Ue48 = Data.Reader("Ue48")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Ue48")) Then projektzeiterfassung.Ue48 = Data.Reader("Ue48")
 
                 Case "UE49"
-                  If Not Data.Reader.IsDBNull(14) Then projektzeiterfassung.Ue49 = Data.Reader("Ue49")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Ue49")) Then projektzeiterfassung.Ue49 = Data.Reader("Ue49")
 
                 Case "UE50"
-                  If Not Data.Reader.IsDBNull(15) Then projektzeiterfassung.Ue50 = Data.Reader("Ue50")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Ue50")) Then projektzeiterfassung.Ue50 = Data.Reader("Ue50")
 
                 Case "EMISNUMMER"
-                  If Not Data.Reader.IsDBNull(16) Then projektzeiterfassung.ALTATECNummer = Data.Reader("ALTATECNummer")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("ALTATECNummer")) Then projektzeiterfassung.ALTATECNummer = Data.Reader("ALTATECNummer")
 
                 Case "FB"
-                  If Not Data.Reader.IsDBNull(17) Then projektzeiterfassung.FB = Data.Reader("FB").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("FB")) Then projektzeiterfassung.FB = Data.Reader("FB").ToString
 
                 Case "PROJEKTNUMMERNEU"
-                  If Not Data.Reader.IsDBNull(18) Then projektzeiterfassung.ProjektnummerNeu = Data.Reader("ProjektnummerNeu").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("ProjektnummerNeu")) Then projektzeiterfassung.ProjektnummerNeu = Data.Reader("ProjektnummerNeu").ToString
 
                 Case "AUFTRAGSNUMMER"
-                  If Not Data.Reader.IsDBNull(19) Then projektzeiterfassung.Auftragsnummer = Data.Reader("Auftragsnummer")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Auftragsnummer")) Then projektzeiterfassung.Auftragsnummer = Data.Reader("Auftragsnummer")
 
                 Case "STUNDENLOHN"
-                  If Not Data.Reader.IsDBNull(20) Then projektzeiterfassung.Stundenlohn = Data.Reader("Stundenlohn")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Stundenlohn")) Then projektzeiterfassung.Stundenlohn = Data.Reader("Stundenlohn")
 
                 Case "LOHNKOSTEN"
-                  If Not Data.Reader.IsDBNull(21) Then projektzeiterfassung.Lohnkosten = Data.Reader("Lohnkosten")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Lohnkosten")) Then projektzeiterfassung.Lohnkosten = Data.Reader("Lohnkosten")
 
                 Case "PAUSE"
-                  If Not Data.Reader.IsDBNull(22) Then projektzeiterfassung.Pause = Data.Reader("Pause")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Pause")) Then projektzeiterfassung.Pause = Data.Reader("Pause")
 
                 Case "TSTAMP"
-                  If Not Data.Reader.IsDBNull(23) Then projektzeiterfassung.TStamp = Data.Reader.GetDateTime("TStamp")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("TStamp")) Then projektzeiterfassung.TStamp = Data.Reader.GetDateTime("TStamp")
 
                 Case "BEARBEITER"
-                  If Not Data.Reader.IsDBNull(24) Then projektzeiterfassung.Bearbeiter = Data.Reader("Bearbeiter").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Bearbeiter")) Then projektzeiterfassung.Bearbeiter = Data.Reader("Bearbeiter").ToString
 
                 Case "ASP"
-                  If Not Data.Reader.IsDBNull(25) Then projektzeiterfassung.ASP = Data.Reader("ASP").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("ASP")) Then projektzeiterfassung.ASP = Data.Reader("ASP").ToString
 
                 Case "TÄTIGKEITSKATEGORIE"
-                  If Not Data.Reader.IsDBNull(26) Then projektzeiterfassung.Tätigkeitskategorie = Data.Reader("Tätigkeitskategorie").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Tätigkeitskategorie")) Then projektzeiterfassung.Tätigkeitskategorie = Data.Reader("Tätigkeitskategorie").ToString
 
                 Case "BERECHNEN"
-                  If Not Data.Reader.IsDBNull(27) Then projektzeiterfassung.Berechnen = Data.Reader("Berechnen").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Berechnen")) Then projektzeiterfassung.Berechnen = Data.Reader("Berechnen").ToString
 
                 Case "AUFSCHLAG"
-                  If Not Data.Reader.IsDBNull(28) Then projektzeiterfassung.Aufschlag = Data.Reader("Aufschlag").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Aufschlag")) Then projektzeiterfassung.Aufschlag = Data.Reader("Aufschlag").ToString
 
                 Case "ANDRUCKEN"
-                  If Not Data.Reader.IsDBNull(29) Then projektzeiterfassung.Andrucken = Data.Reader("Andrucken").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Andrucken")) Then projektzeiterfassung.Andrucken = Data.Reader("Andrucken").ToString
 
                 Case "TICKETNUMMER"
-                  If Not Data.Reader.IsDBNull(30) Then projektzeiterfassung.TicketNummer = Data.Reader("TicketNummer")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("TicketNummer")) Then projektzeiterfassung.TicketNummer = Data.Reader("TicketNummer")
 
                 Case "AUFTRAGSPOS"
-                  If Not Data.Reader.IsDBNull(31) Then projektzeiterfassung.AuftragsPos = Data.Reader("AuftragsPos").ToString
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("AuftragsPos")) Then projektzeiterfassung.AuftragsPos = Data.Reader("AuftragsPos").ToString
 
                 Case "AUFTRAGSPOSNUMMER"
-                  If Not Data.Reader.IsDBNull(32) Then projektzeiterfassung.AuftragsPosNummer = Data.Reader("AuftragsPosNummer")
+                  If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("AuftragsPosNummer")) Then projektzeiterfassung.AuftragsPosNummer = Data.Reader("AuftragsPosNummer")
 
               End Select
 

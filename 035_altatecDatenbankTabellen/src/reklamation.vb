@@ -495,79 +495,79 @@ Public Class reklamation
                         For Each strFeld As String In arrFelder
                             Select Case strFeld.Trim
                                 Case "NUMMER"
-                                    If Not DB.Reader.IsDBNull(0) Then Obj.Nummer = DB.Reader.Item("Nummer")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) Then Obj.Nummer = DB.Reader.Item("Nummer")
                                 Case "ARTIKELNUMMERINTERN"
-                                    If Not DB.Reader.IsDBNull(1) Then Obj.ArtikelnummerIntern = DB.Reader.Item("ArtikelnummerIntern")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ArtikelnummerIntern")) Then Obj.ArtikelnummerIntern = DB.Reader.Item("ArtikelnummerIntern")
                                 Case "ARTIKELNUMMERKUNDE"
-                                    If Not DB.Reader.IsDBNull(2) Then Obj.ArtikelnummerKunde = DB.Reader.Item("ArtikelnummerKunde").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ArtikelnummerKunde")) Then Obj.ArtikelnummerKunde = DB.Reader.Item("ArtikelnummerKunde").ToString
                                 Case "ARTIKELNUMMERLIEFERANT"
-                                    If Not DB.Reader.IsDBNull(3) Then Obj.ArtikelnummerLieferant = DB.Reader.Item("ArtikelnummerLieferant").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ArtikelnummerLieferant")) Then Obj.ArtikelnummerLieferant = DB.Reader.Item("ArtikelnummerLieferant").ToString
                                 Case "GEÄNDERT_VON"
-                                    If Not DB.Reader.IsDBNull(4) Then Obj.Geändert_Von = DB.Reader.Item("Geändert_Von").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Geändert_Von")) Then Obj.Geändert_Von = DB.Reader.Item("Geändert_Von").ToString
                                 Case "GEÄNDERT_AM"
-                                    If Not DB.Reader.IsDBNull(5) Then Obj.Geändert_Am = DB.Reader.GetDateTime("Geändert_Am")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Geändert_Am")) Then Obj.Geändert_Am = DB.Reader.GetDateTime("Geändert_Am")
                                 Case "ANGELEGT_VON"
-                                    If Not DB.Reader.IsDBNull(6) Then Obj.Angelegt_Von = DB.Reader.Item("Angelegt_Von").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Angelegt_Von")) Then Obj.Angelegt_Von = DB.Reader.Item("Angelegt_Von").ToString
                                 Case "ANGELEGT_AM"
-                                    If Not DB.Reader.IsDBNull(7) Then Obj.Angelegt_Am = DB.Reader.GetDateTime("Angelegt_Am")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Angelegt_Am")) Then Obj.Angelegt_Am = DB.Reader.GetDateTime("Angelegt_Am")
                                 Case "KUNDENNUMMER"
-                                    If Not DB.Reader.IsDBNull(8) Then Obj.Kundennummer = DB.Reader.Item("Kundennummer")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kundennummer")) Then Obj.Kundennummer = DB.Reader.Item("Kundennummer")
                                 Case "KUNDENANSCHRIFT"
-                                    If Not DB.Reader.IsDBNull(9) Then Obj.Kundenanschrift = DB.Reader.Item("Kundenanschrift").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kundenanschrift")) Then Obj.Kundenanschrift = DB.Reader.Item("Kundenanschrift").ToString
                                 Case "KUNDENANREDE"
-                                    If Not DB.Reader.IsDBNull(10) Then Obj.Kundenanrede = DB.Reader.Item("Kundenanrede").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kundenanrede")) Then Obj.Kundenanrede = DB.Reader.Item("Kundenanrede").ToString
                                 Case "LIEFERANTENNUMMER"
-                                    If Not DB.Reader.IsDBNull(11) Then Obj.Lieferantennummer = DB.Reader.Item("Lieferantennummer")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Lieferantennummer")) Then Obj.Lieferantennummer = DB.Reader.Item("Lieferantennummer")
                                 Case "LIEFERANTENANSCHRIFT"
-                                    If Not DB.Reader.IsDBNull(12) Then Obj.Lieferantenanschrift = DB.Reader.Item("Lieferantenanschrift").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Lieferantenanschrift")) Then Obj.Lieferantenanschrift = DB.Reader.Item("Lieferantenanschrift").ToString
                                 Case "LIEFERANTENANREDE"
-                                    If Not DB.Reader.IsDBNull(13) Then Obj.Lieferantenanrede = DB.Reader.Item("Lieferantenanrede").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Lieferantenanrede")) Then Obj.Lieferantenanrede = DB.Reader.Item("Lieferantenanrede").ToString
                                 Case "LIEFERANTENKUNDENNUMMER"
-                                    If Not DB.Reader.IsDBNull(14) Then Obj.LieferantenKundennummer = DB.Reader.Item("LieferantenKundennummer").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("LieferantenKundennummer")) Then Obj.LieferantenKundennummer = DB.Reader.Item("LieferantenKundennummer").ToString
                                 Case "MENGE"
-                                    If Not DB.Reader.IsDBNull(15) Then Obj.Menge = DB.Reader.Item("Menge").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Menge")) Then Obj.Menge = DB.Reader.Item("Menge").ToString
                                 Case "MENGENEINHEIT"
-                                    If Not DB.Reader.IsDBNull(16) Then Obj.Mengeneinheit = DB.Reader.Item("Mengeneinheit").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Mengeneinheit")) Then Obj.Mengeneinheit = DB.Reader.Item("Mengeneinheit").ToString
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not DB.Reader.IsDBNull(17) Then Obj.Artikelbezeichnung = DB.Reader.Item("Artikelbezeichnung").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Artikelbezeichnung")) Then Obj.Artikelbezeichnung = DB.Reader.Item("Artikelbezeichnung").ToString
                                 Case "BEMERKUNGEN"
-                                    If Not DB.Reader.IsDBNull(18) Then Obj.Bemerkungen = DB.Reader.Item("Bemerkungen").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Bemerkungen")) Then Obj.Bemerkungen = DB.Reader.Item("Bemerkungen").ToString
                                 Case "AUSDRUCK"
-                                    If Not DB.Reader.IsDBNull(19) Then Obj.Ausdruck = DB.Reader.GetDateTime("Ausdruck")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Ausdruck")) Then Obj.Ausdruck = DB.Reader.GetDateTime("Ausdruck")
                                 Case "ZURÜCKKUNDE"
-                                    If Not DB.Reader.IsDBNull(20) Then Obj.ZurückKunde = DB.Reader.GetDateTime("ZurückKunde")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ZurückKunde")) Then Obj.ZurückKunde = DB.Reader.GetDateTime("ZurückKunde")
                                 Case "VERSANDLIEFERANT"
-                                    If Not DB.Reader.IsDBNull(21) Then Obj.VersandLieferant = DB.Reader.GetDateTime("VersandLieferant")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("VersandLieferant")) Then Obj.VersandLieferant = DB.Reader.GetDateTime("VersandLieferant")
                                 Case "ZURÜCKLIEFERANT"
-                                    If Not DB.Reader.IsDBNull(22) Then Obj.ZurückLieferant = DB.Reader.GetDateTime("ZurückLieferant")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ZurückLieferant")) Then Obj.ZurückLieferant = DB.Reader.GetDateTime("ZurückLieferant")
                                 Case "VERSANDKUNDE"
-                                    If Not DB.Reader.IsDBNull(23) Then Obj.VersandKunde = DB.Reader.GetDateTime("VersandKunde")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("VersandKunde")) Then Obj.VersandKunde = DB.Reader.GetDateTime("VersandKunde")
                                 Case "ZUSATZBEMERKUNGEN"
-                                    If Not DB.Reader.IsDBNull(24) Then Obj.Zusatzbemerkungen = DB.Reader.Item("Zusatzbemerkungen").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Zusatzbemerkungen")) Then Obj.Zusatzbemerkungen = DB.Reader.Item("Zusatzbemerkungen").ToString
                                 Case "ABGESCHLOSSEN"
-                                    If Not DB.Reader.IsDBNull(25) Then Obj.Abgeschlossen = DB.Reader.Item("Abgeschlossen")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Abgeschlossen")) Then Obj.Abgeschlossen = DB.Reader.Item("Abgeschlossen")
                                 Case "LIEFERSCHEINLIEFERANT"
-                                    If Not DB.Reader.IsDBNull(26) Then Obj.LieferscheinLieferant = DB.Reader.Item("LieferscheinLieferant")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("LieferscheinLieferant")) Then Obj.LieferscheinLieferant = DB.Reader.Item("LieferscheinLieferant")
                                 Case "LIEFERSCHEINKUNDE"
-                                    If Not DB.Reader.IsDBNull(27) Then Obj.LieferscheinKunde = DB.Reader.Item("LieferscheinKunde")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("LieferscheinKunde")) Then Obj.LieferscheinKunde = DB.Reader.Item("LieferscheinKunde")
                                 Case "SERIENNUMMER"
-                                    If Not DB.Reader.IsDBNull(28) Then Obj.Seriennummer = DB.Reader.Item("Seriennummer").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Seriennummer")) Then Obj.Seriennummer = DB.Reader.Item("Seriennummer").ToString
                                 Case "RMANUMMER"
-                                    If Not DB.Reader.IsDBNull(29) Then Obj.RMANummer = DB.Reader.Item("RMANummer").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("RMANummer")) Then Obj.RMANummer = DB.Reader.Item("RMANummer").ToString
                                 Case "RECHNUNGSNUMMER"
-                                    If Not DB.Reader.IsDBNull(30) Then Obj.Rechnungsnummer = DB.Reader.Item("Rechnungsnummer").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Rechnungsnummer")) Then Obj.Rechnungsnummer = DB.Reader.Item("Rechnungsnummer").ToString
                                 Case "LIEFERSCHEINNUMMER"
-                                    If Not DB.Reader.IsDBNull(31) Then Obj.Lieferscheinnummer = DB.Reader.Item("Lieferscheinnummer").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Lieferscheinnummer")) Then Obj.Lieferscheinnummer = DB.Reader.Item("Lieferscheinnummer").ToString
                                 Case "LIEFERDATUM"
-                                    If Not DB.Reader.IsDBNull(32) Then Obj.Lieferdatum = DB.Reader.Item("Lieferdatum").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Lieferdatum")) Then Obj.Lieferdatum = DB.Reader.Item("Lieferdatum").ToString
                                 Case "WARENEINGANGKUNDE"
-                                    If Not DB.Reader.IsDBNull(33) Then Obj.WareneingangKunde = DB.Reader.GetDateTime("WareneingangKunde")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("WareneingangKunde")) Then Obj.WareneingangKunde = DB.Reader.GetDateTime("WareneingangKunde")
                                 Case "STATUS"
-                                    If Not DB.Reader.IsDBNull(34) Then Obj.Status = DB.Reader.Item("Status").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Status")) Then Obj.Status = DB.Reader.Item("Status").ToString
                                 Case "TSTAMP"
-                                    If Not DB.Reader.IsDBNull(35) Then Obj.TStamp = DB.Reader.GetDateTime("TStamp")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) Then Obj.TStamp = DB.Reader.GetDateTime("TStamp")
                                 Case "FIRMANR"
-                                    If Not DB.Reader.IsDBNull(36) Then Obj.FirmaNr = DB.Reader.Item("FirmaNr")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FirmaNr")) Then Obj.FirmaNr = DB.Reader.Item("FirmaNr")
                             End Select
                         Next
                     End If

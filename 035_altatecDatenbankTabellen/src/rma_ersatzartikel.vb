@@ -272,67 +272,67 @@ If Not Reader.IsDBNull(12) Then  'TSTAMP
              For Each sFeld As String In arFelder
                  Select Case sFeld.Trim
                      Case "NUMMER"
-                If Not Reader.IsDBNull(0) Then  'Nummer 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("Nummer")) Then  'Nummer 
                  x.Nummer = CLng(Reader("Nummer"))
                 End If
 
                      Case "RMAPOSNUMMER"
-                If Not Reader.IsDBNull(1) Then  'RmaPosNummer 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("RmaPosNummer")) Then  'RmaPosNummer 
                  x.RmaPosNummer = CLng(Reader("RmaPosNummer"))
                 End If
 
                      Case "INTERNEARTIKELNUMMER"
-                If Not Reader.IsDBNull(2) Then  'InterneArtikelNummer 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("InterneArtikelNummer")) Then  'InterneArtikelNummer 
                  x.InterneArtikelNummer = CLng(Reader("InterneArtikelNummer"))
                 End If
 
                      Case "ARTIKELNUMMERKUNDE"
-                If Not Reader.IsDBNull(3) Then  'ArtikelNummerKunde 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("ArtikelNummerKunde")) Then  'ArtikelNummerKunde 
                  x.ArtikelNummerKunde = Reader("ArtikelNummerKunde").ToString
                 End If
 
                      Case "ARTIKELBEZEICHNUNG"
-                If Not Reader.IsDBNull(4) Then  'ArtikelBezeichnung 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("ArtikelBezeichnung")) Then  'ArtikelBezeichnung 
                  x.ArtikelBezeichnung = Reader("ArtikelBezeichnung").ToString
                 End If
 
                      Case "SERIENNUMMER"
-                If Not Reader.IsDBNull(5) Then  'Seriennummer 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("Seriennummer")) Then  'Seriennummer 
                  x.Seriennummer = Reader("Seriennummer").ToString
                 End If
 
                      Case "MENGE"
-                If Not Reader.IsDBNull(6) Then  'Menge 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("Menge")) Then  'Menge 
                  x.Menge = CDbl(Reader("Menge"))
                 End If
 
                      Case "MENGENEINHEIT"
-                If Not Reader.IsDBNull(7) Then  'Mengeneinheit 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("Mengeneinheit")) Then  'Mengeneinheit 
                  x.Mengeneinheit = Reader("Mengeneinheit").ToString
                 End If
 
                      Case "ANGELEGT_AM"
-                If Not Reader.IsDBNull(8) Then  'Angelegt_Am 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("Angelegt_Am")) Then  'Angelegt_Am 
                  x.Angelegt_Am = Reader.GetDateTime("Angelegt_Am")
                 End If
 
                      Case "ANGELEGT_VON"
-                If Not Reader.IsDBNull(9) Then  'Angelegt_Von 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("Angelegt_Von")) Then  'Angelegt_Von 
                  x.Angelegt_Von = Reader("Angelegt_Von").ToString
                 End If
 
                      Case "GEAENDERT_AM"
-                If Not Reader.IsDBNull(10) Then  'Geaendert_Am 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("Geaendert_Am")) Then  'Geaendert_Am 
                  x.Geaendert_Am = Reader.GetDateTime("Geaendert_Am")
                 End If
 
                      Case "GEAENDERT_VON"
-                If Not Reader.IsDBNull(11) Then  'Geaendert_Von 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("Geaendert_Von")) Then  'Geaendert_Von 
                  x.Geaendert_Von = Reader("Geaendert_Von").ToString
                 End If
 
                      Case "TSTAMP"
-                If Not Reader.IsDBNull(12) Then  'TSTAMP 
+                If Not Reader.IsDBNull(Reader.GetOrdinal("TSTAMP")) Then  'TSTAMP 
                  x.TSTAMP = Reader.GetDateTime("TSTAMP")
                 End If
 

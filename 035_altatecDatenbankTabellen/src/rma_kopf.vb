@@ -412,115 +412,115 @@ Public Class rma_kopf
 						For Each FeldName In tmp
 							Select Case FeldName.Trim
 								Case "NUMMER"
-									If DBReader.Reader.IsDBNull(0) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("Nummer")) Then Continue For
 									tmp_rma_kopf.Nummer = DBReader.Reader("Nummer")
 									Continue For
 								Case "EMISNUMMER"
-									If DBReader.Reader.IsDBNull(1) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("ALTATECNummer")) Then Continue For
 									tmp_rma_kopf.ALTATECNummer = DBReader.Reader("ALTATECNummer")
 									Continue For
 								Case "ASPNUMMER"
-									If DBReader.Reader.IsDBNull(2) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("ASPNummer")) Then Continue For
 									tmp_rma_kopf.ASPNummer = DBReader.Reader("ASPNummer")
 									Continue For
 								Case "ASPNAME"
-									If DBReader.Reader.IsDBNull(3) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("ASPName")) Then Continue For
 									tmp_rma_kopf.ASPName = DBReader.Reader("ASPName").ToString
 									Continue For
 								Case "ANGELEGT_AM"
-									If DBReader.Reader.IsDBNull(4) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("Angelegt_Am")) Then Continue For
 									tmp_rma_kopf.Angelegt_Am = DBReader.Reader.GetDateTime("Angelegt_Am")
 									Continue For
 								Case "ANGELEGT_VON"
-									If DBReader.Reader.IsDBNull(5) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("Angelegt_Von")) Then Continue For
 									tmp_rma_kopf.Angelegt_Von = DBReader.Reader("Angelegt_Von").ToString
 									Continue For
 								Case "GEAENDERT_AM"
-									If DBReader.Reader.IsDBNull(6) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("Geaendert_Am")) Then Continue For
 									tmp_rma_kopf.Geaendert_Am = DBReader.Reader.GetDateTime("Geaendert_Am")
 									Continue For
 								Case "GEAENDERT_VON"
-									If DBReader.Reader.IsDBNull(7) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("Geaendert_Von")) Then Continue For
 									tmp_rma_kopf.Geaendert_Von = DBReader.Reader("Geaendert_Von").ToString
 									Continue For
 								Case "STATUSGELIEFERT"
-									If DBReader.Reader.IsDBNull(8) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("StatusGeliefert")) Then Continue For
 									tmp_rma_kopf.StatusGeliefert = DBReader.Reader("StatusGeliefert")
 									Continue For
 								Case "STATUSZURUECKLIEFERANT"
-									If DBReader.Reader.IsDBNull(9) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("StatusZurueckLieferant")) Then Continue For
 									tmp_rma_kopf.StatusZurueckLieferant = DBReader.Reader("StatusZurueckLieferant")
 									Continue For
 								Case "STAUTSZURUECKANKUNDE"
-									If DBReader.Reader.IsDBNull(10) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("StautsZurueckAnKunde")) Then Continue For
 									tmp_rma_kopf.StautsZurueckAnKunde = DBReader.Reader("StautsZurueckAnKunde")
 									Continue For
 								Case "STATUSABGESCHLOSSEN"
-									If DBReader.Reader.IsDBNull(11) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("StatusAbgeschlossen")) Then Continue For
 									tmp_rma_kopf.StatusAbgeschlossen = DBReader.Reader("StatusAbgeschlossen")
 									Continue For
 								Case "RMANUMMERLIEFERANT"
-									If DBReader.Reader.IsDBNull(12) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("RmaNummerLieferant")) Then Continue For
 									tmp_rma_kopf.RmaNummerLieferant = DBReader.Reader("RmaNummerLieferant").ToString
 									Continue For
 								Case "BEMERKUNGEN"
-									If DBReader.Reader.IsDBNull(13) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("Bemerkungen")) Then Continue For
 									tmp_rma_kopf.Bemerkungen = DBReader.Reader("Bemerkungen").ToString
 									Continue For
 								Case "KUNDENNRLIEFERANT"
-									If DBReader.Reader.IsDBNull(14) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("KundenNrLieferant")) Then Continue For
 									tmp_rma_kopf.KundenNrLieferant = DBReader.Reader("KundenNrLieferant").ToString
 									Continue For
 								Case "DATUMVERSANDANLIEFERANT"
-									If DBReader.Reader.IsDBNull(15) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("DatumVersandAnLieferant")) Then Continue For
 									tmp_rma_kopf.DatumVersandAnLieferant = DBReader.Reader.GetDateTime("DatumVersandAnLieferant")
 									Continue For
 								Case "DATUMWAREZURUECK"
-									If DBReader.Reader.IsDBNull(16) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("DatumWareZurueck")) Then Continue For
 									tmp_rma_kopf.DatumWareZurueck = DBReader.Reader.GetDateTime("DatumWareZurueck")
 									Continue For
 								Case "ERINNERNAM"
-									If DBReader.Reader.IsDBNull(17) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("ErinnernAm")) Then Continue For
 									tmp_rma_kopf.ErinnernAm = DBReader.Reader.GetDateTime("ErinnernAm")
 									Continue For
 								Case "TSTAMP"
-									If DBReader.Reader.IsDBNull(18) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("TStamp")) Then Continue For
 									tmp_rma_kopf.TStamp = DBReader.Reader.GetDateTime("TStamp")
 									Continue For
 								Case "TELEFAXANWAHLSTRING"
-									If DBReader.Reader.IsDBNull(19) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("TelefaxAnwahlString")) Then Continue For
 									tmp_rma_kopf.TelefaxAnwahlString = DBReader.Reader("TelefaxAnwahlString").ToString
 									Continue For
 								Case "DRUCKLOGO"
-									If DBReader.Reader.IsDBNull(20) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("DruckLogo")) Then Continue For
 									tmp_rma_kopf.DruckLogo = DBReader.Reader("DruckLogo")
 									Continue For
 								Case "LIEFERANTADRESSE"
-									If DBReader.Reader.IsDBNull(21) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("LieferantAdresse")) Then Continue For
 									tmp_rma_kopf.LieferantAdresse = DBReader.Reader("LieferantAdresse").ToString
 									Continue For
 								Case "LIEFERANTANREDE"
-									If DBReader.Reader.IsDBNull(22) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("LieferantAnrede")) Then Continue For
 									tmp_rma_kopf.LieferantAnrede = DBReader.Reader("LieferantAnrede").ToString
 									Continue For
 								Case "TICKETNUMMER"
-									If DBReader.Reader.IsDBNull(23) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("TicketNummer")) Then Continue For
 									tmp_rma_kopf.TicketNummer = DBReader.Reader("TicketNummer")
 									Continue For
 								Case "SPRACHE"
-									If DBReader.Reader.IsDBNull(24) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("Sprache")) Then Continue For
 									tmp_rma_kopf.Sprache = DBReader.Reader("Sprache").ToString
 									Continue For
 								Case "LIEFERANSCHRIFT"
-									If DBReader.Reader.IsDBNull(25) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("Lieferanschrift")) Then Continue For
 									tmp_rma_kopf.Lieferanschrift = DBReader.Reader("Lieferanschrift").ToString
 									Continue For
 								Case "LIEFERFB"
-									If DBReader.Reader.IsDBNull(26) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("LieferFB")) Then Continue For
 									tmp_rma_kopf.LieferFB = DBReader.Reader("LieferFB").ToString
 									Continue For
 								Case "PARENTRMA"
-									If DBReader.Reader.IsDBNull(27) Then Continue For
+									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("ParentRMA")) Then Continue For
 									tmp_rma_kopf.ParentRMA = DBReader.Reader("ParentRMA")
 									Continue For
 							End Select

@@ -987,251 +987,251 @@ Public Function Getrma_pos(ByVal sFelder as String, ByVal WhereBediengung as str
                         'robuster, bessere Performance
                         Select Case Feld.Trim
                             Case "NUMMER"
-                                If Not container.Reader.IsDBNull(0) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) then
                                     itm.Nummer = container.Reader.Item("Nummer")
                                 End If
                             Case "RMAKOPFNUMMER"
-                                If Not container.Reader.IsDBNull(1) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RmaKopfNummer")) then
                                     itm.RmaKopfNummer = container.Reader.Item("RmaKopfNummer")
                                 End If
                             Case "RMANUMMER"
-                                If Not container.Reader.IsDBNull(2) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RmaNummer")) then
                                     itm.RmaNummer = container.Reader.Item("RmaNummer").ToString
                                 End If
                             Case "EMISNUMMERKUNDE"
-                                If Not container.Reader.IsDBNull(3) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummerKunde")) then
                                     itm.ALTATECNummerKunde = container.Reader.Item("ALTATECNummerKunde")
                                 End If
                             Case "ASPNUMMER"
-                                If Not container.Reader.IsDBNull(4) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ASPNummer")) then
                                     itm.ASPNummer = container.Reader.Item("ASPNummer")
                                 End If
                             Case "ARTIKELNUMMER"
-                                If Not container.Reader.IsDBNull(5) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Artikelnummer")) then
                                     itm.Artikelnummer = container.Reader.Item("Artikelnummer")
                                 End If
                             Case "ARTIKELNUMMERKUNDE"
-                                If Not container.Reader.IsDBNull(6) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ArtikelNummerKunde")) then
                                     itm.ArtikelNummerKunde = container.Reader.Item("ArtikelNummerKunde").ToString
                                 End If
                             Case "ARTIKELNUMMERLIEFERANT"
-                                If Not container.Reader.IsDBNull(7) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ArtikelnummerLieferant")) then
                                     itm.ArtikelnummerLieferant = container.Reader.Item("ArtikelnummerLieferant").ToString
                                 End If
                             Case "SERIENNUMMER"
-                                If Not container.Reader.IsDBNull(8) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Seriennummer")) then
                                     itm.Seriennummer = container.Reader.Item("Seriennummer").ToString
                                 End If
                             Case "SERIENNUMMERNEU"
-                                If Not container.Reader.IsDBNull(9) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("SeriennummerNeu")) then
                                     itm.SeriennummerNeu = container.Reader.Item("SeriennummerNeu").ToString
                                 End If
                             Case "MENGE"
-                                If Not container.Reader.IsDBNull(10) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Menge")) then
                                     itm.Menge = container.Reader.Item("Menge")
                                 End If
                             Case "MENGENEINHEIT"
-                                If Not container.Reader.IsDBNull(11) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Mengeneinheit")) then
                                     itm.Mengeneinheit = container.Reader.Item("Mengeneinheit").ToString
                                 End If
                             Case "ARTIKELBEZEICHNUNG"
-                                If Not container.Reader.IsDBNull(12) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Artikelbezeichnung")) then
                                     itm.Artikelbezeichnung = container.Reader.Item("Artikelbezeichnung").ToString
                                 End If
                             Case "ANGELEGT_AM"
-                                If Not container.Reader.IsDBNull(13) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Angelegt_Am")) then
                                     itm.Angelegt_Am = container.Reader.GetDateTime("Angelegt_Am")
                                 End If
                             Case "ANGELEGT_VON"
-                                If Not container.Reader.IsDBNull(14) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Angelegt_Von")) then
                                     itm.Angelegt_Von = container.Reader.Item("Angelegt_Von").ToString
                                 End If
                             Case "GEAENDERT_AM"
-                                If Not container.Reader.IsDBNull(15) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Geaendert_Am")) then
                                     itm.Geaendert_Am = container.Reader.GetDateTime("Geaendert_Am")
                                 End If
                             Case "GEAENDERT_VON"
-                                If Not container.Reader.IsDBNull(16) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Geaendert_Von")) then
                                     itm.Geaendert_Von = container.Reader.Item("Geaendert_Von").ToString
                                 End If
                             Case "BESTELLNUMMER"
-                                If Not container.Reader.IsDBNull(17) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellnummer")) then
                                     itm.Bestellnummer = container.Reader.Item("Bestellnummer")
                                 End If
                             Case "BESTELLDATUM"
-                                If Not container.Reader.IsDBNull(18) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestelldatum")) then
                                     itm.Bestelldatum = container.Reader.GetDateTime("Bestelldatum")
                                 End If
                             Case "AUFTRAGSNUMMER"
-                                If Not container.Reader.IsDBNull(19) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Auftragsnummer")) then
                                     itm.Auftragsnummer = container.Reader.Item("Auftragsnummer")
                                 End If
                             Case "RECHNUNGSNUMMER"
-                                If Not container.Reader.IsDBNull(20) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Rechnungsnummer")) then
                                     itm.Rechnungsnummer = container.Reader.Item("Rechnungsnummer").ToString
                                 End If
                             Case "BESCHREIBUNGDEFEKT"
-                                If Not container.Reader.IsDBNull(21) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("BeschreibungDefekt")) then
                                     itm.BeschreibungDefekt = container.Reader.Item("BeschreibungDefekt").ToString
                                 End If
                             Case "BESCHREIBUNGLIEFERANT"
-                                If Not container.Reader.IsDBNull(22) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("BeschreibungLieferant")) then
                                     itm.BeschreibungLieferant = container.Reader.Item("BeschreibungLieferant").ToString
                                 End If
                             Case "ZURUECKVONLIEFERANT"
-                                If Not container.Reader.IsDBNull(23) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ZurueckVonLieferant")) then
                                     itm.ZurueckVonLieferant = container.Reader.Item("ZurueckVonLieferant")
                                 End If
                             Case "LIEFERSCHEINANKUNDE"
-                                If Not container.Reader.IsDBNull(24) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LieferscheinAnKunde")) then
                                     itm.LieferscheinAnKunde = container.Reader.Item("LieferscheinAnKunde")
                                 End If
                             Case "DATUMWARENEINGANG"
-                                If Not container.Reader.IsDBNull(25) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("DatumWareneingang")) then
                                     itm.DatumWareneingang = container.Reader.GetDateTime("DatumWareneingang")
                                 End If
                             Case "DATUMDRUCKBELEGKUNDE"
-                                If Not container.Reader.IsDBNull(26) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("DatumDruckBelegKunde")) then
                                     itm.DatumDruckBelegKunde = container.Reader.GetDateTime("DatumDruckBelegKunde")
                                 End If
                             Case "DATUMWARENAUSGANG"
-                                If Not container.Reader.IsDBNull(27) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("DatumWarenausgang")) then
                                     itm.DatumWarenausgang = container.Reader.GetDateTime("DatumWarenausgang")
                                 End If
                             Case "REPARATUR_AUSTAUSCH"
-                                If Not container.Reader.IsDBNull(28) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Reparatur_Austausch")) then
                                     itm.Reparatur_Austausch = container.Reader.Item("Reparatur_Austausch")
                                 End If
                             Case "ERSATZANKUNDE"
-                                If Not container.Reader.IsDBNull(29) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ErsatzAnKunde")) then
                                     itm.ErsatzAnKunde = container.Reader.Item("ErsatzAnKunde")
                                 End If
                             Case "LEIHANKUNDE"
-                                If Not container.Reader.IsDBNull(30) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LeihAnKunde")) then
                                     itm.LeihAnKunde = container.Reader.Item("LeihAnKunde")
                                 End If
                             Case "REPARATURANKUNDE"
-                                If Not container.Reader.IsDBNull(31) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ReparaturAnKunde")) then
                                     itm.ReparaturAnKunde = container.Reader.Item("ReparaturAnKunde")
                                 End If
                             Case "WAREABGEBUCHT"
-                                If Not container.Reader.IsDBNull(32) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("WareAbgebucht")) then
                                     itm.WareAbgebucht = container.Reader.Item("WareAbgebucht")
                                 End If
                             Case "WAREZUGEBUCHT"
-                                If Not container.Reader.IsDBNull(33) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("WareZugebucht")) then
                                     itm.WareZugebucht = container.Reader.Item("WareZugebucht")
                                 End If
                             Case "TSTAMP"
-                                If Not container.Reader.IsDBNull(34) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) then
                                     itm.TStamp = container.Reader.GetDateTime("TStamp")
                                 End If
                             Case "KUNDENADRESSE"
-                                If Not container.Reader.IsDBNull(35) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kundenadresse")) then
                                     itm.Kundenadresse = container.Reader.Item("Kundenadresse").ToString
                                 End If
                             Case "KUNDENANREDE"
-                                If Not container.Reader.IsDBNull(36) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KundenAnrede")) then
                                     itm.KundenAnrede = container.Reader.Item("KundenAnrede").ToString
                                 End If
                             Case "GARANTIESTATUS"
-                                If Not container.Reader.IsDBNull(37) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GarantieStatus")) then
                                     itm.GarantieStatus = container.Reader.Item("GarantieStatus")
                                 End If
                             Case "CHARGENNUMMER"
-                                If Not container.Reader.IsDBNull(38) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ChargenNummer")) then
                                     itm.ChargenNummer = container.Reader.Item("ChargenNummer").ToString
                                 End If
                             Case "KOSTEN"
-                                If Not container.Reader.IsDBNull(39) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Kosten")) then
                                     itm.Kosten = container.Reader.Item("Kosten").ToString
                                 End If
                             Case "BESCHREIBUNGDEFEKTEN"
-                                If Not container.Reader.IsDBNull(40) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("BeschreibungDefektEN")) then
                                     itm.BeschreibungDefektEN = container.Reader.Item("BeschreibungDefektEN").ToString
                                 End If
                             Case "BESCHREIBUNGLIEFERANTEN"
-                                If Not container.Reader.IsDBNull(41) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("BeschreibungLieferantEN")) then
                                     itm.BeschreibungLieferantEN = container.Reader.Item("BeschreibungLieferantEN").ToString
                                 End If
                             Case "KAUFDATUMKUNDE"
-                                If Not container.Reader.IsDBNull(42) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KaufdatumKunde")) then
                                     itm.KaufdatumKunde = container.Reader.GetDateTime("KaufdatumKunde")
                                 End If
                             Case "TICKETNUMMER"
-                                If Not container.Reader.IsDBNull(43) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TicketNummer")) then
                                     itm.TicketNummer = container.Reader.Item("TicketNummer")
                                 End If
                             Case "AKTIV"
-                                If Not container.Reader.IsDBNull(44) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Aktiv")) then
                                     itm.Aktiv = container.Reader.Item("Aktiv")
                                 End If
                             Case "ANKUFTBEILIEFERANT"
-                                If Not container.Reader.IsDBNull(45) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AnkuftBeiLieferant")) then
                                     itm.AnkuftBeiLieferant = container.Reader.GetDateTime("AnkuftBeiLieferant")
                                 End If
                             Case "DATUMRUECKLIEFERUNG"
-                                If Not container.Reader.IsDBNull(46) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("DatumRuecklieferung")) then
                                     itm.DatumRuecklieferung = container.Reader.GetDateTime("DatumRuecklieferung")
                                 End If
                             Case "INTERNEBEMERKUNG"
-                                If Not container.Reader.IsDBNull(47) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("InterneBemerkung")) then
                                     itm.InterneBemerkung = container.Reader.Item("InterneBemerkung").ToString
                                 End If
                             Case "BESTELLNRKUNDE"
-                                If Not container.Reader.IsDBNull(48) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("BestellNrKunde")) then
                                     itm.BestellNrKunde = container.Reader.Item("BestellNrKunde").ToString
                                 End If
                             Case "FEHLERBESCHREIBUNGHERSTELLER"
-                                If Not container.Reader.IsDBNull(49) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("FehlerbeschreibungHersteller")) then
                                     itm.FehlerbeschreibungHersteller = container.Reader.Item("FehlerbeschreibungHersteller").ToString
                                 End If
                             Case "EMISNUMMERLIEFERANT"
-                                If Not container.Reader.IsDBNull(50) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummerLieferant")) then
                                     itm.ALTATECNummerLieferant = container.Reader.Item("ALTATECNummerLieferant")
                                 End If
                             Case "OHNEFEHLER"
-                                If Not container.Reader.IsDBNull(51) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("OhneFehler")) then
                                     itm.OhneFehler = container.Reader.Item("OhneFehler")
                                 End If
                             Case "SNBESTAETIGT"
-                                If Not container.Reader.IsDBNull(52) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("SNBestaetigt")) then
                                     itm.SNBestaetigt = container.Reader.Item("SNBestaetigt")
                                 End If
                             Case "PROFORMABETRAG"
-                                If Not container.Reader.IsDBNull(53) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ProformaBetrag")) then
                                     itm.ProformaBetrag = container.Reader.Item("ProformaBetrag")
                                 End If
                             Case "DATUMWARENEINGANGMANDANT"
-                                If Not container.Reader.IsDBNull(54) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("DatumWareneingangMandant")) then
                                     itm.DatumWareneingangMandant = container.Reader.GetDateTime("DatumWareneingangMandant")
                                 End If
                             Case "FB1"
-                                If Not container.Reader.IsDBNull(55) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("FB1")) then
                                     itm.FB1 = container.Reader.Item("FB1").ToString
                                 End If
                             Case "ANSPRECHPARTNER"
-                                If Not container.Reader.IsDBNull(56) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Ansprechpartner")) then
                                     itm.Ansprechpartner = container.Reader.Item("Ansprechpartner").ToString
                                 End If
                             Case "ZURUECKANKUNDE"
-                                If Not container.Reader.IsDBNull(57) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ZurueckAnKunde")) then
                                     itm.ZurueckAnKunde = container.Reader.Item("ZurueckAnKunde")
                                 End If
                             Case "ERSATZARTIKEL"
-                                If Not container.Reader.IsDBNull(58) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ErsatzArtikel")) then
                                     itm.ErsatzArtikel = container.Reader.Item("ErsatzArtikel")
                                 End If
                             Case "ABGESCHLOSSEN"
-                                If Not container.Reader.IsDBNull(59) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Abgeschlossen")) then
                                     itm.Abgeschlossen = container.Reader.Item("Abgeschlossen")
                                 End If
                             Case "STORNIERT"
-                                If Not container.Reader.IsDBNull(60) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Storniert")) then
                                     itm.Storniert = container.Reader.Item("Storniert")
                                 End If
                             Case "AUFTRAGPOSNR"
-                                If Not container.Reader.IsDBNull(61) then
+                                If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AuftragPosNr")) then
                                     itm.AuftragPosNr = container.Reader.Item("AuftragPosNr")
                                 End If
                         End Select

@@ -384,91 +384,91 @@ Public Class rohstoffe
 
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not container.Reader.IsDBNull(0) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
                                         temp.Nummer = container.Reader.Item("Nummer")
                                     End If
                                 Case "IARTIKELNUMMER"
-                                    If Not container.Reader.IsDBNull(1) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("iArtikelNummer")) Then
                                         temp.iArtikelNummer = container.Reader.Item("iArtikelNummer")
                                     End If
                                 Case "DMENGE"
-                                    If Not container.Reader.IsDBNull(2) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dMenge")) Then
                                         temp.dMenge = container.Reader.Item("dMenge")
                                     End If
                                 Case "ANGELEGTAM"
-                                    If Not container.Reader.IsDBNull(3) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AngelegtAm")) Then
                                         temp.AngelegtAm = container.Reader.Item("AngelegtAm").ToString
                                     End If
                                 Case "ANGELEGTVON"
-                                    If Not container.Reader.IsDBNull(4) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AngelegtVon")) Then
                                         temp.AngelegtVon = container.Reader.Item("AngelegtVon").ToString
                                     End If
                                 Case "GEAENDERTAM"
-                                    If Not container.Reader.IsDBNull(5) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GeaendertAm")) Then
                                         temp.GeaendertAm = container.Reader.Item("GeaendertAm").ToString
                                     End If
                                 Case "GEAENDERTVON"
-                                    If Not container.Reader.IsDBNull(6) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GeaendertVon")) Then
                                         temp.GeaendertVon = container.Reader.Item("GeaendertVon").ToString
                                     End If
                                 Case "DTMENGE"
-                                    If Not container.Reader.IsDBNull(7) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dTMenge")) Then
                                         temp.dTMenge = container.Reader.Item("dTMenge")
                                     End If
                                 Case "DTBREITE"
-                                    If Not container.Reader.IsDBNull(8) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dTBreite")) Then
                                         temp.dTBreite = container.Reader.Item("dTBreite")
                                     End If
                                 Case "DTSTAERKE"
-                                    If Not container.Reader.IsDBNull(9) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dTStaerke")) Then
                                         temp.dTStaerke = container.Reader.Item("dTStaerke")
                                     End If
                                 Case "DTLAENGE"
-                                    If Not container.Reader.IsDBNull(10) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dTLaenge")) Then
                                         temp.dTLaenge = container.Reader.Item("dTLaenge")
                                     End If
                                 Case "BESTELLNUMMER"
-                                    If Not container.Reader.IsDBNull(11) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellnummer")) Then
                                         temp.Bestellnummer = container.Reader.Item("Bestellnummer")
                                     End If
                                 Case "BESTELLDATUM"
-                                    If Not container.Reader.IsDBNull(12) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestelldatum")) Then
                                         temp.Bestelldatum = container.Reader.Item("Bestelldatum").ToString
                                     End If
                                 Case "EMISNUMMER"
-                                    If Not container.Reader.IsDBNull(13) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then
                                         temp.ALTATECNummer = container.Reader.Item("ALTATECNummer")
                                     End If
                                 Case "LIEFERANT"
-                                    If Not container.Reader.IsDBNull(14) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Lieferant")) Then
                                         temp.Lieferant = container.Reader.Item("Lieferant").ToString
                                     End If
                                 Case "DQM"
-                                    If Not container.Reader.IsDBNull(15) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dQM")) Then
                                         temp.dQM = container.Reader.Item("dQM")
                                     End If
                                 Case "GELOESCHTAM"
-                                    If Not container.Reader.IsDBNull(16) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GeloeschtAm")) Then
                                         temp.GeloeschtAm = container.Reader.Item("GeloeschtAm").ToString
                                     End If
                                 Case "GELOESCHTVON"
-                                    If Not container.Reader.IsDBNull(17) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GeloeschtVon")) Then
                                         temp.GeloeschtVon = container.Reader.Item("GeloeschtVon").ToString
                                     End If
                                 Case "DEK"
-                                    If Not container.Reader.IsDBNull(18) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("dEK")) Then
                                         temp.dEK = container.Reader.Item("dEK")
                                     End If
                                 Case "ROHSTOFFE"
-                                    If Not container.Reader.IsDBNull(19) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Rohstoffe")) Then
                                         temp.Rohstoffe = container.Reader.Item("Rohstoffe")
                                     End If
                                 Case "TSTAMP"
-                                    If Not container.Reader.IsDBNull(20) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
                                         temp.TStamp = container.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "GEDRUCKTJN"
-                                    If Not container.Reader.IsDBNull(21) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GedrucktJN")) Then
                                         temp.GedrucktJN = container.Reader.Item("GedrucktJN")
                                     End If
 

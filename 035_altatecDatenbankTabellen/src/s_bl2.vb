@@ -100,13 +100,13 @@ Public Class s_bl2
                         For Each feld As String In listOfFields
                             Select Case feld.Trim
                                 Case "NUMMER"
-                                    If Not con.Reader.IsDBNull(0) Then tmp.Nummer = CType(con.Reader.Item("Nummer"), Long)
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Nummer")) Then tmp.Nummer = CType(con.Reader.Item("Nummer"), Long)
                                 Case "BUNDESLAND"
-                                    If Not con.Reader.IsDBNull(1) Then tmp.Bundesland = con.Reader.Item("Bundesland").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Bundesland")) Then tmp.Bundesland = con.Reader.Item("Bundesland").ToString
                                 Case "LAND"
-                                    If Not con.Reader.IsDBNull(2) Then tmp.Land = con.Reader.Item("Land").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Land")) Then tmp.Land = con.Reader.Item("Land").ToString
                                 Case "TSTAMP"
-                                    If Not con.Reader.IsDBNull(3) Then tmp.TStamp = con.Reader.GetDateTime("TStamp")
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("TStamp")) Then tmp.TStamp = con.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -167,19 +167,19 @@ Public Class s_fftermine
                         For Each Feld As String In SelFelder
                             Select Case Feld.Trim
                                 Case "ID"
-                                    If tmpcon.Reader.IsDBNull(0) = False Then Satz.ID = CType(tmpcon.Reader("ID"), Int64)
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("ID")) = False Then Satz.ID = CType(tmpcon.Reader("ID"), Int64)
                                 Case "BUNDESLAND"
-                                    If tmpcon.Reader.IsDBNull(1) = False Then Satz.bundesland = tmpcon.Reader("bundesland").ToString
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("bundesland")) = False Then Satz.bundesland = tmpcon.Reader("bundesland").ToString
                                 Case "JAHR"
-                                    If tmpcon.Reader.IsDBNull(2) = False Then Satz.jahr = tmpcon.Reader("jahr").ToString
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("jahr")) = False Then Satz.jahr = tmpcon.Reader("jahr").ToString
                                 Case "BESCHREIBUNG"
-                                    If tmpcon.Reader.IsDBNull(3) = False Then Satz.beschreibung = tmpcon.Reader("beschreibung").ToString
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("beschreibung")) = False Then Satz.beschreibung = tmpcon.Reader("beschreibung").ToString
                                 Case "DATUM"
-                                    If tmpcon.Reader.IsDBNull(4) = False Then Satz.datum = tmpcon.Reader.GetDateTime("datum")
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("datum")) = False Then Satz.datum = tmpcon.Reader.GetDateTime("datum")
                                 Case "TYP"
-                                    If tmpcon.Reader.IsDBNull(5) = False Then Satz.typ = CType(tmpcon.Reader("typ"), Int32)
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("typ")) = False Then Satz.typ = CType(tmpcon.Reader("typ"), Int32)
                                 Case "TSTAMP"
-                                    If tmpcon.Reader.IsDBNull(6) = False Then Satz.TStamp = tmpcon.Reader.GetDateTime("TStamp")
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("TStamp")) = False Then Satz.TStamp = tmpcon.Reader.GetDateTime("TStamp")
                             End Select
                         Next
 

@@ -111,11 +111,11 @@ Public Class s_gruppen
                         For Each Feld As String In SelFelder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If tmpcon.Reader.IsDBNull(0) = False Then Satz.Nummer = CType(tmpcon.Reader("Nummer"), Int64)
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("Nummer")) = False Then Satz.Nummer = CType(tmpcon.Reader("Nummer"), Int64)
                                 Case "GRUPPE"
-                                    If tmpcon.Reader.IsDBNull(1) = False Then Satz.Gruppe = tmpcon.Reader("Gruppe").ToString
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("Gruppe")) = False Then Satz.Gruppe = tmpcon.Reader("Gruppe").ToString
                                 Case "TSTAMP"
-                                    If tmpcon.Reader.IsDBNull(2) = False Then Satz.TStamp = tmpcon.Reader.GetDateTime("TStamp")
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("TStamp")) = False Then Satz.TStamp = tmpcon.Reader.GetDateTime("TStamp")
                             End Select
                         Next
 

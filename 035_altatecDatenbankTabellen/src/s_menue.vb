@@ -167,19 +167,19 @@ Public Class s_menue
                         For Each Feld As String In SelFelder
                             Select Case Feld.Trim
                                 Case "USER"
-                                    If tmpcon.Reader.IsDBNull(0) = False Then Satz.User = tmpcon.Reader("User").ToString
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("User")) = False Then Satz.User = tmpcon.Reader("User").ToString
                                 Case "MENUE"
-                                    If tmpcon.Reader.IsDBNull(1) = False Then Satz.Menue = tmpcon.Reader("Menue").ToString
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("Menue")) = False Then Satz.Menue = tmpcon.Reader("Menue").ToString
                                 Case "MENUEPUNKT"
-                                    If tmpcon.Reader.IsDBNull(2) = False Then Satz.Menuepunkt = tmpcon.Reader("Menuepunkt").ToString
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("Menuepunkt")) = False Then Satz.Menuepunkt = tmpcon.Reader("Menuepunkt").ToString
                                 Case "FAVORIT"
-                                    If tmpcon.Reader.IsDBNull(3) = False Then Satz.Favorit = CType(tmpcon.Reader("Favorit"), Int32)
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("Favorit")) = False Then Satz.Favorit = CType(tmpcon.Reader("Favorit"), Int32)
                                 Case "AKTIV"
-                                    If tmpcon.Reader.IsDBNull(4) = False Then Satz.Aktiv = CType(tmpcon.Reader("Aktiv"), Int32)
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("Aktiv")) = False Then Satz.Aktiv = CType(tmpcon.Reader("Aktiv"), Int32)
                                 Case "HAUPTMENUE"
-                                    If tmpcon.Reader.IsDBNull(5) = False Then Satz.Hauptmenue = CType(tmpcon.Reader("Hauptmenue"), Int32)
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("Hauptmenue")) = False Then Satz.Hauptmenue = CType(tmpcon.Reader("Hauptmenue"), Int32)
                                 Case "TSTAMP"
-                                    If tmpcon.Reader.IsDBNull(6) = False Then Satz.TStamp = tmpcon.Reader.GetDateTime("TStamp")
+                                    If tmpcon.Reader.IsDBNull(tmpcon.Reader.GetOrdinal("TStamp")) = False Then Satz.TStamp = tmpcon.Reader.GetDateTime("TStamp")
                             End Select
                         Next
 

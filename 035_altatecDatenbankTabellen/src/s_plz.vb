@@ -123,12 +123,12 @@ Public Class s_plz
                     Else
                         For Each strFeld In FelderListe
                             Select Case strFeld.Trim
-                                Case "NUMMER" : If Not container.Reader.IsDBNull(0) Then newT.Nummer = container.Reader.Item("Nummer")
-                                Case "NEUEPLZ" : If Not container.Reader.IsDBNull(1) Then newT.NeuePLZ = container.Reader.Item("NeuePLZ").ToString
-                                Case "STADT" : If Not container.Reader.IsDBNull(2) Then newT.Stadt = container.Reader.Item("Stadt").ToString
-                                Case "STADTTEIL" : If Not container.Reader.IsDBNull(3) Then newT.Stadtteil = container.Reader.Item("Stadtteil").ToString
-                                Case "LAND" : If Not container.Reader.IsDBNull(4) Then newT.Land = container.Reader.Item("Land").ToString
-                                Case "TSTAMP" : If Not container.Reader.IsDBNull(5) Then newT.TStamp = container.Reader.GetDateTime("TStamp")
+                                Case "NUMMER" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then newT.Nummer = container.Reader.Item("Nummer")
+                                Case "NEUEPLZ" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("NeuePLZ")) Then newT.NeuePLZ = container.Reader.Item("NeuePLZ").ToString
+                                Case "STADT" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Stadt")) Then newT.Stadt = container.Reader.Item("Stadt").ToString
+                                Case "STADTTEIL" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Stadtteil")) Then newT.Stadtteil = container.Reader.Item("Stadtteil").ToString
+                                Case "LAND" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Land")) Then newT.Land = container.Reader.Item("Land").ToString
+                                Case "TSTAMP" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then newT.TStamp = container.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -84,9 +84,9 @@ Public Class s_region
                     Else
                         For Each strFeld In FelderListe
                             Select Case strFeld.Trim
-                                Case "NUMMER" : If Not container.Reader.IsDBNull(0) Then newT.Nummer = container.Reader.Item("Nummer")
-                                Case "BUNDESLAND" : If Not container.Reader.IsDBNull(1) Then newT.Bundesland = container.Reader.Item("Bundesland").ToString
-                                Case "TSTAMP" : If Not container.Reader.IsDBNull(2) Then newT.TStamp = container.Reader.GetDateTime("TStamp")
+                                Case "NUMMER" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then newT.Nummer = container.Reader.Item("Nummer")
+                                Case "BUNDESLAND" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bundesland")) Then newT.Bundesland = container.Reader.Item("Bundesland").ToString
+                                Case "TSTAMP" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then newT.TStamp = container.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -163,15 +163,15 @@ Public Class s_spesen
                     Else
                         For Each strFeld In FelderListe
                             Select Case strFeld.Trim
-                                Case "NUMMER" : If Not container.Reader.IsDBNull(0) Then newT.Nummer = container.Reader.Item("Nummer")
-                                Case "LAND" : If Not container.Reader.IsDBNull(1) Then newT.Land = container.Reader.Item("Land").ToString
-                                Case "ZAHL24STD" : If Not container.Reader.IsDBNull(2) Then newT.Zahl24std = container.Reader.Item("Zahl24std")
-                                Case "ZAHL14STD" : If Not container.Reader.IsDBNull(3) Then newT.Zahl14std = container.Reader.Item("Zahl14std")
-                                Case "ZAHL8STD" : If Not container.Reader.IsDBNull(4) Then newT.Zahl8std = container.Reader.Item("Zahl8std")
-                                Case "NACHT" : If Not container.Reader.IsDBNull(5) Then newT.Nacht = container.Reader.Item("Nacht")
-                                Case "ABZUGEUR" : If Not container.Reader.IsDBNull(6) Then newT.AbzugEUR = container.Reader.Item("AbzugEUR")
-                                Case "ABZUGPROZENT" : If Not container.Reader.IsDBNull(7) Then newT.AbzugProzent = container.Reader.Item("AbzugProzent")
-                                Case "TSTAMP" : If Not container.Reader.IsDBNull(8) Then newT.TStamp = container.Reader.GetDateTime("TStamp")
+                                Case "NUMMER" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then newT.Nummer = container.Reader.Item("Nummer")
+                                Case "LAND" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Land")) Then newT.Land = container.Reader.Item("Land").ToString
+                                Case "ZAHL24STD" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Zahl24std")) Then newT.Zahl24std = container.Reader.Item("Zahl24std")
+                                Case "ZAHL14STD" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Zahl14std")) Then newT.Zahl14std = container.Reader.Item("Zahl14std")
+                                Case "ZAHL8STD" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Zahl8std")) Then newT.Zahl8std = container.Reader.Item("Zahl8std")
+                                Case "NACHT" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nacht")) Then newT.Nacht = container.Reader.Item("Nacht")
+                                Case "ABZUGEUR" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AbzugEUR")) Then newT.AbzugEUR = container.Reader.Item("AbzugEUR")
+                                Case "ABZUGPROZENT" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AbzugProzent")) Then newT.AbzugProzent = container.Reader.Item("AbzugProzent")
+                                Case "TSTAMP" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then newT.TStamp = container.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -110,13 +110,13 @@ Public Class s_vorwahl_ort
                         For Each feld As String In Felder
                             Select Case feld.Trim
                                 Case "NUMMER"
-                                    If Not db.Reader.IsDBNull(0) Then _1_s_vorwahl_ort.Nummer = db.Reader("Nummer")
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Nummer")) Then _1_s_vorwahl_ort.Nummer = db.Reader("Nummer")
                                 Case "VORWAHL"
-                                    If Not db.Reader.IsDBNull(1) Then _1_s_vorwahl_ort.Vorwahl = db.Reader("Vorwahl").ToString
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Vorwahl")) Then _1_s_vorwahl_ort.Vorwahl = db.Reader("Vorwahl").ToString
                                 Case "ORT"
-                                    If Not db.Reader.IsDBNull(2) Then _1_s_vorwahl_ort.Ort = db.Reader("Ort").ToString
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Ort")) Then _1_s_vorwahl_ort.Ort = db.Reader("Ort").ToString
                                 Case "TSTAMP"
-                                    If Not db.Reader.IsDBNull(3) Then _1_s_vorwahl_ort.TStamp = db.Reader.GetDateTime("TStamp")
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("TStamp")) Then _1_s_vorwahl_ort.TStamp = db.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -367,79 +367,79 @@ Public Class schulungenkopf
                         For Each itm As String In Felder
                             Select Case itm.Trim
                                 Case "NUMMER"
-                                    If dbcontainer.Reader.IsDBNull(0) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("Nummer")) = False Then
                                         itmschulungenkopf.Nummer = dbcontainer.Reader.Item("Nummer")
                                     End If
                                 Case "LEITER"
-                                    If dbcontainer.Reader.IsDBNull(1) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("Leiter")) = False Then
                                         itmschulungenkopf.Leiter = dbcontainer.Reader.Item("Leiter").ToString
                                     End If
                                 Case "DATUM"
-                                    If dbcontainer.Reader.IsDBNull(2) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("Datum")) = False Then
                                         itmschulungenkopf.Datum = dbcontainer.Reader.GetDateTime("Datum")
                                     End If
                                 Case "VON"
-                                    If dbcontainer.Reader.IsDBNull(3) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("Von")) = False Then
                                         itmschulungenkopf.Von = dbcontainer.Reader.Item("Von").ToString
                                     End If
                                 Case "BIS"
-                                    If dbcontainer.Reader.IsDBNull(4) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("Bis")) = False Then
                                         itmschulungenkopf.Bis = dbcontainer.Reader.Item("Bis").ToString
                                     End If
                                 Case "PAUSEVON"
-                                    If dbcontainer.Reader.IsDBNull(5) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("PauseVon")) = False Then
                                         itmschulungenkopf.PauseVon = dbcontainer.Reader.Item("PauseVon").ToString
                                     End If
                                 Case "PAUSEBIS"
-                                    If dbcontainer.Reader.IsDBNull(6) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("PauseBis")) = False Then
                                         itmschulungenkopf.PauseBis = dbcontainer.Reader.Item("PauseBis").ToString
                                     End If
                                 Case "ORT"
-                                    If dbcontainer.Reader.IsDBNull(7) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("Ort")) = False Then
                                         itmschulungenkopf.Ort = dbcontainer.Reader.Item("Ort").ToString
                                     End If
                                 Case "THEMA"
-                                    If dbcontainer.Reader.IsDBNull(8) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("Thema")) = False Then
                                         itmschulungenkopf.Thema = dbcontainer.Reader.Item("Thema").ToString
                                     End If
                                 Case "BESCHREIBUNG"
-                                    If dbcontainer.Reader.IsDBNull(9) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("Beschreibung")) = False Then
                                         itmschulungenkopf.Beschreibung = dbcontainer.Reader.Item("Beschreibung").ToString
                                     End If
                                 Case "KOSTEN"
-                                    If dbcontainer.Reader.IsDBNull(10) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("Kosten")) = False Then
                                         itmschulungenkopf.Kosten = dbcontainer.Reader.Item("Kosten").ToString
                                     End If
                                 Case "ANGELEGTAM"
-                                    If dbcontainer.Reader.IsDBNull(11) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("AngelegtAm")) = False Then
                                         itmschulungenkopf.AngelegtAm = dbcontainer.Reader.GetDateTime("AngelegtAm")
                                     End If
                                 Case "ANGELEGTVON"
-                                    If dbcontainer.Reader.IsDBNull(12) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("AngelegtVon")) = False Then
                                         itmschulungenkopf.AngelegtVon = dbcontainer.Reader.Item("AngelegtVon").ToString
                                     End If
                                 Case "GEÄNDERTAM"
-                                    If dbcontainer.Reader.IsDBNull(13) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("GeändertAm")) = False Then
                                         itmschulungenkopf.GeändertAm = dbcontainer.Reader.GetDateTime("GeändertAm")
                                     End If
                                 Case "GEÄNDERTVON"
-                                    If dbcontainer.Reader.IsDBNull(14) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("GeändertVon")) = False Then
                                         itmschulungenkopf.GeändertVon = dbcontainer.Reader.Item("GeändertVon").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If dbcontainer.Reader.IsDBNull(15) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("TStamp")) = False Then
                                         itmschulungenkopf.TStamp = dbcontainer.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "INTERNEBEMERKUNG"
-                                    If dbcontainer.Reader.IsDBNull(16) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("InterneBemerkung")) = False Then
                                         itmschulungenkopf.InterneBemerkung = dbcontainer.Reader.Item("InterneBemerkung").ToString
                                     End If
                                 Case "VERANSTALTUNGSART"
-                                    If dbcontainer.Reader.IsDBNull(17) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("Veranstaltungsart")) = False Then
                                         itmschulungenkopf.Veranstaltungsart = dbcontainer.Reader.Item("Veranstaltungsart").ToString
                                     End If
                                 Case "ANZTEILNEHMER"
-                                    If dbcontainer.Reader.IsDBNull(18) = False Then
+                                    If dbcontainer.Reader.IsDBNull(dbcontainer.Reader.GetOrdinal("AnzTeilnehmer")) = False Then
                                         itmschulungenkopf.AnzTeilnehmer = dbcontainer.Reader.Item("AnzTeilnehmer")
                                     End If
                             End Select

@@ -370,83 +370,83 @@ End Sub
                         For Each Feldname As String In aFelder
                             Select Case Feldname.Trim()
                                 Case "NUMMER"
-                                    If Dispo.Reader.IsDBNull(0) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("Nummer")) = False Then
                                     tmpschulungenpos.Nummer = Dispo.Reader("Nummer")
                                     End If
                                 Case "KOPFNUMMER"
-                                    If Dispo.Reader.IsDBNull(1) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("KopfNummer")) = False Then
                                     tmpschulungenpos.KopfNummer = Dispo.Reader("KopfNummer")
                                     End If
                                 Case "EMISNUMMER"
-                                    If Dispo.Reader.IsDBNull(2) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("ALTATECNummer")) = False Then
                                     tmpschulungenpos.ALTATECNummer = Dispo.Reader("ALTATECNummer")
                                     End If
                                 Case "ASPNUMMER"
-                                    If Dispo.Reader.IsDBNull(3) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("ASPNummer")) = False Then
                                     tmpschulungenpos.ASPNummer = Dispo.Reader("ASPNummer")
                                     End If
                                 Case "FIRMA"
-                                    If Dispo.Reader.IsDBNull(4) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("Firma")) = False Then
                                     tmpschulungenpos.Firma = Dispo.Reader("Firma").ToString()
                                     End If
                                 Case "ASPNAME"
-                                    If Dispo.Reader.IsDBNull(5) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("ASPName")) = False Then
                                     tmpschulungenpos.ASPName = Dispo.Reader("ASPName").ToString()
                                     End If
                                 Case "TELEFON"
-                                    If Dispo.Reader.IsDBNull(6) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("Telefon")) = False Then
                                     tmpschulungenpos.Telefon = Dispo.Reader("Telefon").ToString()
                                     End If
                                 Case "TELEFAX"
-                                    If Dispo.Reader.IsDBNull(7) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("Telefax")) = False Then
                                     tmpschulungenpos.Telefax = Dispo.Reader("Telefax").ToString()
                                     End If
                                 Case "EMAIL"
-                                    If Dispo.Reader.IsDBNull(8) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("Email")) = False Then
                                     tmpschulungenpos.Email = Dispo.Reader("Email").ToString()
                                     End If
                                 Case "BEZAHLTJN"
-                                    If Dispo.Reader.IsDBNull(9) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("BezahltJN")) = False Then
                                     tmpschulungenpos.BezahltJN = Dispo.Reader("BezahltJN")
                                     End If
                                 Case "ZUSAGEJN"
-                                    If Dispo.Reader.IsDBNull(10) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("ZusageJN")) = False Then
                                     tmpschulungenpos.ZusageJN = Dispo.Reader("ZusageJN")
                                     End If
                                 Case "TEILGENOMMENJN"
-                                    If Dispo.Reader.IsDBNull(11) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("TeilgenommenJN")) = False Then
                                     tmpschulungenpos.TeilgenommenJN = Dispo.Reader("TeilgenommenJN")
                                     End If
                                 Case "EINLADUNGGESENDETJN"
-                                    If Dispo.Reader.IsDBNull(12) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("EinladungGesendetJN")) = False Then
                                     tmpschulungenpos.EinladungGesendetJN = Dispo.Reader("EinladungGesendetJN")
                                     End If
                                 Case "ANGELEGTAM"
-                                    If Dispo.Reader.IsDBNull(13) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("AngelegtAm")) = False Then
                                     tmpschulungenpos.AngelegtAm = Dispo.Reader.GetDateTime("AngelegtAm")
                                     End If
                                 Case "ANGELEGTVON"
-                                    If Dispo.Reader.IsDBNull(14) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("AngelegtVon")) = False Then
                                     tmpschulungenpos.AngelegtVon = Dispo.Reader("AngelegtVon").ToString()
                                     End If
                                 Case "GEÄNDERTAM"
-                                    If Dispo.Reader.IsDBNull(15) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("GeändertAm")) = False Then
                                     tmpschulungenpos.GeändertAm = Dispo.Reader.GetDateTime("GeändertAm")
                                     End If
                                 Case "GEÄNDERTVON"
-                                    If Dispo.Reader.IsDBNull(16) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("GeändertVon")) = False Then
                                     tmpschulungenpos.GeändertVon = Dispo.Reader("GeändertVon").ToString()
                                     End If
                                 Case "TSTAMP"
-                                    If Dispo.Reader.IsDBNull(17) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("TStamp")) = False Then
                                     tmpschulungenpos.TStamp = Dispo.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "INTERNEBEMERKUNG"
-                                    If Dispo.Reader.IsDBNull(18) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("InterneBemerkung")) = False Then
                                     tmpschulungenpos.InterneBemerkung = Dispo.Reader("InterneBemerkung").ToString()
                                     End If
                                 Case "TEILNAHMEBESTÄTIGUNG"
-                                    If Dispo.Reader.IsDBNull(19) = False Then
+                                    If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("Teilnahmebestätigung")) = False Then
                                     tmpschulungenpos.Teilnahmebestätigung = Dispo.Reader("Teilnahmebestätigung")
                                     End If
                             End Select

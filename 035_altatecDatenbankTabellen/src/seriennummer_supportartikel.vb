@@ -160,21 +160,21 @@ Public Class seriennummer_supportartikel
                         For Each Select_Item In sFelderList
                             Select Case Select_Item.Trim
                                 Case "NUMMER"
-                                    If Not tmd.Reader.IsDBNull(0) Then ent.Nummer = tmd.Reader("Nummer")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Nummer")) Then ent.Nummer = tmd.Reader("Nummer")
                                 Case "INTERNEAUFTRAGPOSNUMMER"
-                                    If Not tmd.Reader.IsDBNull(1) Then ent.InterneAuftragPosNummer = tmd.Reader("InterneAuftragPosNummer")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("InterneAuftragPosNummer")) Then ent.InterneAuftragPosNummer = tmd.Reader("InterneAuftragPosNummer")
                                 Case "INTERNEARTIKELNUMMER"
-                                    If Not tmd.Reader.IsDBNull(2) Then ent.InterneArtikelNummer = tmd.Reader("InterneArtikelNummer")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("InterneArtikelNummer")) Then ent.InterneArtikelNummer = tmd.Reader("InterneArtikelNummer")
                                 Case "BEMERKUNG"
-                                    If Not tmd.Reader.IsDBNull(3) Then ent.Bemerkung = tmd.Reader("Bemerkung").ToString
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Bemerkung")) Then ent.Bemerkung = tmd.Reader("Bemerkung").ToString
                                 Case "SERIENNUMMER"
-                                    If Not tmd.Reader.IsDBNull(4) Then ent.Seriennummer = tmd.Reader("Seriennummer").ToString
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Seriennummer")) Then ent.Seriennummer = tmd.Reader("Seriennummer").ToString
                                 Case "STARTDATUM"
-                                    If Not tmd.Reader.IsDBNull(5) Then ent.Startdatum = tmd.Reader.GetDateTime("Startdatum")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Startdatum")) Then ent.Startdatum = tmd.Reader.GetDateTime("Startdatum")
                                 Case "ENDDATUM"
-                                    If Not tmd.Reader.IsDBNull(6) Then ent.Enddatum = tmd.Reader.GetDateTime("Enddatum")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Enddatum")) Then ent.Enddatum = tmd.Reader.GetDateTime("Enddatum")
                                 Case "TSTAMP"
-                                    If Not tmd.Reader.IsDBNull(7) Then ent.TStamp = tmd.Reader.GetDateTime("TStamp")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("TStamp")) Then ent.TStamp = tmd.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -872,131 +872,131 @@ Public Class seriennummern
                         For Each TempName In Felder
                             Select Case TempName.Trim
                                 Case "NUMMER"
-                                    If Not Container.Reader.IsDBNull(0) Then tmp.Nummer = CLng(Container.Reader.Item("Nummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then tmp.Nummer = CLng(Container.Reader.Item("Nummer"))
                                 Case "INTERNEARTIKELNUMMER"
-                                    If Not Container.Reader.IsDBNull(1) Then tmp.InterneArtikelNummer = CLng(Container.Reader.Item("InterneArtikelNummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InterneArtikelNummer")) Then tmp.InterneArtikelNummer = CLng(Container.Reader.Item("InterneArtikelNummer"))
                                 Case "INTERNESTELLPLATZNUMMER"
-                                    If Not Container.Reader.IsDBNull(2) Then tmp.InterneStellplatzNummer = CLng(Container.Reader.Item("InterneStellplatzNummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InterneStellplatzNummer")) Then tmp.InterneStellplatzNummer = CLng(Container.Reader.Item("InterneStellplatzNummer"))
                                 Case "INTERNEAUFTRAGSNUMMERNUMMER"
-                                    If Not Container.Reader.IsDBNull(3) Then tmp.InterneAuftragsnummerNummer = CLng(Container.Reader.Item("InterneAuftragsnummerNummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InterneAuftragsnummerNummer")) Then tmp.InterneAuftragsnummerNummer = CLng(Container.Reader.Item("InterneAuftragsnummerNummer"))
                                 Case "INTERNEEMISNUMMER"
-                                    If Not Container.Reader.IsDBNull(4) Then tmp.InterneALTATECNummer = CLng(Container.Reader.Item("InterneALTATECNummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InterneALTATECNummer")) Then tmp.InterneALTATECNummer = CLng(Container.Reader.Item("InterneALTATECNummer"))
                                 Case "SERIENNUMMER"
-                                    If Not Container.Reader.IsDBNull(5) Then tmp.Seriennummer = Container.Reader.Item("Seriennummer").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Seriennummer")) Then tmp.Seriennummer = Container.Reader.Item("Seriennummer").ToString
                                 Case "INTERNEPOSNUMMER"
-                                    If Not Container.Reader.IsDBNull(6) Then tmp.InternePosNummer = CLng(Container.Reader.Item("InternePosNummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InternePosNummer")) Then tmp.InternePosNummer = CLng(Container.Reader.Item("InternePosNummer"))
                                 Case "ENDKUNDEEMISNUMMER"
-                                    If Not Container.Reader.IsDBNull(7) Then tmp.EndkundeALTATECNummer = CLng(Container.Reader.Item("EndkundeALTATECNummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("EndkundeALTATECNummer")) Then tmp.EndkundeALTATECNummer = CLng(Container.Reader.Item("EndkundeALTATECNummer"))
                                 Case "DATUM"
-                                    If Not Container.Reader.IsDBNull(8) Then tmp.Datum = CDate(Container.Reader.GetDateTime("Datum"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Datum")) Then tmp.Datum = CDate(Container.Reader.GetDateTime("Datum"))
                                 Case "BESTELLNUMMER"
-                                    If Not Container.Reader.IsDBNull(9) Then tmp.Bestellnummer = CLng(Container.Reader.Item("Bestellnummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Bestellnummer")) Then tmp.Bestellnummer = CLng(Container.Reader.Item("Bestellnummer"))
                                 Case "LIEFERANTENNUMMER"
-                                    If Not Container.Reader.IsDBNull(10) Then tmp.Lieferantennummer = CLng(Container.Reader.Item("Lieferantennummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Lieferantennummer")) Then tmp.Lieferantennummer = CLng(Container.Reader.Item("Lieferantennummer"))
                                 Case "BEMERKUNG"
-                                    If Not Container.Reader.IsDBNull(11) Then tmp.Bemerkung = Container.Reader.Item("Bemerkung").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Bemerkung")) Then tmp.Bemerkung = Container.Reader.Item("Bemerkung").ToString
                                 Case "PANUMMER"
-                                    If Not Container.Reader.IsDBNull(12) Then tmp.PANummer = CLng(Container.Reader.Item("PANummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("PANummer")) Then tmp.PANummer = CLng(Container.Reader.Item("PANummer"))
                                 Case "USER"
-                                    If Not Container.Reader.IsDBNull(13) Then tmp.User = Container.Reader.Item("User").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("User")) Then tmp.User = Container.Reader.Item("User").ToString
                                 Case "SNGEDRUCKTJN"
-                                    If Not Container.Reader.IsDBNull(14) Then tmp.SNGedrucktJN = CInt(Container.Reader.Item("SNGedrucktJN"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SNGedrucktJN")) Then tmp.SNGedrucktJN = CInt(Container.Reader.Item("SNGedrucktJN"))
                                 Case "TSTAMP"
-                                    If Not Container.Reader.IsDBNull(15) Then tmp.TStamp = CDate(Container.Reader.GetDateTime("TStamp"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then tmp.TStamp = CDate(Container.Reader.GetDateTime("TStamp"))
                                 Case "ANGELEGTAM"
-                                    If Not Container.Reader.IsDBNull(16) Then tmp.Angelegtam = Container.Reader.Item("Angelegtam").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Angelegtam")) Then tmp.Angelegtam = Container.Reader.Item("Angelegtam").ToString
                                 Case "ANGELEGTVON"
-                                    If Not Container.Reader.IsDBNull(17) Then tmp.Angelegtvon = Container.Reader.Item("Angelegtvon").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Angelegtvon")) Then tmp.Angelegtvon = Container.Reader.Item("Angelegtvon").ToString
                                 Case "GEÄNDERTAM"
-                                    If Not Container.Reader.IsDBNull(18) Then tmp.Geändertam = Container.Reader.Item("Geändertam").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Geändertam")) Then tmp.Geändertam = Container.Reader.Item("Geändertam").ToString
                                 Case "GEÄNDERTVON"
-                                    If Not Container.Reader.IsDBNull(19) Then tmp.Geändertvon = Container.Reader.Item("Geändertvon").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Geändertvon")) Then tmp.Geändertvon = Container.Reader.Item("Geändertvon").ToString
                                 Case "AUFSTELLUNGSORT"
-                                    If Not Container.Reader.IsDBNull(20) Then tmp.Aufstellungsort = Container.Reader.Item("Aufstellungsort").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Aufstellungsort")) Then tmp.Aufstellungsort = Container.Reader.Item("Aufstellungsort").ToString
                                 Case "GERÄTETYP"
-                                    If Not Container.Reader.IsDBNull(21) Then tmp.Gerätetyp = Container.Reader.Item("Gerätetyp").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gerätetyp")) Then tmp.Gerätetyp = Container.Reader.Item("Gerätetyp").ToString
                                 Case "GEBÄUDE"
-                                    If Not Container.Reader.IsDBNull(22) Then tmp.Gebäude = Container.Reader.Item("Gebäude").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gebäude")) Then tmp.Gebäude = Container.Reader.Item("Gebäude").ToString
                                 Case "ANSPRECHPARTNER"
-                                    If Not Container.Reader.IsDBNull(23) Then tmp.Ansprechpartner = Container.Reader.Item("Ansprechpartner").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ansprechpartner")) Then tmp.Ansprechpartner = Container.Reader.Item("Ansprechpartner").ToString
                                 Case "BESCHREIBUNG2"
-                                    If Not Container.Reader.IsDBNull(24) Then tmp.Beschreibung2 = Container.Reader.Item("Beschreibung2").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Beschreibung2")) Then tmp.Beschreibung2 = Container.Reader.Item("Beschreibung2").ToString
                                 Case "GEKAUFTAM"
-                                    If Not Container.Reader.IsDBNull(25) Then tmp.Gekauftam = Container.Reader.Item("Gekauftam").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Gekauftam")) Then tmp.Gekauftam = Container.Reader.Item("Gekauftam").ToString
                                 Case "INSTALLIERTAM"
-                                    If Not Container.Reader.IsDBNull(26) Then tmp.Installiertam = Container.Reader.Item("Installiertam").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Installiertam")) Then tmp.Installiertam = Container.Reader.Item("Installiertam").ToString
                                 Case "STATUS"
-                                    If Not Container.Reader.IsDBNull(27) Then tmp.Status = Container.Reader.Item("Status").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Status")) Then tmp.Status = Container.Reader.Item("Status").ToString
                                 Case "WARTUNGJN"
-                                    If Not Container.Reader.IsDBNull(28) Then tmp.WartungJN = CInt(Container.Reader.Item("WartungJN"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WartungJN")) Then tmp.WartungJN = CInt(Container.Reader.Item("WartungJN"))
                                 Case "WARTUNGANRUFE"
-                                    If Not Container.Reader.IsDBNull(29) Then tmp.WartungAnrufe = Container.Reader.Item("WartungAnrufe").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WartungAnrufe")) Then tmp.WartungAnrufe = Container.Reader.Item("WartungAnrufe").ToString
                                 Case "WARTUNGBEGINN"
-                                    If Not Container.Reader.IsDBNull(30) Then tmp.WartungBeginn = Container.Reader.Item("WartungBeginn").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WartungBeginn")) Then tmp.WartungBeginn = Container.Reader.Item("WartungBeginn").ToString
                                 Case "WARTUNGENDE"
-                                    If Not Container.Reader.IsDBNull(31) Then tmp.WartungEnde = Container.Reader.Item("WartungEnde").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WartungEnde")) Then tmp.WartungEnde = Container.Reader.Item("WartungEnde").ToString
                                 Case "AUFTRAGSDATUM"
-                                    If Not Container.Reader.IsDBNull(32) Then tmp.Auftragsdatum = Container.Reader.Item("Auftragsdatum").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Auftragsdatum")) Then tmp.Auftragsdatum = Container.Reader.Item("Auftragsdatum").ToString
                                 Case "AUFTRAGSNUMMER"
-                                    If Not Container.Reader.IsDBNull(33) Then tmp.Auftragsnummer = Container.Reader.Item("Auftragsnummer").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Auftragsnummer")) Then tmp.Auftragsnummer = Container.Reader.Item("Auftragsnummer").ToString
                                 Case "LIEFERDATUM"
-                                    If Not Container.Reader.IsDBNull(34) Then tmp.Lieferdatum = Container.Reader.Item("Lieferdatum").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Lieferdatum")) Then tmp.Lieferdatum = Container.Reader.Item("Lieferdatum").ToString
                                 Case "INBETRIEBNAHMEDATUM"
-                                    If Not Container.Reader.IsDBNull(35) Then tmp.Inbetriebnahmedatum = Container.Reader.Item("Inbetriebnahmedatum").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Inbetriebnahmedatum")) Then tmp.Inbetriebnahmedatum = Container.Reader.Item("Inbetriebnahmedatum").ToString
                                 Case "ABNAHMEDATUM"
-                                    If Not Container.Reader.IsDBNull(36) Then tmp.Abnahmedatum = Container.Reader.Item("Abnahmedatum").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Abnahmedatum")) Then tmp.Abnahmedatum = Container.Reader.Item("Abnahmedatum").ToString
                                 Case "GARANTIEDATUM"
-                                    If Not Container.Reader.IsDBNull(37) Then tmp.Garantiedatum = Container.Reader.Item("Garantiedatum").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Garantiedatum")) Then tmp.Garantiedatum = Container.Reader.Item("Garantiedatum").ToString
                                 Case "WARTUNGBERECHNETBIS"
-                                    If Not Container.Reader.IsDBNull(38) Then tmp.WartungBerechnetBis = Container.Reader.Item("WartungBerechnetBis").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WartungBerechnetBis")) Then tmp.WartungBerechnetBis = Container.Reader.Item("WartungBerechnetBis").ToString
                                 Case "DAUERTAGE"
-                                    If Not Container.Reader.IsDBNull(39) Then tmp.DauerTage = Container.Reader.Item("DauerTage").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("DauerTage")) Then tmp.DauerTage = Container.Reader.Item("DauerTage").ToString
                                 Case "PROJEKTNUMMER"
-                                    If Not Container.Reader.IsDBNull(40) Then tmp.ProjektNummer = Container.Reader.Item("ProjektNummer").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ProjektNummer")) Then tmp.ProjektNummer = Container.Reader.Item("ProjektNummer").ToString
                                 Case "BEMERKUNG2"
-                                    If Not Container.Reader.IsDBNull(41) Then tmp.Bemerkung2 = Container.Reader.Item("Bemerkung2").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Bemerkung2")) Then tmp.Bemerkung2 = Container.Reader.Item("Bemerkung2").ToString
                                 Case "BEMERKUNG3"
-                                    If Not Container.Reader.IsDBNull(42) Then tmp.Bemerkung3 = Container.Reader.Item("Bemerkung3").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Bemerkung3")) Then tmp.Bemerkung3 = Container.Reader.Item("Bemerkung3").ToString
                                 Case "BEMERKUNG4"
-                                    If Not Container.Reader.IsDBNull(43) Then tmp.Bemerkung4 = Container.Reader.Item("Bemerkung4").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Bemerkung4")) Then tmp.Bemerkung4 = Container.Reader.Item("Bemerkung4").ToString
                                 Case "WARTUNGBETRAG"
-                                    If Not Container.Reader.IsDBNull(44) Then tmp.WartungBetrag = Container.Reader.Item("WartungBetrag").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WartungBetrag")) Then tmp.WartungBetrag = Container.Reader.Item("WartungBetrag").ToString
                                 Case "WARTUNGVERTRAGSNR"
-                                    If Not Container.Reader.IsDBNull(45) Then tmp.WartungVertragsnr = Container.Reader.Item("WartungVertragsnr").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WartungVertragsnr")) Then tmp.WartungVertragsnr = Container.Reader.Item("WartungVertragsnr").ToString
                                 Case "SWVERSION"
-                                    If Not Container.Reader.IsDBNull(46) Then tmp.SWVersion = Container.Reader.Item("SWVersion").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SWVersion")) Then tmp.SWVersion = Container.Reader.Item("SWVersion").ToString
                                 Case "INSTALLATIONSDATUM"
-                                    If Not Container.Reader.IsDBNull(47) Then tmp.Installationsdatum = Container.Reader.Item("Installationsdatum").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Installationsdatum")) Then tmp.Installationsdatum = Container.Reader.Item("Installationsdatum").ToString
                                 Case "WARTUNGMONATJAHR"
-                                    If Not Container.Reader.IsDBNull(48) Then tmp.WartungMonatJahr = Container.Reader.Item("WartungMonatJahr").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("WartungMonatJahr")) Then tmp.WartungMonatJahr = Container.Reader.Item("WartungMonatJahr").ToString
                                 Case "RMANUMMER"
-                                    If Not Container.Reader.IsDBNull(49) Then tmp.RMANummer = CLng(Container.Reader.Item("RMANummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("RMANummer")) Then tmp.RMANummer = CLng(Container.Reader.Item("RMANummer"))
                                 Case "TEMPRESERVIERT"
-                                    If Not Container.Reader.IsDBNull(50) Then tmp.TempReserviert = CLng(Container.Reader.Item("TempReserviert"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TempReserviert")) Then tmp.TempReserviert = CLng(Container.Reader.Item("TempReserviert"))
                                 Case "SBJN"
-                                    If Not Container.Reader.IsDBNull(51) Then tmp.SBJN = CInt(Container.Reader.Item("SBJN"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SBJN")) Then tmp.SBJN = CInt(Container.Reader.Item("SBJN"))
                                 Case "SBASPNAME"
-                                    If Not Container.Reader.IsDBNull(52) Then tmp.SBASPName = Container.Reader.Item("SBASPName").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SBASPName")) Then tmp.SBASPName = Container.Reader.Item("SBASPName").ToString
                                 Case "SBMETHODE"
-                                    If Not Container.Reader.IsDBNull(53) Then tmp.SBMethode = Container.Reader.Item("SBMethode").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SBMethode")) Then tmp.SBMethode = Container.Reader.Item("SBMethode").ToString
                                 Case "SBVORLAGE"
-                                    If Not Container.Reader.IsDBNull(54) Then tmp.SBVorlage = Container.Reader.Item("SBVorlage").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SBVorlage")) Then tmp.SBVorlage = Container.Reader.Item("SBVorlage").ToString
                                 Case "SBASPNUMMER"
-                                    If Not Container.Reader.IsDBNull(55) Then tmp.SBASPNummer = CLng(Container.Reader.Item("SBASPNummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SBASPNummer")) Then tmp.SBASPNummer = CLng(Container.Reader.Item("SBASPNummer"))
                                 Case "NAECHSTEWARTUNG"
-                                    If Not Container.Reader.IsDBNull(56) Then tmp.NaechsteWartung = CDate(Container.Reader.GetDateTime("NaechsteWartung"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("NaechsteWartung")) Then tmp.NaechsteWartung = CDate(Container.Reader.GetDateTime("NaechsteWartung"))
                                 Case "EMISNRBETREIBER"
-                                    If Not Container.Reader.IsDBNull(57) Then tmp.ALTATECNrBetreiber = CLng(Container.Reader.Item("ALTATECNrBetreiber"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNrBetreiber")) Then tmp.ALTATECNrBetreiber = CLng(Container.Reader.Item("ALTATECNrBetreiber"))
                                 Case "RESERVIERTFÜRAUFTRAG"
-                                    If Not Container.Reader.IsDBNull(58) Then tmp.ReserviertFürAuftrag = Container.Reader.Item("ReserviertFürAuftrag").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ReserviertFürAuftrag")) Then tmp.ReserviertFürAuftrag = Container.Reader.Item("ReserviertFürAuftrag").ToString
                                 Case "LETZTEWARTUNG"
-                                    If Not Container.Reader.IsDBNull(59) Then tmp.LetzteWartung = CDate(Container.Reader.GetDateTime("LetzteWartung"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("LetzteWartung")) Then tmp.LetzteWartung = CDate(Container.Reader.GetDateTime("LetzteWartung"))
                                 Case "ARTIKELNUMMERKUNDE"
-                                    If Not Container.Reader.IsDBNull(60) Then tmp.ArtikelnummerKunde = Container.Reader.Item("ArtikelnummerKunde").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ArtikelnummerKunde")) Then tmp.ArtikelnummerKunde = Container.Reader.Item("ArtikelnummerKunde").ToString
                                 Case "INTERNEPAPOSNUMMER"
-                                    If Not Container.Reader.IsDBNull(61) Then tmp.InternePAPosNummer = CLng(Container.Reader.Item("InternePAPosNummer"))
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InternePAPosNummer")) Then tmp.InternePAPosNummer = CLng(Container.Reader.Item("InternePAPosNummer"))
                                 Case "RMA_ALTE_AUF_UND_EMISNR"
-                                    If Not Container.Reader.IsDBNull(62) Then tmp.RMA_Alte_Auf_Und_ALTATECNr = Container.Reader.Item("RMA_Alte_Auf_Und_ALTATECNr").ToString
+                                    If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("RMA_Alte_Auf_Und_ALTATECNr")) Then tmp.RMA_Alte_Auf_Und_ALTATECNr = Container.Reader.Item("RMA_Alte_Auf_Und_ALTATECNr").ToString
 
                             End Select
                         Next

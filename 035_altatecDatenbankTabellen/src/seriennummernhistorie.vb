@@ -186,25 +186,25 @@ Public Class seriennummernhistorie
                         For Each Select_Item In sFelderList
                             Select Case Select_Item.Trim
                                 Case "NUMMER"
-                                    If Not tmd.Reader.IsDBNull(0) Then ent.Nummer = tmd.Reader("Nummer")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Nummer")) Then ent.Nummer = tmd.Reader("Nummer")
                                 Case "SERIENNUMMER"
-                                    If Not tmd.Reader.IsDBNull(1) Then ent.Seriennummer = tmd.Reader("Seriennummer").ToString
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Seriennummer")) Then ent.Seriennummer = tmd.Reader("Seriennummer").ToString
                                 Case "BEMERKUNG"
-                                    If Not tmd.Reader.IsDBNull(2) Then ent.Bemerkung = tmd.Reader("Bemerkung").ToString
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Bemerkung")) Then ent.Bemerkung = tmd.Reader("Bemerkung").ToString
                                 Case "DATUM"
-                                    If Not tmd.Reader.IsDBNull(3) Then ent.Datum = tmd.Reader.GetDateTime("Datum")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Datum")) Then ent.Datum = tmd.Reader.GetDateTime("Datum")
                                 Case "ANWENDER"
-                                    If Not tmd.Reader.IsDBNull(4) Then ent.Anwender = tmd.Reader("Anwender").ToString
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Anwender")) Then ent.Anwender = tmd.Reader("Anwender").ToString
                                 Case "EMISNUMMER"
-                                    If Not tmd.Reader.IsDBNull(5) Then ent.ALTATECNummer = tmd.Reader("ALTATECNummer")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("ALTATECNummer")) Then ent.ALTATECNummer = tmd.Reader("ALTATECNummer")
                                 Case "TSTAMP"
-                                    If Not tmd.Reader.IsDBNull(6) Then ent.TStamp = tmd.Reader.GetDateTime("TStamp")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("TStamp")) Then ent.TStamp = tmd.Reader.GetDateTime("TStamp")
                                 Case "IARTIKELNR"
-                                    If Not tmd.Reader.IsDBNull(7) Then ent.iArtikelNr = tmd.Reader("iArtikelNr")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("iArtikelNr")) Then ent.iArtikelNr = tmd.Reader("iArtikelNr")
                                 Case "AUFPOSNUMMER"
-                                    If Not tmd.Reader.IsDBNull(8) Then ent.AufPosNummer = tmd.Reader("AufPosNummer")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("AufPosNummer")) Then ent.AufPosNummer = tmd.Reader("AufPosNummer")
                                 Case "BESTPOSNUMMER"
-                                    If Not tmd.Reader.IsDBNull(9) Then ent.BestPosNummer = tmd.Reader("BestPosNummer")
+                                    If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("BestPosNummer")) Then ent.BestPosNummer = tmd.Reader("BestPosNummer")
                             End Select
                         Next
                     End If

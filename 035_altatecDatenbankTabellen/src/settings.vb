@@ -833,215 +833,215 @@ End Sub
                          For Each sFeld As String in sFelderList
                              Select Case sFeld.Trim
                                  Case "NUMMER"
-                                     If Not MyConnection.Reader.IsDBNull(0) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Nummer")) Then
                                          Daten.Nummer = CType(MyConnection.reader("Nummer"),Long)
                                       End If
                                  Case "ANZAHL_LIZENZEN"
-                                     If Not MyConnection.Reader.IsDBNull(1) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Anzahl_Lizenzen")) Then
                                          Daten.Anzahl_Lizenzen = MyConnection.reader("Anzahl_Lizenzen").ToString
                                       End If
                                  Case "MWST"
-                                     If Not MyConnection.Reader.IsDBNull(2) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("MwSt")) Then
                                          Daten.MwSt = MyConnection.reader("MwSt").ToString
                                       End If
                                  Case "WAEHRUNG"
-                                     If Not MyConnection.Reader.IsDBNull(3) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Waehrung")) Then
                                          Daten.Waehrung = MyConnection.reader("Waehrung").ToString
                                       End If
                                  Case "SPESENVONSTD1"
-                                     If Not MyConnection.Reader.IsDBNull(4) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SpesenVonStd1")) Then
                                          Daten.SpesenVonStd1 = MyConnection.reader("SpesenVonStd1").ToString
                                       End If
                                  Case "SPESENVONSTD2"
-                                     If Not MyConnection.Reader.IsDBNull(5) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SpesenVonStd2")) Then
                                          Daten.SpesenVonStd2 = MyConnection.reader("SpesenVonStd2").ToString
                                       End If
                                  Case "SPESENVONSTD3"
-                                     If Not MyConnection.Reader.IsDBNull(6) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SpesenVonStd3")) Then
                                          Daten.SpesenVonStd3 = MyConnection.reader("SpesenVonStd3").ToString
                                       End If
                                  Case "SPESENBISSTD1"
-                                     If Not MyConnection.Reader.IsDBNull(7) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SpesenBisStd1")) Then
                                          Daten.SpesenBisStd1 = MyConnection.reader("SpesenBisStd1").ToString
                                       End If
                                  Case "SPESENBISSTD2"
-                                     If Not MyConnection.Reader.IsDBNull(8) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SpesenBisStd2")) Then
                                          Daten.SpesenBisStd2 = MyConnection.reader("SpesenBisStd2").ToString
                                       End If
                                  Case "SPESENBISSTD3"
-                                     If Not MyConnection.Reader.IsDBNull(9) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SpesenBisStd3")) Then
                                          Daten.SpesenBisStd3 = MyConnection.reader("SpesenBisStd3").ToString
                                       End If
                                  Case "SPESENBETRAG1"
-                                     If Not MyConnection.Reader.IsDBNull(10) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SpesenBetrag1")) Then
                                          Daten.SpesenBetrag1 = MyConnection.reader("SpesenBetrag1").ToString
                                       End If
                                  Case "SPESENBETRAG2"
-                                     If Not MyConnection.Reader.IsDBNull(11) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SpesenBetrag2")) Then
                                          Daten.SpesenBetrag2 = MyConnection.reader("SpesenBetrag2").ToString
                                       End If
                                  Case "SPESENBETRAG3"
-                                     If Not MyConnection.Reader.IsDBNull(12) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SpesenBetrag3")) Then
                                          Daten.SpesenBetrag3 = MyConnection.reader("SpesenBetrag3").ToString
                                       End If
                                  Case "KILOMETERGELD"
-                                     If Not MyConnection.Reader.IsDBNull(13) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Kilometergeld")) Then
                                          Daten.Kilometergeld = MyConnection.reader("Kilometergeld").ToString
                                       End If
                                  Case "MAHNUNG1"
-                                     If Not MyConnection.Reader.IsDBNull(14) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Mahnung1")) Then
                                          Daten.Mahnung1 = CType(MyConnection.reader("Mahnung1"),Long)
                                       End If
                                  Case "MAHNUNG2"
-                                     If Not MyConnection.Reader.IsDBNull(15) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Mahnung2")) Then
                                          Daten.Mahnung2 = CType(MyConnection.reader("Mahnung2"),Long)
                                       End If
                                  Case "MAHNUNG3"
-                                     If Not MyConnection.Reader.IsDBNull(16) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Mahnung3")) Then
                                          Daten.Mahnung3 = CType(MyConnection.reader("Mahnung3"),Long)
                                       End If
                                  Case "MAHNUNG4"
-                                     If Not MyConnection.Reader.IsDBNull(17) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Mahnung4")) Then
                                          Daten.Mahnung4 = CType(MyConnection.reader("Mahnung4"),Long)
                                       End If
                                  Case "ANGEBOTZAEHLER"
-                                     If Not MyConnection.Reader.IsDBNull(18) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("AngebotZaehler")) Then
                                          Daten.AngebotZaehler = CType(MyConnection.reader("AngebotZaehler"),Long)
                                       End If
                                  Case "RABATT1"
-                                     If Not MyConnection.Reader.IsDBNull(19) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Rabatt1")) Then
                                          Daten.Rabatt1 = CType(MyConnection.reader("Rabatt1"),Long)
                                       End If
                                  Case "RABATT2"
-                                     If Not MyConnection.Reader.IsDBNull(20) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Rabatt2")) Then
                                          Daten.Rabatt2 = CType(MyConnection.reader("Rabatt2"),Long)
                                       End If
                                  Case "RABATT3"
-                                     If Not MyConnection.Reader.IsDBNull(21) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Rabatt3")) Then
                                          Daten.Rabatt3 = CType(MyConnection.reader("Rabatt3"),Long)
                                       End If
                                  Case "RABATT4"
-                                     If Not MyConnection.Reader.IsDBNull(22) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("Rabatt4")) Then
                                          Daten.Rabatt4 = CType(MyConnection.reader("Rabatt4"),Long)
                                       End If
                                  Case "ARTIKELNRFREIEINGABEJN"
-                                     If Not MyConnection.Reader.IsDBNull(23) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("ArtikelNrFreieingabeJN")) Then
                                          Daten.ArtikelNrFreieingabeJN = CType(MyConnection.reader("ArtikelNrFreieingabeJN"),Integer)
                                       End If
                                  Case "ARTIKELNRFREIEINGABEFORMAT"
-                                     If Not MyConnection.Reader.IsDBNull(24) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("ArtikelNrFreieingabeFormat")) Then
                                          Daten.ArtikelNrFreieingabeFormat = MyConnection.reader("ArtikelNrFreieingabeFormat").ToString
                                       End If
                                  Case "ARTIKELNRFREIEINGABELAENGE"
-                                     If Not MyConnection.Reader.IsDBNull(25) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("ArtikelNrFreieingabeLaenge")) Then
                                          Daten.ArtikelNrFreieingabeLaenge = MyConnection.reader("ArtikelNrFreieingabeLaenge").ToString
                                       End If
                                  Case "AUFTRAGNROHNEKOSTENSTELLEJN"
-                                     If Not MyConnection.Reader.IsDBNull(26) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("AuftragNrOhneKostenstelleJN")) Then
                                          Daten.AuftragNrOhneKostenstelleJN = CType(MyConnection.reader("AuftragNrOhneKostenstelleJN"),Integer)
                                       End If
                                  Case "RCHNGNURZÄHLERJN"
-                                     If Not MyConnection.Reader.IsDBNull(27) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("RchngNurZählerJN")) Then
                                          Daten.RchngNurZählerJN = CType(MyConnection.reader("RchngNurZählerJN"),Integer)
                                       End If
                                  Case "AUFTRAGNACHLIEFERSEDIT"
-                                     If Not MyConnection.Reader.IsDBNull(28) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("AuftragNachLiefersEdit")) Then
                                          Daten.AuftragNachLiefersEdit = CType(MyConnection.reader("AuftragNachLiefersEdit"),Integer)
                                       End If
                                  Case "ERSTEWAEHRUNG"
-                                     If Not MyConnection.Reader.IsDBNull(29) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("ErsteWaehrung")) Then
                                          Daten.ErsteWaehrung = MyConnection.reader("ErsteWaehrung").ToString
                                       End If
                                  Case "LIEFERANTENJN"
-                                     If Not MyConnection.Reader.IsDBNull(30) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("LieferantenJN")) Then
                                          Daten.LieferantenJN = CType(MyConnection.reader("LieferantenJN"),Integer)
                                       End If
                                  Case "KDNARTIKELJN"
-                                     If Not MyConnection.Reader.IsDBNull(31) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("KdnArtikelJN")) Then
                                          Daten.KdnArtikelJN = CType(MyConnection.reader("KdnArtikelJN"),Integer)
                                       End If
                                  Case "BAUGRUPPENJN"
-                                     If Not MyConnection.Reader.IsDBNull(32) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("BaugruppenJN")) Then
                                          Daten.BaugruppenJN = CType(MyConnection.reader("BaugruppenJN"),Integer)
                                       End If
                                  Case "SERIENNUMMERJN"
-                                     If Not MyConnection.Reader.IsDBNull(33) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SeriennummerJN")) Then
                                          Daten.SeriennummerJN = CType(MyConnection.reader("SeriennummerJN"),Integer)
                                       End If
                                  Case "TEILLIERFERUNGJN"
-                                     If Not MyConnection.Reader.IsDBNull(34) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("TeillierferungJN")) Then
                                          Daten.TeillierferungJN = CType(MyConnection.reader("TeillierferungJN"),Integer)
                                       End If
                                  Case "VARIANTENJN"
-                                     If Not MyConnection.Reader.IsDBNull(35) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("VariantenJN")) Then
                                          Daten.VariantenJN = CType(MyConnection.reader("VariantenJN"),Integer)
                                       End If
                                  Case "STAFFELPREISEJN"
-                                     If Not MyConnection.Reader.IsDBNull(36) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("StaffelpreiseJN")) Then
                                          Daten.StaffelpreiseJN = CType(MyConnection.reader("StaffelpreiseJN"),Integer)
                                       End If
                                  Case "VARIANTENBEZ1"
-                                     If Not MyConnection.Reader.IsDBNull(37) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("VariantenBez1")) Then
                                          Daten.VariantenBez1 = MyConnection.reader("VariantenBez1").ToString
                                       End If
                                  Case "VARIANTENBEZ2"
-                                     If Not MyConnection.Reader.IsDBNull(38) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("VariantenBez2")) Then
                                          Daten.VariantenBez2 = MyConnection.reader("VariantenBez2").ToString
                                       End If
                                  Case "MWSTPROARTIKELJN"
-                                     If Not MyConnection.Reader.IsDBNull(39) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("MwStProArtikelJN")) Then
                                          Daten.MwStProArtikelJN = CType(MyConnection.reader("MwStProArtikelJN"),Integer)
                                       End If
                                  Case "WEBSHOP"
-                                     If Not MyConnection.Reader.IsDBNull(40) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("WEBShop")) Then
                                          Daten.WEBShop = CType(MyConnection.reader("WEBShop"),Integer)
                                       End If
                                  Case "NACHKOMMASTELLEN"
-                                     If Not MyConnection.Reader.IsDBNull(41) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("NachKommaStellen")) Then
                                          Daten.NachKommaStellen = CType(MyConnection.reader("NachKommaStellen"),Integer)
                                       End If
                                  Case "FREIEKUNDENNUMMERJN"
-                                     If Not MyConnection.Reader.IsDBNull(42) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("FreieKundennummerJN")) Then
                                          Daten.FreieKundennummerJN = CType(MyConnection.reader("FreieKundennummerJN"),Integer)
                                       End If
                                  Case "AKONTOJN"
-                                     If Not MyConnection.Reader.IsDBNull(43) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("AkontoJN")) Then
                                          Daten.AkontoJN = CType(MyConnection.reader("AkontoJN"),Integer)
                                       End If
                                  Case "PORTNUMMER"
-                                     If Not MyConnection.Reader.IsDBNull(44) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("PortNummer")) Then
                                          Daten.PortNummer = MyConnection.reader("PortNummer").ToString
                                       End If
                                  Case "AUFTRAGLÖSCHEN"
-                                     If Not MyConnection.Reader.IsDBNull(45) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("AuftragLöschen")) Then
                                          Daten.AuftragLöschen = CType(MyConnection.reader("AuftragLöschen"),Integer)
                                       End If
                                  Case "MAXUE"
-                                     If Not MyConnection.Reader.IsDBNull(46) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("MaxUe")) Then
                                          Daten.MaxUe = CType(MyConnection.reader("MaxUe"),Long)
                                       End If
                                  Case "SERIENNUMMERJN2"
-                                     If Not MyConnection.Reader.IsDBNull(47) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SeriennummerJN2")) Then
                                          Daten.SeriennummerJN2 = CType(MyConnection.reader("SeriennummerJN2"),Integer)
                                       End If
                                  Case "WARENGRUPPENRABATTEJN"
-                                     If Not MyConnection.Reader.IsDBNull(48) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("WarengruppenRabatteJN")) Then
                                          Daten.WarengruppenRabatteJN = CType(MyConnection.reader("WarengruppenRabatteJN"),Integer)
                                       End If
                                  Case "KHKJN"
-                                     If Not MyConnection.Reader.IsDBNull(49) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("KHKJN")) Then
                                          Daten.KHKJN = CType(MyConnection.reader("KHKJN"),Integer)
                                       End If
                                  Case "SAMMELRECHNUNGENJN"
-                                     If Not MyConnection.Reader.IsDBNull(50) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("SammelrechnungenJN")) Then
                                          Daten.SammelrechnungenJN = CType(MyConnection.reader("SammelrechnungenJN"),Integer)
                                       End If
                                  Case "CHARGENJN"
-                                     If Not MyConnection.Reader.IsDBNull(51) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("ChargenJN")) Then
                                          Daten.ChargenJN = CType(MyConnection.reader("ChargenJN"),Long)
                                       End If
                                  Case "TSTAMP"
-                                     If Not MyConnection.Reader.IsDBNull(52) Then
+                                     If Not MyConnection.Reader.IsDBNull(MyConnection.Reader.GetOrdinal("TStamp")) Then
                                          Daten.TStamp = MyConnection.Reader.GetDateTime("TStamp")
                                       End If
                              End Select

@@ -937,239 +937,239 @@ Public Class settings2
                         For Each einFeld In s
                             Select Case einFeld.Trim
                                 Case "NUMMER"
-                                    If Not DB.Reader.IsDBNull(0) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) Then
                                         ettt.Nummer = CLng(DB.Reader("Nummer"))
                                     End If
                                 Case "TSTAMP"
-                                    If Not DB.Reader.IsDBNull(1) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) Then
                                         ettt.TStamp = DB.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "FIBU_EMAILADRESSE"
-                                    If Not DB.Reader.IsDBNull(2) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_EmailAdresse")) Then
                                         ettt.FIBU_EmailAdresse = DB.Reader("FIBU_EmailAdresse").ToString
                                     End If
                                 Case "FIBU_TEILESTEUER"
-                                    If Not DB.Reader.IsDBNull(3) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_TeileSteuer")) Then
                                         ettt.FIBU_TeileSteuer = DB.Reader("FIBU_TeileSteuer").ToString
                                     End If
                                 Case "FIBU_KASSENKONTO"
-                                    If Not DB.Reader.IsDBNull(4) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_KassenKonto")) Then
                                         ettt.FIBU_KassenKonto = DB.Reader("FIBU_KassenKonto").ToString
                                     End If
                                 Case "FIBU_DFORMAT"
-                                    If Not DB.Reader.IsDBNull(5) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_DFormat")) Then
                                         ettt.FIBU_DFormat = DB.Reader("FIBU_DFormat").ToString
                                     End If
                                 Case "FIBU_BELEGNUMMERNKREIS"
-                                    If Not DB.Reader.IsDBNull(6) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Belegnummernkreis")) Then
                                         ettt.FIBU_Belegnummernkreis = DB.Reader("FIBU_Belegnummernkreis").ToString
                                     End If
                                 Case "FIBU_BUCHUNGSTEXT"
-                                    If Not DB.Reader.IsDBNull(7) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Buchungstext")) Then
                                         ettt.FIBU_Buchungstext = DB.Reader("FIBU_Buchungstext").ToString
                                     End If
                                 Case "FIBU_HABENKONTO1"
-                                    If Not DB.Reader.IsDBNull(8) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Habenkonto1")) Then
                                         ettt.FIBU_Habenkonto1 = DB.Reader("FIBU_Habenkonto1").ToString
                                     End If
                                 Case "FIBU_HABENKONTO2"
-                                    If Not DB.Reader.IsDBNull(9) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Habenkonto2")) Then
                                         ettt.FIBU_Habenkonto2 = DB.Reader("FIBU_Habenkonto2").ToString
                                     End If
                                 Case "FIBU_HABENKONTO3"
-                                    If Not DB.Reader.IsDBNull(10) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Habenkonto3")) Then
                                         ettt.FIBU_Habenkonto3 = DB.Reader("FIBU_Habenkonto3").ToString
                                     End If
                                 Case "FIBU_HABENKONTO4"
-                                    If Not DB.Reader.IsDBNull(11) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Habenkonto4")) Then
                                         ettt.FIBU_Habenkonto4 = DB.Reader("FIBU_Habenkonto4").ToString
                                     End If
                                 Case "FIBU_PORTOKONTO1"
-                                    If Not DB.Reader.IsDBNull(12) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Portokonto1")) Then
                                         ettt.FIBU_Portokonto1 = DB.Reader("FIBU_Portokonto1").ToString
                                     End If
                                 Case "FIBU_PORTOKONTO2"
-                                    If Not DB.Reader.IsDBNull(13) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Portokonto2")) Then
                                         ettt.FIBU_Portokonto2 = DB.Reader("FIBU_Portokonto2").ToString
                                     End If
                                 Case "FIBU_PORTOKONTO3"
-                                    If Not DB.Reader.IsDBNull(14) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Portokonto3")) Then
                                         ettt.FIBU_Portokonto3 = DB.Reader("FIBU_Portokonto3").ToString
                                     End If
                                 Case "FIBU_PORTOKONTO4"
-                                    If Not DB.Reader.IsDBNull(15) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Portokonto4")) Then
                                         ettt.FIBU_Portokonto4 = DB.Reader("FIBU_Portokonto4").ToString
                                     End If
                                 Case "FIBU_BARKONTO"
-                                    If Not DB.Reader.IsDBNull(16) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Barkonto")) Then
                                         ettt.FIBU_Barkonto = DB.Reader("FIBU_Barkonto").ToString
                                     End If
                                 Case "FIBU_CU1"
-                                    If Not DB.Reader.IsDBNull(17) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_CU1")) Then
                                         ettt.FIBU_CU1 = DB.Reader("FIBU_CU1").ToString
                                     End If
                                 Case "FIBU_CU2"
-                                    If Not DB.Reader.IsDBNull(18) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_CU2")) Then
                                         ettt.FIBU_CU2 = DB.Reader("FIBU_CU2").ToString
                                     End If
                                 Case "FIBU_CU3"
-                                    If Not DB.Reader.IsDBNull(19) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_CU3")) Then
                                         ettt.FIBU_CU3 = DB.Reader("FIBU_CU3").ToString
                                     End If
                                 Case "FIBU_CU4"
-                                    If Not DB.Reader.IsDBNull(20) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_CU4")) Then
                                         ettt.FIBU_CU4 = DB.Reader("FIBU_CU4").ToString
                                     End If
                                 Case "FIBU_CU"
-                                    If Not DB.Reader.IsDBNull(21) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_CU")) Then
                                         ettt.FIBU_CU = DB.Reader("FIBU_CU").ToString
                                     End If
                                 Case "FIBU_KS1"
-                                    If Not DB.Reader.IsDBNull(22) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_KS1")) Then
                                         ettt.FIBU_KS1 = DB.Reader("FIBU_KS1").ToString
                                     End If
                                 Case "FIBU_KS2"
-                                    If Not DB.Reader.IsDBNull(23) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_KS2")) Then
                                         ettt.FIBU_KS2 = DB.Reader("FIBU_KS2").ToString
                                     End If
                                 Case "FIBU_KS3"
-                                    If Not DB.Reader.IsDBNull(24) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_KS3")) Then
                                         ettt.FIBU_KS3 = DB.Reader("FIBU_KS3").ToString
                                     End If
                                 Case "FIBU_KS4"
-                                    If Not DB.Reader.IsDBNull(25) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_KS4")) Then
                                         ettt.FIBU_KS4 = DB.Reader("FIBU_KS4").ToString
                                     End If
                                 Case "FIBU_SOFTWARE"
-                                    If Not DB.Reader.IsDBNull(26) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Software")) Then
                                         ettt.FIBU_Software = DB.Reader("FIBU_Software").ToString
                                     End If
                                 Case "FIBU_DFVKENNZEICHEN"
-                                    If Not DB.Reader.IsDBNull(27) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_DFVKennzeichen")) Then
                                         ettt.FIBU_DFVKennzeichen = DB.Reader("FIBU_DFVKennzeichen").ToString
                                     End If
                                 Case "FIBU_BERATER"
-                                    If Not DB.Reader.IsDBNull(28) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Berater")) Then
                                         ettt.FIBU_Berater = DB.Reader("FIBU_Berater").ToString
                                     End If
                                 Case "FIBU_MANDANT"
-                                    If Not DB.Reader.IsDBNull(29) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Mandant")) Then
                                         ettt.FIBU_Mandant = DB.Reader("FIBU_Mandant").ToString
                                     End If
                                 Case "FIBU_ABRECHNUNGSNUMMER"
-                                    If Not DB.Reader.IsDBNull(30) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Abrechnungsnummer")) Then
                                         ettt.FIBU_Abrechnungsnummer = DB.Reader("FIBU_Abrechnungsnummer").ToString
                                     End If
                                 Case "FIBU_ABRECHNUNGSNUMMERK"
-                                    If Not DB.Reader.IsDBNull(31) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_AbrechnungsnummerK")) Then
                                         ettt.FIBU_AbrechnungsnummerK = DB.Reader("FIBU_AbrechnungsnummerK").ToString
                                     End If
                                 Case "FIBU_SACHKONTONUMMERNLÄNGE"
-                                    If Not DB.Reader.IsDBNull(32) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Sachkontonummernlänge")) Then
                                         ettt.FIBU_Sachkontonummernlänge = DB.Reader("FIBU_Sachkontonummernlänge").ToString
                                     End If
                                 Case "FIBU_ZWISCHENKONTO"
-                                    If Not DB.Reader.IsDBNull(33) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_ZwischenKonto")) Then
                                         ettt.FIBU_ZwischenKonto = DB.Reader("FIBU_ZwischenKonto").ToString
                                     End If
                                 Case "FIBU_KONTOGELOESCHTERARTIKEL"
-                                    If Not DB.Reader.IsDBNull(34) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_KontoGeloeschterArtikel")) Then
                                         ettt.FIBU_KontoGeloeschterArtikel = DB.Reader("FIBU_KontoGeloeschterArtikel").ToString
                                     End If
                                 Case "FIBU_AKONTOANGEFORDERTEAZ"
-                                    If Not DB.Reader.IsDBNull(35) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_AkontoAngeforderteAZ")) Then
                                         ettt.FIBU_AkontoAngeforderteAZ = DB.Reader("FIBU_AkontoAngeforderteAZ").ToString
                                     End If
                                 Case "FIBU_AKONTOGEGENKONTOAZ"
-                                    If Not DB.Reader.IsDBNull(36) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_AkontoGegenkontoAZ")) Then
                                         ettt.FIBU_AkontoGegenkontoAZ = DB.Reader("FIBU_AkontoGegenkontoAZ").ToString
                                     End If
                                 Case "FIBU_PORTONETTO"
-                                    If Not DB.Reader.IsDBNull(37) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_PortoNetto")) Then
                                         ettt.FIBU_PortoNetto = DB.Reader("FIBU_PortoNetto").ToString
                                     End If
                                 Case "FIBU_KOPFJN"
-                                    If Not DB.Reader.IsDBNull(38) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_KopfJN")) Then
                                         ettt.FIBU_KopfJN = DB.Reader("FIBU_KopfJN").ToString
                                     End If
                                 Case "FIBU_POS_NETTO"
-                                    If Not DB.Reader.IsDBNull(39) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_POS_Netto")) Then
                                         ettt.FIBU_POS_Netto = DB.Reader("FIBU_POS_Netto").ToString
                                     End If
                                 Case "FIBU_KEINPROTOKOLL"
-                                    If Not DB.Reader.IsDBNull(40) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_KeinProtokoll")) Then
                                         ettt.FIBU_KeinProtokoll = DB.Reader("FIBU_KeinProtokoll").ToString
                                     End If
                                 Case "FIBU_PORTO2KONTO1"
-                                    If Not DB.Reader.IsDBNull(41) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto2konto1")) Then
                                         ettt.FIBU_Porto2konto1 = DB.Reader("FIBU_Porto2konto1").ToString
                                     End If
                                 Case "FIBU_PORTO2KONTO2"
-                                    If Not DB.Reader.IsDBNull(42) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto2konto2")) Then
                                         ettt.FIBU_Porto2konto2 = DB.Reader("FIBU_Porto2konto2").ToString
                                     End If
                                 Case "FIBU_PORTO2KONTO3"
-                                    If Not DB.Reader.IsDBNull(43) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto2konto3")) Then
                                         ettt.FIBU_Porto2konto3 = DB.Reader("FIBU_Porto2konto3").ToString
                                     End If
                                 Case "FIBU_PORTO2KONTO4"
-                                    If Not DB.Reader.IsDBNull(44) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto2konto4")) Then
                                         ettt.FIBU_Porto2konto4 = DB.Reader("FIBU_Porto2konto4").ToString
                                     End If
                                 Case "FIBU_PORTO3KONTO1"
-                                    If Not DB.Reader.IsDBNull(45) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto3konto1")) Then
                                         ettt.FIBU_Porto3konto1 = DB.Reader("FIBU_Porto3konto1").ToString
                                     End If
                                 Case "FIBU_PORTO3KONTO2"
-                                    If Not DB.Reader.IsDBNull(46) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto3konto2")) Then
                                         ettt.FIBU_Porto3konto2 = DB.Reader("FIBU_Porto3konto2").ToString
                                     End If
                                 Case "FIBU_PORTO3KONTO3"
-                                    If Not DB.Reader.IsDBNull(47) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto3konto3")) Then
                                         ettt.FIBU_Porto3konto3 = DB.Reader("FIBU_Porto3konto3").ToString
                                     End If
                                 Case "FIBU_PORTO3KONTO4"
-                                    If Not DB.Reader.IsDBNull(48) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto3konto4")) Then
                                         ettt.FIBU_Porto3konto4 = DB.Reader("FIBU_Porto3konto4").ToString
                                     End If
                                 Case "FIBU_PORTO4KONTO1"
-                                    If Not DB.Reader.IsDBNull(49) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto4konto1")) Then
                                         ettt.FIBU_Porto4konto1 = DB.Reader("FIBU_Porto4konto1").ToString
                                     End If
                                 Case "FIBU_PORTO4KONTO2"
-                                    If Not DB.Reader.IsDBNull(50) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto4konto2")) Then
                                         ettt.FIBU_Porto4konto2 = DB.Reader("FIBU_Porto4konto2").ToString
                                     End If
                                 Case "FIBU_PORTO4KONTO3"
-                                    If Not DB.Reader.IsDBNull(51) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto4konto3")) Then
                                         ettt.FIBU_Porto4konto3 = DB.Reader("FIBU_Porto4konto3").ToString
                                     End If
                                 Case "FIBU_PORTO4KONTO4"
-                                    If Not DB.Reader.IsDBNull(52) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_Porto4konto4")) Then
                                         ettt.FIBU_Porto4konto4 = DB.Reader("FIBU_Porto4konto4").ToString
                                     End If
                                 Case "FIBU_FTPSERVER"
-                                    If Not DB.Reader.IsDBNull(53) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_FTPServer")) Then
                                         ettt.FIBU_FTPServer = DB.Reader("FIBU_FTPServer").ToString
                                     End If
                                 Case "FIBU_FTPPORT"
-                                    If Not DB.Reader.IsDBNull(54) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_FTPPort")) Then
                                         ettt.FIBU_FTPPort = DB.Reader("FIBU_FTPPort").ToString
                                     End If
                                 Case "FIBU_FTPUSERNAME"
-                                    If Not DB.Reader.IsDBNull(55) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_FTPUsername")) Then
                                         ettt.FIBU_FTPUsername = DB.Reader("FIBU_FTPUsername").ToString
                                     End If
                                 Case "FIBU_FTPPASSWORT"
-                                    If Not DB.Reader.IsDBNull(56) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_FTPPasswort")) Then
                                         ettt.FIBU_FTPPasswort = DB.Reader("FIBU_FTPPasswort").ToString
                                     End If
                                 Case "FIBU_FTPVERZEICHNIS"
-                                    If Not DB.Reader.IsDBNull(57) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_FTPVerzeichnis")) Then
                                         ettt.FIBU_FTPVerzeichnis = DB.Reader("FIBU_FTPVerzeichnis").ToString
                                     End If
                                 Case "FIBU_FTPBENUTZEN"
-                                    If Not DB.Reader.IsDBNull(58) Then
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("FIBU_FTPBenutzen")) Then
                                         ettt.FIBU_FTPBenutzen = DB.Reader("FIBU_FTPBenutzen").ToString
                                     End If
                             End Select

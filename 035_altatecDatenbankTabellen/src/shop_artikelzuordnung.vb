@@ -137,17 +137,17 @@ Public Class shop_artikelzuordnung
                         For Each sFeld As String In sParsFelder
                             Select Case sFeld.Trim
                                 Case "ID"
-                                    If Not Daten.Reader.IsDBNull(0) Then Eintrag.ID = Daten.Reader.Item("ID")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("ID")) Then Eintrag.ID = Daten.Reader.Item("ID")
                                 Case "WARENGRUPPEID"
-                                    If Not Daten.Reader.IsDBNull(1) Then Eintrag.WarengruppeID = Daten.Reader.Item("WarengruppeID")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("WarengruppeID")) Then Eintrag.WarengruppeID = Daten.Reader.Item("WarengruppeID")
                                 Case "KATALOGID"
-                                    If Not Daten.Reader.IsDBNull(2) Then Eintrag.KatalogID = Daten.Reader.Item("KatalogID")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("KatalogID")) Then Eintrag.KatalogID = Daten.Reader.Item("KatalogID")
                                 Case "ARTIKELID"
-                                    If Not Daten.Reader.IsDBNull(3) Then Eintrag.ArtikelID = Daten.Reader.Item("ArtikelID")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("ArtikelID")) Then Eintrag.ArtikelID = Daten.Reader.Item("ArtikelID")
                                 Case "MANDANT"
-                                    If Not Daten.Reader.IsDBNull(4) Then Eintrag.Mandant = Daten.Reader.Item("Mandant")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Mandant")) Then Eintrag.Mandant = Daten.Reader.Item("Mandant")
                                 Case "TSTAMP"
-                                    If Not Daten.Reader.IsDBNull(5) Then Eintrag.TStamp = Daten.Reader.GetDateTime("TStamp")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("TStamp")) Then Eintrag.TStamp = Daten.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

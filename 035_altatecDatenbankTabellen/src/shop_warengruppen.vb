@@ -152,19 +152,19 @@ Public Class shop_warengruppen
                         For Each sFeld As String In sParsFelder
                             Select Case sFeld.Trim
                                 Case "ID"
-                                    If Not Daten.Reader.IsDBNull(0) Then Eintrag.ID = Daten.Reader.Item("ID")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("ID")) Then Eintrag.ID = Daten.Reader.Item("ID")
                                 Case "PARENTID"
-                                    If Not Daten.Reader.IsDBNull(1) Then Eintrag.ParentID = Daten.Reader.Item("ParentID")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("ParentID")) Then Eintrag.ParentID = Daten.Reader.Item("ParentID")
                                 Case "KATALOGID"
-                                    If Not Daten.Reader.IsDBNull(2) Then Eintrag.KatalogID = Daten.Reader.Item("KatalogID")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("KatalogID")) Then Eintrag.KatalogID = Daten.Reader.Item("KatalogID")
                                 Case "NAME"
-                                    If Not Daten.Reader.IsDBNull(3) Then Eintrag.Name = Daten.Reader.Item("Name").ToString
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Name")) Then Eintrag.Name = Daten.Reader.Item("Name").ToString
                                 Case "SORT"
-                                    If Not Daten.Reader.IsDBNull(4) Then Eintrag.Sort = Daten.Reader.Item("Sort")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Sort")) Then Eintrag.Sort = Daten.Reader.Item("Sort")
                                 Case "MANDANT"
-                                    If Not Daten.Reader.IsDBNull(5) Then Eintrag.Mandant = Daten.Reader.Item("Mandant")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("Mandant")) Then Eintrag.Mandant = Daten.Reader.Item("Mandant")
                                 Case "TSTAMP"
-                                    If Not Daten.Reader.IsDBNull(6) Then Eintrag.TStamp = Daten.Reader.GetDateTime("TStamp")
+                                    If Not Daten.Reader.IsDBNull(Daten.Reader.GetOrdinal("TStamp")) Then Eintrag.TStamp = Daten.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -198,31 +198,31 @@ Public Class sms
                         For Each Feld As String In arrFelder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not Tabelle.Reader.IsDBNull(0) Then neuer_sms.Nummer = Tabelle.Reader("Nummer")
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Nummer")) Then neuer_sms.Nummer = Tabelle.Reader("Nummer")
                                 Case "EMISNUMMER"
-                                    If Not Tabelle.Reader.IsDBNull(1) Then neuer_sms.ALTATECNummer = Tabelle.Reader("ALTATECNummer")
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("ALTATECNummer")) Then neuer_sms.ALTATECNummer = Tabelle.Reader("ALTATECNummer")
                                 Case "BETREFF"
-                                    If Not Tabelle.Reader.IsDBNull(2) Then neuer_sms.Betreff = Tabelle.Reader("Betreff").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Betreff")) Then neuer_sms.Betreff = Tabelle.Reader("Betreff").ToString
                                 Case "UHRZEIT"
-                                    If Not Tabelle.Reader.IsDBNull(3) Then neuer_sms.Uhrzeit = Tabelle.Reader.GetDateTime("Uhrzeit")
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Uhrzeit")) Then neuer_sms.Uhrzeit = Tabelle.Reader.GetDateTime("Uhrzeit")
                                 Case "HANDYNUMMER"
-                                    If Not Tabelle.Reader.IsDBNull(4) Then neuer_sms.HandyNummer = Tabelle.Reader("HandyNummer").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("HandyNummer")) Then neuer_sms.HandyNummer = Tabelle.Reader("HandyNummer").ToString
                                 Case "ANWENDER"
-                                    If Not Tabelle.Reader.IsDBNull(5) Then neuer_sms.Anwender = Tabelle.Reader("Anwender").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Anwender")) Then neuer_sms.Anwender = Tabelle.Reader("Anwender").ToString
                                 Case "STATUS"
-                                    If Not Tabelle.Reader.IsDBNull(6) Then neuer_sms.Status = Tabelle.Reader("Status").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Status")) Then neuer_sms.Status = Tabelle.Reader("Status").ToString
                                 Case "ASPNUMMER"
-                                    If Not Tabelle.Reader.IsDBNull(7) Then neuer_sms.ASPNummer = Tabelle.Reader("ASPNummer")
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("ASPNummer")) Then neuer_sms.ASPNummer = Tabelle.Reader("ASPNummer")
                                 Case "SMSANTWORT"
-                                    If Not Tabelle.Reader.IsDBNull(8) Then neuer_sms.SMSAntwort = Tabelle.Reader("SMSAntwort").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("SMSAntwort")) Then neuer_sms.SMSAntwort = Tabelle.Reader("SMSAntwort").ToString
                                 Case "USERSMSUSERNAME"
-                                    If Not Tabelle.Reader.IsDBNull(9) Then neuer_sms.UserSMSUsername = Tabelle.Reader("UserSMSUsername").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("UserSMSUsername")) Then neuer_sms.UserSMSUsername = Tabelle.Reader("UserSMSUsername").ToString
                                 Case "USERSMSKENNWORT"
-                                    If Not Tabelle.Reader.IsDBNull(10) Then neuer_sms.UserSMSKennwort = Tabelle.Reader("UserSMSKennwort").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("UserSMSKennwort")) Then neuer_sms.UserSMSKennwort = Tabelle.Reader("UserSMSKennwort").ToString
                                 Case "BESTAETIGUNG"
-                                    If Not Tabelle.Reader.IsDBNull(11) Then neuer_sms.Bestaetigung = Tabelle.Reader("Bestaetigung").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Bestaetigung")) Then neuer_sms.Bestaetigung = Tabelle.Reader("Bestaetigung").ToString
                                 Case "TSTAMP"
-                                    If Not Tabelle.Reader.IsDBNull(12) Then neuer_sms.TStamp = Tabelle.Reader.GetDateTime("TStamp")
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("TStamp")) Then neuer_sms.TStamp = Tabelle.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -716,115 +716,115 @@ Public Class spedition
                             For Each sFeld As String In aryFelder
                                 Select Case sFeld.Trim
                                     Case "NUMMER"
-                                        If Not .Reader.IsDBNull(0) Then itm.Nummer = .Reader.Item("Nummer")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("Nummer")) Then itm.Nummer = .Reader.Item("Nummer")
                                     Case "SPEDITION"
-                                        If Not .Reader.IsDBNull(1) Then itm.Spedition = .Reader.Item("Spedition").ToString()
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("Spedition")) Then itm.Spedition = .Reader.Item("Spedition").ToString()
                                     Case "EMISNUMMER"
-                                        If Not .Reader.IsDBNull(2) Then itm.ALTATECNummer = .Reader.Item("ALTATECNummer")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("ALTATECNummer")) Then itm.ALTATECNummer = .Reader.Item("ALTATECNummer")
                                     Case "KMBIS"
-                                        If Not .Reader.IsDBNull(3) Then itm.KMBis = .Reader.Item("KMBis")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("KMBis")) Then itm.KMBis = .Reader.Item("KMBis")
                                     Case "VKPALETTE01"
-                                        If Not .Reader.IsDBNull(4) Then itm.VKPalette01 = .Reader.Item("VKPalette01")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette01")) Then itm.VKPalette01 = .Reader.Item("VKPalette01")
                                     Case "VKPALETTE02"
-                                        If Not .Reader.IsDBNull(5) Then itm.VKPalette02 = .Reader.Item("VKPalette02")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette02")) Then itm.VKPalette02 = .Reader.Item("VKPalette02")
                                     Case "VKPALETTE03"
-                                        If Not .Reader.IsDBNull(6) Then itm.VKPalette03 = .Reader.Item("VKPalette03")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette03")) Then itm.VKPalette03 = .Reader.Item("VKPalette03")
                                     Case "VKPALETTE04"
-                                        If Not .Reader.IsDBNull(7) Then itm.VKPalette04 = .Reader.Item("VKPalette04")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette04")) Then itm.VKPalette04 = .Reader.Item("VKPalette04")
                                     Case "VKPALETTE05"
-                                        If Not .Reader.IsDBNull(8) Then itm.VKPalette05 = .Reader.Item("VKPalette05")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette05")) Then itm.VKPalette05 = .Reader.Item("VKPalette05")
                                     Case "VKPALETTE06"
-                                        If Not .Reader.IsDBNull(9) Then itm.VKPalette06 = .Reader.Item("VKPalette06")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette06")) Then itm.VKPalette06 = .Reader.Item("VKPalette06")
                                     Case "VKPALETTE07"
-                                        If Not .Reader.IsDBNull(10) Then itm.VKPalette07 = .Reader.Item("VKPalette07")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette07")) Then itm.VKPalette07 = .Reader.Item("VKPalette07")
                                     Case "VKPALETTE08"
-                                        If Not .Reader.IsDBNull(11) Then itm.VKPalette08 = .Reader.Item("VKPalette08")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette08")) Then itm.VKPalette08 = .Reader.Item("VKPalette08")
                                     Case "VKPALETTE09"
-                                        If Not .Reader.IsDBNull(12) Then itm.VKPalette09 = .Reader.Item("VKPalette09")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette09")) Then itm.VKPalette09 = .Reader.Item("VKPalette09")
                                     Case "VKPALETTE10"
-                                        If Not .Reader.IsDBNull(13) Then itm.VKPalette10 = .Reader.Item("VKPalette10")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette10")) Then itm.VKPalette10 = .Reader.Item("VKPalette10")
                                     Case "VKPALETTE11"
-                                        If Not .Reader.IsDBNull(14) Then itm.VKPalette11 = .Reader.Item("VKPalette11")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette11")) Then itm.VKPalette11 = .Reader.Item("VKPalette11")
                                     Case "VKPALETTE12"
-                                        If Not .Reader.IsDBNull(15) Then itm.VKPalette12 = .Reader.Item("VKPalette12")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette12")) Then itm.VKPalette12 = .Reader.Item("VKPalette12")
                                     Case "VKPALETTE13"
-                                        If Not .Reader.IsDBNull(16) Then itm.VKPalette13 = .Reader.Item("VKPalette13")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette13")) Then itm.VKPalette13 = .Reader.Item("VKPalette13")
                                     Case "VKPALETTE14"
-                                        If Not .Reader.IsDBNull(17) Then itm.VKPalette14 = .Reader.Item("VKPalette14")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette14")) Then itm.VKPalette14 = .Reader.Item("VKPalette14")
                                     Case "VKPALETTE15"
-                                        If Not .Reader.IsDBNull(18) Then itm.VKPalette15 = .Reader.Item("VKPalette15")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette15")) Then itm.VKPalette15 = .Reader.Item("VKPalette15")
                                     Case "VKPALETTE16"
-                                        If Not .Reader.IsDBNull(19) Then itm.VKPalette16 = .Reader.Item("VKPalette16")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette16")) Then itm.VKPalette16 = .Reader.Item("VKPalette16")
                                     Case "VKPALETTE17"
-                                        If Not .Reader.IsDBNull(20) Then itm.VKPalette17 = .Reader.Item("VKPalette17")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette17")) Then itm.VKPalette17 = .Reader.Item("VKPalette17")
                                     Case "VKPALETTE18"
-                                        If Not .Reader.IsDBNull(21) Then itm.VKPalette18 = .Reader.Item("VKPalette18")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette18")) Then itm.VKPalette18 = .Reader.Item("VKPalette18")
                                     Case "VKPALETTE19"
-                                        If Not .Reader.IsDBNull(22) Then itm.VKPalette19 = .Reader.Item("VKPalette19")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette19")) Then itm.VKPalette19 = .Reader.Item("VKPalette19")
                                     Case "VKPALETTE20"
-                                        If Not .Reader.IsDBNull(23) Then itm.VKPalette20 = .Reader.Item("VKPalette20")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette20")) Then itm.VKPalette20 = .Reader.Item("VKPalette20")
                                     Case "VKPALETTE21"
-                                        If Not .Reader.IsDBNull(24) Then itm.VKPalette21 = .Reader.Item("VKPalette21")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette21")) Then itm.VKPalette21 = .Reader.Item("VKPalette21")
                                     Case "VKPALETTE22"
-                                        If Not .Reader.IsDBNull(25) Then itm.VKPalette22 = .Reader.Item("VKPalette22")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette22")) Then itm.VKPalette22 = .Reader.Item("VKPalette22")
                                     Case "VKPALETTE23"
-                                        If Not .Reader.IsDBNull(26) Then itm.VKPalette23 = .Reader.Item("VKPalette23")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette23")) Then itm.VKPalette23 = .Reader.Item("VKPalette23")
                                     Case "VKPALETTE24"
-                                        If Not .Reader.IsDBNull(27) Then itm.VKPalette24 = .Reader.Item("VKPalette24")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette24")) Then itm.VKPalette24 = .Reader.Item("VKPalette24")
                                     Case "VKPALETTE25"
-                                        If Not .Reader.IsDBNull(28) Then itm.VKPalette25 = .Reader.Item("VKPalette25")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("VKPalette25")) Then itm.VKPalette25 = .Reader.Item("VKPalette25")
                                     Case "EKPALETTE01"
-                                        If Not .Reader.IsDBNull(29) Then itm.EKPalette01 = .Reader.Item("EKPalette01")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette01")) Then itm.EKPalette01 = .Reader.Item("EKPalette01")
                                     Case "EKPALETTE02"
-                                        If Not .Reader.IsDBNull(30) Then itm.EKPalette02 = .Reader.Item("EKPalette02")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette02")) Then itm.EKPalette02 = .Reader.Item("EKPalette02")
                                     Case "EKPALETTE03"
-                                        If Not .Reader.IsDBNull(31) Then itm.EKPalette03 = .Reader.Item("EKPalette03")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette03")) Then itm.EKPalette03 = .Reader.Item("EKPalette03")
                                     Case "EKPALETTE04"
-                                        If Not .Reader.IsDBNull(32) Then itm.EKPalette04 = .Reader.Item("EKPalette04")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette04")) Then itm.EKPalette04 = .Reader.Item("EKPalette04")
                                     Case "EKPALETTE05"
-                                        If Not .Reader.IsDBNull(33) Then itm.EKPalette05 = .Reader.Item("EKPalette05")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette05")) Then itm.EKPalette05 = .Reader.Item("EKPalette05")
                                     Case "EKPALETTE06"
-                                        If Not .Reader.IsDBNull(34) Then itm.EKPalette06 = .Reader.Item("EKPalette06")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette06")) Then itm.EKPalette06 = .Reader.Item("EKPalette06")
                                     Case "EKPALETTE07"
-                                        If Not .Reader.IsDBNull(35) Then itm.EKPalette07 = .Reader.Item("EKPalette07")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette07")) Then itm.EKPalette07 = .Reader.Item("EKPalette07")
                                     Case "EKPALETTE08"
-                                        If Not .Reader.IsDBNull(36) Then itm.EKPalette08 = .Reader.Item("EKPalette08")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette08")) Then itm.EKPalette08 = .Reader.Item("EKPalette08")
                                     Case "EKPALETTE09"
-                                        If Not .Reader.IsDBNull(37) Then itm.EKPalette09 = .Reader.Item("EKPalette09")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette09")) Then itm.EKPalette09 = .Reader.Item("EKPalette09")
                                     Case "EKPALETTE10"
-                                        If Not .Reader.IsDBNull(38) Then itm.EKPalette10 = .Reader.Item("EKPalette10")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette10")) Then itm.EKPalette10 = .Reader.Item("EKPalette10")
                                     Case "EKPALETTE11"
-                                        If Not .Reader.IsDBNull(39) Then itm.EKPalette11 = .Reader.Item("EKPalette11")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette11")) Then itm.EKPalette11 = .Reader.Item("EKPalette11")
                                     Case "EKPALETTE12"
-                                        If Not .Reader.IsDBNull(40) Then itm.EKPalette12 = .Reader.Item("EKPalette12")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette12")) Then itm.EKPalette12 = .Reader.Item("EKPalette12")
                                     Case "EKPALETTE13"
-                                        If Not .Reader.IsDBNull(41) Then itm.EKPalette13 = .Reader.Item("EKPalette13")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette13")) Then itm.EKPalette13 = .Reader.Item("EKPalette13")
                                     Case "EKPALETTE14"
-                                        If Not .Reader.IsDBNull(42) Then itm.EKPalette14 = .Reader.Item("EKPalette14")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette14")) Then itm.EKPalette14 = .Reader.Item("EKPalette14")
                                     Case "EKPALETTE15"
-                                        If Not .Reader.IsDBNull(43) Then itm.EKPalette15 = .Reader.Item("EKPalette15")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette15")) Then itm.EKPalette15 = .Reader.Item("EKPalette15")
                                     Case "EKPALETTE16"
-                                        If Not .Reader.IsDBNull(44) Then itm.EKPalette16 = .Reader.Item("EKPalette16")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette16")) Then itm.EKPalette16 = .Reader.Item("EKPalette16")
                                     Case "EKPALETTE17"
-                                        If Not .Reader.IsDBNull(45) Then itm.EKPalette17 = .Reader.Item("EKPalette17")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette17")) Then itm.EKPalette17 = .Reader.Item("EKPalette17")
                                     Case "EKPALETTE18"
-                                        If Not .Reader.IsDBNull(46) Then itm.EKPalette18 = .Reader.Item("EKPalette18")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette18")) Then itm.EKPalette18 = .Reader.Item("EKPalette18")
                                     Case "EKPALETTE19"
-                                        If Not .Reader.IsDBNull(47) Then itm.EKPalette19 = .Reader.Item("EKPalette19")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette19")) Then itm.EKPalette19 = .Reader.Item("EKPalette19")
                                     Case "EKPALETTE20"
-                                        If Not .Reader.IsDBNull(48) Then itm.EKPalette20 = .Reader.Item("EKPalette20")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette20")) Then itm.EKPalette20 = .Reader.Item("EKPalette20")
                                     Case "EKPALETTE21"
-                                        If Not .Reader.IsDBNull(49) Then itm.EKPalette21 = .Reader.Item("EKPalette21")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette21")) Then itm.EKPalette21 = .Reader.Item("EKPalette21")
                                     Case "EKPALETTE22"
-                                        If Not .Reader.IsDBNull(50) Then itm.EKPalette22 = .Reader.Item("EKPalette22")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette22")) Then itm.EKPalette22 = .Reader.Item("EKPalette22")
                                     Case "EKPALETTE23"
-                                        If Not .Reader.IsDBNull(51) Then itm.EKPalette23 = .Reader.Item("EKPalette23")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette23")) Then itm.EKPalette23 = .Reader.Item("EKPalette23")
                                     Case "EKPALETTE24"
-                                        If Not .Reader.IsDBNull(52) Then itm.EKPalette24 = .Reader.Item("EKPalette24")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette24")) Then itm.EKPalette24 = .Reader.Item("EKPalette24")
                                     Case "EKPALETTE25"
-                                        If Not .Reader.IsDBNull(53) Then itm.EKPalette25 = .Reader.Item("EKPalette25")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("EKPalette25")) Then itm.EKPalette25 = .Reader.Item("EKPalette25")
                                     Case "TSTAMP"
-                                        If Not .Reader.IsDBNull(54) Then itm.TStamp = .Reader.GetDateTime("TStamp")
+                                        If Not .Reader.IsDBNull(.Reader.GetOrdinal("TStamp")) Then itm.TStamp = .Reader.GetDateTime("TStamp")
                                 End Select
                             Next
                         End If

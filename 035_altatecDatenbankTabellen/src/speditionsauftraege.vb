@@ -434,69 +434,69 @@ Else
 For Each element As String In sF
 Select Case element.Trim
 Case "NUMMER"
-If Not R.Reader.IsDBNull(0) Then temp.Nummer = R.Reader.Item("Nummer") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Nummer")) Then temp.Nummer = R.Reader.Item("Nummer") 
 Case "VERSAND_FB"
-If Not R.Reader.IsDBNull(1) Then temp.Versand_FB = R.Reader.Item("Versand_FB").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_FB")) Then temp.Versand_FB = R.Reader.Item("Versand_FB").ToString 
 Case "VERSAND_STRASSE"
-If Not R.Reader.IsDBNull(2) Then temp.Versand_Strasse = R.Reader.Item("Versand_Strasse").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_Strasse")) Then temp.Versand_Strasse = R.Reader.Item("Versand_Strasse").ToString 
 Case "VERSAND_PLZ"
-If Not R.Reader.IsDBNull(3) Then temp.Versand_PLZ = R.Reader.Item("Versand_PLZ").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_PLZ")) Then temp.Versand_PLZ = R.Reader.Item("Versand_PLZ").ToString 
 Case "VERSAND_ORT"
-If Not R.Reader.IsDBNull(4) Then temp.Versand_Ort = R.Reader.Item("Versand_Ort").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_Ort")) Then temp.Versand_Ort = R.Reader.Item("Versand_Ort").ToString 
 Case "VERSAND_TELEFON"
-If Not R.Reader.IsDBNull(5) Then temp.Versand_Telefon = R.Reader.Item("Versand_Telefon").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_Telefon")) Then temp.Versand_Telefon = R.Reader.Item("Versand_Telefon").ToString 
 Case "VERSAND_EMISNUMMER"
-If Not R.Reader.IsDBNull(6) Then temp.Versand_ALTATECNummer = R.Reader.Item("Versand_ALTATECNummer") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_ALTATECNummer")) Then temp.Versand_ALTATECNummer = R.Reader.Item("Versand_ALTATECNummer") 
 Case "VERSAND_BEMERKUNG"
-If Not R.Reader.IsDBNull(7) Then temp.Versand_Bemerkung = R.Reader.Item("Versand_Bemerkung").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_Bemerkung")) Then temp.Versand_Bemerkung = R.Reader.Item("Versand_Bemerkung").ToString 
 Case "KASSIERENJN"
-If Not R.Reader.IsDBNull(8) Then temp.KassierenJN = R.Reader.Item("KassierenJN") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("KassierenJN")) Then temp.KassierenJN = R.Reader.Item("KassierenJN") 
 Case "LIEFERDATUM"
-If Not R.Reader.IsDBNull(9) Then temp.Lieferdatum = R.Reader.GetDateTime("Lieferdatum") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Lieferdatum")) Then temp.Lieferdatum = R.Reader.GetDateTime("Lieferdatum") 
 Case "LADEDATUM"
-If Not R.Reader.IsDBNull(10) Then temp.Ladedatum = R.Reader.GetDateTime("Ladedatum") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Ladedatum")) Then temp.Ladedatum = R.Reader.GetDateTime("Ladedatum") 
 Case "LADEZEIT"
-If Not R.Reader.IsDBNull(11) Then temp.Ladezeit = R.Reader.Item("Ladezeit").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Ladezeit")) Then temp.Ladezeit = R.Reader.Item("Ladezeit").ToString 
 Case "MENGE"
-If Not R.Reader.IsDBNull(12) Then temp.Menge = R.Reader.Item("Menge") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Menge")) Then temp.Menge = R.Reader.Item("Menge") 
 Case "ANZAHLPALETTEN"
-If Not R.Reader.IsDBNull(13) Then temp.AnzahlPaletten = R.Reader.Item("AnzahlPaletten") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("AnzahlPaletten")) Then temp.AnzahlPaletten = R.Reader.Item("AnzahlPaletten") 
 Case "GEWICHT"
-If Not R.Reader.IsDBNull(14) Then temp.Gewicht = R.Reader.Item("Gewicht") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Gewicht")) Then temp.Gewicht = R.Reader.Item("Gewicht") 
 Case "ENTFERNUNG"
-If Not R.Reader.IsDBNull(15) Then temp.Entfernung = R.Reader.Item("Entfernung") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Entfernung")) Then temp.Entfernung = R.Reader.Item("Entfernung") 
 Case "SPEDITION_FB1"
-If Not R.Reader.IsDBNull(16) Then temp.Spedition_FB1 = R.Reader.Item("Spedition_FB1").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_FB1")) Then temp.Spedition_FB1 = R.Reader.Item("Spedition_FB1").ToString 
 Case "SPEDITION_FB2"
-If Not R.Reader.IsDBNull(17) Then temp.Spedition_FB2 = R.Reader.Item("Spedition_FB2").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_FB2")) Then temp.Spedition_FB2 = R.Reader.Item("Spedition_FB2").ToString 
 Case "SPEDITION_STRASSE"
-If Not R.Reader.IsDBNull(18) Then temp.Spedition_Strasse = R.Reader.Item("Spedition_Strasse").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_Strasse")) Then temp.Spedition_Strasse = R.Reader.Item("Spedition_Strasse").ToString 
 Case "SPEDITION_PLZ"
-If Not R.Reader.IsDBNull(19) Then temp.Spedition_PLZ = R.Reader.Item("Spedition_PLZ").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_PLZ")) Then temp.Spedition_PLZ = R.Reader.Item("Spedition_PLZ").ToString 
 Case "SPEDITION_ORT"
-If Not R.Reader.IsDBNull(20) Then temp.Spedition_Ort = R.Reader.Item("Spedition_Ort").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_Ort")) Then temp.Spedition_Ort = R.Reader.Item("Spedition_Ort").ToString 
 Case "SPEDITION_EMAIL"
-If Not R.Reader.IsDBNull(21) Then temp.Spedition_Email = R.Reader.Item("Spedition_Email").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_Email")) Then temp.Spedition_Email = R.Reader.Item("Spedition_Email").ToString 
 Case "SPEDITION_TELEFON"
-If Not R.Reader.IsDBNull(22) Then temp.Spedition_Telefon = R.Reader.Item("Spedition_Telefon").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_Telefon")) Then temp.Spedition_Telefon = R.Reader.Item("Spedition_Telefon").ToString 
 Case "SPEDITION_TELEFAX"
-If Not R.Reader.IsDBNull(23) Then temp.Spedition_Telefax = R.Reader.Item("Spedition_Telefax").ToString 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_Telefax")) Then temp.Spedition_Telefax = R.Reader.Item("Spedition_Telefax").ToString 
 Case "SPEDITION_EMISNUMMER"
-If Not R.Reader.IsDBNull(24) Then temp.Spedition_ALTATECNummer = R.Reader.Item("Spedition_ALTATECNummer") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_ALTATECNummer")) Then temp.Spedition_ALTATECNummer = R.Reader.Item("Spedition_ALTATECNummer") 
 Case "SPEDITION_EK"
-If Not R.Reader.IsDBNull(25) Then temp.Spedition_EK = R.Reader.Item("Spedition_EK") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_EK")) Then temp.Spedition_EK = R.Reader.Item("Spedition_EK") 
 Case "SPEDITION_VK"
-If Not R.Reader.IsDBNull(26) Then temp.Spedition_VK = R.Reader.Item("Spedition_VK") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_VK")) Then temp.Spedition_VK = R.Reader.Item("Spedition_VK") 
 Case "AUFTRAGKOPFNUMMER"
-If Not R.Reader.IsDBNull(27) Then temp.AuftragKopfNummer = R.Reader.Item("AuftragKopfNummer") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("AuftragKopfNummer")) Then temp.AuftragKopfNummer = R.Reader.Item("AuftragKopfNummer") 
 Case "AUFTRAGPOSNUMMER"
-If Not R.Reader.IsDBNull(28) Then temp.AuftragPOSNummer = R.Reader.Item("AuftragPOSNummer") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("AuftragPOSNummer")) Then temp.AuftragPOSNummer = R.Reader.Item("AuftragPOSNummer") 
 Case "VERSENDETJN"
-If Not R.Reader.IsDBNull(29) Then temp.VersendetJN = R.Reader.Item("VersendetJN") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("VersendetJN")) Then temp.VersendetJN = R.Reader.Item("VersendetJN") 
 Case "ABGESCHLOSSENJN"
-If Not R.Reader.IsDBNull(30) Then temp.AbgeschlossenJN = R.Reader.Item("AbgeschlossenJN") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("AbgeschlossenJN")) Then temp.AbgeschlossenJN = R.Reader.Item("AbgeschlossenJN") 
 Case "TSTAMP"
-If Not R.Reader.IsDBNull(31) Then temp.TStamp = R.Reader.GetDateTime("TStamp") 
+If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("TStamp")) Then temp.TStamp = R.Reader.GetDateTime("TStamp") 
 End Select
 Next
 End If

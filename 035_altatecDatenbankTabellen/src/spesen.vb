@@ -301,47 +301,47 @@ Public Class spesen
 
                             Select Case sAktuellesFeld.Trim
                                 Case "NUMMER"
-                                    If Not cn.Reader.IsDBNull(0) Then Eintrag.Nummer = CLng(cn.Reader("Nummer"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Nummer")) Then Eintrag.Nummer = CLng(cn.Reader("Nummer"))
                                 Case "DATUM"
-                                    If Not cn.Reader.IsDBNull(1) Then Eintrag.Datum = cn.Reader.GetDateTime("Datum")
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Datum")) Then Eintrag.Datum = cn.Reader.GetDateTime("Datum")
                                 Case "VON"
-                                    If Not cn.Reader.IsDBNull(2) Then Eintrag.Von = cn.Reader("Von").ToString
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Von")) Then Eintrag.Von = cn.Reader("Von").ToString
                                 Case "BIS"
-                                    If Not cn.Reader.IsDBNull(3) Then Eintrag.Bis = cn.Reader("Bis").ToString
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Bis")) Then Eintrag.Bis = cn.Reader("Bis").ToString
                                 Case "BETRAG"
-                                    If Not cn.Reader.IsDBNull(4) Then Eintrag.Betrag = CDbl(cn.Reader("Betrag"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Betrag")) Then Eintrag.Betrag = CDbl(cn.Reader("Betrag"))
                                 Case "ORT"
-                                    If Not cn.Reader.IsDBNull(5) Then Eintrag.Ort = cn.Reader("Ort").ToString
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Ort")) Then Eintrag.Ort = cn.Reader("Ort").ToString
                                 Case "KUNDENNUMMER"
-                                    If Not cn.Reader.IsDBNull(6) Then Eintrag.Kundennummer = CLng(cn.Reader("Kundennummer"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Kundennummer")) Then Eintrag.Kundennummer = CLng(cn.Reader("Kundennummer"))
                                 Case "BELEGNUMMER"
-                                    If Not cn.Reader.IsDBNull(7) Then Eintrag.Belegnummer = cn.Reader("Belegnummer").ToString
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Belegnummer")) Then Eintrag.Belegnummer = cn.Reader("Belegnummer").ToString
                                 Case "BELEGART"
-                                    If Not cn.Reader.IsDBNull(8) Then Eintrag.Belegart = cn.Reader("Belegart").ToString
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Belegart")) Then Eintrag.Belegart = cn.Reader("Belegart").ToString
                                 Case "MITARBEITER"
-                                    If Not cn.Reader.IsDBNull(9) Then Eintrag.Mitarbeiter = cn.Reader("Mitarbeiter").ToString
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Mitarbeiter")) Then Eintrag.Mitarbeiter = cn.Reader("Mitarbeiter").ToString
                                 Case "UEBERNACHTUNGJN"
-                                    If Not cn.Reader.IsDBNull(10) Then Eintrag.UebernachtungJN = CInt(cn.Reader("UebernachtungJN"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("UebernachtungJN")) Then Eintrag.UebernachtungJN = CInt(cn.Reader("UebernachtungJN"))
                                 Case "FRUEHSTUECKJN"
-                                    If Not cn.Reader.IsDBNull(11) Then Eintrag.FruehstueckJN = CInt(cn.Reader("FruehstueckJN"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("FruehstueckJN")) Then Eintrag.FruehstueckJN = CInt(cn.Reader("FruehstueckJN"))
                                 Case "LAND"
-                                    If Not cn.Reader.IsDBNull(12) Then Eintrag.Land = cn.Reader("Land").ToString
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Land")) Then Eintrag.Land = cn.Reader("Land").ToString
                                 Case "DBLUEBERNACHTUNG"
-                                    If Not cn.Reader.IsDBNull(13) Then Eintrag.dblUebernachtung = CDbl(cn.Reader("dblUebernachtung"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("dblUebernachtung")) Then Eintrag.dblUebernachtung = CDbl(cn.Reader("dblUebernachtung"))
                                 Case "DBLFRUEHSTUECK"
-                                    If Not cn.Reader.IsDBNull(14) Then Eintrag.dblFruehstueck = CDbl(cn.Reader("dblFruehstueck"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("dblFruehstueck")) Then Eintrag.dblFruehstueck = CDbl(cn.Reader("dblFruehstueck"))
                                 Case "DBLFRUEHSTUECKPROZENT"
-                                    If Not cn.Reader.IsDBNull(15) Then Eintrag.dblFruehstueckProzent = CDbl(cn.Reader("dblFruehstueckProzent"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("dblFruehstueckProzent")) Then Eintrag.dblFruehstueckProzent = CDbl(cn.Reader("dblFruehstueckProzent"))
                                 Case "PROJEKTNUMMER"
-                                    If Not cn.Reader.IsDBNull(16) Then Eintrag.Projektnummer = cn.Reader("Projektnummer").ToString
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Projektnummer")) Then Eintrag.Projektnummer = cn.Reader("Projektnummer").ToString
                                 Case "TSTAMP"
-                                    If Not cn.Reader.IsDBNull(17) Then Eintrag.TStamp = cn.Reader.GetDateTime("TStamp")
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("TStamp")) Then Eintrag.TStamp = cn.Reader.GetDateTime("TStamp")
                                 Case "DBLSPESEN"
-                                    If Not cn.Reader.IsDBNull(18) Then Eintrag.dblSpesen = CDbl(cn.Reader("dblSpesen"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("dblSpesen")) Then Eintrag.dblSpesen = CDbl(cn.Reader("dblSpesen"))
                                 Case "DBLFRUEHSTUECKWERT"
-                                    If Not cn.Reader.IsDBNull(19) Then Eintrag.dblFruehstueckWert = CDbl(cn.Reader("dblFruehstueckWert"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("dblFruehstueckWert")) Then Eintrag.dblFruehstueckWert = CDbl(cn.Reader("dblFruehstueckWert"))
                                 Case "GEDRUCKT"
-                                    If Not cn.Reader.IsDBNull(20) Then Eintrag.Gedruckt = CInt(cn.Reader("Gedruckt"))
+                                    If Not cn.Reader.IsDBNull(cn.Reader.GetOrdinal("Gedruckt")) Then Eintrag.Gedruckt = CInt(cn.Reader("Gedruckt"))
                             End Select
 
                         Next

@@ -226,33 +226,33 @@ Public Class sprachen
                   For Each sFeld As String In sSplitFelder
                      Select Case sFeld.Trim
                         Case "NUMMER"
-                           If Not dbContainer.Reader.IsDBNull(0) Then tbsprachen.Nummer = CType(dbContainer.Reader.Item("Nummer"), Long)             '1. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("Nummer")) Then tbsprachen.Nummer = CType(dbContainer.Reader.Item("Nummer"), Long)             '1. Feld
                         Case "FORM"
-                           If Not dbContainer.Reader.IsDBNull(1) Then tbsprachen.Form = dbContainer.Reader.Item("Form").ToString             '2. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("Form")) Then tbsprachen.Form = dbContainer.Reader.Item("Form").ToString             '2. Feld
                         Case "CONTROLNAME"
-                           If Not dbContainer.Reader.IsDBNull(2) Then tbsprachen.ControlName = dbContainer.Reader.Item("ControlName").ToString             '3. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("ControlName")) Then tbsprachen.ControlName = dbContainer.Reader.Item("ControlName").ToString             '3. Feld
                         Case "CONTROLCOLUMN"
-                           If Not dbContainer.Reader.IsDBNull(3) Then tbsprachen.ControlColumn = dbContainer.Reader.Item("ControlColumn").ToString             '4. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("ControlColumn")) Then tbsprachen.ControlColumn = dbContainer.Reader.Item("ControlColumn").ToString             '4. Feld
                         Case "CONTROLINDEX"
-                           If Not dbContainer.Reader.IsDBNull(4) Then tbsprachen.ControlIndex = CType(dbContainer.Reader.Item("ControlIndex"), Long)             '5. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("ControlIndex")) Then tbsprachen.ControlIndex = CType(dbContainer.Reader.Item("ControlIndex"), Long)             '5. Feld
                         Case "CAPTIONDE"
-                           If Not dbContainer.Reader.IsDBNull(5) Then tbsprachen.CaptionDE = dbContainer.Reader.Item("CaptionDE").ToString             '6. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("CaptionDE")) Then tbsprachen.CaptionDE = dbContainer.Reader.Item("CaptionDE").ToString             '6. Feld
                         Case "TOOLTIPDE"
-                           If Not dbContainer.Reader.IsDBNull(6) Then tbsprachen.ToolTipDE = dbContainer.Reader.Item("ToolTipDE").ToString             '7. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("ToolTipDE")) Then tbsprachen.ToolTipDE = dbContainer.Reader.Item("ToolTipDE").ToString             '7. Feld
                         Case "CAPTIONEN"
-                           If Not dbContainer.Reader.IsDBNull(7) Then tbsprachen.CaptionEN = dbContainer.Reader.Item("CaptionEN").ToString             '8. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("CaptionEN")) Then tbsprachen.CaptionEN = dbContainer.Reader.Item("CaptionEN").ToString             '8. Feld
                         Case "TOOLTIPEN"
-                           If Not dbContainer.Reader.IsDBNull(8) Then tbsprachen.ToolTipEN = dbContainer.Reader.Item("ToolTipEN").ToString             '9. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("ToolTipEN")) Then tbsprachen.ToolTipEN = dbContainer.Reader.Item("ToolTipEN").ToString             '9. Feld
                         Case "TSTAMP"
-                           If Not dbContainer.Reader.IsDBNull(9) Then tbsprachen.TStamp = dbContainer.Reader.GetDateTime("TStamp")             '10. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("TStamp")) Then tbsprachen.TStamp = dbContainer.Reader.GetDateTime("TStamp")             '10. Feld
                         Case "SSDBGRIDJN"
-                           If Not dbContainer.Reader.IsDBNull(10) Then tbsprachen.SSDBGridJN = CType(dbContainer.Reader.Item("SSDBGridJN"), Integer)             '11. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("SSDBGridJN")) Then tbsprachen.SSDBGridJN = CType(dbContainer.Reader.Item("SSDBGridJN"), Integer)             '11. Feld
                         Case "EXEPROGRAMM"
-                           If Not dbContainer.Reader.IsDBNull(11) Then tbsprachen.EXEProgramm = dbContainer.Reader.Item("EXEProgramm").ToString             '12. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("EXEProgramm")) Then tbsprachen.EXEProgramm = dbContainer.Reader.Item("EXEProgramm").ToString             '12. Feld
                         Case "MSGBOXJN"
-                           If Not dbContainer.Reader.IsDBNull(12) Then tbsprachen.MsgBoxJN = CType(dbContainer.Reader.Item("MsgBoxJN"), Integer)             '13. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("MsgBoxJN")) Then tbsprachen.MsgBoxJN = CType(dbContainer.Reader.Item("MsgBoxJN"), Integer)             '13. Feld
                         Case "UEBERSETZTJN"
-                           If Not dbContainer.Reader.IsDBNull(13) Then tbsprachen.UebersetztJN = CType(dbContainer.Reader.Item("UebersetztJN"), Integer)             '14. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("UebersetztJN")) Then tbsprachen.UebersetztJN = CType(dbContainer.Reader.Item("UebersetztJN"), Integer)             '14. Feld
                      End Select
                   Next
                End If

@@ -96,13 +96,13 @@ Public Class sql_selects
                   For Each sFeld As String In sSplitFelder
                      Select Case sFeld.Trim
                         Case "NUMMER"
-                           If Not dbContainer.Reader.IsDBNull(0) Then tbsql_selects.Nummer = CType(dbContainer.Reader.Item("Nummer"), Long)             '1. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("Nummer")) Then tbsql_selects.Nummer = CType(dbContainer.Reader.Item("Nummer"), Long)             '1. Feld
                         Case "BESCHREIBUNG"
-                           If Not dbContainer.Reader.IsDBNull(1) Then tbsql_selects.Beschreibung = dbContainer.Reader.Item("Beschreibung").ToString             '2. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("Beschreibung")) Then tbsql_selects.Beschreibung = dbContainer.Reader.Item("Beschreibung").ToString             '2. Feld
                         Case "SQL_CODE"
-                           If Not dbContainer.Reader.IsDBNull(2) Then tbsql_selects.SQL_Code = dbContainer.Reader.Item("SQL_Code").ToString             '3. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("SQL_Code")) Then tbsql_selects.SQL_Code = dbContainer.Reader.Item("SQL_Code").ToString             '3. Feld
                         Case "TSTAMP"
-                           If Not dbContainer.Reader.IsDBNull(3) Then tbsql_selects.TStamp = dbContainer.Reader.GetDateTime("TStamp")             '4. Feld
+                           If Not dbContainer.Reader.IsDBNull(dbContainer.Reader.GetOrdinal("TStamp")) Then tbsql_selects.TStamp = dbContainer.Reader.GetDateTime("TStamp")             '4. Feld
                      End Select
                   Next
                End If

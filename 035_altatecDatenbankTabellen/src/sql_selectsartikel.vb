@@ -111,19 +111,19 @@ Public Class sql_selectsartikel
 						For Each feld As String In FeldArray
 							Select Case feld.Trim
 								Case "NUMMER"
-									If Not container.Reader.IsDBNull(0) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
 										sqlSelect.Nummer = CType(container.Reader.Item("Nummer"), Int64)
 									End If
 								Case "BESCHREIBUNG"
-									If Not container.Reader.IsDBNull(1) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Beschreibung")) Then
 										sqlSelect.Beschreibung = container.Reader.Item("Beschreibung").ToString
 									End If
 								Case "SQL_CODE"
-									If Not container.Reader.IsDBNull(2) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("SQL_Code")) Then
 										sqlSelect.SQL_Code = container.Reader.Item("SQL_Code").ToString
 									End If
 								Case "TSTAMP"
-									If Not container.Reader.IsDBNull(3) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
 										sqlSelect.TStamp = container.Reader.GetDateTime("TStamp")
 									End If
 							End Select

@@ -201,43 +201,43 @@ Public Class staffelpreisewg
 						For Each feld As String In FeldArray
 							Select Case feld.Trim
 								Case "NUMMER"
-									If Not container.Reader.IsDBNull(0) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
 										staffelpreiseg.Nummer = CType(container.Reader.Item("Nummer"), Int64)
 									End If
 								Case "MENGE"
-									If Not container.Reader.IsDBNull(1) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Menge")) Then
 										staffelpreiseg.Menge = CType(container.Reader.Item("Menge"), Double)
 									End If
 								Case "WARENGRUPPE"
-									If Not container.Reader.IsDBNull(2) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe")) Then
 										staffelpreiseg.Warengruppe = container.Reader.Item("Warengruppe").ToString
 									End If
 								Case "KDNART1"
-									If Not container.Reader.IsDBNull(3) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KdnArt1")) Then
 										staffelpreiseg.KdnArt1 = CType(container.Reader.Item("KdnArt1"), Double)
 									End If
 								Case "KDNART2"
-									If Not container.Reader.IsDBNull(4) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KdnArt2")) Then
 										staffelpreiseg.KdnArt2 = CType(container.Reader.Item("KdnArt2"), Double)
 									End If
 								Case "KDNART3"
-									If Not container.Reader.IsDBNull(5) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KdnArt3")) Then
 										staffelpreiseg.KdnArt3 = CType(container.Reader.Item("KdnArt3"), Double)
 									End If
 								Case "KDNART4"
-									If Not container.Reader.IsDBNull(6) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KdnArt4")) Then
 										staffelpreiseg.KdnArt4 = CType(container.Reader.Item("KdnArt4"), Double)
 									End If
 								Case "KDNART5"
-									If Not container.Reader.IsDBNull(7) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KdnArt5")) Then
 										staffelpreiseg.KdnArt5 = CType(container.Reader.Item("KdnArt5"), Double)
 									End If
 								Case "KDNART6"
-									If Not container.Reader.IsDBNull(8) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("KdnArt6")) Then
 										staffelpreiseg.KdnArt6 = CType(container.Reader.Item("KdnArt6"), Double)
 									End If
 								Case "TSTAMP"
-									If Not container.Reader.IsDBNull(9) Then
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
 										staffelpreiseg.TStamp = container.Reader.GetDateTime("TStamp")
 									End If
 							End Select

@@ -178,25 +178,25 @@ Public Class stammartikel
                         For Each feld As String In listOfFields
                             Select Case feld.Trim
                                 Case "NUMMER"
-                                    If Not con.Reader.IsDBNull(0) Then tmp.Nummer = CType(con.Reader.Item("Nummer"), Long)
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Nummer")) Then tmp.Nummer = CType(con.Reader.Item("Nummer"), Long)
                                 Case "STAMMARTIKELNUMMER"
-                                    If Not con.Reader.IsDBNull(1) Then tmp.StammArtikelNummer = CType(con.Reader.Item("StammArtikelNummer"), Long)
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("StammArtikelNummer")) Then tmp.StammArtikelNummer = CType(con.Reader.Item("StammArtikelNummer"), Long)
                                 Case "TEILARTIKELNUMMER"
-                                    If Not con.Reader.IsDBNull(2) Then tmp.TeilArtikelNummer = CType(con.Reader.Item("TeilArtikelNummer"), Long)
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("TeilArtikelNummer")) Then tmp.TeilArtikelNummer = CType(con.Reader.Item("TeilArtikelNummer"), Long)
                                 Case "UNTERARTIKELMENGE"
-                                    If Not con.Reader.IsDBNull(3) Then tmp.UnterartikelMenge = CType(con.Reader.Item("UnterartikelMenge"), Double)
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("UnterartikelMenge")) Then tmp.UnterartikelMenge = CType(con.Reader.Item("UnterartikelMenge"), Double)
                                 Case "POS"
-                                    If Not con.Reader.IsDBNull(4) Then tmp.POS = con.Reader.Item("POS").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("POS")) Then tmp.POS = con.Reader.Item("POS").ToString
                                 Case "BEMERKUNG"
-                                    If Not con.Reader.IsDBNull(5) Then tmp.Bemerkung = con.Reader.Item("Bemerkung").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Bemerkung")) Then tmp.Bemerkung = con.Reader.Item("Bemerkung").ToString
                                 Case "ARTBEZTEMP"
-                                    If Not con.Reader.IsDBNull(6) Then tmp.ArtbezTEMP = con.Reader.Item("ArtbezTEMP").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("ArtbezTEMP")) Then tmp.ArtbezTEMP = con.Reader.Item("ArtbezTEMP").ToString
                                 Case "EK"
-                                    If Not con.Reader.IsDBNull(7) Then tmp.EK = con.Reader.Item("EK").ToString
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("EK")) Then tmp.EK = con.Reader.Item("EK").ToString
                                 Case "DBLEK"
-                                    If Not con.Reader.IsDBNull(8) Then tmp.dblEK = CType(con.Reader.Item("dblEK"), Double)
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("dblEK")) Then tmp.dblEK = CType(con.Reader.Item("dblEK"), Double)
                                 Case "TSTAMP"
-                                    If Not con.Reader.IsDBNull(9) Then tmp.TStamp = con.Reader.GetDateTime("TStamp")
+                                    If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("TStamp")) Then tmp.TStamp = con.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

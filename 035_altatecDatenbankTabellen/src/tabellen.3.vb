@@ -181,43 +181,43 @@ Public Class temproute
                         For Each Spalte In Spalten
                             Select Case Spalte.Trim
                                 Case "NUMMER"
-                                    If Not DC.Reader.IsDBNull(0) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Nummer")) Then
                                         temp.Nummer = CType(DC.Reader.Item("Nummer"), Long)
                                     End If
                                 Case "FB1"
-                                    If Not DC.Reader.IsDBNull(1) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("FB1")) Then
                                         temp.FB1 = DC.Reader.Item("FB1").ToString
                                     End If
                                 Case "STRASSE"
-                                    If Not DC.Reader.IsDBNull(2) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Strasse")) Then
                                         temp.Strasse = DC.Reader.Item("Strasse").ToString
                                     End If
                                 Case "HAUSNUMMER"
-                                    If Not DC.Reader.IsDBNull(3) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Hausnummer")) Then
                                         temp.Hausnummer = DC.Reader.Item("Hausnummer").ToString
                                     End If
                                 Case "PLZ"
-                                    If Not DC.Reader.IsDBNull(4) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("PLZ")) Then
                                         temp.PLZ = DC.Reader.Item("PLZ").ToString
                                     End If
                                 Case "ORT"
-                                    If Not DC.Reader.IsDBNull(5) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Ort")) Then
                                         temp.Ort = DC.Reader.Item("Ort").ToString
                                     End If
                                 Case "LAND"
-                                    If Not DC.Reader.IsDBNull(6) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Land")) Then
                                         temp.Land = DC.Reader.Item("Land").ToString
                                     End If
                                 Case "COMPUTERNAME"
-                                    If Not DC.Reader.IsDBNull(7) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Computername")) Then
                                         temp.Computername = DC.Reader.Item("Computername").ToString
                                     End If
                                 Case "SORT"
-                                    If Not DC.Reader.IsDBNull(8) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Sort")) Then
                                         temp.Sort = CType(DC.Reader.Item("Sort"), Long)
                                     End If
                                 Case "TSTAMP"
-                                    If Not DC.Reader.IsDBNull(9) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("TStamp")) Then
                                         temp.TStamp = DC.Reader.GetDateTime("TStamp")
                                     End If
                             End Select
@@ -348,19 +348,19 @@ Public Class tempsbdruck
                         For Each Spalte In Spalten
                             Select Case Spalte.Trim
                                 Case "NUMMER"
-                                    If Not DC.Reader.IsDBNull(0) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("Nummer")) Then
                                         temp.Nummer = CType(DC.Reader.Item("Nummer"), Long)
                                     End If
                                 Case "COMPUTERNAME"
-                                    If Not DC.Reader.IsDBNull(1) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("ComputerName")) Then
                                         temp.ComputerName = DC.Reader.Item("ComputerName").ToString
                                     End If
                                 Case "ASPNUMMER"
-                                    If Not DC.Reader.IsDBNull(2) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("ASPNummer")) Then
                                         temp.ASPNummer = CType(DC.Reader.Item("ASPNummer"), Long)
                                     End If
                                 Case "TSTAMP"
-                                    If Not DC.Reader.IsDBNull(3) Then
+                                    If Not DC.Reader.IsDBNull(DC.Reader.GetOrdinal("TStamp")) Then
                                         temp.TStamp = DC.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

@@ -301,43 +301,43 @@ Public Class tagesabschluss
                         For Each Feld As String In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not dc.Reader.IsDBNull(0) Then _tagesabschluss.Nummer = CLng(dc.Reader("Nummer"))
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Nummer")) Then _tagesabschluss.Nummer = CLng(dc.Reader("Nummer"))
                                 Case "IAUFTRAGSNUMMER"
-                                    If Not dc.Reader.IsDBNull(1) Then _tagesabschluss.iAuftragsnummer = CLng(dc.Reader("iAuftragsnummer"))
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("iAuftragsnummer")) Then _tagesabschluss.iAuftragsnummer = CLng(dc.Reader("iAuftragsnummer"))
                                 Case "AUFTRAGSNUMMER"
-                                    If Not dc.Reader.IsDBNull(2) Then _tagesabschluss.Auftragsnummer = CLng(dc.Reader("Auftragsnummer"))
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Auftragsnummer")) Then _tagesabschluss.Auftragsnummer = CLng(dc.Reader("Auftragsnummer"))
                                 Case "MANDANT"
-                                    If Not dc.Reader.IsDBNull(3) Then _tagesabschluss.Mandant = dc.Reader("Mandant").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Mandant")) Then _tagesabschluss.Mandant = dc.Reader("Mandant").ToString
                                 Case "RECHNNGSNUMMER"
-                                    If Not dc.Reader.IsDBNull(4) Then _tagesabschluss.Rechnngsnummer = dc.Reader("Rechnngsnummer").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Rechnngsnummer")) Then _tagesabschluss.Rechnngsnummer = dc.Reader("Rechnngsnummer").ToString
                                 Case "RECHNUNGSDATUM"
-                                    If Not dc.Reader.IsDBNull(5) Then _tagesabschluss.RechnungsDatum = dc.Reader.GetDateTime("RechnungsDatum")
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("RechnungsDatum")) Then _tagesabschluss.RechnungsDatum = dc.Reader.GetDateTime("RechnungsDatum")
                                 Case "BEZAHLT_AM"
-                                    If Not dc.Reader.IsDBNull(6) Then _tagesabschluss.Bezahlt_Am = dc.Reader.GetDateTime("Bezahlt_Am")
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Bezahlt_Am")) Then _tagesabschluss.Bezahlt_Am = dc.Reader.GetDateTime("Bezahlt_Am")
                                 Case "EMISNUMMER"
-                                    If Not dc.Reader.IsDBNull(7) Then _tagesabschluss.ALTATECNummer = CLng(dc.Reader("ALTATECNummer"))
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ALTATECNummer")) Then _tagesabschluss.ALTATECNummer = CLng(dc.Reader("ALTATECNummer"))
                                 Case "FB"
-                                    If Not dc.Reader.IsDBNull(8) Then _tagesabschluss.FB = dc.Reader("FB").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("FB")) Then _tagesabschluss.FB = dc.Reader("FB").ToString
                                 Case "ZAHLART"
-                                    If Not dc.Reader.IsDBNull(9) Then _tagesabschluss.Zahlart = dc.Reader("Zahlart").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Zahlart")) Then _tagesabschluss.Zahlart = dc.Reader("Zahlart").ToString
                                 Case "BETRAGBRUTTO"
-                                    If Not dc.Reader.IsDBNull(10) Then _tagesabschluss.BetragBrutto = CDbl(dc.Reader("BetragBrutto"))
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("BetragBrutto")) Then _tagesabschluss.BetragBrutto = CDbl(dc.Reader("BetragBrutto"))
                                 Case "BEMERKUNGEN"
-                                    If Not dc.Reader.IsDBNull(11) Then _tagesabschluss.Bemerkungen = dc.Reader("Bemerkungen").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Bemerkungen")) Then _tagesabschluss.Bemerkungen = dc.Reader("Bemerkungen").ToString
                                 Case "ÜBERTRAGENJN"
-                                    If Not dc.Reader.IsDBNull(12) Then _tagesabschluss.ÜbertragenJN = CInt(dc.Reader("ÜbertragenJN"))
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ÜbertragenJN")) Then _tagesabschluss.ÜbertragenJN = CInt(dc.Reader("ÜbertragenJN"))
                                 Case "TSTAMP"
-                                    If Not dc.Reader.IsDBNull(13) Then _tagesabschluss.TStamp = dc.Reader.GetDateTime("TStamp")
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) Then _tagesabschluss.TStamp = dc.Reader.GetDateTime("TStamp")
                                 Case "GEDRUCKJN"
-                                    If Not dc.Reader.IsDBNull(14) Then _tagesabschluss.GedruckJN = CInt(dc.Reader("GedruckJN"))
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("GedruckJN")) Then _tagesabschluss.GedruckJN = CInt(dc.Reader("GedruckJN"))
                                 Case "COMPUTER"
-                                    If Not dc.Reader.IsDBNull(15) Then _tagesabschluss.Computer = dc.Reader("Computer").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Computer")) Then _tagesabschluss.Computer = dc.Reader("Computer").ToString
                                 Case "ANWENDER"
-                                    If Not dc.Reader.IsDBNull(16) Then _tagesabschluss.Anwender = dc.Reader("Anwender").ToString
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Anwender")) Then _tagesabschluss.Anwender = dc.Reader("Anwender").ToString
                                 Case "MWST"
-                                    If Not dc.Reader.IsDBNull(17) Then _tagesabschluss.MwSt = CDbl(dc.Reader("MwSt"))
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("MwSt")) Then _tagesabschluss.MwSt = CDbl(dc.Reader("MwSt"))
                                 Case "INKASSEUEBERGEBENJN"
-                                    If Not dc.Reader.IsDBNull(18) Then _tagesabschluss.InKasseUebergebenJN = CInt(dc.Reader("InKasseUebergebenJN"))
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("InKasseUebergebenJN")) Then _tagesabschluss.InKasseUebergebenJN = CInt(dc.Reader("InKasseUebergebenJN"))
                             End Select
 
                         Next

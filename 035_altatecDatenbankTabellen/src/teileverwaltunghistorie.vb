@@ -218,51 +218,51 @@ Public Class teileverwaltunghistorie
                         For Each Feld As String In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not container.Reader.IsDBNull(0) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
                                         teileverwaltunghistorie.Nummer = CType(container.Reader("Nummer"), Int64)
                                     End If
                                 Case "TEILENUMMER"
-                                    If Not container.Reader.IsDBNull(1) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Teilenummer")) Then
                                         teileverwaltunghistorie.Teilenummer = CType(container.Reader("Teilenummer"), Int64)
                                     End If
                                 Case "EMISNUMMER"
-                                    If Not container.Reader.IsDBNull(2) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then
                                         teileverwaltunghistorie.ALTATECNummer = CType(container.Reader("ALTATECNummer"), Int64)
                                     End If
                                 Case "STATUS"
-                                    If Not container.Reader.IsDBNull(3) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Status")) Then
                                         teileverwaltunghistorie.Status = container.Reader("Status").ToString
                                     End If
                                 Case "BEMERKUNGEN"
-                                    If Not container.Reader.IsDBNull(4) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bemerkungen")) Then
                                         teileverwaltunghistorie.Bemerkungen = container.Reader("Bemerkungen").ToString
                                     End If
                                 Case "GETESTETAM"
-                                    If Not container.Reader.IsDBNull(5) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GetestetAm")) Then
                                         teileverwaltunghistorie.GetestetAm = container.Reader("GetestetAm").ToString
                                     End If
                                 Case "GETESTETVON"
-                                    If Not container.Reader.IsDBNull(6) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GetestetVon")) Then
                                         teileverwaltunghistorie.GetestetVon = container.Reader("GetestetVon").ToString
                                     End If
                                 Case "ANGELEGTAM"
-                                    If Not container.Reader.IsDBNull(7) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AngelegtAm")) Then
                                         teileverwaltunghistorie.AngelegtAm = container.Reader("AngelegtAm").ToString
                                     End If
                                 Case "ANGELEGTVON"
-                                    If Not container.Reader.IsDBNull(8) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AngelegtVon")) Then
                                         teileverwaltunghistorie.AngelegtVon = container.Reader("AngelegtVon").ToString
                                     End If
                                 Case "GEAENDERTAM"
-                                    If Not container.Reader.IsDBNull(9) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GeaendertAm")) Then
                                         teileverwaltunghistorie.GeaendertAm = container.Reader("GeaendertAm").ToString
                                     End If
                                 Case "GEAENDERTVON"
-                                    If Not container.Reader.IsDBNull(10) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GeaendertVon")) Then
                                         teileverwaltunghistorie.GeaendertVon = container.Reader("GeaendertVon").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not container.Reader.IsDBNull(11) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
                                         teileverwaltunghistorie.TStamp = container.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

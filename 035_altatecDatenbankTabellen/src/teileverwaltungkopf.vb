@@ -190,43 +190,43 @@ Public Class teileverwaltungkopf
                         For Each Feld As String In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not container.Reader.IsDBNull(0) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
                                         teileverwaltungkopf.Nummer = CType(container.Reader("Nummer"), Int64)
                                     End If
                                 Case "TEILENUMMER"
-                                    If Not container.Reader.IsDBNull(1) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TeileNummer")) Then
                                         teileverwaltungkopf.TeileNummer = container.Reader("TeileNummer").ToString
                                     End If
                                 Case "ARTIKELNUMMERI"
-                                    If Not container.Reader.IsDBNull(2) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ArtikelnummerI")) Then
                                         teileverwaltungkopf.ArtikelnummerI = CType(container.Reader("ArtikelnummerI"), Int64)
                                     End If
                                 Case "ARTIKELNUMMERK"
-                                    If Not container.Reader.IsDBNull(3) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ArtikelnummerK")) Then
                                         teileverwaltungkopf.ArtikelnummerK = container.Reader("ArtikelnummerK").ToString
                                     End If
                                 Case "SERIENNUMMER"
-                                    If Not container.Reader.IsDBNull(4) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Seriennummer")) Then
                                         teileverwaltungkopf.Seriennummer = container.Reader("Seriennummer").ToString
                                     End If
                                 Case "ANGELEGTAM"
-                                    If Not container.Reader.IsDBNull(5) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AngelegtAm")) Then
                                         teileverwaltungkopf.AngelegtAm = container.Reader("AngelegtAm").ToString
                                     End If
                                 Case "ANGELEGTVON"
-                                    If Not container.Reader.IsDBNull(6) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("AngelegtVon")) Then
                                         teileverwaltungkopf.AngelegtVon = container.Reader("AngelegtVon").ToString
                                     End If
                                 Case "GEAENDERTAM"
-                                    If Not container.Reader.IsDBNull(7) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GeaendertAm")) Then
                                         teileverwaltungkopf.GeaendertAm = container.Reader("GeaendertAm").ToString
                                     End If
                                 Case "GEAENDERTVON"
-                                    If Not container.Reader.IsDBNull(8) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("GeaendertVon")) Then
                                         teileverwaltungkopf.GeaendertVon = container.Reader("GeaendertVon").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not container.Reader.IsDBNull(9) Then
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
                                         teileverwaltungkopf.TStamp = container.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

@@ -382,87 +382,87 @@ Public Class telefoneinheiten
             For Each sFeld As String In Felderliste
               Select Case sFeld.Trim
                 Case "ZÄHLER"
-                  If Not Container.Reader.IsDBNull(0) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Zähler")) Then
                     neuEntitie.Zähler = CType(Container.Reader("Zähler"), Int64)
                   End If
                 Case "DATUM"
-                  If Not Container.Reader.IsDBNull(1) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Datum")) Then
                     neuEntitie.Datum = Container.Reader.GetDateTime("Datum")
                   End If
                 Case "ZEIT"
-                  If Not Container.Reader.IsDBNull(2) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Zeit")) Then
                     neuEntitie.Zeit = Container.Reader("Zeit").ToString()
                   End If
                 Case "NEBENSTELLE"
-                  If Not Container.Reader.IsDBNull(3) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nebenstelle")) Then
                     neuEntitie.Nebenstelle = Container.Reader("Nebenstelle").ToString()
                   End If
                 Case "AL"
-                  If Not Container.Reader.IsDBNull(4) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AL")) Then
                     neuEntitie.AL = Container.Reader("AL").ToString()
                   End If
                 Case "RUFNUMMER"
-                  If Not Container.Reader.IsDBNull(5) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Rufnummer")) Then
                     neuEntitie.Rufnummer = Container.Reader("Rufnummer").ToString()
                   End If
                 Case "EINHEITEN"
-                  If Not Container.Reader.IsDBNull(6) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Einheiten")) Then
                     neuEntitie.Einheiten = Container.Reader("Einheiten").ToString()
                   End If
                 Case "PREIS"
-                  If Not Container.Reader.IsDBNull(7) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Preis")) Then
                     neuEntitie.Preis = Container.Reader("Preis").ToString()
                   End If
                 Case "BEMERKUNG"
-                  If Not Container.Reader.IsDBNull(8) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Bemerkung")) Then
                     neuEntitie.Bemerkung = Container.Reader("Bemerkung").ToString()
                   End If
                 Case "EMISNUMMER"
-                  If Not Container.Reader.IsDBNull(9) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) Then
                     neuEntitie.ALTATECNummer = CType(Container.Reader("ALTATECNummer"), Int64)
                   End If
                 Case "USER"
-                  If Not Container.Reader.IsDBNull(10) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("User")) Then
                     neuEntitie.User = Container.Reader("User").ToString()
                   End If
                 Case "KUNDENNAME"
-                  If Not Container.Reader.IsDBNull(11) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundenname")) Then
                     neuEntitie.Kundenname = Container.Reader("Kundenname").ToString()
                   End If
                 Case "ASP"
-                  If Not Container.Reader.IsDBNull(12) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ASP")) Then
                     neuEntitie.ASP = Container.Reader("ASP").ToString()
                   End If
                 Case "UE48"
-                  If Not Container.Reader.IsDBNull(13) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ue48")) Then
                     neuEntitie.Ue48 = CType(Container.Reader("Ue48"), Int64)
                   End If
                 Case "UE49"
-                  If Not Container.Reader.IsDBNull(14) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ue49")) Then
                     neuEntitie.Ue49 = CType(Container.Reader("Ue49"), Int32)
                   End If
                 Case "UE50"
-                  If Not Container.Reader.IsDBNull(15) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Ue50")) Then
                     neuEntitie.Ue50 = CType(Container.Reader("Ue50"), Int64)
                   End If
                 Case "BEMERKUNGNEU"
-                  If Not Container.Reader.IsDBNull(16) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("BemerkungNeu")) Then
                     neuEntitie.BemerkungNeu = Container.Reader("BemerkungNeu").ToString()
                   End If
                 Case "TSTAMP"
-                  If Not Container.Reader.IsDBNull(17) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then
                     neuEntitie.TStamp = Container.Reader.GetDateTime("TStamp")
                   End If
                 Case "NOTIZ"
-                  If Not Container.Reader.IsDBNull(18) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Notiz")) Then
                     neuEntitie.Notiz = Container.Reader("Notiz").ToString()
                   End If
                 Case "ERLEDIGT"
-                  If Not Container.Reader.IsDBNull(19) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Erledigt")) Then
                     neuEntitie.Erledigt = CType(Container.Reader("Erledigt"), Int32)
                   End If
                 Case "ASPNUMMER"
-                  If Not Container.Reader.IsDBNull(20) Then
+                  If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ASPNummer")) Then
                     neuEntitie.ASPNummer = CType(Container.Reader("ASPNummer"), Int64)
                   End If
               End Select

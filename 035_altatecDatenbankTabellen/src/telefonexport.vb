@@ -144,19 +144,19 @@ Public Class telefonexport
 						For Each Feld As String in arrFelder
 							Select case Feld.Trim()
 								Case "NUMMER"
-									If Not db.Reader.IsDBNull(0) Then item.Nummer = CLng(db.Reader("Nummer"))
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Nummer")) Then item.Nummer = CLng(db.Reader("Nummer"))
 								Case "NAME"
-									If Not db.Reader.IsDBNull(1) Then item.Name = db.Reader("Name").ToString
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Name")) Then item.Name = db.Reader("Name").ToString
 								Case "TNUMMER"
-									If Not db.Reader.IsDBNull(2) Then item.TNummer = db.Reader("TNummer").ToString
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("TNummer")) Then item.TNummer = db.Reader("TNummer").ToString
 								Case "TSTAMP"
-									If Not db.Reader.IsDBNull(3) Then item.TStamp = db.Reader.GetDateTime("TStamp")
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("TStamp")) Then item.TStamp = db.Reader.GetDateTime("TStamp")
 								Case "MNUMMER"
-									If Not db.Reader.IsDBNull(4) Then item.MNummer = db.Reader("MNummer").ToString
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("MNummer")) Then item.MNummer = db.Reader("MNummer").ToString
 								Case "PTNUMMER"
-									If Not db.Reader.IsDBNull(5) Then item.PTNummer = db.Reader("PTNummer").ToString
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("PTNummer")) Then item.PTNummer = db.Reader("PTNummer").ToString
 								Case "PMNUMMER"
-									If Not db.Reader.IsDBNull(6) Then item.PMNummer = db.Reader("PMNummer").ToString
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("PMNummer")) Then item.PMNummer = db.Reader("PMNummer").ToString
 							End Select
 						Next
 					End If

@@ -110,10 +110,10 @@ Private _Mandant as string
                     Else
                         For Each sfeld As String In mFelderListe
                             Select Case sfeld.Trim
-                                Case "NUMMER" : If Not mdbContainer.Reader.IsDBNull(0) Then mTemp_etikett.Nummer = CType(mdbContainer.Reader("Nummer"), long)
-                                Case "ADRESSE" : If Not mdbContainer.Reader.IsDBNull(1) Then mTemp_etikett.Adresse = mdbContainer.Reader("Adresse").ToString
-                                Case "TSTAMP" : If Not mdbContainer.Reader.IsDBNull(2) Then mTemp_etikett.TStamp = mdbContainer.Reader.GetDateTime("TStamp")
-                                Case "MANDANT" : If Not mdbContainer.Reader.IsDBNull(3) Then mTemp_etikett.Mandant = mdbContainer.Reader("Mandant").ToString
+                                Case "NUMMER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Nummer")) Then mTemp_etikett.Nummer = CType(mdbContainer.Reader("Nummer"), long)
+                                Case "ADRESSE" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Adresse")) Then mTemp_etikett.Adresse = mdbContainer.Reader("Adresse").ToString
+                                Case "TSTAMP" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("TStamp")) Then mTemp_etikett.TStamp = mdbContainer.Reader.GetDateTime("TStamp")
+                                Case "MANDANT" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Mandant")) Then mTemp_etikett.Mandant = mdbContainer.Reader("Mandant").ToString
                             End Select
                         Next
                     End If

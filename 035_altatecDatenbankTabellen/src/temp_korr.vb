@@ -305,23 +305,23 @@ Private _TStamp as DateTime
                     Else
                         For Each sfeld As String In mFelderListe
                             Select Case sfeld.Trim
-                                Case "NUMMER" : If Not mdbContainer.Reader.IsDBNull(0) Then mTemp_korr.Nummer = CType(mdbContainer.Reader("Nummer"), long)
-                                Case "WAS" : If Not mdbContainer.Reader.IsDBNull(1) Then mTemp_korr.Was = mdbContainer.Reader("Was").ToString
-                                Case "USER" : If Not mdbContainer.Reader.IsDBNull(2) Then mTemp_korr.User = mdbContainer.Reader("User").ToString
-                                Case "UHRZEIT" : If Not mdbContainer.Reader.IsDBNull(3) Then mTemp_korr.Uhrzeit = mdbContainer.Reader.GetDateTime("Uhrzeit")
-                                Case "DSNUMMER" : If Not mdbContainer.Reader.IsDBNull(4) Then mTemp_korr.DSNummer = CType(mdbContainer.Reader("DSNummer"), long)
-                                Case "EMISNUMMER" : If Not mdbContainer.Reader.IsDBNull(5) Then mTemp_korr.ALTATECNummer = CType(mdbContainer.Reader("ALTATECNummer"), long)
-                                Case "SICHERHEITSSTUFE" : If Not mdbContainer.Reader.IsDBNull(6) Then mTemp_korr.SicherheitsStufe = CType(mdbContainer.Reader("SicherheitsStufe"), long)
-                                Case "BETREFF" : If Not mdbContainer.Reader.IsDBNull(7) Then mTemp_korr.Betreff = mdbContainer.Reader("Betreff").ToString
-                                Case "BEMERKUNGEN" : If Not mdbContainer.Reader.IsDBNull(8) Then mTemp_korr.Bemerkungen = mdbContainer.Reader("Bemerkungen").ToString
-                                Case "WORDPFAD_TELEFAXNUMMER" : If Not mdbContainer.Reader.IsDBNull(9) Then mTemp_korr.WordPfad_TelefaxNummer = mdbContainer.Reader("WordPfad_TelefaxNummer").ToString
-                                Case "CC" : If Not mdbContainer.Reader.IsDBNull(10) Then mTemp_korr.Cc = mdbContainer.Reader("Cc").ToString
-                                Case "ANWENDER" : If Not mdbContainer.Reader.IsDBNull(11) Then mTemp_korr.Anwender = mdbContainer.Reader("Anwender").ToString
-                                Case "KZ" : If Not mdbContainer.Reader.IsDBNull(12) Then mTemp_korr.KZ = mdbContainer.Reader("KZ").ToString
-                                Case "WAV" : If Not mdbContainer.Reader.IsDBNull(13) Then mTemp_korr.WAV = mdbContainer.Reader("WAV").ToString
-                                Case "ASP" : If Not mdbContainer.Reader.IsDBNull(14) Then mTemp_korr.ASP = mdbContainer.Reader("ASP").ToString
-                                Case "PROJEKTNUMMER" : If Not mdbContainer.Reader.IsDBNull(15) Then mTemp_korr.Projektnummer = mdbContainer.Reader("Projektnummer").ToString
-                                Case "TSTAMP" : If Not mdbContainer.Reader.IsDBNull(16) Then mTemp_korr.TStamp = mdbContainer.Reader.GetDateTime("TStamp")
+                                Case "NUMMER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Nummer")) Then mTemp_korr.Nummer = CType(mdbContainer.Reader("Nummer"), long)
+                                Case "WAS" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Was")) Then mTemp_korr.Was = mdbContainer.Reader("Was").ToString
+                                Case "USER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("User")) Then mTemp_korr.User = mdbContainer.Reader("User").ToString
+                                Case "UHRZEIT" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Uhrzeit")) Then mTemp_korr.Uhrzeit = mdbContainer.Reader.GetDateTime("Uhrzeit")
+                                Case "DSNUMMER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("DSNummer")) Then mTemp_korr.DSNummer = CType(mdbContainer.Reader("DSNummer"), long)
+                                Case "EMISNUMMER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("ALTATECNummer")) Then mTemp_korr.ALTATECNummer = CType(mdbContainer.Reader("ALTATECNummer"), long)
+                                Case "SICHERHEITSSTUFE" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("SicherheitsStufe")) Then mTemp_korr.SicherheitsStufe = CType(mdbContainer.Reader("SicherheitsStufe"), long)
+                                Case "BETREFF" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Betreff")) Then mTemp_korr.Betreff = mdbContainer.Reader("Betreff").ToString
+                                Case "BEMERKUNGEN" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Bemerkungen")) Then mTemp_korr.Bemerkungen = mdbContainer.Reader("Bemerkungen").ToString
+                                Case "WORDPFAD_TELEFAXNUMMER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("WordPfad_TelefaxNummer")) Then mTemp_korr.WordPfad_TelefaxNummer = mdbContainer.Reader("WordPfad_TelefaxNummer").ToString
+                                Case "CC" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Cc")) Then mTemp_korr.Cc = mdbContainer.Reader("Cc").ToString
+                                Case "ANWENDER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Anwender")) Then mTemp_korr.Anwender = mdbContainer.Reader("Anwender").ToString
+                                Case "KZ" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("KZ")) Then mTemp_korr.KZ = mdbContainer.Reader("KZ").ToString
+                                Case "WAV" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("WAV")) Then mTemp_korr.WAV = mdbContainer.Reader("WAV").ToString
+                                Case "ASP" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("ASP")) Then mTemp_korr.ASP = mdbContainer.Reader("ASP").ToString
+                                Case "PROJEKTNUMMER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Projektnummer")) Then mTemp_korr.Projektnummer = mdbContainer.Reader("Projektnummer").ToString
+                                Case "TSTAMP" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("TStamp")) Then mTemp_korr.TStamp = mdbContainer.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -247,51 +247,51 @@ Using Connection = GetContainer(sSQLBefehl, Datenbank)
     			sFeld = sFeld.Trim
     			Select Case sFeld
     			  Case "NUMMER"
-              If not Connection.reader.IsDBNull(0) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("Nummer")) Then
                 entry.Nummer = Connection.Reader("Nummer")
               End If
     			  Case "COMPUTERNAME"
-              If not Connection.reader.IsDBNull(1) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("ComputerName")) Then
                 entry.ComputerName = Connection.reader.Item("ComputerName").ToString
               End If
     			  Case "ANWENDER"
-              If not Connection.reader.IsDBNull(2) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("Anwender")) Then
                 entry.Anwender = Connection.reader.Item("Anwender").ToString
               End If
     			  Case "USER"
-              If not Connection.reader.IsDBNull(3) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("User")) Then
                 entry.User = Connection.reader.Item("User").ToString
               End If
     			  Case "DRUCKTYP"
-              If not Connection.reader.IsDBNull(4) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("DruckTyp")) Then
                 entry.DruckTyp = Connection.reader.Item("DruckTyp").ToString
               End If
     			  Case "WVDATUM"
-              If not Connection.reader.IsDBNull(5) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("WVDatum")) Then
                 entry.WVDatum = Connection.reader.GetDateTime("WVDatum")
               End If
     			  Case "AKTIONKDN"
-              If not Connection.reader.IsDBNull(6) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("AktionKdn")) Then
                 entry.AktionKdn = Connection.Reader("AktionKdn")
               End If
     			  Case "AKTIONINT"
-              If not Connection.reader.IsDBNull(7) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("AktionInt")) Then
                 entry.AktionInt = Connection.Reader("AktionInt")
               End If
     			  Case "EIGENEKDN"
-              If not Connection.reader.IsDBNull(8) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("EigeneKdn")) Then
                 entry.EigeneKdn = Connection.Reader("EigeneKdn")
               End If
     			  Case "EIGENEINT"
-              If not Connection.reader.IsDBNull(9) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("EigeneInt")) Then
                 entry.EigeneInt = Connection.Reader("EigeneInt")
               End If
     			  Case "UHRZEIT"
-              If not Connection.reader.IsDBNull(10) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("Uhrzeit")) Then
                 entry.Uhrzeit = Connection.Reader("Uhrzeit")
               End If
     			  Case "TSTAMP"
-              If not Connection.reader.IsDBNull(11) Then
+              If not Connection.reader.IsDBNull(Connection.reader.GetOrdinal("TStamp")) Then
                 entry.TStamp = Connection.reader.GetDateTime("TStamp")
               End If
     			End Select

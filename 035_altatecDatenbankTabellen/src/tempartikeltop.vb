@@ -183,25 +183,25 @@ Public Class tempartikeltop
 						For Each Feld As String in arrFelder
 							Select case Feld.Trim()
 								Case "NUMMER"
-									If Not db.Reader.IsDBNull(0) Then item.Nummer = CLng(db.Reader("Nummer"))
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Nummer")) Then item.Nummer = CLng(db.Reader("Nummer"))
 								Case "INTERNEARTIKELNUMMER"
-									If Not db.Reader.IsDBNull(1) Then item.InterneArtikelnummer = CLng(db.Reader("InterneArtikelnummer"))
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("InterneArtikelnummer")) Then item.InterneArtikelnummer = CLng(db.Reader("InterneArtikelnummer"))
 								Case "KUNDENARTIKELNUMMER"
-									If Not db.Reader.IsDBNull(2) Then item.KundenArtikelnummer = db.Reader("KundenArtikelnummer").ToString
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("KundenArtikelnummer")) Then item.KundenArtikelnummer = db.Reader("KundenArtikelnummer").ToString
 								Case "MENGEVERKAUFT"
-									If Not db.Reader.IsDBNull(3) Then item.MengeVerkauft = CDbl(db.Reader("MengeVerkauft"))
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("MengeVerkauft")) Then item.MengeVerkauft = CDbl(db.Reader("MengeVerkauft"))
 								Case "MENGENEINHEIT"
-									If Not db.Reader.IsDBNull(4) Then item.MengenEinheit = db.Reader("MengenEinheit").ToString
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("MengenEinheit")) Then item.MengenEinheit = db.Reader("MengenEinheit").ToString
 								Case "ARTIKELBEZEICHNUNG"
-									If Not db.Reader.IsDBNull(5) Then item.ArtikelBezeichnung = db.Reader("ArtikelBezeichnung").ToString
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("ArtikelBezeichnung")) Then item.ArtikelBezeichnung = db.Reader("ArtikelBezeichnung").ToString
 								Case "UMSATZ"
-									If Not db.Reader.IsDBNull(6) Then item.Umsatz = CDbl(db.Reader("Umsatz"))
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Umsatz")) Then item.Umsatz = CDbl(db.Reader("Umsatz"))
 								Case "TITEL"
-									If Not db.Reader.IsDBNull(7) Then item.Titel = db.Reader("Titel").ToString
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Titel")) Then item.Titel = db.Reader("Titel").ToString
 								Case "BESCHREIBUNG"
-									If Not db.Reader.IsDBNull(8) Then item.Beschreibung = db.Reader("Beschreibung").ToString
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Beschreibung")) Then item.Beschreibung = db.Reader("Beschreibung").ToString
 								Case "TSTAMP"
-									If Not db.Reader.IsDBNull(9) Then item.TStamp = db.Reader.GetDateTime("TStamp")
+									If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("TStamp")) Then item.TStamp = db.Reader.GetDateTime("TStamp")
 							End Select
 						Next
 					End If

@@ -202,27 +202,27 @@ Public Class tempbgrpbestell
             For Each Feld As String In Felder
               Select Case Feld.Trim
                 Case "NUMMER"
-                  If Not Cont.Reader.IsDBNull(0) Then Daten.Nummer = CLng(Cont.Reader("Nummer"))
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Nummer")) Then Daten.Nummer = CLng(Cont.Reader("Nummer"))
                 Case "ARTIKELNRI"
-                  If Not Cont.Reader.IsDBNull(1) Then Daten.ArtikelNrI = CLng(Cont.Reader("ArtikelNrI"))
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ArtikelNrI")) Then Daten.ArtikelNrI = CLng(Cont.Reader("ArtikelNrI"))
                 Case "ARTIKELNRK"
-                  If Not Cont.Reader.IsDBNull(2) Then Daten.ArtikelNrK = Cont.Reader("ArtikelNrK").ToString
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ArtikelNrK")) Then Daten.ArtikelNrK = Cont.Reader("ArtikelNrK").ToString
                 Case "ARTIKELBEZEICHNUNG"
-                  If Not Cont.Reader.IsDBNull(3) Then Daten.Artikelbezeichnung = Cont.Reader("Artikelbezeichnung").ToString
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Artikelbezeichnung")) Then Daten.Artikelbezeichnung = Cont.Reader("Artikelbezeichnung").ToString
                 Case "MENGE"
-                  If Not Cont.Reader.IsDBNull(4) Then Daten.Menge = CDbl(Cont.Reader("Menge"))
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Menge")) Then Daten.Menge = CDbl(Cont.Reader("Menge"))
                 Case "ANWENDER"
-                  If Not Cont.Reader.IsDBNull(5) Then Daten.Anwender = Cont.Reader("Anwender").ToString
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Anwender")) Then Daten.Anwender = Cont.Reader("Anwender").ToString
                 Case "BESTELLTJN"
-                  If Not Cont.Reader.IsDBNull(6) Then Daten.BestelltJN = CInt(Cont.Reader("BestelltJN"))
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("BestelltJN")) Then Daten.BestelltJN = CInt(Cont.Reader("BestelltJN"))
                 Case "HERSTELLER"
-                  If Not Cont.Reader.IsDBNull(7) Then Daten.Hersteller = Cont.Reader("Hersteller").ToString
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Hersteller")) Then Daten.Hersteller = Cont.Reader("Hersteller").ToString
                 Case "HERSTELLERNUMMER"
-                  If Not Cont.Reader.IsDBNull(8) Then Daten.Herstellernummer = Cont.Reader("Herstellernummer").ToString
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Herstellernummer")) Then Daten.Herstellernummer = Cont.Reader("Herstellernummer").ToString
                 Case "WARENGRUPPE"
-                  If Not Cont.Reader.IsDBNull(9) Then Daten.Warengruppe = Cont.Reader("Warengruppe").ToString
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Warengruppe")) Then Daten.Warengruppe = Cont.Reader("Warengruppe").ToString
                 Case "TSTAMP"
-                  If Not Cont.Reader.IsDBNull(10) Then Daten.TStamp = Cont.Reader.GetDateTime("TStamp")
+                  If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("TStamp")) Then Daten.TStamp = Cont.Reader.GetDateTime("TStamp")
 
               End Select
             Next

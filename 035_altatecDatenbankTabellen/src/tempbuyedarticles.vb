@@ -329,75 +329,75 @@ Public Class tempbuyedarticles
                         For Each sFeld As String In sFelderArray
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If Not Cont.Reader.IsDBNull(0) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Nummer")) Then
                                         tmptempbuyedarticle.Nummer = CType(Cont.Reader.Item("Nummer"), Long)
                                     End If
                                 Case "AUFTRAGSNUMMER"
-                                    If Not Cont.Reader.IsDBNull(1) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Auftragsnummer")) Then
                                         tmptempbuyedarticle.Auftragsnummer = Cont.Reader.Item("Auftragsnummer").ToString
                                     End If
                                 Case "AUFNUMMER"
-                                    If Not Cont.Reader.IsDBNull(2) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("AufNummer")) Then
                                         tmptempbuyedarticle.AufNummer = CType(Cont.Reader.Item("AufNummer"), Long)
                                     End If
                                 Case "LIEFERTAG"
-                                    If Not Cont.Reader.IsDBNull(3) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Liefertag")) Then
                                         tmptempbuyedarticle.Liefertag = Cont.Reader.GetDateTime("Liefertag")
                                     End If
                                 Case "RNGDRUCKDATUM"
-                                    If Not Cont.Reader.IsDBNull(4) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("RngDruckDatum")) Then
                                         tmptempbuyedarticle.RngDruckDatum = Cont.Reader.GetDateTime("RngDruckDatum")
                                     End If
                                 Case "RECHNUNGSNUMMER"
-                                    If Not Cont.Reader.IsDBNull(5) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Rechnungsnummer")) Then
                                         tmptempbuyedarticle.Rechnungsnummer = Cont.Reader.Item("Rechnungsnummer").ToString
                                     End If
                                 Case "ANGELEGT_AM"
-                                    If Not Cont.Reader.IsDBNull(6) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Angelegt_Am")) Then
                                         tmptempbuyedarticle.Angelegt_Am = Cont.Reader.GetDateTime("Angelegt_Am")
                                     End If
                                 Case "ARTIKELNUMMERKUNDE"
-                                    If Not Cont.Reader.IsDBNull(7) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ArtikelNummerKunde")) Then
                                         tmptempbuyedarticle.ArtikelNummerKunde = Cont.Reader.Item("ArtikelNummerKunde").ToString
                                     End If
                                 Case "ARTNUMMER"
-                                    If Not Cont.Reader.IsDBNull(8) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ArtNummer")) Then
                                         tmptempbuyedarticle.ArtNummer = CType(Cont.Reader.Item("ArtNummer"), Long)
                                     End If
                                 Case "ARTBEZKURZ"
-                                    If Not Cont.Reader.IsDBNull(9) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ArtBezKurz")) Then
                                         tmptempbuyedarticle.ArtBezKurz = Cont.Reader.Item("ArtBezKurz").ToString
                                     End If
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not Cont.Reader.IsDBNull(10) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Artikelbezeichnung")) Then
                                         tmptempbuyedarticle.Artikelbezeichnung = Cont.Reader.Item("Artikelbezeichnung").ToString
                                     End If
                                 Case "DBLEKEURO"
-                                    If Not Cont.Reader.IsDBNull(11) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("dblEKEuro")) Then
                                         tmptempbuyedarticle.dblEKEuro = CType(Cont.Reader.Item("dblEKEuro"), Double)
                                     End If
                                 Case "DBLRABATT"
-                                    If Not Cont.Reader.IsDBNull(12) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("dblRabatt")) Then
                                         tmptempbuyedarticle.dblRabatt = CType(Cont.Reader.Item("dblRabatt"), Double)
                                     End If
                                 Case "DBLEINZELPREISEURO"
-                                    If Not Cont.Reader.IsDBNull(13) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("dblEinzelPreisEuro")) Then
                                         tmptempbuyedarticle.dblEinzelPreisEuro = CType(Cont.Reader.Item("dblEinzelPreisEuro"), Double)
                                     End If
                                 Case "DBLTEMPMENGE"
-                                    If Not Cont.Reader.IsDBNull(14) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("dblTempMenge")) Then
                                         tmptempbuyedarticle.dblTempMenge = CType(Cont.Reader.Item("dblTempMenge"), Double)
                                     End If
                                 Case "MENGE"
-                                    If Not Cont.Reader.IsDBNull(15) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Menge")) Then
                                         tmptempbuyedarticle.Menge = CType(Cont.Reader.Item("Menge"), Double)
                                     End If
                                 Case "COMPUTER"
-                                    If Not Cont.Reader.IsDBNull(16) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Computer")) Then
                                         tmptempbuyedarticle.Computer = Cont.Reader.Item("Computer").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not Cont.Reader.IsDBNull(17) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("TStamp")) Then
                                         tmptempbuyedarticle.TStamp = Cont.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

@@ -254,52 +254,52 @@ Public Class tempjahr
                             'Select-Case für den Sonderfall des Gebrauchs von Alias-Feldern im Statement
                             Select Case FeldName.Trim
                                 Case "NUMMER"
-                                    If DBResult.Reader.IsDBNull(0) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("Nummer")) Then Continue For
                                     TempItem.Nummer = DBResult.Reader.Item("Nummer")
                                 Case "JAHR"
-                                    If DBResult.Reader.IsDBNull(1) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("Jahr")) Then Continue For
                                     TempItem.Jahr = DBResult.Reader.Item("Jahr")
                                 Case "M01"
-                                    If DBResult.Reader.IsDBNull(2) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M01")) Then Continue For
                                     TempItem.M01 = DBResult.Reader.Item("M01")
                                 Case "M02"
-                                    If DBResult.Reader.IsDBNull(3) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M02")) Then Continue For
                                     TempItem.M02 = DBResult.Reader.Item("M02")
                                 Case "M03"
-                                    If DBResult.Reader.IsDBNull(4) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M03")) Then Continue For
                                     TempItem.M03 = DBResult.Reader.Item("M03")
                                 Case "M04"
-                                    If DBResult.Reader.IsDBNull(5) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M04")) Then Continue For
                                     TempItem.M04 = DBResult.Reader.Item("M04")
                                 Case "M05"
-                                    If DBResult.Reader.IsDBNull(6) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M05")) Then Continue For
                                     TempItem.M05 = DBResult.Reader.Item("M05")
                                 Case "M06"
-                                    If DBResult.Reader.IsDBNull(7) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M06")) Then Continue For
                                     TempItem.M06 = DBResult.Reader.Item("M06")
                                 Case "M07"
-                                    If DBResult.Reader.IsDBNull(8) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M07")) Then Continue For
                                     TempItem.M07 = DBResult.Reader.Item("M07")
                                 Case "M08"
-                                    If DBResult.Reader.IsDBNull(9) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M08")) Then Continue For
                                     TempItem.M08 = DBResult.Reader.Item("M08")
                                 Case "M09"
-                                    If DBResult.Reader.IsDBNull(10) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M09")) Then Continue For
                                     TempItem.M09 = DBResult.Reader.Item("M09")
                                 Case "M10"
-                                    If DBResult.Reader.IsDBNull(11) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M10")) Then Continue For
                                     TempItem.M10 = DBResult.Reader.Item("M10")
                                 Case "M11"
-                                    If DBResult.Reader.IsDBNull(12) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M11")) Then Continue For
                                     TempItem.M11 = DBResult.Reader.Item("M11")
                                 Case "M12"
-                                    If DBResult.Reader.IsDBNull(13) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("M12")) Then Continue For
                                     TempItem.M12 = DBResult.Reader.Item("M12")
                                 Case "GESAMT"
-                                    If DBResult.Reader.IsDBNull(14) Then Continue For
+                                    If DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("Gesamt")) Then Continue For
                                     TempItem.Gesamt = DBResult.Reader.Item("Gesamt")
                                 Case "TSTAMP"
-                                    If Not DBResult.Reader.IsDBNull(15) Then TempItem.TStamp = DBResult.Reader.GetDateTime("TStamp")
+                                    If Not DBResult.Reader.IsDBNull(DBResult.Reader.GetOrdinal("TStamp")) Then TempItem.TStamp = DBResult.Reader.GetDateTime("TStamp")
                             End Select
                         Next
 

@@ -237,19 +237,19 @@ Public Class tempjahr2
                     Else
                         For Each s As String In sSplit
                             Select Case s.Trim
-                                Case "NUMMER" : If Not dc.Reader.IsDBNull(0) Then tmp.Nummer = dc.Reader("Nummer")
-                                Case "BEZEICHNUNG" : If Not dc.Reader.IsDBNull(1) Then tmp.Bezeichnung = dc.Reader("Bezeichnung").ToString
-                                Case "BETRAG1" : If Not dc.Reader.IsDBNull(2) Then tmp.Betrag1 = dc.Reader("Betrag1")
-                                Case "BETRAG2" : If Not dc.Reader.IsDBNull(3) Then tmp.Betrag2 = dc.Reader("Betrag2")
-                                Case "BETRAG3" : If Not dc.Reader.IsDBNull(4) Then tmp.Betrag3 = dc.Reader("Betrag3")
-                                Case "BETRAG4" : If Not dc.Reader.IsDBNull(5) Then tmp.Betrag4 = dc.Reader("Betrag4")
-                                Case "BETRAG5" : If Not dc.Reader.IsDBNull(6) Then tmp.Betrag5 = dc.Reader("Betrag5")
-                                Case "BETRAG6" : If Not dc.Reader.IsDBNull(7) Then tmp.Betrag6 = dc.Reader("Betrag6")
-                                Case "BETRAG7" : If Not dc.Reader.IsDBNull(8) Then tmp.Betrag7 = dc.Reader("Betrag7")
-                                Case "BETRAG8" : If Not dc.Reader.IsDBNull(9) Then tmp.Betrag8 = dc.Reader("Betrag8")
-                                Case "BETRAG9" : If Not dc.Reader.IsDBNull(10) Then tmp.Betrag9 = dc.Reader("Betrag9")
-                                Case "BETRAG10" : If Not dc.Reader.IsDBNull(11) Then tmp.Betrag10 = dc.Reader("Betrag10")
-                                Case "TSTAMP" : If Not dc.Reader.IsDBNull(12) Then tmp.TStamp = dc.Reader.GetDateTime("TStamp")
+                                Case "NUMMER" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Nummer")) Then tmp.Nummer = dc.Reader("Nummer")
+                                Case "BEZEICHNUNG" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Bezeichnung")) Then tmp.Bezeichnung = dc.Reader("Bezeichnung").ToString
+                                Case "BETRAG1" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betrag1")) Then tmp.Betrag1 = dc.Reader("Betrag1")
+                                Case "BETRAG2" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betrag2")) Then tmp.Betrag2 = dc.Reader("Betrag2")
+                                Case "BETRAG3" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betrag3")) Then tmp.Betrag3 = dc.Reader("Betrag3")
+                                Case "BETRAG4" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betrag4")) Then tmp.Betrag4 = dc.Reader("Betrag4")
+                                Case "BETRAG5" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betrag5")) Then tmp.Betrag5 = dc.Reader("Betrag5")
+                                Case "BETRAG6" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betrag6")) Then tmp.Betrag6 = dc.Reader("Betrag6")
+                                Case "BETRAG7" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betrag7")) Then tmp.Betrag7 = dc.Reader("Betrag7")
+                                Case "BETRAG8" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betrag8")) Then tmp.Betrag8 = dc.Reader("Betrag8")
+                                Case "BETRAG9" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betrag9")) Then tmp.Betrag9 = dc.Reader("Betrag9")
+                                Case "BETRAG10" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Betrag10")) Then tmp.Betrag10 = dc.Reader("Betrag10")
+                                Case "TSTAMP" : If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) Then tmp.TStamp = dc.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -887,267 +887,267 @@ Public Class tempkalender
                     For Each field As String In felder
                         Select Case field.Trim
                             Case "NUMMER"
-                                If ctn.Reader.IsDBNull(0) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("Nummer")) = False Then
                                     Eintrag.Nummer = ctn.Reader("Nummer")
                                 End If
 
                             Case "DATUM"
-                                If ctn.Reader.IsDBNull(1) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("Datum")) = False Then
                                     Eintrag.Datum = ctn.Reader.GetDateTime("Datum")
                                 End If
 
                             Case "MA1"
-                                If ctn.Reader.IsDBNull(2) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA1")) = False Then
                                     Eintrag.MA1 = ctn.Reader("MA1")
                                 End If
 
                             Case "MA2"
-                                If ctn.Reader.IsDBNull(3) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA2")) = False Then
                                     Eintrag.MA2 = ctn.Reader("MA2")
                                 End If
 
                             Case "MA3"
-                                If ctn.Reader.IsDBNull(4) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA3")) = False Then
                                     Eintrag.MA3 = ctn.Reader("MA3")
                                 End If
 
                             Case "MA4"
-                                If ctn.Reader.IsDBNull(5) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA4")) = False Then
                                     Eintrag.MA4 = ctn.Reader("MA4")
                                 End If
 
                             Case "MA5"
-                                If ctn.Reader.IsDBNull(6) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA5")) = False Then
                                     Eintrag.MA5 = ctn.Reader("MA5")
                                 End If
 
                             Case "MA6"
-                                If ctn.Reader.IsDBNull(7) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA6")) = False Then
                                     Eintrag.MA6 = ctn.Reader("MA6")
                                 End If
 
                             Case "MA7"
-                                If ctn.Reader.IsDBNull(8) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA7")) = False Then
                                     Eintrag.MA7 = ctn.Reader("MA7")
                                 End If
 
                             Case "MA8"
-                                If ctn.Reader.IsDBNull(9) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA8")) = False Then
                                     Eintrag.MA8 = ctn.Reader("MA8")
                                 End If
 
                             Case "MA9"
-                                If ctn.Reader.IsDBNull(10) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA9")) = False Then
                                     Eintrag.MA9 = ctn.Reader("MA9")
                                 End If
 
                             Case "MA10"
-                                If ctn.Reader.IsDBNull(11) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA10")) = False Then
                                     Eintrag.MA10 = ctn.Reader("MA10")
                                 End If
 
                             Case "MA11"
-                                If ctn.Reader.IsDBNull(12) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA11")) = False Then
                                     Eintrag.MA11 = ctn.Reader("MA11")
                                 End If
 
                             Case "MA12"
-                                If ctn.Reader.IsDBNull(13) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA12")) = False Then
                                     Eintrag.MA12 = ctn.Reader("MA12")
                                 End If
 
                             Case "MA13"
-                                If ctn.Reader.IsDBNull(14) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA13")) = False Then
                                     Eintrag.MA13 = ctn.Reader("MA13")
                                 End If
 
                             Case "MA14"
-                                If ctn.Reader.IsDBNull(15) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA14")) = False Then
                                     Eintrag.MA14 = ctn.Reader("MA14")
                                 End If
 
                             Case "MA15"
-                                If ctn.Reader.IsDBNull(16) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA15")) = False Then
                                     Eintrag.MA15 = ctn.Reader("MA15")
                                 End If
 
                             Case "MA16"
-                                If ctn.Reader.IsDBNull(17) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA16")) = False Then
                                     Eintrag.MA16 = ctn.Reader("MA16")
                                 End If
 
                             Case "MA17"
-                                If ctn.Reader.IsDBNull(18) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA17")) = False Then
                                     Eintrag.MA17 = ctn.Reader("MA17")
                                 End If
 
                             Case "MA18"
-                                If ctn.Reader.IsDBNull(19) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA18")) = False Then
                                     Eintrag.MA18 = ctn.Reader("MA18")
                                 End If
 
                             Case "MA19"
-                                If ctn.Reader.IsDBNull(20) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA19")) = False Then
                                     Eintrag.MA19 = ctn.Reader("MA19")
                                 End If
 
                             Case "MA20"
-                                If ctn.Reader.IsDBNull(21) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA20")) = False Then
                                     Eintrag.MA20 = ctn.Reader("MA20")
                                 End If
 
                             Case "MA21"
-                                If ctn.Reader.IsDBNull(22) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA21")) = False Then
                                     Eintrag.MA21 = ctn.Reader("MA21")
                                 End If
 
                             Case "MA22"
-                                If ctn.Reader.IsDBNull(23) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA22")) = False Then
                                     Eintrag.MA22 = ctn.Reader("MA22")
                                 End If
 
                             Case "MA23"
-                                If ctn.Reader.IsDBNull(24) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA23")) = False Then
                                     Eintrag.MA23 = ctn.Reader("MA23")
                                 End If
 
                             Case "MA24"
-                                If ctn.Reader.IsDBNull(25) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA24")) = False Then
                                     Eintrag.MA24 = ctn.Reader("MA24")
                                 End If
 
                             Case "MA25"
-                                If ctn.Reader.IsDBNull(26) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA25")) = False Then
                                     Eintrag.MA25 = ctn.Reader("MA25")
                                 End If
 
                             Case "MA26"
-                                If ctn.Reader.IsDBNull(27) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA26")) = False Then
                                     Eintrag.MA26 = ctn.Reader("MA26")
                                 End If
 
                             Case "MA27"
-                                If ctn.Reader.IsDBNull(28) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA27")) = False Then
                                     Eintrag.MA27 = ctn.Reader("MA27")
                                 End If
 
                             Case "MA28"
-                                If ctn.Reader.IsDBNull(29) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA28")) = False Then
                                     Eintrag.MA28 = ctn.Reader("MA28")
                                 End If
 
                             Case "MA29"
-                                If ctn.Reader.IsDBNull(30) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA29")) = False Then
                                     Eintrag.MA29 = ctn.Reader("MA29")
                                 End If
 
                             Case "MA30"
-                                If ctn.Reader.IsDBNull(31) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA30")) = False Then
                                     Eintrag.MA30 = ctn.Reader("MA30")
                                 End If
 
                             Case "MA31"
-                                If ctn.Reader.IsDBNull(32) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA31")) = False Then
                                     Eintrag.MA31 = ctn.Reader("MA31")
                                 End If
 
                             Case "MA32"
-                                If ctn.Reader.IsDBNull(33) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA32")) = False Then
                                     Eintrag.MA32 = ctn.Reader("MA32")
                                 End If
 
                             Case "MA33"
-                                If ctn.Reader.IsDBNull(34) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA33")) = False Then
                                     Eintrag.MA33 = ctn.Reader("MA33")
                                 End If
 
                             Case "MA34"
-                                If ctn.Reader.IsDBNull(35) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA34")) = False Then
                                     Eintrag.MA34 = ctn.Reader("MA34")
                                 End If
 
                             Case "MA35"
-                                If ctn.Reader.IsDBNull(36) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA35")) = False Then
                                     Eintrag.MA35 = ctn.Reader("MA35")
                                 End If
 
                             Case "MA36"
-                                If ctn.Reader.IsDBNull(37) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA36")) = False Then
                                     Eintrag.MA36 = ctn.Reader("MA36")
                                 End If
 
                             Case "MA37"
-                                If ctn.Reader.IsDBNull(38) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA37")) = False Then
                                     Eintrag.MA37 = ctn.Reader("MA37")
                                 End If
 
                             Case "MA38"
-                                If ctn.Reader.IsDBNull(39) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA38")) = False Then
                                     Eintrag.MA38 = ctn.Reader("MA38")
                                 End If
 
                             Case "MA39"
-                                If ctn.Reader.IsDBNull(40) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA39")) = False Then
                                     Eintrag.MA39 = ctn.Reader("MA39")
                                 End If
 
                             Case "MA40"
-                                If ctn.Reader.IsDBNull(41) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA40")) = False Then
                                     Eintrag.MA40 = ctn.Reader("MA40")
                                 End If
 
                             Case "MA41"
-                                If ctn.Reader.IsDBNull(42) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA41")) = False Then
                                     Eintrag.MA41 = ctn.Reader("MA41")
                                 End If
 
                             Case "MA42"
-                                If ctn.Reader.IsDBNull(43) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA42")) = False Then
                                     Eintrag.MA42 = ctn.Reader("MA42")
                                 End If
 
                             Case "MA43"
-                                If ctn.Reader.IsDBNull(44) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA43")) = False Then
                                     Eintrag.MA43 = ctn.Reader("MA43")
                                 End If
 
                             Case "MA44"
-                                If ctn.Reader.IsDBNull(45) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA44")) = False Then
                                     Eintrag.MA44 = ctn.Reader("MA44")
                                 End If
 
                             Case "MA45"
-                                If ctn.Reader.IsDBNull(46) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA45")) = False Then
                                     Eintrag.MA45 = ctn.Reader("MA45")
                                 End If
 
                             Case "MA46"
-                                If ctn.Reader.IsDBNull(47) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA46")) = False Then
                                     Eintrag.MA46 = ctn.Reader("MA46")
                                 End If
 
                             Case "MA47"
-                                If ctn.Reader.IsDBNull(48) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA47")) = False Then
                                     Eintrag.MA47 = ctn.Reader("MA47")
                                 End If
 
                             Case "MA48"
-                                If ctn.Reader.IsDBNull(49) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA48")) = False Then
                                     Eintrag.MA48 = ctn.Reader("MA48")
                                 End If
 
                             Case "MA49"
-                                If ctn.Reader.IsDBNull(50) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA49")) = False Then
                                     Eintrag.MA49 = ctn.Reader("MA49")
                                 End If
 
                             Case "MA50"
-                                If ctn.Reader.IsDBNull(51) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("MA50")) = False Then
                                     Eintrag.MA50 = ctn.Reader("MA50")
                                 End If
 
                             Case "TSTAMP"
-                                If ctn.Reader.IsDBNull(52) = False Then
+                                If ctn.Reader.IsDBNull(ctn.Reader.GetOrdinal("TStamp")) = False Then
                                     Eintrag.TStamp = ctn.Reader.GetDateTime("TStamp")
                                 End If
 

@@ -104,15 +104,15 @@ Public Class tempkdndruck
                             Select Case Feld.Trim
 
                                 Case "NUMMER"
-                                    If Not reader.IsDBNull(0) Then neu.Nummer = CType(reader.Item("Nummer"), Long)
+                                    If Not reader.IsDBNull(reader.GetOrdinal("Nummer")) Then neu.Nummer = CType(reader.Item("Nummer"), Long)
                                 Case "EMISNUMMER"
-                                    If Not reader.IsDBNull(1) Then neu.ALTATECNummer = CType(reader.Item("ALTATECNummer"), Long)
+                                    If Not reader.IsDBNull(reader.GetOrdinal("ALTATECNummer")) Then neu.ALTATECNummer = CType(reader.Item("ALTATECNummer"), Long)
                                 Case "FB1"
-                                    If Not reader.IsDBNull(2) Then neu.FB1 = reader.Item("FB1").ToString
+                                    If Not reader.IsDBNull(reader.GetOrdinal("FB1")) Then neu.FB1 = reader.Item("FB1").ToString
                                 Case "USER"
-                                    If Not reader.IsDBNull(3) Then neu.User = reader.Item("User").ToString
+                                    If Not reader.IsDBNull(reader.GetOrdinal("User")) Then neu.User = reader.Item("User").ToString
                                 Case "TSTAMP"
-                                    If Not reader.IsDBNull(4) Then neu.TStamp = reader.GetDateTime("TStamp")
+                                    If Not reader.IsDBNull(reader.GetOrdinal("TStamp")) Then neu.TStamp = reader.GetDateTime("TStamp")
 
                             End Select
                         Next

@@ -188,29 +188,29 @@ Public Class tempprojekt
                             Select Case Feld.Trim
 
                                 Case "NUMMER"
-                                    If Not reader.IsDBNull(0) Then neu.Nummer = CType(reader.Item("Nummer"), Long)
+                                    If Not reader.IsDBNull(reader.GetOrdinal("Nummer")) Then neu.Nummer = CType(reader.Item("Nummer"), Long)
                                 Case "EMISNUMMER"
-                                    If Not reader.IsDBNull(1) Then neu.ALTATECNummer = CType(reader.Item("ALTATECNummer"), Long)
+                                    If Not reader.IsDBNull(reader.GetOrdinal("ALTATECNummer")) Then neu.ALTATECNummer = CType(reader.Item("ALTATECNummer"), Long)
                                 Case "DSNUMMER"
-                                    If Not reader.IsDBNull(2) Then neu.DSNummer = CType(reader.Item("DSNummer"), Long)
+                                    If Not reader.IsDBNull(reader.GetOrdinal("DSNummer")) Then neu.DSNummer = CType(reader.Item("DSNummer"), Long)
                                 Case "FIRMA"
-                                    If Not reader.IsDBNull(3) Then neu.Firma = reader.Item("Firma").ToString
+                                    If Not reader.IsDBNull(reader.GetOrdinal("Firma")) Then neu.Firma = reader.Item("Firma").ToString
                                 Case "PROJEKTNR"
-                                    If Not reader.IsDBNull(4) Then neu.Projektnr = reader.Item("Projektnr").ToString
+                                    If Not reader.IsDBNull(reader.GetOrdinal("Projektnr")) Then neu.Projektnr = reader.Item("Projektnr").ToString
                                 Case "KZ"
-                                    If Not reader.IsDBNull(5) Then neu.KZ = reader.Item("KZ").ToString
+                                    If Not reader.IsDBNull(reader.GetOrdinal("KZ")) Then neu.KZ = reader.Item("KZ").ToString
                                 Case "KZLANG"
-                                    If Not reader.IsDBNull(6) Then neu.KZLang = reader.Item("KZLang").ToString
+                                    If Not reader.IsDBNull(reader.GetOrdinal("KZLang")) Then neu.KZLang = reader.Item("KZLang").ToString
                                 Case "BETREFF"
-                                    If Not reader.IsDBNull(7) Then neu.Betreff = reader.Item("Betreff").ToString
+                                    If Not reader.IsDBNull(reader.GetOrdinal("Betreff")) Then neu.Betreff = reader.Item("Betreff").ToString
                                 Case "COMPUTER"
-                                    If Not reader.IsDBNull(8) Then neu.Computer = reader.Item("Computer").ToString
+                                    If Not reader.IsDBNull(reader.GetOrdinal("Computer")) Then neu.Computer = reader.Item("Computer").ToString
                                 Case "ANWENDER"
-                                    If Not reader.IsDBNull(9) Then neu.Anwender = reader.Item("Anwender").ToString
+                                    If Not reader.IsDBNull(reader.GetOrdinal("Anwender")) Then neu.Anwender = reader.Item("Anwender").ToString
                                 Case "DATUM"
-                                    If Not reader.IsDBNull(10) Then neu.Datum = reader.GetDateTime("Datum")
+                                    If Not reader.IsDBNull(reader.GetOrdinal("Datum")) Then neu.Datum = reader.GetDateTime("Datum")
                                 Case "TSTAMP"
-                                    If Not reader.IsDBNull(11) Then neu.TStamp = reader.GetDateTime("TStamp")
+                                    If Not reader.IsDBNull(reader.GetOrdinal("TStamp")) Then neu.TStamp = reader.GetDateTime("TStamp")
 
                             End Select
                         Next

@@ -243,31 +243,31 @@ Public Class tempshtmlemail
                     For Each sFeld As String In ArrFelder
                         Select Case sFeld.Trim
                             Case "NUMMER"
-                                If Not Cont.Reader.IsDBNull(0) Then t.Nummer = Cont.Reader.Item("Nummer")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Nummer")) Then t.Nummer = Cont.Reader.Item("Nummer")
                             Case "COMPUTERNAME"
-                                If Not Cont.Reader.IsDBNull(1) Then t.ComputerName = Cont.Reader.Item("ComputerName").ToString
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ComputerName")) Then t.ComputerName = Cont.Reader.Item("ComputerName").ToString
                             Case "EMAIL"
-                                If Not Cont.Reader.IsDBNull(2) Then t.Email = Cont.Reader.Item("Email").ToString
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Email")) Then t.Email = Cont.Reader.Item("Email").ToString
                             Case "ANREDE"
-                                If Not Cont.Reader.IsDBNull(3) Then t.Anrede = Cont.Reader.Item("Anrede").ToString
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Anrede")) Then t.Anrede = Cont.Reader.Item("Anrede").ToString
                             Case "EMISNUMMER"
-                                If Not Cont.Reader.IsDBNull(4) Then t.ALTATECNummer = Cont.Reader.Item("ALTATECNummer")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ALTATECNummer")) Then t.ALTATECNummer = Cont.Reader.Item("ALTATECNummer")
                             Case "GESENDET"
-                                If Not Cont.Reader.IsDBNull(5) Then t.Gesendet = Cont.Reader.Item("Gesendet")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Gesendet")) Then t.Gesendet = Cont.Reader.Item("Gesendet")
                             Case "SMS"
-                                If Not Cont.Reader.IsDBNull(6) Then t.SMS = Cont.Reader.Item("SMS").ToString
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("SMS")) Then t.SMS = Cont.Reader.Item("SMS").ToString
                             Case "USERNAME"
-                                If Not Cont.Reader.IsDBNull(7) Then t.Username = Cont.Reader.Item("Username").ToString
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Username")) Then t.Username = Cont.Reader.Item("Username").ToString
                             Case "SMSANTWORTADRESSE"
-                                If Not Cont.Reader.IsDBNull(8) Then t.SMSAntwortAdresse = Cont.Reader.Item("SMSAntwortAdresse").ToString
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("SMSAntwortAdresse")) Then t.SMSAntwortAdresse = Cont.Reader.Item("SMSAntwortAdresse").ToString
                             Case "SMSUSER"
-                                If Not Cont.Reader.IsDBNull(9) Then t.SMSUser = Cont.Reader.Item("SMSUser").ToString
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("SMSUser")) Then t.SMSUser = Cont.Reader.Item("SMSUser").ToString
                             Case "SMSKENNWORT"
-                                If Not Cont.Reader.IsDBNull(10) Then t.SMSKennwort = Cont.Reader.Item("SMSKennwort").ToString
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("SMSKennwort")) Then t.SMSKennwort = Cont.Reader.Item("SMSKennwort").ToString
                             Case "ASPNUMMER"
-                                If Not Cont.Reader.IsDBNull(11) Then t.ASPNummer = Cont.Reader.Item("ASPNummer")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ASPNummer")) Then t.ASPNummer = Cont.Reader.Item("ASPNummer")
                             Case "TSTAMP"
-                                If Not Cont.Reader.IsDBNull(12) Then t.TStamp = Cont.Reader.GetDateTime("TStamp")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("TStamp")) Then t.TStamp = Cont.Reader.GetDateTime("TStamp")
                         End Select
                     Next
                 End If

@@ -188,23 +188,23 @@ Public Class tempstrukturliste
                     For Each sFeld As String In ArrFelder
                         Select Case sFeld.Trim
                             Case "NUMMER"
-                                If Not Cont.Reader.IsDBNull(0) Then t.Nummer = Cont.Reader.Item("Nummer")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Nummer")) Then t.Nummer = Cont.Reader.Item("Nummer")
                             Case "STUFE"
-                                If Not Cont.Reader.IsDBNull(1) Then t.Stufe = Cont.Reader.Item("Stufe")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Stufe")) Then t.Stufe = Cont.Reader.Item("Stufe")
                             Case "ARTIKELNUMMERINTERN"
-                                If Not Cont.Reader.IsDBNull(2) Then t.ArtikelnummerIntern = Cont.Reader.Item("ArtikelnummerIntern")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ArtikelnummerIntern")) Then t.ArtikelnummerIntern = Cont.Reader.Item("ArtikelnummerIntern")
                             Case "ARTIKELNUMMERKUNDE"
-                                If Not Cont.Reader.IsDBNull(3) Then t.ArtikelnummerKunde = Cont.Reader.Item("ArtikelnummerKunde").ToString
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ArtikelnummerKunde")) Then t.ArtikelnummerKunde = Cont.Reader.Item("ArtikelnummerKunde").ToString
                             Case "ARTIKELBEZEICHNUNG"
-                                If Not Cont.Reader.IsDBNull(4) Then t.Artikelbezeichnung = Cont.Reader.Item("Artikelbezeichnung").ToString
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Artikelbezeichnung")) Then t.Artikelbezeichnung = Cont.Reader.Item("Artikelbezeichnung").ToString
                             Case "MENGE"
-                                If Not Cont.Reader.IsDBNull(5) Then t.Menge = Cont.Reader.Item("Menge")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Menge")) Then t.Menge = Cont.Reader.Item("Menge")
                             Case "TSTAMP"
-                                If Not Cont.Reader.IsDBNull(6) Then t.TStamp = Cont.Reader.GetDateTime("TStamp")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("TStamp")) Then t.TStamp = Cont.Reader.GetDateTime("TStamp")
                             Case "EK"
-                                If Not Cont.Reader.IsDBNull(7) Then t.EK = Cont.Reader.Item("EK")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("EK")) Then t.EK = Cont.Reader.Item("EK")
                             Case "STAMMARTNO"
-                                If Not Cont.Reader.IsDBNull(8) Then t.StammArtNo = Cont.Reader.Item("StammArtNo")
+                                If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("StammArtNo")) Then t.StammArtNo = Cont.Reader.Item("StammArtNo")
                         End Select
                     Next
                 End If

@@ -225,40 +225,40 @@ Public Class tempstueckliste
                             Select Case Feld.Trim
 
                                 Case "NUMMER"
-                                    If Not rCn.Reader.IsDBNull(0) Then _MyObj.Nummer = rCn.Reader("Nummer")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("Nummer")) Then _MyObj.Nummer = rCn.Reader("Nummer")
 
                                 Case "IARTIKELNO"
-                                    If Not rCn.Reader.IsDBNull(1) Then _MyObj.IArtikelNo = rCn.Reader("IArtikelNo")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("IArtikelNo")) Then _MyObj.IArtikelNo = rCn.Reader("IArtikelNo")
 
                                 Case "ARTIKELNO"
-                                    If Not rCn.Reader.IsDBNull(2) Then _MyObj.ArtikelNo = rCn.Reader("ArtikelNo").ToString
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("ArtikelNo")) Then _MyObj.ArtikelNo = rCn.Reader("ArtikelNo").ToString
 
                                 Case "ARTBEZ"
-                                    If Not rCn.Reader.IsDBNull(3) Then _MyObj.ArtBez = rCn.Reader("ArtBez").ToString
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("ArtBez")) Then _MyObj.ArtBez = rCn.Reader("ArtBez").ToString
 
                                 Case "DBLMENGE"
-                                    If Not rCn.Reader.IsDBNull(4) Then _MyObj.dblMenge = rCn.Reader("dblMenge")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("dblMenge")) Then _MyObj.dblMenge = rCn.Reader("dblMenge")
 
                                 Case "DBLBESTAND"
-                                    If Not rCn.Reader.IsDBNull(5) Then _MyObj.dblBestand = rCn.Reader("dblBestand")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("dblBestand")) Then _MyObj.dblBestand = rCn.Reader("dblBestand")
 
                                 Case "COMPUTERNAME"
-                                    If Not rCn.Reader.IsDBNull(6) Then _MyObj.Computername = rCn.Reader("Computername").ToString
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("Computername")) Then _MyObj.Computername = rCn.Reader("Computername").ToString
 
                                 Case "MENGENEINHEIT"
-                                    If Not rCn.Reader.IsDBNull(7) Then _MyObj.Mengeneinheit = rCn.Reader("Mengeneinheit").ToString
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("Mengeneinheit")) Then _MyObj.Mengeneinheit = rCn.Reader("Mengeneinheit").ToString
 
                                 Case "IHAUPTARTIKELNO"
-                                    If Not rCn.Reader.IsDBNull(8) Then _MyObj.IHauptArtikelNo = rCn.Reader("IHauptArtikelNo")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("IHauptArtikelNo")) Then _MyObj.IHauptArtikelNo = rCn.Reader("IHauptArtikelNo")
 
                                 Case "EMISNO"
-                                    If Not rCn.Reader.IsDBNull(9) Then _MyObj.ALTATECNo = rCn.Reader("ALTATECNo")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("ALTATECNo")) Then _MyObj.ALTATECNo = rCn.Reader("ALTATECNo")
 
                                 Case "POSNR"
-                                    If Not rCn.Reader.IsDBNull(10) Then _MyObj.POSNr = rCn.Reader("POSNr").ToString
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("POSNr")) Then _MyObj.POSNr = rCn.Reader("POSNr").ToString
 
                                 Case "TSTAMP"
-                                    If Not rCn.Reader.IsDBNull(11) Then _MyObj.TStamp = rCn.Reader.GetDateTime("TStamp")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("TStamp")) Then _MyObj.TStamp = rCn.Reader.GetDateTime("TStamp")
 
                             End Select
                         Next

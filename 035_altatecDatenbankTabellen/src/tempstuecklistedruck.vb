@@ -197,34 +197,34 @@ Public Class tempstuecklistedruck
                             Select Case Feld.Trim
 
                                 Case "NUMMER"
-                                    If Not rCn.Reader.IsDBNull(0) Then _MyObj.Nummer = rCn.Reader("Nummer")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("Nummer")) Then _MyObj.Nummer = rCn.Reader("Nummer")
 
                                 Case "IAUFTRAGSPOSNR"
-                                    If Not rCn.Reader.IsDBNull(1) Then _MyObj.iAuftragsPosNr = rCn.Reader("iAuftragsPosNr")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("iAuftragsPosNr")) Then _MyObj.iAuftragsPosNr = rCn.Reader("iAuftragsPosNr")
 
                                 Case "ARTIKELNUMMER"
-                                    If Not rCn.Reader.IsDBNull(2) Then _MyObj.Artikelnummer = rCn.Reader("Artikelnummer").ToString
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("Artikelnummer")) Then _MyObj.Artikelnummer = rCn.Reader("Artikelnummer").ToString
 
                                 Case "MENGENHEINHEIT"
-                                    If Not rCn.Reader.IsDBNull(3) Then _MyObj.Mengenheinheit = rCn.Reader("Mengenheinheit").ToString
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("Mengenheinheit")) Then _MyObj.Mengenheinheit = rCn.Reader("Mengenheinheit").ToString
 
                                 Case "WAS"
-                                    If Not rCn.Reader.IsDBNull(4) Then _MyObj.WAS = rCn.Reader("WAS").ToString
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("WAS")) Then _MyObj.WAS = rCn.Reader("WAS").ToString
 
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not rCn.Reader.IsDBNull(5) Then _MyObj.Artikelbezeichnung = rCn.Reader("Artikelbezeichnung").ToString
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("Artikelbezeichnung")) Then _MyObj.Artikelbezeichnung = rCn.Reader("Artikelbezeichnung").ToString
 
                                 Case "SERIENNUMMERN"
-                                    If Not rCn.Reader.IsDBNull(6) Then _MyObj.Seriennummern = rCn.Reader("Seriennummern").ToString
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("Seriennummern")) Then _MyObj.Seriennummern = rCn.Reader("Seriennummern").ToString
 
                                 Case "DBLMENGE"
-                                    If Not rCn.Reader.IsDBNull(7) Then _MyObj.dblMenge = rCn.Reader("dblMenge")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("dblMenge")) Then _MyObj.dblMenge = rCn.Reader("dblMenge")
 
                                 Case "DBLPOS"
-                                    If Not rCn.Reader.IsDBNull(8) Then _MyObj.dblPOS = rCn.Reader("dblPOS")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("dblPOS")) Then _MyObj.dblPOS = rCn.Reader("dblPOS")
 
                                 Case "TSTAMP"
-                                    If Not rCn.Reader.IsDBNull(9) Then _MyObj.TStamp = rCn.Reader.GetDateTime("TStamp")
+                                    If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("TStamp")) Then _MyObj.TStamp = rCn.Reader.GetDateTime("TStamp")
 
                             End Select
                         Next

@@ -186,31 +186,31 @@ Inherits altatec.MVVM.EntitieBase
                         For Each _Feld As String In tmpFelderliste
                             Select Case _Feld.Trim
                                 Case "NUMMER"
-                                    If dc.Reader.IsDBNull(0) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Nummer")) Then Continue For
                                     iteminstance.Nummer = CLng(dc.Reader.Item("Nummer"))
                                 Case "QUELLMENGE"
-                                    If dc.Reader.IsDBNull(1) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("QuellMenge")) Then Continue For
                                     iteminstance.QuellMenge = CLng(dc.Reader.Item("QuellMenge"))
                                 Case "ZUGEORDNETEMENGE"
-                                    If dc.Reader.IsDBNull(2) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZugeordneteMenge")) Then Continue For
                                     iteminstance.ZugeordneteMenge = CLng(dc.Reader.Item("ZugeordneteMenge"))
                                 Case "ARTIKELNUMMERKUNDE"
-                                    If dc.Reader.IsDBNull(3) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ArtikelNummerKunde")) Then Continue For
                                     iteminstance.ArtikelNummerKunde = dc.Reader.Item("ArtikelNummerKunde").ToString
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If dc.Reader.IsDBNull(4) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Artikelbezeichnung")) Then Continue For
                                     iteminstance.Artikelbezeichnung = dc.Reader.Item("Artikelbezeichnung").ToString
                                 Case "SUPPORTARTIKELJN"
-                                    If dc.Reader.IsDBNull(5) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("SupportArtikelJN")) Then Continue For
                                     iteminstance.SupportArtikelJN = CInt(dc.Reader.Item("SupportArtikelJN"))
                                 Case "USER"
-                                    If dc.Reader.IsDBNull(6) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("User")) Then Continue For
                                     iteminstance.User = dc.Reader.Item("User").ToString
                                 Case "SERIENNUMMER"
-                                    If dc.Reader.IsDBNull(7) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Seriennummer")) Then Continue For
                                     iteminstance.Seriennummer = dc.Reader.Item("Seriennummer").ToString
                                 Case "TSTAMP"
-                                    If Not dc.Reader.IsDBNull(8) Then iteminstance.TStamp = dc.Reader.GetDateTime("TStamp")
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) Then iteminstance.TStamp = dc.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -251,46 +251,46 @@ Inherits altatec.MVVM.EntitieBase
                         For Each _Feld As String In tmpFelderliste
                             Select Case _Feld.Trim
                                 Case "NUMMER"
-                                    If dc.Reader.IsDBNull(0) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Nummer")) Then Continue For
                                     iteminstance.Nummer = CLng(dc.Reader.Item("Nummer"))
                                 Case "NAME1"
-                                    If dc.Reader.IsDBNull(1) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Name1")) Then Continue For
                                     iteminstance.Name1 = dc.Reader.Item("Name1").ToString
                                 Case "NAME2"
-                                    If dc.Reader.IsDBNull(2) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Name2")) Then Continue For
                                     iteminstance.Name2 = dc.Reader.Item("Name2").ToString
                                 Case "STRASSE"
-                                    If dc.Reader.IsDBNull(3) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Strasse")) Then Continue For
                                     iteminstance.Strasse = dc.Reader.Item("Strasse").ToString
                                 Case "PLZ"
-                                    If dc.Reader.IsDBNull(4) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("PLZ")) Then Continue For
                                     iteminstance.PLZ = dc.Reader.Item("PLZ").ToString
                                 Case "ORT"
-                                    If dc.Reader.IsDBNull(5) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Ort")) Then Continue For
                                     iteminstance.Ort = dc.Reader.Item("Ort").ToString
                                 Case "TELEFON"
-                                    If dc.Reader.IsDBNull(6) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Telefon")) Then Continue For
                                     iteminstance.Telefon = dc.Reader.Item("Telefon").ToString
                                 Case "TELEFAX"
-                                    If dc.Reader.IsDBNull(7) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Telefax")) Then Continue For
                                     iteminstance.Telefax = dc.Reader.Item("Telefax").ToString
                                 Case "KAT"
-                                    If dc.Reader.IsDBNull(8) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Kat")) Then Continue For
                                     iteminstance.Kat = dc.Reader.Item("Kat").ToString
                                 Case "COMPNAME"
-                                    If dc.Reader.IsDBNull(9) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("CompName")) Then Continue For
                                     iteminstance.CompName = dc.Reader.Item("CompName").ToString
                                 Case "DUPLIKATE"
-                                    If dc.Reader.IsDBNull(10) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Duplikate")) Then Continue For
                                     iteminstance.Duplikate = dc.Reader.Item("Duplikate").ToString
                                 Case "INTERNET"
-                                    If dc.Reader.IsDBNull(11) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Internet")) Then Continue For
                                     iteminstance.Internet = dc.Reader.Item("Internet").ToString
                                 Case "EMAIL"
-                                    If dc.Reader.IsDBNull(12) Then Continue For
+                                    If dc.Reader.IsDBNull(dc.Reader.GetOrdinal("EMail")) Then Continue For
                                     iteminstance.EMail = dc.Reader.Item("EMail").ToString
                                 Case "TSTAMP"
-                                    If Not dc.Reader.IsDBNull(13) Then iteminstance.TStamp = dc.Reader.GetDateTime("TStamp")
+                                    If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) Then iteminstance.TStamp = dc.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -207,37 +207,37 @@ Public Class tempumsatzland
                             Select Case Feld.Trim
                                 Case "NUMMER"
 
-                                    If Client.Reader.IsDBNull(0) = False Then
+                                    If Client.Reader.IsDBNull(Client.Reader.GetOrdinal("Nummer")) = False Then
                                         Tabelle.Nummer = CLng(Client.Reader("Nummer"))
                                     End If
 
                                 Case "LAND"
 
-                                    If Client.Reader.IsDBNull(1) = False Then
+                                    If Client.Reader.IsDBNull(Client.Reader.GetOrdinal("Land")) = False Then
                                         Tabelle.Land = Client.Reader("Land").ToString
                                     End If
 
                                 Case "COMPUTERNAME"
 
-                                    If Client.Reader.IsDBNull(2) = False Then
+                                    If Client.Reader.IsDBNull(Client.Reader.GetOrdinal("Computername")) = False Then
                                         Tabelle.Computername = Client.Reader("Computername").ToString
                                     End If
 
                                 Case "TSTAMP"
 
-                                    If Client.Reader.IsDBNull(3) = False Then
+                                    If Client.Reader.IsDBNull(Client.Reader.GetOrdinal("TStamp")) = False Then
                                         Tabelle.TStamp = Client.Reader.GetDateTime("TStamp")
                                     End If
 
                                 Case "DBLUMSATZ"
 
-                                    If Client.Reader.IsDBNull(4) = False Then
+                                    If Client.Reader.IsDBNull(Client.Reader.GetOrdinal("dblUmsatz")) = False Then
                                         Tabelle.dblUmsatz = CDbl(Client.Reader("dblUmsatz"))
                                     End If
 
                                 Case "DBLUMSATZPROZENT"
 
-                                    If Client.Reader.IsDBNull(5) = False Then
+                                    If Client.Reader.IsDBNull(Client.Reader.GetOrdinal("dblUmsatzProzent")) = False Then
                                         Tabelle.dblUmsatzProzent = CDbl(Client.Reader("dblUmsatzProzent"))
                                     End If
                             End Select

@@ -849,91 +849,91 @@ Public Class tempurlaub
 						For Each Feld In Felder
 							Select Case Feld.Trim
 								Case "BEZ"
-									If Not container.Reader.IsDBNull(0) Then o.Bez = (container.Reader("Bez")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bez")) Then o.Bez = (container.Reader("Bez")).ToString()
 								Case "T01"
-									If Not container.Reader.IsDBNull(1) Then o.T01 = (container.Reader("T01")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T01")) Then o.T01 = (container.Reader("T01")).ToString()
 								Case "T02"
-									If Not container.Reader.IsDBNull(2) Then o.T02 = (container.Reader("T02")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T02")) Then o.T02 = (container.Reader("T02")).ToString()
 								Case "T03"
-									If Not container.Reader.IsDBNull(3) Then o.T03 = (container.Reader("T03")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T03")) Then o.T03 = (container.Reader("T03")).ToString()
 								Case "T04"
-									If Not container.Reader.IsDBNull(4) Then o.T04 = (container.Reader("T04")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T04")) Then o.T04 = (container.Reader("T04")).ToString()
 								Case "T05"
-									If Not container.Reader.IsDBNull(5) Then o.T05 = (container.Reader("T05")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T05")) Then o.T05 = (container.Reader("T05")).ToString()
 								Case "T06"
-									If Not container.Reader.IsDBNull(6) Then o.T06 = (container.Reader("T06")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T06")) Then o.T06 = (container.Reader("T06")).ToString()
 								Case "T07"
-									If Not container.Reader.IsDBNull(7) Then o.T07 = (container.Reader("T07")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T07")) Then o.T07 = (container.Reader("T07")).ToString()
 								Case "T08"
-									If Not container.Reader.IsDBNull(8) Then o.T08 = (container.Reader("T08")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T08")) Then o.T08 = (container.Reader("T08")).ToString()
 								Case "T09"
-									If Not container.Reader.IsDBNull(9) Then o.T09 = (container.Reader("T09")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T09")) Then o.T09 = (container.Reader("T09")).ToString()
 								Case "T10"
-									If Not container.Reader.IsDBNull(10) Then o.T10 = (container.Reader("T10")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T10")) Then o.T10 = (container.Reader("T10")).ToString()
 								Case "T11"
-									If Not container.Reader.IsDBNull(11) Then o.T11 = (container.Reader("T11")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T11")) Then o.T11 = (container.Reader("T11")).ToString()
 								Case "T12"
-									If Not container.Reader.IsDBNull(12) Then o.T12 = (container.Reader("T12")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T12")) Then o.T12 = (container.Reader("T12")).ToString()
 								Case "T13"
-									If Not container.Reader.IsDBNull(13) Then o.T13 = (container.Reader("T13")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T13")) Then o.T13 = (container.Reader("T13")).ToString()
 								Case "T14"
-									If Not container.Reader.IsDBNull(14) Then o.T14 = (container.Reader("T14")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T14")) Then o.T14 = (container.Reader("T14")).ToString()
 								Case "T15"
-									If Not container.Reader.IsDBNull(15) Then o.T15 = (container.Reader("T15")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T15")) Then o.T15 = (container.Reader("T15")).ToString()
 								Case "T16"
-									If Not container.Reader.IsDBNull(16) Then o.T16 = (container.Reader("T16")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T16")) Then o.T16 = (container.Reader("T16")).ToString()
 								Case "T17"
-									If Not container.Reader.IsDBNull(17) Then o.T17 = (container.Reader("T17")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T17")) Then o.T17 = (container.Reader("T17")).ToString()
 								Case "T18"
-									If Not container.Reader.IsDBNull(18) Then o.T18 = (container.Reader("T18")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T18")) Then o.T18 = (container.Reader("T18")).ToString()
 								Case "T19"
-									If Not container.Reader.IsDBNull(19) Then o.T19 = (container.Reader("T19")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T19")) Then o.T19 = (container.Reader("T19")).ToString()
 								Case "T20"
-									If Not container.Reader.IsDBNull(20) Then o.T20 = (container.Reader("T20")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T20")) Then o.T20 = (container.Reader("T20")).ToString()
 								Case "T21"
-									If Not container.Reader.IsDBNull(21) Then o.T21 = (container.Reader("T21")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T21")) Then o.T21 = (container.Reader("T21")).ToString()
 								Case "T22"
-									If Not container.Reader.IsDBNull(22) Then o.T22 = (container.Reader("T22")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T22")) Then o.T22 = (container.Reader("T22")).ToString()
 								Case "T23"
-									If Not container.Reader.IsDBNull(23) Then o.T23 = (container.Reader("T23")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T23")) Then o.T23 = (container.Reader("T23")).ToString()
 								Case "T24"
-									If Not container.Reader.IsDBNull(24) Then o.T24 = (container.Reader("T24")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T24")) Then o.T24 = (container.Reader("T24")).ToString()
 								Case "T25"
-									If Not container.Reader.IsDBNull(25) Then o.T25 = (container.Reader("T25")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T25")) Then o.T25 = (container.Reader("T25")).ToString()
 								Case "T26"
-									If Not container.Reader.IsDBNull(26) Then o.T26 = (container.Reader("T26")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T26")) Then o.T26 = (container.Reader("T26")).ToString()
 								Case "T27"
-									If Not container.Reader.IsDBNull(27) Then o.T27 = (container.Reader("T27")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T27")) Then o.T27 = (container.Reader("T27")).ToString()
 								Case "T28"
-									If Not container.Reader.IsDBNull(28) Then o.T28 = (container.Reader("T28")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T28")) Then o.T28 = (container.Reader("T28")).ToString()
 								Case "T29"
-									If Not container.Reader.IsDBNull(29) Then o.T29 = (container.Reader("T29")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T29")) Then o.T29 = (container.Reader("T29")).ToString()
 								Case "T30"
-									If Not container.Reader.IsDBNull(30) Then o.T30 = (container.Reader("T30")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T30")) Then o.T30 = (container.Reader("T30")).ToString()
 								Case "T31"
-									If Not container.Reader.IsDBNull(31) Then o.T31 = (container.Reader("T31")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T31")) Then o.T31 = (container.Reader("T31")).ToString()
 								Case "T32"
-									If Not container.Reader.IsDBNull(32) Then o.T32 = (container.Reader("T32")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T32")) Then o.T32 = (container.Reader("T32")).ToString()
 								Case "T33"
-									If Not container.Reader.IsDBNull(33) Then o.T33 = (container.Reader("T33")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T33")) Then o.T33 = (container.Reader("T33")).ToString()
 								Case "T34"
-									If Not container.Reader.IsDBNull(34) Then o.T34 = (container.Reader("T34")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T34")) Then o.T34 = (container.Reader("T34")).ToString()
 								Case "T35"
-									If Not container.Reader.IsDBNull(35) Then o.T35 = (container.Reader("T35")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T35")) Then o.T35 = (container.Reader("T35")).ToString()
 								Case "T36"
-									If Not container.Reader.IsDBNull(36) Then o.T36 = (container.Reader("T36")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T36")) Then o.T36 = (container.Reader("T36")).ToString()
 								Case "T37"
-									If Not container.Reader.IsDBNull(37) Then o.T37 = (container.Reader("T37")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T37")) Then o.T37 = (container.Reader("T37")).ToString()
 								Case "T38"
-									If Not container.Reader.IsDBNull(38) Then o.T38 = (container.Reader("T38")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T38")) Then o.T38 = (container.Reader("T38")).ToString()
 								Case "T39"
-									If Not container.Reader.IsDBNull(39) Then o.T39 = (container.Reader("T39")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T39")) Then o.T39 = (container.Reader("T39")).ToString()
 								Case "T40"
-									If Not container.Reader.IsDBNull(40) Then o.T40 = (container.Reader("T40")).ToString()
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("T40")) Then o.T40 = (container.Reader("T40")).ToString()
 								Case "NR"
-									If Not container.Reader.IsDBNull(41) Then o.Nr = CLng((container.Reader("Nr")))
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nr")) Then o.Nr = CLng((container.Reader("Nr")))
 								Case "TSTAMP"
-									If Not container.Reader.IsDBNull(42) Then o.TStamp = container.Reader.GetDateTime("TStamp")
+									If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then o.TStamp = container.Reader.GetDateTime("TStamp")
 							End Select
 						Next
 					End If

@@ -488,127 +488,127 @@ Public Class terminplaner
                         For Each sFeld As String In FelderArray
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If MySqlContainer.Reader.IsDBNull(0) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Nummer")) = False Then
                                         neuterminplaner.Nummer = CType(MySqlContainer.Reader("Nummer"), Long)
                                     End If
                                 Case "DATUM"
-                                    If MySqlContainer.Reader.IsDBNull(1) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Datum")) = False Then
                                         neuterminplaner.Datum = MySqlContainer.Reader.GetDateTime("Datum")
                                     End If
                                 Case "VON"
-                                    If MySqlContainer.Reader.IsDBNull(2) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Von")) = False Then
                                         neuterminplaner.Von = MySqlContainer.Reader("Von").ToString
                                     End If
                                 Case "BIS"
-                                    If MySqlContainer.Reader.IsDBNull(3) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Bis")) = False Then
                                         neuterminplaner.Bis = MySqlContainer.Reader("Bis").ToString
                                     End If
                                 Case "ANWENDER"
-                                    If MySqlContainer.Reader.IsDBNull(4) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Anwender")) = False Then
                                         neuterminplaner.Anwender = MySqlContainer.Reader("Anwender").ToString
                                     End If
                                 Case "BETREFF"
-                                    If MySqlContainer.Reader.IsDBNull(5) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Betreff")) = False Then
                                         neuterminplaner.Betreff = MySqlContainer.Reader("Betreff").ToString
                                     End If
                                 Case "ORT"
-                                    If MySqlContainer.Reader.IsDBNull(6) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Ort")) = False Then
                                         neuterminplaner.Ort = MySqlContainer.Reader("Ort").ToString
                                     End If
                                 Case "KATEGORIE"
-                                    If MySqlContainer.Reader.IsDBNull(7) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Kategorie")) = False Then
                                         neuterminplaner.Kategorie = MySqlContainer.Reader("Kategorie").ToString
                                     End If
                                 Case "ERRINNERN"
-                                    If MySqlContainer.Reader.IsDBNull(8) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Errinnern")) = False Then
                                         neuterminplaner.Errinnern = CType(MySqlContainer.Reader("Errinnern"), Integer)
                                     End If
                                 Case "BEMERKUNG"
-                                    If MySqlContainer.Reader.IsDBNull(9) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Bemerkung")) = False Then
                                         neuterminplaner.Bemerkung = MySqlContainer.Reader("Bemerkung").ToString
                                     End If
                                 Case "UE48"
-                                    If MySqlContainer.Reader.IsDBNull(10) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Ue48")) = False Then
                                         neuterminplaner.Ue48 = CType(MySqlContainer.Reader("Ue48"), Long)
                                     End If
                                 Case "UE49"
-                                    If MySqlContainer.Reader.IsDBNull(11) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Ue49")) = False Then
                                         neuterminplaner.Ue49 = CType(MySqlContainer.Reader("Ue49"), Integer)
                                     End If
                                 Case "UE50"
-                                    If MySqlContainer.Reader.IsDBNull(12) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Ue50")) = False Then
                                         neuterminplaner.Ue50 = CType(MySqlContainer.Reader("Ue50"), Long)
                                     End If
                                 Case "ENTRYID"
-                                    If MySqlContainer.Reader.IsDBNull(13) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("EntryID")) = False Then
                                         neuterminplaner.EntryID = MySqlContainer.Reader("EntryID").ToString
                                     End If
                                 Case "GEÄNDERTAM"
-                                    If MySqlContainer.Reader.IsDBNull(14) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("GeändertAm")) = False Then
                                         neuterminplaner.GeändertAm = MySqlContainer.Reader.GetDateTime("GeändertAm")
                                     End If
                                 Case "EMISNUMMER"
-                                    If MySqlContainer.Reader.IsDBNull(15) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("ALTATECNummer")) = False Then
                                         neuterminplaner.ALTATECNummer = CType(MySqlContainer.Reader("ALTATECNummer"), Long)
                                     End If
                                 Case "TELEFONNUMMER"
-                                    If MySqlContainer.Reader.IsDBNull(16) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Telefonnummer")) = False Then
                                         neuterminplaner.Telefonnummer = MySqlContainer.Reader("Telefonnummer").ToString
                                     End If
                                 Case "PRIVAT"
-                                    If MySqlContainer.Reader.IsDBNull(17) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Privat")) = False Then
                                         neuterminplaner.Privat = CType(MySqlContainer.Reader("Privat"), Integer)
                                     End If
                                 Case "ASP"
-                                    If MySqlContainer.Reader.IsDBNull(18) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("ASP")) = False Then
                                         neuterminplaner.ASP = MySqlContainer.Reader("ASP").ToString
                                     End If
                                 Case "OLID"
-                                    If MySqlContainer.Reader.IsDBNull(19) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("OLID")) = False Then
                                         neuterminplaner.OLID = MySqlContainer.Reader("OLID").ToString
                                     End If
                                 Case "ANGELEGTVON"
-                                    If MySqlContainer.Reader.IsDBNull(20) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("AngelegtVon")) = False Then
                                         neuterminplaner.AngelegtVon = MySqlContainer.Reader("AngelegtVon").ToString
                                     End If
                                 Case "ANGELEGTAM"
-                                    If MySqlContainer.Reader.IsDBNull(21) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("AngelegtAm")) = False Then
                                         neuterminplaner.AngelegtAm = MySqlContainer.Reader.GetDateTime("AngelegtAm")
                                     End If
                                 Case "DATUMVON"
-                                    If MySqlContainer.Reader.IsDBNull(22) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Datumvon")) = False Then
                                         neuterminplaner.Datumvon = MySqlContainer.Reader("Datumvon").ToString
                                     End If
                                 Case "DATUMBIS"
-                                    If MySqlContainer.Reader.IsDBNull(23) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Datumbis")) = False Then
                                         neuterminplaner.Datumbis = MySqlContainer.Reader("Datumbis").ToString
                                     End If
                                 Case "FAHRT"
-                                    If MySqlContainer.Reader.IsDBNull(24) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Fahrt")) = False Then
                                         neuterminplaner.Fahrt = MySqlContainer.Reader("Fahrt").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If MySqlContainer.Reader.IsDBNull(25) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("TStamp")) = False Then
                                         neuterminplaner.TStamp = MySqlContainer.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "TAETIGKEIT"
-                                    If MySqlContainer.Reader.IsDBNull(26) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("Taetigkeit")) = False Then
                                         neuterminplaner.Taetigkeit = MySqlContainer.Reader("Taetigkeit").ToString
                                     End If
                                 Case "LOG"
-                                    If MySqlContainer.Reader.IsDBNull(27) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("LOG")) = False Then
                                         neuterminplaner.LOG = MySqlContainer.Reader("LOG").ToString
                                     End If
                                 Case "AUFTRAGSPOSANGELEGTJN"
-                                    If MySqlContainer.Reader.IsDBNull(28) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("AuftragsPOSAngelegtJN")) = False Then
                                         neuterminplaner.AuftragsPOSAngelegtJN = CType(MySqlContainer.Reader("AuftragsPOSAngelegtJN"), Integer)
                                     End If
                                 Case "TID"
-                                    If MySqlContainer.Reader.IsDBNull(29) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("TID")) = False Then
                                         neuterminplaner.TID = MySqlContainer.Reader("TID").ToString
                                     End If
                                 Case "SCHONERINNERTJN"
-                                    If MySqlContainer.Reader.IsDBNull(30) = False Then
+                                    If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("SchonErinnertJN")) = False Then
                                         neuterminplaner.SchonErinnertJN = CType(MySqlContainer.Reader("SchonErinnertJN"), Integer)
                                     End If
                             End Select

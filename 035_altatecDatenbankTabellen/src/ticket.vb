@@ -968,282 +968,282 @@ Public Class ticket
                         For Each F2Ftyp As String In sFelderListe
                             Select Case F2Ftyp.Trim()
                                 Case "NUMMER"
-                                    If container.Reader.IsDBNull(0) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
                                         Continue For
                                     End If
                                     _entity.Nummer = container.Reader.Item("Nummer")
                                 Case "EMISNUMMER"
-                                    If container.Reader.IsDBNull(1) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then
                                         Continue For
                                     End If
                                     _entity.ALTATECNummer = container.Reader.Item("ALTATECNummer")
                                 Case "FB"
-                                    If container.Reader.IsDBNull(2) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("FB")) Then
                                         Continue For
                                     End If
                                     _entity.FB = container.Reader.Item("FB").ToString()
                                 Case "ASP"
-                                    If container.Reader.IsDBNull(3) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ASP")) Then
                                         Continue For
                                     End If
                                     _entity.ASP = container.Reader.Item("ASP").ToString()
                                 Case "EMAIL"
-                                    If container.Reader.IsDBNull(4) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("EMail")) Then
                                         Continue For
                                     End If
                                     _entity.EMail = container.Reader.Item("EMail").ToString()
                                 Case "FAX"
-                                    If container.Reader.IsDBNull(5) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Fax")) Then
                                         Continue For
                                     End If
                                     _entity.Fax = container.Reader.Item("Fax").ToString()
                                 Case "TEL"
-                                    If container.Reader.IsDBNull(6) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("TEL")) Then
                                         Continue For
                                     End If
                                     _entity.TEL = container.Reader.Item("TEL").ToString()
                                 Case "MELDUNG"
-                                    If container.Reader.IsDBNull(7) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Meldung")) Then
                                         Continue For
                                     End If
                                     _entity.Meldung = container.Reader.Item("Meldung").ToString()
                                 Case "LOESUNG"
-                                    If container.Reader.IsDBNull(8) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Loesung")) Then
                                         Continue For
                                     End If
                                     _entity.Loesung = container.Reader.Item("Loesung").ToString()
                                 Case "ANGELEGT_VON"
-                                    If container.Reader.IsDBNull(9) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Angelegt_Von")) Then
                                         Continue For
                                     End If
                                     _entity.Angelegt_Von = container.Reader.Item("Angelegt_Von").ToString()
                                 Case "ANGELEGT_AM"
-                                    If container.Reader.IsDBNull(10) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Angelegt_Am")) Then
                                         Continue For
                                     End If
                                     _entity.Angelegt_Am = container.Reader.GetDateTime("Angelegt_Am")
                                 Case "GEAENDERT_VON"
-                                    If container.Reader.IsDBNull(11) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Geaendert_Von")) Then
                                         Continue For
                                     End If
                                     _entity.Geaendert_Von = container.Reader.Item("Geaendert_Von").ToString()
                                 Case "GEAENDERT_AM"
-                                    If container.Reader.IsDBNull(12) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Geaendert_Am")) Then
                                         Continue For
                                     End If
                                     _entity.Geaendert_Am = container.Reader.GetDateTime("Geaendert_Am")
                                 Case "MODUL"
-                                    If container.Reader.IsDBNull(13) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Modul")) Then
                                         Continue For
                                     End If
                                     _entity.Modul = container.Reader.Item("Modul").ToString()
                                 Case "ABGESCHLOSSEN"
-                                    If container.Reader.IsDBNull(14) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Abgeschlossen")) Then
                                         Continue For
                                     End If
                                     _entity.Abgeschlossen = container.Reader.Item("Abgeschlossen")
                                 Case "STATUS"
-                                    If container.Reader.IsDBNull(15) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Status")) Then
                                         Continue For
                                     End If
                                     _entity.Status = container.Reader.Item("Status").ToString()
                                 Case "BEARBEITER"
-                                    If container.Reader.IsDBNull(16) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Bearbeiter")) Then
                                         Continue For
                                     End If
                                     _entity.Bearbeiter = container.Reader.Item("Bearbeiter").ToString()
                                 Case "ASPNUMMER"
-                                    If container.Reader.IsDBNull(17) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ASPNummer")) Then
                                         Continue For
                                     End If
                                     _entity.ASPNummer = container.Reader.Item("ASPNummer")
                                 Case "BETREFF"
-                                    If container.Reader.IsDBNull(18) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Betreff")) Then
                                         Continue For
                                     End If
                                     _entity.Betreff = container.Reader.Item("Betreff").ToString()
                                 Case "PRIO"
-                                    If container.Reader.IsDBNull(19) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Prio")) Then
                                         Continue For
                                     End If
                                     _entity.Prio = container.Reader.Item("Prio").ToString()
                                 Case "VERSION"
-                                    If container.Reader.IsDBNull(20) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Version")) Then
                                         Continue For
                                     End If
                                     _entity.Version = container.Reader.Item("Version").ToString()
                                 Case "ANSCHREIBENJN"
-                                    If container.Reader.IsDBNull(21) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("AnschreibenJN")) Then
                                         Continue For
                                     End If
                                     _entity.AnschreibenJN = container.Reader.Item("AnschreibenJN").ToString()
                                 Case "ANTWORTJN"
-                                    If container.Reader.IsDBNull(22) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("AntwortJN")) Then
                                         Continue For
                                     End If
                                     _entity.AntwortJN = container.Reader.Item("AntwortJN").ToString()
                                 Case "SONSTIGESJN01"
-                                    If container.Reader.IsDBNull(23) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("SonstigesJN01")) Then
                                         Continue For
                                     End If
                                     _entity.SonstigesJN01 = container.Reader.Item("SonstigesJN01")
                                 Case "SONSTIGESJN02"
-                                    If container.Reader.IsDBNull(24) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("SonstigesJN02")) Then
                                         Continue For
                                     End If
                                     _entity.SonstigesJN02 = container.Reader.Item("SonstigesJN02")
                                 Case "SONSTIGESJN03"
-                                    If container.Reader.IsDBNull(25) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("SonstigesJN03")) Then
                                         Continue For
                                     End If
                                     _entity.SonstigesJN03 = container.Reader.Item("SonstigesJN03")
                                 Case "SONSTIGESJN04"
-                                    If container.Reader.IsDBNull(26) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("SonstigesJN04")) Then
                                         Continue For
                                     End If
                                     _entity.SonstigesJN04 = container.Reader.Item("SonstigesJN04")
                                 Case "SONSTIGESJN05"
-                                    If container.Reader.IsDBNull(27) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("SonstigesJN05")) Then
                                         Continue For
                                     End If
                                     _entity.SonstigesJN05 = container.Reader.Item("SonstigesJN05")
                                 Case "ARBEITSZEIT"
-                                    If container.Reader.IsDBNull(28) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Arbeitszeit")) Then
                                         Continue For
                                     End If
                                     _entity.Arbeitszeit = container.Reader.Item("Arbeitszeit").ToString()
                                 Case "INTERNEBEM"
-                                    If container.Reader.IsDBNull(29) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("InterneBem")) Then
                                         Continue For
                                     End If
                                     _entity.InterneBem = container.Reader.Item("InterneBem").ToString()
                                 Case "TSTAMP"
-                                    If container.Reader.IsDBNull(30) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
                                         Continue For
                                     End If
                                     _entity.TStamp = container.Reader.GetDateTime("TStamp")
                                 Case "PFAD"
-                                    If container.Reader.IsDBNull(31) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Pfad")) Then
                                         Continue For
                                     End If
                                     _entity.Pfad = container.Reader.Item("Pfad").ToString()
                                 Case "MOBILTELEFON"
-                                    If container.Reader.IsDBNull(32) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Mobiltelefon")) Then
                                         Continue For
                                     End If
                                     _entity.Mobiltelefon = container.Reader.Item("Mobiltelefon").ToString()
                                 Case "BESTELLT_AM"
-                                    If container.Reader.IsDBNull(33) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestellt_am")) Then
                                         Continue For
                                     End If
                                     _entity.Bestellt_am = container.Reader.GetDateTime("Bestellt_am")
                                 Case "TERMIN_AM"
-                                    If container.Reader.IsDBNull(34) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Termin_am")) Then
                                         Continue For
                                     End If
                                     _entity.Termin_am = container.Reader.GetDateTime("Termin_am")
                                 Case "ABGESCHLOSSEN_VON"
-                                    If container.Reader.IsDBNull(35) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Abgeschlossen_VON")) Then
                                         Continue For
                                     End If
                                     _entity.Abgeschlossen_VON = container.Reader.Item("Abgeschlossen_VON").ToString()
                                 Case "ABGESCHLOSSEN_AM"
-                                    If container.Reader.IsDBNull(36) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Abgeschlossen_AM")) Then
                                         Continue For
                                     End If
                                     _entity.Abgeschlossen_AM = container.Reader.GetDateTime("Abgeschlossen_AM")
                                 Case "EXPRESS"
-                                    If container.Reader.IsDBNull(37) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Express")) Then
                                         Continue For
                                     End If
                                     _entity.Express = container.Reader.Item("Express")
                                 Case "USERID"
-                                    If container.Reader.IsDBNull(38) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("UserID")) Then
                                         Continue For
                                     End If
                                     _entity.UserID = container.Reader.Item("UserID")
                                 Case "AUFTRAGSNUMMER"
-                                    If container.Reader.IsDBNull(39) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("AuftragsNummer")) Then
                                         Continue For
                                     End If
                                     _entity.AuftragsNummer = container.Reader.Item("AuftragsNummer")
                                 Case "SELEKTIONZURBERECHNUNG"
-                                    If container.Reader.IsDBNull(40) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("SelektionZurBerechnung")) Then
                                         Continue For
                                     End If
                                     _entity.SelektionZurBerechnung = container.Reader.Item("SelektionZurBerechnung")
                                 Case "DBLANFAHRTEN"
-                                    If container.Reader.IsDBNull(41) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("dblAnfahrten")) Then
                                         Continue For
                                     End If
                                     _entity.dblAnfahrten = container.Reader.Item("dblAnfahrten")
                                 Case "PROJEKTNUMMER"
-                                    If container.Reader.IsDBNull(42) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ProjektNummer")) Then
                                         Continue For
                                     End If
                                     _entity.ProjektNummer = container.Reader.Item("ProjektNummer").ToString()
                                 Case "VERANTWORTLICHER"
-                                    If container.Reader.IsDBNull(43) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Verantwortlicher")) Then
                                         Continue For
                                     End If
                                     _entity.Verantwortlicher = container.Reader.Item("Verantwortlicher").ToString()
                                 Case "ABSCHLUSSTERMIN"
-                                    If container.Reader.IsDBNull(44) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("AbschlussTermin")) Then
                                         Continue For
                                     End If
                                     _entity.AbschlussTermin = container.Reader.GetDateTime("AbschlussTermin")
                                 Case "TICKETART"
-                                    If container.Reader.IsDBNull(45) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("TicketArt")) Then
                                         Continue For
                                     End If
                                     _entity.TicketArt = container.Reader.Item("TicketArt").ToString()
                                 Case "TICKETTYP"
-                                    If container.Reader.IsDBNull(46) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("TicketTyp")) Then
                                         Continue For
                                     End If
                                     _entity.TicketTyp = container.Reader.Item("TicketTyp").ToString()
                                 Case "PARENTTICKET"
-                                    If container.Reader.IsDBNull(47) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("ParentTicket")) Then
                                         Continue For
                                     End If
                                     _entity.ParentTicket = container.Reader.Item("ParentTicket")
                                 Case "ANZEIGENAB"
-                                    If container.Reader.IsDBNull(48) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("AnzeigenAb")) Then
                                         Continue For
                                     End If
                                     _entity.AnzeigenAb = container.Reader.GetDateTime("AnzeigenAb")
                                 Case "GEPLANTERZEITAUFWAND"
-                                    If container.Reader.IsDBNull(49) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("GeplanterZeitaufwand")) Then
                                         Continue For
                                     End If
                                     _entity.GeplanterZeitaufwand = container.Reader.Item("GeplanterZeitaufwand")
                                 Case "KUNDENSYSTEM"
-                                    If container.Reader.IsDBNull(50) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Kundensystem")) Then
                                         Continue For
                                     End If
                                     _entity.Kundensystem = container.Reader.Item("Kundensystem").ToString()
                                 Case "LOG"
-                                    If container.Reader.IsDBNull(51) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Log")) Then
                                         Continue For
                                     End If
                                     _entity.Log = container.Reader.Item("Log").ToString()
                                 Case "BEARBEITUNGSTERMIN"
-                                    If container.Reader.IsDBNull(52) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("BearbeitungsTermin")) Then
                                         Continue For
                                     End If
                                     _entity.BearbeitungsTermin = container.Reader.GetDateTime("BearbeitungsTermin")
                                 Case "UPDATEJN"
-                                    If container.Reader.IsDBNull(53) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("UpdateJN")) Then
                                         Continue For
                                     End If
                                     _entity.UpdateJN = container.Reader.Item("UpdateJN")
                                 Case "FREIGEGEBENJN"
-                                    If container.Reader.IsDBNull(54) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("FreigegebenJN")) Then
                                         Continue For
                                     End If
                                     _entity.FreigegebenJN = container.Reader.Item("FreigegebenJN")
                                 Case "EINORDNUNG"
-                                    If container.Reader.IsDBNull(55) Then
+                                    If container.Reader.IsDBNull(container.Reader.GetOrdinal("Einordnung")) Then
                                         Continue For
                                     End If
                                     _entity.Einordnung = container.Reader.Item("Einordnung")

@@ -641,175 +641,175 @@ Public Class tkb
 						For Each _Feldname As String In _Felder
 							Select Case _Feldname.Trim
 								Case "NUMMER"
-									If Reader.Reader.IsDBNull(0) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Nummer")) = False Then
 										_EntryNew.Nummer = Reader.Reader.Item("Nummer")
 									End If
 								Case "EMISNUMMER"
-									If Reader.Reader.IsDBNull(1) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ALTATECNummer")) = False Then
 										_EntryNew.ALTATECNummer = Reader.Reader.Item("ALTATECNummer")
 									End If
 								Case "BESUCHAM"
-									If Reader.Reader.IsDBNull(2) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("BesuchAm")) = False Then
 										_EntryNew.BesuchAm = Reader.Reader.GetDateTime("BesuchAm")
 									End If
 								Case "ERSTELLTAM"
-									If Reader.Reader.IsDBNull(3) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ErstelltAm")) = False Then
 										_EntryNew.ErstelltAm = Reader.Reader.GetDateTime("ErstelltAm")
 									End If
 								Case "ERSTELLTVON"
-									If Reader.Reader.IsDBNull(4) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ErstelltVon")) = False Then
 										_EntryNew.ErstelltVon = Reader.Reader.Item("ErstelltVon").ToString
 									End If
 								Case "TAETIGKEIT"
-									If Reader.Reader.IsDBNull(5) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Taetigkeit")) = False Then
 										_EntryNew.Taetigkeit = Reader.Reader.Item("Taetigkeit").ToString
 									End If
 								Case "MANDANT"
-									If Reader.Reader.IsDBNull(6) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Mandant")) = False Then
 										_EntryNew.Mandant = Reader.Reader.Item("Mandant").ToString
 									End If
 								Case "TAETIGKEIT1"
-									If Reader.Reader.IsDBNull(7) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Taetigkeit1")) = False Then
 										_EntryNew.Taetigkeit1 = Reader.Reader.Item("Taetigkeit1").ToString
 									End If
 								Case "TAETIGKEIT2"
-									If Reader.Reader.IsDBNull(8) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Taetigkeit2")) = False Then
 										_EntryNew.Taetigkeit2 = Reader.Reader.Item("Taetigkeit2").ToString
 									End If
 								Case "TAETIGKEIT3"
-									If Reader.Reader.IsDBNull(9) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Taetigkeit3")) = False Then
 										_EntryNew.Taetigkeit3 = Reader.Reader.Item("Taetigkeit3").ToString
 									End If
 								Case "TAETIGKEIT4"
-									If Reader.Reader.IsDBNull(10) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Taetigkeit4")) = False Then
 										_EntryNew.Taetigkeit4 = Reader.Reader.Item("Taetigkeit4").ToString
 									End If
 								Case "TAETIGKEIT5"
-									If Reader.Reader.IsDBNull(11) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Taetigkeit5")) = False Then
 										_EntryNew.Taetigkeit5 = Reader.Reader.Item("Taetigkeit5").ToString
 									End If
 								Case "PROJEKTNUMMER"
-									If Reader.Reader.IsDBNull(12) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Projektnummer")) = False Then
 										_EntryNew.Projektnummer = Reader.Reader.Item("Projektnummer").ToString
 									End If
 								Case "WEB_ID"
-									If Reader.Reader.IsDBNull(13) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("WEB_ID")) = False Then
 										_EntryNew.WEB_ID = Reader.Reader.Item("WEB_ID")
 									End If
 								Case "GSTUNDEN"
-									If Reader.Reader.IsDBNull(14) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("GStunden")) = False Then
 										_EntryNew.GStunden = Reader.Reader.Item("GStunden").ToString
 									End If
 								Case "ASPNR"
-									If Reader.Reader.IsDBNull(15) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ASPNr")) = False Then
 										_EntryNew.ASPNr = Reader.Reader.Item("ASPNr")
 									End If
 								Case "BESCHREIBUNG"
-									If Reader.Reader.IsDBNull(16) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Beschreibung")) = False Then
 										_EntryNew.Beschreibung = Reader.Reader.Item("Beschreibung").ToString
 									End If
 								Case "TSTAMP"
-									If Reader.Reader.IsDBNull(17) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TStamp")) = False Then
 										_EntryNew.TStamp = Reader.Reader.GetDateTime("TStamp")
 									End If
 								Case "UEBERTRAGEN"
-									If Reader.Reader.IsDBNull(18) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Uebertragen")) = False Then
 										_EntryNew.Uebertragen = Reader.Reader.Item("Uebertragen")
 									End If
 								Case "ABGESCHLOSSEN"
-									If Reader.Reader.IsDBNull(19) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("abgeschlossen")) = False Then
 										_EntryNew.abgeschlossen = Reader.Reader.Item("abgeschlossen")
 									End If
 								Case "BEKANNTE_PROBLEME"
-									If Reader.Reader.IsDBNull(20) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("bekannte_probleme")) = False Then
 										_EntryNew.bekannte_probleme = Reader.Reader.Item("bekannte_probleme").ToString
 									End If
 								Case "INTERNE_BEMERKUNG"
-									If Reader.Reader.IsDBNull(21) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("interne_bemerkung")) = False Then
 										_EntryNew.interne_bemerkung = Reader.Reader.Item("interne_bemerkung").ToString
 									End If
 								Case "WARRANTY"
-									If Reader.Reader.IsDBNull(22) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("warranty")) = False Then
 										_EntryNew.warranty = Reader.Reader.Item("warranty")
 									End If
 								Case "INSTALLATION"
-									If Reader.Reader.IsDBNull(23) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("installation")) = False Then
 										_EntryNew.installation = Reader.Reader.Item("installation")
 									End If
 								Case "CHARGED_SERVICE"
-									If Reader.Reader.IsDBNull(24) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("charged_service")) = False Then
 										_EntryNew.charged_service = Reader.Reader.Item("charged_service")
 									End If
 								Case "SERVICE_CONTRACT"
-									If Reader.Reader.IsDBNull(25) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("service_contract")) = False Then
 										_EntryNew.service_contract = Reader.Reader.Item("service_contract")
 									End If
 								Case "C_C"
-									If Reader.Reader.IsDBNull(26) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("c_c")) = False Then
 										_EntryNew.c_c = Reader.Reader.Item("c_c")
 									End If
 								Case "NC_NC"
-									If Reader.Reader.IsDBNull(27) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("nc_nc")) = False Then
 										_EntryNew.nc_nc = Reader.Reader.Item("nc_nc")
 									End If
 								Case "PRODUCT_CODE"
-									If Reader.Reader.IsDBNull(28) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("product_code")) = False Then
 										_EntryNew.product_code = Reader.Reader.Item("product_code").ToString
 									End If
 								Case "MACHINE_TYPE"
-									If Reader.Reader.IsDBNull(29) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("machine_type")) = False Then
 										_EntryNew.machine_type = Reader.Reader.Item("machine_type").ToString
 									End If
 								Case "SERIAL_NO"
-									If Reader.Reader.IsDBNull(30) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("serial_no")) = False Then
 										_EntryNew.serial_no = Reader.Reader.Item("serial_no").ToString
 									End If
 								Case "CUSTOMER_ORDER_NO"
-									If Reader.Reader.IsDBNull(31) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("customer_order_no")) = False Then
 										_EntryNew.customer_order_no = Reader.Reader.Item("customer_order_no").ToString
 									End If
 								Case "FB1"
-									If Reader.Reader.IsDBNull(32) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("FB1")) = False Then
 										_EntryNew.FB1 = Reader.Reader.Item("FB1").ToString
 									End If
 								Case "STRASSE"
-									If Reader.Reader.IsDBNull(33) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Strasse")) = False Then
 										_EntryNew.Strasse = Reader.Reader.Item("Strasse").ToString
 									End If
 								Case "PLZ"
-									If Reader.Reader.IsDBNull(34) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("PLZ")) = False Then
 										_EntryNew.PLZ = Reader.Reader.Item("PLZ").ToString
 									End If
 								Case "ORT"
-									If Reader.Reader.IsDBNull(35) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Ort")) = False Then
 										_EntryNew.Ort = Reader.Reader.Item("Ort").ToString
 									End If
 								Case "LAND"
-									If Reader.Reader.IsDBNull(36) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Land")) = False Then
 										_EntryNew.Land = Reader.Reader.Item("Land").ToString
 									End If
 								Case "TELEFAXANWAHLSTRING"
-									If Reader.Reader.IsDBNull(37) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TelefaxAnwahlString")) = False Then
 										_EntryNew.TelefaxAnwahlString = Reader.Reader.Item("TelefaxAnwahlString").ToString
 									End If
 								Case "DRUCKLOGO"
-									If Reader.Reader.IsDBNull(38) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("DruckLogo")) = False Then
 										_EntryNew.DruckLogo = Reader.Reader.Item("DruckLogo")
 									End If
 								Case "TICKETNUMMER"
-									If Reader.Reader.IsDBNull(39) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("TicketNummer")) = False Then
 										_EntryNew.TicketNummer = Reader.Reader.Item("TicketNummer")
 									End If
 								Case "INHAUS"
-									If Reader.Reader.IsDBNull(40) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Inhaus")) = False Then
 										_EntryNew.Inhaus = Reader.Reader.Item("Inhaus")
 									End If
 								Case "UNNÖTIG"
-									If Reader.Reader.IsDBNull(41) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Unnötig")) = False Then
 										_EntryNew.Unnötig = Reader.Reader.Item("Unnötig")
 									End If
 								Case "UEBERTRAGENAG"
-									If Reader.Reader.IsDBNull(42) = False Then
+									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("UebertragenAG")) = False Then
 										_EntryNew.UebertragenAG = Reader.Reader.Item("UebertragenAG")
 									End If
 							End Select

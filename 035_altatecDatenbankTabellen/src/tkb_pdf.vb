@@ -184,37 +184,37 @@ Public Class tkb_pdf
                         For Each Feldname In Felder
                             Select Case Feldname.Trim()
                                 Case "ID"
-                                    If rdr.Reader.IsDBNull(0) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("id")) = False Then
                                         NeuerEintrag.id = rdr.Reader("id")
                                     End If
                                     Continue For
                                 Case "BIN_DATA"
-                                    If rdr.Reader.IsDBNull(1) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("bin_data")) = False Then
                                         NeuerEintrag.bin_data = rdr.Reader("bin_data").ToString()
                                     End If
                                     Continue For
                                 Case "FILENAME"
-                                    If rdr.Reader.IsDBNull(2) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("filename")) = False Then
                                         NeuerEintrag.filename = rdr.Reader("filename").ToString()
                                     End If
                                     Continue For
                                 Case "FILESIZE"
-                                    If rdr.Reader.IsDBNull(3) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("filesize")) = False Then
                                         NeuerEintrag.filesize = rdr.Reader("filesize").ToString()
                                     End If
                                     Continue For
                                 Case "FILETYPE"
-                                    If rdr.Reader.IsDBNull(4) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("filetype")) = False Then
                                         NeuerEintrag.filetype = rdr.Reader("filetype").ToString()
                                     End If
                                     Continue For
                                 Case "WEB_ID"
-                                    If rdr.Reader.IsDBNull(5) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("WEB_ID")) = False Then
                                         NeuerEintrag.WEB_ID = rdr.Reader("WEB_ID")
                                     End If
                                     Continue For
                                 Case "TSTAMP"
-                                    If rdr.Reader.IsDBNull(6) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("TStamp")) = False Then
                                         NeuerEintrag.TStamp = rdr.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

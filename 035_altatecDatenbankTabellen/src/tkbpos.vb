@@ -328,77 +328,77 @@ Public Class tkbpos
                         For Each Feldname In Felder
                             Select Case Feldname.Trim()
                                 Case "NUMMER"
-                                    If rdr.Reader.IsDBNull(0) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("Nummer")) = False Then
                                         NeuerEintrag.Nummer = rdr.Reader("Nummer")
                                     End If
                                     Continue For
                                 Case "WEB_ID"
-                                    If rdr.Reader.IsDBNull(1) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("WEB_ID")) = False Then
                                         NeuerEintrag.WEB_ID = rdr.Reader("WEB_ID")
                                     End If
                                     Continue For
                                 Case "BEGINN"
-                                    If rdr.Reader.IsDBNull(2) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("Beginn")) = False Then
                                         NeuerEintrag.Beginn = rdr.Reader("Beginn").ToString()
                                     End If
                                     Continue For
                                 Case "ENDE"
-                                    If rdr.Reader.IsDBNull(3) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("Ende")) = False Then
                                         NeuerEintrag.Ende = rdr.Reader("Ende").ToString()
                                     End If
                                     Continue For
                                 Case "STUNDEN"
-                                    If rdr.Reader.IsDBNull(4) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("Stunden")) = False Then
                                         NeuerEintrag.Stunden = rdr.Reader("Stunden").ToString()
                                     End If
                                     Continue For
                                 Case "BEMERKUNG"
-                                    If rdr.Reader.IsDBNull(5) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("Bemerkung")) = False Then
                                         NeuerEintrag.Bemerkung = rdr.Reader("Bemerkung").ToString()
                                     End If
                                     Continue For
                                 Case "GESAMT"
-                                    If rdr.Reader.IsDBNull(6) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("Gesamt")) = False Then
                                         NeuerEintrag.Gesamt = rdr.Reader("Gesamt")
                                     End If
                                     Continue For
                                 Case "KOSTENPFLICHTIG"
-                                    If rdr.Reader.IsDBNull(7) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("Kostenpflichtig")) = False Then
                                         NeuerEintrag.Kostenpflichtig = rdr.Reader("Kostenpflichtig")
                                     End If
                                     Continue For
                                 Case "TSTAMP"
-                                    If rdr.Reader.IsDBNull(8) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("TStamp")) = False Then
                                         NeuerEintrag.TStamp = rdr.Reader.GetDateTime("TStamp")
                                     End If
                                     Continue For
                                 Case "MENGE"
-                                    If rdr.Reader.IsDBNull(9) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("Menge")) = False Then
                                         NeuerEintrag.Menge = rdr.Reader("Menge")
                                     End If
                                     Continue For
                                 Case "ARTIKELNUMMER"
-                                    If rdr.Reader.IsDBNull(10) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("Artikelnummer")) = False Then
                                         NeuerEintrag.Artikelnummer = rdr.Reader("Artikelnummer").ToString()
                                     End If
                                     Continue For
                                 Case "EINZELPREIS"
-                                    If rdr.Reader.IsDBNull(11) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("EinzelPreis")) = False Then
                                         NeuerEintrag.EinzelPreis = rdr.Reader("EinzelPreis")
                                     End If
                                     Continue For
                                 Case "DATUM"
-                                    If rdr.Reader.IsDBNull(12) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("datum")) = False Then
                                         NeuerEintrag.datum = rdr.Reader.GetDateTime("datum")
                                     End If
                                     Continue For
                                 Case "MENGENEINHEIT"
-                                    If rdr.Reader.IsDBNull(13) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("Mengeneinheit")) = False Then
                                         NeuerEintrag.Mengeneinheit = rdr.Reader("Mengeneinheit").ToString()
                                     End If
                                     Continue For
                                 Case "IARTNO"
-                                    If rdr.Reader.IsDBNull(14) = False Then
+                                    If rdr.Reader.IsDBNull(rdr.Reader.GetOrdinal("iArtNo")) = False Then
                                         NeuerEintrag.iArtNo = rdr.Reader("iArtNo")
                                     End If
                             End Select

@@ -213,33 +213,33 @@ Public Class urlaub
                         For Each sF As String In saFelder
                             Select Case sF.Trim
                                 Case "NUMMER"
-                                    If Not Tabelle.Reader.IsDBNull(0) Then ltitem.Nummer = CType(Tabelle.Reader("Nummer"), Long)
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Nummer")) Then ltitem.Nummer = CType(Tabelle.Reader("Nummer"), Long)
                                 Case "MITARBEITER"
-                                    If Not Tabelle.Reader.IsDBNull(1) Then ltitem.Mitarbeiter = Tabelle.Reader("Mitarbeiter").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Mitarbeiter")) Then ltitem.Mitarbeiter = Tabelle.Reader("Mitarbeiter").ToString
                                 Case "URLAUBVON"
-                                    If Not Tabelle.Reader.IsDBNull(2) Then ltitem.UrlaubVon = Tabelle.Reader.GetDateTime("UrlaubVon")
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("UrlaubVon")) Then ltitem.UrlaubVon = Tabelle.Reader.GetDateTime("UrlaubVon")
                                 Case "URLAUBBIS"
-                                    If Not Tabelle.Reader.IsDBNull(3) Then ltitem.UrlaubBis = Tabelle.Reader.GetDateTime("UrlaubBis")
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("UrlaubBis")) Then ltitem.UrlaubBis = Tabelle.Reader.GetDateTime("UrlaubBis")
                                 Case "TAGE"
-                                    If Not Tabelle.Reader.IsDBNull(4) Then ltitem.Tage = CType(Tabelle.Reader("Tage"), Double)
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Tage")) Then ltitem.Tage = CType(Tabelle.Reader("Tage"), Double)
                                 Case "SONDERURLAUB"
-                                    If Not Tabelle.Reader.IsDBNull(5) Then ltitem.Sonderurlaub = CType(Tabelle.Reader("Sonderurlaub"), Integer)
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Sonderurlaub")) Then ltitem.Sonderurlaub = CType(Tabelle.Reader("Sonderurlaub"), Integer)
                                 Case "BEMERKUNG"
-                                    If Not Tabelle.Reader.IsDBNull(6) Then ltitem.Bemerkung = Tabelle.Reader("Bemerkung").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Bemerkung")) Then ltitem.Bemerkung = Tabelle.Reader("Bemerkung").ToString
                                 Case "GENEMIGT"
-                                    If Not Tabelle.Reader.IsDBNull(7) Then ltitem.Genemigt = CType(Tabelle.Reader("Genemigt"), Integer)
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Genemigt")) Then ltitem.Genemigt = CType(Tabelle.Reader("Genemigt"), Integer)
                                 Case "GENOMMEN"
-                                    If Not Tabelle.Reader.IsDBNull(8) Then ltitem.Genommen = CType(Tabelle.Reader("Genommen"), Integer)
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Genommen")) Then ltitem.Genommen = CType(Tabelle.Reader("Genommen"), Integer)
                                 Case "DATUMANGELEGT"
-                                    If Not Tabelle.Reader.IsDBNull(9) Then ltitem.DatumAngelegt = Tabelle.Reader.GetDateTime("DatumAngelegt")
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("DatumAngelegt")) Then ltitem.DatumAngelegt = Tabelle.Reader.GetDateTime("DatumAngelegt")
                                 Case "STATUS"
-                                    If Not Tabelle.Reader.IsDBNull(10) Then ltitem.Status = Tabelle.Reader("Status").ToString
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Status")) Then ltitem.Status = Tabelle.Reader("Status").ToString
                                 Case "TSTAMP"
-                                    If Not Tabelle.Reader.IsDBNull(11) Then ltitem.TStamp = Tabelle.Reader.GetDateTime("TStamp")
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("TStamp")) Then ltitem.TStamp = Tabelle.Reader.GetDateTime("TStamp")
                                 Case "URLAUBSANSPRUCH"
-                                    If Not Tabelle.Reader.IsDBNull(12) Then ltitem.Urlaubsanspruch = CType(Tabelle.Reader("Urlaubsanspruch"), Double)
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Urlaubsanspruch")) Then ltitem.Urlaubsanspruch = CType(Tabelle.Reader("Urlaubsanspruch"), Double)
                                 Case "ART"
-                                    If Not Tabelle.Reader.IsDBNull(13) Then ltitem.Art = CType(Tabelle.Reader("Art"), Integer)
+                                    If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Art")) Then ltitem.Art = CType(Tabelle.Reader("Art"), Integer)
                             End Select
                         Next
                     End If

@@ -632,151 +632,151 @@ Public Class urlaubstage
 						For Each Feld As String In Felder
 							Select Case Feld.Trim
 								Case "NUMMER"
-									If Not DiCo.Reader.IsDBNull(0) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Nummer")) Then
 										Temp.Nummer = DiCo.Reader("Nummer")
 									End If
 								Case "MITARBEITER"
-									If Not DiCo.Reader.IsDBNull(1) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Mitarbeiter")) Then
 										Temp.Mitarbeiter = DiCo.Reader("Mitarbeiter").ToString
 									End If
 								Case "JAHR"
-									If Not DiCo.Reader.IsDBNull(2) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Jahr")) Then
 										Temp.Jahr = DiCo.Reader("Jahr")
 									End If
 								Case "ANSPRUCH"
-									If Not DiCo.Reader.IsDBNull(3) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Anspruch")) Then
 										Temp.Anspruch = DiCo.Reader("Anspruch")
 									End If
 								Case "GENOMMEN"
-									If Not DiCo.Reader.IsDBNull(4) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Genommen")) Then
 										Temp.Genommen = DiCo.Reader("Genommen")
 									End If
 								Case "REST"
-									If Not DiCo.Reader.IsDBNull(5) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Rest")) Then
 										Temp.Rest = DiCo.Reader("Rest")
 									End If
 								Case "SONDERURLAUB"
-									If Not DiCo.Reader.IsDBNull(6) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Sonderurlaub")) Then
 										Temp.Sonderurlaub = DiCo.Reader("Sonderurlaub")
 									End If
 								Case "AUSGEZAHLT"
-									If Not DiCo.Reader.IsDBNull(7) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Ausgezahlt")) Then
 										Temp.Ausgezahlt = DiCo.Reader("Ausgezahlt")
 									End If
 								Case "VERFALLEN"
-									If Not DiCo.Reader.IsDBNull(8) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Verfallen")) Then
 										Temp.Verfallen = DiCo.Reader("Verfallen")
 									End If
 								Case "TSTAMP"
-									If Not DiCo.Reader.IsDBNull(9) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("TStamp")) Then
 										Temp.TStamp = DiCo.Reader.GetDateTime("TStamp")
 									End If
 								Case "USJAN"
-									If Not DiCo.Reader.IsDBNull(10) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USJan")) Then
 										Temp.USJan = DiCo.Reader("USJan")
 									End If
 								Case "USFEB"
-									If Not DiCo.Reader.IsDBNull(11) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USFeb")) Then
 										Temp.USFeb = DiCo.Reader("USFeb")
 									End If
 								Case "USMAR"
-									If Not DiCo.Reader.IsDBNull(12) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USMar")) Then
 										Temp.USMar = DiCo.Reader("USMar")
 									End If
 								Case "USAPR"
-									If Not DiCo.Reader.IsDBNull(13) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USApr")) Then
 										Temp.USApr = DiCo.Reader("USApr")
 									End If
 								Case "USMAI"
-									If Not DiCo.Reader.IsDBNull(14) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USMai")) Then
 										Temp.USMai = DiCo.Reader("USMai")
 									End If
 								Case "USJUN"
-									If Not DiCo.Reader.IsDBNull(15) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USJun")) Then
 										Temp.USJun = DiCo.Reader("USJun")
 									End If
 								Case "USJUL"
-									If Not DiCo.Reader.IsDBNull(16) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USJul")) Then
 										Temp.USJul = DiCo.Reader("USJul")
 									End If
 								Case "USAUG"
-									If Not DiCo.Reader.IsDBNull(17) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USAug")) Then
 										Temp.USAug = DiCo.Reader("USAug")
 									End If
 								Case "USSEP"
-									If Not DiCo.Reader.IsDBNull(18) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USSep")) Then
 										Temp.USSep = DiCo.Reader("USSep")
 									End If
 								Case "USOKT"
-									If Not DiCo.Reader.IsDBNull(19) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USOkt")) Then
 										Temp.USOkt = DiCo.Reader("USOkt")
 									End If
 								Case "USNOV"
-									If Not DiCo.Reader.IsDBNull(20) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USNov")) Then
 										Temp.USNov = DiCo.Reader("USNov")
 									End If
 								Case "USDEZ"
-									If Not DiCo.Reader.IsDBNull(21) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("USDez")) Then
 										Temp.USDez = DiCo.Reader("USDez")
 									End If
 								Case "ANSPRUCHPROJAHR"
-									If Not DiCo.Reader.IsDBNull(22) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("AnspruchProJahr")) Then
 										Temp.AnspruchProJahr = DiCo.Reader("AnspruchProJahr")
 									End If
 								Case "UEBERSTUNDENJAN"
-									If Not DiCo.Reader.IsDBNull(23) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenJan")) Then
 										Temp.UeberstundenJan = DiCo.Reader("UeberstundenJan")
 									End If
 								Case "UEBERSTUNDENFEB"
-									If Not DiCo.Reader.IsDBNull(24) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenFeb")) Then
 										Temp.UeberstundenFeb = DiCo.Reader("UeberstundenFeb")
 									End If
 								Case "UEBERSTUNDENMAR"
-									If Not DiCo.Reader.IsDBNull(25) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenMar")) Then
 										Temp.UeberstundenMar = DiCo.Reader("UeberstundenMar")
 									End If
 								Case "UEBERSTUNDENAPR"
-									If Not DiCo.Reader.IsDBNull(26) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenApr")) Then
 										Temp.UeberstundenApr = DiCo.Reader("UeberstundenApr")
 									End If
 								Case "UEBERSTUNDENMAI"
-									If Not DiCo.Reader.IsDBNull(27) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenMai")) Then
 										Temp.UeberstundenMai = DiCo.Reader("UeberstundenMai")
 									End If
 								Case "UEBERSTUNDENJUN"
-									If Not DiCo.Reader.IsDBNull(28) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenJun")) Then
 										Temp.UeberstundenJun = DiCo.Reader("UeberstundenJun")
 									End If
 								Case "UEBERSTUNDENJUL"
-									If Not DiCo.Reader.IsDBNull(29) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenJul")) Then
 										Temp.UeberstundenJul = DiCo.Reader("UeberstundenJul")
 									End If
 								Case "UEBERSTUNDENAUG"
-									If Not DiCo.Reader.IsDBNull(30) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenAug")) Then
 										Temp.UeberstundenAug = DiCo.Reader("UeberstundenAug")
 									End If
 								Case "UEBERSTUNDENSEP"
-									If Not DiCo.Reader.IsDBNull(31) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenSep")) Then
 										Temp.UeberstundenSep = DiCo.Reader("UeberstundenSep")
 									End If
 								Case "UEBERSTUNDENOKT"
-									If Not DiCo.Reader.IsDBNull(32) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenOkt")) Then
 										Temp.UeberstundenOkt = DiCo.Reader("UeberstundenOkt")
 									End If
 								Case "UEBERSTUNDENNOV"
-									If Not DiCo.Reader.IsDBNull(33) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenNov")) Then
 										Temp.UeberstundenNov = DiCo.Reader("UeberstundenNov")
 									End If
 								Case "UEBERSTUNDENDEZ"
-									If Not DiCo.Reader.IsDBNull(34) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("UeberstundenDez")) Then
 										Temp.UeberstundenDez = DiCo.Reader("UeberstundenDez")
 									End If
 								Case "FREIZEIT"
-									If Not DiCo.Reader.IsDBNull(35) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Freizeit")) Then
 										Temp.Freizeit = DiCo.Reader("Freizeit")
 									End If
 								Case "UEBERTRAG"
-									If Not DiCo.Reader.IsDBNull(36) Then
+									If Not DiCo.Reader.IsDBNull(DiCo.Reader.GetOrdinal("Uebertrag")) Then
 										Temp.Uebertrag = DiCo.Reader("Uebertrag")
 									End If
 							End Select

@@ -177,28 +177,28 @@ Public Class vertreterprovision
                         For Each s As String In Spalten
                             Select Case s.Trim
                                 Case "NUMMER"
-                                    If Not Cont.Reader.IsDBNull(0) Then Rec.Nummer = CLng(Cont.Reader("Nummer"))
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Nummer")) Then Rec.Nummer = CLng(Cont.Reader("Nummer"))
 
                                 Case "AUFTRAGSNRUMMER"
-                                    If Not Cont.Reader.IsDBNull(1) Then Rec.AuftragsNrummer = CLng(Cont.Reader("AuftragsNrummer"))
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("AuftragsNrummer")) Then Rec.AuftragsNrummer = CLng(Cont.Reader("AuftragsNrummer"))
 
                                 Case "AUFTRAGSPOSNUMMER"
-                                    If Not Cont.Reader.IsDBNull(2) Then Rec.AuftragsPosNummer = CLng(Cont.Reader("AuftragsPosNummer"))
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("AuftragsPosNummer")) Then Rec.AuftragsPosNummer = CLng(Cont.Reader("AuftragsPosNummer"))
 
                                 Case "VERTRETER"
-                                    If Not Cont.Reader.IsDBNull(3) Then Rec.Vertreter = (Cont.Reader("Vertreter")).ToString
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Vertreter")) Then Rec.Vertreter = (Cont.Reader("Vertreter")).ToString
 
                                 Case "PROVISION"
-                                    If Not Cont.Reader.IsDBNull(4) Then Rec.Provision = CDbl(Cont.Reader("Provision"))
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Provision")) Then Rec.Provision = CDbl(Cont.Reader("Provision"))
 
                                 Case "GEDRUCKTJN"
-                                    If Not Cont.Reader.IsDBNull(5) Then Rec.GedrucktJN = CInt(Cont.Reader("GedrucktJN"))
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("GedrucktJN")) Then Rec.GedrucktJN = CInt(Cont.Reader("GedrucktJN"))
 
                                 Case "MENGE"
-                                    If Not Cont.Reader.IsDBNull(6) Then Rec.Menge = CLng(Cont.Reader("Menge"))
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Menge")) Then Rec.Menge = CLng(Cont.Reader("Menge"))
 
                                 Case "TSTAMP"
-                                    If Not Cont.Reader.IsDBNull(7) Then Rec.TStamp = Cont.Reader.GetDateTime("TStamp")
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("TStamp")) Then Rec.TStamp = Cont.Reader.GetDateTime("TStamp")
 
                             End Select
                         Next

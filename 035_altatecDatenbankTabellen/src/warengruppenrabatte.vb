@@ -493,73 +493,73 @@ Public Class warengruppenrabatte
                         For Each sFeldname As String In aFelder
                             Select Case sFeldname.Trim
                                 Case "NUMMER"
-                                    If Not container.Reader.IsDBNull(0) Then warengruppenrabatteErgebnis.Nummer = CLng(container.Reader.Item("Nummer"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then warengruppenrabatteErgebnis.Nummer = CLng(container.Reader.Item("Nummer"))
                                 Case "WARENGRUPPE"
-                                    If Not container.Reader.IsDBNull(1) Then warengruppenrabatteErgebnis.Warengruppe = container.Reader.Item("Warengruppe").ToString
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe")) Then warengruppenrabatteErgebnis.Warengruppe = container.Reader.Item("Warengruppe").ToString
                                 Case "RABATTART1"
-                                    If Not container.Reader.IsDBNull(2) Then warengruppenrabatteErgebnis.RabattArt1 = CDbl(container.Reader.Item("RabattArt1"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt1")) Then warengruppenrabatteErgebnis.RabattArt1 = CDbl(container.Reader.Item("RabattArt1"))
                                 Case "RABATTART2"
-                                    If Not container.Reader.IsDBNull(3) Then warengruppenrabatteErgebnis.RabattArt2 = CDbl(container.Reader.Item("RabattArt2"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt2")) Then warengruppenrabatteErgebnis.RabattArt2 = CDbl(container.Reader.Item("RabattArt2"))
                                 Case "RABATTART3"
-                                    If Not container.Reader.IsDBNull(4) Then warengruppenrabatteErgebnis.RabattArt3 = CDbl(container.Reader.Item("RabattArt3"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt3")) Then warengruppenrabatteErgebnis.RabattArt3 = CDbl(container.Reader.Item("RabattArt3"))
                                 Case "RABATTART4"
-                                    If Not container.Reader.IsDBNull(5) Then warengruppenrabatteErgebnis.RabattArt4 = CDbl(container.Reader.Item("RabattArt4"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt4")) Then warengruppenrabatteErgebnis.RabattArt4 = CDbl(container.Reader.Item("RabattArt4"))
                                 Case "RABATTART5"
-                                    If Not container.Reader.IsDBNull(6) Then warengruppenrabatteErgebnis.RabattArt5 = CDbl(container.Reader.Item("RabattArt5"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt5")) Then warengruppenrabatteErgebnis.RabattArt5 = CDbl(container.Reader.Item("RabattArt5"))
                                 Case "RABATTART6"
-                                    If Not container.Reader.IsDBNull(7) Then warengruppenrabatteErgebnis.RabattArt6 = CDbl(container.Reader.Item("RabattArt6"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt6")) Then warengruppenrabatteErgebnis.RabattArt6 = CDbl(container.Reader.Item("RabattArt6"))
                                 Case "RABATTART7"
-                                    If Not container.Reader.IsDBNull(8) Then warengruppenrabatteErgebnis.RabattArt7 = CDbl(container.Reader.Item("RabattArt7"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt7")) Then warengruppenrabatteErgebnis.RabattArt7 = CDbl(container.Reader.Item("RabattArt7"))
                                 Case "RABATTART8"
-                                    If Not container.Reader.IsDBNull(9) Then warengruppenrabatteErgebnis.RabattArt8 = CDbl(container.Reader.Item("RabattArt8"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt8")) Then warengruppenrabatteErgebnis.RabattArt8 = CDbl(container.Reader.Item("RabattArt8"))
                                 Case "RABATTART9"
-                                    If Not container.Reader.IsDBNull(10) Then warengruppenrabatteErgebnis.RabattArt9 = CDbl(container.Reader.Item("RabattArt9"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt9")) Then warengruppenrabatteErgebnis.RabattArt9 = CDbl(container.Reader.Item("RabattArt9"))
                                 Case "EMISNUMMER"
-                                    If Not container.Reader.IsDBNull(11) Then warengruppenrabatteErgebnis.ALTATECNummer = CLng(container.Reader.Item("ALTATECNummer"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then warengruppenrabatteErgebnis.ALTATECNummer = CLng(container.Reader.Item("ALTATECNummer"))
                                 Case "JAHR"
-                                    If Not container.Reader.IsDBNull(12) Then warengruppenrabatteErgebnis.Jahr = container.Reader.Item("Jahr").ToString
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Jahr")) Then warengruppenrabatteErgebnis.Jahr = container.Reader.Item("Jahr").ToString
                                 Case "RABATTART10"
-                                    If Not container.Reader.IsDBNull(13) Then warengruppenrabatteErgebnis.RabattArt10 = CDbl(container.Reader.Item("RabattArt10"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt10")) Then warengruppenrabatteErgebnis.RabattArt10 = CDbl(container.Reader.Item("RabattArt10"))
                                 Case "RABATTART11"
-                                    If Not container.Reader.IsDBNull(14) Then warengruppenrabatteErgebnis.RabattArt11 = CDbl(container.Reader.Item("RabattArt11"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt11")) Then warengruppenrabatteErgebnis.RabattArt11 = CDbl(container.Reader.Item("RabattArt11"))
                                 Case "RABATTART12"
-                                    If Not container.Reader.IsDBNull(15) Then warengruppenrabatteErgebnis.RabattArt12 = CDbl(container.Reader.Item("RabattArt12"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt12")) Then warengruppenrabatteErgebnis.RabattArt12 = CDbl(container.Reader.Item("RabattArt12"))
                                 Case "RABATTART13"
-                                    If Not container.Reader.IsDBNull(16) Then warengruppenrabatteErgebnis.RabattArt13 = CDbl(container.Reader.Item("RabattArt13"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt13")) Then warengruppenrabatteErgebnis.RabattArt13 = CDbl(container.Reader.Item("RabattArt13"))
                                 Case "RABATTART14"
-                                    If Not container.Reader.IsDBNull(17) Then warengruppenrabatteErgebnis.RabattArt14 = CDbl(container.Reader.Item("RabattArt14"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt14")) Then warengruppenrabatteErgebnis.RabattArt14 = CDbl(container.Reader.Item("RabattArt14"))
                                 Case "RABATTART15"
-                                    If Not container.Reader.IsDBNull(18) Then warengruppenrabatteErgebnis.RabattArt15 = CDbl(container.Reader.Item("RabattArt15"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt15")) Then warengruppenrabatteErgebnis.RabattArt15 = CDbl(container.Reader.Item("RabattArt15"))
                                 Case "RABATTART16"
-                                    If Not container.Reader.IsDBNull(19) Then warengruppenrabatteErgebnis.RabattArt16 = CDbl(container.Reader.Item("RabattArt16"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt16")) Then warengruppenrabatteErgebnis.RabattArt16 = CDbl(container.Reader.Item("RabattArt16"))
                                 Case "RABATTART17"
-                                    If Not container.Reader.IsDBNull(20) Then warengruppenrabatteErgebnis.RabattArt17 = CDbl(container.Reader.Item("RabattArt17"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt17")) Then warengruppenrabatteErgebnis.RabattArt17 = CDbl(container.Reader.Item("RabattArt17"))
                                 Case "RABATTART18"
-                                    If Not container.Reader.IsDBNull(21) Then warengruppenrabatteErgebnis.RabattArt18 = CDbl(container.Reader.Item("RabattArt18"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt18")) Then warengruppenrabatteErgebnis.RabattArt18 = CDbl(container.Reader.Item("RabattArt18"))
                                 Case "RABATTART19"
-                                    If Not container.Reader.IsDBNull(22) Then warengruppenrabatteErgebnis.RabattArt19 = CDbl(container.Reader.Item("RabattArt19"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt19")) Then warengruppenrabatteErgebnis.RabattArt19 = CDbl(container.Reader.Item("RabattArt19"))
                                 Case "RABATTART20"
-                                    If Not container.Reader.IsDBNull(23) Then warengruppenrabatteErgebnis.RabattArt20 = CDbl(container.Reader.Item("RabattArt20"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt20")) Then warengruppenrabatteErgebnis.RabattArt20 = CDbl(container.Reader.Item("RabattArt20"))
                                 Case "RABATTART21"
-                                    If Not container.Reader.IsDBNull(24) Then warengruppenrabatteErgebnis.RabattArt21 = CDbl(container.Reader.Item("RabattArt21"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt21")) Then warengruppenrabatteErgebnis.RabattArt21 = CDbl(container.Reader.Item("RabattArt21"))
                                 Case "RABATTART22"
-                                    If Not container.Reader.IsDBNull(25) Then warengruppenrabatteErgebnis.RabattArt22 = CDbl(container.Reader.Item("RabattArt22"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt22")) Then warengruppenrabatteErgebnis.RabattArt22 = CDbl(container.Reader.Item("RabattArt22"))
                                 Case "RABATTART23"
-                                    If Not container.Reader.IsDBNull(26) Then warengruppenrabatteErgebnis.RabattArt23 = CDbl(container.Reader.Item("RabattArt23"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt23")) Then warengruppenrabatteErgebnis.RabattArt23 = CDbl(container.Reader.Item("RabattArt23"))
                                 Case "RABATTART24"
-                                    If Not container.Reader.IsDBNull(27) Then warengruppenrabatteErgebnis.RabattArt24 = CDbl(container.Reader.Item("RabattArt24"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt24")) Then warengruppenrabatteErgebnis.RabattArt24 = CDbl(container.Reader.Item("RabattArt24"))
                                 Case "RABATTART25"
-                                    If Not container.Reader.IsDBNull(28) Then warengruppenrabatteErgebnis.RabattArt25 = CDbl(container.Reader.Item("RabattArt25"))
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt25")) Then warengruppenrabatteErgebnis.RabattArt25 = CDbl(container.Reader.Item("RabattArt25"))
                                 Case "TSTAMP"
-                                    If Not container.Reader.IsDBNull(29) Then warengruppenrabatteErgebnis.TStamp = container.Reader.GetDateTime("TStamp")
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then warengruppenrabatteErgebnis.TStamp = container.Reader.GetDateTime("TStamp")
                                 Case "WARENGRUPPE2"
-                                    If Not container.Reader.IsDBNull(30) Then warengruppenrabatteErgebnis.Warengruppe2 = container.Reader.Item("Warengruppe2").ToString
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe2")) Then warengruppenrabatteErgebnis.Warengruppe2 = container.Reader.Item("Warengruppe2").ToString
                                 Case "WARENGRUPPE3"
-                                    If Not container.Reader.IsDBNull(31) Then warengruppenrabatteErgebnis.Warengruppe3 = container.Reader.Item("Warengruppe3").ToString
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe3")) Then warengruppenrabatteErgebnis.Warengruppe3 = container.Reader.Item("Warengruppe3").ToString
                                 Case "WARENGRUPPE4"
-                                    If Not container.Reader.IsDBNull(32) Then warengruppenrabatteErgebnis.Warengruppe4 = container.Reader.Item("Warengruppe4").ToString
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe4")) Then warengruppenrabatteErgebnis.Warengruppe4 = container.Reader.Item("Warengruppe4").ToString
                                 Case "WARENGRUPPE5"
-                                    If Not container.Reader.IsDBNull(33) Then warengruppenrabatteErgebnis.Warengruppe5 = container.Reader.Item("Warengruppe5").ToString
+                                    If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe5")) Then warengruppenrabatteErgebnis.Warengruppe5 = container.Reader.Item("Warengruppe5").ToString
                             End Select
                         Next
                     End If

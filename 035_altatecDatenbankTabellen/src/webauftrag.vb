@@ -375,61 +375,61 @@ Public Class webauftrag
                         For Each sFeld As String In sFelderArray
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If Not Connection.Reader.IsDBNull(0) Then item.Nummer = Connection.Reader.Item("Nummer")
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Nummer")) Then item.Nummer = Connection.Reader.Item("Nummer")
                                 Case "AUFTRAGSNUMMER"
-                                    If Not Connection.Reader.IsDBNull(1) Then item.AuftragsNummer = Connection.Reader.Item("AuftragsNummer")
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("AuftragsNummer")) Then item.AuftragsNummer = Connection.Reader.Item("AuftragsNummer")
                                 Case "MANDANT"
-                                    If Not Connection.Reader.IsDBNull(2) Then item.Mandant = Connection.Reader.Item("Mandant").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Mandant")) Then item.Mandant = Connection.Reader.Item("Mandant").ToString
                                 Case "KUNDENKLASSE"
-                                    If Not Connection.Reader.IsDBNull(3) Then item.KundenKlasse = Connection.Reader.Item("KundenKlasse").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("KundenKlasse")) Then item.KundenKlasse = Connection.Reader.Item("KundenKlasse").ToString
                                 Case "KUNDENNUMMER"
-                                    If Not Connection.Reader.IsDBNull(4) Then item.Kundennummer = Connection.Reader.Item("Kundennummer").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Kundennummer")) Then item.Kundennummer = Connection.Reader.Item("Kundennummer").ToString
                                 Case "FB1"
-                                    If Not Connection.Reader.IsDBNull(5) Then item.FB1 = Connection.Reader.Item("FB1").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("FB1")) Then item.FB1 = Connection.Reader.Item("FB1").ToString
                                 Case "ANREDE"
-                                    If Not Connection.Reader.IsDBNull(6) Then item.Anrede = Connection.Reader.Item("Anrede").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Anrede")) Then item.Anrede = Connection.Reader.Item("Anrede").ToString
                                 Case "VORNAME"
-                                    If Not Connection.Reader.IsDBNull(7) Then item.Vorname = Connection.Reader.Item("Vorname").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Vorname")) Then item.Vorname = Connection.Reader.Item("Vorname").ToString
                                 Case "NACHNAME"
-                                    If Not Connection.Reader.IsDBNull(8) Then item.Nachname = Connection.Reader.Item("Nachname").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Nachname")) Then item.Nachname = Connection.Reader.Item("Nachname").ToString
                                 Case "STRASSE"
-                                    If Not Connection.Reader.IsDBNull(9) Then item.Strasse = Connection.Reader.Item("Strasse").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Strasse")) Then item.Strasse = Connection.Reader.Item("Strasse").ToString
                                 Case "PLZ"
-                                    If Not Connection.Reader.IsDBNull(10) Then item.PLZ = Connection.Reader.Item("PLZ").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("PLZ")) Then item.PLZ = Connection.Reader.Item("PLZ").ToString
                                 Case "ORT"
-                                    If Not Connection.Reader.IsDBNull(11) Then item.Ort = Connection.Reader.Item("Ort").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Ort")) Then item.Ort = Connection.Reader.Item("Ort").ToString
                                 Case "LAND"
-                                    If Not Connection.Reader.IsDBNull(12) Then item.Land = Connection.Reader.Item("Land").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Land")) Then item.Land = Connection.Reader.Item("Land").ToString
                                 Case "TELEFON"
-                                    If Not Connection.Reader.IsDBNull(13) Then item.Telefon = Connection.Reader.Item("Telefon").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Telefon")) Then item.Telefon = Connection.Reader.Item("Telefon").ToString
                                 Case "EMAIL"
-                                    If Not Connection.Reader.IsDBNull(14) Then item.EMail = Connection.Reader.Item("EMail").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("EMail")) Then item.EMail = Connection.Reader.Item("EMail").ToString
                                 Case "BANK"
-                                    If Not Connection.Reader.IsDBNull(15) Then item.Bank = Connection.Reader.Item("Bank").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Bank")) Then item.Bank = Connection.Reader.Item("Bank").ToString
                                 Case "BLZ"
-                                    If Not Connection.Reader.IsDBNull(16) Then item.BLZ = Connection.Reader.Item("BLZ").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("BLZ")) Then item.BLZ = Connection.Reader.Item("BLZ").ToString
                                 Case "KONTONUMMER"
-                                    If Not Connection.Reader.IsDBNull(17) Then item.Kontonummer = Connection.Reader.Item("Kontonummer").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Kontonummer")) Then item.Kontonummer = Connection.Reader.Item("Kontonummer").ToString
                                 Case "LIEFERFB1"
-                                    If Not Connection.Reader.IsDBNull(18) Then item.LieferFB1 = Connection.Reader.Item("LieferFB1").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("LieferFB1")) Then item.LieferFB1 = Connection.Reader.Item("LieferFB1").ToString
                                 Case "LIEFERANREDE"
-                                    If Not Connection.Reader.IsDBNull(19) Then item.LieferAnrede = Connection.Reader.Item("LieferAnrede").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("LieferAnrede")) Then item.LieferAnrede = Connection.Reader.Item("LieferAnrede").ToString
                                 Case "LIEFERVORNAME"
-                                    If Not Connection.Reader.IsDBNull(20) Then item.LieferVorname = Connection.Reader.Item("LieferVorname").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("LieferVorname")) Then item.LieferVorname = Connection.Reader.Item("LieferVorname").ToString
                                 Case "LIEFERNACHNAME"
-                                    If Not Connection.Reader.IsDBNull(21) Then item.LieferNachname = Connection.Reader.Item("LieferNachname").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("LieferNachname")) Then item.LieferNachname = Connection.Reader.Item("LieferNachname").ToString
                                 Case "LIEFERSTRASSE"
-                                    If Not Connection.Reader.IsDBNull(22) Then item.LieferStrasse = Connection.Reader.Item("LieferStrasse").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("LieferStrasse")) Then item.LieferStrasse = Connection.Reader.Item("LieferStrasse").ToString
                                 Case "LIEFERPLZ"
-                                    If Not Connection.Reader.IsDBNull(23) Then item.LieferPLZ = Connection.Reader.Item("LieferPLZ").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("LieferPLZ")) Then item.LieferPLZ = Connection.Reader.Item("LieferPLZ").ToString
                                 Case "LIEFERORT"
-                                    If Not Connection.Reader.IsDBNull(24) Then item.LieferOrt = Connection.Reader.Item("LieferOrt").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("LieferOrt")) Then item.LieferOrt = Connection.Reader.Item("LieferOrt").ToString
                                 Case "LIEFERLAND"
-                                    If Not Connection.Reader.IsDBNull(25) Then item.LieferLand = Connection.Reader.Item("LieferLand").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("LieferLand")) Then item.LieferLand = Connection.Reader.Item("LieferLand").ToString
                                 Case "BEZAHLUNG"
-                                    If Not Connection.Reader.IsDBNull(26) Then item.Bezahlung = Connection.Reader.Item("Bezahlung").ToString
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("Bezahlung")) Then item.Bezahlung = Connection.Reader.Item("Bezahlung").ToString
                                 Case "TSTAMP"
-                                    If Not Connection.Reader.IsDBNull(27) Then item.TStamp = Connection.Reader.GetDateTime("TStamp")
+                                    If Not Connection.Reader.IsDBNull(Connection.Reader.GetOrdinal("TStamp")) Then item.TStamp = Connection.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

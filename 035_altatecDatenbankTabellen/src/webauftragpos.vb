@@ -240,55 +240,55 @@ Public Class webauftragpos
                         For Each Entry As String In Felder
                             Select Case Entry.Trim()
                                 Case "NUMMER"
-                                    If Not Conn.Reader.IsDBNull(0) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("Nummer")) Then
                                         b.Nummer = Conn.Reader("Nummer")
                                     End If
                                 Case "POSNUMMER"
-                                    If Not Conn.Reader.IsDBNull(1) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("PosNummer")) Then
                                         b.PosNummer = Conn.Reader("PosNummer")
                                     End If
                                 Case "BESTELLNUMMER"
-                                    If Not Conn.Reader.IsDBNull(2) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("BestellNummer")) Then
                                         b.BestellNummer = Conn.Reader("BestellNummer").ToString
                                     End If
                                 Case "ARTIKELNUMMER"
-                                    If Not Conn.Reader.IsDBNull(3) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("Artikelnummer")) Then
                                         b.Artikelnummer = Conn.Reader("Artikelnummer").ToString
                                     End If
                                 Case "VARIANTENNUMMER1"
-                                    If Not Conn.Reader.IsDBNull(4) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("VariantenNummer1")) Then
                                         b.VariantenNummer1 = Conn.Reader("VariantenNummer1").ToString
                                     End If
                                 Case "VARIANTENNUMMER2"
-                                    If Not Conn.Reader.IsDBNull(5) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("VariantenNummer2")) Then
                                         b.VariantenNummer2 = Conn.Reader("VariantenNummer2").ToString
                                     End If
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not Conn.Reader.IsDBNull(6) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("ArtikelBezeichnung")) Then
                                         b.ArtikelBezeichnung = Conn.Reader("ArtikelBezeichnung").ToString
                                     End If
                                 Case "MENGE"
-                                    If Not Conn.Reader.IsDBNull(7) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("Menge")) Then
                                         b.Menge = Conn.Reader("Menge").ToString
                                     End If
                                 Case "EINZELPREIS"
-                                    If Not Conn.Reader.IsDBNull(8) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("Einzelpreis")) Then
                                         b.Einzelpreis = Conn.Reader("Einzelpreis").ToString
                                     End If
                                 Case "GESAMTPREIS"
-                                    If Not Conn.Reader.IsDBNull(9) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("Gesamtpreis")) Then
                                         b.Gesamtpreis = Conn.Reader("Gesamtpreis").ToString
                                     End If
                                 Case "AUFTRAGSNUMMER"
-                                    If Not Conn.Reader.IsDBNull(10) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("AuftragsNummer")) Then
                                         b.AuftragsNummer = Conn.Reader("AuftragsNummer")
                                     End If
                                 Case "VARIANTENNUMMER"
-                                    If Not Conn.Reader.IsDBNull(11) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("VariantenNummer")) Then
                                         b.VariantenNummer = Conn.Reader("VariantenNummer").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not Conn.Reader.IsDBNull(12) Then
+                                    If Not Conn.Reader.IsDBNull(Conn.Reader.GetOrdinal("TStamp")) Then
                                         b.TStamp = Conn.Reader.GetDateTime("TStamp")
                                     End If
                             End Select

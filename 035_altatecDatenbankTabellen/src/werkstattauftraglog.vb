@@ -157,31 +157,31 @@ Public Class werkstattauftraglog
                         For Each Feld In felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not gcon.Reader.IsDBNull(0) Then
+                                    If Not gcon.Reader.IsDBNull(gcon.Reader.GetOrdinal("Nummer")) Then
                                         Item.Nummer = gcon.Reader("Nummer")
                                     End If
                                 Case "KOPFNUMMER"
-                                    If Not gcon.Reader.IsDBNull(1) Then
+                                    If Not gcon.Reader.IsDBNull(gcon.Reader.GetOrdinal("KopfNummer")) Then
                                         Item.KopfNummer = gcon.Reader("KopfNummer")
                                     End If
                                 Case "TEXT"
-                                    If Not gcon.Reader.IsDBNull(2) Then
+                                    If Not gcon.Reader.IsDBNull(gcon.Reader.GetOrdinal("Text")) Then
                                         Item.Text = gcon.Reader("Text").ToString
                                     End If
                                 Case "ANWENDER"
-                                    If Not gcon.Reader.IsDBNull(3) Then
+                                    If Not gcon.Reader.IsDBNull(gcon.Reader.GetOrdinal("Anwender")) Then
                                         Item.Anwender = gcon.Reader("Anwender").ToString
                                     End If
                                 Case "COMPUTER"
-                                    If Not gcon.Reader.IsDBNull(4) Then
+                                    If Not gcon.Reader.IsDBNull(gcon.Reader.GetOrdinal("Computer")) Then
                                         Item.Computer = gcon.Reader("Computer").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not gcon.Reader.IsDBNull(5) Then
+                                    If Not gcon.Reader.IsDBNull(gcon.Reader.GetOrdinal("TStamp")) Then
                                         Item.TStamp = gcon.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "BEARBEITER"
-                                    If Not gcon.Reader.IsDBNull(6) Then
+                                    If Not gcon.Reader.IsDBNull(gcon.Reader.GetOrdinal("Bearbeiter")) Then
                                         Item.Bearbeiter = gcon.Reader("Bearbeiter").ToString
                                     End If
                             End Select

@@ -352,23 +352,23 @@ Public Class werkstattauftragpos
                     Else
                         For Each feld As String In aFelder
                             Select Case feld.Trim
-                                Case "NUMMER" : If Not conn.Reader.IsDBNull(0) Then ent.Nummer = conn.Reader.Item("Nummer")
-                                Case "KOPFNUMMER" : If Not conn.Reader.IsDBNull(1) Then ent.Kopfnummer = conn.Reader.Item("Kopfnummer")
-                                Case "IARTIKELNUMMER" : If Not conn.Reader.IsDBNull(2) Then ent.iArtikelnummer = conn.Reader.Item("iArtikelnummer")
-                                Case "ARTIKELNUMMER" : If Not conn.Reader.IsDBNull(3) Then ent.Artikelnummer = conn.Reader.Item("Artikelnummer").ToString
-                                Case "ARTIKELBESCHREIBUNG" : If Not conn.Reader.IsDBNull(4) Then ent.Artikelbeschreibung = conn.Reader.Item("Artikelbeschreibung").ToString
-                                Case "DAUERMINUTEN" : If Not conn.Reader.IsDBNull(5) Then ent.DauerMinuten = conn.Reader.Item("DauerMinuten")
-                                Case "ANGELEGTAM" : If Not conn.Reader.IsDBNull(6) Then ent.AngelegtAm = conn.Reader.GetDateTime("AngelegtAm")
-                                Case "ANGELEGTVON" : If Not conn.Reader.IsDBNull(7) Then ent.AngelegtVon = conn.Reader.Item("AngelegtVon").ToString
-                                Case "GEAENDERTAM" : If Not conn.Reader.IsDBNull(8) Then ent.GeaendertAm = conn.Reader.GetDateTime("GeaendertAm")
-                                Case "GEAENDERTVON" : If Not conn.Reader.IsDBNull(9) Then ent.GeaendertVon = conn.Reader.Item("GeaendertVon").ToString
-                                Case "TSTAMP" : If Not conn.Reader.IsDBNull(10) Then ent.TStamp = conn.Reader.GetDateTime("TStamp")
-                                Case "MENGENEINHEIT" : If Not conn.Reader.IsDBNull(11) Then ent.Mengeneinheit = conn.Reader.Item("Mengeneinheit").ToString
-                                Case "MENGE" : If Not conn.Reader.IsDBNull(12) Then ent.Menge = conn.Reader.Item("Menge")
-                                Case "EINZELPREIS" : If Not conn.Reader.IsDBNull(13) Then ent.EinzelPreis = conn.Reader.Item("EinzelPreis")
-                                Case "GESAMT" : If Not conn.Reader.IsDBNull(14) Then ent.Gesamt = conn.Reader.Item("Gesamt")
-                                Case "ARTIKELBESCHREIBUNGOBEN" : If Not conn.Reader.IsDBNull(15) Then ent.ArtikelbeschreibungOben = conn.Reader.Item("ArtikelbeschreibungOben").ToString
-                                Case "ARTIKELBESCHREIBUNGUNTEN" : If Not conn.Reader.IsDBNull(16) Then ent.ArtikelbeschreibungUnten = conn.Reader.Item("ArtikelbeschreibungUnten").ToString
+                                Case "NUMMER" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Nummer")) Then ent.Nummer = conn.Reader.Item("Nummer")
+                                Case "KOPFNUMMER" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Kopfnummer")) Then ent.Kopfnummer = conn.Reader.Item("Kopfnummer")
+                                Case "IARTIKELNUMMER" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("iArtikelnummer")) Then ent.iArtikelnummer = conn.Reader.Item("iArtikelnummer")
+                                Case "ARTIKELNUMMER" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Artikelnummer")) Then ent.Artikelnummer = conn.Reader.Item("Artikelnummer").ToString
+                                Case "ARTIKELBESCHREIBUNG" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Artikelbeschreibung")) Then ent.Artikelbeschreibung = conn.Reader.Item("Artikelbeschreibung").ToString
+                                Case "DAUERMINUTEN" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("DauerMinuten")) Then ent.DauerMinuten = conn.Reader.Item("DauerMinuten")
+                                Case "ANGELEGTAM" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("AngelegtAm")) Then ent.AngelegtAm = conn.Reader.GetDateTime("AngelegtAm")
+                                Case "ANGELEGTVON" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("AngelegtVon")) Then ent.AngelegtVon = conn.Reader.Item("AngelegtVon").ToString
+                                Case "GEAENDERTAM" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("GeaendertAm")) Then ent.GeaendertAm = conn.Reader.GetDateTime("GeaendertAm")
+                                Case "GEAENDERTVON" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("GeaendertVon")) Then ent.GeaendertVon = conn.Reader.Item("GeaendertVon").ToString
+                                Case "TSTAMP" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("TStamp")) Then ent.TStamp = conn.Reader.GetDateTime("TStamp")
+                                Case "MENGENEINHEIT" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Mengeneinheit")) Then ent.Mengeneinheit = conn.Reader.Item("Mengeneinheit").ToString
+                                Case "MENGE" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Menge")) Then ent.Menge = conn.Reader.Item("Menge")
+                                Case "EINZELPREIS" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("EinzelPreis")) Then ent.EinzelPreis = conn.Reader.Item("EinzelPreis")
+                                Case "GESAMT" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("Gesamt")) Then ent.Gesamt = conn.Reader.Item("Gesamt")
+                                Case "ARTIKELBESCHREIBUNGOBEN" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("ArtikelbeschreibungOben")) Then ent.ArtikelbeschreibungOben = conn.Reader.Item("ArtikelbeschreibungOben").ToString
+                                Case "ARTIKELBESCHREIBUNGUNTEN" : If Not conn.Reader.IsDBNull(conn.Reader.GetOrdinal("ArtikelbeschreibungUnten")) Then ent.ArtikelbeschreibungUnten = conn.Reader.Item("ArtikelbeschreibungUnten").ToString
                             End Select
                         Next
                     End If

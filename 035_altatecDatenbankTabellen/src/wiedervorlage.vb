@@ -612,163 +612,163 @@ Public Class wiedervorlage : Inherits altatec.MVVM.EntitieBase
                         For Each Feld As String In f
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not db.Reader.IsDBNull(0) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("nummer")) Then
                                         neuwiedervorlage.nummer = db.Reader("nummer")
                                     End If
                                 Case "VON_MITARBEITER"
-                                    If Not db.Reader.IsDBNull(1) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("von_mitarbeiter")) Then
                                         neuwiedervorlage.von_mitarbeiter = db.Reader("von_mitarbeiter").ToString
                                     End If
                                 Case "AN_MITARBEITER"
-                                    If Not db.Reader.IsDBNull(2) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("an_mitarbeiter")) Then
                                         neuwiedervorlage.an_mitarbeiter = db.Reader("an_mitarbeiter").ToString
                                     End If
                                 Case "DATUM"
-                                    If Not db.Reader.IsDBNull(3) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("datum")) Then
                                         neuwiedervorlage.datum = db.Reader.GetDateTime("datum")
                                     End If
                                 Case "UHRZEIT"
-                                    If Not db.Reader.IsDBNull(4) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("uhrzeit")) Then
                                         neuwiedervorlage.uhrzeit = db.Reader.GetDateTime("uhrzeit")
                                     End If
                                 Case "TEXT"
-                                    If Not db.Reader.IsDBNull(5) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("text")) Then
                                         neuwiedervorlage.text = db.Reader("text").ToString
                                     End If
                                 Case "ERLEDIGT"
-                                    If Not db.Reader.IsDBNull(6) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("erledigt")) Then
                                         neuwiedervorlage.erledigt = db.Reader("erledigt")
                                     End If
                                 Case "NICHTMEHR_ERINNERN"
-                                    If Not db.Reader.IsDBNull(7) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("nichtmehr_erinnern")) Then
                                         neuwiedervorlage.nichtmehr_erinnern = db.Reader("nichtmehr_erinnern")
                                     End If
                                 Case "EMISNUMMER"
-                                    If Not db.Reader.IsDBNull(8) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer")) Then
                                         neuwiedervorlage.ALTATECNummer = db.Reader("ALTATECNummer")
                                     End If
                                 Case "KUNDEN_NAME_1"
-                                    If Not db.Reader.IsDBNull(9) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Kunden_Name_1")) Then
                                         neuwiedervorlage.Kunden_Name_1 = db.Reader("Kunden_Name_1").ToString
                                     End If
                                 Case "ERRINNERN_AM"
-                                    If Not db.Reader.IsDBNull(10) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("errinnern_am")) Then
                                         neuwiedervorlage.errinnern_am = db.Reader.GetDateTime("errinnern_am")
                                     End If
                                 Case "WAV"
-                                    If Not db.Reader.IsDBNull(11) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("WAV")) Then
                                         neuwiedervorlage.WAV = db.Reader("WAV").ToString
                                     End If
                                 Case "AUFTRAGJN"
-                                    If Not db.Reader.IsDBNull(12) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("AuftragJN")) Then
                                         neuwiedervorlage.AuftragJN = db.Reader("AuftragJN")
                                     End If
                                 Case "AUFTRAGSNUMMER"
-                                    If Not db.Reader.IsDBNull(13) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Auftragsnummer")) Then
                                         neuwiedervorlage.Auftragsnummer = db.Reader("Auftragsnummer").ToString
                                     End If
                                 Case "AUFTRAGSMANDANTENNUMMER"
-                                    If Not db.Reader.IsDBNull(14) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("AuftragsMandantennummer")) Then
                                         neuwiedervorlage.AuftragsMandantennummer = db.Reader("AuftragsMandantennummer").ToString
                                     End If
                                 Case "PROJEKTNUMMER"
-                                    If Not db.Reader.IsDBNull(15) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Projektnummer")) Then
                                         neuwiedervorlage.Projektnummer = db.Reader("Projektnummer").ToString
                                     End If
                                 Case "TEXTM"
-                                    If Not db.Reader.IsDBNull(16) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("TextM")) Then
                                         neuwiedervorlage.TextM = db.Reader("TextM").ToString
                                     End If
                                 Case "ASP"
-                                    If Not db.Reader.IsDBNull(17) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("ASP")) Then
                                         neuwiedervorlage.ASP = db.Reader("ASP").ToString
                                     End If
                                 Case "RUECKMELDUNG"
-                                    If Not db.Reader.IsDBNull(18) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Rueckmeldung")) Then
                                         neuwiedervorlage.Rueckmeldung = db.Reader("Rueckmeldung")
                                     End If
                                 Case "FAELLIGBIS"
-                                    If Not db.Reader.IsDBNull(19) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("FaelligBis")) Then
                                         neuwiedervorlage.FaelligBis = db.Reader.GetDateTime("FaelligBis")
                                     End If
                                 Case "UE48"
-                                    If Not db.Reader.IsDBNull(20) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Ue48")) Then
                                         neuwiedervorlage.Ue48 = db.Reader("Ue48")
                                     End If
                                 Case "UE49"
-                                    If Not db.Reader.IsDBNull(21) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Ue49")) Then
                                         neuwiedervorlage.Ue49 = db.Reader("Ue49")
                                     End If
                                 Case "UE50"
-                                    If Not db.Reader.IsDBNull(22) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Ue50")) Then
                                         neuwiedervorlage.Ue50 = db.Reader("Ue50")
                                     End If
                                 Case "GEÄNDERTAM"
-                                    If Not db.Reader.IsDBNull(23) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("GeändertAm")) Then
                                         neuwiedervorlage.GeändertAm = db.Reader.GetDateTime("GeändertAm")
                                     End If
                                 Case "TEMPZEIT"
-                                    If Not db.Reader.IsDBNull(24) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("TempZeit")) Then
                                         neuwiedervorlage.TempZeit = db.Reader("TempZeit").ToString
                                     End If
                                 Case "TSTAMP"
-                                    If Not db.Reader.IsDBNull(25) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("TStamp")) Then
                                         neuwiedervorlage.TStamp = db.Reader.GetDateTime("TStamp")
                                     End If
                                 Case "AID"
-                                    If Not db.Reader.IsDBNull(26) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("AID")) Then
                                         neuwiedervorlage.AID = db.Reader("AID").ToString
                                     End If
                                 Case "ASPNUMMER"
-                                    If Not db.Reader.IsDBNull(27) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("ASPNummer")) Then
                                         neuwiedervorlage.ASPNummer = db.Reader("ASPNummer")
                                     End If
                                 Case "PROJEKTSTEUERUNGNR"
-                                    If Not db.Reader.IsDBNull(28) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("PROJEKTSteuerungNr")) Then
                                         neuwiedervorlage.PROJEKTSteuerungNr = db.Reader("PROJEKTSteuerungNr")
                                     End If
                                 Case "GRPNR"
-                                    If Not db.Reader.IsDBNull(29) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("GrpNr")) Then
                                         neuwiedervorlage.GrpNr = db.Reader("GrpNr")
                                     End If
                                 Case "TYPWV"
-                                    If Not db.Reader.IsDBNull(30) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("TypWV")) Then
                                         neuwiedervorlage.TypWV = db.Reader("TypWV").ToString
                                     End If
                                 Case "TYPADR"
-                                    If Not db.Reader.IsDBNull(31) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("TypAdr")) Then
                                         neuwiedervorlage.TypAdr = db.Reader("TypAdr").ToString
                                     End If
                                 Case "VERMERK"
-                                    If Not db.Reader.IsDBNull(32) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Vermerk")) Then
                                         neuwiedervorlage.Vermerk = db.Reader("Vermerk").ToString
                                     End If
                                 Case "AKTIONSDOKUMENT"
-                                    If Not db.Reader.IsDBNull(33) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("AktionsDokument")) Then
                                         neuwiedervorlage.AktionsDokument = db.Reader("AktionsDokument").ToString
                                     End If
                                 Case "ERLEDIGT_VON"
-                                    If Not db.Reader.IsDBNull(34) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Erledigt_Von")) Then
                                         neuwiedervorlage.Erledigt_Von = db.Reader("Erledigt_Von").ToString
                                     End If
                                 Case "DAT_GESTARTET"
-                                    If Not db.Reader.IsDBNull(35) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("dat_Gestartet")) Then
                                         neuwiedervorlage.dat_Gestartet = db.Reader.GetDateTime("dat_Gestartet")
                                     End If
                                 Case "DAT_ERLEDIGT_AM"
-                                    If Not db.Reader.IsDBNull(36) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("dat_Erledigt_Am")) Then
                                         neuwiedervorlage.dat_Erledigt_Am = db.Reader.GetDateTime("dat_Erledigt_Am")
                                     End If
                                 Case "IARTIKELNR"
-                                    If Not db.Reader.IsDBNull(37) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("iArtikelNr")) Then
                                         neuwiedervorlage.iArtikelNr = db.Reader("iArtikelNr")
                                     End If
                                 Case "TYPERLEDIGT"
-                                    If Not db.Reader.IsDBNull(38) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("TypErledigt")) Then
                                         neuwiedervorlage.TypErledigt = db.Reader("TypErledigt").ToString
                                     End If
                                 Case "ANGEBOTSNUMMER"
-                                    If Not db.Reader.IsDBNull(39) Then
+                                    If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("Angebotsnummer")) Then
                                         neuwiedervorlage.Angebotsnummer = db.Reader("Angebotsnummer")
                                     End If
 

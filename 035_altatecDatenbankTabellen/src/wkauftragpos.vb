@@ -99,85 +99,85 @@ Partial Public Class wkauftragpos
                         For Each sFeld In EinzelneFelder
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If Not Cont.Reader.IsDBNull(0) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Nummer")) Then
                                         neuewkauftragpos.Nummer = CType(Cont.Reader("Nummer"), Long)
 
                                     End If
 
                                 Case "KOPFNUMMER"
-                                    If Not Cont.Reader.IsDBNull(1) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("KopfNummer")) Then
                                         neuewkauftragpos.KopfNummer = CType(Cont.Reader("KopfNummer"), Long)
 
                                     End If
 
                                 Case "POSITION"
-                                    If Not Cont.Reader.IsDBNull(2) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Position")) Then
                                         neuewkauftragpos.Position = Cont.Reader("Position").ToString
 
                                     End If
 
                                 Case "MENGENEINHEIT"
-                                    If Not Cont.Reader.IsDBNull(3) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Mengeneinheit")) Then
                                         neuewkauftragpos.Mengeneinheit = Cont.Reader("Mengeneinheit").ToString
 
                                     End If
 
                                 Case "IARTIKELNUMMER"
-                                    If Not Cont.Reader.IsDBNull(4) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("iArtikelNummer")) Then
                                         neuewkauftragpos.iArtikelNummer = CType(Cont.Reader("iArtikelNummer"), Long)
 
                                     End If
 
                                 Case "ARTIKELNUMMER"
-                                    If Not Cont.Reader.IsDBNull(5) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ArtikelNummer")) Then
                                         neuewkauftragpos.ArtikelNummer = Cont.Reader("ArtikelNummer").ToString
 
                                     End If
 
                                 Case "ARTIKELBEZEICHNUNG"
-                                    If Not Cont.Reader.IsDBNull(6) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ArtikelBezeichnung")) Then
                                         neuewkauftragpos.ArtikelBezeichnung = Cont.Reader("ArtikelBezeichnung").ToString
 
                                     End If
 
                                 Case "MENGE"
-                                    If Not Cont.Reader.IsDBNull(7) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Menge")) Then
                                         neuewkauftragpos.Menge = CType(Cont.Reader("Menge"), Double)
 
                                     End If
 
                                 Case "EPREIS"
-                                    If Not Cont.Reader.IsDBNull(8) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("EPreis")) Then
                                         neuewkauftragpos.EPreis = CType(Cont.Reader("EPreis"), Double)
 
                                     End If
 
                                 Case "TSTAMP"
-                                    If Not Cont.Reader.IsDBNull(9) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("TStamp")) Then
                                         neuewkauftragpos.TStamp = Cont.Reader.GetDateTime("TStamp")
 
                                     End If
 
                                 Case "MWST"
-                                    If Not Cont.Reader.IsDBNull(10) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("MwSt")) Then
                                         neuewkauftragpos.MwSt = CType(Cont.Reader("MwSt"), Double)
 
                                     End If
 
                                 Case "VORTEXT"
-                                    If Not Cont.Reader.IsDBNull(11) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("VorText")) Then
                                         neuewkauftragpos.VorText = Cont.Reader("VorText").ToString
 
                                     End If
 
                                 Case "NACHTEXT"
-                                    If Not Cont.Reader.IsDBNull(12) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("NachText")) Then
                                         neuewkauftragpos.NachText = Cont.Reader("NachText").ToString
 
                                     End If
 
                                 Case "SEITENWECHSEL"
-                                    If Not Cont.Reader.IsDBNull(13) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Seitenwechsel")) Then
                                         neuewkauftragpos.Seitenwechsel = CType(Cont.Reader("Seitenwechsel"), Integer)
 
                                     End If

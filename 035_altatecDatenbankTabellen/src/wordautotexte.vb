@@ -63,31 +63,31 @@ Partial Public Class wordautotexte
                         For Each sFeld In EinzelneFelder
                             Select Case sFeld.Trim
                                 Case "NUMMER"
-                                    If Not Cont.Reader.IsDBNull(0) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Nummer")) Then
                                         neuewordautotexte.Nummer = CType(Cont.Reader("Nummer"), Long)
 
                                     End If
 
                                 Case "KURZTEXT"
-                                    If Not Cont.Reader.IsDBNull(1) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("KurzText")) Then
                                         neuewordautotexte.KurzText = Cont.Reader("KurzText").ToString
 
                                     End If
 
                                 Case "TEXT"
-                                    If Not Cont.Reader.IsDBNull(2) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Text")) Then
                                         neuewordautotexte.Text = Cont.Reader("Text").ToString
 
                                     End If
 
                                 Case "KZ"
-                                    If Not Cont.Reader.IsDBNull(3) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("KZ")) Then
                                         neuewordautotexte.KZ = Cont.Reader("KZ").ToString
 
                                     End If
 
                                 Case "TSTAMP"
-                                    If Not Cont.Reader.IsDBNull(4) Then
+                                    If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("TStamp")) Then
                                         neuewordautotexte.TStamp = Cont.Reader.GetDateTime("TStamp")
 
                                     End If

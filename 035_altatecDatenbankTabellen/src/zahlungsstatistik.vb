@@ -325,63 +325,63 @@ Public Class zahlungsstatistik
 
                           Select Case sFelderValue
                               Case "NUMMER"
-                                  If Not container.Reader.IsDBNull(0) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then
                                       temp.Nummer = container.Reader.Item("Nummer")
                                   End If
                               Case "IAUFTRAGSNUMMER"
-                                  If Not container.Reader.IsDBNull(1) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("iAuftragsnummer")) Then
                                       temp.iAuftragsnummer = container.Reader.Item("iAuftragsnummer")
                                   End If
                               Case "BETREFF"
-                                  If Not container.Reader.IsDBNull(2) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Betreff")) Then
                                       temp.Betreff = container.Reader.Item("Betreff").ToString
                                   End If
                               Case "RECHNUNGSDATUM"
-                                  If Not container.Reader.IsDBNull(3) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Rechnungsdatum")) Then
                                       temp.Rechnungsdatum = container.Reader.GetDateTime("Rechnungsdatum")
                                   End If
                               Case "BETRAG"
-                                  If Not container.Reader.IsDBNull(4) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Betrag")) Then
                                       temp.Betrag = container.Reader.Item("Betrag")
                                   End If
                               Case "TSTAMP"
-                                  If Not container.Reader.IsDBNull(5) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("TStamp")) Then
                                       temp.TStamp = container.Reader.GetDateTime("TStamp")
                                   End If
                               Case "GEGENKONTO"
-                                  If Not container.Reader.IsDBNull(6) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Gegenkonto")) Then
                                       temp.Gegenkonto = container.Reader.Item("Gegenkonto")
                                   End If
                               Case "KONTO"
-                                  If Not container.Reader.IsDBNull(7) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Konto")) Then
                                       temp.Konto = container.Reader.Item("Konto")
                                   End If
                               Case "BELEGFELD1"
-                                  If Not container.Reader.IsDBNull(8) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Belegfeld1")) Then
                                       temp.Belegfeld1 = container.Reader.Item("Belegfeld1").ToString
                                   End If
                               Case "BELEGFELD2"
-                                  If Not container.Reader.IsDBNull(9) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Belegfeld2")) Then
                                       temp.Belegfeld2 = container.Reader.Item("Belegfeld2").ToString
                                   End If
                               Case "FIBU"
-                                  If Not container.Reader.IsDBNull(10) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("FIBU")) Then
                                       temp.FIBU = container.Reader.Item("FIBU")
                                   End If
                               Case "SCHLUESSEL"
-                                  If Not container.Reader.IsDBNull(11) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Schluessel")) Then
                                       temp.Schluessel = container.Reader.Item("Schluessel")
                                   End If
                               Case "TEXT"
-                                  If Not container.Reader.IsDBNull(12) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Text")) Then
                                       temp.Text = container.Reader.Item("Text").ToString
                                   End If
                               Case "DATUM"
-                                  If Not container.Reader.IsDBNull(13) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Datum")) Then
                                       temp.Datum = container.Reader.GetDateTime("Datum")
                                   End If
                               Case "MANDANTENNUMMER"
-                                  If Not container.Reader.IsDBNull(14) Then
+                                  If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Mandantennummer")) Then
                                       temp.Mandantennummer = container.Reader.Item("Mandantennummer")
                                   End If
 

@@ -124,13 +124,13 @@ Public Class zaltatraasp
                         For Each Feld As String In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not Dispose.Reader.IsDBNull(0) Then zaltatraasp.Nummer = CType(Dispose.Reader.Item("Nummer"), Long)
+                                    If Not Dispose.Reader.IsDBNull(Dispose.Reader.GetOrdinal("Nummer")) Then zaltatraasp.Nummer = CType(Dispose.Reader.Item("Nummer"), Long)
                                 Case "ASPNUMMER"
-                                    If Not Dispose.Reader.IsDBNull(1) Then zaltatraasp.ASPNummer = CType(Dispose.Reader.Item("ASPNummer"), Long)
+                                    If Not Dispose.Reader.IsDBNull(Dispose.Reader.GetOrdinal("ASPNummer")) Then zaltatraasp.ASPNummer = CType(Dispose.Reader.Item("ASPNummer"), Long)
                                 Case "TEST123"
-                                    If Not Dispose.Reader.IsDBNull(2) Then zaltatraasp.Test123 = Dispose.Reader.Item("Test123").ToString
+                                    If Not Dispose.Reader.IsDBNull(Dispose.Reader.GetOrdinal("Test123")) Then zaltatraasp.Test123 = Dispose.Reader.Item("Test123").ToString
                                 Case "TSTAMP"
-                                    If Not Dispose.Reader.IsDBNull(3) Then zaltatraasp.TStamp = Dispose.Reader.GetDateTime("TStamp")
+                                    If Not Dispose.Reader.IsDBNull(Dispose.Reader.GetOrdinal("TStamp")) Then zaltatraasp.TStamp = Dispose.Reader.GetDateTime("TStamp")
                             End Select
                         Next
                     End If

@@ -320,55 +320,55 @@ Public Class zeiterfassung
             For Each Feld As String In FelderArray
               Select Case Feld.Trim
                 Case "NUMMER"
-                  If DataContainer.Reader.IsDBNull(0) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("Nummer")) = True Then Continue For
                   DS.Nummer = CLng(DataContainer.Reader("Nummer"))
                 Case "ANWENDER"
-                  If DataContainer.Reader.IsDBNull(1) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("Anwender")) = True Then Continue For
                   DS.Anwender = DataContainer.Reader("Anwender").ToString
                 Case "KOMMEN"
-                  If DataContainer.Reader.IsDBNull(2) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("Kommen")) = True Then Continue For
                   DS.Kommen = DataContainer.Reader("Kommen").ToString
                 Case "GEHEN"
-                  If DataContainer.Reader.IsDBNull(3) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("Gehen")) = True Then Continue For
                   DS.Gehen = DataContainer.Reader("Gehen").ToString
                 Case "DATUM"
-                  If DataContainer.Reader.IsDBNull(4) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("Datum")) = True Then Continue For
                   DS.Datum = DataContainer.Reader.GetDateTime("Datum")
                 Case "ANZAHLMINUTEN"
-                  If DataContainer.Reader.IsDBNull(5) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("AnzahlMinuten")) = True Then Continue For
                   DS.AnzahlMinuten = CDbl(DataContainer.Reader("AnzahlMinuten"))
                 Case "KATEGORIE"
-                  If DataContainer.Reader.IsDBNull(6) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("Kategorie")) = True Then Continue For
                   DS.Kategorie = DataContainer.Reader("Kategorie").ToString
                 Case "BETREFF"
-                  If DataContainer.Reader.IsDBNull(7) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("Betreff")) = True Then Continue For
                   DS.Betreff = DataContainer.Reader("Betreff").ToString
                 Case "PERS_NR"
-                  If DataContainer.Reader.IsDBNull(8) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("pers_nr")) = True Then Continue For
                   DS.pers_nr = CLng(DataContainer.Reader("pers_nr"))
                 Case "URLAUBSNUMMER"
-                  If DataContainer.Reader.IsDBNull(9) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("Urlaubsnummer")) = True Then Continue For
                   DS.Urlaubsnummer = CLng(DataContainer.Reader("Urlaubsnummer"))
                 Case "HALBERTAG"
-                  If DataContainer.Reader.IsDBNull(10) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("HalberTag")) = True Then Continue For
                   DS.HalberTag = CInt(DataContainer.Reader("HalberTag"))
                 Case "VORNACHMITTAG"
-                  If DataContainer.Reader.IsDBNull(11) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("VorNachmittag")) = True Then Continue For
                   DS.VorNachmittag = DataContainer.Reader("VorNachmittag").ToString
                 Case "SELECTKEY"
-                  If DataContainer.Reader.IsDBNull(12) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("SelectKey")) = True Then Continue For
                   DS.SelectKey = DataContainer.Reader("SelectKey").ToString
                 Case "EDITJN"
-                  If DataContainer.Reader.IsDBNull(13) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("EditJN")) = True Then Continue For
                   DS.EditJN = CInt(DataContainer.Reader("EditJN"))
                 Case "TSTAMP"
-                  If DataContainer.Reader.IsDBNull(14) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("TStamp")) = True Then Continue For
                   DS.TStamp = DataContainer.Reader.GetDateTime("TStamp")
                 Case "TKBNUMMER"
-                  If DataContainer.Reader.IsDBNull(15) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("TKBNummer")) = True Then Continue For
                   DS.TKBNummer = CLng(DataContainer.Reader("TKBNummer"))
                 Case "ART"
-                  If DataContainer.Reader.IsDBNull(16) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("Art")) = True Then Continue For
                   DS.Art = CInt(DataContainer.Reader("Art"))
               End Select
             Next

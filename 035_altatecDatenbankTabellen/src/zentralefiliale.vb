@@ -111,16 +111,16 @@ Public Class zentralefiliale
             For Each Feld As String In FelderArray
               Select Case Feld.Trim
                 Case "EMISNUMMER1"
-                  If DataContainer.Reader.IsDBNull(0) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("ALTATECNummer1")) = True Then Continue For
                   DS.ALTATECNummer1 = CLng(DataContainer.Reader("ALTATECNummer1"))
                 Case "EMISNUMMER2"
-                  If DataContainer.Reader.IsDBNull(1) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("ALTATECNummer2")) = True Then Continue For
                   DS.ALTATECNummer2 = CLng(DataContainer.Reader("ALTATECNummer2"))
                 Case "FIRMENBEZEICHNUNG"
-                  If DataContainer.Reader.IsDBNull(2) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("Firmenbezeichnung")) = True Then Continue For
                   DS.Firmenbezeichnung = DataContainer.Reader("Firmenbezeichnung").ToString
                 Case "TSTAMP"
-                  If DataContainer.Reader.IsDBNull(3) = True Then Continue For
+                  If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("TStamp")) = True Then Continue For
                   DS.TStamp = DataContainer.Reader.GetDateTime("TStamp")
               End Select
             Next
