@@ -290,7 +290,7 @@ Public Class egeko_pos
                                     If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("EgekoKopfNummer")) Then
                                         newegeko_pos.EgekoKopfNummer = cmd.Reader.Item("EgekoKopfNummer")
                                     End If
-                                Case "EMISANGEBOTPOSNUMMER"
+                                Case "EMISANGEBOTPOSNUMMER", "ALTATECANGEBOTPOSNUMMER"
                                     If Not cmd.Reader.IsDBNull(cmd.Reader.GetOrdinal("ALTATECAngebotPosNummer")) Then
                                         newegeko_pos.ALTATECAngebotPosNummer = cmd.Reader.Item("ALTATECAngebotPosNummer")
                                     End If

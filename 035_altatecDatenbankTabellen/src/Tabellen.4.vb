@@ -453,7 +453,7 @@ Public Class tkabgleich
                                     If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("Nummer")) = False) Then
                                         tmp.Nummer = CLng(conToClone.Reader.Item("Nummer"))
                                     End If
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If (conToClone.Reader.IsDBNull(conToClone.Reader.GetOrdinal("ALTATECNummer")) = False) Then
                                         tmp.ALTATECNummer = CLng(conToClone.Reader.Item("ALTATECNummer"))
                                     End If

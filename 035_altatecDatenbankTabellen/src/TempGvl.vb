@@ -1595,7 +1595,7 @@ Public Class tempgvl
                             Select Case Feld.Trim
                                 Case "NUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then neu.Nummer = Container.Reader("Nummer")
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) Then neu.ALTATECNummer = Container.Reader("ALTATECNummer")
                                 Case "KUNDENNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Kundennummer")) Then neu.Kundennummer = Container.Reader("Kundennummer").ToString

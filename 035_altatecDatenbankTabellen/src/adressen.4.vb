@@ -291,7 +291,7 @@ Partial Public Class adressen
                         '// Given Fields
                         For n As Integer = 0 To sFields.Length - 1
                             Select Case sFields(n).Trim
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) Then EntitieValue.ALTATECNummer = CType(Container.Reader.Item("ALTATECNummer"), Long)
                                 Case "MATCHCODE"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("MatchCode")) Then EntitieValue.MatchCode = Container.Reader.Item("MatchCode").ToString
@@ -717,9 +717,9 @@ Partial Public Class adressen
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesDBL03")) Then EntitieValue.SonstigesDBL03 = CType(Container.Reader.Item("SonstigesDBL03"), Double)
                                 Case "SONSTIGESDBL04"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SonstigesDBL04")) Then EntitieValue.SonstigesDBL04 = CType(Container.Reader.Item("SonstigesDBL04"), Double)
-                                Case "EMISKUNDEJN"
+                                Case "EMISKUNDEJN", "ALTATECKUNDEJN"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("altatecKundeJN")) Then EntitieValue.altatecKundeJN = CType(Container.Reader.Item("altatecKundeJN"), Integer)
-                                Case "EMISKUNDEJNAKTIV"
+                                Case "EMISKUNDEJNAKTIV", "ALTATECKUNDEJNAKTIV"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("altatecKundeJNaktiv")) Then EntitieValue.altatecKundeJNaktiv = CType(Container.Reader.Item("altatecKundeJNaktiv"), Integer)
                                 Case "EMISWEBKUNDEJN"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("emiswebKundeJN")) Then EntitieValue.emiswebKundeJN = CType(Container.Reader.Item("emiswebKundeJN"), Integer)

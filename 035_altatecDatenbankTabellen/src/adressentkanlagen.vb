@@ -1214,7 +1214,7 @@ Public Class adressentkanlagen
                             Select Case sFeldDefinition.Trim
                                 Case "NUMMER"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then objadressentkanlagen.Nummer = container.Reader("Nummer")
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then objadressentkanlagen.ALTATECNummer = container.Reader("ALTATECNummer")
                                 Case "CONSULTER"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Consulter")) Then objadressentkanlagen.Consulter = container.Reader("Consulter").ToString()

@@ -756,7 +756,7 @@ Public Class akonto
                                         akonto_Object.dblBezahltNetto = DB.Reader.Item("dblBezahltNetto")
                                     End If
 
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ALTATECNummer")) Then
                                         akonto_Object.ALTATECNummer = DB.Reader.Item("ALTATECNummer")
                                     End If

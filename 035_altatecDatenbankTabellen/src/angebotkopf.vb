@@ -2007,7 +2007,7 @@ Public Class angebotkopf
                                     If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) = False Then Eintrag.Nummer = Container.Reader.Item("Nummer")
                                 Case "AUFTRAGSTEXTINTERN"
                                     If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("AuftragstextIntern")) = False Then Eintrag.AuftragstextIntern = Container.Reader.Item("AuftragstextIntern").ToString
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) = False Then Eintrag.ALTATECNummer = Container.Reader.Item("ALTATECNummer")
                                 Case "KUNDEMATCHCODE"
                                     If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("KundeMatchCode")) = False Then Eintrag.KundeMatchCode = Container.Reader.Item("KundeMatchCode").ToString
@@ -2285,7 +2285,7 @@ Public Class angebotkopf
                                     If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("dblChange")) = False Then Eintrag.dblChange = Container.Reader.Item("dblChange")
                                 Case "VERTRIEBSINFO"
                                     If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vertriebsinfo")) = False Then Eintrag.Vertriebsinfo = Container.Reader.Item("Vertriebsinfo").ToString
-                                Case "VERS_EMISNUMMER"
+                                Case "VERS_EMISNUMMER", "VERS_ALTATECNUMMER"
                                     If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_ALTATECNummer")) = False Then Eintrag.Vers_ALTATECNummer = Container.Reader.Item("Vers_ALTATECNummer").ToString
                                 Case "VERS_TELEFON"
                                     If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Vers_Telefon")) = False Then Eintrag.Vers_Telefon = Container.Reader.Item("Vers_Telefon").ToString

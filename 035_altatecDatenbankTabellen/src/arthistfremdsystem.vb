@@ -197,7 +197,7 @@ End Property
 								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ArtikelNummer")) Then localarthistfremdsystemItem.ArtikelNummer = dc.Reader.Item("ArtikelNummer").ToString
 							Case "ARTIKELBEZEICHNUNG"
 								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ArtikelBezeichnung")) Then localarthistfremdsystemItem.ArtikelBezeichnung = dc.Reader.Item("ArtikelBezeichnung").ToString
-							Case "EMISNUMMER"
+							Case "EMISNUMMER", "ALTATECNUMMER"
 								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ALTATECNummer")) Then localarthistfremdsystemItem.ALTATECNummer = CLng(dc.Reader.Item("ALTATECNummer"))
 							Case "FIRMENBEZEICHNUNG"
 								If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Firmenbezeichnung")) Then localarthistfremdsystemItem.Firmenbezeichnung = dc.Reader.Item("Firmenbezeichnung").ToString

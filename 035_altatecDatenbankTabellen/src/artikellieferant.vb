@@ -1871,7 +1871,7 @@ Public Class artikellieferant
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("LiefEKEuro")) Then
                                         einartikellieferant.LiefEKEuro = container.Reader.Item("LiefEKEuro").ToString
                                     End If
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then
                                         einartikellieferant.ALTATECNummer = container.Reader.Item("ALTATECNummer")
                                     End If

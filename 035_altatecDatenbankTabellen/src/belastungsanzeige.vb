@@ -422,7 +422,7 @@ Public Function Getbelastungsanzeige(ByVal sFelder As String, ByVal WhereBedieng
 
 							Case "NUMMER"
 								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("Nummer")) Then tmpbelastungsanzeige.Nummer = CType(tmpContainer.Reader("Nummer"), Long)
-							Case "EMISNUMMER"
+							Case "EMISNUMMER", "ALTATECNUMMER"
 								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("ALTATECNummer")) Then tmpbelastungsanzeige.ALTATECNummer = CType(tmpContainer.Reader("ALTATECNummer"), Long)
 							Case "ASPNUMMER"
 								If Not tmpContainer.Reader.IsDBNull(tmpContainer.Reader.GetOrdinal("ASPNummer")) Then tmpbelastungsanzeige.ASPNummer = CType(tmpContainer.Reader("ASPNummer"), Long)

@@ -481,7 +481,7 @@ Public Property Betreff As String
                             Select Case Feld.Trim
                                 Case "NUMMER"
                                     If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Nummer")) Then neueMeldung.Nummer = retVal.Reader("Nummer")
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer")) Then neueMeldung.ALTATECNummer = retVal.Reader("ALTATECNummer")
                                 Case "BEMERKUNGEN"
                                     If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Bemerkungen")) Then neueMeldung.Bemerkungen = retVal.Reader("Bemerkungen").ToString
@@ -529,19 +529,19 @@ Public Property Betreff As String
 						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("SonstigesText03")) Then neueMeldung.SonstigesText03 = retVal.Reader("SonstigesText03").ToString
 					Case "SONSTIGESTEXT04"
 						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("SonstigesText04")) Then neueMeldung.SonstigesText04 = retVal.Reader("SonstigesText04").ToString
-					Case "EMISNUMMER2"
+					Case "EMISNUMMER2", "ALTATECNUMMER2"
 						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer2")) Then neueMeldung.ALTATECNummer2 = retVal.Reader("ALTATECNummer2")
-					Case "EMISNUMMER3"
+					Case "EMISNUMMER3", "ALTATECNUMMER3"
 						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer3")) Then neueMeldung.ALTATECNummer3 = retVal.Reader("ALTATECNummer3")
-					Case "EMISNUMMER4"
+					Case "EMISNUMMER4", "ALTATECNUMMER4"
 						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer4")) Then neueMeldung.ALTATECNummer4 = retVal.Reader("ALTATECNummer4")
-					Case "EMISNUMMER5"
+					Case "EMISNUMMER5", "ALTATECNUMMER5"
 						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer5")) Then neueMeldung.ALTATECNummer5 = retVal.Reader("ALTATECNummer5")
-					Case "EMISNUMMER6"
+					Case "EMISNUMMER6", "ALTATECNUMMER6"
 						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer6")) Then neueMeldung.ALTATECNummer6 = retVal.Reader("ALTATECNummer6")
-					Case "EMISNUMMER7"
+					Case "EMISNUMMER7", "ALTATECNUMMER7"
 						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer7")) Then neueMeldung.ALTATECNummer7 = retVal.Reader("ALTATECNummer7")
-					Case "EMISNUMMER8"
+					Case "EMISNUMMER8", "ALTATECNUMMER8"
 						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("ALTATECNummer8")) Then neueMeldung.ALTATECNummer8 = retVal.Reader("ALTATECNummer8")
 					Case "BETREFF"
 						If Not retVal.Reader.IsDBNull(retVal.Reader.GetOrdinal("Betreff")) Then neueMeldung.Betreff = retVal.Reader("Betreff").ToString

@@ -139,9 +139,9 @@ Public Class bezugsadressen
                             Select Case key.Trim
                                 Case "NUMMER"
                                     If Not SQLcontainer.Reader.IsDBNull(SQLcontainer.Reader.GetOrdinal("Nummer")) Then NeueBezugsadresse.Nummer = CLng(SQLcontainer.Reader.Item("Nummer"))
-                                Case "EMISNUMMERQUELLADRESSE"
+                                Case "EMISNUMMERQUELLADRESSE", "ALTATECNUMMERQUELLADRESSE"
                                     If Not SQLcontainer.Reader.IsDBNull(SQLcontainer.Reader.GetOrdinal("ALTATECNummerQuelladresse")) Then NeueBezugsadresse.ALTATECNummerQuelladresse = CLng(SQLcontainer.Reader.Item("ALTATECNummerQuelladresse"))
-                                Case "EMISNUMMERBEZUGSADRESSE"
+                                Case "EMISNUMMERBEZUGSADRESSE", "ALTATECNUMMERBEZUGSADRESSE"
                                     If Not SQLcontainer.Reader.IsDBNull(SQLcontainer.Reader.GetOrdinal("ALTATECNummerBezugsadresse")) Then NeueBezugsadresse.ALTATECNummerBezugsadresse = CLng(SQLcontainer.Reader.Item("ALTATECNummerBezugsadresse"))
                                 Case "TSTAMP"
                                     If Not SQLcontainer.Reader.IsDBNull(SQLcontainer.Reader.GetOrdinal("TStamp")) Then NeueBezugsadresse.TStamp = SQLcontainer.Reader.GetDateTime("TStamp")

@@ -162,9 +162,9 @@ Public Class ecommerce_warengruppen
                                     If con.Reader.IsDBNull(con.Reader.GetOrdinal("Nummer")) = False Then e.Nummer = CType(con.Reader("Nummer"), Long)
                                 Case "INTERNEARTIKELNUMMER"
                                     If con.Reader.IsDBNull(con.Reader.GetOrdinal("InterneArtikelNummer")) = False Then e.InterneArtikelNummer = CType(con.Reader("InterneArtikelNummer"), Long)
-                                Case "EMISWARENGRUPPEID"
+                                Case "EMISWARENGRUPPEID", "ALTATECWARENGRUPPEID"
                                     If con.Reader.IsDBNull(con.Reader.GetOrdinal("AltatecWarengruppeID")) = False Then e.AltatecWarengruppeID = CType(con.Reader("AltatecWarengruppeID"), Long)
-                                Case "EMISWARENGRUPPENAME"
+                                Case "EMISWARENGRUPPENAME", "ALTATECWARENGRUPPENAME"
                                     If con.Reader.IsDBNull(con.Reader.GetOrdinal("AltatecWarengruppeName")) = False Then e.AltatecWarengruppeName = con.Reader("AltatecWarengruppeName").ToString
                                 Case "EXTERNERPROVIDER"
                                     If con.Reader.IsDBNull(con.Reader.GetOrdinal("ExternerProvider")) = False Then e.ExternerProvider = con.Reader("ExternerProvider").ToString

@@ -363,7 +363,7 @@ Public Class egeko_kopf
 									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) = False Then
 										zTmp.Nummer = CLng(Container.Reader("Nummer"))
 									End If
-								Case "EMISANGEBOTNUMMER"
+								Case "EMISANGEBOTNUMMER", "ALTATECANGEBOTNUMMER"
 									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECAngebotNummer")) = False Then
 										zTmp.ALTATECAngebotNummer = CLng(Container.Reader("ALTATECAngebotNummer"))
 									End If
@@ -407,7 +407,7 @@ Public Class egeko_kopf
 									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Legs")) = False Then
 										zTmp.Legs = Container.Reader("Legs").ToString
 									End If
-								Case "EMISNUMMER"
+								Case "EMISNUMMER", "ALTATECNUMMER"
 									If Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) = False Then
 										zTmp.ALTATECNummer = CLng(Container.Reader("ALTATECNummer"))
 									End If

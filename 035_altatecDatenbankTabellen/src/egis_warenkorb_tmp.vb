@@ -373,7 +373,7 @@ NotifyPropertyChanged("ArtikelNummerIntern")
                               Select case sFeldName      'Feldnamen mit Großbuchstaben vergleichen
                                  Case "NUMMER"
                                     If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("Nummer")) Then Eintrag.Nummer = CType(Verb.Reader("Nummer"), Long)
-                                 Case "EMISNUMMER"
+                                 Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("ALTATECNummer")) Then Eintrag.ALTATECNummer = CType(Verb.Reader("ALTATECNummer"), Long)
                                  Case "WARENKORBNAME"
                                     If Not Verb.Reader.IsDBNull(Verb.Reader.GetOrdinal("WarenkorbName")) Then Eintrag.WarenkorbName = Verb.Reader("WarenkorbName").ToString

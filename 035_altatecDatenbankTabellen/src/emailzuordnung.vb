@@ -140,7 +140,7 @@ Public Class emailzuordnung
                             Select Case Feld.Trim
                                 Case "NUMMER"
                                     If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) = False Then newemailzuordnung.Nummer = DB.Reader("Nummer")
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("ALTATECNummer")) = False Then newemailzuordnung.ALTATECNummer = DB.Reader("ALTATECNummer")
                                 Case "EMAIL"
                                     If DB.Reader.IsDBNull(DB.Reader.GetOrdinal("EMail")) = False Then newemailzuordnung.EMail = DB.Reader("EMail").ToString

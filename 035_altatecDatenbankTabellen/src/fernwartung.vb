@@ -282,7 +282,7 @@ Public Class fernwartung
                             Case "NUMMER"
                                 If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("Nummer")) Then recfernwartung.Nummer = CType(dis.Reader("Nummer"), Long)
 
-                            Case "EMISNUMMER"
+                            Case "EMISNUMMER", "ALTATECNUMMER"
                                 If Not dis.Reader.IsDBNull(dis.Reader.GetOrdinal("ALTATECNummer")) Then recfernwartung.ALTATECNummer = CType(dis.Reader("ALTATECNummer"), Long)
 
                             Case "FEWAART"

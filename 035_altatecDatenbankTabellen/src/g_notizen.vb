@@ -493,7 +493,7 @@ For Each feld As String In aFelder
 Select Case feld.Trim
 Case "NUMMER"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("Nummer")) = False Then g_notizenObj.Nummer = db.Reader("Nummer")
-Case "EMISNUMMER"
+Case "EMISNUMMER", "ALTATECNUMMER"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer")) = False Then g_notizenObj.ALTATECNummer = db.Reader("ALTATECNummer")
 Case "BEMERKUNGEN"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("Bemerkungen")) = False Then g_notizenObj.Bemerkungen = db.Reader("Bemerkungen").ToString()
@@ -531,19 +531,19 @@ Case "ASPNUMMER"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("ASPNummer")) = False Then g_notizenObj.ASPNummer = db.Reader("ASPNummer")
 Case "TSTAMP"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("TStamp")) = False Then g_notizenObj.TStamp = db.Reader.GetDateTime("TStamp")
-Case "EMISNUMMER2"
+Case "EMISNUMMER2", "ALTATECNUMMER2"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer2")) = False Then g_notizenObj.ALTATECNummer2 = db.Reader("ALTATECNummer2")
-Case "EMISNUMMER3"
+Case "EMISNUMMER3", "ALTATECNUMMER3"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer3")) = False Then g_notizenObj.ALTATECNummer3 = db.Reader("ALTATECNummer3")
-Case "EMISNUMMER4"
+Case "EMISNUMMER4", "ALTATECNUMMER4"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer4")) = False Then g_notizenObj.ALTATECNummer4 = db.Reader("ALTATECNummer4")
-Case "EMISNUMMER5"
+Case "EMISNUMMER5", "ALTATECNUMMER5"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer5")) = False Then g_notizenObj.ALTATECNummer5 = db.Reader("ALTATECNummer5")
-Case "EMISNUMMER6"
+Case "EMISNUMMER6", "ALTATECNUMMER6"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer6")) = False Then g_notizenObj.ALTATECNummer6 = db.Reader("ALTATECNummer6")
-Case "EMISNUMMER7"
+Case "EMISNUMMER7", "ALTATECNUMMER7"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer7")) = False Then g_notizenObj.ALTATECNummer7 = db.Reader("ALTATECNummer7")
-Case "EMISNUMMER8"
+Case "EMISNUMMER8", "ALTATECNUMMER8"
 If db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer8")) = False Then g_notizenObj.ALTATECNummer8 = db.Reader("ALTATECNummer8")
 End Select
 Next

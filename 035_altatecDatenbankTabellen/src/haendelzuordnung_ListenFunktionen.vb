@@ -71,7 +71,7 @@ Partial Public Class haendelzuordnung
                                     If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("Nummer")) Then
                                         Eintrag.Nummer = CLng(readerTable.Reader("Nummer"))
                                     End If
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not readerTable.Reader.IsDBNull(readerTable.Reader.GetOrdinal("ALTATECNummer")) Then
                                         Eintrag.ALTATECNummer = CLng(readerTable.Reader("ALTATECNummer"))
                                     End If

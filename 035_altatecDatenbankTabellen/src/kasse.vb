@@ -864,7 +864,7 @@ Public Class kasse
                             Select Case Feld.Trim
                                 Case "NUMMER"
                                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) = False Then kasse1.Nummer = container.Reader.Item("Nummer")
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) = False Then kasse1.ALTATECNummer = container.Reader.Item("ALTATECNummer")
                                 Case "LIEFERANT"
                                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("Lieferant")) = False Then kasse1.Lieferant = container.Reader.Item("Lieferant").ToString

@@ -212,7 +212,7 @@ Public Class kdngruppenzuordnung
                             Select Case sFeld.Trim
                                 Case "NUMMER"
                                     If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Nummer")) Then neueigene.Nummer = CType(con.Reader.Item("Nummer"), Long)
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("ALTATECNummer")) Then neueigene.ALTATECNummer = CType(con.Reader.Item("ALTATECNummer"), Long)
                                 Case "GRUPPE"
                                     If Not con.Reader.IsDBNull(con.Reader.GetOrdinal("Gruppe")) Then neueigene.Gruppe = con.Reader.Item("Gruppe").ToString

@@ -960,7 +960,7 @@ Public Class korrespondenz
                         For Each öFeld As String In sArr
                             Select Case öFeld.Trim
                                 Case "NUMMER" : If Not (DerContainer.Reader.IsDBNull(DerContainer.Reader.GetOrdinal("Nummer"))) Then derLoader.Nummer = CLng(DerContainer.Reader("Nummer"))
-                                Case "EMISNUMMER" : If Not (DerContainer.Reader.IsDBNull(DerContainer.Reader.GetOrdinal("ALTATECNummer"))) Then derLoader.ALTATECNummer = CLng(DerContainer.Reader("ALTATECNummer"))
+                                Case "EMISNUMMER", "ALTATECNUMMER" : If Not (DerContainer.Reader.IsDBNull(DerContainer.Reader.GetOrdinal("ALTATECNummer"))) Then derLoader.ALTATECNummer = CLng(DerContainer.Reader("ALTATECNummer"))
                                 Case "BETREFF" : If Not (DerContainer.Reader.IsDBNull(DerContainer.Reader.GetOrdinal("Betreff"))) Then derLoader.Betreff = DerContainer.Reader("Betreff").ToString
                                 Case "BEMERKUNGEN" : If Not (DerContainer.Reader.IsDBNull(DerContainer.Reader.GetOrdinal("Bemerkungen"))) Then derLoader.Bemerkungen = DerContainer.Reader("Bemerkungen").ToString
                                 Case "UHRZEIT" : If Not (DerContainer.Reader.IsDBNull(DerContainer.Reader.GetOrdinal("Uhrzeit"))) Then derLoader.Uhrzeit = DerContainer.Reader.GetDateTime("Uhrzeit")

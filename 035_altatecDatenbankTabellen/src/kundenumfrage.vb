@@ -475,7 +475,7 @@ Public Class kundenumfrage
                                         tempValuemComponent.Notiz = Reader.Reader("Notiz").ToString
                                     End If
 
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ALTATECNummer")) = False Then
                                         tempValuemComponent.ALTATECNummer = CLng(Reader.Reader("ALTATECNummer"))
                                     End If

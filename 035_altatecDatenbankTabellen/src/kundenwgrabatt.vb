@@ -192,7 +192,7 @@ Public Class kundenwgrabatt
                             Select Case sFeld.Trim
                                 Case "NUMMER"
                                     If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("Nummer")) Then AktuellerDatensatz.Nummer = CLng(AktuellerContainer.Reader("Nummer"))
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("ALTATECNummer")) Then AktuellerDatensatz.ALTATECNummer = CLng(AktuellerContainer.Reader("ALTATECNummer"))
                                 Case "RABATT"
                                     If Not AktuellerContainer.Reader.IsDBNull(AktuellerContainer.Reader.GetOrdinal("Rabatt")) Then AktuellerDatensatz.Rabatt = CDbl(AktuellerContainer.Reader("Rabatt"))

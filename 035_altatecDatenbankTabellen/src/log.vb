@@ -160,7 +160,7 @@ Public Class log
               Select Case Value.Trim
                 Case "NUMMER"
                   If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then daten_log.Nummer = container.Reader("Nummer")
-                Case "EMISNUMMER"
+                Case "EMISNUMMER", "ALTATECNUMMER"
                   If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then daten_log.ALTATECNummer = container.Reader("ALTATECNummer")
                 Case "DSNUMMER"
                   If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("DSNummer")) Then daten_log.DSNummer = container.Reader("DSNummer")

@@ -205,7 +205,7 @@ Public Class manarthist
                             Select Case Spaltenname.Trim
                                 Case "NUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Nummer")) Then Zeile.Nummer = CLng(Container.Reader("Nummer"))
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) Then Zeile.ALTATECNummer = CLng(Container.Reader("ALTATECNummer"))
                                 Case "ARTIKELNR"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Artikelnr")) Then Zeile.Artikelnr = Container.Reader("Artikelnr").ToString()

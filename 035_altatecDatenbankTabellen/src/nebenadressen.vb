@@ -173,9 +173,9 @@ Public Class nebenadressen
                             Select Case sFeld.Trim
                                 Case "NUMMER"
                                     If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Nummer")) Then Classnebenadressen.Nummer = CType(Rec.Reader("Nummer"), Int64)
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("ALTATECNummer")) Then Classnebenadressen.ALTATECNummer = CType(Rec.Reader("ALTATECNummer"), Int64)
-                                Case "EMISNUMMERNADR"
+                                Case "EMISNUMMERNADR", "ALTATECNUMMERNADR"
                                     If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("ALTATECNummerNAdr")) Then Classnebenadressen.ALTATECNummerNAdr = CType(Rec.Reader("ALTATECNummerNAdr"), Int64)
                                 Case "BEZEICHNUNG"
                                     If Not Rec.Reader.IsDBNull(Rec.Reader.GetOrdinal("Bezeichnung")) Then Classnebenadressen.Bezeichnung = Rec.Reader("Bezeichnung").ToString

@@ -228,9 +228,9 @@ Public Class nebenadressen2
                             Select Case sFeldname.Trim
                                 Case "NUMMER"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then newEntity.Nummer = container.Reader.Item("Nummer")
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then newEntity.ALTATECNummer = container.Reader.Item("ALTATECNummer")
-                                Case "EMISNUMMERNADR"
+                                Case "EMISNUMMERNADR", "ALTATECNUMMERNADR"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummerNAdr")) Then newEntity.ALTATECNummerNAdr = container.Reader.Item("ALTATECNummerNAdr")
                                 Case "WARENGRUPPE1"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Warengruppe1")) Then newEntity.Warengruppe1 = container.Reader.Item("Warengruppe1").ToString()

@@ -578,7 +578,7 @@ Public Class pakopf
                                         pakopfIn.TStamp = ct.Reader.GetDateTime("TStamp")
                                     End If
 
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not ct.Reader.IsDBNull(ct.Reader.GetOrdinal("ALTATECNummer")) Then
                                         pakopfIn.ALTATECNummer = ct.Reader.Item("ALTATECNummer").ToString
                                     End If

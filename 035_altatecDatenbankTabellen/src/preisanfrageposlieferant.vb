@@ -311,7 +311,7 @@ Public Class preisanfrageposlieferant
                                         preisanfrageposlieferant.PreisanfrageNummer = DBC.Reader.Item("PreisanfrageNummer")
                                     End If
 
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("ALTATECNummer")) Then
                                         preisanfrageposlieferant.ALTATECNummer = DBC.Reader.Item("ALTATECNummer")
                                     End If

@@ -380,7 +380,7 @@ Public Class projektsteuerungkopf
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("TStamp")) Then oNeueEntitie.TStamp = Container.Reader.GetDateTime("TStamp")
                                 Case "ART"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Art")) Then oNeueEntitie.Art = Container.Reader("Art").ToString
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) Then oNeueEntitie.ALTATECNummer = CType(Container.Reader("ALTATECNummer"), Long)
                                 Case "BESPRECHUNGSTAG"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Besprechungstag")) Then oNeueEntitie.Besprechungstag = Container.Reader.GetDateTime("Besprechungstag")

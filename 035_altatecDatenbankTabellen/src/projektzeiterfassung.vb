@@ -667,7 +667,7 @@ Public Class projektzeiterfassung
                 Case "UE50"
                   If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("Ue50")) Then projektzeiterfassung.Ue50 = Data.Reader("Ue50")
 
-                Case "EMISNUMMER"
+                Case "EMISNUMMER", "ALTATECNUMMER"
                   If Not Data.Reader.IsDBNull(Data.Reader.GetOrdinal("ALTATECNummer")) Then projektzeiterfassung.ALTATECNummer = Data.Reader("ALTATECNummer")
 
                 Case "FB"

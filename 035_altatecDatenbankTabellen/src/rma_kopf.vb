@@ -415,7 +415,7 @@ Public Class rma_kopf
 									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("Nummer")) Then Continue For
 									tmp_rma_kopf.Nummer = DBReader.Reader("Nummer")
 									Continue For
-								Case "EMISNUMMER"
+								Case "EMISNUMMER", "ALTATECNUMMER"
 									If DBReader.Reader.IsDBNull(DBReader.Reader.GetOrdinal("ALTATECNummer")) Then Continue For
 									tmp_rma_kopf.ALTATECNummer = DBReader.Reader("ALTATECNummer")
 									Continue For

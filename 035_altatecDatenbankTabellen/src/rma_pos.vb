@@ -998,7 +998,7 @@ Public Function Getrma_pos(ByVal sFelder as String, ByVal WhereBediengung as str
                                 If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RmaNummer")) then
                                     itm.RmaNummer = container.Reader.Item("RmaNummer").ToString
                                 End If
-                            Case "EMISNUMMERKUNDE"
+                            Case "EMISNUMMERKUNDE", "ALTATECNUMMERKUNDE"
                                 If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummerKunde")) then
                                     itm.ALTATECNummerKunde = container.Reader.Item("ALTATECNummerKunde")
                                 End If
@@ -1186,7 +1186,7 @@ Public Function Getrma_pos(ByVal sFelder as String, ByVal WhereBediengung as str
                                 If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("FehlerbeschreibungHersteller")) then
                                     itm.FehlerbeschreibungHersteller = container.Reader.Item("FehlerbeschreibungHersteller").ToString
                                 End If
-                            Case "EMISNUMMERLIEFERANT"
+                            Case "EMISNUMMERLIEFERANT", "ALTATECNUMMERLIEFERANT"
                                 If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummerLieferant")) then
                                     itm.ALTATECNummerLieferant = container.Reader.Item("ALTATECNummerLieferant")
                                 End If

@@ -435,7 +435,7 @@ Public Class rohstoffe
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Bestelldatum")) Then
                                         temp.Bestelldatum = container.Reader.Item("Bestelldatum").ToString
                                     End If
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then
                                         temp.ALTATECNummer = container.Reader.Item("ALTATECNummer")
                                     End If

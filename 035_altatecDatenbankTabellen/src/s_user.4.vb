@@ -366,7 +366,7 @@ Partial Public Class s_user
                                 Case "P_TELEFAX"
                                     If cont.Reader.IsDBNull(cont.Reader.GetOrdinal("P_Telefax")) Then Continue For
                                     dummy.P_Telefax = cont.Reader("P_Telefax").ToString
-                                Case "P_EMAIL"
+                                Case "P_EMAIL", "P_E-MAIL"
                                     If cont.Reader.IsDBNull(cont.Reader.GetOrdinal("P_E-Mail")) Then Continue For
                                     dummy.P_EMail = cont.Reader("P_E-Mail").ToString
                                 Case "P_INTERNET"
@@ -783,7 +783,7 @@ Partial Public Class s_user
                                 Case "EPOP3PASSWORD"
                                     If cont.Reader.IsDBNull(cont.Reader.GetOrdinal("EPOP3Password")) Then Continue For
                                     dummy.EPOP3Password = cont.Reader("EPOP3Password").ToString
-                                Case "EMISMAILJN"
+                                Case "EMISMAILJN", "ALTATECMAILJN"
                                     If cont.Reader.IsDBNull(cont.Reader.GetOrdinal("ALTATECMailJN")) Then Continue For
                                     dummy.ALTATECMailJN = CType(cont.Reader("ALTATECMailJN"), Integer)
                                 Case "DFELD1"

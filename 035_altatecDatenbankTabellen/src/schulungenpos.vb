@@ -377,7 +377,7 @@ End Sub
                                     If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("KopfNummer")) = False Then
                                     tmpschulungenpos.KopfNummer = Dispo.Reader("KopfNummer")
                                     End If
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Dispo.Reader.IsDBNull(Dispo.Reader.GetOrdinal("ALTATECNummer")) = False Then
                                     tmpschulungenpos.ALTATECNummer = Dispo.Reader("ALTATECNummer")
                                     End If

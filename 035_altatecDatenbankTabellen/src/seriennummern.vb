@@ -879,13 +879,13 @@ Public Class seriennummern
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InterneStellplatzNummer")) Then tmp.InterneStellplatzNummer = CLng(Container.Reader.Item("InterneStellplatzNummer"))
                                 Case "INTERNEAUFTRAGSNUMMERNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InterneAuftragsnummerNummer")) Then tmp.InterneAuftragsnummerNummer = CLng(Container.Reader.Item("InterneAuftragsnummerNummer"))
-                                Case "INTERNEEMISNUMMER"
+                                Case "INTERNEEMISNUMMER", "INTERNEALTATECNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InterneALTATECNummer")) Then tmp.InterneALTATECNummer = CLng(Container.Reader.Item("InterneALTATECNummer"))
                                 Case "SERIENNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Seriennummer")) Then tmp.Seriennummer = Container.Reader.Item("Seriennummer").ToString
                                 Case "INTERNEPOSNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InternePosNummer")) Then tmp.InternePosNummer = CLng(Container.Reader.Item("InternePosNummer"))
-                                Case "ENDKUNDEEMISNUMMER"
+                                Case "ENDKUNDEEMISNUMMER", "ENDKUNDEALTATECNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("EndkundeALTATECNummer")) Then tmp.EndkundeALTATECNummer = CLng(Container.Reader.Item("EndkundeALTATECNummer"))
                                 Case "DATUM"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Datum")) Then tmp.Datum = CDate(Container.Reader.GetDateTime("Datum"))
@@ -985,7 +985,7 @@ Public Class seriennummern
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("SBASPNummer")) Then tmp.SBASPNummer = CLng(Container.Reader.Item("SBASPNummer"))
                                 Case "NAECHSTEWARTUNG"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("NaechsteWartung")) Then tmp.NaechsteWartung = CDate(Container.Reader.GetDateTime("NaechsteWartung"))
-                                Case "EMISNRBETREIBER"
+                                Case "EMISNRBETREIBER", "ALTATECNRBETREIBER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNrBetreiber")) Then tmp.ALTATECNrBetreiber = CLng(Container.Reader.Item("ALTATECNrBetreiber"))
                                 Case "RESERVIERTFÜRAUFTRAG"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ReserviertFürAuftrag")) Then tmp.ReserviertFürAuftrag = Container.Reader.Item("ReserviertFürAuftrag").ToString
@@ -995,7 +995,7 @@ Public Class seriennummern
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ArtikelnummerKunde")) Then tmp.ArtikelnummerKunde = Container.Reader.Item("ArtikelnummerKunde").ToString
                                 Case "INTERNEPAPOSNUMMER"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("InternePAPosNummer")) Then tmp.InternePAPosNummer = CLng(Container.Reader.Item("InternePAPosNummer"))
-                                Case "RMA_ALTE_AUF_UND_EMISNR"
+                                Case "RMA_ALTE_AUF_UND_EMISNR", "RMA_ALTE_AUF_UND_ALTATECNR"
                                     If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("RMA_Alte_Auf_Und_ALTATECNr")) Then tmp.RMA_Alte_Auf_Und_ALTATECNr = Container.Reader.Item("RMA_Alte_Auf_Und_ALTATECNr").ToString
 
                             End Select

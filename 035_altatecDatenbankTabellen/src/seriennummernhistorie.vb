@@ -195,7 +195,7 @@ Public Class seriennummernhistorie
                                     If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Datum")) Then ent.Datum = tmd.Reader.GetDateTime("Datum")
                                 Case "ANWENDER"
                                     If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("Anwender")) Then ent.Anwender = tmd.Reader("Anwender").ToString
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("ALTATECNummer")) Then ent.ALTATECNummer = tmd.Reader("ALTATECNummer")
                                 Case "TSTAMP"
                                     If Not tmd.Reader.IsDBNull(tmd.Reader.GetOrdinal("TStamp")) Then ent.TStamp = tmd.Reader.GetDateTime("TStamp")

@@ -199,7 +199,7 @@ Public Class sms
                             Select Case Feld.Trim
                                 Case "NUMMER"
                                     If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Nummer")) Then neuer_sms.Nummer = Tabelle.Reader("Nummer")
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("ALTATECNummer")) Then neuer_sms.ALTATECNummer = Tabelle.Reader("ALTATECNummer")
                                 Case "BETREFF"
                                     If Not Tabelle.Reader.IsDBNull(Tabelle.Reader.GetOrdinal("Betreff")) Then neuer_sms.Betreff = Tabelle.Reader("Betreff").ToString

@@ -719,7 +719,7 @@ Public Class spedition
                                         If Not .Reader.IsDBNull(.Reader.GetOrdinal("Nummer")) Then itm.Nummer = .Reader.Item("Nummer")
                                     Case "SPEDITION"
                                         If Not .Reader.IsDBNull(.Reader.GetOrdinal("Spedition")) Then itm.Spedition = .Reader.Item("Spedition").ToString()
-                                    Case "EMISNUMMER"
+                                    Case "EMISNUMMER", "ALTATECNUMMER"
                                         If Not .Reader.IsDBNull(.Reader.GetOrdinal("ALTATECNummer")) Then itm.ALTATECNummer = .Reader.Item("ALTATECNummer")
                                     Case "KMBIS"
                                         If Not .Reader.IsDBNull(.Reader.GetOrdinal("KMBis")) Then itm.KMBis = .Reader.Item("KMBis")

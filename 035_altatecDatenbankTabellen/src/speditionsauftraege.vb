@@ -445,7 +445,7 @@ Case "VERSAND_ORT"
 If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_Ort")) Then temp.Versand_Ort = R.Reader.Item("Versand_Ort").ToString 
 Case "VERSAND_TELEFON"
 If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_Telefon")) Then temp.Versand_Telefon = R.Reader.Item("Versand_Telefon").ToString 
-Case "VERSAND_EMISNUMMER"
+Case "VERSAND_EMISNUMMER", "VERSAND_ALTATECNUMMER"
 If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_ALTATECNummer")) Then temp.Versand_ALTATECNummer = R.Reader.Item("Versand_ALTATECNummer") 
 Case "VERSAND_BEMERKUNG"
 If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Versand_Bemerkung")) Then temp.Versand_Bemerkung = R.Reader.Item("Versand_Bemerkung").ToString 
@@ -481,7 +481,7 @@ Case "SPEDITION_TELEFON"
 If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_Telefon")) Then temp.Spedition_Telefon = R.Reader.Item("Spedition_Telefon").ToString 
 Case "SPEDITION_TELEFAX"
 If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_Telefax")) Then temp.Spedition_Telefax = R.Reader.Item("Spedition_Telefax").ToString 
-Case "SPEDITION_EMISNUMMER"
+Case "SPEDITION_EMISNUMMER", "SPEDITION_ALTATECNUMMER"
 If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_ALTATECNummer")) Then temp.Spedition_ALTATECNummer = R.Reader.Item("Spedition_ALTATECNummer") 
 Case "SPEDITION_EK"
 If Not R.Reader.IsDBNull(R.Reader.GetOrdinal("Spedition_EK")) Then temp.Spedition_EK = R.Reader.Item("Spedition_EK") 

@@ -314,7 +314,7 @@ Public Class tagesabschluss
                                     If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("RechnungsDatum")) Then _tagesabschluss.RechnungsDatum = dc.Reader.GetDateTime("RechnungsDatum")
                                 Case "BEZAHLT_AM"
                                     If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Bezahlt_Am")) Then _tagesabschluss.Bezahlt_Am = dc.Reader.GetDateTime("Bezahlt_Am")
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ALTATECNummer")) Then _tagesabschluss.ALTATECNummer = CLng(dc.Reader("ALTATECNummer"))
                                 Case "FB"
                                     If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("FB")) Then _tagesabschluss.FB = dc.Reader("FB").ToString

@@ -225,7 +225,7 @@ Public Class teileverwaltunghistorie
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Teilenummer")) Then
                                         teileverwaltunghistorie.Teilenummer = CType(container.Reader("Teilenummer"), Int64)
                                     End If
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then
                                         teileverwaltunghistorie.ALTATECNummer = CType(container.Reader("ALTATECNummer"), Int64)
                                     End If

@@ -417,7 +417,7 @@ Public Class telefoneinheiten
                   If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("Bemerkung")) Then
                     neuEntitie.Bemerkung = Container.Reader("Bemerkung").ToString()
                   End If
-                Case "EMISNUMMER"
+                Case "EMISNUMMER", "ALTATECNUMMER"
                   If Not Container.Reader.IsDBNull(Container.Reader.GetOrdinal("ALTATECNummer")) Then
                     neuEntitie.ALTATECNummer = CType(Container.Reader("ALTATECNummer"), Int64)
                   End If

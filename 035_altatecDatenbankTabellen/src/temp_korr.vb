@@ -310,7 +310,7 @@ Private _TStamp as DateTime
                                 Case "USER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("User")) Then mTemp_korr.User = mdbContainer.Reader("User").ToString
                                 Case "UHRZEIT" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Uhrzeit")) Then mTemp_korr.Uhrzeit = mdbContainer.Reader.GetDateTime("Uhrzeit")
                                 Case "DSNUMMER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("DSNummer")) Then mTemp_korr.DSNummer = CType(mdbContainer.Reader("DSNummer"), long)
-                                Case "EMISNUMMER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("ALTATECNummer")) Then mTemp_korr.ALTATECNummer = CType(mdbContainer.Reader("ALTATECNummer"), long)
+                                Case "EMISNUMMER", "ALTATECNUMMER" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("ALTATECNummer")) Then mTemp_korr.ALTATECNummer = CType(mdbContainer.Reader("ALTATECNummer"), long)
                                 Case "SICHERHEITSSTUFE" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("SicherheitsStufe")) Then mTemp_korr.SicherheitsStufe = CType(mdbContainer.Reader("SicherheitsStufe"), long)
                                 Case "BETREFF" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Betreff")) Then mTemp_korr.Betreff = mdbContainer.Reader("Betreff").ToString
                                 Case "BEMERKUNGEN" : If Not mdbContainer.Reader.IsDBNull(mdbContainer.Reader.GetOrdinal("Bemerkungen")) Then mTemp_korr.Bemerkungen = mdbContainer.Reader("Bemerkungen").ToString

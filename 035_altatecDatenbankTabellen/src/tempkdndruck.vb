@@ -105,7 +105,7 @@ Public Class tempkdndruck
 
                                 Case "NUMMER"
                                     If Not reader.IsDBNull(reader.GetOrdinal("Nummer")) Then neu.Nummer = CType(reader.Item("Nummer"), Long)
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not reader.IsDBNull(reader.GetOrdinal("ALTATECNummer")) Then neu.ALTATECNummer = CType(reader.Item("ALTATECNummer"), Long)
                                 Case "FB1"
                                     If Not reader.IsDBNull(reader.GetOrdinal("FB1")) Then neu.FB1 = reader.Item("FB1").ToString

@@ -189,7 +189,7 @@ Public Class tempprojekt
 
                                 Case "NUMMER"
                                     If Not reader.IsDBNull(reader.GetOrdinal("Nummer")) Then neu.Nummer = CType(reader.Item("Nummer"), Long)
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not reader.IsDBNull(reader.GetOrdinal("ALTATECNummer")) Then neu.ALTATECNummer = CType(reader.Item("ALTATECNummer"), Long)
                                 Case "DSNUMMER"
                                     If Not reader.IsDBNull(reader.GetOrdinal("DSNummer")) Then neu.DSNummer = CType(reader.Item("DSNummer"), Long)

@@ -250,7 +250,7 @@ Public Class tempshtmlemail
                                 If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Email")) Then t.Email = Cont.Reader.Item("Email").ToString
                             Case "ANREDE"
                                 If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Anrede")) Then t.Anrede = Cont.Reader.Item("Anrede").ToString
-                            Case "EMISNUMMER"
+                            Case "EMISNUMMER", "ALTATECNUMMER"
                                 If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("ALTATECNummer")) Then t.ALTATECNummer = Cont.Reader.Item("ALTATECNummer")
                             Case "GESENDET"
                                 If Not Cont.Reader.IsDBNull(Cont.Reader.GetOrdinal("Gesendet")) Then t.Gesendet = Cont.Reader.Item("Gesendet")

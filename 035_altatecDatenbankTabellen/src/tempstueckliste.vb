@@ -251,7 +251,7 @@ Public Class tempstueckliste
                                 Case "IHAUPTARTIKELNO"
                                     If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("IHauptArtikelNo")) Then _MyObj.IHauptArtikelNo = rCn.Reader("IHauptArtikelNo")
 
-                                Case "EMISNO"
+                                Case "EMISNO", "ALTATECNO"
                                     If Not rCn.Reader.IsDBNull(rCn.Reader.GetOrdinal("ALTATECNo")) Then _MyObj.ALTATECNo = rCn.Reader("ALTATECNo")
 
                                 Case "POSNR"

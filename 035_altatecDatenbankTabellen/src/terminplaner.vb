@@ -547,7 +547,7 @@ Public Class terminplaner
                                     If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("GeändertAm")) = False Then
                                         neuterminplaner.GeändertAm = MySqlContainer.Reader.GetDateTime("GeändertAm")
                                     End If
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If MySqlContainer.Reader.IsDBNull(MySqlContainer.Reader.GetOrdinal("ALTATECNummer")) = False Then
                                         neuterminplaner.ALTATECNummer = CType(MySqlContainer.Reader("ALTATECNummer"), Long)
                                     End If

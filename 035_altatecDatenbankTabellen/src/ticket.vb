@@ -972,7 +972,7 @@ Public Class ticket
                                         Continue For
                                     End If
                                     _entity.Nummer = container.Reader.Item("Nummer")
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then
                                         Continue For
                                     End If

@@ -644,7 +644,7 @@ Public Class tkb
 									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Nummer")) = False Then
 										_EntryNew.Nummer = Reader.Reader.Item("Nummer")
 									End If
-								Case "EMISNUMMER"
+								Case "EMISNUMMER", "ALTATECNUMMER"
 									If Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ALTATECNummer")) = False Then
 										_EntryNew.ALTATECNummer = Reader.Reader.Item("ALTATECNummer")
 									End If

@@ -514,7 +514,7 @@ Public Class warengruppenrabatte
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt8")) Then warengruppenrabatteErgebnis.RabattArt8 = CDbl(container.Reader.Item("RabattArt8"))
                                 Case "RABATTART9"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("RabattArt9")) Then warengruppenrabatteErgebnis.RabattArt9 = CDbl(container.Reader.Item("RabattArt9"))
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then warengruppenrabatteErgebnis.ALTATECNummer = CLng(container.Reader.Item("ALTATECNummer"))
                                 Case "JAHR"
                                     If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Jahr")) Then warengruppenrabatteErgebnis.Jahr = container.Reader.Item("Jahr").ToString

@@ -601,7 +601,7 @@ Public Class werkstattauftragkopf : Inherits altatec.MVVM.EntitieBase
                            For Each itm In FelderToArray
                                Select Case itm.Trim
                                    Case "NUMMER" : If Not Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Nummer")) Then _werkstattauftragkopf.Nummer = Reader.Reader("Nummer") 'Long
-                                   Case "EMISNUMMER" : If Not Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ALTATECNummer")) Then _werkstattauftragkopf.ALTATECNummer = Reader.Reader("ALTATECNummer") 'Long
+                                   Case "EMISNUMMER", "ALTATECNUMMER" : If Not Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ALTATECNummer")) Then _werkstattauftragkopf.ALTATECNummer = Reader.Reader("ALTATECNummer") 'Long
                                    Case "ASPNUMMER" : If Not Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("ASPNummer")) Then _werkstattauftragkopf.ASPNummer = Reader.Reader("ASPNummer") 'Long
                                    Case "FIRMENBEZEICHNUNG" : If Not Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Firmenbezeichnung")) Then _werkstattauftragkopf.Firmenbezeichnung = Reader.Reader("Firmenbezeichnung").ToString
                                    Case "STRASSE" : If Not Reader.Reader.IsDBNull(Reader.Reader.GetOrdinal("Strasse")) Then _werkstattauftragkopf.Strasse = Reader.Reader("Strasse").ToString

@@ -643,7 +643,7 @@ Public Class wiedervorlage : Inherits altatec.MVVM.EntitieBase
                                     If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("nichtmehr_erinnern")) Then
                                         neuwiedervorlage.nichtmehr_erinnern = db.Reader("nichtmehr_erinnern")
                                     End If
-                                Case "EMISNUMMER"
+                                Case "EMISNUMMER", "ALTATECNUMMER"
                                     If Not db.Reader.IsDBNull(db.Reader.GetOrdinal("ALTATECNummer")) Then
                                         neuwiedervorlage.ALTATECNummer = db.Reader("ALTATECNummer")
                                     End If

@@ -466,7 +466,7 @@ Public Class wkauftragkopf
                         For Each f In Felder
                             Select Case f.Trim()
                                 Case "NUMMER" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Nummer")) Then loadrec3.Nummer = container.Reader.Item("Nummer")
-                                Case "EMISNUMMER" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then loadrec3.ALTATECNummer = container.Reader.Item("ALTATECNummer")
+                                Case "EMISNUMMER", "ALTATECNUMMER" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECNummer")) Then loadrec3.ALTATECNummer = container.Reader.Item("ALTATECNummer")
                                 Case "ASPNUMMER" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("ASPNummer")) Then loadrec3.ASPNummer = container.Reader.Item("ASPNummer")
                                 Case "LIEFERBEDINGUNGEN" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Lieferbedingungen")) Then loadrec3.Lieferbedingungen = container.Reader.Item("Lieferbedingungen").ToString()
                                 Case "LIEFERART" : If Not container.Reader.IsDBNull(container.Reader.GetOrdinal("Lieferart")) Then loadrec3.Lieferart = container.Reader.Item("Lieferart").ToString()

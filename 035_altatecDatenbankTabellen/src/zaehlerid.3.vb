@@ -309,7 +309,7 @@ Partial Public Class zaehlerid
                                 Case "FIBU"
                                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("FIBU")) Then Continue For
                                     result.FIBU = CLng(container.Reader("FIBU"))
-                                Case "FIRMAEMIS"
+                                Case "FIRMAEMIS", "FIRMAALTATEC"
                                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("FirmaALTATEC")) Then Continue For
                                     result.FirmaALTATEC = CLng(container.Reader("FirmaALTATEC"))
                                 Case "G_NOTIZEN"
@@ -660,7 +660,7 @@ Partial Public Class zaehlerid
                                 Case "FEIERTAGE"
                                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("Feiertage")) Then Continue For
                                     result.Feiertage = CLng(container.Reader("Feiertage"))
-                                Case "EMISMAIL"
+                                Case "EMISMAIL", "ALTATECMAIL"
                                     If container.Reader.IsDBNull(container.Reader.GetOrdinal("ALTATECMail")) Then Continue For
                                     result.ALTATECMail = CLng(container.Reader("ALTATECMail"))
                                 Case "TEILEVERWALTUNGKOPF"

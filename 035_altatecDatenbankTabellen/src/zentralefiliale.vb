@@ -110,10 +110,10 @@ Public Class zentralefiliale
           Else
             For Each Feld As String In FelderArray
               Select Case Feld.Trim
-                Case "EMISNUMMER1"
+                Case "EMISNUMMER1", "ALTATECNUMMER1"
                   If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("ALTATECNummer1")) = True Then Continue For
                   DS.ALTATECNummer1 = CLng(DataContainer.Reader("ALTATECNummer1"))
-                Case "EMISNUMMER2"
+                Case "EMISNUMMER2", "ALTATECNUMMER2"
                   If DataContainer.Reader.IsDBNull(DataContainer.Reader.GetOrdinal("ALTATECNummer2")) = True Then Continue For
                   DS.ALTATECNummer2 = CLng(DataContainer.Reader("ALTATECNummer2"))
                 Case "FIRMENBEZEICHNUNG"
