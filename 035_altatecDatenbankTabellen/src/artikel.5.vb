@@ -40,9 +40,9 @@ Partial Public Class artikel
             "'" & SqlText(Ertragskonten) & "', " & _
             "'" & SqlText(ErtragskontenText) & "', " & _
             "'" & SqlText(Geändert_Von) & "', " & _
-            "'" & Geändert_Am & "', " & _
+            "'" & SqlDatum(Geändert_Am) & "', " & _
             "'" & SqlText(Angelegt_Von) & "', " & _
-            "'" & Angelegt_Am & "', " & _
+            "'" & SqlDatum(Angelegt_Am) & "', " & _
             Kundennnummer & ", " & _
             "'" & SqlText(Kundenname) & "', " & _
             "'" & SqlText(Matchcode) & "', " & _
@@ -73,8 +73,8 @@ Partial Public Class artikel
             Untervariante & ", " & _
             WEBExport & ", " & _
              TEMP & ", " & _
-            dblEKDM & ", " & _
-            dblEKEuro & ", " & _
+            SqlZahl(dblEKDM) & ", " & _
+            SqlZahl(dblEKEuro) & ", " & _
              "'" & SqlText(Variantennummer2) & "', " & _
             "'" & SqlText(Variantennummer1) & "', " & _
              "'" & SqlText(Bestand) & "', " & _
@@ -84,11 +84,11 @@ Partial Public Class artikel
              "'" & SqlText(Warenzollnummer) & "', " & _
             Preisliste & ", " & _
             SeriennummerJN & ", " & _
-            dblPreisDEM & ", " & _
-            dblPreisEUR & ", " & _
+            SqlZahl(dblPreisDEM) & ", " & _
+            SqlZahl(dblPreisEUR) & ", " & _
             LBewertung & ", " & _
              "'" & SqlText(Lagerbewertung) & "', " & _
-            dblLagerbewertung & ", " & _
+            SqlZahl(dblLagerbewertung) & ", " & _
             GesamtRabatt & ", " & _
             ME_X_Stueck & ", " & _
              LBewertung2 & ", " & _
@@ -123,16 +123,16 @@ Partial Public Class artikel
              "'" & SqlText(SonstigesMemo09) & "', " & _
              "'" & SqlText(SonstigesMemo10) & "', " & _
             HauptArtikelJN & ", " & _
-             dblBestand & ", " & _
-            dblMinBestand & ", " & _
-            dblAuftragBestand & ", " & _
-             dblTotalBestand & ", " & _
-             dblProduktionBestand & ", " & _
-             dblBestelltBestand & ", " & _
+             SqlZahl(dblBestand) & ", " & _
+            SqlZahl(dblMinBestand) & ", " & _
+            SqlZahl(dblAuftragBestand) & ", " & _
+             SqlZahl(dblTotalBestand) & ", " & _
+             SqlZahl(dblProduktionBestand) & ", " & _
+             SqlZahl(dblBestelltBestand) & ", " & _
              "'" & SqlText(BarCode) & "', " & _
              "'" & SqlText(EANCode) & "', " & _
              products_id & ", " & _
-             dblBestellt & ", " & _
+             SqlZahl(dblBestellt) & ", " & _
              "'" & SqlText(Bestellnummern) & "', " & _
              Option1 & ", " & _
              Option2 & ", " & _
@@ -140,7 +140,7 @@ Partial Public Class artikel
              Option4 & ", " & _
              Option5 & ", " & _
              Gewicht & ", " & _
-             SollBestand & ", " & _
+             SqlZahl(SollBestand) & ", " & _
              "'" & SqlText(Verpackung) & "', " & _
              Stueck & ", " & _
              "'" & SqlText(Herstellernummer) & "', " & _
@@ -150,48 +150,48 @@ Partial Public Class artikel
              Preisliste4 & ", " & _
              Preisliste5 & ", " & _
              "'" & SqlText(Kontonummer) & "', " & _
-             EKMin & ", " & _
-             EKMax & ", " & _
-             EKMittel1 & ", " & _
-             EKMittel2 & ", " & _
-             EKLast & ", " & _
-             PreisTemp & ", " & _
-             Inventar & ", " & _
-             InventarAlt & ", " & _
-             InventarFaktor & ", " & _
-             Rabattgruppe & ", " & _
-             Hoch & ", " & _
-             Breit & ", " & _
-             Tief & ", " & _
+             SqlZahl(EKMin) & ", " & _
+             SqlZahl(EKMax) & ", " & _
+             SqlZahl(EKMittel1) & ", " & _
+             SqlZahl(EKMittel2) & ", " & _
+             SqlZahl(EKLast) & ", " & _
+             SqlZahl(PreisTemp) & ", " & _
+             SqlZahl(Inventar) & ", " & _
+             SqlZahl(InventarAlt) & ", " & _
+             SqlZahl(InventarFaktor) & ", " & _
+             SqlZahl(Rabattgruppe) & ", " & _
+             SqlZahl(Hoch) & ", " & _
+             SqlZahl(Breit) & ", " & _
+             SqlZahl(Tief) & ", " & _
              "'" & SqlText(ArtBezKurz) & "', " & _
-             PLPreis1 & ", " & _
-             PLPreis2 & ", " & _
+             SqlZahl(PLPreis1) & ", " & _
+             SqlZahl(PLPreis2) & ", " & _
              "'" & SqlText(AnzPackstuecke) & "', " & _
              TempSelect & ", " & _
              "'" & SqlText(Artikelgruppe) & "', " & _
              "'" & SqlText(ErsatzArNo) & "', " & _
-             MengeVPE & ", " & _
+             SqlZahl(MengeVPE) & ", " & _
              "'" & SqlText(Grundpreis4Euro) & "', " & _
              "'" & SqlText(Grundpreis5Euro) & "', " & _
              "'" & SqlText(Grundpreis6Euro) & "', " & _
              "'" & SqlText(Warengruppe2) & "', " & _
-             Grundpreis1Prozent & ", " & _
-             Grundpreis2Prozent & ", " & _
-             Grundpreis3Prozent & ", " & _
-             Grundpreis4Prozent & ", " & _
-             Grundpreis5Prozent & ", " & _
-             Grundpreis6Prozent & ", " & _
+             SqlZahl(Grundpreis1Prozent) & ", " & _
+             SqlZahl(Grundpreis2Prozent) & ", " & _
+             SqlZahl(Grundpreis3Prozent) & ", " & _
+             SqlZahl(Grundpreis4Prozent) & ", " & _
+             SqlZahl(Grundpreis5Prozent) & ", " & _
+             SqlZahl(Grundpreis6Prozent) & ", " & _
              "'" & SqlText(Hersteller) & "', " & _
              ShopJN & ", " & _
-             NeuerVK1 & ", " & _
-              NeuerVK2 & ", " & _
-             NeuerVK3 & ", " & _
-             NeuerVK4 & ", " & _
-             NeuerVK5 & ", " & _
-             NeuerVK6 & ", " & _
-             "'" & NeuerVKGueltigAb & "', " & _
+             SqlZahl(NeuerVK1) & ", " & _
+              SqlZahl(NeuerVK2) & ", " & _
+             SqlZahl(NeuerVK3) & ", " & _
+             SqlZahl(NeuerVK4) & ", " & _
+             SqlZahl(NeuerVK5) & ", " & _
+             SqlZahl(NeuerVK6) & ", " & _
+             "'" & SqlDatum(NeuerVKGueltigAb) & "', " & _
              EOL & ", " & _
-             dblDurchschnittspreis & ", " & _
+             SqlZahl(dblDurchschnittspreis) & ", " & _
              "'" & SqlText(Durchschnittspreis) & "', " & _
              PCSImportJN & ", " & _
              "'" & SqlText(WWW) & "', " & _
@@ -215,15 +215,15 @@ Partial Public Class artikel
              HauptLieferant & ", " & _
                "'" & SqlText(Kostenträger) & "', " & _
                "'" & SqlText(PfadBilderWAWI) & "', " & _
-                              dblLIFO & ", " & _
+                              SqlZahl(dblLIFO) & ", " & _
                                "'" & SqlText(TempText) & "', " & _
-                              NettoGewicht & ", " & _
-                               EARGewicht & ", " & _
-                              VerpGewichtPapier & ", " & _
-                               VerpGewichtFolie & ", " & _
-                               VerpGewichtMetall & ", " & _
-                              dblBestandSoll & ", " & _
-                              dblFIFO & ", " & _
+                              SqlZahl(NettoGewicht) & ", " & _
+                               SqlZahl(EARGewicht) & ", " & _
+                              SqlZahl(VerpGewichtPapier) & ", " & _
+                               SqlZahl(VerpGewichtFolie) & ", " & _
+                               SqlZahl(VerpGewichtMetall) & ", " & _
+                              SqlZahl(dblBestandSoll) & ", " & _
+                              SqlZahl(dblFIFO) & ", " & _
                               TempJaNein & ", " & _
                               "'" & SqlText(VK_CHF) & "', " & _
                               "'" & SqlText(VK_USD) & "', " & _
@@ -232,12 +232,12 @@ Partial Public Class artikel
                                   "'" & SqlText(Endverbraucher_USD) & "', " & _
                                   "'" & SqlText(TEMPBestLager) & "', " & _
                                   "'" & SqlText(Zubehoergruppe) & "', " & _
-                               dblMittlerer24Mon & ", " & _
+                               SqlZahl(dblMittlerer24Mon) & ", " & _
                               intrahandel_export_jn & ", " & _
                                "'" & SqlText(EARKategorie) & "', " & _
                                 "'" & SqlText(EARRücklaufquote) & "', " & _
                                  "'" & SqlText(EARLebensdauer) & "', " & _
-                              EAREntsorgungskosten & ", " & _
+                              SqlZahl(EAREntsorgungskosten) & ", " & _
                               EARArtikelJN & ", " & _
                                 "'" & SqlText(Notiz) & "', " & _
                               SonderartikelJN & ", " & _
@@ -259,23 +259,23 @@ Partial Public Class artikel
                              Preisliste18 & ", " & _
                              Preisliste19 & ", " & _
                              Preisliste20 & ", " & _
-                            dblLegierungszuschlag & ", " & _
-                               dblMindermengenzuschlag & ", " & _
+                            SqlZahl(dblLegierungszuschlag) & ", " & _
+                               SqlZahl(dblMindermengenzuschlag) & ", " & _
                                WartungspflichtJN & ", " & _
-               ProfilZylinderLaenge & ", " & _
+               SqlZahl(ProfilZylinderLaenge) & ", " & _
                "'" & SqlText(Endverbraucher_KD1) & "', " & _
                "'" & SqlText(Endverbraucher_KD2) & "', " & _
                "'" & SqlText(Endverbraucher_KD3) & "', " & _
                "'" & SqlText(Endverbraucher_KD4) & "', " & _
                "'" & SqlText(Endverbraucher_KD5) & "', " & _
                "'" & SqlText(Endverbraucher_KD6) & "', " & _
-               DurchschittVerkaufMenge & ", " & _
-               Reichweite & ", " & _
+               SqlZahl(DurchschittVerkaufMenge) & ", " & _
+               SqlZahl(Reichweite) & ", " & _
                VariantenUeberschrift1 & ", " & _
                VariantenUeberschrift2 & ", " & _
                "'" & SqlText(AusschreibungsTextKurz) & "', " & _
              "'" & SqlText(AusschreibungsTextLang) & "', " & _
-             "'" & LetzteInventur & "');"
+             "'" & SqlDatum(LetzteInventur) & "');"
 
 
         Else
@@ -292,9 +292,9 @@ Partial Public Class artikel
             "Ertragskonten = '" & SqlText(Ertragskonten) & "', " & _
             "ErtragskontenText = '" & SqlText(ErtragskontenText) & "', " & _
             "Geändert_Von = '" & SqlText(Geändert_Von) & "', " & _
-            "Geändert_Am = '" & Geändert_Am & "', " & _
+            "Geändert_Am = '" & SqlDatum(Geändert_Am) & "', " & _
             "Angelegt_Von = '" & SqlText(Angelegt_Von) & "', " & _
-            "Angelegt_Am = '" & Angelegt_Am & "', " & _
+            "Angelegt_Am = '" & SqlDatum(Angelegt_Am) & "', " & _
             "Kundennnummer = " & Kundennnummer & ", " & _
             "Kundenname = '" & SqlText(Kundenname) & "', " & _
             "Matchcode = '" & SqlText(Matchcode) & "', " & _
@@ -325,8 +325,8 @@ Partial Public Class artikel
             "Untervariante = " & Untervariante & ", " & _
             "WEBExport = " & WEBExport & ", " & _
             "TEMP = " & TEMP & ", " & _
-            "dblEKDM = " & dblEKDM & ", " & _
-            "dblEKEuro = " & dblEKEuro & ", " & _
+            "dblEKDM = " & SqlZahl(dblEKDM) & ", " & _
+            "dblEKEuro = " & SqlZahl(dblEKEuro) & ", " & _
             "Variantennummer2 = '" & SqlText(Variantennummer2) & "', " & _
             "Variantennummer1 = '" & SqlText(Variantennummer1) & "', " & _
             "Bestand = '" & SqlText(Bestand) & "', " & _
@@ -336,11 +336,11 @@ Partial Public Class artikel
             "Warenzollnummer = '" & SqlText(Warenzollnummer) & "', " & _
             "Preisliste = " & Preisliste & ", " & _
             "SeriennummerJN = " & SeriennummerJN & ", " & _
-            "dblPreisDEM = " & dblPreisDEM & ", " & _
-            "dblPreisEUR = " & dblPreisEUR & ", " & _
+            "dblPreisDEM = " & SqlZahl(dblPreisDEM) & ", " & _
+            "dblPreisEUR = " & SqlZahl(dblPreisEUR) & ", " & _
             "LBewertung = " & LBewertung & ", " & _
             "Lagerbewertung = '" & SqlText(Lagerbewertung) & "', " & _
-            "dblLagerbewertung = " & dblLagerbewertung & ", " & _
+            "dblLagerbewertung = " & SqlZahl(dblLagerbewertung) & ", " & _
             "GesamtRabatt = " & GesamtRabatt & ", " & _
             "ME_X_Stueck = " & ME_X_Stueck & ", " & _
             "LBewertung2 = " & LBewertung2 & ", " & _
@@ -375,16 +375,16 @@ Partial Public Class artikel
             "SonstigesMemo09 = '" & SqlText(SonstigesMemo09) & "', " & _
             "SonstigesMemo10 = '" & SqlText(SonstigesMemo10) & "', " & _
             "HauptArtikelJN = " & HauptArtikelJN & ", " & _
-            "dblBestand = " & dblBestand & ", " & _
-            "dblMinBestand = " & dblMinBestand & ", " & _
-            "dblAuftragBestand = " & dblAuftragBestand & ", " & _
-            "dblTotalBestand = " & dblTotalBestand & ", " & _
-            "dblProduktionBestand = " & dblProduktionBestand & ", " & _
-            "dblBestelltBestand = " & dblBestelltBestand & ", " & _
+            "dblBestand = " & SqlZahl(dblBestand) & ", " & _
+            "dblMinBestand = " & SqlZahl(dblMinBestand) & ", " & _
+            "dblAuftragBestand = " & SqlZahl(dblAuftragBestand) & ", " & _
+            "dblTotalBestand = " & SqlZahl(dblTotalBestand) & ", " & _
+            "dblProduktionBestand = " & SqlZahl(dblProduktionBestand) & ", " & _
+            "dblBestelltBestand = " & SqlZahl(dblBestelltBestand) & ", " & _
             "BarCode = '" & SqlText(BarCode) & "', " & _
             "EANCode = '" & SqlText(EANCode) & "', " & _
             "products_id = " & products_id & ", " & _
-            "dblBestellt = " & dblBestellt & ", " & _
+            "dblBestellt = " & SqlZahl(dblBestellt) & ", " & _
             "Bestellnummern = '" & SqlText(Bestellnummern) & "', " & _
             "Option1 = " & Option1 & ", " & _
             "Option2 = " & Option2 & ", " & _
@@ -392,7 +392,7 @@ Partial Public Class artikel
             "Option4 = " & Option4 & ", " & _
             "Option5 = " & Option5 & ", " & _
             "Gewicht = " & Gewicht & ", " & _
-            "SollBestand = " & SollBestand & ", " & _
+            "SollBestand = " & SqlZahl(SollBestand) & ", " & _
             "Verpackung = '" & SqlText(Verpackung) & "', " & _
             "Stueck = " & Stueck & ", " & _
             "Herstellernummer = '" & SqlText(Herstellernummer) & "', " & _
@@ -402,48 +402,48 @@ Partial Public Class artikel
             "Preisliste4 = " & Preisliste4 & ", " & _
             "Preisliste5 = " & Preisliste5 & ", " & _
             "Kontonummer = '" & SqlText(Kontonummer) & "', " & _
-            "EKMin = " & EKMin & ", " & _
-            "EKMax = " & EKMax & ", " & _
-            "EKMittel1 = " & EKMittel1 & ", " & _
-            "EKMittel2 = " & EKMittel2 & ", " & _
-            "EKLast = " & EKLast & ", " & _
-            "PreisTemp = " & PreisTemp & ", " & _
-            "Inventar = " & Inventar & ", " & _
-            "InventarAlt = " & InventarAlt & ", " & _
-            "InventarFaktor = " & InventarFaktor & ", " & _
-            "Rabattgruppe = " & Rabattgruppe & ", " & _
-            "Hoch = " & Hoch & ", " & _
-            "Breit = " & Breit & ", " & _
-            "Tief = " & Tief & ", " & _
+            "EKMin = " & SqlZahl(EKMin) & ", " & _
+            "EKMax = " & SqlZahl(EKMax) & ", " & _
+            "EKMittel1 = " & SqlZahl(EKMittel1) & ", " & _
+            "EKMittel2 = " & SqlZahl(EKMittel2) & ", " & _
+            "EKLast = " & SqlZahl(EKLast) & ", " & _
+            "PreisTemp = " & SqlZahl(PreisTemp) & ", " & _
+            "Inventar = " & SqlZahl(Inventar) & ", " & _
+            "InventarAlt = " & SqlZahl(InventarAlt) & ", " & _
+            "InventarFaktor = " & SqlZahl(InventarFaktor) & ", " & _
+            "Rabattgruppe = " & SqlZahl(Rabattgruppe) & ", " & _
+            "Hoch = " & SqlZahl(Hoch) & ", " & _
+            "Breit = " & SqlZahl(Breit) & ", " & _
+            "Tief = " & SqlZahl(Tief) & ", " & _
             "ArtBezKurz = '" & SqlText(ArtBezKurz) & "', " & _
-            "PLPreis1 = " & PLPreis1 & ", " & _
-            "PLPreis2 = " & PLPreis2 & ", " & _
+            "PLPreis1 = " & SqlZahl(PLPreis1) & ", " & _
+            "PLPreis2 = " & SqlZahl(PLPreis2) & ", " & _
             "AnzPackstuecke = '" & SqlText(AnzPackstuecke) & "', " & _
             "TempSelect = " & TempSelect & ", " & _
              "Artikelgruppe = '" & SqlText(Artikelgruppe) & "', " & _
              "ErsatzArNo = '" & SqlText(ErsatzArNo) & "', " & _
-            "MengeVPE = " & MengeVPE & ", " & _
+            "MengeVPE = " & SqlZahl(MengeVPE) & ", " & _
             "Grundpreis4Euro = '" & SqlText(Grundpreis4Euro) & "', " & _
             "Grundpreis5Euro = '" & SqlText(Grundpreis5Euro) & "', " & _
             "Grundpreis6Euro = '" & SqlText(Grundpreis6Euro) & "', " & _
             "Warengruppe2 = '" & SqlText(Warengruppe2) & "', " & _
-            "Grundpreis1Prozent = " & Grundpreis1Prozent & ", " & _
-            "Grundpreis2Prozent = " & Grundpreis2Prozent & ", " & _
-            "Grundpreis3Prozent = " & Grundpreis3Prozent & ", " & _
-            "Grundpreis4Prozent = " & Grundpreis4Prozent & ", " & _
-            "Grundpreis5Prozent = " & Grundpreis5Prozent & ", " & _
-            "Grundpreis6Prozent = " & Grundpreis6Prozent & ", " & _
+            "Grundpreis1Prozent = " & SqlZahl(Grundpreis1Prozent) & ", " & _
+            "Grundpreis2Prozent = " & SqlZahl(Grundpreis2Prozent) & ", " & _
+            "Grundpreis3Prozent = " & SqlZahl(Grundpreis3Prozent) & ", " & _
+            "Grundpreis4Prozent = " & SqlZahl(Grundpreis4Prozent) & ", " & _
+            "Grundpreis5Prozent = " & SqlZahl(Grundpreis5Prozent) & ", " & _
+            "Grundpreis6Prozent = " & SqlZahl(Grundpreis6Prozent) & ", " & _
             "Hersteller = '" & SqlText(Hersteller) & "', " & _
             "ShopJN = " & ShopJN & ", " & _
-            "NeuerVK1 = " & NeuerVK1 & ", " & _
-             "NeuerVK2 = " & NeuerVK2 & ", " & _
-            "NeuerVK3 = " & NeuerVK3 & ", " & _
-            "NeuerVK4 = " & NeuerVK4 & ", " & _
-            "NeuerVK5 = " & NeuerVK5 & ", " & _
-            "NeuerVK6 = " & NeuerVK6 & ", " & _
-            "NeuerVKGueltigAb = '" & NeuerVKGueltigAb & "', " & _
+            "NeuerVK1 = " & SqlZahl(NeuerVK1) & ", " & _
+             "NeuerVK2 = " & SqlZahl(NeuerVK2) & ", " & _
+            "NeuerVK3 = " & SqlZahl(NeuerVK3) & ", " & _
+            "NeuerVK4 = " & SqlZahl(NeuerVK4) & ", " & _
+            "NeuerVK5 = " & SqlZahl(NeuerVK5) & ", " & _
+            "NeuerVK6 = " & SqlZahl(NeuerVK6) & ", " & _
+            "NeuerVKGueltigAb = '" & SqlDatum(NeuerVKGueltigAb) & "', " & _
             "EOL = " & EOL & ", " & _
-             "dblDurchschnittspreis = " & dblDurchschnittspreis & ", " & _
+             "dblDurchschnittspreis = " & SqlZahl(dblDurchschnittspreis) & ", " & _
              "Durchschnittspreis = '" & SqlText(Durchschnittspreis) & "', " & _
              "PCSImportJN = " & PCSImportJN & ", " & _
              "WWW = '" & SqlText(WWW) & "', " & _
@@ -467,15 +467,15 @@ Partial Public Class artikel
              "HauptLieferant = " & HauptLieferant & ", " & _
              "Kostenträger = '" & SqlText(Kostenträger) & "', " & _
              "PfadBilderWAWI = '" & SqlText(PfadBilderWAWI) & "', " & _
-                              "dblLIFO = " & dblLIFO & ", " & _
+                              "dblLIFO = " & SqlZahl(dblLIFO) & ", " & _
                                "TempText = '" & SqlText(TempText) & "', " & _
-                              "NettoGewicht = " & NettoGewicht & ", " & _
-                               "EARGewicht = " & EARGewicht & ", " & _
-                              "VerpGewichtPapier = " & VerpGewichtPapier & ", " & _
-                               "VerpGewichtFolie = " & VerpGewichtFolie & ", " & _
-                               "VerpGewichtMetall = " & VerpGewichtMetall & ", " & _
-                              "dblBestandSoll = " & dblBestandSoll & ", " & _
-                              "dblFIFO = " & dblFIFO & ", " & _
+                              "NettoGewicht = " & SqlZahl(NettoGewicht) & ", " & _
+                               "EARGewicht = " & SqlZahl(EARGewicht) & ", " & _
+                              "VerpGewichtPapier = " & SqlZahl(VerpGewichtPapier) & ", " & _
+                               "VerpGewichtFolie = " & SqlZahl(VerpGewichtFolie) & ", " & _
+                               "VerpGewichtMetall = " & SqlZahl(VerpGewichtMetall) & ", " & _
+                              "dblBestandSoll = " & SqlZahl(dblBestandSoll) & ", " & _
+                              "dblFIFO = " & SqlZahl(dblFIFO) & ", " & _
                               "TempJaNein = " & TempJaNein & ", " & _
                               "VK_CHF = '" & SqlText(VK_CHF) & "', " & _
                               "VK_USD = '" & SqlText(VK_USD) & "', " & _
@@ -484,12 +484,12 @@ Partial Public Class artikel
                                   "Endverbraucher_USD = '" & SqlText(Endverbraucher_USD) & "', " & _
                                   "TEMPBestLager = '" & SqlText(TEMPBestLager) & "', " & _
                                   "Zubehoergruppe = '" & SqlText(Zubehoergruppe) & "', " & _
-                               "dblMittlerer24Mon = " & dblMittlerer24Mon & ", " & _
+                               "dblMittlerer24Mon = " & SqlZahl(dblMittlerer24Mon) & ", " & _
                               "intrahandel_export_jn = " & intrahandel_export_jn & ", " & _
                                "EARKategorie = '" & SqlText(EARKategorie) & "', " & _
                                 "EARRücklaufquote = '" & SqlText(EARRücklaufquote) & "', " & _
                                  "EARLebensdauer = '" & SqlText(EARLebensdauer) & "', " & _
-                              "EAREntsorgungskosten = " & EAREntsorgungskosten & ", " & _
+                              "EAREntsorgungskosten = " & SqlZahl(EAREntsorgungskosten) & ", " & _
                               "EARArtikelJN = " & EARArtikelJN & ", " & _
                                "Notiz = '" & SqlText(Notiz) & "', " & _
                               "SonderartikelJN = " & SonderartikelJN & ", " & _
@@ -511,23 +511,23 @@ Partial Public Class artikel
                                   "Preisliste18 = " & Preisliste18 & ", " & _
                                   "Preisliste19 = " & Preisliste19 & ", " & _
                                   "Preisliste20 = " & Preisliste20 & ", " & _
-                              "dblLegierungszuschlag = " & dblLegierungszuschlag & ", " & _
-                               "dblMindermengenzuschlag = " & dblMindermengenzuschlag & ", " & _
+                              "dblLegierungszuschlag = " & SqlZahl(dblLegierungszuschlag) & ", " & _
+                               "dblMindermengenzuschlag = " & SqlZahl(dblMindermengenzuschlag) & ", " & _
                                "WartungspflichtJN = " & WartungspflichtJN & ", " & _
-              "ProfilZylinderLaenge = " & ProfilZylinderLaenge & ", " & _
+              "ProfilZylinderLaenge = " & SqlZahl(ProfilZylinderLaenge) & ", " & _
               "Endverbraucher_KD1 = '" & SqlText(Endverbraucher_KD1) & "', " & _
               "Endverbraucher_KD2 = '" & SqlText(Endverbraucher_KD2) & "', " & _
               "Endverbraucher_KD3 = '" & SqlText(Endverbraucher_KD3) & "', " & _
               "Endverbraucher_KD4 = '" & SqlText(Endverbraucher_KD4) & "', " & _
               "Endverbraucher_KD5 = '" & SqlText(Endverbraucher_KD5) & "', " & _
               "Endverbraucher_KD6 = '" & SqlText(Endverbraucher_KD6) & "', " & _
-              "DurchschittVerkaufMenge = " & DurchschittVerkaufMenge & ", " & _
-              "Reichweite = " & Reichweite & ", " & _
+              "DurchschittVerkaufMenge = " & SqlZahl(DurchschittVerkaufMenge) & ", " & _
+              "Reichweite = " & SqlZahl(Reichweite) & ", " & _
               "VariantenUeberschrift1 = " & VariantenUeberschrift1 & ", " & _
               "VariantenUeberschrift2 = " & VariantenUeberschrift2 & ", " & _
               "AusschreibungsTextKurz = '" & SqlText(AusschreibungsTextKurz) & "', " & _
             "AusschreibungsTextLang = '" & SqlText(AusschreibungsTextLang) & "', " & _
-            "LetzteInventur = '" & LetzteInventur & "' " & _
+            "LetzteInventur = '" & SqlDatum(LetzteInventur) & "' " & _
             "WHERE Nummer = " & Nummer & ";"
 
         End If
