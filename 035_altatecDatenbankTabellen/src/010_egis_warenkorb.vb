@@ -366,10 +366,10 @@ Public Class egeko_pos
                 Me.Nummer = Zaehler.ZählerID("egeko_pos")
             End If
             SQLUpIn = String.Format("INSERT INTO egeko_pos(Nummer, EgekoKopfNummer, ALTATECAngebotPosNummer, additional_fee, additional_payment, hmv_number, own_contribution, pharma_central_number, service_indicator, legs, serial_number, supply_period_from, supply_period_until, pool_number, edv_number) VALUES ({0}, {1}, {2}, {3}, {4}, '{5}', {6}, '{7}', '{8}', '{9}', '{10}', '{11}', '{12}', '{13}', '{14}');",
-                            Nummer, EgekoKopfNummer, ALTATECAngebotPosNummer, additional_fee, additional_payment, SqlText(hmv_number), own_contribution, SqlText(pharma_central_number), SqlText(service_indicator), SqlText(legs), SqlText(serial_number), supply_period_from, supply_period_until, SqlText(pool_number), SqlText(edv_number))
+                            Nummer, EgekoKopfNummer, ALTATECAngebotPosNummer, additional_fee, SqlZahl(additional_payment), SqlText(hmv_number), SqlZahl(own_contribution), SqlText(pharma_central_number), SqlText(service_indicator), SqlText(legs), SqlText(serial_number), SqlDatum(supply_period_from), SqlDatum(supply_period_until), SqlText(pool_number), SqlText(edv_number))
         Else
             SQLUpIn = String.Format("UPDATE egeko_pos SET Nummer = {0}, EgekoKopfNummer = {1}, ALTATECAngebotPosNummer = {2}, additional_fee = {3}, additional_payment = {4}, hmv_number = '{5}', own_contribution = {6}, pharma_central_number = '{7}', service_indicator = '{8}', legs = '{9}', serial_number = '{10}', supply_period_from = '{11}', supply_period_until = '{12}', pool_number = '{13}', edv_number = '{14}' WHERE Nummer = {15};",
-                         Nummer, EgekoKopfNummer, ALTATECAngebotPosNummer, additional_fee, additional_payment, SqlText(hmv_number), own_contribution, SqlText(pharma_central_number), SqlText(service_indicator), SqlText(legs), SqlText(serial_number), supply_period_from, supply_period_until, SqlText(pool_number), SqlText(edv_number), Nummer)
+                         Nummer, EgekoKopfNummer, ALTATECAngebotPosNummer, additional_fee, SqlZahl(additional_payment), SqlText(hmv_number), SqlZahl(own_contribution), SqlText(pharma_central_number), SqlText(service_indicator), SqlText(legs), SqlText(serial_number), SqlDatum(supply_period_from), SqlDatum(supply_period_until), SqlText(pool_number), SqlText(edv_number), Nummer)
         End If
 
         Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQLUpIn, Datenbank))
@@ -545,10 +545,10 @@ Public Class egis_warenkorb
                 Me.Nummer = Zaehler.ZählerID("egis_warenkorb")
             End If
             SQLUpIn = String.Format("INSERT INTO egis_warenkorb(Nummer, iArtikelnummer, dblMenge, EGIS_WarenkorbJN) VALUES ({0}, {1}, {2}, {3});",
-                            Nummer, iArtikelnummer, dblMenge, EGIS_WarenkorbJN)
+                            Nummer, iArtikelnummer, SqlZahl(dblMenge), EGIS_WarenkorbJN)
         Else
             SQLUpIn = String.Format("UPDATE egis_warenkorb SET Nummer = {0}, iArtikelnummer = {1}, dblMenge = {2}, EGIS_WarenkorbJN = {3} WHERE Nummer = {4};",
-                         Nummer, iArtikelnummer, dblMenge, EGIS_WarenkorbJN, Nummer)
+                         Nummer, iArtikelnummer, SqlZahl(dblMenge), EGIS_WarenkorbJN, Nummer)
         End If
 
         Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQLUpIn, Datenbank))

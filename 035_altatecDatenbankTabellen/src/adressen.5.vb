@@ -100,12 +100,12 @@ Partial Public Class adressen
         & "', '" & SqlText(Firmengroesse) _
         & "', '" & SqlText(Vertreter) _
         & "', '" & SqlText(Geändert_von) _
-        & "', '" & Geändert_am _
+        & "', '" & SqlDatum(Geändert_am) _
         & "', '" & SqlText(Angelegt_von) _
-        & "', '" & Angelegt_am _
+        & "', '" & SqlDatum(Angelegt_am) _
         & "', " & Serienbrief _
         & ", '" & SqlText(Zahlungsbedingungen) _
-        & "', " & Rabatt1 _
+        & "', " & SqlZahl(Rabatt1) _
         & ", " & Rabatt2 _
         & ", " & Rabatt3 _
         & ", " & Rabatt4 _
@@ -130,7 +130,7 @@ Partial Public Class adressen
         & "', '" & SqlText(Kontakt) _
         & "', '" & SqlText(BasisNr) _
         & "', '" & SqlText(LetzteAktion_Von) _
-        & "', '" & LetzteAktion_AM _
+        & "', '" & SqlDatum(LetzteAktion_AM) _
         & "', '" & SqlText(USTID) _
         & "', '" & SqlText(Lieferbedingungen) _
         & "', '" & SqlText(Lieferart) _
@@ -157,17 +157,17 @@ Partial Public Class adressen
         & "', '" & SqlText(MwSt) _
         & "', " & Privat _
         & ", '" & SqlText(AuftragsMemo) _
-        & "', " & Kundennummer _
-        & ", " & Lieferantennummer _
+        & "', " & SqlZahl(Kundennummer) _
+        & ", " & SqlZahl(Lieferantennummer) _
         & ", " & FIBUKontonummer _
         & ", " & Zahlungsziel _
         & ", " & SkontoProzent _
         & ", " & SkontoZiel _
         & ", " & KHKKZ _
-        & ", " & ZahlWahrenumsatzVJ _
-        & ", " & ZahlWahrenumsatzLJ _
-        & ", " & ZahlWahrenumsatzGesamt _
-        & ", " & ZahlOffen _
+        & ", " & SqlZahl(ZahlWahrenumsatzVJ) _
+        & ", " & SqlZahl(ZahlWahrenumsatzLJ) _
+        & ", " & SqlZahl(ZahlWahrenumsatzGesamt) _
+        & ", " & SqlZahl(ZahlOffen) _
         & ", '" & SqlText(AuftragZusatzText) _
         & "', " & SonstigesJN01 _
         & ", " & SonstigesJN02 _
@@ -200,9 +200,9 @@ Partial Public Class adressen
         & "', '" & SqlText(SonstigesMemo09) _
         & "', '" & SqlText(SonstigesMemo10) _
         & "', " & BesuchenAlleXTage _
-        & ", '" & LetzterBesuch _
+        & ", '" & SqlDatum(LetzterBesuch) _
         & "', '" & SqlText(LetzterBesuchVon) _
-        & "', '" & NaechsterBesuch _
+        & "', '" & SqlDatum(NaechsterBesuch) _
         & "', '" & SqlText(TourGebiet) _
         & "', " & Ue48 _
         & ", " & Ue49 _
@@ -215,7 +215,7 @@ Partial Public Class adressen
         & "', '" & SqlText(CCStatus) _
         & "', " & CCSort _
         & ", " & CCNummer _
-        & ", '" & CCTermin _
+        & ", '" & SqlDatum(CCTermin) _
         & "', '" & SqlText(CCUser) _
         & "', '" & SqlText(AnredeA) _
         & "', '" & SqlText(Preisgruppe) _
@@ -228,13 +228,13 @@ Partial Public Class adressen
         & "', " & Ortszeit _
         & ", '" & SqlText(Steuernummer) _
         & "', " & RabattGruppe _
-        & ", '" & SonstigesDate01 _
-        & "', '" & SonstigesDate02 _
-        & "', " & SonstigesDouble02 _
-        & ", " & SonstigesDouble01 _
-        & ", '" & SonstigesDate03 _
-        & "', '" & SonstigesDate04 _
-        & "', " & TransportversProzenz _
+        & ", '" & SqlDatum(SonstigesDate01) _
+        & "', '" & SqlDatum(SonstigesDate02) _
+        & "', " & SqlZahl(SonstigesDouble02) _
+        & ", " & SqlZahl(SonstigesDouble01) _
+        & ", '" & SqlDatum(SonstigesDate03) _
+        & "', '" & SqlDatum(SonstigesDate04) _
+        & "', " & SqlZahl(TransportversProzenz) _
         & ", " & SammelRechnungJN _
         & ", '" & SqlText(IBAN) _
         & "', '" & SqlText(BIC) _
@@ -252,19 +252,19 @@ Partial Public Class adressen
         & ", '" & SqlText(UnterAdressgruppe) _
         & "', '" & SqlText(Chance) _
         & "', " & SBJN _
-        & ", " & ZahlWahrenumsatzVVJ _
-        & ", " & ZahlWahrenumsatzVVVJ _
+        & ", " & SqlZahl(ZahlWahrenumsatzVVJ) _
+        & ", " & SqlZahl(ZahlWahrenumsatzVVVJ) _
         & ", '" & SqlText(LLieferbedingungen) _
         & "', '" & SqlText(LLieferart) _
         & "', '" & SqlText(LZahlungsbedingungen) _
         & "', '" & SqlText(Kundenstatus) _
         & "', " & KreditwuerdigJN _
-        & ", " & dblLiefSkontoTage _
-        & ", " & dblLiefSkontoProzent _
-        & ", " & dblLiefNettoTage _
-        & ", " & dblLiefGUmsatz _
-        & ", " & dblEKZoll _
-        & ", " & dblEKNebenkosten _
+        & ", " & SqlZahl(dblLiefSkontoTage) _
+        & ", " & SqlZahl(dblLiefSkontoProzent) _
+        & ", " & SqlZahl(dblLiefNettoTage) _
+        & ", " & SqlZahl(dblLiefGUmsatz) _
+        & ", " & SqlZahl(dblEKZoll) _
+        & ", " & SqlZahl(dblEKNebenkosten) _
         & ", '" & SqlText(TelefaxBuchhaltung) _
         & "', '" & SqlText(Soll) _
         & "', '" & SqlText(GeplanteSteigerung) _
@@ -279,16 +279,16 @@ Partial Public Class adressen
         & ", " & SStufe _
         & ", " & RngViaEmailJN _
         & ", '" & SqlText(RngEmailAdresse) _
-        & "', '" & SonstigesDatum01 _
-        & "', '" & SonstigesDatum02 _
-        & "', '" & SonstigesDatum03 _
-        & "', '" & SonstigesDatum04 _
-        & "', '" & SonstigesDatum05 _
+        & "', '" & SqlDatum(SonstigesDatum01) _
+        & "', '" & SqlDatum(SonstigesDatum02) _
+        & "', '" & SqlDatum(SonstigesDatum03) _
+        & "', '" & SqlDatum(SonstigesDatum04) _
+        & "', '" & SqlDatum(SonstigesDatum05) _
         & "', '" & SqlText(Niederlassung) _
-        & "', " & SonstigesDBL01 _
-        & ", " & SonstigesDBL02 _
-        & ", " & SonstigesDBL03 _
-        & ", " & SonstigesDBL04 _
+        & "', " & SqlZahl(SonstigesDBL01) _
+        & ", " & SqlZahl(SonstigesDBL02) _
+        & ", " & SqlZahl(SonstigesDBL03) _
+        & ", " & SqlZahl(SonstigesDBL04) _
         & ", " & altatecKundeJN _
         & ", " & altatecKundeJNaktiv _
         & ", " & emiswebKundeJN _
@@ -310,12 +310,12 @@ Partial Public Class adressen
         & "', '" & SqlText(WVZusatz) _
         & "', " & HasChanged _
         & ", " & SonstigesJN11 _
-        & ", " & dblMindestBestellWert _
-        & ", " & dblMindestverkaufsWert _
+        & ", " & SqlZahl(dblMindestBestellWert) _
+        & ", " & SqlZahl(dblMindestverkaufsWert) _
         & ", '" & SqlText(SonstigesText11) _
         & "', '" & SqlText(UPSKdNr) _
         & "', '" & SqlText(UPSQVNEmail) _
-        & "', '" & LetzteGN _
+        & "', '" & SqlDatum(LetzteGN) _
         & "', '" & SqlText(SonstigesText12) _
         & "');"
 
@@ -346,12 +346,12 @@ Partial Public Class adressen
                     & "', Firmengroesse = '" & SqlText(Firmengroesse) _
                     & "', Vertreter = '" & SqlText(Vertreter) _
                     & "', Geändert_von = '" & SqlText(Geändert_von) _
-                    & "', Geändert_am = '" & Geändert_am _
+                    & "', Geändert_am = '" & SqlDatum(Geändert_am) _
                     & "', Angelegt_von = '" & SqlText(Angelegt_von) _
-                    & "', Angelegt_am = '" & Angelegt_am _
+                    & "', Angelegt_am = '" & SqlDatum(Angelegt_am) _
                     & "', Serienbrief = " & Serienbrief _
                     & ", Zahlungsbedingungen = '" & SqlText(Zahlungsbedingungen) _
-                    & "', Rabatt1 = " & Rabatt1 _
+                    & "', Rabatt1 = " & SqlZahl(Rabatt1) _
                     & ", Rabatt2 = " & Rabatt2 _
                     & ", Rabatt3 = " & Rabatt3 _
                     & ", Rabatt4 = " & Rabatt4 _
@@ -376,7 +376,7 @@ Partial Public Class adressen
                     & "', Kontakt = '" & SqlText(Kontakt) _
                     & "', BasisNr = '" & SqlText(BasisNr) _
                     & "', LetzteAktion_Von = '" & SqlText(LetzteAktion_Von) _
-                    & "', LetzteAktion_AM = '" & LetzteAktion_AM _
+                    & "', LetzteAktion_AM = '" & SqlDatum(LetzteAktion_AM) _
                     & "', USTID = '" & SqlText(USTID) _
                     & "', Lieferbedingungen = '" & SqlText(Lieferbedingungen) _
                     & "', Lieferart = '" & SqlText(Lieferart) _
@@ -403,17 +403,17 @@ Partial Public Class adressen
                     & "', MwSt = '" & SqlText(MwSt) _
                     & "', Privat = " & Privat _
                     & ", AuftragsMemo = '" & SqlText(AuftragsMemo) _
-                    & "', Kundennummer = " & Kundennummer _
-                    & ", Lieferantennummer = " & Lieferantennummer _
+                    & "', Kundennummer = " & SqlZahl(Kundennummer) _
+                    & ", Lieferantennummer = " & SqlZahl(Lieferantennummer) _
                     & ", FIBUKontonummer = " & FIBUKontonummer _
                     & ", Zahlungsziel = " & Zahlungsziel _
                     & ", SkontoProzent = " & SkontoProzent _
                     & ", SkontoZiel = " & SkontoZiel _
                     & ", KHKKZ = " & KHKKZ _
-                    & ", ZahlWahrenumsatzVJ = " & ZahlWahrenumsatzVJ _
-                    & ", ZahlWahrenumsatzLJ = " & ZahlWahrenumsatzLJ _
-                    & ", ZahlWahrenumsatzGesamt = " & ZahlWahrenumsatzGesamt _
-                    & ", ZahlOffen = " & ZahlOffen _
+                    & ", ZahlWahrenumsatzVJ = " & SqlZahl(ZahlWahrenumsatzVJ) _
+                    & ", ZahlWahrenumsatzLJ = " & SqlZahl(ZahlWahrenumsatzLJ) _
+                    & ", ZahlWahrenumsatzGesamt = " & SqlZahl(ZahlWahrenumsatzGesamt) _
+                    & ", ZahlOffen = " & SqlZahl(ZahlOffen) _
                     & ", AuftragZusatzText = '" & SqlText(AuftragZusatzText) _
                     & "', SonstigesJN01 = " & SonstigesJN01 _
                     & ", SonstigesJN02 = " & SonstigesJN02 _
@@ -446,9 +446,9 @@ Partial Public Class adressen
                     & "', SonstigesMemo09 = '" & SqlText(SonstigesMemo09) _
                     & "', SonstigesMemo10 = '" & SqlText(SonstigesMemo10) _
                     & "', BesuchenAlleXTage = " & BesuchenAlleXTage _
-                    & ", LetzterBesuch = '" & LetzterBesuch _
+                    & ", LetzterBesuch = '" & SqlDatum(LetzterBesuch) _
                     & "', LetzterBesuchVon = '" & SqlText(LetzterBesuchVon) _
-                    & "', NaechsterBesuch = '" & NaechsterBesuch _
+                    & "', NaechsterBesuch = '" & SqlDatum(NaechsterBesuch) _
                     & "', TourGebiet = '" & SqlText(TourGebiet) _
                     & "', Ue48 = " & Ue48 _
                     & ", Ue49 = " & Ue49 _
@@ -461,7 +461,7 @@ Partial Public Class adressen
                     & "', CCStatus = '" & SqlText(CCStatus) _
                     & "', CCSort = " & CCSort _
                     & ", CCNummer = " & CCNummer _
-                    & ", CCTermin = '" & CCTermin _
+                    & ", CCTermin = '" & SqlDatum(CCTermin) _
                     & "', CCUser = '" & SqlText(CCUser) _
                     & "', AnredeA = '" & SqlText(AnredeA) _
                     & "', Preisgruppe = '" & SqlText(Preisgruppe) _
@@ -474,13 +474,13 @@ Partial Public Class adressen
                     & "', Ortszeit = " & Ortszeit _
                     & ", Steuernummer = '" & SqlText(Steuernummer) _
                     & "', RabattGruppe = " & RabattGruppe _
-                    & ", SonstigesDate01 = '" & SonstigesDate01 _
-                    & "', SonstigesDate02 = '" & SonstigesDate02 _
-                    & "', SonstigesDouble02 = " & SonstigesDouble02 _
-                    & ", SonstigesDouble01 = " & SonstigesDouble01 _
-                    & ", SonstigesDate03 = '" & SonstigesDate03 _
-                    & "', SonstigesDate04 = '" & SonstigesDate04 _
-                    & "', TransportversProzenz = " & TransportversProzenz _
+                    & ", SonstigesDate01 = '" & SqlDatum(SonstigesDate01) _
+                    & "', SonstigesDate02 = '" & SqlDatum(SonstigesDate02) _
+                    & "', SonstigesDouble02 = " & SqlZahl(SonstigesDouble02) _
+                    & ", SonstigesDouble01 = " & SqlZahl(SonstigesDouble01) _
+                    & ", SonstigesDate03 = '" & SqlDatum(SonstigesDate03) _
+                    & "', SonstigesDate04 = '" & SqlDatum(SonstigesDate04) _
+                    & "', TransportversProzenz = " & SqlZahl(TransportversProzenz) _
                     & ", SammelRechnungJN = " & SammelRechnungJN _
                     & ", IBAN = '" & SqlText(IBAN) _
                     & "', BIC = '" & SqlText(BIC) _
@@ -498,19 +498,19 @@ Partial Public Class adressen
                     & ", UnterAdressgruppe = '" & SqlText(UnterAdressgruppe) _
                     & "', Chance = '" & SqlText(Chance) _
                     & "', SBJN = " & SBJN _
-                    & ", ZahlWahrenumsatzVVJ = " & ZahlWahrenumsatzVVJ _
-                    & ", ZahlWahrenumsatzVVVJ = " & ZahlWahrenumsatzVVVJ _
+                    & ", ZahlWahrenumsatzVVJ = " & SqlZahl(ZahlWahrenumsatzVVJ) _
+                    & ", ZahlWahrenumsatzVVVJ = " & SqlZahl(ZahlWahrenumsatzVVVJ) _
                     & ", LLieferbedingungen = '" & SqlText(LLieferbedingungen) _
                     & "', LLieferart = '" & SqlText(LLieferart) _
                     & "', LZahlungsbedingungen = '" & SqlText(LZahlungsbedingungen) _
                     & "', Kundenstatus = '" & SqlText(Kundenstatus) _
                     & "', KreditwuerdigJN = " & KreditwuerdigJN _
-                    & ", dblLiefSkontoTage = " & dblLiefSkontoTage _
-                    & ", dblLiefSkontoProzent = " & dblLiefSkontoProzent _
-                    & ", dblLiefNettoTage = " & dblLiefNettoTage _
-                    & ", dblLiefGUmsatz = " & dblLiefGUmsatz _
-                    & ", dblEKZoll = " & dblEKZoll _
-                    & ", dblEKNebenkosten = " & dblEKNebenkosten _
+                    & ", dblLiefSkontoTage = " & SqlZahl(dblLiefSkontoTage) _
+                    & ", dblLiefSkontoProzent = " & SqlZahl(dblLiefSkontoProzent) _
+                    & ", dblLiefNettoTage = " & SqlZahl(dblLiefNettoTage) _
+                    & ", dblLiefGUmsatz = " & SqlZahl(dblLiefGUmsatz) _
+                    & ", dblEKZoll = " & SqlZahl(dblEKZoll) _
+                    & ", dblEKNebenkosten = " & SqlZahl(dblEKNebenkosten) _
                     & ", TelefaxBuchhaltung = '" & SqlText(TelefaxBuchhaltung) _
                     & "', Soll = '" & SqlText(Soll) _
                     & "', GeplanteSteigerung = '" & SqlText(GeplanteSteigerung) _
@@ -525,16 +525,16 @@ Partial Public Class adressen
                     & ", SStufe = " & SStufe _
                     & ", RngViaEmailJN = " & RngViaEmailJN _
                     & ", RngEmailAdresse = '" & SqlText(RngEmailAdresse) _
-                    & "', SonstigesDatum01 = '" & SonstigesDatum01 _
-                    & "', SonstigesDatum02 = '" & SonstigesDatum02 _
-                    & "', SonstigesDatum03 = '" & SonstigesDatum03 _
-                    & "', SonstigesDatum04 = '" & SonstigesDatum04 _
-                    & "', SonstigesDatum05 = '" & SonstigesDatum05 _
+                    & "', SonstigesDatum01 = '" & SqlDatum(SonstigesDatum01) _
+                    & "', SonstigesDatum02 = '" & SqlDatum(SonstigesDatum02) _
+                    & "', SonstigesDatum03 = '" & SqlDatum(SonstigesDatum03) _
+                    & "', SonstigesDatum04 = '" & SqlDatum(SonstigesDatum04) _
+                    & "', SonstigesDatum05 = '" & SqlDatum(SonstigesDatum05) _
                     & "', Niederlassung = '" & SqlText(Niederlassung) _
-                    & "', SonstigesDBL01 = " & SonstigesDBL01 _
-                    & ", SonstigesDBL02 = " & SonstigesDBL02 _
-                    & ", SonstigesDBL03 = " & SonstigesDBL03 _
-                    & ", SonstigesDBL04 = " & SonstigesDBL04 _
+                    & "', SonstigesDBL01 = " & SqlZahl(SonstigesDBL01) _
+                    & ", SonstigesDBL02 = " & SqlZahl(SonstigesDBL02) _
+                    & ", SonstigesDBL03 = " & SqlZahl(SonstigesDBL03) _
+                    & ", SonstigesDBL04 = " & SqlZahl(SonstigesDBL04) _
                     & ", altatecKundeJN = " & altatecKundeJN _
                     & ", altatecKundeJNaktiv = " & altatecKundeJNaktiv _
                     & ", emiswebKundeJN = " & emiswebKundeJN _
@@ -556,12 +556,12 @@ Partial Public Class adressen
                     & "', WVZusatz = '" & SqlText(WVZusatz) _
                     & "', HasChanged = " & HasChanged _
                     & ", SonstigesJN11 = " & SonstigesJN11 _
-                    & ", dblMindestBestellWert = " & dblMindestBestellWert _
-                    & ", dblMindestverkaufsWert = " & dblMindestverkaufsWert _
+                    & ", dblMindestBestellWert = " & SqlZahl(dblMindestBestellWert) _
+                    & ", dblMindestverkaufsWert = " & SqlZahl(dblMindestverkaufsWert) _
                     & ", SonstigesText11 = '" & SqlText(SonstigesText11) _
                     & "', UPSKdNr = '" & SqlText(UPSKdNr) _
                     & "', UPSQVNEmail = '" & SqlText(UPSQVNEmail) _
-                    & "', LetzteGN = '" & LetzteGN _
+                    & "', LetzteGN = '" & SqlDatum(LetzteGN) _
                     & "', SonstigesText12 = '" & SqlText(SonstigesText12) _
                     & "' WHERE ALTATECNummer = " & ALTATECNummer & ";"
 

@@ -218,7 +218,7 @@ End Property
 			If Me.Nummer = -1 Then Me.Nummer = New Global.altatec.Database.Database().ZählerID("")
             sSQL = "INSERT INTO arbeitsschrittartikel(Nummer, PosNummer, ArtikelNummer, Bemerkung1, Bemerkung2, Bemerkung3, AngelegtAm, AngelegtVon, Mitarbeiter) VALUES (" & _
                     Me.Nummer & _
-                    ", " & Me.PosNummer & _
+                    ", " & SqlZahl(Me.PosNummer) & _
                     ", " & Me.ArtikelNummer & _
                     ", '" & SqlText(Me.Bemerkung1) & _
                     "', '" & SqlText(Me.Bemerkung2) & _
@@ -229,7 +229,7 @@ End Property
 
 		Else
             sSQL = "UPDATE arbeitsschrittartikel SET Nummer = " & Me.Nummer & _
-                    ", PosNummer = " & Me.PosNummer & _
+                    ", PosNummer = " & SqlZahl(Me.PosNummer) & _
                     ", ArtikelNummer = " & Me.ArtikelNummer & _
                     ", Bemerkung1 = '" & SqlText(Me.Bemerkung1) & _
                     "', Bemerkung2 = '" & SqlText(Me.Bemerkung2) & _

@@ -237,9 +237,9 @@ End Property
                     "', '" & SqlText(Me.ArtikelBezeichnung) & _
                     "', " & Me.ALTATECNummer & _
                     ", '" & SqlText(Me.Firmenbezeichnung) & _
-                    "', " & Me.Menge & _
-                    ", " & Me.Preis & _
-                    ", '" & Me.Datum & _
+                    "', " & SqlZahl(Me.Menge) & _
+                    ", " & SqlZahl(Me.Preis) & _
+                    ", '" & SqlDatum(Me.Datum) & _
                     "', '" & SqlText(Me.RechnungsNummer) & "');"
 
 		Else
@@ -249,9 +249,9 @@ End Property
                     "', ArtikelBezeichnung = '" & SqlText(Me.ArtikelBezeichnung) & _
                     "', ALTATECNummer = " & Me.ALTATECNummer & _
                     ", Firmenbezeichnung = '" & SqlText(Me.Firmenbezeichnung) & _
-                    "', Menge = " & Me.Menge & _
-                    ", Preis = " & Me.Preis & _
-                    ", Datum = '" & Me.Datum & _
+                    "', Menge = " & SqlZahl(Me.Menge) & _
+                    ", Preis = " & SqlZahl(Me.Preis) & _
+                    ", Datum = '" & SqlDatum(Me.Datum) & _
                     "', RechnungsNummer = '" & SqlText(Me.RechnungsNummer) & _
                     "' WHERE nummer = " & Me.nummer & ";"
 		End If

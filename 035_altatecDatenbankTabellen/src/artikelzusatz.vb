@@ -1427,18 +1427,18 @@ Public Class artikelzusatz
                 SqlText(MEMO01) & "', '" &
                 SqlText(MEMO02) & "', '" &
                 SqlText(MEMO03) & "', " &
-                CStr(Kundenart1Betrag) & ", " &
-                CStr(Kundenart1Prozent) & ", " &
-                CStr(Kundenart2Betrag) & ", " &
-                CStr(Kundenart2Prozent) & ", " &
-                CStr(Kundenart3Betrag) & ", " &
-                CStr(Kundenart3Prozent) & ", " &
-                CStr(Kundenart4Betrag) & ", " &
-                CStr(Kundenart4Prozent) & ", " &
-                CStr(Kundenart5Betrag) & ", " &
-                CStr(Kundenart5Prozent) & ", " &
-                CStr(Kundenart6Betrag) & ", " &
-                CStr(Kundenart6Prozent) & ");"
+                SqlZahl(Kundenart1Betrag) & ", " &
+                SqlZahl(Kundenart1Prozent) & ", " &
+                SqlZahl(Kundenart2Betrag) & ", " &
+                SqlZahl(Kundenart2Prozent) & ", " &
+                SqlZahl(Kundenart3Betrag) & ", " &
+                SqlZahl(Kundenart3Prozent) & ", " &
+                SqlZahl(Kundenart4Betrag) & ", " &
+                SqlZahl(Kundenart4Prozent) & ", " &
+                SqlZahl(Kundenart5Betrag) & ", " &
+                SqlZahl(Kundenart5Prozent) & ", " &
+                SqlZahl(Kundenart6Betrag) & ", " &
+                SqlZahl(Kundenart6Prozent) & ");"
 
         Else
             sSql = "UPDATE artikelzusatz SET " &
@@ -1496,18 +1496,18 @@ Public Class artikelzusatz
                 "MEMO01 = '" & SqlText(MEMO01) & "', " &
                 "MEMO02 = '" & SqlText(MEMO02) & "', " &
                 "MEMO03 = '" & SqlText(MEMO03) & "', " &
-                "Kundenart1Betrag = " & CStr(Kundenart1Betrag) & ", " &
-                "Kundenart1Prozent = " & CStr(Kundenart1Prozent) & ", " &
-                "Kundenart2Betrag = " & CStr(Kundenart2Betrag) & ", " &
-                "Kundenart2Prozent = " & CStr(Kundenart2Prozent) & ", " &
-                "Kundenart3Betrag = " & CStr(Kundenart3Betrag) & ", " &
-                "Kundenart3Prozent = " & CStr(Kundenart3Prozent) & ", " &
-                "Kundenart4Betrag = " & CStr(Kundenart4Betrag) & ", " &
-                "Kundenart4Prozent = " & CStr(Kundenart4Prozent) & ", " &
-                "Kundenart5Betrag = " & CStr(Kundenart5Betrag) & ", " &
-                "Kundenart5Prozent = " & CStr(Kundenart5Prozent) & ", " &
-                "Kundenart6Betrag = " & CStr(Kundenart6Betrag) & ", " &
-                "Kundenart6Prozent = " & CStr(Kundenart6Prozent) & " WHERE Nummer = " & CStr(Nummer) & ";"
+                "Kundenart1Betrag = " & SqlZahl(Kundenart1Betrag) & ", " &
+                "Kundenart1Prozent = " & SqlZahl(Kundenart1Prozent) & ", " &
+                "Kundenart2Betrag = " & SqlZahl(Kundenart2Betrag) & ", " &
+                "Kundenart2Prozent = " & SqlZahl(Kundenart2Prozent) & ", " &
+                "Kundenart3Betrag = " & SqlZahl(Kundenart3Betrag) & ", " &
+                "Kundenart3Prozent = " & SqlZahl(Kundenart3Prozent) & ", " &
+                "Kundenart4Betrag = " & SqlZahl(Kundenart4Betrag) & ", " &
+                "Kundenart4Prozent = " & SqlZahl(Kundenart4Prozent) & ", " &
+                "Kundenart5Betrag = " & SqlZahl(Kundenart5Betrag) & ", " &
+                "Kundenart5Prozent = " & SqlZahl(Kundenart5Prozent) & ", " &
+                "Kundenart6Betrag = " & SqlZahl(Kundenart6Betrag) & ", " &
+                "Kundenart6Prozent = " & SqlZahl(Kundenart6Prozent) & " WHERE Nummer = " & CStr(Nummer) & ";"
 
         End If
         Return System.Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sSql, Datenbank))

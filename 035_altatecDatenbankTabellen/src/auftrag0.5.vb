@@ -270,7 +270,7 @@ Partial Public Class auftrag0
         ") VALUES (" &
             Nummer & ", " &
             Auftragsnummer & ", '" &
-            BestellDatumKunde & "', '" &
+            SqlDatum(BestellDatumKunde) & "', '" &
             Rechnungsnummer & "', " &
             Mahnstufe & ", '" &
             Auftragstext1 & "', " &
@@ -285,7 +285,7 @@ Partial Public Class auftrag0
             OrtUndDatum & "', '" &
             DruckAnwender & "', '" &
             Zahlungsbedingungen & "', " &
-            Rabatt1 & ", " &
+            SqlZahl(Rabatt1) & ", " &
             Rabatt2 & ", " &
             Rabatt3 & ", " &
             Rabatt4 & ", '" &
@@ -293,7 +293,7 @@ Partial Public Class auftrag0
             Lieferbedingungen & "', '" &
             Lieferart & "', '" &
             Lieferwoche & "', '" &
-            Liefertag & "', '" &
+            SqlDatum(Liefertag) & "', '" &
             Nettowert & "', '" &
             NettowertEuro & "', '" &
             Portowert & "', '" &
@@ -304,23 +304,23 @@ Partial Public Class auftrag0
             MwStBetragDM & "', '" &
             MwStBetragEuro & "', '" &
             Bearbeiter & "', '" &
-            RngDruckDatum & "', '" &
-            AuftragsbDruckDatum & "', '" &
-            LieferDruckDatum & "', '" &
-            Mahnung1DruckDatum & "', '" &
-            Mahnung2DruckDatum & "', '" &
-            Mahnung3DruckDatum & "', '" &
-            Mahnung4DruckDatum & "', '" &
-            GutschriftDruckDatum & "', " &
+            SqlDatum(RngDruckDatum) & "', '" &
+            SqlDatum(AuftragsbDruckDatum) & "', '" &
+            SqlDatum(LieferDruckDatum) & "', '" &
+            SqlDatum(Mahnung1DruckDatum) & "', '" &
+            SqlDatum(Mahnung2DruckDatum) & "', '" &
+            SqlDatum(Mahnung3DruckDatum) & "', '" &
+            SqlDatum(Mahnung4DruckDatum) & "', '" &
+            SqlDatum(GutschriftDruckDatum) & "', " &
             Abgeschlossen & ", " &
             Geliefert & ", " &
             Berechnet & ", " &
             Bezahlt & ", '" &
             Geändert_Von & "', '" &
-            Geändert_Am & "', '" &
+            SqlDatum(Geändert_Am) & "', '" &
             Angelegt_Von & "', '" &
-            Angelegt_Am & "', '" &
-            Angelegt_Am2 & "', '" &
+            SqlDatum(Angelegt_Am) & "', '" &
+            SqlDatum(Angelegt_Am2) & "', '" &
             Angebot1 & "', '" &
             Angebot2 & "', '" &
             Auftrag1 & "', '" &
@@ -339,7 +339,7 @@ Partial Public Class auftrag0
             Mahnung3_2 & "', '" &
             Mahnung4_1 & "', '" &
             Mahnung4_2 & "', '" &
-            Bezahlt_Am & "', '" &
+            SqlDatum(Bezahlt_Am) & "', '" &
             BezahltBetragDM & "', '" &
             BezahltBetragEuro & "', '" &
             BezahltBetragProzent & "', '" &
@@ -368,18 +368,18 @@ Partial Public Class auftrag0
             OffenBetragEuro & "', '" &
             Trackingnummer & "', " &
             Ueberfaellig & ", " &
-            dblDruckBrutto & ", " &
-            dblDruckNetto & ", " &
-            dblDruckOffen & ", " &
-            dblDruckBruttoEuro & ", " &
-            dblDruckNettoEuro & ", " &
-            dblDruckOffenEuro & ", '" &
+            SqlZahl(dblDruckBrutto) & ", " &
+            SqlZahl(dblDruckNetto) & ", " &
+            SqlZahl(dblDruckOffen) & ", " &
+            SqlZahl(dblDruckBruttoEuro) & ", " &
+            SqlZahl(dblDruckNettoEuro) & ", " &
+            SqlZahl(dblDruckOffenEuro) & ", '" &
             Bemerkung & "', " &
             Lieferscheinnummer & ", '" &
-            A1DruckDatum & "', '" &
-            A2DruckDatum & "', '" &
-            SRDruckDatum & "', '" &
-            PDruckDatum & "', '" &
+            SqlDatum(A1DruckDatum) & "', '" &
+            SqlDatum(A2DruckDatum) & "', '" &
+            SqlDatum(SRDruckDatum) & "', '" &
+            SqlDatum(PDruckDatum) & "', '" &
             PRechnung1 & "', '" &
             PRechnung2 & "', '" &
             A1Rechnung1 & "', '" &
@@ -411,24 +411,24 @@ Partial Public Class auftrag0
             Sammelrechnung & ", " &
             ProvisionJN & ", '" &
             ProvisionFuer & "', " &
-            ProvisionProzent & ", " &
+            SqlZahl(ProvisionProzent) & ", " &
             FIBU & ", '" &
             AuftragZusatzText & "', " &
             SammelrechnungJN & ", " &
             ALTATECNummerLieferanschrift & ", " &
             SteuerSchluessel & ", " &
-            Skonto1Betrag & ", " &
-            Skonto2Betrag & ", '" &
+            SqlZahl(Skonto1Betrag) & ", " &
+            SqlZahl(Skonto2Betrag) & ", '" &
             Tage1 & "', '" &
             Tage2 & "', " &
             Skonto1AnzeigenJN & ", " &
             Skonto2AnzeigenJN & ", '" &
             UstIDNr_Kunde & "', " &
-            Kurs & ", " &
-            LK_Netto & ", " &
-            LK_Brutto & ", " &
-            LK_Porto & ", " &
-            LK_MwSt & ", " &
+            SqlZahl(Kurs) & ", " &
+            SqlZahl(LK_Netto) & ", " &
+            SqlZahl(LK_Brutto) & ", " &
+            SqlZahl(LK_Porto) & ", " &
+            SqlZahl(LK_MwSt) & ", " &
             SonstigesJN01 & ", " &
             SonstigesJN02 & ", " &
             SonstigesJN03 & ", " &
@@ -463,27 +463,27 @@ Partial Public Class auftrag0
             BackeinzugJobNr & ", '" &
             Sprache & "', " &
             DruckLogo & ", " &
-            BankeinzugBetrag & ", '" &
-            BankeinzugDatum & "', '" &
+            SqlZahl(BankeinzugBetrag) & ", '" &
+            SqlDatum(BankeinzugDatum) & "', '" &
             BankeinzugText1 & "', '" &
             BankeinzugText2 & "', " &
             Status & ", " &
             WasDrucken & ", " &
             DruckenMandant & ", " &
-            ProvisionProzent1 & ", '" &
+            SqlZahl(ProvisionProzent1) & ", '" &
             ProvisionFuer1 & "', " &
-            ProvisionProzent2 & ", '" &
+            SqlZahl(ProvisionProzent2) & ", '" &
             ProvisionFuer2 & "', " &
-            ProvisionProzent3 & ", '" &
+            SqlZahl(ProvisionProzent3) & ", '" &
             ProvisionFuer3 & "', " &
-            ProvisionProzent4 & ", '" &
+            SqlZahl(ProvisionProzent4) & ", '" &
             ProvisionFuer4 & "', " &
-            ProvisionProzent5 & ", '" &
+            SqlZahl(ProvisionProzent5) & ", '" &
             ProvisionFuer5 & "', '" &
             RabattBetrag & "', " &
-            LK_RabattBetrag & ", " &
-            MwSt1 & ", " &
-            MwSt2 & ", " &
+            SqlZahl(LK_RabattBetrag) & ", " &
+            SqlZahl(MwSt1) & ", " &
+            SqlZahl(MwSt2) & ", " &
             AuftragsNummerAlt & ", '" &
             strAuftragsNummer & "', '" &
             LiefRechAbw & "', '" &
@@ -491,9 +491,9 @@ Partial Public Class auftrag0
             BestellNo & ", " &
             AngebotNo & ", '" &
             IRT & "', " &
-            BStatus & ", " &
-            dblEK & ", " &
-            dblMarsche & ", '" &
+            SqlZahl(BStatus) & ", " &
+            SqlZahl(dblEK) & ", " &
+            SqlZahl(dblMarsche) & ", '" &
             PortowertEuro2 & "', '" &
             PortowertEuro3 & "', '" &
             PortowertEuro4 & "', '" &
@@ -505,23 +505,23 @@ Partial Public Class auftrag0
             IhrZeichen & "', '" &
             KommissionsNo & "', '" &
             RngDuplikat & "', " &
-            TransportversProzenz & ", " &
-            LK_Porto1 & ", " &
-            LK_Porto2 & ", " &
-            LK_Porto3 & ", " &
-            LK_Porto4 & ", " &
+            SqlZahl(TransportversProzenz) & ", " &
+            SqlZahl(LK_Porto1) & ", " &
+            SqlZahl(LK_Porto2) & ", " &
+            SqlZahl(LK_Porto3) & ", " &
+            SqlZahl(LK_Porto4) & ", " &
             ASPNummer & ", '" &
             Kommissionskiste & "', " &
             AuftragGestoppt & ", " &
-            dblDurchschnittsGPreis & ", '" &
-            Faellig_Ab & "', " &
-            dblBetragErhalten & ", '" &
+            SqlZahl(dblDurchschnittsGPreis) & ", '" &
+            SqlDatum(Faellig_Ab) & "', " &
+            SqlZahl(dblBetragErhalten) & ", '" &
             Prio & "', '" &
             sAuftragsnummer & "', '" &
             TelefaxBuchhaltung & "', " &
-            LStatus & ", " &
-            MwSt3 & ", '" &
-            Fertigstellungstermin &
+            SqlZahl(LStatus) & ", " &
+            SqlZahl(MwSt3) & ", '" &
+            SqlDatum(Fertigstellungstermin) &
         "');"
 
         Else
@@ -529,7 +529,7 @@ Partial Public Class auftrag0
             strCommand = "UPDATE auftrag0 SET " &
             "Nummer = " & Nummer & ", " &
             "Auftragsnummer = " & Auftragsnummer & ", " &
-            "BestellDatumKunde = '" & BestellDatumKunde & "', " &
+            "BestellDatumKunde = '" & SqlDatum(BestellDatumKunde) & "', " &
             "Rechnungsnummer = '" & Rechnungsnummer & "', " &
             "Mahnstufe = " & Mahnstufe & ", " &
             "Auftragstext1 = '" & Auftragstext1 & "', " &
@@ -544,7 +544,7 @@ Partial Public Class auftrag0
             "OrtUndDatum = '" & OrtUndDatum & "', " &
             "DruckAnwender = '" & DruckAnwender & "', " &
             "Zahlungsbedingungen = '" & Zahlungsbedingungen & "', " &
-            "Rabatt1 = " & Rabatt1 & ", " &
+            "Rabatt1 = " & SqlZahl(Rabatt1) & ", " &
             "Rabatt2 = " & Rabatt2 & ", " &
             "Rabatt3 = " & Rabatt3 & ", " &
             "Rabatt4 = " & Rabatt4 & ", " &
@@ -552,7 +552,7 @@ Partial Public Class auftrag0
             "Lieferbedingungen = '" & Lieferbedingungen & "', " &
             "Lieferart = '" & Lieferart & "', " &
             "Lieferwoche = '" & Lieferwoche & "', " &
-            "Liefertag = '" & Liefertag & "', " &
+            "Liefertag = '" & SqlDatum(Liefertag) & "', " &
             "Nettowert = '" & Nettowert & "', " &
             "NettowertEuro = '" & NettowertEuro & "', " &
             "Portowert = '" & Portowert & "', " &
@@ -563,23 +563,23 @@ Partial Public Class auftrag0
             "MwStBetragDM = '" & MwStBetragDM & "', " &
             "MwStBetragEuro = '" & MwStBetragEuro & "', " &
             "Bearbeiter = '" & Bearbeiter & "', " &
-            "RngDruckDatum = '" & RngDruckDatum & "', " &
-            "AuftragsbDruckDatum = '" & AuftragsbDruckDatum & "', " &
-            "LieferDruckDatum = '" & LieferDruckDatum & "', " &
-            "Mahnung1DruckDatum = '" & Mahnung1DruckDatum & "', " &
-            "Mahnung2DruckDatum = '" & Mahnung2DruckDatum & "', " &
-            "Mahnung3DruckDatum = '" & Mahnung3DruckDatum & "', " &
-            "Mahnung4DruckDatum = '" & Mahnung4DruckDatum & "', " &
-            "GutschriftDruckDatum = '" & GutschriftDruckDatum & "', " &
+            "RngDruckDatum = '" & SqlDatum(RngDruckDatum) & "', " &
+            "AuftragsbDruckDatum = '" & SqlDatum(AuftragsbDruckDatum) & "', " &
+            "LieferDruckDatum = '" & SqlDatum(LieferDruckDatum) & "', " &
+            "Mahnung1DruckDatum = '" & SqlDatum(Mahnung1DruckDatum) & "', " &
+            "Mahnung2DruckDatum = '" & SqlDatum(Mahnung2DruckDatum) & "', " &
+            "Mahnung3DruckDatum = '" & SqlDatum(Mahnung3DruckDatum) & "', " &
+            "Mahnung4DruckDatum = '" & SqlDatum(Mahnung4DruckDatum) & "', " &
+            "GutschriftDruckDatum = '" & SqlDatum(GutschriftDruckDatum) & "', " &
             "Abgeschlossen = " & Abgeschlossen & ", " &
             "Geliefert = " & Geliefert & ", " &
             "Berechnet = " & Berechnet & ", " &
             "Bezahlt = " & Bezahlt & ", " &
             "Geändert_Von = '" & Geändert_Von & "', " &
-            "Geändert_Am = '" & Geändert_Am & "', " &
+            "Geändert_Am = '" & SqlDatum(Geändert_Am) & "', " &
             "Angelegt_Von = '" & Angelegt_Von & "', " &
-            "Angelegt_Am = '" & Angelegt_Am & "', " &
-            "Angelegt_Am2 = '" & Angelegt_Am2 & "', " &
+            "Angelegt_Am = '" & SqlDatum(Angelegt_Am) & "', " &
+            "Angelegt_Am2 = '" & SqlDatum(Angelegt_Am2) & "', " &
             "Angebot1 = '" & Angebot1 & "', " &
             "Angebot2 = '" & Angebot2 & "', " &
             "Auftrag1 = '" & Auftrag1 & "', " &
@@ -598,7 +598,7 @@ Partial Public Class auftrag0
             "Mahnung3_2 = '" & Mahnung3_2 & "', " &
             "Mahnung4_1 = '" & Mahnung4_1 & "', " &
             "Mahnung4_2 = '" & Mahnung4_2 & "', " &
-            "Bezahlt_Am = '" & Bezahlt_Am & "', " &
+            "Bezahlt_Am = '" & SqlDatum(Bezahlt_Am) & "', " &
             "BezahltBetragDM = '" & BezahltBetragDM & "', " &
             "BezahltBetragEuro = '" & BezahltBetragEuro & "', " &
             "BezahltBetragProzent = '" & BezahltBetragProzent & "', " &
@@ -627,18 +627,18 @@ Partial Public Class auftrag0
             "OffenBetragEuro = '" & OffenBetragEuro & "', " &
             "Trackingnummer = '" & Trackingnummer & "', " &
             "Ueberfaellig = " & Ueberfaellig & ", " &
-            "dblDruckBrutto = " & dblDruckBrutto & ", " &
-            "dblDruckNetto = " & dblDruckNetto & ", " &
-            "dblDruckOffen = " & dblDruckOffen & ", " &
-            "dblDruckBruttoEuro = " & dblDruckBruttoEuro & ", " &
-            "dblDruckNettoEuro = " & dblDruckNettoEuro & ", " &
-            "dblDruckOffenEuro = " & dblDruckOffenEuro & ", " &
+            "dblDruckBrutto = " & SqlZahl(dblDruckBrutto) & ", " &
+            "dblDruckNetto = " & SqlZahl(dblDruckNetto) & ", " &
+            "dblDruckOffen = " & SqlZahl(dblDruckOffen) & ", " &
+            "dblDruckBruttoEuro = " & SqlZahl(dblDruckBruttoEuro) & ", " &
+            "dblDruckNettoEuro = " & SqlZahl(dblDruckNettoEuro) & ", " &
+            "dblDruckOffenEuro = " & SqlZahl(dblDruckOffenEuro) & ", " &
             "Bemerkung = '" & Bemerkung & "', " &
             "Lieferscheinnummer = " & Lieferscheinnummer & ", " &
-            "A1DruckDatum = '" & A1DruckDatum & "', " &
-            "A2DruckDatum = '" & A2DruckDatum & "', " &
-            "SRDruckDatum = '" & SRDruckDatum & "', " &
-            "PDruckDatum = '" & PDruckDatum & "', " &
+            "A1DruckDatum = '" & SqlDatum(A1DruckDatum) & "', " &
+            "A2DruckDatum = '" & SqlDatum(A2DruckDatum) & "', " &
+            "SRDruckDatum = '" & SqlDatum(SRDruckDatum) & "', " &
+            "PDruckDatum = '" & SqlDatum(PDruckDatum) & "', " &
             "PRechnung1 = '" & PRechnung1 & "', " &
             "PRechnung2 = '" & PRechnung2 & "', " &
             "A1Rechnung1 = '" & A1Rechnung1 & "', " &
@@ -670,24 +670,24 @@ Partial Public Class auftrag0
             "Sammelrechnung = " & Sammelrechnung & ", " &
             "ProvisionJN = " & ProvisionJN & ", " &
             "ProvisionFuer = '" & ProvisionFuer & "', " &
-            "ProvisionProzent = " & ProvisionProzent & ", " &
+            "ProvisionProzent = " & SqlZahl(ProvisionProzent) & ", " &
             "FIBU = " & FIBU & ", " &
             "AuftragZusatzText = '" & AuftragZusatzText & "', " &
             "SammelrechnungJN = " & SammelrechnungJN & ", " &
             "ALTATECNummerLieferanschrift = " & ALTATECNummerLieferanschrift & ", " &
             "SteuerSchluessel = " & SteuerSchluessel & ", " &
-            "Skonto1Betrag = " & Skonto1Betrag & ", " &
-            "Skonto2Betrag = " & Skonto2Betrag & ", " &
+            "Skonto1Betrag = " & SqlZahl(Skonto1Betrag) & ", " &
+            "Skonto2Betrag = " & SqlZahl(Skonto2Betrag) & ", " &
             "Tage1 = '" & Tage1 & "', " &
             "Tage2 = '" & Tage2 & "', " &
             "Skonto1AnzeigenJN = " & Skonto1AnzeigenJN & ", " &
             "Skonto2AnzeigenJN = " & Skonto2AnzeigenJN & ", " &
             "UstIDNr_Kunde = '" & UstIDNr_Kunde & "', " &
-            "Kurs = " & Kurs & ", " &
-            "LK_Netto = " & LK_Netto & ", " &
-            "LK_Brutto = " & LK_Brutto & ", " &
-            "LK_Porto = " & LK_Porto & ", " &
-            "LK_MwSt = " & LK_MwSt & ", " &
+            "Kurs = " & SqlZahl(Kurs) & ", " &
+            "LK_Netto = " & SqlZahl(LK_Netto) & ", " &
+            "LK_Brutto = " & SqlZahl(LK_Brutto) & ", " &
+            "LK_Porto = " & SqlZahl(LK_Porto) & ", " &
+            "LK_MwSt = " & SqlZahl(LK_MwSt) & ", " &
             "SonstigesJN01 = " & SonstigesJN01 & ", " &
             "SonstigesJN02 = " & SonstigesJN02 & ", " &
             "SonstigesJN03 = " & SonstigesJN03 & ", " &
@@ -722,27 +722,27 @@ Partial Public Class auftrag0
             "BackeinzugJobNr = " & BackeinzugJobNr & ", " &
             "Sprache = '" & Sprache & "', " &
             "DruckLogo = " & DruckLogo & ", " &
-            "BankeinzugBetrag = " & BankeinzugBetrag & ", " &
-            "BankeinzugDatum = '" & BankeinzugDatum & "', " &
+            "BankeinzugBetrag = " & SqlZahl(BankeinzugBetrag) & ", " &
+            "BankeinzugDatum = '" & SqlDatum(BankeinzugDatum) & "', " &
             "BankeinzugText1 = '" & BankeinzugText1 & "', " &
             "BankeinzugText2 = '" & BankeinzugText2 & "', " &
             "Status = " & Status & ", " &
             "WasDrucken = " & WasDrucken & ", " &
             "DruckenMandant = " & DruckenMandant & ", " &
-            "ProvisionProzent1 = " & ProvisionProzent1 & ", " &
+            "ProvisionProzent1 = " & SqlZahl(ProvisionProzent1) & ", " &
             "ProvisionFuer1 = '" & ProvisionFuer1 & "', " &
-            "ProvisionProzent2 = " & ProvisionProzent2 & ", " &
+            "ProvisionProzent2 = " & SqlZahl(ProvisionProzent2) & ", " &
             "ProvisionFuer2 = '" & ProvisionFuer2 & "', " &
-            "ProvisionProzent3 = " & ProvisionProzent3 & ", " &
+            "ProvisionProzent3 = " & SqlZahl(ProvisionProzent3) & ", " &
             "ProvisionFuer3 = '" & ProvisionFuer3 & "', " &
-            "ProvisionProzent4 = " & ProvisionProzent4 & ", " &
+            "ProvisionProzent4 = " & SqlZahl(ProvisionProzent4) & ", " &
             "ProvisionFuer4 = '" & ProvisionFuer4 & "', " &
-            "ProvisionProzent5 = " & ProvisionProzent5 & ", " &
+            "ProvisionProzent5 = " & SqlZahl(ProvisionProzent5) & ", " &
             "ProvisionFuer5 = '" & ProvisionFuer5 & "', " &
             "RabattBetrag = '" & RabattBetrag & "', " &
-            "LK_RabattBetrag = " & LK_RabattBetrag & ", " &
-            "MwSt1 = " & MwSt1 & ", " &
-            "MwSt2 = " & MwSt2 & ", " &
+            "LK_RabattBetrag = " & SqlZahl(LK_RabattBetrag) & ", " &
+            "MwSt1 = " & SqlZahl(MwSt1) & ", " &
+            "MwSt2 = " & SqlZahl(MwSt2) & ", " &
             "AuftragsNummerAlt = " & AuftragsNummerAlt & ", " &
             "strAuftragsNummer = '" & strAuftragsNummer & "', " &
             "LiefRechAbw = '" & LiefRechAbw & "', " &
@@ -750,9 +750,9 @@ Partial Public Class auftrag0
             "BestellNo = " & BestellNo & ", " &
             "AngebotNo = " & AngebotNo & ", " &
             "IRT = '" & IRT & "', " &
-            "BStatus = " & BStatus & ", " &
-            "dblEK = " & dblEK & ", " &
-            "dblMarsche = " & dblMarsche & ", " &
+            "BStatus = " & SqlZahl(BStatus) & ", " &
+            "dblEK = " & SqlZahl(dblEK) & ", " &
+            "dblMarsche = " & SqlZahl(dblMarsche) & ", " &
             "PortowertEuro2 = '" & PortowertEuro2 & "', " &
             "PortowertEuro3 = '" & PortowertEuro3 & "', " &
             "PortowertEuro4 = '" & PortowertEuro4 & "', " &
@@ -764,23 +764,23 @@ Partial Public Class auftrag0
             "IhrZeichen = '" & IhrZeichen & "', " &
             "KommissionsNo = '" & KommissionsNo & "', " &
             "RngDuplikat = '" & RngDuplikat & "', " &
-            "TransportversProzenz = " & TransportversProzenz & ", " &
-            "LK_Porto1 = " & LK_Porto1 & ", " &
-            "LK_Porto2 = " & LK_Porto2 & ", " &
-            "LK_Porto3 = " & LK_Porto3 & ", " &
-            "LK_Porto4 = " & LK_Porto4 & ", " &
+            "TransportversProzenz = " & SqlZahl(TransportversProzenz) & ", " &
+            "LK_Porto1 = " & SqlZahl(LK_Porto1) & ", " &
+            "LK_Porto2 = " & SqlZahl(LK_Porto2) & ", " &
+            "LK_Porto3 = " & SqlZahl(LK_Porto3) & ", " &
+            "LK_Porto4 = " & SqlZahl(LK_Porto4) & ", " &
             "ASPNummer = " & ASPNummer & ", " &
             "Kommissionskiste = '" & Kommissionskiste & "', " &
             "AuftragGestoppt = " & AuftragGestoppt & ", " &
-            "dblDurchschnittsGPreis = " & dblDurchschnittsGPreis & ", " &
-            "Faellig_Ab = '" & Faellig_Ab & "', " &
-            "dblBetragErhalten = " & dblBetragErhalten & ", " &
+            "dblDurchschnittsGPreis = " & SqlZahl(dblDurchschnittsGPreis) & ", " &
+            "Faellig_Ab = '" & SqlDatum(Faellig_Ab) & "', " &
+            "dblBetragErhalten = " & SqlZahl(dblBetragErhalten) & ", " &
             "Prio = '" & Prio & "', " &
             "sAuftragsnummer = '" & sAuftragsnummer & "', " &
             "TelefaxBuchhaltung = '" & TelefaxBuchhaltung & "', " &
-            "LStatus = " & LStatus & ", " &
-            "MwSt3 = " & MwSt3 & ", " &
-            "Fertigstellungstermin = '" & Fertigstellungstermin & "'" &
+            "LStatus = " & SqlZahl(LStatus) & ", " &
+            "MwSt3 = " & SqlZahl(MwSt3) & ", " &
+            "Fertigstellungstermin = '" & SqlDatum(Fertigstellungstermin) & "'" &
         " WHERE Nummer = " & Nummer & ";"
         End If
 

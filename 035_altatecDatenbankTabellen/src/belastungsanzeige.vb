@@ -540,7 +540,7 @@ Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altat
 "Anschrift, " & 
 "Artikelbezeichnung, " & 
 "dblPreiseinhait" & 
-") VALUES (" & Nummer & ", " &ALTATECNummer & ", " &ASPNummer & ", " &iArtNummer & ", '" &SqlText(FB) & "', '" &SqlText(ASP) & "', '" &SqlText(ASPAnrede) & "', '" &SqlText(EMail) & "', '" &SqlText(Telefax) & "', '" &SqlText(Betreff) & "', '" &SqlText(Sprache) & "', '" &SqlText(LogoJN) & "', '" &SqlText(Artikelnummer) & "', '" &Datum & "', " &dblMenge & ", " &dblEPreis & ", " &dblGPreis & ", " &dblMwSt & ", " &dblMwStBetrag & ", " &dblBrutto & ", '" &SqlText(VorText) & "', '" &SqlText(NachText) & "', '" &SqlText(Anschrift) & "', '" &SqlText(Artikelbezeichnung) & "', " &dblPreiseinhait & ");"
+") VALUES (" & Nummer & ", " &ALTATECNummer & ", " &ASPNummer & ", " &iArtNummer & ", '" &SqlText(FB) & "', '" &SqlText(ASP) & "', '" &SqlText(ASPAnrede) & "', '" &SqlText(EMail) & "', '" &SqlText(Telefax) & "', '" &SqlText(Betreff) & "', '" &SqlText(Sprache) & "', '" &SqlText(LogoJN) & "', '" &SqlText(Artikelnummer) & "', '" &SqlDatum(Datum) & "', " &SqlZahl(dblMenge) & ", " &SqlZahl(dblEPreis) & ", " &SqlZahl(dblGPreis) & ", " &SqlZahl(dblMwSt) & ", " &SqlZahl(dblMwStBetrag) & ", " &SqlZahl(dblBrutto) & ", '" &SqlText(VorText) & "', '" &SqlText(NachText) & "', '" &SqlText(Anschrift) & "', '" &SqlText(Artikelbezeichnung) & "', " &SqlZahl(dblPreiseinhait) & ");"
 				
 	Else
 
@@ -558,18 +558,18 @@ Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altat
 "Sprache = '" &SqlText(Sprache) & "', " & 
 "LogoJN = '" &SqlText(LogoJN) & "', " & 
 "Artikelnummer = '" &SqlText(Artikelnummer) & "', " & 
-"Datum = '" &Datum & "', " & 
-"dblMenge = " &dblMenge & ", " & 
-"dblEPreis = " &dblEPreis & ", " & 
-"dblGPreis = " &dblGPreis & ", " & 
-"dblMwSt = " &dblMwSt & ", " & 
-"dblMwStBetrag = " &dblMwStBetrag & ", " & 
-"dblBrutto = " &dblBrutto & ", " & 
+"Datum = '" &SqlDatum(Datum) & "', " & 
+"dblMenge = " &SqlZahl(dblMenge) & ", " & 
+"dblEPreis = " &SqlZahl(dblEPreis) & ", " & 
+"dblGPreis = " &SqlZahl(dblGPreis) & ", " & 
+"dblMwSt = " &SqlZahl(dblMwSt) & ", " & 
+"dblMwStBetrag = " &SqlZahl(dblMwStBetrag) & ", " & 
+"dblBrutto = " &SqlZahl(dblBrutto) & ", " & 
 "VorText = '" &SqlText(VorText) & "', " & 
 "NachText = '" &SqlText(NachText) & "', " & 
 "Anschrift = '" &SqlText(Anschrift) & "', " & 
 "Artikelbezeichnung = '" &SqlText(Artikelbezeichnung) & "', " & 
-"dblPreiseinhait = " &dblPreiseinhait & " WHERE Nummer = " & Nummer & ";"
+"dblPreiseinhait = " &SqlZahl(dblPreiseinhait) & " WHERE Nummer = " & Nummer & ";"
 
 	End If
 

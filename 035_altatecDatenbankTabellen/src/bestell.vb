@@ -2575,13 +2575,13 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
                 & ", " & AngeschlossenJN _
                 & ", " & InKasseUebernommenJN _
                 & ", " & BestelltJN _
-                & ", '" & BestellungGedrucktAm _
+                & ", '" & SqlDatum(BestellungGedrucktAm) _
                 & "', '" & SqlText(BestellungGedrucktVon) _
-                & "', '" & AngelegtAm _
+                & "', '" & SqlDatum(AngelegtAm) _
                 & "', '" & SqlText(AngelegtVon) _
-                & "', '" & GeaendertAm _
+                & "', '" & SqlDatum(GeaendertAm) _
                 & "', '" & SqlText(GeaendertVon) _
-                & "', '" & BezahltAm _
+                & "', '" & SqlDatum(BezahltAm) _
                 & "', '" & SqlText(BezahltVon) _
                 & "', '" & SqlText(Beschreibung) _
                 & "', '" & SqlText(Bemerkung) _
@@ -2599,14 +2599,14 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
                 & "', '" & SqlText(DruckBrutto) _
                 & "', '" & SqlText(DruckProto) _
                 & "', '" & SqlText(DruckMwSt) _
-                & "', " & dblNettoDM _
-                & ", " & dblNettoEuro _
-                & ", " & dblBruttoDM _
-                & ", " & dblBruttoEuro _
-                & ", " & dblProtoDM _
-                & ", " & dblPortoEuro _
-                & ", " & dblDruckNetto _
-                & ", " & dblDruckBrutto _
+                & "', " & SqlZahl(dblNettoDM) _
+                & ", " & SqlZahl(dblNettoEuro) _
+                & ", " & SqlZahl(dblBruttoDM) _
+                & ", " & SqlZahl(dblBruttoEuro) _
+                & ", " & SqlZahl(dblProtoDM) _
+                & ", " & SqlZahl(dblPortoEuro) _
+                & ", " & SqlZahl(dblDruckNetto) _
+                & ", " & SqlZahl(dblDruckBrutto) _
                 & ", '" & SqlText(MwSt) _
                 & "', '" & SqlText(Mandant) _
                 & "', '" & SqlText(ProtoFreiDM) _
@@ -2619,11 +2619,11 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
                 & "', '" & SqlText(WunschTermin) _
                 & "', '" & SqlText(TelefaxAnwahlString) _
                 & "', '" & SqlText(Zusatz) _
-                & "', " & LK_Netto _
-                & ", " & LK_Brutto _
-                & ", " & LK_Porto _
-                & ", " & LK_MwSt _
-                & ", " & Kurs _
+                & "', " & SqlZahl(LK_Netto) _
+                & ", " & SqlZahl(LK_Brutto) _
+                & ", " & SqlZahl(LK_Porto) _
+                & ", " & SqlZahl(LK_MwSt) _
+                & ", " & SqlZahl(Kurs) _
                 & ", '" & SqlText(Projektnummer) _
                 & "', '" & SqlText(Sprache) _
                 & "', " & DruckLogo _
@@ -2651,17 +2651,17 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
                 & "', '" & SqlText(EMCD) _
                 & "', '" & SqlText(Rechnungsnummer) _
                 & "', '" & SqlText(Lieferscheinnummer) _
-                & "', '" & Lieferscheindatum _
-                & "', '" & dateWunschTermin _
-                & "', '" & RechnungBezahltAm _
-                & "', '" & RechnungEingegangenAm _
+                & "', '" & SqlDatum(Lieferscheindatum) _
+                & "', '" & SqlDatum(dateWunschTermin) _
+                & "', '" & SqlDatum(RechnungBezahltAm) _
+                & "', '" & SqlDatum(RechnungEingegangenAm) _
                 & "', " & TEMPSuchen _
                 & ", " & DruckSelektion _
                 & ", " & LStatus _
                 & ", '" & SqlText(KommissionsNo) _
                 & "', " & ABeingetroffen _
-                & ", '" & Druckdatum _
-                & "', '" & ABTermin _
+                & ", '" & SqlDatum(Druckdatum) _
+                & "', '" & SqlDatum(ABTermin) _
                 & "', '" & SqlText(Lieferbedingungen) _
                 & "', '" & SqlText(VorText) _
                 & "', '" & SqlText(NachText) _
@@ -2670,18 +2670,18 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
                 & ", " & QuellBestellnummer _
                 & ", '" & SqlText(BestellNrLieferant) _
                 & "', '" & SqlText(BestellStatusLieferant) _
-                & "', " & dblSkontoTage _
-                & ", " & dblSkontoProzent _
-                & ", " & dblNettoTage _
+                & "', " & SqlZahl(dblSkontoTage) _
+                & ", " & SqlZahl(dblSkontoProzent) _
+                & ", " & SqlZahl(dblNettoTage) _
                 & ", '" & SqlText(NebenkostenEUR) _
                 & "', " & ASPNummer _
                 & ", '" & SqlText(ABNummer) _
-                & "', " & MwSt1 _
-                & ", " & MwSt2 _
-                & ", " & MwSt3 _
+                & "', " & SqlZahl(MwSt1) _
+                & ", " & SqlZahl(MwSt2) _
+                & ", " & SqlZahl(MwSt3) _
                 & ", '" & SqlText(Anlieferwoche) _
                 & "', '" & SqlText(Verkehrszweig) _
-                & "', '" & BestaetigterLieferTermin _
+                & "', '" & SqlDatum(BestaetigterLieferTermin) _
                 & "', " & ABInhaltlichIO _
                 & ", " & TempJN _
                 & ");"
@@ -2701,13 +2701,13 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
                 & ", AngeschlossenJN = " & AngeschlossenJN _
                 & ", InKasseUebernommenJN = " & InKasseUebernommenJN _
                 & ", BestelltJN = " & BestelltJN _
-                & ", BestellungGedrucktAm = '" & BestellungGedrucktAm _
+                & ", BestellungGedrucktAm = '" & SqlDatum(BestellungGedrucktAm) _
                 & "', BestellungGedrucktVon = '" & SqlText(BestellungGedrucktVon) _
-                & "', AngelegtAm = '" & AngelegtAm _
+                & "', AngelegtAm = '" & SqlDatum(AngelegtAm) _
                 & "', AngelegtVon = '" & SqlText(AngelegtVon) _
-                & "', GeaendertAm = '" & GeaendertAm _
+                & "', GeaendertAm = '" & SqlDatum(GeaendertAm) _
                 & "', GeaendertVon = '" & SqlText(GeaendertVon) _
-                & "', BezahltAm = '" & BezahltAm _
+                & "', BezahltAm = '" & SqlDatum(BezahltAm) _
                 & "', BezahltVon = '" & SqlText(BezahltVon) _
                 & "', Beschreibung = '" & SqlText(Beschreibung) _
                 & "', Bemerkung = '" & SqlText(Bemerkung) _
@@ -2725,14 +2725,14 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
                 & "', DruckBrutto = '" & SqlText(DruckBrutto) _
                 & "', DruckProto = '" & SqlText(DruckProto) _
                 & "', DruckMwSt = '" & SqlText(DruckMwSt) _
-                & "', dblNettoDM = " & dblNettoDM _
-                & ", dblNettoEuro = " & dblNettoEuro _
-                & ", dblBruttoDM = " & dblBruttoDM _
-                & ", dblBruttoEuro = " & dblBruttoEuro _
-                & ", dblProtoDM = " & dblProtoDM _
-                & ", dblPortoEuro = " & dblPortoEuro _
-                & ", dblDruckNetto = " & dblDruckNetto _
-                & ", dblDruckBrutto = " & dblDruckBrutto _
+                & "', dblNettoDM = " & SqlZahl(dblNettoDM) _
+                & ", dblNettoEuro = " & SqlZahl(dblNettoEuro) _
+                & ", dblBruttoDM = " & SqlZahl(dblBruttoDM) _
+                & ", dblBruttoEuro = " & SqlZahl(dblBruttoEuro) _
+                & ", dblProtoDM = " & SqlZahl(dblProtoDM) _
+                & ", dblPortoEuro = " & SqlZahl(dblPortoEuro) _
+                & ", dblDruckNetto = " & SqlZahl(dblDruckNetto) _
+                & ", dblDruckBrutto = " & SqlZahl(dblDruckBrutto) _
                 & ", MwSt = '" & SqlText(MwSt) _
                 & "', Mandant = '" & SqlText(Mandant) _
                 & "', ProtoFreiDM = '" & SqlText(ProtoFreiDM) _
@@ -2745,11 +2745,11 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
                 & "', WunschTermin = '" & SqlText(WunschTermin) _
                 & "', TelefaxAnwahlString = '" & SqlText(TelefaxAnwahlString) _
                 & "', Zusatz = '" & SqlText(Zusatz) _
-                & "', LK_Netto = " & LK_Netto _
-                & ", LK_Brutto = " & LK_Brutto _
-                & ", LK_Porto = " & LK_Porto _
-                & ", LK_MwSt = " & LK_MwSt _
-                & ", Kurs = " & Kurs _
+                & "', LK_Netto = " & SqlZahl(LK_Netto) _
+                & ", LK_Brutto = " & SqlZahl(LK_Brutto) _
+                & ", LK_Porto = " & SqlZahl(LK_Porto) _
+                & ", LK_MwSt = " & SqlZahl(LK_MwSt) _
+                & ", Kurs = " & SqlZahl(Kurs) _
                 & ", Projektnummer = '" & SqlText(Projektnummer) _
                 & "', Sprache = '" & SqlText(Sprache) _
                 & "', DruckLogo = " & DruckLogo _
@@ -2777,17 +2777,17 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
                 & "', EMCD = '" & SqlText(EMCD) _
                 & "', Rechnungsnummer = '" & SqlText(Rechnungsnummer) _
                 & "', Lieferscheinnummer = '" & SqlText(Lieferscheinnummer) _
-                & "', Lieferscheindatum = '" & Lieferscheindatum _
-                & "', dateWunschTermin = '" & dateWunschTermin _
-                & "', RechnungBezahltAm = '" & RechnungBezahltAm _
-                & "', RechnungEingegangenAm = '" & RechnungEingegangenAm _
+                & "', Lieferscheindatum = '" & SqlDatum(Lieferscheindatum) _
+                & "', dateWunschTermin = '" & SqlDatum(dateWunschTermin) _
+                & "', RechnungBezahltAm = '" & SqlDatum(RechnungBezahltAm) _
+                & "', RechnungEingegangenAm = '" & SqlDatum(RechnungEingegangenAm) _
                 & "', TEMPSuchen = " & TEMPSuchen _
                 & ", DruckSelektion = " & DruckSelektion _
                 & ", LStatus = " & LStatus _
                 & ", KommissionsNo = '" & SqlText(KommissionsNo) _
                 & "', ABeingetroffen = " & ABeingetroffen _
-                & ", Druckdatum = '" & Druckdatum _
-                & "', ABTermin = '" & ABTermin _
+                & ", Druckdatum = '" & SqlDatum(Druckdatum) _
+                & "', ABTermin = '" & SqlDatum(ABTermin) _
                 & "', Lieferbedingungen = '" & SqlText(Lieferbedingungen) _
                 & "', VorText = '" & SqlText(VorText) _
                 & "', NachText = '" & SqlText(NachText) _
@@ -2796,18 +2796,18 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
                 & ", QuellBestellnummer = " & QuellBestellnummer _
                 & ", BestellNrLieferant = '" & SqlText(BestellNrLieferant) _
                 & "', BestellStatusLieferant = '" & SqlText(BestellStatusLieferant) _
-                & "', dblSkontoTage = " & dblSkontoTage _
-                & ", dblSkontoProzent = " & dblSkontoProzent _
-                & ", dblNettoTage = " & dblNettoTage _
+                & "', dblSkontoTage = " & SqlZahl(dblSkontoTage) _
+                & ", dblSkontoProzent = " & SqlZahl(dblSkontoProzent) _
+                & ", dblNettoTage = " & SqlZahl(dblNettoTage) _
                 & ", NebenkostenEUR = '" & SqlText(NebenkostenEUR) _
                 & "', ASPNummer = " & ASPNummer _
                 & ", ABNummer = '" & SqlText(ABNummer) _
-                & "', MwSt1 = " & MwSt1 _
-                & ", MwSt2 = " & MwSt2 _
-                & ", MwSt3 = " & MwSt3 _
+                & "', MwSt1 = " & SqlZahl(MwSt1) _
+                & ", MwSt2 = " & SqlZahl(MwSt2) _
+                & ", MwSt3 = " & SqlZahl(MwSt3) _
                 & ", Anlieferwoche = '" & SqlText(Anlieferwoche) _
                 & "', Verkehrszweig = '" & SqlText(Verkehrszweig) _
-                & "', BestaetigterLieferTermin = '" & BestaetigterLieferTermin _
+                & "', BestaetigterLieferTermin = '" & SqlDatum(BestaetigterLieferTermin) _
                 & "', ABInhaltlichIO = " & ABInhaltlichIO _
                 & ", TempJN = " & TempJN _
                 & " WHERE Nummer = " & Nummer _

@@ -660,11 +660,11 @@ Public Class chargenhistorie
 				 " VALUES (" & Nummer & ", " & _
 					 iArtikelNummer & ", '" & _
 					 SqlText(Chargennummer) & "', '" & _
-					 Datum & "', '" & _
+					 SqlDatum(Datum) & "', '" & _
 					 SqlText(User) & "', " & _
-					 Zugang & ", " & _
-					 MengeChargen & ", " & _
-					 MengeLager & ", " & _
+					 SqlZahl(Zugang) & ", " & _
+					 SqlZahl(MengeChargen) & ", " & _
+					 SqlZahl(MengeLager) & ", " & _
 					 ChargenDiffJN & ", '" & _
 					 SqlText(Bemerkung) & "', " & _
 					 BestellNo & ", " & _
@@ -673,7 +673,7 @@ Public Class chargenhistorie
 					 SqlText(ArtikelNrKunde) & "', '" & _
 					 SqlText(Artikelbezeichnung) & "', '" & _
 					 SqlText(Mengeneinheit) & "', '" & _
-					 Datum & "', '" & _
+					 SqlDatum(Datum) & "', '" & _
 					 SqlText(Lager) & "', " & _
 					 BestellnummerPOS & ", " & _
 					 AuftragsNummerPOS & ", " & _
@@ -684,11 +684,11 @@ Public Class chargenhistorie
 				" Nummer = "          & CStr(Nummer) & "," & _
 				" iArtikelNummer = "  & CStr(iArtikelNummer) & "," & _
 				" Chargennummer = '"  & SqlText(Chargennummer) & "'," & _
-				" Datum = '"          & CStr(Datum) & "'," & _
+				" Datum = '"          & SqlDatum(Datum) & "'," & _
 				" User = '"           & SqlText(User) & "'," & _
-				" Zugang = "          & CStr(Zugang) & "," & _
-				" MengeChargen = "    & CStr(MengeChargen) & "," & _
-				" MengeLager = "      & CStr(MengeLager) & "," & _
+				" Zugang = "          & SqlZahl(Zugang) & "," & _
+				" MengeChargen = "    & SqlZahl(MengeChargen) & "," & _
+				" MengeLager = "      & SqlZahl(MengeLager) & "," & _
 				" ChargenDiffJN = "   & CStr(ChargenDiffJN) & "," & _
 				" Bemerkung = '"      & SqlText(Bemerkung) & "'," & _
 				" BestellNo = "       & CStr(BestellNo) & "," & _

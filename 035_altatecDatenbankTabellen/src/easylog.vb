@@ -1261,7 +1261,7 @@ Public Class easylog
                 & "'" & altatec.Database.MySql.QuoteMySql(Me.SendungsinhaltIntExp) & "', " _
                 & Me.RechnungsartIntExp & ", " _
                 & "'" & altatec.Database.MySql.QuoteMySql(Me.RechnungsnrIntExp) & "', " _
-                & "'" & altatec.Database.MySql.QuoteMySql(Me.RechnungsdatumIntExp) & "', " _
+                & "'" & SqlDatum(Me.RechnungsdatumIntExp) & "', " _
                 & "'" & altatec.Database.MySql.QuoteMySql(Me.UnterzeichnerIntExp) & "', " _
                 & "'" & altatec.Database.MySql.QuoteMySql(Me.ZolltarifnrIntExp) & "', " _
                 & "'" & altatec.Database.MySql.QuoteMySql(Me.BemerkungenIntExp) & "', " _
@@ -1321,7 +1321,7 @@ Public Class easylog
                 & "SendungsinhaltIntExp = '" & altatec.Database.MySql.QuoteMySql(Me.SendungsinhaltIntExp) & "', " _
                 & "RechnungsartIntExp = " & Me.RechnungsartIntExp & ", " _
                 & "RechnungsnrIntExp = '" & altatec.Database.MySql.QuoteMySql(Me.RechnungsnrIntExp) & "', " _
-                & "RechnungsdatumIntExp = '" & altatec.Database.MySql.QuoteMySql(Me.RechnungsdatumIntExp) & "', " _
+                & "RechnungsdatumIntExp = '" & SqlDatum(Me.RechnungsdatumIntExp) & "', " _
                 & "UnterzeichnerIntExp = '" & altatec.Database.MySql.QuoteMySql(Me.UnterzeichnerIntExp) & "', " _
                 & "ZolltarifnrIntExp = '" & altatec.Database.MySql.QuoteMySql(Me.ZolltarifnrIntExp) & "', " _
                 & "BemerkungenIntExp = '" & altatec.Database.MySql.QuoteMySql(Me.BemerkungenIntExp) & "', " _

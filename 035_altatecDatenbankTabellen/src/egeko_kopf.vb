@@ -483,13 +483,13 @@ Public Class egeko_kopf
 "', '" & SqlText(Legs) &
 "', " & CStr(ALTATECNummer) &
 ", " & CStr(ASPNummer) &
-", '" & CStr(Verordnungsdatum) &
+", '" & SqlDatum(Verordnungsdatum) &
 "', " & CStr(Zuzahlungsbefreit) &
 ", '" & SqlText(MedicoNumber) &
 "', '" & SqlText(MedicoFaciltyNumber) &
 "', '" & SqlText(Kopftext) &
-"', '" & CStr(ZuzahlungsbefreitVon) &
-"', '" & CStr(ZuzahlungsbefreitBis) &
+"', '" & SqlDatum(ZuzahlungsbefreitVon) &
+"', '" & SqlDatum(ZuzahlungsbefreitBis) &
 "');"
 
 		Else
@@ -506,13 +506,13 @@ Public Class egeko_kopf
 "', Legs = '" & SqlText(Legs) &
 "', ALTATECNummer = " & CStr(ALTATECNummer) &
 ", ASPNummer = " & CStr(ASPNummer) &
-", Verordnungsdatum = '" & CStr(Verordnungsdatum) &
+", Verordnungsdatum = '" & SqlDatum(Verordnungsdatum) &
 "', Zuzahlungsbefreit = " & CStr(Zuzahlungsbefreit) &
 ", MedicoNumber = '" & SqlText(MedicoNumber) &
 "', MedicoFaciltyNumber = '" & SqlText(MedicoFaciltyNumber) &
 "', Kopftext = '" & SqlText(Kopftext) &
-"', ZuzahlungsbefreitVon = '" & CStr(ZuzahlungsbefreitVon) &
-"', ZuzahlungsbefreitBis = '" & CStr(ZuzahlungsbefreitBis) & "' " &
+"', ZuzahlungsbefreitVon = '" & SqlDatum(ZuzahlungsbefreitVon) &
+"', ZuzahlungsbefreitBis = '" & SqlDatum(ZuzahlungsbefreitBis) & "' " &
 "WHERE Nummer = " & CStr(Nummer) & ";"
 		End If
 		Return altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank)

@@ -297,9 +297,9 @@ Public Function Update(Optional AnlegenWennNeu As Boolean = True, Optional Daten
     If Nummer = -1 Then 
       Nummer = New altatec.Database.Database().ZählerID("eingangsbelegpos")
     End If 
-    sSQL = "INSERT INTO eingangsbelegpos(Nummer, KopfNummer, ArtikelNrI, ArtikelNrK, Artikelbezeichnung, Menge, EinzelPreis, GesamtPreis, MengeVPE, Rabatt, IBestellNo) VALUES (" & Nummer & ", " & KopfNummer & ", " & ArtikelNrI & ", '" & sArtikelNrK  & "', '" & sArtikelbezeichnung  & "', " & Menge & ", " & EinzelPreis & ", " & GesamtPreis & ", " & MengeVPE & ", " & Rabatt & ", " & IBestellNo & ");"
+    sSQL = "INSERT INTO eingangsbelegpos(Nummer, KopfNummer, ArtikelNrI, ArtikelNrK, Artikelbezeichnung, Menge, EinzelPreis, GesamtPreis, MengeVPE, Rabatt, IBestellNo) VALUES (" & Nummer & ", " & KopfNummer & ", " & ArtikelNrI & ", '" & sArtikelNrK  & "', '" & sArtikelbezeichnung  & "', " & SqlZahl(Menge) & ", " & SqlZahl(EinzelPreis) & ", " & SqlZahl(GesamtPreis) & ", " & SqlZahl(MengeVPE) & ", " & SqlZahl(Rabatt) & ", " & IBestellNo & ");"
   Else
-    sSQL = "UPDATE eingangsbelegpos SET Nummer = " & Nummer & ", KopfNummer = " & KopfNummer & ", ArtikelNrI = " & ArtikelNrI & ", ArtikelNrK = '" & sArtikelNrK  & "', Artikelbezeichnung = '" & sArtikelbezeichnung  & "', Menge = " & Menge & ", EinzelPreis = " & EinzelPreis & ", GesamtPreis = " & GesamtPreis & ", MengeVPE = " & MengeVPE & ", Rabatt = " & Rabatt & ", IBestellNo = " & IBestellNo & " WHERE Nummer = " & Nummer & ";"
+    sSQL = "UPDATE eingangsbelegpos SET Nummer = " & Nummer & ", KopfNummer = " & KopfNummer & ", ArtikelNrI = " & ArtikelNrI & ", ArtikelNrK = '" & sArtikelNrK  & "', Artikelbezeichnung = '" & sArtikelbezeichnung  & "', Menge = " & SqlZahl(Menge) & ", EinzelPreis = " & SqlZahl(EinzelPreis) & ", GesamtPreis = " & SqlZahl(GesamtPreis) & ", MengeVPE = " & SqlZahl(MengeVPE) & ", Rabatt = " & SqlZahl(Rabatt) & ", IBestellNo = " & IBestellNo & " WHERE Nummer = " & Nummer & ";"
   End If
 
   Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sSQL, Datenbank))

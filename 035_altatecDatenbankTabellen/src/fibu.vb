@@ -163,12 +163,12 @@ Public Class fibu
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("fibu")
 
             'Befehl zusammenbauen
-            sBefehl = "INSERT INTO fibu(Nummer, Datum) VALUES (" & Nummer & ", '" & Datum & "');"
+            sBefehl = "INSERT INTO fibu(Nummer, Datum) VALUES (" & Nummer & ", '" & SqlDatum(Datum) & "');"
 
         Else
 
             'Befehl zusammenbauen
-            sBefehl = "UPDATE fibu SET Nummer = " & Nummer & ", Datum = '" & Datum & "' WHERE Nummer = " & Nummer & ";"
+            sBefehl = "UPDATE fibu SET Nummer = " & Nummer & ", Datum = '" & SqlDatum(Datum) & "' WHERE Nummer = " & Nummer & ";"
 
         End If
 

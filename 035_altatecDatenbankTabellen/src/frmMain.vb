@@ -188,7 +188,7 @@ Public Class terminplanerdays
                      "(" & _
                      Nummer & ", " & _
                      "'" & MySqlHelper.EscapeString(If(User, String.Empty)) & "', " & _
-                     "'" & Datum & "', " & _
+                     "'" & SqlDatum(Datum) & "', " & _
                      "'" & MySqlHelper.EscapeString(If(Betreff, String.Empty)) & "');"
 
         Else
@@ -196,7 +196,7 @@ Public Class terminplanerdays
             mySQL = "UPDATE terminplanerdays SET " & _
                      "Nummer = " & Nummer & ", " & _
                      "User = " & "'" & MySqlHelper.EscapeString(If(User, String.Empty)) & "', " & _
-                     "Datum = " & "'" & Datum & "', " & _
+                     "Datum = " & "'" & SqlDatum(Datum) & "', " & _
                      "Betreff = " & "'" & MySqlHelper.EscapeString(If(Betreff, String.Empty)) & "' " & _
                      "WHERE Nummer = " & Nummer & ";"
 

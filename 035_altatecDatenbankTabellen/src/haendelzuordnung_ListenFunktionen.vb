@@ -121,10 +121,10 @@ Partial Public Class haendelzuordnung
         If Not Vorhanden And AnlegenWennNeu Then
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("haendelzuordnung")
             SQL = String.Format("INSERT INTO haendelzuordnung(Nummer, ALTATECNummer, Kunde, HaendlerNummer, Haendler, Seriennummer, Datum) VALUES ({0}, {1}, '{2}', {3}, '{4}', '{5}', '{6}');",
-                                Nummer, ALTATECNummer, MySqlHelper.EscapeString(If(Kunde, String.Empty)), HaendlerNummer, MySqlHelper.EscapeString(If(Haendler, String.Empty)), MySqlHelper.EscapeString(If(Seriennummer, String.Empty)), Datum)
+                                Nummer, ALTATECNummer, MySqlHelper.EscapeString(If(Kunde, String.Empty)), HaendlerNummer, MySqlHelper.EscapeString(If(Haendler, String.Empty)), MySqlHelper.EscapeString(If(Seriennummer, String.Empty)), SqlDatum(Datum))
         Else
             SQL = String.Format("UPDATE haendelzuordnung SET Nummer = {0}, ALTATECNummer = {1}, Kunde = '{2}', HaendlerNummer = {3}, Haendler = '{4}', Seriennummer = '{5}', Datum = '{6}' WHERE Nummer = {0};",
-                                Nummer, ALTATECNummer, MySqlHelper.EscapeString(If(Kunde, String.Empty)), HaendlerNummer, MySqlHelper.EscapeString(If(Haendler, String.Empty)), MySqlHelper.EscapeString(If(Seriennummer, String.Empty)), Datum)
+                                Nummer, ALTATECNummer, MySqlHelper.EscapeString(If(Kunde, String.Empty)), HaendlerNummer, MySqlHelper.EscapeString(If(Haendler, String.Empty)), MySqlHelper.EscapeString(If(Seriennummer, String.Empty)), SqlDatum(Datum))
         End If
 
         Return CBool(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))

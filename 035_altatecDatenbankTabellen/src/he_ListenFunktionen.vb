@@ -114,10 +114,10 @@ Partial Public Class he
         If Not Vorhanden And AnlegenWennNeu Then
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("he")
             SQL = String.Format("INSERT INTO he(Nummer, iAuftragsnummer, iArtikelnummer, Menge, Datum, User) VALUES ({0}, {1}, {2}, {3}, '{4}', '{5}');",
-                                Nummer, iAuftragsnummer, iArtikelnummer, Menge, Datum, MySqlHelper.EscapeString(If(User, String.Empty)))
+                                Nummer, iAuftragsnummer, iArtikelnummer, SqlZahl(Menge), SqlDatum(Datum), MySqlHelper.EscapeString(If(User, String.Empty)))
         Else
             SQL = String.Format("UPDATE he SET Nummer = {0}, iAuftragsnummer = {1}, iArtikelnummer = {2}, Menge = {3}, Datum = '{4}', User = '{5}' WHERE Nummer = {0};",
-                                Nummer, iAuftragsnummer, iArtikelnummer, Menge, Datum, MySqlHelper.EscapeString(If(User, String.Empty)))
+                                Nummer, iAuftragsnummer, iArtikelnummer, SqlZahl(Menge), SqlDatum(Datum), MySqlHelper.EscapeString(If(User, String.Empty)))
         End If
 
         Return CBool(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))

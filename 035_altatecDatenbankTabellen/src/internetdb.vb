@@ -265,12 +265,12 @@ Public Class internetdb
             If Nummer = -1 Then Nummer = New Global.altatec.Database.Database().ZählerID("internetdb")
             SQL = "INSERT INTO internetdb(" &
                     "Nummer, Kurzbeschreibung, Internetadresse, Beschreibung, Username, Computername, Datum, Kategorie) " &
-                    "VALUES (" & Nummer & ", '" & SqlText(Kurzbeschreibung) & "', '" & SqlText(Internetadresse) & "', '" & SqlText(Beschreibung) & "', '" & SqlText(Username) & "', '" & SqlText(Computername) & "', '" & Datum & "', '" & SqlText(Kategorie) & "');"
+                    "VALUES (" & Nummer & ", '" & SqlText(Kurzbeschreibung) & "', '" & SqlText(Internetadresse) & "', '" & SqlText(Beschreibung) & "', '" & SqlText(Username) & "', '" & SqlText(Computername) & "', '" & SqlDatum(Datum) & "', '" & SqlText(Kategorie) & "');"
         Else
             SQL = "UPDATE internetdb SET " &
                     "Nummer = " & Nummer & ", Kurzbeschreibung = '" & SqlText(Kurzbeschreibung) & "', Internetadresse = '" &
                     SqlText(Internetadresse) & "', Beschreibung = '" & SqlText(Beschreibung) & "', Username = '" & SqlText(Username) &
-                    "', Computername = '" & SqlText(Computername) & "', Datum = '" & Datum & "', Kategorie = '" & SqlText(Kategorie) &
+                    "', Computername = '" & SqlText(Computername) & "', Datum = '" & SqlDatum(Datum) & "', Kategorie = '" & SqlText(Kategorie) &
                     "' WHERE Nummer = " & Nummer & ";"
         End If
         Return Convert.ToBoolean(Global.altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))

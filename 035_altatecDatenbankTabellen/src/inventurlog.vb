@@ -253,9 +253,9 @@ Public Class inventurlog
             End If
 
 
-            sSQL = "INSERT INTO inventurlog(Nummer, Computername, Angelegt_VON, Angelegt_AM, ArtikelnummerKunde, Artikelnummer, Bewegung, Stellplatz, BestandNeu, BestandAlt) VALUES (" & Nummer & ", '" & SqlText(Computername) & "', '" & SqlText(Angelegt_VON) & "', '" & Angelegt_AM & "', '" & SqlText(ArtikelnummerKunde) & "', " & Artikelnummer & ", " & Bewegung & ", '" & SqlText(Stellplatz) & "', " & BestandNeu & ", " & BestandAlt & ");"
+            sSQL = "INSERT INTO inventurlog(Nummer, Computername, Angelegt_VON, Angelegt_AM, ArtikelnummerKunde, Artikelnummer, Bewegung, Stellplatz, BestandNeu, BestandAlt) VALUES (" & Nummer & ", '" & SqlText(Computername) & "', '" & SqlText(Angelegt_VON) & "', '" & SqlDatum(Angelegt_AM) & "', '" & SqlText(ArtikelnummerKunde) & "', " & Artikelnummer & ", " & SqlZahl(Bewegung) & ", '" & SqlText(Stellplatz) & "', " & SqlZahl(BestandNeu) & ", " & SqlZahl(BestandAlt) & ");"
         Else
-            sSQL = "UPDATE inventurlog SET " & "Nummer = " & Nummer & ", Computername = '" & SqlText(Computername) & "', Angelegt_VON = '" & SqlText(Angelegt_VON) & "', Angelegt_AM = '" & Angelegt_AM & "', ArtikelnummerKunde = '" & SqlText(ArtikelnummerKunde) & "', Artikelnummer = " & Artikelnummer & ", Bewegung = " & Bewegung & ", Stellplatz = '" & SqlText(Stellplatz) & "', BestandNeu = " & BestandNeu & ", BestandAlt = " & BestandAlt & " WHERE Nummer = " & Nummer & ";"
+            sSQL = "UPDATE inventurlog SET " & "Nummer = " & Nummer & ", Computername = '" & SqlText(Computername) & "', Angelegt_VON = '" & SqlText(Angelegt_VON) & "', Angelegt_AM = '" & SqlDatum(Angelegt_AM) & "', ArtikelnummerKunde = '" & SqlText(ArtikelnummerKunde) & "', Artikelnummer = " & Artikelnummer & ", Bewegung = " & SqlZahl(Bewegung) & ", Stellplatz = '" & SqlText(Stellplatz) & "', BestandNeu = " & SqlZahl(BestandNeu) & ", BestandAlt = " & SqlZahl(BestandAlt) & " WHERE Nummer = " & Nummer & ";"
         End If
         r = altatec.Database.MySql.ExecuteNonQuery(sSQL, Datenbank)
         Return r

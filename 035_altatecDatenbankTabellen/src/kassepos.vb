@@ -479,11 +479,11 @@ Public Class kassepos
 			& SqlText(Zahlart) & "', '" _
 			& SqlText(Computername) & "', '" _
 			& SqlText(Angelegt_VON) & "', '" _
-			& Angelegt_AM & "', " _
-			& Netto & ", " _
-			& Brutto & ", " _
-			& NettoFW & ", " _
-			& BruttoFW & ");"
+			& SqlDatum(Angelegt_AM) & "', " _
+			& SqlZahl(Netto) & ", " _
+			& SqlZahl(Brutto) & ", " _
+			& SqlZahl(NettoFW) & ", " _
+			& SqlZahl(BruttoFW) & ");"
 
 		Else
 
@@ -499,11 +499,11 @@ Public Class kassepos
 			& SqlText(Zahlart) & "', Computername = '" _
 			& SqlText(Computername) & "', Angelegt_VON = '" _
 			& SqlText(Angelegt_VON) & "', Angelegt_AM = '" _
-			& Angelegt_AM & "', Netto = " _
-			& Netto & ", Brutto = " _
-			& Brutto & ", NettoFW = " _
-			& NettoFW & ", BruttoFW = " _
-			& BruttoFW & " WHERE Nummer = " _
+			& SqlDatum(Angelegt_AM) & "', Netto = " _
+			& SqlZahl(Netto) & ", Brutto = " _
+			& SqlZahl(Brutto) & ", NettoFW = " _
+			& SqlZahl(NettoFW) & ", BruttoFW = " _
+			& SqlZahl(BruttoFW) & " WHERE Nummer = " _
 			& Nummer & ";"
 
 		End If

@@ -234,9 +234,9 @@ Public Class kilometergeld
         Dim SQLUpdate As String = String.Empty
         If Not Vorhanden And AnlegenWennNeu Then
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("kilometergeld")
-            SQLUpdate = "INSERT INTO kilometergeld(Nummer, Datum, Kilometer, Betrag, Ort, Kundennummer, Mitarbeiter, Beschreibung, Projektnummer, Gedruckt) VALUES (" & Nummer & ", '" & Datum & "', '" & SqlText(Kilometer) & "', " & Betrag & ", '" & SqlText(Ort) & "', " & Kundennummer & ", '" & SqlText(Mitarbeiter) & "', '" & SqlText(Beschreibung) & "', '" & SqlText(Projektnummer) & "', " & Gedruckt & ");"
+            SQLUpdate = "INSERT INTO kilometergeld(Nummer, Datum, Kilometer, Betrag, Ort, Kundennummer, Mitarbeiter, Beschreibung, Projektnummer, Gedruckt) VALUES (" & Nummer & ", '" & SqlDatum(Datum) & "', '" & SqlText(Kilometer) & "', " & SqlZahl(Betrag) & ", '" & SqlText(Ort) & "', " & Kundennummer & ", '" & SqlText(Mitarbeiter) & "', '" & SqlText(Beschreibung) & "', '" & SqlText(Projektnummer) & "', " & Gedruckt & ");"
         Else
-            SQLUpdate = "UPDATE kilometergeld SET Nummer = " & Nummer & ", Datum = '" & Datum & "', Kilometer = '" & SqlText(Kilometer) & "', Betrag = " & Betrag & ", Ort = '" & SqlText(Ort) & "', Kundennummer = " & Kundennummer & ", Mitarbeiter = '" & SqlText(Mitarbeiter) & "', Beschreibung = '" & SqlText(Beschreibung) & "', Projektnummer = '" & SqlText(Projektnummer) & "', Gedruckt = " & Gedruckt & " WHERE Nummer = " & Nummer & ";"
+            SQLUpdate = "UPDATE kilometergeld SET Nummer = " & Nummer & ", Datum = '" & SqlDatum(Datum) & "', Kilometer = '" & SqlText(Kilometer) & "', Betrag = " & SqlZahl(Betrag) & ", Ort = '" & SqlText(Ort) & "', Kundennummer = " & Kundennummer & ", Mitarbeiter = '" & SqlText(Mitarbeiter) & "', Beschreibung = '" & SqlText(Beschreibung) & "', Projektnummer = '" & SqlText(Projektnummer) & "', Gedruckt = " & Gedruckt & " WHERE Nummer = " & Nummer & ";"
         End If
         Return Convert.ToBoolean(ExecuteNonQuery(SQLUpdate, Datenbank))
     End Function

@@ -356,22 +356,22 @@ Public Class lagerbewertung
                 Me.Nummer = New altatec.Database.Database().ZählerID("lagerbewertung")
             End If
             SQL = "INSERT INTO lagerbewertung(Nummer, Artikelnummer, Datum, Minus, Jahr, Wert, EK, Bewertung, InventurPreisNeu, InventurPreisAlt, EinkaufsPreis, ReorgJN, LetzterZugang) " &
-            "VALUES (" & Me.Nummer & ", " & Me.Artikelnummer & ", '" & Me.Datum & "', " & Me.Minus & ", " & Me.Jahr & ", " & Me.Wert & ", " & Me.EK & ", " & Me.Bewertung & ", " & Me.InventurPreisNeu & ", " & Me.InventurPreisAlt & ", " & Me.EinkaufsPreis & ", " & Me.ReorgJN & ", '" & Me.LetzterZugang & "');"
+            "VALUES (" & Me.Nummer & ", " & Me.Artikelnummer & ", '" & SqlDatum(Me.Datum) & "', " & Me.Minus & ", " & Me.Jahr & ", " & SqlZahl(Me.Wert) & ", " & SqlZahl(Me.EK) & ", " & Me.Bewertung & ", " & SqlZahl(Me.InventurPreisNeu) & ", " & SqlZahl(Me.InventurPreisAlt) & ", " & SqlZahl(Me.EinkaufsPreis) & ", " & Me.ReorgJN & ", '" & SqlDatum(Me.LetzterZugang) & "');"
         Else
             SQL = "UPDATE lagerbewertung SET " &
             "Nummer = " & Me.Nummer & ", " &
             "Artikelnummer = " & Me.Artikelnummer & ", " &
-            "Datum = '" & Me.Datum & "', " &
+            "Datum = '" & SqlDatum(Me.Datum) & "', " &
             "Minus = " & Me.Minus & ", " &
             "Jahr = " & Me.Jahr & ", " &
-            "Wert = " & Me.Wert & ", " &
-            "EK = " & Me.EK & ", " &
+            "Wert = " & SqlZahl(Me.Wert) & ", " &
+            "EK = " & SqlZahl(Me.EK) & ", " &
             "Bewertung = " & Me.Bewertung & ", " &
-            "InventurPreisNeu = " & Me.InventurPreisNeu & ", " &
-            "InventurPreisAlt = " & Me.InventurPreisAlt & ", " &
-            "EinkaufsPreis = " & Me.EinkaufsPreis & ", " &
+            "InventurPreisNeu = " & SqlZahl(Me.InventurPreisNeu) & ", " &
+            "InventurPreisAlt = " & SqlZahl(Me.InventurPreisAlt) & ", " &
+            "EinkaufsPreis = " & SqlZahl(Me.EinkaufsPreis) & ", " &
             "ReorgJN = " & Me.ReorgJN & ", " &
-            "LetzterZugang = '" & Me.LetzterZugang & "' " &
+            "LetzterZugang = '" & SqlDatum(Me.LetzterZugang) & "' " &
             "WHERE Nummer = " & Me.Nummer & ";"
         End If
         Return CBool(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))

@@ -178,10 +178,10 @@ Public Class lek
     Dim bNeu As Boolean = altatec.Database.MySql.existsRecord("lek", "Nummer", Me.Nummer, Nothing)
     If bNeu = False And AnlegenWennNeu Then
       If Me.Nummer = -1 Then Me.Nummer = New altatec.Database.Database().ZählerID("lek")
-      sSql = "INSERT INTO lek(Nummer, iArtNummer, Datum, dblMenge, dblEK, Anwender) VALUES (" & Me.Nummer & ", " & Me.iArtNummer & ", '" & Me.Datum & "', " & Me.dblMenge & ", " & Me.dblEK & ", '" & SqlText(Me.Anwender) & "');"
+      sSql = "INSERT INTO lek(Nummer, iArtNummer, Datum, dblMenge, dblEK, Anwender) VALUES (" & Me.Nummer & ", " & Me.iArtNummer & ", '" & SqlDatum(Me.Datum) & "', " & SqlZahl(Me.dblMenge) & ", " & SqlZahl(Me.dblEK) & ", '" & SqlText(Me.Anwender) & "');"
 
     Else
-      sSql = "UPDATE lek SET Nummer = " & Me.Nummer & ", iArtNummer = " & Me.iArtNummer & ", Datum = '" & Me.Datum & "', dblMenge = " & Me.dblMenge & ", dblEK = " & Me.dblEK & ", Anwender = '" & SqlText(Me.Anwender) & "' WHERE Nummer = " & Me.Nummer & ";"
+      sSql = "UPDATE lek SET Nummer = " & Me.Nummer & ", iArtNummer = " & Me.iArtNummer & ", Datum = '" & SqlDatum(Me.Datum) & "', dblMenge = " & SqlZahl(Me.dblMenge) & ", dblEK = " & SqlZahl(Me.dblEK) & ", Anwender = '" & SqlText(Me.Anwender) & "' WHERE Nummer = " & Me.Nummer & ";"
 
     End If
 

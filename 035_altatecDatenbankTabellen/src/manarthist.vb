@@ -251,11 +251,11 @@ Public Class manarthist
 
         If Not ExistsRec And AnlegenWennNeu Then
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("manarthist")
-            SQL = "INSERT INTO manarthist(Nummer, ALTATECNummer, Artikelnr, Artikelbez, Mengeneinheit, RechnungsNr, EK, VK, Menge) VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & SqlText(Artikelnr) & "', '" & SqlText(Artikelbez) & "', '" & SqlText(Mengeneinheit) & "', '" & SqlText(RechnungsNr) & "', " & EK & ", " & VK & ", " & Menge & ");"
+            SQL = "INSERT INTO manarthist(Nummer, ALTATECNummer, Artikelnr, Artikelbez, Mengeneinheit, RechnungsNr, EK, VK, Menge) VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & SqlText(Artikelnr) & "', '" & SqlText(Artikelbez) & "', '" & SqlText(Mengeneinheit) & "', '" & SqlText(RechnungsNr) & "', " & SqlZahl(EK) & ", " & SqlZahl(VK) & ", " & SqlZahl(Menge) & ");"
 
         Else
 
-            SQL = "UPDATE manarthist SET Nummer = " & Nummer & ", ALTATECNummer = " & ALTATECNummer & ", Artikelnr = '" & SqlText(Artikelnr) & "', Artikelbez = '" & SqlText(Artikelbez) & "', Mengeneinheit = '" & SqlText(Mengeneinheit) & "', RechnungsNr = '" & SqlText(RechnungsNr) & "', EK = " & EK & ", VK = " & VK & ", Menge = " & Menge & " WHERE Nummer = " & Nummer & ";"
+            SQL = "UPDATE manarthist SET Nummer = " & Nummer & ", ALTATECNummer = " & ALTATECNummer & ", Artikelnr = '" & SqlText(Artikelnr) & "', Artikelbez = '" & SqlText(Artikelbez) & "', Mengeneinheit = '" & SqlText(Mengeneinheit) & "', RechnungsNr = '" & SqlText(RechnungsNr) & "', EK = " & SqlZahl(EK) & ", VK = " & SqlZahl(VK) & ", Menge = " & SqlZahl(Menge) & " WHERE Nummer = " & Nummer & ";"
         End If
 
         Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))

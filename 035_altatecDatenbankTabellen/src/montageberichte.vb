@@ -431,36 +431,36 @@ Public Class montageberichte
                     "Kilometer, Mehrstunden, Hinderungsgrund, MontageBerichtsNr, AuftragAbgeschlossenJN, " & _
                     "Abrechnungsart, TStamp, Arbeitsbericht, MontageTermin, FehlendeStunden" & _
                 ") VALUES (" & _
-                    "" & Nummer & ", '" & SqlText(Anwender) & "', '" & Arbeitstag & "', '" & SqlText(Fahrzeug) & "', " & AuftragsNummer & ", " & MitarbeiterNummer & ", '" & SqlText(Mitarbeiter) & "', " & _
-                    "'" & ZeitVon & "', '" & ZeitBis & "', " & ArbeitszeitErfasser & ", " & GesamtStunden & ", '" & SqlText(AspNameFunktion) & "', " & Fahrzeit & ", " & _
-                    "" & Kilometer & ", " & Mehrstunden & ", '" & SqlText(Hinderungsgrund) & "', '" & SqlText(MontageBerichtsNr) & "', " & AuftragAbgeschlossenJN & ", " & _
-                    "'" & SqlText(Abrechnungsart) & "', '" & TStamp & "', '" & SqlText(Arbeitsbericht) & "', " & MontageTermin & ", " & FehlendeStunden & _
+                    "" & Nummer & ", '" & SqlText(Anwender) & "', '" & SqlDatum(Arbeitstag) & "', '" & SqlText(Fahrzeug) & "', " & AuftragsNummer & ", " & MitarbeiterNummer & ", '" & SqlText(Mitarbeiter) & "', " & _
+                    "'" & SqlDatum(ZeitVon) & "', '" & SqlDatum(ZeitBis) & "', " & SqlZahl(ArbeitszeitErfasser) & ", " & SqlZahl(GesamtStunden) & ", '" & SqlText(AspNameFunktion) & "', " & SqlZahl(Fahrzeit) & ", " & _
+                    "" & SqlZahl(Kilometer) & ", " & SqlZahl(Mehrstunden) & ", '" & SqlText(Hinderungsgrund) & "', '" & SqlText(MontageBerichtsNr) & "', " & AuftragAbgeschlossenJN & ", " & _
+                    "'" & SqlText(Abrechnungsart) & "', '" & SqlDatum(TStamp) & "', '" & SqlText(Arbeitsbericht) & "', " & MontageTermin & ", " & SqlZahl(FehlendeStunden) & _
                 ");"
         Else
             SQL = "" & _
                 "UPDATE montageberichte SET " & _
                 "" & "Nummer" & " = " & Nummer & ", " & _
                 "" & "Anwender" & " = '" & SqlText(Anwender) & "', " & _
-                "" & "Arbeitstag" & " = '" & Arbeitstag & "', " & _
+                "" & "Arbeitstag" & " = '" & SqlDatum(Arbeitstag) & "', " & _
                 "" & "Fahrzeug" & " = '" & SqlText(Fahrzeug) & "', " & _
                 "" & "AuftragsNummer" & " = " & AuftragsNummer & ", " & _
                 "" & "MitarbeiterNummer" & " = " & MitarbeiterNummer & ", " & _
                 "" & "Mitarbeiter" & " = '" & SqlText(Mitarbeiter) & "', " & _
-                "" & "ZeitVon" & " = '" & ZeitVon & "', " & _
-                "" & "ZeitBis" & " = '" & ZeitBis & "', " & _
-                "" & "ArbeitszeitErfasser" & " = " & ArbeitszeitErfasser & ", " & _
-                "" & "GesamtStunden" & " = " & GesamtStunden & ", " & _
+                "" & "ZeitVon" & " = '" & SqlDatum(ZeitVon) & "', " & _
+                "" & "ZeitBis" & " = '" & SqlDatum(ZeitBis) & "', " & _
+                "" & "ArbeitszeitErfasser" & " = " & SqlZahl(ArbeitszeitErfasser) & ", " & _
+                "" & "GesamtStunden" & " = " & SqlZahl(GesamtStunden) & ", " & _
                 "" & "AspNameFunktion" & " = '" & SqlText(AspNameFunktion) & "', " & _
-                "" & "Fahrzeit" & " = " & Fahrzeit & ", " & _
-                "" & "Kilometer" & " = " & Kilometer & ", " & _
-                "" & "Mehrstunden" & " = " & Mehrstunden & ", " & _
+                "" & "Fahrzeit" & " = " & SqlZahl(Fahrzeit) & ", " & _
+                "" & "Kilometer" & " = " & SqlZahl(Kilometer) & ", " & _
+                "" & "Mehrstunden" & " = " & SqlZahl(Mehrstunden) & ", " & _
                 "" & "Hinderungsgrund" & " = '" & SqlText(Hinderungsgrund) & "', " & _
                 "" & "MontageBerichtsNr" & " = '" & SqlText(MontageBerichtsNr) & "', " & _
                 "" & "AuftragAbgeschlossenJN" & " = " & AuftragAbgeschlossenJN & ", " & _
                 "" & "Abrechnungsart" & " = '" & SqlText(Abrechnungsart) & "', " & _
                 "" & "Arbeitsbericht" & " = '" & SqlText(Arbeitsbericht) & "', " & _
                 "" & "MontageTermin" & " = " & MontageTermin & ", " & _
-                "" & "FehlendeStunden" & " = " & FehlendeStunden & " " & _
+                "" & "FehlendeStunden" & " = " & SqlZahl(FehlendeStunden) & " " & _
                 "WHERE Nummer = " & Nummer & ";"
         End If
 

@@ -347,7 +347,7 @@ Public Class multishop
                          Shop8 & ", " & _
                          Shop9 & ", " & _
                          Shop10 & ", " & _
-                         "'" & TimeStamp & "');"
+                         "'" & SqlDatum(TimeStamp) & "');"
         Else
             'Der Datensatz wurde gefunden oder es soll kein Datensatz neu angelegt werden
             szSQL = "UPDATE multishop SET " & _
@@ -364,7 +364,7 @@ Public Class multishop
                          "Shop8 = " & Shop8 & ", " & _
                          "Shop9 = " & Shop9 & ", " & _
                          "Shop10 = " & Shop10 & ", " & _
-                         "TimeStamp = " & "'" & TimeStamp & "'" & _
+                         "TimeStamp = " & "'" & SqlDatum(TimeStamp) & "'" & _
                          " WHERE Nummer = " & _
                          Nummer & ";"
         End If

@@ -281,8 +281,8 @@ Public Class nebenadressen2
                 & SqlText(Warengruppe4) & "', '" _
                 & SqlText(Warengruppe5) & "', '" _
                 & SqlText(Vertragsnummer) & "', '" _
-                & Anfangsdatum & "', '" _
-                & Enddatum & "', " _
+                & SqlDatum(Anfangsdatum) & "', '" _
+                & SqlDatum(Enddatum) & "', " _
                 & Tage & ", " _
                 & AbgelaufenJN & ");"
         Else
@@ -296,8 +296,8 @@ Public Class nebenadressen2
                  & "Warengruppe4 = '" & SqlText(Warengruppe4) & "', " _
                  & "Warengruppe5 = '" & SqlText(Warengruppe5) & "', " _
                  & "Vertragsnummer = '" & SqlText(Vertragsnummer) & "', " _
-                 & "Anfangsdatum = '" & Anfangsdatum & "', " _
-                 & "Enddatum = '" & Enddatum & "', " _
+                 & "Anfangsdatum = '" & SqlDatum(Anfangsdatum) & "', " _
+                 & "Enddatum = '" & SqlDatum(Enddatum) & "', " _
                  & "Tage = " & Tage & ", " _
                  & "AbgelaufenJN = " & AbgelaufenJN & " WHERE Nummer = " & Nummer & ";"
 

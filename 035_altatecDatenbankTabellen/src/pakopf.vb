@@ -650,13 +650,13 @@ Public Class pakopf
             ", '" & SqlText(PATextIntern) &
             "', " & Abgeschlossen &
             ", " & Gedruckt &
-            ", '" & Gedruckt_Am & "'" &
+            ", '" & SqlDatum(Gedruckt_Am) & "'" &
             ", " & Lagerzugang &
             ", " & Lagerabgang &
             ", '" & SqlText(Geändert_Von) &
-            "', '" & Geändert_Am & "'" &
+            "', '" & SqlDatum(Geändert_Am) & "'" &
             ", '" & SqlText(Angelegt_Von) &
-            "', '" & Angelegt_Am & "'" &
+            "', '" & SqlDatum(Angelegt_Am) & "'" &
             ", '" & SqlText(Bemerkung) &
             "', " & InterneArtikelnummer &
             ", '" & SqlText(ArtikelnummerKunde) &
@@ -680,13 +680,13 @@ Public Class pakopf
             ", PATextIntern = '" & SqlText(PATextIntern) &
             "', Abgeschlossen = " & Abgeschlossen &
             ", Gedruckt = " & Gedruckt &
-            ", Gedruckt_Am = '" & Gedruckt_Am & "'" &
+            ", Gedruckt_Am = '" & SqlDatum(Gedruckt_Am) & "'" &
             ", Lagerzugang = " & Lagerzugang &
             ", Lagerabgang = " & Lagerabgang &
             ", Geändert_Von = '" & SqlText(Geändert_Von) &
-            "', Geändert_Am = '" & Geändert_Am & "'" &
+            "', Geändert_Am = '" & SqlDatum(Geändert_Am) & "'" &
             ", Angelegt_Von = '" & SqlText(Angelegt_Von) &
-            "', Angelegt_Am = '" & Angelegt_Am & "'" &
+            "', Angelegt_Am = '" & SqlDatum(Angelegt_Am) & "'" &
             ", Bemerkung = '" & SqlText(Bemerkung) &
             "', InterneArtikelnummer = " & InterneArtikelnummer &
             ", ArtikelnummerKunde = '" & SqlText(ArtikelnummerKunde) &

@@ -372,17 +372,17 @@ Public Class papos
                   "'" & SqlText(ArtikelnummerKunde) & "', " & _
                   "'" & SqlText(Artikelbezeichnung) & "', " & _
                   "'" & SqlText(MengenEinheit) & "', " & _
-                  Menge & ", " & _
-                  GMenge & ", " & _
+                  SqlZahl(Menge) & ", " & _
+                  SqlZahl(GMenge) & ", " & _
                   "'" & SqlText(Stellplatz) & "', " & _
-                  Bestand & ", " & _
-                  MBestand & ", " & _
+                  SqlZahl(Bestand) & ", " & _
+                  SqlZahl(MBestand) & ", " & _
                   "'" & SqlText(Bemerkung) & "', " & _
                   LagerNummer & ", " & _
-                  BestandX & ", " & _
-                  BestandY & ", " & _
-                  Lagerwert & ", " & _
-                  InventurWert & ", " & _
+                  SqlZahl(BestandX) & ", " & _
+                  SqlZahl(BestandY) & ", " & _
+                  SqlZahl(Lagerwert) & ", " & _
+                  SqlZahl(InventurWert) & ", " & _
                   "'" & SqlText(Hersteller) & "');"
         Else
             sql = "UPDATE papos SET " & _
@@ -392,17 +392,17 @@ Public Class papos
                   "ArtikelnummerKunde = '" & SqlText(ArtikelnummerKunde) & "', " & _
                   "Artikelbezeichnung = '" & SqlText(Artikelbezeichnung) & "', " & _
                   "MengenEinheit = '" & SqlText(MengenEinheit) & "', " & _
-                  "Menge = " & Menge & ", " & _
-                  "GMenge = " & GMenge & ", " & _
+                  "Menge = " & SqlZahl(Menge) & ", " & _
+                  "GMenge = " & SqlZahl(GMenge) & ", " & _
                   "Stellplatz = '" & SqlText(Stellplatz) & "', " & _
-                  "Bestand = " & Bestand & ", " & _
-                  "MBestand = " & MBestand & ", " & _
+                  "Bestand = " & SqlZahl(Bestand) & ", " & _
+                  "MBestand = " & SqlZahl(MBestand) & ", " & _
                   "Bemerkung = '" & SqlText(Bemerkung) & "', " & _
                   "LagerNummer = " & LagerNummer & ", " & _
-                  "BestandX = " & BestandX & ", " & _
-                  "BestandY = " & BestandY & ", " & _
-                  "Lagerwert = " & Lagerwert & ", " & _
-                  "InventurWert = " & InventurWert & ", " & _
+                  "BestandX = " & SqlZahl(BestandX) & ", " & _
+                  "BestandY = " & SqlZahl(BestandY) & ", " & _
+                  "Lagerwert = " & SqlZahl(Lagerwert) & ", " & _
+                  "InventurWert = " & SqlZahl(InventurWert) & ", " & _
                   "Hersteller = '" & SqlText(Hersteller) & "' " & _
                   "WHERE Nummer = " & Nummer & ";"
         End If

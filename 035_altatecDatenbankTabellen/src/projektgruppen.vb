@@ -1237,36 +1237,36 @@ Public Class projektgruppen
 				"'" & SqlText(Me.AusgabeBem2) & "', " & _
 				"'" & SqlText(Me.AusgabeBem3) & "', " & _
 				"'" & SqlText(Me.Angelegt_Von) & "', " & _
-				"'" & Me.Angelegt_Am & "', " & _
+				"'" & SqlDatum(Me.Angelegt_Am) & "', " & _
 				"'" & SqlText(Me.Geaendert_Von) & "', " & _
-				"'" & Me.Geaendert_Am & "', " & _
+				"'" & SqlDatum(Me.Geaendert_Am) & "', " & _
 				Me.DruckJN & ", " & _
 				"'" & SqlText(Me.Kundenbudget) & "', " & _
 				"'" & SqlText(Me.KundenbudgetEK) & "', " & _
-				Me.dblErgebnis & ", " & _
-				Me.dblBezahlteBestellungen & ", " & _
-				Me.dblErfassteUndNichtBezBest & ", " & _
-				Me.dblAlleNichtBezBestellungen & ", " & _
-				Me.dblUmsatzAuftraege & ", " & _
-				Me.dblBezahlteNettoBetraege & ", " & _
-				Me.dblUmsatzAllerAuftraege & ", " & _
-				Me.dblWarenbestellungen & ", " & _
-				Me.dblAlleErfasstenBest & ", " & _
-				Me.dblNichtBezahlteBest & ", " & _
-				Me.dblAusgProjektZeiterfassung & ", " & _
-				Me.dblAusgAusKilometerabrechnung & ", " & _
-				Me.dblAusgAusSpesen & ", " & _
-				Me.dblAusgKassenbuch & ", " & _
-				Me.dblAusgZahlungsverkehr & ", " & _
-				Me.dblMargeInProzent & ", " & _
-				Me.dblAusgangsrechnungenGesamt & ", " & _
-				Me.dblGebuchteEingangsrechnungenGesamt & ", " & _
-				Me.dblGesamtergebnis & ", " & _
-				Me.dblGesamtergebnisProzent & ", " & _
-				Me.dblKundenbudget & ", " & _
-				Me.dblKundenbudgetEK & ", " & _
-				Me.dblGesamtPlanErgebnis & ", " & _
-				Me.dblGesamtPlanErgebnisProzent & ", " & _
+				SqlZahl(Me.dblErgebnis) & ", " & _
+				SqlZahl(Me.dblBezahlteBestellungen) & ", " & _
+				SqlZahl(Me.dblErfassteUndNichtBezBest) & ", " & _
+				SqlZahl(Me.dblAlleNichtBezBestellungen) & ", " & _
+				SqlZahl(Me.dblUmsatzAuftraege) & ", " & _
+				SqlZahl(Me.dblBezahlteNettoBetraege) & ", " & _
+				SqlZahl(Me.dblUmsatzAllerAuftraege) & ", " & _
+				SqlZahl(Me.dblWarenbestellungen) & ", " & _
+				SqlZahl(Me.dblAlleErfasstenBest) & ", " & _
+				SqlZahl(Me.dblNichtBezahlteBest) & ", " & _
+				SqlZahl(Me.dblAusgProjektZeiterfassung) & ", " & _
+				SqlZahl(Me.dblAusgAusKilometerabrechnung) & ", " & _
+				SqlZahl(Me.dblAusgAusSpesen) & ", " & _
+				SqlZahl(Me.dblAusgKassenbuch) & ", " & _
+				SqlZahl(Me.dblAusgZahlungsverkehr) & ", " & _
+				SqlZahl(Me.dblMargeInProzent) & ", " & _
+				SqlZahl(Me.dblAusgangsrechnungenGesamt) & ", " & _
+				SqlZahl(Me.dblGebuchteEingangsrechnungenGesamt) & ", " & _
+				SqlZahl(Me.dblGesamtergebnis) & ", " & _
+				SqlZahl(Me.dblGesamtergebnisProzent) & ", " & _
+				SqlZahl(Me.dblKundenbudget) & ", " & _
+				SqlZahl(Me.dblKundenbudgetEK) & ", " & _
+				SqlZahl(Me.dblGesamtPlanErgebnis) & ", " & _
+				SqlZahl(Me.dblGesamtPlanErgebnisProzent) & ", " & _
 				"'" & SqlText(Me.ProjektFirmenbezeichnung) & "'" & _
 				");"
 		Else
@@ -1293,36 +1293,36 @@ Public Class projektgruppen
 				"AusgabeBem2 = '" & SqlText(Me.AusgabeBem2) & "', " & _
 				"AusgabeBem3 = '" & SqlText(Me.AusgabeBem3) & "', " & _
 				"Angelegt_Von = '" & SqlText(Me.Angelegt_Von) & "', " & _
-				"Angelegt_Am = '" & Me.Angelegt_Am & "', " & _
+				"Angelegt_Am = '" & SqlDatum(Me.Angelegt_Am) & "', " & _
 				"Geaendert_Von = '" & SqlText(Me.Geaendert_Von) & "', " & _
-				"Geaendert_Am = '" & Me.Geaendert_Am & "', " & _
+				"Geaendert_Am = '" & SqlDatum(Me.Geaendert_Am) & "', " & _
 				"DruckJN = " & Me.DruckJN & ", " & _
 				"Kundenbudget = '" & SqlText(Me.Kundenbudget) & "', " & _
 				"KundenbudgetEK = '" & SqlText(Me.KundenbudgetEK) & "', " & _
-				"dblErgebnis = " & Me.dblErgebnis & ", " & _
-				"dblBezahlteBestellungen = " & Me.dblBezahlteBestellungen & ", " & _
-				"dblErfassteUndNichtBezBest = " & Me.dblErfassteUndNichtBezBest & ", " & _
-				"dblAlleNichtBezBestellungen = " & Me.dblAlleNichtBezBestellungen & ", " & _
-				"dblUmsatzAuftraege = " & Me.dblUmsatzAuftraege & ", " & _
-				"dblBezahlteNettoBetraege = " & Me.dblBezahlteNettoBetraege & ", " & _
-				"dblUmsatzAllerAuftraege = " & Me.dblUmsatzAllerAuftraege & ", " & _
-				"dblWarenbestellungen = " & Me.dblWarenbestellungen & ", " & _
-				"dblAlleErfasstenBest = " & Me.dblAlleErfasstenBest & ", " & _
-				"dblNichtBezahlteBest = " & Me.dblNichtBezahlteBest & ", " & _
-				"dblAusgProjektZeiterfassung = " & Me.dblAusgProjektZeiterfassung & ", " & _
-				"dblAusgAusKilometerabrechnung = " & Me.dblAusgAusKilometerabrechnung & ", " & _
-				"dblAusgAusSpesen = " & Me.dblAusgAusSpesen & ", " & _
-				"dblAusgKassenbuch = " & Me.dblAusgKassenbuch & ", " & _
-				"dblAusgZahlungsverkehr = " & Me.dblAusgZahlungsverkehr & ", " & _
-				"dblMargeInProzent = " & Me.dblMargeInProzent & ", " & _
-				"dblAusgangsrechnungenGesamt = " & Me.dblAusgangsrechnungenGesamt & ", " & _
-				"dblGebuchteEingangsrechnungenGesamt = " & Me.dblGebuchteEingangsrechnungenGesamt & ", " & _
-				"dblGesamtergebnis = " & Me.dblGesamtergebnis & ", " & _
-				"dblGesamtergebnisProzent = " & Me.dblGesamtergebnisProzent & ", " & _
-				"dblKundenbudget = " & Me.dblKundenbudget & ", " & _
-				"dblKundenbudgetEK = " & Me.dblKundenbudgetEK & ", " & _
-				"dblGesamtPlanErgebnis = " & Me.dblGesamtPlanErgebnis & ", " & _
-				"dblGesamtPlanErgebnisProzent = " & Me.dblGesamtPlanErgebnisProzent & ", " & _
+				"dblErgebnis = " & SqlZahl(Me.dblErgebnis) & ", " & _
+				"dblBezahlteBestellungen = " & SqlZahl(Me.dblBezahlteBestellungen) & ", " & _
+				"dblErfassteUndNichtBezBest = " & SqlZahl(Me.dblErfassteUndNichtBezBest) & ", " & _
+				"dblAlleNichtBezBestellungen = " & SqlZahl(Me.dblAlleNichtBezBestellungen) & ", " & _
+				"dblUmsatzAuftraege = " & SqlZahl(Me.dblUmsatzAuftraege) & ", " & _
+				"dblBezahlteNettoBetraege = " & SqlZahl(Me.dblBezahlteNettoBetraege) & ", " & _
+				"dblUmsatzAllerAuftraege = " & SqlZahl(Me.dblUmsatzAllerAuftraege) & ", " & _
+				"dblWarenbestellungen = " & SqlZahl(Me.dblWarenbestellungen) & ", " & _
+				"dblAlleErfasstenBest = " & SqlZahl(Me.dblAlleErfasstenBest) & ", " & _
+				"dblNichtBezahlteBest = " & SqlZahl(Me.dblNichtBezahlteBest) & ", " & _
+				"dblAusgProjektZeiterfassung = " & SqlZahl(Me.dblAusgProjektZeiterfassung) & ", " & _
+				"dblAusgAusKilometerabrechnung = " & SqlZahl(Me.dblAusgAusKilometerabrechnung) & ", " & _
+				"dblAusgAusSpesen = " & SqlZahl(Me.dblAusgAusSpesen) & ", " & _
+				"dblAusgKassenbuch = " & SqlZahl(Me.dblAusgKassenbuch) & ", " & _
+				"dblAusgZahlungsverkehr = " & SqlZahl(Me.dblAusgZahlungsverkehr) & ", " & _
+				"dblMargeInProzent = " & SqlZahl(Me.dblMargeInProzent) & ", " & _
+				"dblAusgangsrechnungenGesamt = " & SqlZahl(Me.dblAusgangsrechnungenGesamt) & ", " & _
+				"dblGebuchteEingangsrechnungenGesamt = " & SqlZahl(Me.dblGebuchteEingangsrechnungenGesamt) & ", " & _
+				"dblGesamtergebnis = " & SqlZahl(Me.dblGesamtergebnis) & ", " & _
+				"dblGesamtergebnisProzent = " & SqlZahl(Me.dblGesamtergebnisProzent) & ", " & _
+				"dblKundenbudget = " & SqlZahl(Me.dblKundenbudget) & ", " & _
+				"dblKundenbudgetEK = " & SqlZahl(Me.dblKundenbudgetEK) & ", " & _
+				"dblGesamtPlanErgebnis = " & SqlZahl(Me.dblGesamtPlanErgebnis) & ", " & _
+				"dblGesamtPlanErgebnisProzent = " & SqlZahl(Me.dblGesamtPlanErgebnisProzent) & ", " & _
 				"ProjektFirmenbezeichnung = '" & SqlText(Me.ProjektFirmenbezeichnung) & "' " & _
 					"WHERE Nummer = " & Me.Nummer & ";"
 		End If

@@ -447,16 +447,16 @@ Public Class projektsteuerungkopf
              & SqlText(Me.Beschreibung) & "', '" _
              & SqlText(Me.Bemerkungen) & "', " _
              & Me.Abgeschlossen & ", '" _
-             & Me.Angelegtam & "', '" _
+             & SqlDatum(Me.Angelegtam) & "', '" _
              & SqlText(Me.Angelegtvon) & "', '" _
-             & Me.Geändertam & "', '" _
+             & SqlDatum(Me.Geändertam) & "', '" _
              & SqlText(Me.Geändertvon) & "', '" _
              & SqlText(Me.Art) & "', " _
              & Me.ALTATECNummer & ", '" _
-             & Me.Besprechungstag & "', '" _
+             & SqlDatum(Me.Besprechungstag) & "', '" _
              & SqlText(Me.Projektleiter) & "', '" _
-             & Me.Eingangsdatum & "', " _
-             & Me.GeschaetzterUmsatz & ", '" _
+             & SqlDatum(Me.Eingangsdatum) & "', " _
+             & SqlZahl(Me.GeschaetzterUmsatz) & ", '" _
              & SqlText(Me.Wahrscheinlichkeit) & "', '" _
              & SqlText(Me.Priorität) & "', '" _
              & SqlText(Me.Gruppe) & "', " _
@@ -469,16 +469,16 @@ Public Class projektsteuerungkopf
                & "Beschreibung = '" & SqlText(Me.Beschreibung) & "', " _
                & "Bemerkungen = '" & SqlText(Me.Bemerkungen) & "', " _
                & "Abgeschlossen = " & Me.Abgeschlossen & ", " _
-               & "Angelegtam = '" & Me.Angelegtam & "', " _
+               & "Angelegtam = '" & SqlDatum(Me.Angelegtam) & "', " _
                & "Angelegtvon = '" & SqlText(Me.Angelegtvon) & "', " _
-               & "Geändertam = '" & Me.Geändertam & "', " _
+               & "Geändertam = '" & SqlDatum(Me.Geändertam) & "', " _
                & "Geändertvon = '" & SqlText(Me.Geändertvon) & "', " _
                & "Art = '" & SqlText(Me.Art) & "', " _
                & "ALTATECNummer = " & Me.ALTATECNummer & ", " _
-               & "Besprechungstag = '" & Me.Besprechungstag & "', " _
+               & "Besprechungstag = '" & SqlDatum(Me.Besprechungstag) & "', " _
                & "Projektleiter = '" & SqlText(Me.Projektleiter) & "', " _
-               & "Eingangsdatum = '" & Me.Eingangsdatum & "', " _
-               & "GeschaetzterUmsatz = " & Me.GeschaetzterUmsatz & ", " _
+               & "Eingangsdatum = '" & SqlDatum(Me.Eingangsdatum) & "', " _
+               & "GeschaetzterUmsatz = " & SqlZahl(Me.GeschaetzterUmsatz) & ", " _
                & "Wahrscheinlichkeit = '" & SqlText(Me.Wahrscheinlichkeit) & "', " _
                & "Priorität = '" & SqlText(Me.Priorität) & "', " _
                & "Gruppe = '" & SqlText(Me.Gruppe) & "', " _

@@ -189,9 +189,9 @@ Dim sSQL As String = string.Empty
 If IstNeu = False And AnlegenWennNeu Then
 If Me.ID = -1 Then Me.ID = New altatec.Database.Database().ZählerID("projektsteuerungpos_zeiten")
 
-sSQL = "INSERT INTO projektsteuerungpos_zeiten(ID, PSKopf, PSPos, Phase, Beginn, Ende) VALUES (" & Me.ID & ", " & Me.PSKopf & ", " & Me.PSPos & ", '" & MySqlHelper.EscapeString(If(Me.Phase, "")) & "', '" & Me.Beginn & "', '" & Me.Ende & "');"
+sSQL = "INSERT INTO projektsteuerungpos_zeiten(ID, PSKopf, PSPos, Phase, Beginn, Ende) VALUES (" & Me.ID & ", " & Me.PSKopf & ", " & Me.PSPos & ", '" & MySqlHelper.EscapeString(If(Me.Phase, "")) & "', '" & SqlDatum(Me.Beginn) & "', '" & SqlDatum(Me.Ende) & "');"
 Else
-sSQL = "UPDATE projektsteuerungpos_zeiten SET ID = " & Me.ID & ", PSKopf = " & Me.PSKopf & ", PSPos = " & Me.PSPos & ", Phase = '" & MySqlHelper.EscapeString(If(Me.Phase, "")) & "', Beginn = '" & Me.Beginn & "', Ende = '" & Me.Ende & "' WHERE ID = " & Me.ID & ";"
+sSQL = "UPDATE projektsteuerungpos_zeiten SET ID = " & Me.ID & ", PSKopf = " & Me.PSKopf & ", PSPos = " & Me.PSPos & ", Phase = '" & MySqlHelper.EscapeString(If(Me.Phase, "")) & "', Beginn = '" & SqlDatum(Me.Beginn) & "', Ende = '" & SqlDatum(Me.Ende) & "' WHERE ID = " & Me.ID & ";"
 End If
 
 

@@ -361,7 +361,7 @@ If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("rma_ersa
 SQL = "INSERT INTO rma_ersatzartikel(" & _
 "Nummer, RmaPosNummer, InterneArtikelNummer, ArtikelNummerKunde, ArtikelBezeichnung, Seriennummer, Menge, Mengeneinheit, Angelegt_Am, Angelegt_Von, Geaendert_Am, Geaendert_Von" & _ 
 ") VALUES (" & _ 
-Nummer & ", " & RmaPosNummer & ", " & InterneArtikelNummer & ", '" & SqlText(ArtikelNummerKunde) & "', '" & SqlText(ArtikelBezeichnung) & "', '" & SqlText(Seriennummer) & "', " & Menge & ", '" & SqlText(Mengeneinheit) & "', '" & Angelegt_Am & "', '" & SqlText(Angelegt_Von) & "', '" & Geaendert_Am & "', '" & SqlText(Geaendert_Von) & "'" & _
+Nummer & ", " & RmaPosNummer & ", " & InterneArtikelNummer & ", '" & SqlText(ArtikelNummerKunde) & "', '" & SqlText(ArtikelBezeichnung) & "', '" & SqlText(Seriennummer) & "', " & SqlZahl(Menge) & ", '" & SqlText(Mengeneinheit) & "', '" & SqlDatum(Angelegt_Am) & "', '" & SqlText(Angelegt_Von) & "', '" & SqlDatum(Geaendert_Am) & "', '" & SqlText(Geaendert_Von) & "'" & _
 ");"
 
 Else
@@ -372,11 +372,11 @@ SQL = "UPDATE rma_ersatzartikel SET " & _
 "ArtikelNummerKunde = '" & SqlText(ArtikelNummerKunde) & "', " & _
 "ArtikelBezeichnung = '" & SqlText(ArtikelBezeichnung) & "', " & _
 "Seriennummer = '" & SqlText(Seriennummer) & "', " & _
-"Menge = " & Menge & ", " & _
+"Menge = " & SqlZahl(Menge) & ", " & _
 "Mengeneinheit = '" & SqlText(Mengeneinheit) & "', " & _
-"Angelegt_Am = '" & Angelegt_Am & "', " & _
+"Angelegt_Am = '" & SqlDatum(Angelegt_Am) & "', " & _
 "Angelegt_Von = '" & SqlText(Angelegt_Von) & "', " & _
-"Geaendert_Am = '" & Geaendert_Am & "', " & _
+"Geaendert_Am = '" & SqlDatum(Geaendert_Am) & "', " & _
 "Geaendert_Von = '" & SqlText(Geaendert_Von) & "'" & _ 
 " WHERE " & _
 "Nummer = " & Nummer & ";"

@@ -556,16 +556,16 @@ Public Class rma_kopf
 				Me.Nummer = DataBase.ZählerID("rma_kopf")
 			End If
 
-				sSqlString = "INSERT INTO rma_kopf(Nummer, ALTATECNummer, ASPNummer, ASPName, Angelegt_Am, Angelegt_Von, Geaendert_Am, Geaendert_Von, StatusGeliefert, StatusZurueckLieferant, StautsZurueckAnKunde, StatusAbgeschlossen, RmaNummerLieferant, Bemerkungen, KundenNrLieferant, DatumVersandAnLieferant, DatumWareZurueck, ErinnernAm, TelefaxAnwahlString, DruckLogo, LieferantAdresse, LieferantAnrede, TicketNummer, Sprache, Lieferanschrift, LieferFB, ParentRMA) VALUES (" & Nummer & ", " & ALTATECNummer & ", " & ASPNummer & ", '" & SqlText(ASPName) & "', '" & Angelegt_Am & "', '" & SqlText(Angelegt_Von) & "', '" & Geaendert_Am & "', '" & SqlText(Geaendert_Von) & "', " & StatusGeliefert & ", " & StatusZurueckLieferant & ", " & StautsZurueckAnKunde & ", " & StatusAbgeschlossen & ", '" & SqlText(RmaNummerLieferant) & "', '" & SqlText(Bemerkungen) & "', '" & SqlText(KundenNrLieferant) & "', '" & DatumVersandAnLieferant & "', '" & DatumWareZurueck & "', '" & ErinnernAm & "', '" & SqlText(TelefaxAnwahlString) & "', " & DruckLogo & ", '" & SqlText(LieferantAdresse) & "', '" & SqlText(LieferantAnrede) & "', " & TicketNummer & ", '" & SqlText(Sprache) & "', '" & SqlText(Lieferanschrift) & "', '" & SqlText(LieferFB) & "', " & ParentRMA & ");"
+				sSqlString = "INSERT INTO rma_kopf(Nummer, ALTATECNummer, ASPNummer, ASPName, Angelegt_Am, Angelegt_Von, Geaendert_Am, Geaendert_Von, StatusGeliefert, StatusZurueckLieferant, StautsZurueckAnKunde, StatusAbgeschlossen, RmaNummerLieferant, Bemerkungen, KundenNrLieferant, DatumVersandAnLieferant, DatumWareZurueck, ErinnernAm, TelefaxAnwahlString, DruckLogo, LieferantAdresse, LieferantAnrede, TicketNummer, Sprache, Lieferanschrift, LieferFB, ParentRMA) VALUES (" & Nummer & ", " & ALTATECNummer & ", " & ASPNummer & ", '" & SqlText(ASPName) & "', '" & SqlDatum(Angelegt_Am) & "', '" & SqlText(Angelegt_Von) & "', '" & SqlDatum(Geaendert_Am) & "', '" & SqlText(Geaendert_Von) & "', " & StatusGeliefert & ", " & StatusZurueckLieferant & ", " & StautsZurueckAnKunde & ", " & StatusAbgeschlossen & ", '" & SqlText(RmaNummerLieferant) & "', '" & SqlText(Bemerkungen) & "', '" & SqlText(KundenNrLieferant) & "', '" & SqlDatum(DatumVersandAnLieferant) & "', '" & SqlDatum(DatumWareZurueck) & "', '" & SqlDatum(ErinnernAm) & "', '" & SqlText(TelefaxAnwahlString) & "', " & DruckLogo & ", '" & SqlText(LieferantAdresse) & "', '" & SqlText(LieferantAnrede) & "', " & TicketNummer & ", '" & SqlText(Sprache) & "', '" & SqlText(Lieferanschrift) & "', '" & SqlText(LieferFB) & "', " & ParentRMA & ");"
 		Else
 			sSqlString = "UPDATE rma_kopf " & _
 							"SET Nummer = " & Nummer & ", " & _
 							"ALTATECNummer = " & ALTATECNummer & ", " & _
 							"ASPNummer = " & ASPNummer & ", " & _
 							"ASPName = '" & SqlText(ASPName) & "', " & _
-							"Angelegt_Am = '" & Angelegt_Am & "', " & _
+							"Angelegt_Am = '" & SqlDatum(Angelegt_Am) & "', " & _
 							"Angelegt_Von = '" & SqlText(Angelegt_Von) & "', " & _
-							"Geaendert_Am = '" & Geaendert_Am & "', " & _
+							"Geaendert_Am = '" & SqlDatum(Geaendert_Am) & "', " & _
 							"Geaendert_Von = '" & SqlText(Geaendert_Von) & "', " & _
 							"StatusGeliefert = " & StatusGeliefert & ", " & _
 							"StatusZurueckLieferant = " & StatusZurueckLieferant & ", " & _
@@ -574,9 +574,9 @@ Public Class rma_kopf
 							"RmaNummerLieferant = '" & SqlText(RmaNummerLieferant) & "', " & _
 							"Bemerkungen = '" & SqlText(Bemerkungen) & "', " & _
 							"KundenNrLieferant = '" & SqlText(KundenNrLieferant) & "', " & _
-							"DatumVersandAnLieferant = '" & DatumVersandAnLieferant & "', " & _
-							"DatumWareZurueck = '" & DatumWareZurueck & "', " & _
-							"ErinnernAm = '" & ErinnernAm & "', " & _
+							"DatumVersandAnLieferant = '" & SqlDatum(DatumVersandAnLieferant) & "', " & _
+							"DatumWareZurueck = '" & SqlDatum(DatumWareZurueck) & "', " & _
+							"ErinnernAm = '" & SqlDatum(ErinnernAm) & "', " & _
 							"TelefaxAnwahlString = '" & SqlText(TelefaxAnwahlString) & "', " & _
 							"DruckLogo = " & DruckLogo & ", " & _
 							"LieferantAdresse = '" & SqlText(LieferantAdresse) & "', " & _

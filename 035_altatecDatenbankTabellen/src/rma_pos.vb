@@ -1279,24 +1279,24 @@ Public  Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As alta
         "'" & SqlText(ArtikelnummerLieferant) & "', " & _
         "'" & SqlText(Seriennummer) & "', " & _
         "'" & SqlText(SeriennummerNeu) & "', " & _
-        Menge & ", " & _
+        SqlZahl(Menge) & ", " & _
         "'" & SqlText(Mengeneinheit) & "', " & _
         "'" & SqlText(Artikelbezeichnung) & "', " & _
-        "'" & Angelegt_Am & "', " & _
+        "'" & SqlDatum(Angelegt_Am) & "', " & _
         "'" & SqlText(Angelegt_Von) & "', " & _
-        "'" & Geaendert_Am & "', " & _
+        "'" & SqlDatum(Geaendert_Am) & "', " & _
         "'" & SqlText(Geaendert_Von) & "', " & _
         Bestellnummer & ", " & _
-        "'" & Bestelldatum & "', " & _
+        "'" & SqlDatum(Bestelldatum) & "', " & _
         Auftragsnummer & ", " & _
         "'" & SqlText(Rechnungsnummer) & "', " & _
         "'" & SqlText(BeschreibungDefekt) & "', " & _
         "'" & SqlText(BeschreibungLieferant) & "', " & _
         ZurueckVonLieferant & ", " & _
         LieferscheinAnKunde & ", " & _
-        "'" & DatumWareneingang & "', " & _
-        "'" & DatumDruckBelegKunde & "', " & _
-        "'" & DatumWarenausgang & "', " & _
+        "'" & SqlDatum(DatumWareneingang) & "', " & _
+        "'" & SqlDatum(DatumDruckBelegKunde) & "', " & _
+        "'" & SqlDatum(DatumWarenausgang) & "', " & _
         Reparatur_Austausch & ", " & _
         ErsatzAnKunde & ", " & _
         LeihAnKunde & ", " & _
@@ -1310,19 +1310,19 @@ Public  Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As alta
         "'" & SqlText(Kosten) & "', " & _
         "'" & SqlText(BeschreibungDefektEN) & "', " & _
         "'" & SqlText(BeschreibungLieferantEN) & "', " & _
-        "'" & KaufdatumKunde & "', " & _
+        "'" & SqlDatum(KaufdatumKunde) & "', " & _
         TicketNummer & ", " & _
         Aktiv & ", " & _
-        "'" & AnkuftBeiLieferant & "', " & _
-        "'" & DatumRuecklieferung & "', " & _
+        "'" & SqlDatum(AnkuftBeiLieferant) & "', " & _
+        "'" & SqlDatum(DatumRuecklieferung) & "', " & _
         "'" & SqlText(InterneBemerkung) & "', " & _
         "'" & SqlText(BestellNrKunde) & "', " & _
         "'" & SqlText(FehlerbeschreibungHersteller) & "', " & _
         ALTATECNummerLieferant & ", " & _
         OhneFehler & ", " & _
         SNBestaetigt & ", " & _
-        ProformaBetrag & ", " & _
-        "'" & DatumWareneingangMandant & "', " & _
+        SqlZahl(ProformaBetrag) & ", " & _
+        "'" & SqlDatum(DatumWareneingangMandant) & "', " & _
         "'" & SqlText(FB1) & "', " & _
         "'" & SqlText(Ansprechpartner) & "', " & _
         ZurueckAnKunde & ", " & _
@@ -1344,24 +1344,24 @@ Public  Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As alta
         "ArtikelnummerLieferant = '" & SqlText(ArtikelnummerLieferant) & "', " & _
         "Seriennummer = '" & SqlText(Seriennummer) & "', " & _
         "SeriennummerNeu = '" & SqlText(SeriennummerNeu) & "', " & _
-        "Menge = " & Menge & ", " & _
+        "Menge = " & SqlZahl(Menge) & ", " & _
         "Mengeneinheit = '" & SqlText(Mengeneinheit) & "', " & _
         "Artikelbezeichnung = '" & SqlText(Artikelbezeichnung) & "', " & _
-        "Angelegt_Am = '" & Angelegt_Am & "', " & _
+        "Angelegt_Am = '" & SqlDatum(Angelegt_Am) & "', " & _
         "Angelegt_Von = '" & SqlText(Angelegt_Von) & "', " & _
-        "Geaendert_Am = '" & Geaendert_Am & "', " & _
+        "Geaendert_Am = '" & SqlDatum(Geaendert_Am) & "', " & _
         "Geaendert_Von = '" & SqlText(Geaendert_Von) & "', " & _
         "Bestellnummer = " & Bestellnummer & ", " & _
-        "Bestelldatum = '" & Bestelldatum & "', " & _
+        "Bestelldatum = '" & SqlDatum(Bestelldatum) & "', " & _
         "Auftragsnummer = " & Auftragsnummer & ", " & _
         "Rechnungsnummer = '" & SqlText(Rechnungsnummer) & "', " & _
         "BeschreibungDefekt = '" & SqlText(BeschreibungDefekt) & "', " & _
         "BeschreibungLieferant = '" & SqlText(BeschreibungLieferant) & "', " & _
         "ZurueckVonLieferant = " & ZurueckVonLieferant & ", " & _
         "LieferscheinAnKunde = " & LieferscheinAnKunde & ", " & _
-        "DatumWareneingang = '" & DatumWareneingang & "', " & _
-        "DatumDruckBelegKunde = '" & DatumDruckBelegKunde & "', " & _
-        "DatumWarenausgang = '" & DatumWarenausgang & "', " & _
+        "DatumWareneingang = '" & SqlDatum(DatumWareneingang) & "', " & _
+        "DatumDruckBelegKunde = '" & SqlDatum(DatumDruckBelegKunde) & "', " & _
+        "DatumWarenausgang = '" & SqlDatum(DatumWarenausgang) & "', " & _
         "Reparatur_Austausch = " & Reparatur_Austausch & ", " & _
         "ErsatzAnKunde = " & ErsatzAnKunde & ", " & _
         "LeihAnKunde = " & LeihAnKunde & ", " & _
@@ -1375,19 +1375,19 @@ Public  Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As alta
         "Kosten = '" & SqlText(Kosten) & "', " & _
         "BeschreibungDefektEN = '" & SqlText(BeschreibungDefektEN) & "', " & _
         "BeschreibungLieferantEN = '" & SqlText(BeschreibungLieferantEN) & "', " & _
-        "KaufdatumKunde = '" & KaufdatumKunde & "', " & _
+        "KaufdatumKunde = '" & SqlDatum(KaufdatumKunde) & "', " & _
         "TicketNummer = " & TicketNummer & ", " & _
         "Aktiv = " & Aktiv & ", " & _
-        "AnkuftBeiLieferant = '" & AnkuftBeiLieferant & "', " & _
-        "DatumRuecklieferung = '" & DatumRuecklieferung & "', " & _
+        "AnkuftBeiLieferant = '" & SqlDatum(AnkuftBeiLieferant) & "', " & _
+        "DatumRuecklieferung = '" & SqlDatum(DatumRuecklieferung) & "', " & _
         "InterneBemerkung = '" & SqlText(InterneBemerkung) & "', " & _
         "BestellNrKunde = '" & SqlText(BestellNrKunde) & "', " & _
         "FehlerbeschreibungHersteller = '" & SqlText(FehlerbeschreibungHersteller) & "', " & _
         "ALTATECNummerLieferant = " & ALTATECNummerLieferant & ", " & _
         "OhneFehler = " & OhneFehler & ", " & _
         "SNBestaetigt = " & SNBestaetigt & ", " & _
-        "ProformaBetrag = " & ProformaBetrag & ", " & _
-        "DatumWareneingangMandant = '" & DatumWareneingangMandant & "', " & _
+        "ProformaBetrag = " & SqlZahl(ProformaBetrag) & ", " & _
+        "DatumWareneingangMandant = '" & SqlDatum(DatumWareneingangMandant) & "', " & _
         "FB1 = '" & SqlText(FB1) & "', " & _
         "Ansprechpartner = '" & SqlText(Ansprechpartner) & "', " & _
         "ZurueckAnKunde = " & ZurueckAnKunde & ", " & _

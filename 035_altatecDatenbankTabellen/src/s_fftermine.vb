@@ -202,11 +202,11 @@ Public Class s_fftermine
 
             If ID = -1 Then ID = New altatec.Database.Database().ZählerID("s_fftermine")
 
-            SQL = "INSERT INTO s_fftermine(ID, bundesland, jahr, beschreibung, datum, typ) VALUES (" & ID & ", '" & MySqlHelper.EscapeString(If(bundesland, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(jahr, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(beschreibung, String.Empty)) & "', '" & datum & "', " & typ & ");"
+            SQL = "INSERT INTO s_fftermine(ID, bundesland, jahr, beschreibung, datum, typ) VALUES (" & ID & ", '" & MySqlHelper.EscapeString(If(bundesland, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(jahr, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(beschreibung, String.Empty)) & "', '" & SqlDatum(datum) & "', " & typ & ");"
 
         Else
 
-            SQL = "UPDATE s_fftermine SET ID = " & ID & ", bundesland = '" & MySqlHelper.EscapeString(If(bundesland, String.Empty)) & "', jahr = '" & MySqlHelper.EscapeString(If(jahr, String.Empty)) & "', beschreibung = '" & MySqlHelper.EscapeString(If(beschreibung, String.Empty)) & "', datum = '" & datum & "', typ = " & typ & " WHERE ID = " & ID & ";"
+            SQL = "UPDATE s_fftermine SET ID = " & ID & ", bundesland = '" & MySqlHelper.EscapeString(If(bundesland, String.Empty)) & "', jahr = '" & MySqlHelper.EscapeString(If(jahr, String.Empty)) & "', beschreibung = '" & MySqlHelper.EscapeString(If(beschreibung, String.Empty)) & "', datum = '" & SqlDatum(datum) & "', typ = " & typ & " WHERE ID = " & ID & ";"
 
         End If
 

@@ -297,7 +297,7 @@ Partial Public Class s_user
                                 & "', '" & esc(Me.P_Mobil) _
                                 & "', '" & esc(Me.Bild) _
                                 & "', " & Me.PAdresse _
-                                & ", '" & Me.Geburtstag _
+                                & ", '" & SqlDatum(Me.Geburtstag) _
                                 & "', " & Me.AuftragEditJN _
                                 & ", " & Me.AuftragViewJN _
                                 & ", '" & esc(Me.PinBoard) _
@@ -348,26 +348,26 @@ Partial Public Class s_user
                                 & "', '" & esc(Me.PinboardSecJN) _
                                 & "', '" & esc(Me.PinboardSecPWD) _
                                 & "', '" & esc(Me.Anrede) _
-                                & "', " & Me.WG01 _
-                                & ", " & Me.WG02 _
-                                & ", " & Me.WG03 _
-                                & ", " & Me.WG04 _
-                                & ", " & Me.WG05 _
-                                & ", " & Me.WG06 _
-                                & ", " & Me.WG07 _
-                                & ", " & Me.WG08 _
-                                & ", " & Me.WG09 _
-                                & ", " & Me.WG10 _
-                                & ", " & Me.WG11 _
-                                & ", " & Me.WG12 _
-                                & ", " & Me.WG13 _
-                                & ", " & Me.WG14 _
-                                & ", " & Me.WG15 _
-                                & ", " & Me.WG16 _
-                                & ", " & Me.WG17 _
-                                & ", " & Me.WG18 _
-                                & ", " & Me.WG19 _
-                                & ", " & Me.WG20 _
+                                & "', " & SqlZahl(Me.WG01) _
+                                & ", " & SqlZahl(Me.WG02) _
+                                & ", " & SqlZahl(Me.WG03) _
+                                & ", " & SqlZahl(Me.WG04) _
+                                & ", " & SqlZahl(Me.WG05) _
+                                & ", " & SqlZahl(Me.WG06) _
+                                & ", " & SqlZahl(Me.WG07) _
+                                & ", " & SqlZahl(Me.WG08) _
+                                & ", " & SqlZahl(Me.WG09) _
+                                & ", " & SqlZahl(Me.WG10) _
+                                & ", " & SqlZahl(Me.WG11) _
+                                & ", " & SqlZahl(Me.WG12) _
+                                & ", " & SqlZahl(Me.WG13) _
+                                & ", " & SqlZahl(Me.WG14) _
+                                & ", " & SqlZahl(Me.WG15) _
+                                & ", " & SqlZahl(Me.WG16) _
+                                & ", " & SqlZahl(Me.WG17) _
+                                & ", " & SqlZahl(Me.WG18) _
+                                & ", " & SqlZahl(Me.WG19) _
+                                & ", " & SqlZahl(Me.WG20) _
                                 & ", '" & esc(Me.EmailAdr1) _
                                 & "', '" & esc(Me.EmailAdr2) _
                                 & "', '" & esc(Me.EmailAdr3) _
@@ -399,11 +399,11 @@ Partial Public Class s_user
                                 & ", " & Me.ControlingAngebot _
                                 & ", " & Me.ControlingBestell _
                                 & ", " & Me.ControlingJN _
-                                & ", " & Me.ControlingAuftragNetto _
-                                & ", " & Me.ControlingAuftragMarge _
-                                & ", " & Me.ControlingAngebotNetto _
-                                & ", " & Me.ControlingAngebotMarge _
-                                & ", " & Me.ControlingAngebotWertung _
+                                & ", " & SqlZahl(Me.ControlingAuftragNetto) _
+                                & ", " & SqlZahl(Me.ControlingAuftragMarge) _
+                                & ", " & SqlZahl(Me.ControlingAngebotNetto) _
+                                & ", " & SqlZahl(Me.ControlingAngebotMarge) _
+                                & ", " & SqlZahl(Me.ControlingAngebotWertung) _
                                 & ", '" & esc(Me.Stundensatz) _
                                 & "', '" & esc(Me.GehaltArt) _
                                 & "', '" & esc(Me.Bank) _
@@ -432,14 +432,14 @@ Partial Public Class s_user
                                 & "', '" & esc(Me.EPOP3Username) _
                                 & "', '" & esc(Me.EPOP3Password) _
                                 & "', " & Me.ALTATECMailJN _
-                                & ", " & Me.dFeld1 _
-                                & ", " & Me.dFeld2 _
-                                & ", " & Me.dFeld3 _
-                                & ", " & Me.dFeld4 _
-                                & ", " & Me.dFeld5 _
-                                & ", " & Me.dFeld6 _
-                                & ", " & Me.dFeld7 _
-                                & ", " & Me.dFeld8 _
+                                & ", " & SqlZahl(Me.dFeld1) _
+                                & ", " & SqlZahl(Me.dFeld2) _
+                                & ", " & SqlZahl(Me.dFeld3) _
+                                & ", " & SqlZahl(Me.dFeld4) _
+                                & ", " & SqlZahl(Me.dFeld5) _
+                                & ", " & SqlZahl(Me.dFeld6) _
+                                & ", " & SqlZahl(Me.dFeld7) _
+                                & ", " & SqlZahl(Me.dFeld8) _
                                 & ", " & Me.Recht31 _
                                 & ", " & Me.Recht32 _
                                 & ", " & Me.Recht33 _
@@ -461,7 +461,7 @@ Partial Public Class s_user
                                 & "', '" & esc(Me.UrlaubsAnsprEinstieg) _
                                 & "', '" & esc(Me.UrlaubsAnsprEinstiegJahr) _
                                 & "', " & Me.AnwenderInaktiv _
-                                & ", " & Me.Provision _
+                                & ", " & SqlZahl(Me.Provision) _
                                 & ", '" & esc(Me.ProvisionZ) _
                                 & "', " & Me.KreditwJN _
                                 & ", " & Me.ASPBildJN _
@@ -472,21 +472,21 @@ Partial Public Class s_user
                                 & ", " & Me.ZVJN _
                                 & ", '" & esc(Me.MaxWVProTag) _
                                 & "', " & Me.ArbeitstagMontag _
-                                & ", " & Me.ArbeitszeitMontag _
+                                & ", " & SqlZahl(Me.ArbeitszeitMontag) _
                                 & ", " & Me.ArbeitstagDienstag _
-                                & ", " & Me.ArbeitszeitDienstag _
+                                & ", " & SqlZahl(Me.ArbeitszeitDienstag) _
                                 & ", " & Me.ArbeitstagMittwoch _
-                                & ", " & Me.ArbeitszeitMittwoch _
+                                & ", " & SqlZahl(Me.ArbeitszeitMittwoch) _
                                 & ", " & Me.ArbeitstagDonnerstag _
-                                & ", " & Me.ArbeitszeitDonnerstag _
+                                & ", " & SqlZahl(Me.ArbeitszeitDonnerstag) _
                                 & ", " & Me.ArbeitstagFreitag _
-                                & ", " & Me.ArbeitszeitFreitag _
+                                & ", " & SqlZahl(Me.ArbeitszeitFreitag) _
                                 & ", " & Me.ArbeitstagSamstag _
-                                & ", " & Me.ArbeitszeitSamstag _
+                                & ", " & SqlZahl(Me.ArbeitszeitSamstag) _
                                 & ", " & Me.ArbeitstagSonntag _
-                                & ", " & Me.ArbeitszeitSonntag _
-                                & ", " & Me.UnentgeldlicheUeberstunden _
-                                & ", " & Me.Ubertragsstunden _
+                                & ", " & SqlZahl(Me.ArbeitszeitSonntag) _
+                                & ", " & SqlZahl(Me.UnentgeldlicheUeberstunden) _
+                                & ", " & SqlZahl(Me.Ubertragsstunden) _
                                 & ", '" & esc(Me.MontagVon) _
                                 & "', '" & esc(Me.MontagBis) _
                                 & "', '" & esc(Me.DienstagVon) _
@@ -501,17 +501,17 @@ Partial Public Class s_user
                                 & "', '" & esc(Me.SamstagBis) _
                                 & "', '" & esc(Me.SonntagVon) _
                                 & "', '" & esc(Me.SonntagBis) _
-                                & "', " & Me.PauseMontag _
-                                & ", " & Me.PauseDienstag _
-                                & ", " & Me.PauseMittwoch _
-                                & ", " & Me.PauseDonnerstag _
-                                & ", " & Me.PauseFreitag _
-                                & ", " & Me.PauseSamstag _
-                                & ", " & Me.PauseSonntag _
+                                & "', " & SqlZahl(Me.PauseMontag) _
+                                & ", " & SqlZahl(Me.PauseDienstag) _
+                                & ", " & SqlZahl(Me.PauseMittwoch) _
+                                & ", " & SqlZahl(Me.PauseDonnerstag) _
+                                & ", " & SqlZahl(Me.PauseFreitag) _
+                                & ", " & SqlZahl(Me.PauseSamstag) _
+                                & ", " & SqlZahl(Me.PauseSonntag) _
                                 & ", " & Me.Recht41 _
                                 & ", " & Me.DienstortPrivatJN _
                                 & ", " & Me.AussendienstJN _
-                                & ", " & Me.Soll _
+                                & ", " & SqlZahl(Me.Soll) _
                                 & ", " & Me.KernzeitIgnorierenJN _
                                 & ", '" & esc(Me.Hash) & "');"
 
@@ -548,7 +548,7 @@ Partial Public Class s_user
                                 & "', P_Mobil = '" & esc(Me.P_Mobil) _
                                 & "', Bild = '" & esc(Me.Bild) _
                                 & "', PAdresse = " & Me.PAdresse _
-                                & ", Geburtstag = '" & Me.Geburtstag _
+                                & ", Geburtstag = '" & SqlDatum(Me.Geburtstag) _
                                 & "', AuftragEditJN = " & Me.AuftragEditJN _
                                 & ", AuftragViewJN = " & Me.AuftragViewJN _
                                 & ", PinBoard = '" & esc(Me.PinBoard) _
@@ -599,26 +599,26 @@ Partial Public Class s_user
                                 & "', PinboardSecJN = '" & esc(Me.PinboardSecJN) _
                                 & "', PinboardSecPWD = '" & esc(Me.PinboardSecPWD) _
                                 & "', Anrede = '" & esc(Me.Anrede) _
-                                & "', WG01 = " & Me.WG01 _
-                                & ", WG02 = " & Me.WG02 _
-                                & ", WG03 = " & Me.WG03 _
-                                & ", WG04 = " & Me.WG04 _
-                                & ", WG05 = " & Me.WG05 _
-                                & ", WG06 = " & Me.WG06 _
-                                & ", WG07 = " & Me.WG07 _
-                                & ", WG08 = " & Me.WG08 _
-                                & ", WG09 = " & Me.WG09 _
-                                & ", WG10 = " & Me.WG10 _
-                                & ", WG11 = " & Me.WG11 _
-                                & ", WG12 = " & Me.WG12 _
-                                & ", WG13 = " & Me.WG13 _
-                                & ", WG14 = " & Me.WG14 _
-                                & ", WG15 = " & Me.WG15 _
-                                & ", WG16 = " & Me.WG16 _
-                                & ", WG17 = " & Me.WG17 _
-                                & ", WG18 = " & Me.WG18 _
-                                & ", WG19 = " & Me.WG19 _
-                                & ", WG20 = " & Me.WG20 _
+                                & "', WG01 = " & SqlZahl(Me.WG01) _
+                                & ", WG02 = " & SqlZahl(Me.WG02) _
+                                & ", WG03 = " & SqlZahl(Me.WG03) _
+                                & ", WG04 = " & SqlZahl(Me.WG04) _
+                                & ", WG05 = " & SqlZahl(Me.WG05) _
+                                & ", WG06 = " & SqlZahl(Me.WG06) _
+                                & ", WG07 = " & SqlZahl(Me.WG07) _
+                                & ", WG08 = " & SqlZahl(Me.WG08) _
+                                & ", WG09 = " & SqlZahl(Me.WG09) _
+                                & ", WG10 = " & SqlZahl(Me.WG10) _
+                                & ", WG11 = " & SqlZahl(Me.WG11) _
+                                & ", WG12 = " & SqlZahl(Me.WG12) _
+                                & ", WG13 = " & SqlZahl(Me.WG13) _
+                                & ", WG14 = " & SqlZahl(Me.WG14) _
+                                & ", WG15 = " & SqlZahl(Me.WG15) _
+                                & ", WG16 = " & SqlZahl(Me.WG16) _
+                                & ", WG17 = " & SqlZahl(Me.WG17) _
+                                & ", WG18 = " & SqlZahl(Me.WG18) _
+                                & ", WG19 = " & SqlZahl(Me.WG19) _
+                                & ", WG20 = " & SqlZahl(Me.WG20) _
                                 & ", EmailAdr1 = '" & esc(Me.EmailAdr1) _
                                 & "', EmailAdr2 = '" & esc(Me.EmailAdr2) _
                                 & "', EmailAdr3 = '" & esc(Me.EmailAdr3) _
@@ -650,11 +650,11 @@ Partial Public Class s_user
                                 & ", ControlingAngebot = " & Me.ControlingAngebot _
                                 & ", ControlingBestell = " & Me.ControlingBestell _
                                 & ", ControlingJN = " & Me.ControlingJN _
-                                & ", ControlingAuftragNetto = " & Me.ControlingAuftragNetto _
-                                & ", ControlingAuftragMarge = " & Me.ControlingAuftragMarge _
-                                & ", ControlingAngebotNetto = " & Me.ControlingAngebotNetto _
-                                & ", ControlingAngebotMarge = " & Me.ControlingAngebotMarge _
-                                & ", ControlingAngebotWertung = " & Me.ControlingAngebotWertung _
+                                & ", ControlingAuftragNetto = " & SqlZahl(Me.ControlingAuftragNetto) _
+                                & ", ControlingAuftragMarge = " & SqlZahl(Me.ControlingAuftragMarge) _
+                                & ", ControlingAngebotNetto = " & SqlZahl(Me.ControlingAngebotNetto) _
+                                & ", ControlingAngebotMarge = " & SqlZahl(Me.ControlingAngebotMarge) _
+                                & ", ControlingAngebotWertung = " & SqlZahl(Me.ControlingAngebotWertung) _
                                 & ", Stundensatz = '" & esc(Me.Stundensatz) _
                                 & "', GehaltArt = '" & esc(Me.GehaltArt) _
                                 & "', Bank = '" & esc(Me.Bank) _
@@ -683,14 +683,14 @@ Partial Public Class s_user
                                 & "', EPOP3Username = '" & esc(Me.EPOP3Username) _
                                 & "', EPOP3Password = '" & esc(Me.EPOP3Password) _
                                 & "', ALTATECMailJN = " & Me.ALTATECMailJN _
-                                & ", dFeld1 = " & Me.dFeld1 _
-                                & ", dFeld2 = " & Me.dFeld2 _
-                                & ", dFeld3 = " & Me.dFeld3 _
-                                & ", dFeld4 = " & Me.dFeld4 _
-                                & ", dFeld5 = " & Me.dFeld5 _
-                                & ", dFeld6 = " & Me.dFeld6 _
-                                & ", dFeld7 = " & Me.dFeld7 _
-                                & ", dFeld8 = " & Me.dFeld8 _
+                                & ", dFeld1 = " & SqlZahl(Me.dFeld1) _
+                                & ", dFeld2 = " & SqlZahl(Me.dFeld2) _
+                                & ", dFeld3 = " & SqlZahl(Me.dFeld3) _
+                                & ", dFeld4 = " & SqlZahl(Me.dFeld4) _
+                                & ", dFeld5 = " & SqlZahl(Me.dFeld5) _
+                                & ", dFeld6 = " & SqlZahl(Me.dFeld6) _
+                                & ", dFeld7 = " & SqlZahl(Me.dFeld7) _
+                                & ", dFeld8 = " & SqlZahl(Me.dFeld8) _
                                 & ", Recht31 = " & Me.Recht31 _
                                 & ", Recht32 = " & Me.Recht32 _
                                 & ", Recht33 = " & Me.Recht33 _
@@ -712,7 +712,7 @@ Partial Public Class s_user
                                 & "', UrlaubsAnsprEinstieg = '" & esc(Me.UrlaubsAnsprEinstieg) _
                                 & "', UrlaubsAnsprEinstiegJahr = '" & esc(Me.UrlaubsAnsprEinstiegJahr) _
                                 & "', AnwenderInaktiv = " & Me.AnwenderInaktiv _
-                                & ", Provision = " & Me.Provision _
+                                & ", Provision = " & SqlZahl(Me.Provision) _
                                 & ", ProvisionZ = '" & esc(Me.ProvisionZ) _
                                 & "', KreditwJN = " & Me.KreditwJN _
                                 & ", ASPBildJN = " & Me.ASPBildJN _
@@ -723,21 +723,21 @@ Partial Public Class s_user
                                 & ", ZVJN = " & Me.ZVJN _
                                 & ", MaxWVProTag = '" & esc(Me.MaxWVProTag) _
                                 & "', ArbeitstagMontag = " & Me.ArbeitstagMontag _
-                                & ", ArbeitszeitMontag = " & Me.ArbeitszeitMontag _
+                                & ", ArbeitszeitMontag = " & SqlZahl(Me.ArbeitszeitMontag) _
                                 & ", ArbeitstagDienstag = " & Me.ArbeitstagDienstag _
-                                & ", ArbeitszeitDienstag = " & Me.ArbeitszeitDienstag _
+                                & ", ArbeitszeitDienstag = " & SqlZahl(Me.ArbeitszeitDienstag) _
                                 & ", ArbeitstagMittwoch = " & Me.ArbeitstagMittwoch _
-                                & ", ArbeitszeitMittwoch = " & Me.ArbeitszeitMittwoch _
+                                & ", ArbeitszeitMittwoch = " & SqlZahl(Me.ArbeitszeitMittwoch) _
                                 & ", ArbeitstagDonnerstag = " & Me.ArbeitstagDonnerstag _
-                                & ", ArbeitszeitDonnerstag = " & Me.ArbeitszeitDonnerstag _
+                                & ", ArbeitszeitDonnerstag = " & SqlZahl(Me.ArbeitszeitDonnerstag) _
                                 & ", ArbeitstagFreitag = " & Me.ArbeitstagFreitag _
-                                & ", ArbeitszeitFreitag = " & Me.ArbeitszeitFreitag _
+                                & ", ArbeitszeitFreitag = " & SqlZahl(Me.ArbeitszeitFreitag) _
                                 & ", ArbeitstagSamstag = " & Me.ArbeitstagSamstag _
-                                & ", ArbeitszeitSamstag = " & Me.ArbeitszeitSamstag _
+                                & ", ArbeitszeitSamstag = " & SqlZahl(Me.ArbeitszeitSamstag) _
                                 & ", ArbeitstagSonntag = " & Me.ArbeitstagSonntag _
-                                & ", ArbeitszeitSonntag = " & Me.ArbeitszeitSonntag _
-                                & ", UnentgeldlicheUeberstunden = " & Me.UnentgeldlicheUeberstunden _
-                                & ", Ubertragsstunden = " & Me.Ubertragsstunden _
+                                & ", ArbeitszeitSonntag = " & SqlZahl(Me.ArbeitszeitSonntag) _
+                                & ", UnentgeldlicheUeberstunden = " & SqlZahl(Me.UnentgeldlicheUeberstunden) _
+                                & ", Ubertragsstunden = " & SqlZahl(Me.Ubertragsstunden) _
                                 & ", MontagVon = '" & esc(Me.MontagVon) _
                                 & "', MontagBis = '" & esc(Me.MontagBis) _
                                 & "', DienstagVon = '" & esc(Me.DienstagVon) _
@@ -752,17 +752,17 @@ Partial Public Class s_user
                                 & "', SamstagBis = '" & esc(Me.SamstagBis) _
                                 & "', SonntagVon = '" & esc(Me.SonntagVon) _
                                 & "', SonntagBis = '" & esc(Me.SonntagBis) _
-                                & "', PauseMontag = " & Me.PauseMontag _
-                                & ", PauseDienstag = " & Me.PauseDienstag _
-                                & ", PauseMittwoch = " & Me.PauseMittwoch _
-                                & ", PauseDonnerstag = " & Me.PauseDonnerstag _
-                                & ", PauseFreitag = " & Me.PauseFreitag _
-                                & ", PauseSamstag = " & Me.PauseSamstag _
-                                & ", PauseSonntag = " & Me.PauseSonntag _
+                                & "', PauseMontag = " & SqlZahl(Me.PauseMontag) _
+                                & ", PauseDienstag = " & SqlZahl(Me.PauseDienstag) _
+                                & ", PauseMittwoch = " & SqlZahl(Me.PauseMittwoch) _
+                                & ", PauseDonnerstag = " & SqlZahl(Me.PauseDonnerstag) _
+                                & ", PauseFreitag = " & SqlZahl(Me.PauseFreitag) _
+                                & ", PauseSamstag = " & SqlZahl(Me.PauseSamstag) _
+                                & ", PauseSonntag = " & SqlZahl(Me.PauseSonntag) _
                                 & ", Recht41 = " & Me.Recht41 _
                                 & ", DienstortPrivatJN = " & Me.DienstortPrivatJN _
                                 & ", AussendienstJN = " & Me.AussendienstJN _
-                                & ", Soll = " & Me.Soll _
+                                & ", Soll = " & SqlZahl(Me.Soll) _
                                 & ", KernzeitIgnorierenJN = " & Me.KernzeitIgnorierenJN _
                                 & ", Hash = '" & esc(Me.Hash) _
                                 & "' WHERE Nummer = " & Me.Nummer _

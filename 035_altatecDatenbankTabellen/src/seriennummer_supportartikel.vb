@@ -201,9 +201,9 @@ Public Class seriennummer_supportartikel
                 Dim db As New altatec.Database.Database
                 Nummer = db.ZählerID("seriennummer_supportartikel")
             End If
-            strSQL = "INSERT INTO seriennummer_supportartikel(Nummer, InterneAuftragPosNummer, InterneArtikelNummer, Bemerkung, Seriennummer, Startdatum, Enddatum) VALUES (" & Nummer & ", " & InterneAuftragPosNummer & ", " & InterneArtikelNummer & ", '" & SqlText(Bemerkung) & "', '" & SqlText(Seriennummer) & "', '" & Startdatum & "', '" & Enddatum & "');"
+            strSQL = "INSERT INTO seriennummer_supportartikel(Nummer, InterneAuftragPosNummer, InterneArtikelNummer, Bemerkung, Seriennummer, Startdatum, Enddatum) VALUES (" & Nummer & ", " & InterneAuftragPosNummer & ", " & InterneArtikelNummer & ", '" & SqlText(Bemerkung) & "', '" & SqlText(Seriennummer) & "', '" & SqlDatum(Startdatum) & "', '" & SqlDatum(Enddatum) & "');"
         Else
-            strSQL = "UPDATE seriennummer_supportartikel SET Nummer = " & Nummer & ", InterneAuftragPosNummer = " & InterneAuftragPosNummer & ", InterneArtikelNummer = " & InterneArtikelNummer & ", Bemerkung = '" & SqlText(Bemerkung) & "', Seriennummer = '" & SqlText(Seriennummer) & "', Startdatum = '" & Startdatum & "', Enddatum = '" & Enddatum & "' WHERE Nummer = " & Nummer & ";"
+            strSQL = "UPDATE seriennummer_supportartikel SET Nummer = " & Nummer & ", InterneAuftragPosNummer = " & InterneAuftragPosNummer & ", InterneArtikelNummer = " & InterneArtikelNummer & ", Bemerkung = '" & SqlText(Bemerkung) & "', Seriennummer = '" & SqlText(Seriennummer) & "', Startdatum = '" & SqlDatum(Startdatum) & "', Enddatum = '" & SqlDatum(Enddatum) & "' WHERE Nummer = " & Nummer & ";"
         End If
         Return altatec.Database.MySql.ExecuteNonQuery(strSQL, Datenbank)
     End Function

@@ -231,9 +231,9 @@ Public Class seriennummernhistorie
                 Dim db As New altatec.Database.Database
                 Nummer = db.ZählerID("seriennummernhistorie")
             End If
-            strSQL = "INSERT INTO seriennummernhistorie(Nummer, Seriennummer, Bemerkung, Datum, Anwender, ALTATECNummer, iArtikelNr, AufPosNummer, BestPosNummer) VALUES (" & Nummer & ", '" & SqlText(Seriennummer) & "', '" & SqlText(Bemerkung) & "', '" & Datum & "', '" & SqlText(Anwender) & "', " & ALTATECNummer & ", " & iArtikelNr & ", " & AufPosNummer & ", " & BestPosNummer & ");"
+            strSQL = "INSERT INTO seriennummernhistorie(Nummer, Seriennummer, Bemerkung, Datum, Anwender, ALTATECNummer, iArtikelNr, AufPosNummer, BestPosNummer) VALUES (" & Nummer & ", '" & SqlText(Seriennummer) & "', '" & SqlText(Bemerkung) & "', '" & SqlDatum(Datum) & "', '" & SqlText(Anwender) & "', " & ALTATECNummer & ", " & iArtikelNr & ", " & AufPosNummer & ", " & BestPosNummer & ");"
         Else
-            strSQL = "UPDATE seriennummernhistorie SET Nummer = " & Nummer & ", Seriennummer = '" & SqlText(Seriennummer) & "', Bemerkung = '" & SqlText(Bemerkung) & "', Datum = '" & Datum & "', Anwender = '" & SqlText(Anwender) & "', ALTATECNummer = " & ALTATECNummer & ", iArtikelNr = " & iArtikelNr & ", AufPosNummer = " & AufPosNummer & ", BestPosNummer = " & BestPosNummer & " WHERE Nummer = " & Nummer & ";"
+            strSQL = "UPDATE seriennummernhistorie SET Nummer = " & Nummer & ", Seriennummer = '" & SqlText(Seriennummer) & "', Bemerkung = '" & SqlText(Bemerkung) & "', Datum = '" & SqlDatum(Datum) & "', Anwender = '" & SqlText(Anwender) & "', ALTATECNummer = " & ALTATECNummer & ", iArtikelNr = " & iArtikelNr & ", AufPosNummer = " & AufPosNummer & ", BestPosNummer = " & BestPosNummer & " WHERE Nummer = " & Nummer & ";"
         End If
         Return altatec.Database.MySql.ExecuteNonQuery(strSQL, Datenbank)
     End Function

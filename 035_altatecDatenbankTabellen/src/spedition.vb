@@ -914,56 +914,56 @@ Public Class spedition
             Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(If(Me.Spedition, String.Empty)) & "', " & _
             Me.ALTATECNummer & ", " & _
             Me.KMBis & ", " & _
-            Me.VKPalette01 & ", " & _
-            Me.VKPalette02 & ", " & _
-            Me.VKPalette03 & ", " & _
-            Me.VKPalette04 & ", " & _
-            Me.VKPalette05 & ", " & _
-            Me.VKPalette06 & ", " & _
-            Me.VKPalette07 & ", " & _
-            Me.VKPalette08 & ", " & _
-            Me.VKPalette09 & ", " & _
-            Me.VKPalette10 & ", " & _
-            Me.VKPalette11 & ", " & _
-            Me.VKPalette12 & ", " & _
-            Me.VKPalette13 & ", " & _
-            Me.VKPalette14 & ", " & _
-            Me.VKPalette15 & ", " & _
-            Me.VKPalette16 & ", " & _
-            Me.VKPalette17 & ", " & _
-            Me.VKPalette18 & ", " & _
-            Me.VKPalette19 & ", " & _
-            Me.VKPalette20 & ", " & _
-            Me.VKPalette21 & ", " & _
-            Me.VKPalette22 & ", " & _
-            Me.VKPalette23 & ", " & _
-            Me.VKPalette24 & ", " & _
-            Me.VKPalette25 & ", " & _
-            Me.EKPalette01 & ", " & _
-            Me.EKPalette02 & ", " & _
-            Me.EKPalette03 & ", " & _
-            Me.EKPalette04 & ", " & _
-            Me.EKPalette05 & ", " & _
-            Me.EKPalette06 & ", " & _
-            Me.EKPalette07 & ", " & _
-            Me.EKPalette08 & ", " & _
-            Me.EKPalette09 & ", " & _
-            Me.EKPalette10 & ", " & _
-            Me.EKPalette11 & ", " & _
-            Me.EKPalette12 & ", " & _
-            Me.EKPalette13 & ", " & _
-            Me.EKPalette14 & ", " & _
-            Me.EKPalette15 & ", " & _
-            Me.EKPalette16 & ", " & _
-            Me.EKPalette17 & ", " & _
-            Me.EKPalette18 & ", " & _
-            Me.EKPalette19 & ", " & _
-            Me.EKPalette20 & ", " & _
-            Me.EKPalette21 & ", " & _
-            Me.EKPalette22 & ", " & _
-            Me.EKPalette23 & ", " & _
-            Me.EKPalette24 & ", " & _
-            Me.EKPalette25 & ");"
+            SqlZahl(Me.VKPalette01) & ", " & _
+            SqlZahl(Me.VKPalette02) & ", " & _
+            SqlZahl(Me.VKPalette03) & ", " & _
+            SqlZahl(Me.VKPalette04) & ", " & _
+            SqlZahl(Me.VKPalette05) & ", " & _
+            SqlZahl(Me.VKPalette06) & ", " & _
+            SqlZahl(Me.VKPalette07) & ", " & _
+            SqlZahl(Me.VKPalette08) & ", " & _
+            SqlZahl(Me.VKPalette09) & ", " & _
+            SqlZahl(Me.VKPalette10) & ", " & _
+            SqlZahl(Me.VKPalette11) & ", " & _
+            SqlZahl(Me.VKPalette12) & ", " & _
+            SqlZahl(Me.VKPalette13) & ", " & _
+            SqlZahl(Me.VKPalette14) & ", " & _
+            SqlZahl(Me.VKPalette15) & ", " & _
+            SqlZahl(Me.VKPalette16) & ", " & _
+            SqlZahl(Me.VKPalette17) & ", " & _
+            SqlZahl(Me.VKPalette18) & ", " & _
+            SqlZahl(Me.VKPalette19) & ", " & _
+            SqlZahl(Me.VKPalette20) & ", " & _
+            SqlZahl(Me.VKPalette21) & ", " & _
+            SqlZahl(Me.VKPalette22) & ", " & _
+            SqlZahl(Me.VKPalette23) & ", " & _
+            SqlZahl(Me.VKPalette24) & ", " & _
+            SqlZahl(Me.VKPalette25) & ", " & _
+            SqlZahl(Me.EKPalette01) & ", " & _
+            SqlZahl(Me.EKPalette02) & ", " & _
+            SqlZahl(Me.EKPalette03) & ", " & _
+            SqlZahl(Me.EKPalette04) & ", " & _
+            SqlZahl(Me.EKPalette05) & ", " & _
+            SqlZahl(Me.EKPalette06) & ", " & _
+            SqlZahl(Me.EKPalette07) & ", " & _
+            SqlZahl(Me.EKPalette08) & ", " & _
+            SqlZahl(Me.EKPalette09) & ", " & _
+            SqlZahl(Me.EKPalette10) & ", " & _
+            SqlZahl(Me.EKPalette11) & ", " & _
+            SqlZahl(Me.EKPalette12) & ", " & _
+            SqlZahl(Me.EKPalette13) & ", " & _
+            SqlZahl(Me.EKPalette14) & ", " & _
+            SqlZahl(Me.EKPalette15) & ", " & _
+            SqlZahl(Me.EKPalette16) & ", " & _
+            SqlZahl(Me.EKPalette17) & ", " & _
+            SqlZahl(Me.EKPalette18) & ", " & _
+            SqlZahl(Me.EKPalette19) & ", " & _
+            SqlZahl(Me.EKPalette20) & ", " & _
+            SqlZahl(Me.EKPalette21) & ", " & _
+            SqlZahl(Me.EKPalette22) & ", " & _
+            SqlZahl(Me.EKPalette23) & ", " & _
+            SqlZahl(Me.EKPalette24) & ", " & _
+            SqlZahl(Me.EKPalette25) & ");"
         Else
 
             SQL = "UPDATE spedition SET " & _
@@ -971,56 +971,56 @@ Public Class spedition
                 "Spedition = '" & Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(If(Me.Spedition, String.Empty)) & "', " & _
                 "ALTATECNummer = " & Me.ALTATECNummer & ", " & _
                 "KMBis = " & Me.KMBis & ", " & _
-                "VKPalette01 = " & Me.VKPalette01 & ", " & _
-                "VKPalette02 = " & Me.VKPalette02 & ", " & _
-                "VKPalette03 = " & Me.VKPalette03 & ", " & _
-                "VKPalette04 = " & Me.VKPalette04 & ", " & _
-                "VKPalette05 = " & Me.VKPalette05 & ", " & _
-                "VKPalette06 = " & Me.VKPalette06 & ", " & _
-                "VKPalette07 = " & Me.VKPalette07 & ", " & _
-                "VKPalette08 = " & Me.VKPalette08 & ", " & _
-                "VKPalette09 = " & Me.VKPalette09 & ", " & _
-                "VKPalette10 = " & Me.VKPalette10 & ", " & _
-                "VKPalette11 = " & Me.VKPalette11 & ", " & _
-                "VKPalette12 = " & Me.VKPalette12 & ", " & _
-                "VKPalette13 = " & Me.VKPalette13 & ", " & _
-                "VKPalette14 = " & Me.VKPalette14 & ", " & _
-                "VKPalette15 = " & Me.VKPalette15 & ", " & _
-                "VKPalette16 = " & Me.VKPalette16 & ", " & _
-                "VKPalette17 = " & Me.VKPalette17 & ", " & _
-                "VKPalette18 = " & Me.VKPalette18 & ", " & _
-                "VKPalette19 = " & Me.VKPalette19 & ", " & _
-                "VKPalette20 = " & Me.VKPalette20 & ", " & _
-                "VKPalette21 = " & Me.VKPalette21 & ", " & _
-                "VKPalette22 = " & Me.VKPalette22 & ", " & _
-                "VKPalette23 = " & Me.VKPalette23 & ", " & _
-                "VKPalette24 = " & Me.VKPalette24 & ", " & _
-                "VKPalette25 = " & Me.VKPalette25 & ", " & _
-                "EKPalette01 = " & Me.EKPalette01 & ", " & _
-                "EKPalette02 = " & Me.EKPalette02 & ", " & _
-                "EKPalette03 = " & Me.EKPalette03 & ", " & _
-                "EKPalette04 = " & Me.EKPalette04 & ", " & _
-                "EKPalette05 = " & Me.EKPalette05 & ", " & _
-                "EKPalette06 = " & Me.EKPalette06 & ", " & _
-                "EKPalette07 = " & Me.EKPalette07 & ", " & _
-                "EKPalette08 = " & Me.EKPalette08 & ", " & _
-                "EKPalette09 = " & Me.EKPalette09 & ", " & _
-                "EKPalette10 = " & Me.EKPalette10 & ", " & _
-                "EKPalette11 = " & Me.EKPalette11 & ", " & _
-                "EKPalette12 = " & Me.EKPalette12 & ", " & _
-                "EKPalette13 = " & Me.EKPalette13 & ", " & _
-                "EKPalette14 = " & Me.EKPalette14 & ", " & _
-                "EKPalette15 = " & Me.EKPalette15 & ", " & _
-                "EKPalette16 = " & Me.EKPalette16 & ", " & _
-                "EKPalette17 = " & Me.EKPalette17 & ", " & _
-                "EKPalette18 = " & Me.EKPalette18 & ", " & _
-                "EKPalette19 = " & Me.EKPalette19 & ", " & _
-                "EKPalette20 = " & Me.EKPalette20 & ", " & _
-                "EKPalette21 = " & Me.EKPalette21 & ", " & _
-                "EKPalette22 = " & Me.EKPalette22 & ", " & _
-                "EKPalette23 = " & Me.EKPalette23 & ", " & _
-                "EKPalette24 = " & Me.EKPalette24 & ", " & _
-                "EKPalette25 = " & Me.EKPalette25 & _
+                "VKPalette01 = " & SqlZahl(Me.VKPalette01) & ", " & _
+                "VKPalette02 = " & SqlZahl(Me.VKPalette02) & ", " & _
+                "VKPalette03 = " & SqlZahl(Me.VKPalette03) & ", " & _
+                "VKPalette04 = " & SqlZahl(Me.VKPalette04) & ", " & _
+                "VKPalette05 = " & SqlZahl(Me.VKPalette05) & ", " & _
+                "VKPalette06 = " & SqlZahl(Me.VKPalette06) & ", " & _
+                "VKPalette07 = " & SqlZahl(Me.VKPalette07) & ", " & _
+                "VKPalette08 = " & SqlZahl(Me.VKPalette08) & ", " & _
+                "VKPalette09 = " & SqlZahl(Me.VKPalette09) & ", " & _
+                "VKPalette10 = " & SqlZahl(Me.VKPalette10) & ", " & _
+                "VKPalette11 = " & SqlZahl(Me.VKPalette11) & ", " & _
+                "VKPalette12 = " & SqlZahl(Me.VKPalette12) & ", " & _
+                "VKPalette13 = " & SqlZahl(Me.VKPalette13) & ", " & _
+                "VKPalette14 = " & SqlZahl(Me.VKPalette14) & ", " & _
+                "VKPalette15 = " & SqlZahl(Me.VKPalette15) & ", " & _
+                "VKPalette16 = " & SqlZahl(Me.VKPalette16) & ", " & _
+                "VKPalette17 = " & SqlZahl(Me.VKPalette17) & ", " & _
+                "VKPalette18 = " & SqlZahl(Me.VKPalette18) & ", " & _
+                "VKPalette19 = " & SqlZahl(Me.VKPalette19) & ", " & _
+                "VKPalette20 = " & SqlZahl(Me.VKPalette20) & ", " & _
+                "VKPalette21 = " & SqlZahl(Me.VKPalette21) & ", " & _
+                "VKPalette22 = " & SqlZahl(Me.VKPalette22) & ", " & _
+                "VKPalette23 = " & SqlZahl(Me.VKPalette23) & ", " & _
+                "VKPalette24 = " & SqlZahl(Me.VKPalette24) & ", " & _
+                "VKPalette25 = " & SqlZahl(Me.VKPalette25) & ", " & _
+                "EKPalette01 = " & SqlZahl(Me.EKPalette01) & ", " & _
+                "EKPalette02 = " & SqlZahl(Me.EKPalette02) & ", " & _
+                "EKPalette03 = " & SqlZahl(Me.EKPalette03) & ", " & _
+                "EKPalette04 = " & SqlZahl(Me.EKPalette04) & ", " & _
+                "EKPalette05 = " & SqlZahl(Me.EKPalette05) & ", " & _
+                "EKPalette06 = " & SqlZahl(Me.EKPalette06) & ", " & _
+                "EKPalette07 = " & SqlZahl(Me.EKPalette07) & ", " & _
+                "EKPalette08 = " & SqlZahl(Me.EKPalette08) & ", " & _
+                "EKPalette09 = " & SqlZahl(Me.EKPalette09) & ", " & _
+                "EKPalette10 = " & SqlZahl(Me.EKPalette10) & ", " & _
+                "EKPalette11 = " & SqlZahl(Me.EKPalette11) & ", " & _
+                "EKPalette12 = " & SqlZahl(Me.EKPalette12) & ", " & _
+                "EKPalette13 = " & SqlZahl(Me.EKPalette13) & ", " & _
+                "EKPalette14 = " & SqlZahl(Me.EKPalette14) & ", " & _
+                "EKPalette15 = " & SqlZahl(Me.EKPalette15) & ", " & _
+                "EKPalette16 = " & SqlZahl(Me.EKPalette16) & ", " & _
+                "EKPalette17 = " & SqlZahl(Me.EKPalette17) & ", " & _
+                "EKPalette18 = " & SqlZahl(Me.EKPalette18) & ", " & _
+                "EKPalette19 = " & SqlZahl(Me.EKPalette19) & ", " & _
+                "EKPalette20 = " & SqlZahl(Me.EKPalette20) & ", " & _
+                "EKPalette21 = " & SqlZahl(Me.EKPalette21) & ", " & _
+                "EKPalette22 = " & SqlZahl(Me.EKPalette22) & ", " & _
+                "EKPalette23 = " & SqlZahl(Me.EKPalette23) & ", " & _
+                "EKPalette24 = " & SqlZahl(Me.EKPalette24) & ", " & _
+                "EKPalette25 = " & SqlZahl(Me.EKPalette25) & _
                 " WHERE Nummer = " & Nummer & ";"
         End If
 

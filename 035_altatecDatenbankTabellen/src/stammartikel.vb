@@ -217,12 +217,12 @@ Public Class stammartikel
                 Me.Nummer = (New altatec.Database.Database).ZählerID("stammartikel")
             End If
             myStatement = "INSERT INTO stammartikel(Nummer, StammArtikelNummer, TeilArtikelNummer, UnterartikelMenge, POS, Bemerkung, ArtbezTEMP, EK, dblEK) " &
-            "VALUES (" & Me.Nummer & ", " & Me.StammArtikelNummer & ", " & Me.TeilArtikelNummer & ", " & Me.UnterartikelMenge & ", '" & SqlText(Me.POS) & "', '" & SqlText(Me.Bemerkung) & "', '" & SqlText(Me.ArtbezTEMP) & "', '" & SqlText(Me.EK) & "', " & Me.dblEK & ");"
+            "VALUES (" & Me.Nummer & ", " & Me.StammArtikelNummer & ", " & Me.TeilArtikelNummer & ", " & SqlZahl(Me.UnterartikelMenge) & ", '" & SqlText(Me.POS) & "', '" & SqlText(Me.Bemerkung) & "', '" & SqlText(Me.ArtbezTEMP) & "', '" & SqlText(Me.EK) & "', " & SqlZahl(Me.dblEK) & ");"
         Else
             myStatement = "UPDATE stammartikel " &
             "SET Nummer = " & Me.Nummer & ", StammArtikelNummer = " & Me.StammArtikelNummer & ", TeilArtikelNummer = " & Me.TeilArtikelNummer & ", " &
-            "UnterartikelMenge = " & Me.UnterartikelMenge & ", POS = '" & SqlText(Me.POS) & "', Bemerkung = '" & SqlText(Me.Bemerkung) & "', ArtbezTEMP = '" & SqlText(Me.ArtbezTEMP) & "', " &
-            "EK = '" & SqlText(Me.EK) & "', dblEK = " & Me.dblEK & " " &
+            "UnterartikelMenge = " & SqlZahl(Me.UnterartikelMenge) & ", POS = '" & SqlText(Me.POS) & "', Bemerkung = '" & SqlText(Me.Bemerkung) & "', ArtbezTEMP = '" & SqlText(Me.ArtbezTEMP) & "', " &
+            "EK = '" & SqlText(Me.EK) & "', dblEK = " & SqlZahl(Me.dblEK) & " " &
             "WHERE " &
             "Nummer = " & Me.Nummer & ";"
         End If

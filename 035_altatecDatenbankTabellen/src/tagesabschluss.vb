@@ -362,7 +362,7 @@ Public Class tagesabschluss
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("")
             sql = ("INSERT INTO tagesabschluss(" &
                    "Nummer, iAuftragsnummer, Auftragsnummer, Mandant, Rechnngsnummer, RechnungsDatum, Bezahlt_Am, ALTATECNummer, FB, Zahlart, BetragBrutto, Bemerkungen, ÜbertragenJN, GedruckJN, Computer, Anwender, MwSt, InKasseUebergebenJN" &
-                   ") VALUES (" & Nummer & ", " & iAuftragsnummer & ", " & Auftragsnummer & ", '" & SqlText(Mandant) & "', '" & SqlText(Rechnngsnummer) & "', '" & RechnungsDatum & "', '" & Bezahlt_Am & "', " & ALTATECNummer & ", '" & SqlText(FB) & "', '" & SqlText(Zahlart) & "', " & BetragBrutto & ", '" & SqlText(Bemerkungen) & "', " & ÜbertragenJN & ", " & GedruckJN & ", '" & SqlText(Computer) & "', '" & SqlText(Anwender) & "', " & MwSt & ", " & InKasseUebergebenJN &
+                   ") VALUES (" & Nummer & ", " & iAuftragsnummer & ", " & Auftragsnummer & ", '" & SqlText(Mandant) & "', '" & SqlText(Rechnngsnummer) & "', '" & SqlDatum(RechnungsDatum) & "', '" & SqlDatum(Bezahlt_Am) & "', " & ALTATECNummer & ", '" & SqlText(FB) & "', '" & SqlText(Zahlart) & "', " & SqlZahl(BetragBrutto) & ", '" & SqlText(Bemerkungen) & "', " & ÜbertragenJN & ", " & GedruckJN & ", '" & SqlText(Computer) & "', '" & SqlText(Anwender) & "', " & SqlZahl(MwSt) & ", " & InKasseUebergebenJN &
                    ");")
         Else
             sql = ("UPDATE tagesabschluss " &
@@ -371,18 +371,18 @@ Public Class tagesabschluss
                    ", Auftragsnummer = " & Auftragsnummer & "" &
                    ", Mandant = '" & SqlText(Mandant) & "'" &
                    ", Rechnngsnummer = '" & SqlText(Rechnngsnummer) & "'" &
-                   ", RechnungsDatum = '" & RechnungsDatum & "'" &
-                   ", Bezahlt_Am = '" & Bezahlt_Am & "'" &
+                   ", RechnungsDatum = '" & SqlDatum(RechnungsDatum) & "'" &
+                   ", Bezahlt_Am = '" & SqlDatum(Bezahlt_Am) & "'" &
                    ", ALTATECNummer = " & ALTATECNummer & "" &
                    ", FB = '" & SqlText(FB) & "'" &
                    ", Zahlart = '" & SqlText(Zahlart) & "'" &
-                   ", BetragBrutto = " & BetragBrutto & "" &
+                   ", BetragBrutto = " & SqlZahl(BetragBrutto) & "" &
                    ", Bemerkungen = '" & SqlText(Bemerkungen) & "'" &
                    ", ÜbertragenJN = " & ÜbertragenJN & "" &
                    ", GedruckJN = " & GedruckJN & "" &
                    ", Computer = '" & SqlText(Computer) & "'" &
                    ", Anwender = '" & SqlText(Anwender) & "'" &
-                   ", MwSt = " & MwSt & "" &
+                   ", MwSt = " & SqlZahl(MwSt) & "" &
                    ", InKasseUebergebenJN = " & InKasseUebergebenJN & "" &
                    " WHERE Nummer = " & Nummer & ";")
         End If

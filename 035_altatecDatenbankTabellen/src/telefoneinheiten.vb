@@ -491,7 +491,7 @@ Public Class telefoneinheiten
       sAbfrage = "INSERT INTO telefoneinheiten(Zähler, Datum, Zeit, Nebenstelle, AL, Rufnummer, Einheiten, Preis, Bemerkung, ALTATECNummer, User, Kundenname, ASP, Ue48, Ue49, Ue50, BemerkungNeu, Notiz, Erledigt, ASPNummer) " _
                  & "VALUES (" _
                  & Me.Zähler & ", " _
-                 & "'" & Me.Datum & "', " _
+                 & "'" & SqlDatum(Me.Datum) & "', " _
                  & "'" & SqlText(Me.Zeit) & "', " _
                  & "'" & SqlText(Me.Nebenstelle) & "', " _
                  & "'" & SqlText(Me.AL) & "', " _
@@ -513,7 +513,7 @@ Public Class telefoneinheiten
     Else
       sAbfrage = "UPDATE telefoneinheiten SET " _
                  & "Zähler = " & Me.Zähler & ", " _
-                 & "Datum = '" & Me.Datum & "', " _
+                 & "Datum = '" & SqlDatum(Me.Datum) & "', " _
                  & "Zeit = '" & SqlText(Me.Zeit) & "', " _
                  & "Nebenstelle = '" & SqlText(Me.Nebenstelle) & "', " _
                  & "AL = '" & SqlText(Me.AL) & "', " _

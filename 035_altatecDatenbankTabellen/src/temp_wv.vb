@@ -321,7 +321,7 @@ _Nummer & ", " & _
 "'" & SqlText(_Anwender) & "', " & _
 "'" & SqlText(_User) & "', " & _
 "'" & SqlText(_DruckTyp) & "', " & _
-"'" & _WVDatum & "', " & _
+"'" & SqlDatum(_WVDatum) & "', " & _
 _AktionKdn & ", " & _
 _AktionInt & ", " & _
 _EigeneKdn & ", " & _
@@ -334,7 +334,7 @@ sSQLBefehl = "UPDATE temp_wv SET " & _
 "Anwender = '" & SqlText(_Anwender) & "', " & _
 "User = '" & SqlText(_User) & "', " & _
 "DruckTyp = '" & SqlText(_DruckTyp) & "', " & _
-"WVDatum = '" & _WVDatum & "', " & _
+"WVDatum = '" & SqlDatum(_WVDatum) & "', " & _
 "AktionKdn = " & _AktionKdn & ", " & _
 "AktionInt = " & _AktionInt & ", " & _
 "EigeneKdn = " & _EigeneKdn & ", " & _

@@ -231,10 +231,10 @@ Public Class tempartikeltop
 				  "VALUES (" & Nummer & ", " &
 				  "" & InterneArtikelnummer & ", " &
   				  "'" & SqlText(KundenArtikelnummer) & "', " &
-  				  "" & MengeVerkauft & ", " &
+  				  "" & SqlZahl(MengeVerkauft) & ", " &
   				  "'" & SqlText(MengenEinheit) & "', " &
   				  "'" & SqlText(ArtikelBezeichnung) & "', " &
-  				  "" & Umsatz & ", " &
+  				  "" & SqlZahl(Umsatz) & ", " &
   				  "'" & SqlText(Titel) & "', " &
   				  "'" & SqlText(Beschreibung) & "');"
 		Else
@@ -242,10 +242,10 @@ Public Class tempartikeltop
 				  "SET Nummer = " & Nummer & ", " &
 				  "InterneArtikelnummer = " & InterneArtikelnummer & ", " &
 				  "KundenArtikelnummer = '" & SqlText(KundenArtikelnummer) & "', " &
-				  "MengeVerkauft = " & MengeVerkauft & ", " &
+				  "MengeVerkauft = " & SqlZahl(MengeVerkauft) & ", " &
 				  "MengenEinheit = '" & SqlText(MengenEinheit) & "', " &
 				  "ArtikelBezeichnung = '" & SqlText(ArtikelBezeichnung) & "', " &
-				  "Umsatz = " & Umsatz & ", " &
+				  "Umsatz = " & SqlZahl(Umsatz) & ", " &
 				  "Titel = '" & SqlText(Titel) & "', " &
 				  "Beschreibung = '" & SqlText(Beschreibung) & "' " &
 				  "WHERE Nummer = " & Nummer & ";"

@@ -430,38 +430,38 @@ Public Class tempbuyedarticles
                     Nummer & ", " & _
                     "'" & SqlText(Auftragsnummer) & "', " & _
                     AufNummer & ", " & _
-                    "'" & Liefertag & "', " & _
-                    "'" & RngDruckDatum & "', " & _
+                    "'" & SqlDatum(Liefertag) & "', " & _
+                    "'" & SqlDatum(RngDruckDatum) & "', " & _
                     "'" & SqlText(Rechnungsnummer) & "', " & _
-                    "'" & Angelegt_Am & "', " & _
+                    "'" & SqlDatum(Angelegt_Am) & "', " & _
                     "'" & SqlText(ArtikelNummerKunde) & "', " & _
                     ArtNummer & ", " & _
                     "'" & SqlText(ArtBezKurz) & "', " & _
                     "'" & SqlText(Artikelbezeichnung) & "', " & _
-                    dblEKEuro & ", " & _
-                    dblRabatt & ", " & _
-                    dblEinzelPreisEuro & ", " & _
-                    dblTempMenge & ", " & _
-                    Menge & ", " & _
+                    SqlZahl(dblEKEuro) & ", " & _
+                    SqlZahl(dblRabatt) & ", " & _
+                    SqlZahl(dblEinzelPreisEuro) & ", " & _
+                    SqlZahl(dblTempMenge) & ", " & _
+                    SqlZahl(Menge) & ", " & _
                     "'" & SqlText(Computer) & "');"
         Else
             sSQL = "UPDATE tempbuyedarticles SET " & _
                     "Nummer = " & Nummer & ", " & _
                     "Auftragsnummer = '" & SqlText(Auftragsnummer) & "', " & _
                     "AufNummer = " & AufNummer & ", " & _
-                    "Liefertag = '" & Liefertag & "', " & _
-                    "RngDruckDatum = '" & RngDruckDatum & "', " & _
+                    "Liefertag = '" & SqlDatum(Liefertag) & "', " & _
+                    "RngDruckDatum = '" & SqlDatum(RngDruckDatum) & "', " & _
                     "Rechnungsnummer = '" & SqlText(Rechnungsnummer) & "', " & _
-                    "Angelegt_Am = '" & Angelegt_Am & "', " & _
+                    "Angelegt_Am = '" & SqlDatum(Angelegt_Am) & "', " & _
                     "ArtikelNummerKunde = '" & SqlText(ArtikelNummerKunde) & "', " & _
                     "ArtNummer = " & ArtNummer & ", " & _
                     "ArtBezKurz = '" & SqlText(ArtBezKurz) & "', " & _
                     "Artikelbezeichnung = '" & SqlText(Artikelbezeichnung) & "', " & _
-                    "dblEKEuro = " & dblEKEuro & ", " & _
-                    "dblRabatt = " & dblRabatt & ", " & _
-                    "dblEinzelPreisEuro = " & dblEinzelPreisEuro & ", " & _
-                    "dblTempMenge = " & dblTempMenge & ", " & _
-                    "Menge = " & Menge & ", " & _
+                    "dblEKEuro = " & SqlZahl(dblEKEuro) & ", " & _
+                    "dblRabatt = " & SqlZahl(dblRabatt) & ", " & _
+                    "dblEinzelPreisEuro = " & SqlZahl(dblEinzelPreisEuro) & ", " & _
+                    "dblTempMenge = " & SqlZahl(dblTempMenge) & ", " & _
+                    "Menge = " & SqlZahl(Menge) & ", " & _
                     "Computer = '" & SqlText(Computer) & "' " & _
                     "WHERE Nummer = " & Nummer & ";"
         End If

@@ -326,14 +326,14 @@ Public Class tempjahr
         If Not Actualizar And AnlegenWennNeu Then
             If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("tempjahr")
             sSQL = "INSERT INTO tempjahr(Nummer, Jahr, M01, M02, M03, M04, M05, M06, M07, M08, M09, M10, M11, M12, Gesamt) " _
-                & "VALUES (" & Nummer & ", " & Jahr & ", " & M01 & ", " & M02 & ", " & M03 & ", " & M04 & ", " & M05 & "" _
-                & ", " & M06 & ", " & M07 & ", " & M08 & ", " & M09 & ", " & M10 & ", " & M11 & ", " & M12 & ", " & Gesamt & "" _
+                & "VALUES (" & Nummer & ", " & SqlZahl(Jahr) & ", " & SqlZahl(M01) & ", " & SqlZahl(M02) & ", " & SqlZahl(M03) & ", " & SqlZahl(M04) & ", " & SqlZahl(M05) & "" _
+                & ", " & SqlZahl(M06) & ", " & SqlZahl(M07) & ", " & SqlZahl(M08) & ", " & SqlZahl(M09) & ", " & SqlZahl(M10) & ", " & SqlZahl(M11) & ", " & SqlZahl(M12) & ", " & SqlZahl(Gesamt) & "" _
                 & ");"
         Else
-            sSQL = "UPDATE tempjahr SET Nummer = " & Nummer & ", Jahr = " & Jahr & ", M01 = " & M01 & "" _
-                & ", M02 = " & M02 & ", M03 = " & M03 & ", M04 = " & M04 & ", M05 = " & M05 & ", M06 = " & M06 & "" _
-                & ", M07 = " & M07 & ", M08 = " & M08 & ", M09 = " & M09 & ", M10 = " & M10 & ", M11 = " & M11 & "" _
-                & ", M12 = " & M12 & ", Gesamt = " & Gesamt & " WHERE Nummer = " & Nummer & ";"
+            sSQL = "UPDATE tempjahr SET Nummer = " & Nummer & ", Jahr = " & SqlZahl(Jahr) & ", M01 = " & SqlZahl(M01) & "" _
+                & ", M02 = " & SqlZahl(M02) & ", M03 = " & SqlZahl(M03) & ", M04 = " & SqlZahl(M04) & ", M05 = " & SqlZahl(M05) & ", M06 = " & SqlZahl(M06) & "" _
+                & ", M07 = " & SqlZahl(M07) & ", M08 = " & SqlZahl(M08) & ", M09 = " & SqlZahl(M09) & ", M10 = " & SqlZahl(M10) & ", M11 = " & SqlZahl(M11) & "" _
+                & ", M12 = " & SqlZahl(M12) & ", Gesamt = " & SqlZahl(Gesamt) & " WHERE Nummer = " & Nummer & ";"
         End If
         result = altatec.Database.MySql.ExecuteNonQuery(sSQL, Datenbank)
 

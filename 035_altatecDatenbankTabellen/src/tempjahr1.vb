@@ -291,15 +291,15 @@ Public Class tempjahr1
             "VALUES (" & _
              _Nummer & ", " & _
              "'" & BezeichnungSql & "', " & _
-             _Jahr1 & ", " & _
-             _Jahr2 & ", " & _
-             _Jahr3 & ", " & _
-             _Jahr4 & ", " & _
-             _Jahr5 & ", " & _
-             _Jahr6 & _
+             SqlZahl(_Jahr1) & ", " & _
+             SqlZahl(_Jahr2) & ", " & _
+             SqlZahl(_Jahr3) & ", " & _
+             SqlZahl(_Jahr4) & ", " & _
+             SqlZahl(_Jahr5) & ", " & _
+             SqlZahl(_Jahr6) & _
             ");"
         Else
-            sql = "UPDATE tempjahr1 SET Nummer = " & _Nummer & ", Bezeichnung = '" & BezeichnungSql & "', Jahr1 = " & _Jahr1 & ", Jahr2 = " & _Jahr2 & ", Jahr3 = " & _Jahr3 & ", Jahr4 = " & _Jahr4 & ", Jahr5 = " & _Jahr5 & ", Jahr6 = " & _Jahr6 & " WHERE Nummer = " & _Nummer & ";"
+            sql = "UPDATE tempjahr1 SET Nummer = " & _Nummer & ", Bezeichnung = '" & BezeichnungSql & "', Jahr1 = " & SqlZahl(_Jahr1) & ", Jahr2 = " & SqlZahl(_Jahr2) & ", Jahr3 = " & SqlZahl(_Jahr3) & ", Jahr4 = " & SqlZahl(_Jahr4) & ", Jahr5 = " & SqlZahl(_Jahr5) & ", Jahr6 = " & SqlZahl(_Jahr6) & " WHERE Nummer = " & _Nummer & ";"
         End If
 
         Return altatec.Database.MySql.ExecuteNonQuery(sql, Datenbank)

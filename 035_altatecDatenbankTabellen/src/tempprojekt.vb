@@ -242,7 +242,7 @@ Public Class tempprojekt
                 SqlWert(Betreff) & "', '" & _
                 SqlWert(Computer) & "', '" & _
                 SqlWert(Anwender) & "', '" & _
-                Datum.ToString("yyyy-MM-dd HH:mm:ss") & "');"
+                SqlDatum(Datum) & "');"
         Else
 
             sSQL = "UPDATE tempprojekt SET Nummer = " & Nummer & _
@@ -255,7 +255,7 @@ Public Class tempprojekt
                 "', Betreff = '" & SqlWert(Betreff) & _
                 "', Computer = '" & SqlWert(Computer) & _
                 "', Anwender = '" & SqlWert(Anwender) & _
-                "', Datum = '" & Datum.ToString("yyyy-MM-dd HH:mm:ss") & _
+                "', Datum = '" & SqlDatum(Datum) & _
                 "' WHERE Nummer = " & Nummer & ";"
         End If
         Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sSQL, Datenbank))

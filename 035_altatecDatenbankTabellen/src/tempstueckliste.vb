@@ -290,8 +290,8 @@ Public Class tempstueckliste
                   Me.IArtikelNo & ", " & _
                   "'" & SqlText(Me.ArtikelNo) & "', " & _
                   "'" & SqlText(Me.ArtBez) & "', " & _
-                  Me.dblMenge & ", " & _
-                  Me.dblBestand & ", " & _
+                  SqlZahl(Me.dblMenge) & ", " & _
+                  SqlZahl(Me.dblBestand) & ", " & _
                   "'" & SqlText(Me.Computername) & "', " & _
                   "'" & SqlText(Me.Mengeneinheit) & "', " & _
                   Me.IHauptArtikelNo & ", " & _
@@ -304,8 +304,8 @@ Public Class tempstueckliste
                     "IArtikelNo = " & Me.IArtikelNo & ", " & _
                     "ArtikelNo = '" & SqlText(Me.ArtikelNo) & "', " & _
                     "ArtBez = '" & SqlText(Me.ArtBez) & "', " & _
-                    "dblMenge = " & Me.dblMenge & ", " & _
-                    "dblBestand = " & Me.dblBestand & ", " & _
+                    "dblMenge = " & SqlZahl(Me.dblMenge) & ", " & _
+                    "dblBestand = " & SqlZahl(Me.dblBestand) & ", " & _
                     "Computername = '" & SqlText(Me.Computername) & "', " & _
                     "Mengeneinheit = '" & SqlText(Me.Mengeneinheit) & "', " & _
                     "IHauptArtikelNo = " & Me.IHauptArtikelNo & ", " & _

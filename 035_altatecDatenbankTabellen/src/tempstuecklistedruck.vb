@@ -259,8 +259,8 @@ Public Class tempstuecklistedruck
                   "'" & SqlText(Me.WAS) & "', " & _
                   "'" & SqlText(Me.Artikelbezeichnung) & "', " & _
                   "'" & SqlText(Me.Seriennummern) & "', " & _
-                  Me.dblMenge & ", " & _
-                  Me.dblPOS & ");"
+                  SqlZahl(Me.dblMenge) & ", " & _
+                  SqlZahl(Me.dblPOS) & ");"
 
         Else
             sSQL = "UPDATE tempstuecklistedruck SET " & _
@@ -271,8 +271,8 @@ Public Class tempstuecklistedruck
                     "WAS = '" & SqlText(Me.WAS) & "', " & _
                     "Artikelbezeichnung = '" & SqlText(Me.Artikelbezeichnung) & "', " & _
                     "Seriennummern = '" & SqlText(Me.Seriennummern) & "', " & _
-                    "dblMenge = " & Me.dblMenge & ", " & _
-                    "dblPOS = " & Me.dblPOS & " WHERE Nummer = " & Me.Nummer & ";"
+                    "dblMenge = " & SqlZahl(Me.dblMenge) & ", " & _
+                    "dblPOS = " & SqlZahl(Me.dblPOS) & " WHERE Nummer = " & Me.Nummer & ";"
         End If
 
         Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sSQL, Datenbank))

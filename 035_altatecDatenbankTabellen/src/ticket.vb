@@ -1281,20 +1281,20 @@ Public Class ticket
                 Me.Nummer & ", " & Me.ALTATECNummer & ", '" & EscapeSql(Me.FB) & "', '" & EscapeSql(Me.ASP) & "', '" &
                 EscapeSql(Me.EMail) & "', '" & EscapeSql(Me.Fax) & "', '" & EscapeSql(Me.TEL) & "', '" &
                 EscapeSql(Me.Meldung) & "', '" & EscapeSql(Me.Loesung) & "', '" & EscapeSql(Me.Angelegt_Von) & "', '" &
-                Me.Angelegt_Am & "', '" & EscapeSql(Me.Geaendert_Von) & "', '" & Me.Geaendert_Am & "', '" &
+                SqlDatum(Me.Angelegt_Am) & "', '" & EscapeSql(Me.Geaendert_Von) & "', '" & SqlDatum(Me.Geaendert_Am) & "', '" &
                 EscapeSql(Me.Modul) & "', " & Me.Abgeschlossen & ", '" & EscapeSql(Me.Status) & "', '" &
                 EscapeSql(Me.Bearbeiter) & "', " & Me.ASPNummer & ", '" & EscapeSql(Me.Betreff) & "', '" &
                 EscapeSql(Me.Prio) & "', '" & EscapeSql(Me.Version) & "', '" & EscapeSql(Me.AnschreibenJN) & "', '" &
                 EscapeSql(Me.AntwortJN) & "', " & Me.SonstigesJN01 & ", " & Me.SonstigesJN02 & ", " &
                 Me.SonstigesJN03 & ", " & Me.SonstigesJN04 & ", " & Me.SonstigesJN05 & ", '" &
                 EscapeSql(Me.Arbeitszeit) & "', '" & EscapeSql(Me.InterneBem) & "', '" & EscapeSql(Me.Pfad) & "', '" &
-                EscapeSql(Me.Mobiltelefon) & "', '" & Me.Bestellt_am & "', '" & Me.Termin_am & "', '" &
-                EscapeSql(Me.Abgeschlossen_VON) & "', '" & Me.Abgeschlossen_AM & "', " & Me.Express & ", " &
+                EscapeSql(Me.Mobiltelefon) & "', '" & SqlDatum(Me.Bestellt_am) & "', '" & SqlDatum(Me.Termin_am) & "', '" &
+                EscapeSql(Me.Abgeschlossen_VON) & "', '" & SqlDatum(Me.Abgeschlossen_AM) & "', " & Me.Express & ", " &
                 Me.UserID & ", " & Me.AuftragsNummer & ", " & Me.SelektionZurBerechnung & ", " &
-                Me.dblAnfahrten & ", '" & EscapeSql(Me.ProjektNummer) & "', '" & EscapeSql(Me.Verantwortlicher) & "', '" &
-                Me.AbschlussTermin & "', '" & EscapeSql(Me.TicketArt) & "', '" & EscapeSql(Me.TicketTyp) & "', " &
-                Me.ParentTicket & ", '" & Me.AnzeigenAb & "', " & Me.GeplanterZeitaufwand & ", '" &
-                EscapeSql(Me.Kundensystem) & "', '" & EscapeSql(Me.Log) & "', '" & Me.BearbeitungsTermin & "', " &
+                SqlZahl(Me.dblAnfahrten) & ", '" & EscapeSql(Me.ProjektNummer) & "', '" & EscapeSql(Me.Verantwortlicher) & "', '" &
+                SqlDatum(Me.AbschlussTermin) & "', '" & EscapeSql(Me.TicketArt) & "', '" & EscapeSql(Me.TicketTyp) & "', " &
+                Me.ParentTicket & ", '" & SqlDatum(Me.AnzeigenAb) & "', " & Me.GeplanterZeitaufwand & ", '" &
+                EscapeSql(Me.Kundensystem) & "', '" & EscapeSql(Me.Log) & "', '" & SqlDatum(Me.BearbeitungsTermin) & "', " &
                 Me.UpdateJN & ", " & Me.FreigegebenJN & ", " & Me.Einordnung & ");"
         Else
             QueryString = "UPDATE ticket SET " &
@@ -1308,9 +1308,9 @@ Public Class ticket
                 "Meldung = '" & EscapeSql(Me.Meldung) & "', " &
                 "Loesung = '" & EscapeSql(Me.Loesung) & "', " &
                 "Angelegt_Von = '" & EscapeSql(Me.Angelegt_Von) & "', " &
-                "Angelegt_Am = '" & Me.Angelegt_Am & "', " &
+                "Angelegt_Am = '" & SqlDatum(Me.Angelegt_Am) & "', " &
                 "Geaendert_Von = '" & EscapeSql(Me.Geaendert_Von) & "', " &
-                "Geaendert_Am = '" & Me.Geaendert_Am & "', " &
+                "Geaendert_Am = '" & SqlDatum(Me.Geaendert_Am) & "', " &
                 "Modul = '" & EscapeSql(Me.Modul) & "', " &
                 "Abgeschlossen = " & Me.Abgeschlossen & ", " &
                 "Status = '" & EscapeSql(Me.Status) & "', " &
@@ -1330,26 +1330,26 @@ Public Class ticket
                 "InterneBem = '" & EscapeSql(Me.InterneBem) & "', " &
                 "Pfad = '" & EscapeSql(Me.Pfad) & "', " &
                 "Mobiltelefon = '" & EscapeSql(Me.Mobiltelefon) & "', " &
-                "Bestellt_am = '" & Me.Bestellt_am & "', " &
-                "Termin_am = '" & Me.Termin_am & "', " &
+                "Bestellt_am = '" & SqlDatum(Me.Bestellt_am) & "', " &
+                "Termin_am = '" & SqlDatum(Me.Termin_am) & "', " &
                 "Abgeschlossen_VON = '" & EscapeSql(Me.Abgeschlossen_VON) & "', " &
-                "Abgeschlossen_AM = '" & Me.Abgeschlossen_AM & "', " &
+                "Abgeschlossen_AM = '" & SqlDatum(Me.Abgeschlossen_AM) & "', " &
                 "Express = " & Me.Express & ", " &
                 "UserID = " & Me.UserID & ", " &
                 "AuftragsNummer = " & Me.AuftragsNummer & ", " &
                 "SelektionZurBerechnung = " & Me.SelektionZurBerechnung & ", " &
-                "dblAnfahrten = " & Me.dblAnfahrten & ", " &
+                "dblAnfahrten = " & SqlZahl(Me.dblAnfahrten) & ", " &
                 "ProjektNummer = '" & EscapeSql(Me.ProjektNummer) & "', " &
                 "Verantwortlicher = '" & EscapeSql(Me.Verantwortlicher) & "', " &
-                "AbschlussTermin = '" & Me.AbschlussTermin & "', " &
+                "AbschlussTermin = '" & SqlDatum(Me.AbschlussTermin) & "', " &
                 "TicketArt = '" & EscapeSql(Me.TicketArt) & "', " &
                 "TicketTyp = '" & EscapeSql(Me.TicketTyp) & "', " &
                 "ParentTicket = " & Me.ParentTicket & ", " &
-                "AnzeigenAb = '" & Me.AnzeigenAb & "', " &
+                "AnzeigenAb = '" & SqlDatum(Me.AnzeigenAb) & "', " &
                 "GeplanterZeitaufwand = " & Me.GeplanterZeitaufwand & ", " &
                 "Kundensystem = '" & EscapeSql(Me.Kundensystem) & "', " &
                 "Log = '" & EscapeSql(Me.Log) & "', " &
-                "BearbeitungsTermin = '" & Me.BearbeitungsTermin & "', " &
+                "BearbeitungsTermin = '" & SqlDatum(Me.BearbeitungsTermin) & "', " &
                 "UpdateJN = " & Me.UpdateJN & ", " &
                 "FreigegebenJN = " & Me.FreigegebenJN & ", " &
                 "Einordnung = " & Me.Einordnung & " " &

@@ -620,33 +620,33 @@ Public Class warengruppenrabatte
                 "Warengruppe5) VALUES (" & _
                 Nummer & ", '" & _
                 SqlText(Warengruppe) & "', " & _
-                RabattArt1 & ", " & _
-                RabattArt2 & ", " & _
-                RabattArt3 & ", " & _
-                RabattArt4 & ", " & _
-                RabattArt5 & ", " & _
-                RabattArt6 & ", " & _
-                RabattArt7 & ", " & _
-                RabattArt8 & ", " & _
-                RabattArt9 & ", " & _
+                SqlZahl(RabattArt1) & ", " & _
+                SqlZahl(RabattArt2) & ", " & _
+                SqlZahl(RabattArt3) & ", " & _
+                SqlZahl(RabattArt4) & ", " & _
+                SqlZahl(RabattArt5) & ", " & _
+                SqlZahl(RabattArt6) & ", " & _
+                SqlZahl(RabattArt7) & ", " & _
+                SqlZahl(RabattArt8) & ", " & _
+                SqlZahl(RabattArt9) & ", " & _
                 ALTATECNummer & ", '" & _
                 SqlText(Jahr) & "', " & _
-                RabattArt10 & ", " & _
-                RabattArt11 & ", " & _
-                RabattArt12 & ", " & _
-                RabattArt13 & ", " & _
-                RabattArt14 & ", " & _
-                RabattArt15 & ", " & _
-                RabattArt16 & ", " & _
-                RabattArt17 & ", " & _
-                RabattArt18 & ", " & _
-                RabattArt19 & ", " & _
-                RabattArt20 & ", " & _
-                RabattArt21 & ", " & _
-                RabattArt22 & ", " & _
-                RabattArt23 & ", " & _
-                RabattArt24 & ", " & _
-                RabattArt25 & ", '" & _
+                SqlZahl(RabattArt10) & ", " & _
+                SqlZahl(RabattArt11) & ", " & _
+                SqlZahl(RabattArt12) & ", " & _
+                SqlZahl(RabattArt13) & ", " & _
+                SqlZahl(RabattArt14) & ", " & _
+                SqlZahl(RabattArt15) & ", " & _
+                SqlZahl(RabattArt16) & ", " & _
+                SqlZahl(RabattArt17) & ", " & _
+                SqlZahl(RabattArt18) & ", " & _
+                SqlZahl(RabattArt19) & ", " & _
+                SqlZahl(RabattArt20) & ", " & _
+                SqlZahl(RabattArt21) & ", " & _
+                SqlZahl(RabattArt22) & ", " & _
+                SqlZahl(RabattArt23) & ", " & _
+                SqlZahl(RabattArt24) & ", " & _
+                SqlZahl(RabattArt25) & ", '" & _
                 SqlText(Warengruppe2) & "', '" & _
                 SqlText(Warengruppe3) & "', '" & _
                 SqlText(Warengruppe4) & "', '" & _
@@ -656,33 +656,33 @@ Public Class warengruppenrabatte
             sSQL = "UPDATE warengruppenrabatte SET " & _
                 "Nummer = " & Nummer & _
                 ", Warengruppe = '" & SqlText(Warengruppe) & "'" & _
-                ", RabattArt1 = " & RabattArt1 & _
-                ", RabattArt2 = " & RabattArt2 & _
-                ", RabattArt3 = " & RabattArt3 & _
-                ", RabattArt4 = " & RabattArt4 & _
-                ", RabattArt5 = " & RabattArt5 & _
-                ", RabattArt6 = " & RabattArt6 & _
-                ", RabattArt7 = " & RabattArt7 & _
-                ", RabattArt8 = " & RabattArt8 & _
-                ", RabattArt9 = " & RabattArt9 & _
+                ", RabattArt1 = " & SqlZahl(RabattArt1) & _
+                ", RabattArt2 = " & SqlZahl(RabattArt2) & _
+                ", RabattArt3 = " & SqlZahl(RabattArt3) & _
+                ", RabattArt4 = " & SqlZahl(RabattArt4) & _
+                ", RabattArt5 = " & SqlZahl(RabattArt5) & _
+                ", RabattArt6 = " & SqlZahl(RabattArt6) & _
+                ", RabattArt7 = " & SqlZahl(RabattArt7) & _
+                ", RabattArt8 = " & SqlZahl(RabattArt8) & _
+                ", RabattArt9 = " & SqlZahl(RabattArt9) & _
                 ", ALTATECNummer = " & ALTATECNummer & _
                 ", Jahr = '" & SqlText(Jahr) & "'" & _
-                ", RabattArt10 = " & RabattArt10 & _
-                ", RabattArt11 = " & RabattArt11 & _
-                ", RabattArt12 = " & RabattArt12 & _
-                ", RabattArt13 = " & RabattArt13 & _
-                ", RabattArt14 = " & RabattArt14 & _
-                ", RabattArt15 = " & RabattArt15 & _
-                ", RabattArt16 = " & RabattArt16 & _
-                ", RabattArt17 = " & RabattArt17 & _
-                ", RabattArt18 = " & RabattArt18 & _
-                ", RabattArt19 = " & RabattArt19 & _
-                ", RabattArt20 = " & RabattArt20 & _
-                ", RabattArt21 = " & RabattArt21 & _
-                ", RabattArt22 = " & RabattArt22 & _
-                ", RabattArt23 = " & RabattArt23 & _
-                ", RabattArt24 = " & RabattArt24 & _
-                ", RabattArt25 = " & RabattArt25 & _
+                ", RabattArt10 = " & SqlZahl(RabattArt10) & _
+                ", RabattArt11 = " & SqlZahl(RabattArt11) & _
+                ", RabattArt12 = " & SqlZahl(RabattArt12) & _
+                ", RabattArt13 = " & SqlZahl(RabattArt13) & _
+                ", RabattArt14 = " & SqlZahl(RabattArt14) & _
+                ", RabattArt15 = " & SqlZahl(RabattArt15) & _
+                ", RabattArt16 = " & SqlZahl(RabattArt16) & _
+                ", RabattArt17 = " & SqlZahl(RabattArt17) & _
+                ", RabattArt18 = " & SqlZahl(RabattArt18) & _
+                ", RabattArt19 = " & SqlZahl(RabattArt19) & _
+                ", RabattArt20 = " & SqlZahl(RabattArt20) & _
+                ", RabattArt21 = " & SqlZahl(RabattArt21) & _
+                ", RabattArt22 = " & SqlZahl(RabattArt22) & _
+                ", RabattArt23 = " & SqlZahl(RabattArt23) & _
+                ", RabattArt24 = " & SqlZahl(RabattArt24) & _
+                ", RabattArt25 = " & SqlZahl(RabattArt25) & _
                 ", Warengruppe2 = '" & SqlText(Warengruppe2) & "'" & _
                 ", Warengruppe3 = '" & SqlText(Warengruppe3) & "'" & _
                 ", Warengruppe4 = '" & SqlText(Warengruppe4) & "'" & _

@@ -721,8 +721,8 @@ Public Class werkstattauftragkopf : Inherits altatec.MVVM.EntitieBase
                & "'" & SqlText(Me.Geräteart) & "', " _
                & "'" & SqlText(Me.KostenSchluessel) & "', " _
                & "'" & SqlText(Me.Kostentext) & "', " _
-               & "'" & Me.DatumAnnahme & "', " _
-               & "'" & Me.DatumFertigstellung & "', " _
+               & "'" & SqlDatum(Me.DatumAnnahme) & "', " _
+               & "'" & SqlDatum(Me.DatumFertigstellung) & "', " _
                & "'" & SqlText(Me.GeraeteUsername) & "', " _
                & "'" & SqlText(Me.GeraetePasswort) & "', " _
                & "'" & SqlText(Me.Prio) & "', " _
@@ -734,9 +734,9 @@ Public Class werkstattauftragkopf : Inherits altatec.MVVM.EntitieBase
                & Me.WichtigeDatenJN & ", " _
                & "'" & SqlText(Me.WasSollGesichertWerden) & "', " _
                & "'" & SqlText(Me.Sicherungspfad) & "', " _
-               & "'" & Me.AngelegtAm & "', " _
+               & "'" & SqlDatum(Me.AngelegtAm) & "', " _
                & "'" & SqlText(Me.AngelegtVon) & "', " _
-               & "'" & Me.GeaendertAm & "', " _
+               & "'" & SqlDatum(Me.GeaendertAm) & "', " _
                & "'" & SqlText(Me.GeaendertVon) & "', " _
                & "'" & SqlText(Me.BenachrichtigungDurch) & "', " _
                & Me.AbgeschlossenJN & ", " _
@@ -764,8 +764,8 @@ Public Class werkstattauftragkopf : Inherits altatec.MVVM.EntitieBase
                & "Geräteart = '" & SqlText(Me.Geräteart) & "', " _
                & "KostenSchluessel = '" & SqlText(Me.KostenSchluessel) & "', " _
                & "Kostentext = '" & SqlText(Me.Kostentext) & "', " _
-               & "DatumAnnahme = '" & Me.DatumAnnahme & "', " _
-               & "DatumFertigstellung = '" & Me.DatumFertigstellung & "', " _
+               & "DatumAnnahme = '" & SqlDatum(Me.DatumAnnahme) & "', " _
+               & "DatumFertigstellung = '" & SqlDatum(Me.DatumFertigstellung) & "', " _
                & "GeraeteUsername = '" & SqlText(Me.GeraeteUsername) & "', " _
                & "GeraetePasswort = '" & SqlText(Me.GeraetePasswort) & "', " _
                & "Prio = '" & SqlText(Me.Prio) & "', " _
@@ -777,9 +777,9 @@ Public Class werkstattauftragkopf : Inherits altatec.MVVM.EntitieBase
                & "WichtigeDatenJN = " & Me.WichtigeDatenJN & ", " _
                & "WasSollGesichertWerden = '" & SqlText(Me.WasSollGesichertWerden) & "', " _
                & "Sicherungspfad = '" & SqlText(Me.Sicherungspfad) & "', " _
-               & "AngelegtAm = '" & Me.AngelegtAm & "', " _
+               & "AngelegtAm = '" & SqlDatum(Me.AngelegtAm) & "', " _
                & "AngelegtVon = '" & SqlText(Me.AngelegtVon) & "', " _
-               & "GeaendertAm = '" & Me.GeaendertAm & "', " _
+               & "GeaendertAm = '" & SqlDatum(Me.GeaendertAm) & "', " _
                & "GeaendertVon = '" & SqlText(Me.GeaendertVon) & "', " _
                & "BenachrichtigungDurch = '" & SqlText(Me.BenachrichtigungDurch) & "', " _
                & "AbgeschlossenJN = " & Me.AbgeschlossenJN & ", " _

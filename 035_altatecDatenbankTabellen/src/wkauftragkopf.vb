@@ -524,19 +524,19 @@ Public Class wkauftragkopf
 
             sql = "INSERT INTO wkauftragkopf(Nummer, ALTATECNummer, ASPNummer, Lieferbedingungen, Lieferart, Zahlungsbedingungen, Auftragstext, Versandkosten, Intervall, FB, LetzterDruck, FaelligJN, Mandant, StSchl, MwSt, Rabatt1, Rabatt2, Rabatt3, Rabatt4, Kundenbestellnummer, BestellDatumKunde, IhreNachricht, Liefertag, Lieferwoche, Bearbeiter, Vertreter, Projektnummer, LiefAdresse, LiefAnrede, RechAdresse, RechAnrede, Adresse, Anrede, IhrZeichen) VALUES (" &
                 Nummer & ", " & ALTATECNummer & ", " & ASPNummer & ", '" & SqlText(Lieferbedingungen) & "', '" & SqlText(Lieferart) & "', '" & SqlText(Zahlungsbedingungen) & "', '" & SqlText(Auftragstext) & "', " &
-                Versandkosten & ", " & Intervall & ", '" & SqlText(FB) & "', '" & SqlText(LetzterDruck) & "', '" & SqlText(FaelligJN) & "', '" & SqlText(Mandant) & "', " &
-                StSchl & ", " & MwSt & ", " & Rabatt1 & ", " & Rabatt2 & ", " & Rabatt3 & ", " & Rabatt4 & ", '" &
-                SqlText(Kundenbestellnummer) & "', '" & BestellDatumKunde & "', '" & SqlText(IhreNachricht) & "', '" & Liefertag & "', '" & SqlText(Lieferwoche) & "', '" &
+                SqlZahl(Versandkosten) & ", " & Intervall & ", '" & SqlText(FB) & "', '" & SqlText(LetzterDruck) & "', '" & SqlText(FaelligJN) & "', '" & SqlText(Mandant) & "', " &
+                StSchl & ", " & SqlZahl(MwSt) & ", " & Rabatt1 & ", " & Rabatt2 & ", " & Rabatt3 & ", " & Rabatt4 & ", '" &
+                SqlText(Kundenbestellnummer) & "', '" & SqlDatum(BestellDatumKunde) & "', '" & SqlText(IhreNachricht) & "', '" & SqlDatum(Liefertag) & "', '" & SqlText(Lieferwoche) & "', '" &
                 SqlText(Bearbeiter) & "', '" & SqlText(Vertreter) & "', '" & SqlText(Projektnummer) & "', '" & SqlText(LiefAdresse) & "', '" & SqlText(LiefAnrede) & "', '" &
                 SqlText(RechAdresse) & "', '" & SqlText(RechAnrede) & "', '" & SqlText(Adresse) & "', '" & SqlText(Anrede) & "', '" & SqlText(IhrZeichen) & "');"
         Else
             sql = "UPDATE wkauftragkopf SET Nummer = " & Nummer & ", ALTATECNummer = " & ALTATECNummer & ", ASPNummer = " & ASPNummer &
                 ", Lieferbedingungen = '" & SqlText(Lieferbedingungen) & "', Lieferart = '" & SqlText(Lieferart) & "', Zahlungsbedingungen = '" & SqlText(Zahlungsbedingungen) &
-                "', Auftragstext = '" & SqlText(Auftragstext) & "', Versandkosten = " & Versandkosten & ", Intervall = " & Intervall &
+                "', Auftragstext = '" & SqlText(Auftragstext) & "', Versandkosten = " & SqlZahl(Versandkosten) & ", Intervall = " & Intervall &
                 ", FB = '" & SqlText(FB) & "', LetzterDruck = '" & SqlText(LetzterDruck) & "', FaelligJN = '" & SqlText(FaelligJN) & "', Mandant = '" & SqlText(Mandant) &
-                "', StSchl = " & StSchl & ", MwSt = " & MwSt & ", Rabatt1 = " & Rabatt1 & ", Rabatt2 = " & Rabatt2 & ", Rabatt3 = " & Rabatt3 & ", Rabatt4 = " & Rabatt4 &
-                ", Kundenbestellnummer = '" & SqlText(Kundenbestellnummer) & "', BestellDatumKunde = '" & BestellDatumKunde & "', IhreNachricht = '" & SqlText(IhreNachricht) &
-                "', Liefertag = '" & Liefertag & "', Lieferwoche = '" & SqlText(Lieferwoche) & "', Bearbeiter = '" & SqlText(Bearbeiter) & "', Vertreter = '" & SqlText(Vertreter) &
+                "', StSchl = " & StSchl & ", MwSt = " & SqlZahl(MwSt) & ", Rabatt1 = " & Rabatt1 & ", Rabatt2 = " & Rabatt2 & ", Rabatt3 = " & Rabatt3 & ", Rabatt4 = " & Rabatt4 &
+                ", Kundenbestellnummer = '" & SqlText(Kundenbestellnummer) & "', BestellDatumKunde = '" & SqlDatum(BestellDatumKunde) & "', IhreNachricht = '" & SqlText(IhreNachricht) &
+                "', Liefertag = '" & SqlDatum(Liefertag) & "', Lieferwoche = '" & SqlText(Lieferwoche) & "', Bearbeiter = '" & SqlText(Bearbeiter) & "', Vertreter = '" & SqlText(Vertreter) &
                 "', Projektnummer = '" & SqlText(Projektnummer) & "', LiefAdresse = '" & SqlText(LiefAdresse) & "', LiefAnrede = '" & SqlText(LiefAnrede) &
                 "', RechAdresse = '" & SqlText(RechAdresse) & "', RechAnrede = '" & SqlText(RechAnrede) & "', Adresse = '" & SqlText(Adresse) & "', Anrede = '" & SqlText(Anrede) &
                 "', IhrZeichen = '" & SqlText(IhrZeichen) & "' WHERE Nummer = " & Nummer & ";"
