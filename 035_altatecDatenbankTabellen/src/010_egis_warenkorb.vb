@@ -362,7 +362,7 @@ Public Class egeko_pos
         Dim SQLUpIn As String = String.Empty
         If Not Anlegen And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Dim Zaehler As New altatec.Database.Database
+                Dim Zaehler As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
                 Me.Nummer = Zaehler.ZählerID("egeko_pos")
             End If
             SQLUpIn = String.Format("INSERT INTO egeko_pos(Nummer, EgekoKopfNummer, ALTATECAngebotPosNummer, additional_fee, additional_payment, hmv_number, own_contribution, pharma_central_number, service_indicator, legs, serial_number, supply_period_from, supply_period_until, pool_number, edv_number) VALUES ({0}, {1}, {2}, {3}, {4}, '{5}', {6}, '{7}', '{8}', '{9}', '{10}', '{11}', '{12}', '{13}', '{14}');",
@@ -541,7 +541,7 @@ Public Class egis_warenkorb
         Dim SQLUpIn As String = String.Empty
         If Not Anlegen And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Dim Zaehler As New altatec.Database.Database
+                Dim Zaehler As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
                 Me.Nummer = Zaehler.ZählerID("egis_warenkorb")
             End If
             SQLUpIn = String.Format("INSERT INTO egis_warenkorb(Nummer, iArtikelnummer, dblMenge, EGIS_WarenkorbJN) VALUES ({0}, {1}, {2}, {3});",

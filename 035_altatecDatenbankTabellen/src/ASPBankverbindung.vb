@@ -296,7 +296,7 @@ Public Class aspbankverbindung
         Dim SQL As String = String.Empty
         If VorhandenBisher = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("aspbankverbindung")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("aspbankverbindung")
             End If
             SQL = "INSERT INTO aspbankverbindung(Nummer, ASPNummer, KontoTyp, BLZ, Bank, KontoNr, KontoInhaber, Betreuer, Bemerkung, Verpfändet, DEPOT) VALUES (" & Nummer & ", " & ASPNummer & ", '" & SqlWert(KontoTyp) & "', '" & SqlWert(BLZ) & "', '" & SqlWert(Bank) & "', '" & SqlWert(KontoNr) & "', '" & SqlWert(KontoInhaber) & "', '" & SqlWert(Betreuer) & "', '" & SqlWert(Bemerkung) & "', " & Verpfändet & ", " & DEPOT & ");"
         Else

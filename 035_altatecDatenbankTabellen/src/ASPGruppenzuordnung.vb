@@ -151,7 +151,7 @@ Public Class aspgruppenzuordnung
         Dim SQL As String = String.Empty
         If VorhandenBisher = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("aspgruppenzuordnung")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("aspgruppenzuordnung")
             End If
             SQL = "INSERT INTO aspgruppenzuordnung(Nummer, ASPNummer, Gruppe) VALUES (" & Nummer & ", " & ASPNummer & ", '" & SqlWert(Gruppe) & "');"
         Else

@@ -292,12 +292,12 @@ Public Class artikelseleced
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim bExistiergrade As Boolean = altatec.Database.MySql.existsRecord("artikelseleced", "Nummer", Nummer)
+        Dim bExistiergrade As Boolean = altatec.Database.MySql.existsRecord("artikelseleced", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
 
         If bExistiergrade = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("artikelseleced")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikelseleced")
 
             sSQL = "INSERT INTO artikelseleced(Nummer, iArtikelNr, ArtikelNr, Artikelbezeichnung, User, Art, Menge, Pos, SN) VALUES " &
                     "(" & Nummer & ", " & iArtikelNr & ", '" & SqlText(ArtikelNr) & "', '" & SqlText(Artikelbezeichnung) & "', '" & SqlText(User) & "', '" & SqlText(Art) & "', " & Menge.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " & Pos & ", '" & SqlText(SN) & "');"
@@ -585,12 +585,12 @@ Public Class artikelselecedpaket
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim bExistiergrade As Boolean = altatec.Database.MySql.existsRecord("artikelselecedpaket", "Nummer", Nummer)
+        Dim bExistiergrade As Boolean = altatec.Database.MySql.existsRecord("artikelselecedpaket", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
 
         If bExistiergrade = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("artikelselecedpaket")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikelselecedpaket")
 
             sSQL = "INSERT INTO artikelselecedpaket(Nummer, iArtikelNr, ArtikelNr, Artikelbezeichnung, Paket, Art, Menge, Pos) VALUES " &
                    "(" & Nummer & ", " & iArtikelNr & ", '" & SqlText(ArtikelNr) & "', '" & SqlText(Artikelbezeichnung) & "', '" & SqlText(Paket) & "', '" & SqlText(Art) & "', " & Menge.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", " & Pos & ");"

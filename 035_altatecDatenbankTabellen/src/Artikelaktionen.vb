@@ -280,7 +280,7 @@ Public Class artikelaktionen
         Dim SqlQuery As String = String.Empty
         Dim BetreffSql As String = Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(If(Betreff, String.Empty))
         If Not exRec And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("artikelaktionen")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikelaktionen")
             SqlQuery = "INSERT INTO artikelaktionen(" _
             & "Nummer, " _
             & "Betreff, " _

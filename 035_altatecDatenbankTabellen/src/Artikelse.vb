@@ -632,11 +632,11 @@ Public Class artikelse
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         ' den passenden Datensatz aus der Datenbank holen 
-        Dim existiert As Boolean = altatec.Database.MySql.existsRecord("artikelse", "Nummer", Me.Nummer, Nothing)
+        Dim existiert As Boolean = altatec.Database.MySql.existsRecord("artikelse", "Nummer", Me.Nummer, Datenbank)
         Dim SQL As String = String.Empty
         If (Not existiert) And AnlegenWennNeu Then
             If (Me.Nummer = -1) Then
-                Me.Nummer = (New Database.Database).ZählerID("artikelse")
+                Me.Nummer = If(Datenbank, New Database.Database).ZählerID("artikelse")
             End If
             ' exisitiert nicht, aber Anlegen erlaubt 
             SQL = "INSERT INTO artikelse" &

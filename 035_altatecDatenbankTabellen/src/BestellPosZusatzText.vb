@@ -170,13 +170,13 @@ Public Property ZText4() As String
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
 
         'gibt es schon einen Eintrag in der DB?
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("bestellposzusatztext", "Nummer", Nummer, Nothing) 'id vergleich nach Nummer
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("bestellposzusatztext", "Nummer", Nummer, Datenbank) 'id vergleich nach Nummer
 
         Dim SQL As String = String.Empty
         If exists = False And AnlegenWennNeu Then
             'create new database-entry
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("bestellposzusatztext")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("bestellposzusatztext")
             End If
             SQL = String.Concat("INSERT INTO bestellposzusatztext(Nummer, IPosNr, ZText1, ZText2, ZText3, ZText4) VALUES (", Nummer, ", ", IPosNr, ", '", EscapeSql(ZText1), "', '", EscapeSql(ZText2), "', '", EscapeSql(ZText3), "', '", EscapeSql(ZText4), "');")
         Else

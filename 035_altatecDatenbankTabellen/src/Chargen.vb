@@ -461,7 +461,7 @@ Public Class chargen
 
         If bExists = False And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = (New altatec.Database.Database).ZählerID("chargen")
+                Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("chargen")
             End If
 
             sql = "INSERT INTO chargen(Nummer, IArtikelNummer, Datum, Chargennummer, VerfallDatum, iAuftragsNummer, iBestellNummer, iPANummer, iRMANummer, iAuftragsPOSNummer, iBestellPOSNummer, iPAPOSNummer, GeloeschtJN, Bemerkung, Lager, Menge, MengenCharge) " &

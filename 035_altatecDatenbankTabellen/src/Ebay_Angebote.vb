@@ -171,7 +171,7 @@ Public Class ebay_angebote
 		
 		If NeueID = False And AnlegenWennNeu = True Then
 		
-			If Me.ID = -1 Then Me.ID = New altatec.Database.Database().ZählerID("ebay_angebote")
+			If Me.ID = -1 Then Me.ID = If(Datenbank, New altatec.Database.Database()).ZählerID("ebay_angebote")
 			sSQLBefehl = "INSERT INTO ebay_angebote(ID, angebotsnummer, artikelnummer, provision, datum) VALUES (" & Me.ID & ", '" & SqlText(Me.angebotsnummer) & "', " & Me.artikelnummer & ", " & Me.provision.ToString(System.Globalization.CultureInfo.InvariantCulture) & ", '" & Me.datum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "');"
 		Else
 			sSQLBefehl = "UPDATE ebay_angebote SET " _ 

@@ -180,12 +180,12 @@ Public Class ecommerce_artikel
 	
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 		
-		Dim NeueID As Boolean = altatec.Database.MySql.existsRecord("ecommerce_artikel", "Nummer", Me.Nummer, Nothing)
+		Dim NeueID As Boolean = altatec.Database.MySql.existsRecord("ecommerce_artikel", "Nummer", Me.Nummer, Datenbank)
 		Dim sSQLBefehl As String = String.Empty
 		
 		If NeueID = False And AnlegenWennNeu = True Then
 		
-			If Me.Nummer = -1 Then Me.Nummer = New altatec.Database.Database().ZählerID("ecommerce_artikel")
+			If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("ecommerce_artikel")
 			sSQLBefehl = "INSERT INTO ecommerce_artikel(Nummer, InterneArtikelNummer, TradoriaID, AmazonID, EbayID, YategoID) VALUES (" & Me.Nummer & ", " & Me.InterneArtikelNummer & ", '" & SqlText(Me.TradoriaID) & "', '" & SqlText(Me.AmazonID) & "', '" & SqlText(Me.EbayID) & "', '" & SqlText(Me.YategoID) & "');"
 		Else
 			sSQLBefehl = "UPDATE ecommerce_artikel SET " _ 

@@ -305,7 +305,7 @@ Public Class eingangsbelegkopf
 		ret = altatec.Database.MySql.existsRecord ("eingangsbelegkopf", "Nummer", Nummer, Datenbank)
 		If Not ret And AnlegenWennNeu Then
 			If Nummer = -1 Then
-				Nummer = New altatec.Database.Database().ZählerID("eingangsbelegkopf")
+				Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("eingangsbelegkopf")
 			End If
 			sSQL = "INSERT INTO eingangsbelegkopf(Nummer, KorrNummer, ALTATECNummer, Firmenbezeichnung, MwSt, Rabatt, Porto, Netto, Brutto, BezahltJN, Belegart, Belegdatum, BestellNummer, Belegnummer) VALUES (" & _
 			Nummer & _

@@ -177,12 +177,12 @@ Public Class import
     ''' <param name="AnlegenWennNeu">Bei True wird der Datensatz angelegt, wenn er nicht vorhanden ist -> Insert</param>
     ''' <returns>True wenn erfolgreich, sonst False</returns>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("import", "Nummer", Me.Nummer)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("import", "Nummer", Me.Nummer, Datenbank)
         Dim sSql As String = String.Empty
 
         If Not exists And AnlegenWennNeu Then
             If Me.Nummer = -1 Then
-                Me.Nummer = New altatec.Database.Database().ZählerID("import")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("import")
             End If
             sSql = "INSERT INTO import(Nummer, Eintrag, Betreff, ALTATECNummer, Anwender, WAS) VALUES (" &
                 Nummer & ", '" & SqlText(Eintrag) & "', '" & SqlText(Betreff) & "', '" & SqlText(ALTATECNummer) & "', '" & SqlText(Anwender) & "', '" & SqlText(WAS) & "');"

@@ -204,12 +204,12 @@ Public Class infodb
     ''' <param name="AnlegenWennNeu">Bei True wird der Datensatz angelegt, wenn er nicht vorhanden ist -> Insert</param>
     ''' <returns>True wenn erfolgreich, sonst False</returns>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("infodb", "Nummer", Me.Nummer)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("infodb", "Nummer", Me.Nummer, Datenbank)
         Dim sSql As String = String.Empty
 
         If Not exists And AnlegenWennNeu Then
             If Me.Nummer = -1 Then
-                Me.Nummer = New altatec.Database.Database().ZählerID("infodb")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("infodb")
             End If
             sSql = "INSERT INTO infodb(Nummer, Quelle, Kurzbeschreibung, Beschreibung, Datum, Kategorie, Username, Computername, TStamp) VALUES (" &
                 Nummer & ", '" & SqlText(Quelle) & "', '" & SqlText(Kurzbeschreibung) & "', '" & SqlText(Beschreibung) & "', '" & Datum.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "', '" & SqlText(Kategorie) & "', '" & SqlText(Username) & "', '" & SqlText(Computername) & "', '" & TStamp.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "');"

@@ -209,7 +209,7 @@ Public Class serverdrucker
     Dim Anlegen As Boolean = altatec.Database.MySql.existsRecord("serverdrucker", "Nummer", Nummer, Datenbank)
     Dim SQLUpdate As String = String.Empty
     If Anlegen = False And AnlegenWennNeu = True Then
-      If Nummer = -1 Then : Nummer = (New altatec.Database.Database).ZählerID("serverdrucker") : End If
+      If Nummer = -1 Then : Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("serverdrucker") : End If
       SQLUpdate = "INSERT INTO serverdrucker(Nummer, DruckerName, DruckerNameLang, AnzeigenJN, Sort, FaxDrucker) VALUES (" & Nummer & ", '" & MySqlHelper.EscapeString(If(DruckerName, "")) & "', '" & MySqlHelper.EscapeString(If(DruckerNameLang, "")) & "', " & AnzeigenJN & ", " & Sort & ", " & FaxDrucker & ");"
     Else
       SQLUpdate = "UPDATE serverdrucker SET Nummer = " & Nummer & ", DruckerName = '" & MySqlHelper.EscapeString(If(DruckerName, "")) & "', DruckerNameLang = '" & MySqlHelper.EscapeString(If(DruckerNameLang, "")) & "', AnzeigenJN = " & AnzeigenJN & ", Sort = " & Sort & ", FaxDrucker = " & FaxDrucker & " WHERE Nummer = " & Nummer & ";"
@@ -382,7 +382,7 @@ Public Class session
     Dim Anlegen As Boolean = altatec.Database.MySql.existsRecord("session", "ID", ID, Datenbank)
     Dim SQLUpdate As String = String.Empty
     If Anlegen = False And AnlegenWennNeu = True Then
-      If ID = -1 Then : ID = (New altatec.Database.Database).ZählerID("session") : End If
+      If ID = -1 Then : ID = If(Datenbank, New altatec.Database.Database).ZählerID("session") : End If
       SQLUpdate = "INSERT INTO session(ID, eID, value) VALUES (" & ID & ", " & eID & ", '" & MySqlHelper.EscapeString(If(value, "")) & "');"
     Else
       SQLUpdate = "UPDATE session SET ID = " & ID & ", eID = " & eID & ", value = '" & MySqlHelper.EscapeString(If(value, "")) & "' WHERE ID = " & ID & ";"
@@ -591,7 +591,7 @@ Public Class sessions
     Dim Anlegen As Boolean = altatec.Database.MySql.existsRecord("sessions", {{"session_id", session_id}}, Datenbank)
     Dim SQLUpdate As String = String.Empty
     If Anlegen = False And AnlegenWennNeu = True Then
-      If session_id = "-1" Then : session_id = (New altatec.Database.Database).ZählerID("sessions") : End If
+      If session_id = "-1" Then : session_id = If(Datenbank, New altatec.Database.Database).ZählerID("sessions") : End If
       SQLUpdate = "INSERT INTO sessions(session_id, session_last_action, session_altatec_id, session_user_cookies, session_user_password) VALUES ('" & MySqlHelper.EscapeString(If(session_id, "")) & "', " & session_last_action & ", " & session_altatec_id & ", " & session_user_cookies & ", '" & MySqlHelper.EscapeString(If(session_user_password, "")) & "');"
     Else
       SQLUpdate = "UPDATE sessions SET session_id = '" & MySqlHelper.EscapeString(If(session_id, "")) & "', session_last_action = " & session_last_action & ", session_altatec_id = " & session_altatec_id & ", session_user_cookies = " & session_user_cookies & ", session_user_password = '" & MySqlHelper.EscapeString(If(session_user_password, "")) & "' WHERE session_id = '" & MySqlHelper.EscapeString(If(session_id, "")) & "';"

@@ -180,11 +180,11 @@ Public Class ticketdateien
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("ticketdateien", "Nummer", Nummer, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("ticketdateien", "Nummer", Nummer, Datenbank)
         Dim sqlQuery As String = String.Empty
 
         If exists = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = (New Database.Database).ZählerID("ticketdateien")
+            If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database).ZählerID("ticketdateien")
             sqlQuery = "INSERT INTO ticketdateien(Nummer, TicketNummer, Datei, Dateiname) " & _
                        "VALUES (" & Nummer & ", " & TicketNummer & ", '" & SqlText(Datei) & "', '" & SqlText(Dateiname) & "');"
         Else
@@ -506,11 +506,11 @@ Public Class tkabgleich
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("tkabgleich", "Nummer", Nummer, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("tkabgleich", "Nummer", Nummer, Datenbank)
         Dim sqlQuery As String = String.Empty
 
         If exists = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = (New Database.Database).ZählerID("tkabgleich")
+            If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database).ZählerID("tkabgleich")
             sqlQuery = "INSERT INTO tkabgleich(Nummer, ALTATECNummer, ASPNummer, User, Name, Telefon, Mobil, PTelefon, PMobil, Palm) " & _
                        "VALUES (" & Nummer & ", " & ALTATECNummer & ", " & ASPNummer & ", '" & SqlText(User) & "', '" & SqlText(Name) & "', " & Telefon & ", " & Mobil & ", " & PTelefon & ", " & PMobil & ", " & Palm & ");"
         Else

@@ -274,10 +274,10 @@ Public Class vertraege
         Return liste
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("vertraege", "Nummer", Nummer, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("vertraege", "Nummer", Nummer, Datenbank)
         Dim sql As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("vertraege")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("vertraege")
             sql = "INSERT INTO vertraege(Nummer, ALTATECNummer, Vertragsnummer, Beginn, Ablauf, Produktpartner, Betrag, Einlage, Bemerkungen, Inaktiv, ASP, Zahlweise, Vertragsart) VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & SqlText(Vertragsnummer) & "', '" & Beginn.ToString("yyyy-MM-dd HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "', '" & Ablauf.ToString("yyyy-MM-dd HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "', '" & SqlText(Produktpartner) & "', " & Betrag.ToString(Global.System.Globalization.CultureInfo.InvariantCulture) & ", " & Einlage.ToString(Global.System.Globalization.CultureInfo.InvariantCulture) & ", '" & SqlText(Bemerkungen) & "', " & Inaktiv & ", '" & SqlText(ASP) & "', '" & SqlText(Zahlweise) & "', '" & SqlText(Vertragsart) & "');"
         Else
             sql = "UPDATE vertraege SET Nummer = " & Nummer & ", ALTATECNummer = " & ALTATECNummer & ", Vertragsnummer = '" & SqlText(Vertragsnummer) & "', Beginn = '" & Beginn.ToString("yyyy-MM-dd HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "', Ablauf = '" & Ablauf.ToString("yyyy-MM-dd HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "', Produktpartner = '" & SqlText(Produktpartner) & "', Betrag = " & Betrag.ToString(Global.System.Globalization.CultureInfo.InvariantCulture) & ", Einlage = " & Einlage.ToString(Global.System.Globalization.CultureInfo.InvariantCulture) & ", Bemerkungen = '" & SqlText(Bemerkungen) & "', Inaktiv = " & Inaktiv & ", ASP = '" & SqlText(ASP) & "', Zahlweise = '" & SqlText(Zahlweise) & "', Vertragsart = '" & SqlText(Vertragsart) & "' WHERE Nummer = " & Nummer & ";"
@@ -424,10 +424,10 @@ Public Class vertreterplz
         Return liste
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("vertreterplz", "Nummer", Nummer, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("vertreterplz", "Nummer", Nummer, Datenbank)
         Dim sql As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("vertreterplz")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("vertreterplz")
             sql = "INSERT INTO vertreterplz(Nummer, Vertreter, PLZ, Land) VALUES (" & Nummer & ", '" & SqlText(Vertreter) & "', '" & SqlText(PLZ) & "', '" & SqlText(Land) & "');"
         Else
             sql = "UPDATE vertreterplz SET Nummer = " & Nummer & ", Vertreter = '" & SqlText(Vertreter) & "', PLZ = '" & SqlText(PLZ) & "', Land = '" & SqlText(Land) & "' WHERE Nummer = " & Nummer & ";"

@@ -174,7 +174,7 @@ Public Class angebotposzusatztext
         Dim sql As String = String.Empty
         If anlegen = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
-                Dim myZähler As New Database.Database()
+                Dim myZähler As Database.Database = If(Datenbank, New Database.Database())
                 Nummer = myZähler.ZählerID("angebotposzusatztext")
             End If
 
@@ -359,7 +359,7 @@ Public Class anredeasp
         Dim sql As String = String.Empty
         If anlegen = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
-                Dim myZähler As New Database.Database()
+                Dim myZähler As Database.Database = If(Datenbank, New Database.Database())
                 Nummer = myZähler.ZählerID("anredeasp")
             End If
 

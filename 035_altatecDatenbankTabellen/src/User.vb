@@ -168,7 +168,7 @@ Public Class s_usergruppen
 
         If IsNew = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("s_usergruppen")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("s_usergruppen")
             End If
             aSQL = "INSERT INTO s_usergruppen(Nummer, Gruppe, User) VALUES (" & Nummer & ", '" & SqlText(Gruppe) & "', '" & SqlText(User) & "');"
         Else
@@ -588,7 +588,7 @@ Public Class s_userzusatz
 
         If IsNew = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("s_userzusatz")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("s_userzusatz")
             End If
             aSQL = "INSERT INTO s_userzusatz(Nummer, SollTelMontag, SollTelDienstag, SollTelMittwoch, SollTelDonnerstag, SollTelFreitag, SollTelSamstag, SollTelSonntag, MaxWVMontag, MaxWVDienstag, MaxWVMittwoch, MaxWVDonnerstag, MaxWVFreitag, MaxWVSamstag, MaxWVSonntag) VALUES (" & Nummer & ", " & SqlZahl(SollTelMontag) & ", " & SqlZahl(SollTelDienstag) & ", " & SqlZahl(SollTelMittwoch) & ", " & SqlZahl(SollTelDonnerstag) & ", " & SqlZahl(SollTelFreitag) & ", " & SqlZahl(SollTelSamstag) & ", " & SqlZahl(SollTelSonntag) & ", " & SqlZahl(MaxWVMontag) & ", " & SqlZahl(MaxWVDienstag) & ", " & SqlZahl(MaxWVMittwoch) & ", " & SqlZahl(MaxWVDonnerstag) & ", " & SqlZahl(MaxWVFreitag) & ", " & SqlZahl(MaxWVSamstag) & ", " & SqlZahl(MaxWVSonntag) & ");"
         Else

@@ -239,11 +239,11 @@ Public Class abgleichloeschen
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
         Dim bNameVorhanden As Boolean ' Merker ob der Datensatz vorhanden ist
         Dim sSQLSatz As String = String.Empty
-        bNameVorhanden = altatec.Database.MySql.existsRecord("abgleichloeschen", "Nummer", Nummer, Nothing)
+        bNameVorhanden = altatec.Database.MySql.existsRecord("abgleichloeschen", "Nummer", Nummer, Datenbank)
         If bNameVorhanden = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
                 '----- ID von der Hauptdatenbank holen
-                Dim Zaehler As New Database.Database
+                Dim Zaehler As Database.Database = If(Datenbank, New Database.Database)
                 Nummer = Zaehler.ZählerID("abgleichloeschen")
             End If
 			'---- Datensatz nicht vorhanden, neu Anlegen

@@ -769,7 +769,7 @@ Public Class adressenanlagen
 
         Dim cmd As String = String.Empty
         If (Not existrec) And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("adressenanlagen")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("adressenanlagen")
             cmd = "INSERT INTO adressenanlagen(Nummer, ALTATECNummer, Text001, Text002, Text003, Text004, Text005, Text006, Text007, Text008, Text009, Text010, Text011, Text012, Text013, Text014, Text015, Text016, Text017, Text018, Text019, Text020, Text021, Text022, Text023, Text024, Text025, Text026, Text027, Text028, Text029, Text030, Memo001, Memo002, Memo003, Memo004, Memo005, Memo006, Memo007, Memo008, Memo009, Memo010) VALUES (" & _
                 Nummer & ", " &
                 ALTATECNummer & ", '" &

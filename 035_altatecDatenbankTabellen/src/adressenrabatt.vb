@@ -253,11 +253,11 @@ Public Class adressenrabatt
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim exist As Boolean = altatec.Database.MySql.existsRecord("adressenrabatt", "Nummer", Nummer, Nothing)
+        Dim exist As Boolean = altatec.Database.MySql.existsRecord("adressenrabatt", "Nummer", Nummer, Datenbank)
         Dim tmpSQL As String = String.Empty
         Dim tmpWarengruppe As String = If(Warengruppe Is Nothing, String.Empty, MySqlHelper.EscapeString(Warengruppe))
         If exist = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("adressenrabatt")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("adressenrabatt")
             tmpSQL = "INSERT INTO adressenrabatt(Nummer, ALTATECNummer, Warengruppe, RabattArt1, RabattArt2, RabattArt3, RabattArt4, RabattArt5, RabattArt6, RabattArt7, RabattArt8, RabattArt9) VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & tmpWarengruppe & "', " & RabattArt1 & ", " & RabattArt2 & ", " & RabattArt3 & ", " & RabattArt4 & ", " & RabattArt5 & ", " & RabattArt6 & ", " & RabattArt7 & ", " & RabattArt8 & ", " & RabattArt9 & ");"
         Else
             tmpSQL = "UPDATE adressenrabatt SET Nummer = " & Nummer & ", ALTATECNummer = " & ALTATECNummer & ", Warengruppe = '" & tmpWarengruppe & "', RabattArt1 = " & RabattArt1 & ", RabattArt2 = " & RabattArt2 & ", RabattArt3 = " & RabattArt3 & ", RabattArt4 = " & RabattArt4 & ", RabattArt5 = " & RabattArt5 & ", RabattArt6 = " & RabattArt6 & ", RabattArt7 = " & RabattArt7 & ", RabattArt8 = " & RabattArt8 & ", RabattArt9 = " & RabattArt9 & " WHERE Nummer = " & Nummer & ";"

@@ -838,12 +838,12 @@ Public Class adressenzusatz
     ''' <param name="AnlegenWennNeu">gibt an, ob ein Datensatz angelegt werden soll, falls dieser nicht existiert</param>
     ''' <returns>True/False</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("adressenzusatz", "ALTATECNummer", ALTATECNummer)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("adressenzusatz", "ALTATECNummer", ALTATECNummer, Datenbank)
         Dim sQuery As String = String.Empty
 
         If Not exists And AnlegenWennNeu Then
             If ALTATECNummer = -1 Then
-                ALTATECNummer = New altatec.Database.Database().ZählerID("adressenzusatz")
+                ALTATECNummer = If(Datenbank, New altatec.Database.Database()).ZählerID("adressenzusatz")
             End If
             sQuery = "INSERT INTO adressenzusatz(ALTATECNummer, Text001, Text002, Text003, Text004, Text005, Text006, Text007, Text008, Text009, Text010, Text011, Text012, Text013, Text014, Text015, Text016, Text017, Text018, Text019, Text020, Text021, Text022, Text023, Text024, Text025, Text026, Text027, Text028, Text029, Text030, Memo001, Memo002, Memo003, Memo004, Memo005, Memo006, Memo007, Memo008, Memo009, Memo010) VALUES (" & ALTATECNummer & ", '" & SqlText(Text001) & "', '" & SqlText(Text002) & "', '" & SqlText(Text003) & "', '" & SqlText(Text004) & "', '" & SqlText(Text005) & "', '" & SqlText(Text006) & "', '" & SqlText(Text007) & "', '" & SqlText(Text008) & "', '" & SqlText(Text009) & "', '" & SqlText(Text010) & "', '" & SqlText(Text011) & "', '" & SqlText(Text012) & "', '" & SqlText(Text013) & "', '" & SqlText(Text014) & "', '" & SqlText(Text015) & "', '" & SqlText(Text016) & "', '" & SqlText(Text017) & "', '" & SqlText(Text018) & "', '" & SqlText(Text019) & "', '" & SqlText(Text020) & "', '" & SqlText(Text021) & "', '" & SqlText(Text022) & "', '" & SqlText(Text023) & "', '" & SqlText(Text024) & "', '" & SqlText(Text025) & "', '" & SqlText(Text026) & "', '" & SqlText(Text027) & "', '" & SqlText(Text028) & "', '" & SqlText(Text029) & "', '" & SqlText(Text030) & "', '" & SqlText(Memo001) & "', '" & SqlText(Memo002) & "', '" & SqlText(Memo003) & "', '" & SqlText(Memo004) & "', '" & SqlText(Memo005) & "', '" & SqlText(Memo006) & "', '" & SqlText(Memo007) & "', '" & SqlText(Memo008) & "', '" & SqlText(Memo009) & "', '" & SqlText(Memo010) & "');"
         Else

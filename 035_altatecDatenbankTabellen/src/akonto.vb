@@ -797,14 +797,14 @@ Public Class akonto
     ''' <returns>Boolean.</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim Objektexistiert As Boolean = altatec.Database.MySql.existsRecord("akonto", "Nummer", Me.Nummer, Nothing)
+        Dim Objektexistiert As Boolean = altatec.Database.MySql.existsRecord("akonto", "Nummer", Me.Nummer, Datenbank)
 
         Dim strSQL As String = String.Empty
 
         If (Not Objektexistiert) And (AnlegenWennNeu) Then
             'Insert
             If Nummer = -1 Then
-                Dim DB As New altatec.Database.Database
+                Dim DB As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
                 Nummer = DB.ZählerID("akonto")
             End If
             strSQL = "INSERT INTO akonto(Nummer, iAuftragsnummer, Position, dblBetrag, dblBetragLW, dblBezahlt, dblBezahltLW, dblOffen, dblOffenLW, dblMwSt, dblMwStLW, dblProzent, BezahlDatum, RechnungsDatum, Rechnungsnummer, Zahlungsbedingungen, dblGesamtBrutto, dblNettoTage, dblSkontoTage, dblSkontoProzent, dblSkontoBetrag, SkontoDatum, Waehrung, dblSkontoBetragLW, dblKurs, fibu, dblMwStProzent, dblBetragNetto, dblBezahltNetto, ALTATECNummer) VALUES (" & _

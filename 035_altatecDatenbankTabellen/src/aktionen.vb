@@ -568,7 +568,7 @@ Public Class aktionen
 		Dim SQL As String = String.Empty
 
 		If bIstNeu = false And AnlegenWennNeu = True Then
-			If CDbl(KZ_EmailAktion) = -1 Then KZ_EmailAktion = new altatec.Database.Database().ZählerID("aktionen")
+			If CDbl(KZ_EmailAktion) = -1 Then KZ_EmailAktion = If(Datenbank, new altatec.Database.Database()).ZählerID("aktionen")
 			SQL = "INSERT INTO aktionen(" _
 			& "KZ_EmailAktion, " _
 			& "TextBetreff, " _

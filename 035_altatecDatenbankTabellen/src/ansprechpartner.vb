@@ -2049,14 +2049,14 @@ Inherits EntitieBase
 #Region "Commands"
     Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 
-        Dim ExistierenderDatensatz As Boolean = altatec.Database.MySql.existsRecord("ansprechpartner", "Zähler", Me.Zähler, Nothing)
+        Dim ExistierenderDatensatz As Boolean = altatec.Database.MySql.existsRecord("ansprechpartner", "Zähler", Me.Zähler, Datenbank)
         Dim sSqlQuery As String = String.Empty
 
         If ExistierenderDatensatz = False And AnlegenWennNeu = True Then
 
             'Neue ID erstellen
             If Me.Zähler = -1 Then
-                Me.Zähler = (New altatec.Database.Database).ZählerID("ansprechpartner")
+                Me.Zähler = If(Datenbank, New altatec.Database.Database).ZählerID("ansprechpartner")
             End If
 
             sSqlQuery = "INSERT INTO ansprechpartner(Zähler, ALTATECNummer, Anrede, AnsprechpartnerVorname, AnsprechpartnerVorname_verwenden, AnsprechpartnerNachname, Funktion, Abteilung, Anrede_Brief, Telefon, Telefax, Mobiltelefon, EMail, Serienbrief, Bemerkung, Geändert_Von, Geändert_Am, Angelegt_Von, Angelegt_Am, P_Strasse, P_Land, P_PLZ, P_Ort, P_Bemerkung, P_Telefon, P_Telefax, P_EMail, P_Internet, P_Mobil, Bild, Geburtstag, TelefonJN, MobilJN, PTelefonJN, PMobilJN, Kurzname, Sonstiges1, Sonstiges2, Sonstiges3, Sonstiges4, Sonstiges5, Sonstiges6, KHKNr1, KHKNr2, KHKKZ, SonstigesJN01, SonstigesJN02, SonstigesJN03, SonstigesJN04, SonstigesJN05, SonstigesJN06, SonstigesJN07, SonstigesJN08, SonstigesJN09, SonstigesJN10, SonstigesText01, SonstigesText02, SonstigesText03, SonstigesText04, SonstigesText05, SonstigesText06, SonstigesText07, SonstigesText08, SonstigesText09, SonstigesText10, SonstigesMemo01, SonstigesMemo02, SonstigesMemo03, SonstigesMemo04, SonstigesMemo05, SonstigesMemo06, SonstigesMemo07, SonstigesMemo08, SonstigesMemo09, SonstigesMemo10, Ue48, Ue49, Ue50, Fuzzy, Titel, OLID, Hauspostcode, Famiilienstand, Gueterstand, Geburtsname, Geburtsort, Nationalität, SteuerdatenFinanzamt, SteuerdatenSteuernummer, AusweisDukument, AusweisNummer, AusweisBehörde, AusweisAusstellungsort, AusweisAusstellungsdatum, AusweisGueltigBis, Sperre_EMail, Sperre_Telefax, Sperre_Brief, Sperre_Telefon, Sperre_SMS, Beruf, Prioritaet, AdressartASP, GEBMonat, SBJN, webkundejn, webshoppwd, GeprueftJN) VALUES (" & _

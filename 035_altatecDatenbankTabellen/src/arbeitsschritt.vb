@@ -501,11 +501,11 @@ Public Class arbeitsschritt
 
 	Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 		' Prüfung ob Datensatz bereits vorhanden ist
-		Dim existsArtikel As Boolean = altatec.Database.MySql.existsRecord("arbeitsschritt", "Nummer", Me.Nummer, Nothing)
+		Dim existsArtikel As Boolean = altatec.Database.MySql.existsRecord("arbeitsschritt", "Nummer", Me.Nummer, Datenbank)
 		Dim strSQL As String = String.Empty
 		If Not existsArtikel And AnlegenWennNeu Then
 			If Nummer = -1 Then
-				Dim Dat As New altatec.Database.Database
+				Dim Dat As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
 				Nummer = Dat.ZählerID("")
 			End If
 			strSQL = "INSERT INTO arbeitsschritt(Nummer, IAuftragsNummer, IAuftragsPosNummer, PosNummer, ArtikelNummer, BarCode, StartZeit, EndZeit, StartUser, EndUser, Status, Bemerkung1, Bemerkung2, Bemerkung3, AngelegtAm, AngelegtVon, Liefertermin, BarCode2, StammNr, WAS, VorPosOffen, Mitarbeiter) VALUES (" & Nummer & ", " & IAuftragsNummer & ", " & IAuftragsPosNummer & ", " & SqlZahl(PosNummer) & ", " & ArtikelNummer & ", '" & SqlText(BarCode) & "', '" & SqlText(StartZeit) & "', '" & SqlText(EndZeit) & "', '" & SqlText(StartUser) & "', '" & SqlText(EndUser) & "', " & Status & ", '" & SqlText(Bemerkung1) & "', '" & SqlText(Bemerkung2) & "', '" & SqlText(Bemerkung3) & "', '" & SqlText(AngelegtAm) & "', '" & SqlText(AngelegtVon) & "', '" & SqlDatum(Liefertermin) & "', '" & SqlText(BarCode2) & "', " & StammNr & ", '" & SqlText(WAS) & "', " & VorPosOffen & ", '" & SqlText(Mitarbeiter) & "');"

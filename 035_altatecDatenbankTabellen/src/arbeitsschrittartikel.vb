@@ -211,11 +211,11 @@ End Property
 	End Function
 
 	Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Global.altatec.Database.Database) As Boolean
-		Dim Neu As Boolean = Global.altatec.Database.MySql.existsRecord("arbeitsschrittartikel", "Nummer", Me.Nummer, Nothing)
+		Dim Neu As Boolean = Global.altatec.Database.MySql.existsRecord("arbeitsschrittartikel", "Nummer", Me.Nummer, Datenbank)
 		Dim sSQL As String = String.Empty
 
 		If Not Neu And AnlegenWennNeu Then
-			If Me.Nummer = -1 Then Me.Nummer = New Global.altatec.Database.Database().ZählerID("")
+			If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New Global.altatec.Database.Database()).ZählerID("")
             sSQL = "INSERT INTO arbeitsschrittartikel(Nummer, PosNummer, ArtikelNummer, Bemerkung1, Bemerkung2, Bemerkung3, AngelegtAm, AngelegtVon, Mitarbeiter) VALUES (" & _
                     Me.Nummer & _
                     ", " & SqlZahl(Me.PosNummer) & _

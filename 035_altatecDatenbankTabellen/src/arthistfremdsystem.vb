@@ -225,11 +225,11 @@ End Property
 	End Function
 
 	Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Global.altatec.Database.Database) As Boolean
-		Dim Neu As Boolean = Global.altatec.Database.MySql.existsRecord("arthistfremdsystem", "nummer", Me.nummer, Nothing)
+		Dim Neu As Boolean = Global.altatec.Database.MySql.existsRecord("arthistfremdsystem", "nummer", Me.nummer, Datenbank)
 		Dim sSQL As String = String.Empty
 
 		If Not Neu And AnlegenWennNeu Then
-			If Me.nummer = -1 Then Me.nummer = New Global.altatec.Database.Database().ZählerID("arthistfremdsystem")
+			If Me.nummer = -1 Then Me.nummer = If(Datenbank, New Global.altatec.Database.Database()).ZählerID("arthistfremdsystem")
             sSQL = "INSERT INTO arthistfremdsystem(nummer, InterneArtikelNummer, ArtikelNummer, ArtikelBezeichnung, ALTATECNummer, Firmenbezeichnung, Menge, Preis, Datum, RechnungsNummer) VALUES (" & _
                     Me.nummer & _
                     ", " & Me.InterneArtikelNummer & _

@@ -17,14 +17,14 @@ Partial Public Class artikel
         ' ExecuteNonQuery.
         Dim strSQL As String = String.Empty
 
-        ExistiertSchon = altatec.Database.MySql.existsRecord("artikel", "Nummer", Me.Nummer, Nothing)
+        ExistiertSchon = altatec.Database.MySql.existsRecord("artikel", "Nummer", Me.Nummer, Datenbank)
 
         ' With AnlegenWennNeu = False, the Else branch runs even for an article that isn't in the
         ' table. That UPDATE then matches no row and changes nothing.
         If ExistiertSchon = False And AnlegenWennNeu = True Then
 
             ' Nummer Zählen
-            If Me.Nummer = -1 Then Me.Nummer = (New altatec.Database.Database).ZählerID("artikel")
+            If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("artikel")
 
             ' The column list and the VALUES list are matched purely by position. Adding, removing
             ' or moving a column means changing both lists in the same place, and the UPDATE below

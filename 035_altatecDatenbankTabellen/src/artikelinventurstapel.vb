@@ -227,7 +227,7 @@ Public Class artikelinventurstapel
         Dim Result As Boolean
         Dim sSQL As String = String.Empty
         If blnExist = False And AnlegenWennNeu = True Then
-            If Me.Nummer = -1 Then Me.Nummer = New altatec.Database.Database().ZählerID("artikelinventurstapel")
+            If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikelinventurstapel")
                         sSQL = "INSERT INTO artikelinventurstapel(Nummer, iArtikelNummer, dMenge, AngelegtAm, AngelegtVon, GeaendertAm, GeaendertVon, EingelesenJN, Lagernummer) VALUES (" &
                                  Me.Nummer &
                                  ", " & Me.iArtikelNummer &

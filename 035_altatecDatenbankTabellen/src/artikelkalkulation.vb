@@ -576,12 +576,12 @@ Public Class artikelkalkulation
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim blExists As Boolean = altatec.Database.MySql.existsRecord("artikelkalkulation", "Nummer", Nummer, Nothing)
+        Dim blExists As Boolean = altatec.Database.MySql.existsRecord("artikelkalkulation", "Nummer", Nummer, Datenbank)
         Dim strSQL As String = String.Empty
 
         If (Not blExists And AnlegenWennNeu) Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("artikelkalkulation")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("artikelkalkulation")
             End If
             strSQL = "INSERT INTO artikelkalkulation(Nummer, ArtikelNummerIntern, AngelegtAm, AngelegtVon, GeaendertAm, GeaendertVon, Bemerkung, EKDM, EKEuro, RabattDM, RabattEuro, RabattProzent, FrachtkostenDM, FrachtkostenEuro, FrachtkostenProzent, LagerkostenDM, LagerkostenEuro, LagerkostenProzent, SonstigeDM, SonstigeEuro, SonstigeProzent, GemeinkostenDM, GemeinkostenEuro, GemeinkostenProzent, GewinnDM, GewinnEuro, GewinnProzent, VKDM, VKEuro) VALUES (" & CStr(Nummer) & ", " & CStr(ArtikelNummerIntern) & ", '" & SqlDatum(AngelegtAm) & "', '" & SqlText(AngelegtVon) & "', '" & SqlDatum(GeaendertAm) & "', '" & SqlText(GeaendertVon) & "', '" & SqlText(Bemerkung) & "', '" & SqlText(EKDM) & "', '" & SqlText(EKEuro) & "', '" & SqlText(RabattDM) & "', '" & SqlText(RabattEuro) & "', '" & SqlText(RabattProzent) & "', '" & SqlText(FrachtkostenDM) & "', '" & SqlText(FrachtkostenEuro) & "', '" & SqlText(FrachtkostenProzent) & "', '" & SqlText(LagerkostenDM) & "', '" & SqlText(LagerkostenEuro) & "', '" & SqlText(LagerkostenProzent) & "', '" & SqlText(SonstigeDM) & "', '" & SqlText(SonstigeEuro) & "', '" & SqlText(SonstigeProzent) & "', '" & SqlText(GemeinkostenDM) & "', '" & SqlText(GemeinkostenEuro) & "', '" & SqlText(GemeinkostenProzent) & "', '" & SqlText(GewinnDM) & "', '" & SqlText(GewinnEuro) & "', '" & SqlText(GewinnProzent) & "', '" & SqlText(VKDM) & "', '" & SqlText(VKEuro) & "');"
         Else

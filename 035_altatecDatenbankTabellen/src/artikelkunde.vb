@@ -645,7 +645,7 @@ Public Class artikelkunde
         Dim sSQL As String = String.Empty
         If isNew And AnlegenWennNeu Then
             If Me.Nummer = -1 Then
-                Me.Nummer = New altatec.Database.Database().ZählerID("artikelkunde")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikelkunde")
             End If
             sSQL = "INSERT INTO artikelkunde(" &
                    "Nummer, " &

@@ -282,10 +282,10 @@ Public Class artikellagerort
     ''' <param name="Datenbank">Datenbank</param>
     ''' <returns>True / False</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim existiert As Boolean = existsRecord("artikellagerort", "Nummer", Me.Nummer, Nothing)
+        Dim existiert As Boolean = existsRecord("artikellagerort", "Nummer", Me.Nummer, Datenbank)
         Dim sSql As String = String.Empty
         If Not existiert And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("artikellagerort")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikellagerort")
 
 
             sSql = "INSERT INTO artikellagerort(Nummer, Artikelnummer, Stellplatznummer, Stellplatz, Besand, Bemerkung, FullPath, MinBestand, Angelegt_Am, Angelegt_Von, AltBestand, Chargen) VALUES (" & _

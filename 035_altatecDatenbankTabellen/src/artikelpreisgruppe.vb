@@ -145,10 +145,10 @@ Public Class artikelpreisgruppe
         Return rList 
     End Function 
     Function Update(AnlegenWennNeu As Boolean, Datenbank as Database.Database) As Boolean 
-        dim vorhanden as boolean = existsRecord("artikelpreisgruppe", "Nummer", Nummer, Nothing)
+        dim vorhanden as boolean = existsRecord("artikelpreisgruppe", "Nummer", Nummer, Datenbank)
         dim statement as String = String.empty 
         If vorhanden = False And AnlegenWennNeu Then 
-            If Nummer = -1 Then Nummer = new Database.Database().ZählerID("artikelpreisgruppe")
+            If Nummer = -1 Then Nummer = If(Datenbank, new Database.Database()).ZählerID("artikelpreisgruppe")
 			statement = "INSERT INTO artikelpreisgruppe(Nummer, ArtikelNrummer, Preisgruppe, VK) " _ 
 			& "VALUES (" & Nummer & ", " & ArtikelNrummer & ", '" & SqlText(Preisgruppe) & "', " _ 
 			& "'" & SqlText(VK) & "');"

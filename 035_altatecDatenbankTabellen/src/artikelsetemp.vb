@@ -410,12 +410,12 @@ Public Class artikelsetemp
     ''' <param name="AnlegenWennNeu">Bei True, wird ein DS gleich angelegt wenn es noch nicht existiert.</param>
     ''' <returns>Bei erfolgreichen Einfügen oder Update wird True zurückgegeben.</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim _Existiert As Boolean = altatec.Database.MySql.existsRecord("artikelsetemp", "Nummer", Me.Nummer, Nothing)
+        Dim _Existiert As Boolean = altatec.Database.MySql.existsRecord("artikelsetemp", "Nummer", Me.Nummer, Datenbank)
         Dim _sql As String = String.Empty
         If Not _Existiert And AnlegenWennNeu Then
             '//Neuen Primärschlüssel ziehen
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("artikelsetemp")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikelsetemp")
             End If
             _sql = "INSERT INTO artikelsetemp(Nummer, ID, Lang, Model, Name, Description, CatID, Price, Tax, Qty, Status, Manufacturer, Available, Image, Weight, Url, BImage, Options_ID, Options_Values_ID, Options_Values_Price, Stamm_Options) " & _
                                  "VALUES (" & _

@@ -429,13 +429,13 @@ Public Class artikelstaffelpreise
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
 
-        Dim bExists As Boolean = altatec.Database.MySql.existsRecord("artikelstaffelpreise", "Nummer", Nummer, Nothing)
+        Dim bExists As Boolean = altatec.Database.MySql.existsRecord("artikelstaffelpreise", "Nummer", Nummer, Datenbank)
         Dim SQL As String = String.Empty
 
         If (Not bExists And AnlegenWennNeu) Then
 
             If (Nummer = -1) Then
-                Nummer = New altatec.Database.Database().ZählerID("artikelstaffelpreise")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikelstaffelpreise")
             End If
 
             SQL = "INSERT INTO artikelstaffelpreise(Nummer, InterneArtikelnummer, Kundenart, MengeVon, MengeBis, BetragDM, BetragEuro, Betrag2DM, Betrag2Euro, Betrag3DM, Betrag3Euro, Betrag4Euro, Betrag5Euro, Betrag6Euro, NeuerVK1, NeuerVK2, NeuerVK3, NeuerVK4, NeuerVK5, NeuerVK6) VALUES (" & Nummer & ", " & InterneArtikelnummer & ", " & Kundenart & ", " & MengeVon & ", " & MengeBis & ", '" & SqlText(BetragDM) & "', '" & SqlText(BetragEuro) & "', '" & SqlText(Betrag2DM) & "', '" & SqlText(Betrag2Euro) & "', '" & SqlText(Betrag3DM) & "', '" & SqlText(Betrag3Euro) & "', '" & SqlText(Betrag4Euro) & "', '" & SqlText(Betrag5Euro) & "', '" & SqlText(Betrag6Euro) & "', " & SqlZahl(NeuerVK1) & ", " & SqlZahl(NeuerVK2) & ", " & SqlZahl(NeuerVK3) & ", " & SqlZahl(NeuerVK4) & ", " & SqlZahl(NeuerVK5) & ", " & SqlZahl(NeuerVK6) & ");"

@@ -1364,12 +1364,12 @@ Public Class artikelzusatz
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim BestehtDS As Boolean = altatec.Database.MySql.existsRecord("artikelzusatz", "Nummer", Nummer)
+        Dim BestehtDS As Boolean = altatec.Database.MySql.existsRecord("artikelzusatz", "Nummer", Nummer, Datenbank)
         Dim sSql As String = String.Empty
 
         If BestehtDS = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("artikelzusatz")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikelzusatz")
             End If
 
             sSql = "INSERT INTO artikelzusatz(Nummer, Text01, Text02, Text03, Text04, Text05, Text06, Text07, Text08, Text09, Text10, Text11, Text12, Text13, Text14, Text15, Text16, Text17, Text18, Text19, Text20, Text21, Text22, Text23, Text24, Text25, Text26, Text27, Text28, Text29, Text30, Text31, Text32, Text33, Text34, Text35, Text36, Text37, Text38, Text39, Text40, Text41, Text42, Text43, Text44, Text45, Text46, Text47, Text48, Text49, Text50, MEMO01, MEMO02, MEMO03, Kundenart1Betrag, Kundenart1Prozent, Kundenart2Betrag, Kundenart2Prozent, Kundenart3Betrag, Kundenart3Prozent, Kundenart4Betrag, Kundenart4Prozent, Kundenart5Betrag, Kundenart5Prozent, Kundenart6Betrag, Kundenart6Prozent) VALUES (" &

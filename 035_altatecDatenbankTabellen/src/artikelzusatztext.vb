@@ -220,12 +220,12 @@ Public Class artikelzusatztext
 
 	 Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 
-			Dim DoNew As Boolean = altatec.Database.MySql.existsRecord("artikelzusatztext", "Nummer", Me.Nummer, Nothing) 
+			Dim DoNew As Boolean = altatec.Database.MySql.existsRecord("artikelzusatztext", "Nummer", Me.Nummer, Datenbank) 
 			Dim SQL As String = String.Empty
 
 			If Not  DoNew And AnlegenWennNeu Then 
 				If Nummer = -1 Then
-					Nummer = New altatec.Database.Database().ZählerID("artikelzusatztext")
+					Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("artikelzusatztext")
 				End If
 				
 				SQL = "INSERT INTO artikelzusatztext(Nummer, IArtNr, ZText1, ZText2, ZText3, ZText4) VALUES (" + Nummer.ToString() + ", " + IArtNr.ToString() + ", '" + SqlText(ZText1) + "', '" + SqlText(ZText2) + "', '" + SqlText(ZText3) + "', '" + SqlText(ZText4) + "');" 

@@ -203,10 +203,10 @@ Public Class attachments
     Return tmp
   End Function
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-    Dim mitAnlegen As Boolean = altatec.Database.MySql.existsRecord("attachments", "Nummer", Me.Nummer, Nothing)
+    Dim mitAnlegen As Boolean = altatec.Database.MySql.existsRecord("attachments", "Nummer", Me.Nummer, Datenbank)
     Dim sSql As String = String.Empty
     If mitAnlegen = False And AnlegenWennNeu = True Then
-      If Me.Nummer = -1 Then Me.Nummer = (New Database.Database).ZählerID("attachments")
+      If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New Database.Database).ZählerID("attachments")
       sSql = "INSERT INTO attachments(Nummer, KorrNummer, Dateiname, Dateityp, Pfad, Dateigroesse, embeddedjn, Datei, Position) " & _
       String.Format("VALUES ({0}, {1}, '{2}', '{3}', '{4}', {5}, {6}, '{7}', {8});", _
                   Me.Nummer, Me.KorrNummer, SqlText(Me.Dateiname), SqlText(Me.Dateityp), SqlText(Me.Pfad), Me.Dateigroesse, Me.embeddedjn, SqlText(Me.Datei), Me.Position)

@@ -4,13 +4,13 @@ Partial Public Class auftrag0
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Optional Datenbank As altatec.Database.Database = Nothing) As Boolean
 
-        Dim bolNeuerDatensatz As Boolean = altatec.Database.MySql.existsRecord("auftrag0", "Nummer", Me.Nummer, Nothing)
+        Dim bolNeuerDatensatz As Boolean = altatec.Database.MySql.existsRecord("auftrag0", "Nummer", Me.Nummer, Datenbank)
 
         Dim strCommand As String = String.Empty
 
         If bolNeuerDatensatz = False And AnlegenWennNeu = True Then
 
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("auftrag0")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("auftrag0")
 
             strCommand = "INSERT INTO auftrag0(" &
             "Nummer, " &

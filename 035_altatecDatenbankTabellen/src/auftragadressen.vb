@@ -350,7 +350,7 @@ Public Class auftragadressen
         Dim exists As Boolean = altatec.Database.MySql.existsRecord(tableName, keyField, Nummer, Datenbank)
         Dim sql As String = String.Empty
         If Not exists And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("auftragadressen")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("auftragadressen")
             sql = "INSERT INTO auftragadressen(Nummer, ALTATECNummer, Gruppe, FB, Anrede, Strasse, LandPLZOrt, Anrede_Brief, Telefon, LandKurz, LandLang, PLZ, FB2, FB3, LEMISNummer, Telefax) VALUES (" &
                    Nummer & ", " & ALTATECNummer & ", '" & Esc(Gruppe) & "', '" & Esc(FB) & "', '" & Esc(Anrede) & "', '" & Esc(Strasse) & "', '" & Esc(LandPLZOrt) & "', '" & Esc(Anrede_Brief) & "', '" & Esc(Telefon) & "', '" & Esc(LandKurz) & "', '" & Esc(LandLang) & "', '" & Esc(PLZ) & "', '" & Esc(FB2) & "', '" & Esc(FB3) & "', '" & Esc(LEMISNummer) & "', '" & Esc(Telefax) & "');"
         Else

@@ -261,11 +261,11 @@ Public Class auftraglager
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim IstNeu As Boolean = existsRecord("auftraglager", "Nummer", Nummer, Nothing)
+        Dim IstNeu As Boolean = existsRecord("auftraglager", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
         If IstNeu = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Dim db As New altatec.Database.Database
+                Dim db As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
                 Nummer = db.ZählerID("auftraglager")
             End If
             sSQL = "INSERT INTO auftraglager(Nummer, Mandant, AuftragsNummer, ArtikelNummer, Lagerort, Menge, Position, TempPosition, Bemerkung) VALUES (" & Nummer & ", " & Mandant & ", " & AuftragsNummer & ", " & ArtikelNummer & ", '" & SqlText(Lagerort) & "', '" & SqlText(Menge) & "', '" & SqlText(Position) & "', " & TempPosition & ", '" & SqlText(Bemerkung) & "');"

@@ -180,10 +180,10 @@ Public Class auftragposzusatztext
     End Function
 
     Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim _isRecord As Boolean = altatec.Database.MySql.existsRecord("auftragposzusatztext", "Nummer", Me.Nummer, Nothing)
+        Dim _isRecord As Boolean = altatec.Database.MySql.existsRecord("auftragposzusatztext", "Nummer", Me.Nummer, Datenbank)
         Dim sSql As String = String.Empty
         If _isRecord = False And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New Database.Database().ZählerID("auftragposzusatztext")
+            If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database()).ZählerID("auftragposzusatztext")
 
             sSql = "INSERT INTO auftragposzusatztext(Nummer, IPosNr, ZText1, ZText2, ZText3, ZText4) VALUES (" & Me.Nummer & ", " & Me.IPosNr & ", '" & SqlText(Me.ZText1) & "', '" & SqlText(Me.ZText2) & "', '" & SqlText(Me.ZText3) & "', '" & SqlText(Me.ZText4) & "');"
         Else

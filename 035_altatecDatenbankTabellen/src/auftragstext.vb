@@ -164,10 +164,10 @@ Public Class auftragstext
     End Function
 
     Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim _isRecord As Boolean = altatec.Database.MySql.existsRecord("auftragstext", "Nummer", Me.Nummer, Nothing)
+        Dim _isRecord As Boolean = altatec.Database.MySql.existsRecord("auftragstext", "Nummer", Me.Nummer, Datenbank)
         Dim sSql As String = String.Empty
         If _isRecord = False And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New Database.Database().ZählerID("auftragstext")
+            If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database()).ZählerID("auftragstext")
 
             sSql = "INSERT INTO auftragstext(Nummer, TextNummer, Text, Mandant, Sprache) VALUES (" & Me.Nummer & ", '" & SqlText(Me.TextNummer) & "', '" & SqlText(Me.Text) & "', " & Me.Mandant & ", '" & SqlText(Me.Sprache) & "');"
         Else

@@ -773,14 +773,14 @@ Public Class bartend
         ByVal Datenbank As altatec.Database.Database
         ) As Boolean 
 
-        Dim Aktualisiert As Boolean = altatec.Database.MySql.existsRecord("bartend", "ArtikelNummerIntern", ArtikelNummerIntern, Nothing)
+        Dim Aktualisiert As Boolean = altatec.Database.MySql.existsRecord("bartend", "ArtikelNummerIntern", ArtikelNummerIntern, Datenbank)
         Dim sSQL As String = String.Empty
         
         If Not Aktualisiert And AnlegenWennNeu Then
             
             If ArtikelNummerIntern = -1 Then
                 
-                ArtikelNummerIntern = New altatec.Database.Database().ZählerID("bartend")
+                ArtikelNummerIntern = If(Datenbank, New altatec.Database.Database()).ZählerID("bartend")
                 
             End If
             

@@ -505,13 +505,13 @@ End Function
 ''' <returns>Boolean</returns>
 Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-	Dim bExists As Boolean = altatec.Database.MySql.existsRecord("belastungsanzeige", "Nummer", Me.Nummer, Nothing)
+	Dim bExists As Boolean = altatec.Database.MySql.existsRecord("belastungsanzeige", "Nummer", Me.Nummer, Datenbank)
 
 	Dim strSQL As String = String.Empty
 
 	If bExists = False And AnlegenWennNeu Then
 
-		If Me.Nummer = -1 Then Me.Nummer = New altatec.Database.Database().ZählerID("belastungsanzeige")
+		If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("belastungsanzeige")
 
 		strSQL = "INSERT INTO belastungsanzeige" & 
 					    "(" &

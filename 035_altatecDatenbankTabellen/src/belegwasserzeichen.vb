@@ -148,10 +148,10 @@ Public Class belegwasserzeichen
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim bExistiert As Boolean = altatec.Database.MySql.existsRecord("belegwasserzeichen", "Nummer", _Nummer, Nothing)
+        Dim bExistiert As Boolean = altatec.Database.MySql.existsRecord("belegwasserzeichen", "Nummer", _Nummer, Datenbank)
         Dim sSQL As String = String.Empty
         If bExistiert = False And AnlegenWennNeu Then
-            If _Nummer = -1 Then _Nummer = New altatec.Database.Database().ZählerID("belegwasserzeichen")
+            If _Nummer = -1 Then _Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("belegwasserzeichen")
             sSQL = $"INSERT INTO belegwasserzeichen(Nummer, MandantID, DateiName, Typ, Beleg) VALUES ({_Nummer}, {_MandantID}, '{SqlText(_DateiName)}', '{SqlText(_Typ)}', '{SqlText(_Beleg)}');"
         Else
             sSQL = $"UPDATE belegwasserzeichen SET Nummer = {_Nummer}, MandantID = {_MandantID}, DateiName = '{SqlText(_DateiName)}', Typ = '{SqlText(_Typ)}', Beleg = '{SqlText(_Beleg)}' WHERE Nummer = {_Nummer};"

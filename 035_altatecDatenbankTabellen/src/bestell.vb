@@ -2429,12 +2429,12 @@ Public Sub New(ByVal nummer As Long, ByVal bestellnummer As String, ByVal liefer
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim exists As Boolean = Global.altatec.Database.MySql.existsRecord("bestell", "Nummer", Me.Nummer, Nothing)
+        Dim exists As Boolean = Global.altatec.Database.MySql.existsRecord("bestell", "Nummer", Me.Nummer, Datenbank)
         Dim sqlStr As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
 
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("bestell")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("bestell")
             End If
             sqlStr = "INSERT INTO bestell(" _
               & "Nummer, " _

@@ -561,11 +561,11 @@ Public Property Betreff As String
 
 
 Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-Dim blnExists As Boolean = altatec.Database.MySql.existsRecord("besuchsbericht", "Nummer", Nummer, Nothing)
+Dim blnExists As Boolean = altatec.Database.MySql.existsRecord("besuchsbericht", "Nummer", Nummer, Datenbank)
 Dim SQL As String = String.Empty
 
 if Not blnExists And AnlegenWennNeu Then
-If Nummer = -1 Then Nummer = (New Database.Database).ZählerID("besuchsbericht")
+If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database).ZählerID("besuchsbericht")
 SQL = "INSERT INTO besuchsbericht(Nummer, ALTATECNummer, Bemerkungen, Anwender, Besucht_Am, Uhrzeit, ASP, Erstbesuch, Laufender_Besuch, Anfrage_erhalten, Auftrag_erhalten, Abteilung, Projektnummer, SicherheitsStufe, Ue48, Ue49, Ue50, ScannDatei, ASPNummer, TKBNummer, SonstigesText01, SonstigesText02, SonstigesText03, SonstigesText04, ALTATECNummer2, ALTATECNummer3, ALTATECNummer4, ALTATECNummer5, ALTATECNummer6, ALTATECNummer7, ALTATECNummer8, Betreff) VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & SqlText(Bemerkungen) & "', '" & SqlText(Anwender) & "', '" & SqlDatum(Besucht_Am) & "', '" & SqlDatum(Uhrzeit) & "', '" & SqlText(ASP) & "', " & Erstbesuch & ", " & Laufender_Besuch & ", " & Anfrage_erhalten & ", " & Auftrag_erhalten & ", '" & SqlText(Abteilung) & "', '" & SqlText(Projektnummer) & "', " & SicherheitsStufe & ", " & Ue48 & ", " & Ue49 & ", " & Ue50 & ", '" & SqlText(ScannDatei) & "', " & ASPNummer & ", " & TKBNummer & ", '" & SqlText(SonstigesText01) & "', '" & SqlText(SonstigesText02) & "', '" & SqlText(SonstigesText03) & "', '" & SqlText(SonstigesText04) & "', " & ALTATECNummer2 & ", " & ALTATECNummer3 & ", " & ALTATECNummer4 & ", " & ALTATECNummer5 & ", " & ALTATECNummer6 & ", " & ALTATECNummer7 & ", " & ALTATECNummer8 & ", '" & SqlText(Betreff) & "');"
 
 Else

@@ -160,10 +160,10 @@ Public Class bezugsadressen
     ''' Aktualisiert die Tabelle 'bezugsadressen'
     ''' </summary>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim IsNew As Boolean = altatec.Database.MySql.existsRecord("bezugsadressen", "Nummer", Nummer, Nothing)
+        Dim IsNew As Boolean = altatec.Database.MySql.existsRecord("bezugsadressen", "Nummer", Nummer, Datenbank)
         Dim strSQL As String = String.Empty
         If Not IsNew And AnlegenWennNeu Then
-			If Nummer = -1 Then Nummer = New Database.Database().ZählerID("bezugsadressen")
+			If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database()).ZählerID("bezugsadressen")
             strSQL = "INSERT INTO bezugsadressen(Nummer, ALTATECNummerQuelladresse, ALTATECNummerBezugsadresse) VALUES (" & Nummer & ", " & ALTATECNummerQuelladresse & ", " & ALTATECNummerBezugsadresse & ");"
         Else
             strSQL = "UPDATE bezugsadressen SET " _

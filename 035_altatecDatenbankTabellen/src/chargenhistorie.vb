@@ -648,12 +648,12 @@ Public Class chargenhistorie
 
 		Dim Sql As String = String.Empty
 
-		Dim bAnlegen = altatec.Database.MySql.existsRecord("chargenhistorie", "Nummer", Me.Nummer, Nothing)
+		Dim bAnlegen = altatec.Database.MySql.existsRecord("chargenhistorie", "Nummer", Me.Nummer, Datenbank)
 
 
 		If Not bAnlegen And AnlegenWennNeu Then
 
-			If Nummer = -1 Then Nummer = (New altatec.Database.Database).ZählerID("chargenhistorie")
+			If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("chargenhistorie")
 
 			Sql = "INSERT INTO chargenhistorie" &
 				"(Nummer, iArtikelNummer, Chargennummer, Datum, User, Zugang, MengeChargen, MengeLager, ChargenDiffJN, Bemerkung, BestellNo, AuftragsNo, ProduktionNo, ArtikelNrKunde, Artikelbezeichnung, Mengeneinheit, TStamp, Lager, BestellnummerPOS, AuftragsNummerPOS, PANummerPOS) " &

@@ -360,11 +360,11 @@ Public Class dateianhang
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim bObjektexistiert = altatec.Database.MySql.existsRecord("dateianhang", "Nummer", Nummer, Nothing)
+        Dim bObjektexistiert = altatec.Database.MySql.existsRecord("dateianhang", "Nummer", Nummer, Datenbank)
         Dim strSqlCmd = String.Empty
         If bObjektexistiert = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("dateianhang")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("dateianhang")
             End If
             strSqlCmd = "INSERT INTO dateianhang(Nummer, DSNummer, Datei, Betreff, Anwender, WAS, Datum, Sort, DateiPfad, Kennzeichnung, Status, Kategorie, KorrespondenzID, DruckJN, NichtSendenJN) VALUES (" & Nummer & ", " & DSNummer & ", '" & SqlText(Datei) & "', '" & SqlText(Betreff) & "', '" & SqlText(Anwender) & "', '" & SqlText(WAS) & "', '" & SqlDatum(Datum) & "', " & SqlZahl(Sort) & ", '" & SqlText(DateiPfad) & "', '" & SqlText(Kennzeichnung) & "', '" & SqlText(Status) & "', '" & SqlText(Kategorie) & "', " & KorrespondenzID & ", " & DruckJN & ", " & NichtSendenJN & ");"
         Else

@@ -251,12 +251,12 @@ Public Class dateianhang_ordner   ' TABLE
         Dim existiert As Boolean
 
         ' HINWEIS Für verschiedene Tabellen kann die Aktion anders aussehen
-        existiert = existsRecord("dateianhang_ordner", "Nummer", Me.Nummer, Nothing)
+        existiert = existsRecord("dateianhang_ordner", "Nummer", Me.Nummer, Datenbank)
 
         Dim sqlBefehl As String = String.Empty
         If existiert = False And AnlegenWennNeu = True Then
             ' Neuen Datensatz anlegen
-            If Nummer = -1 Then Nummer = New Database.Database().ZählerID("dateianhang_ordner")
+            If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database()).ZählerID("dateianhang_ordner")
             sqlBefehl = "INSERT INTO dateianhang_ordner(Nummer, Name, Parent, Kommentar, Was, DSNummer, Sort) VALUES (" & Nummer & ", '" & SqlText(Name) & "', " & Parent & ", '" & SqlText(Kommentar) & "', '" & SqlText(Was) & "', " & DSNummer & ", " & Sort & ");"
         Else
             ' Vorhandenen Datensatz aktualisieren

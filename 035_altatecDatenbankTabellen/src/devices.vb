@@ -185,12 +185,12 @@ Public Class devices   ' TABLE
         Dim existiert As Boolean
 
         ' HINWEIS Für verschiedene Tabellen kann die Aktion anders aussehen
-        existiert = existsRecord("devices", "ID", Me.ID, Nothing)
+        existiert = existsRecord("devices", "ID", Me.ID, Datenbank)
 
         Dim sqlBefehl As String = String.Empty
         If existiert = False And AnlegenWennNeu = True Then
             ' Neuen Datensatz anlegen
-            If ID = -1 Then ID = New Database.Database().ZählerID("devices")
+            If ID = -1 Then ID = If(Datenbank, New Database.Database()).ZählerID("devices")
             sqlBefehl = "INSERT INTO devices(ID, Name, Seriennummer, Hash) VALUES (" & ID & ", '" & SqlText(Name) & "', '" & SqlText(Seriennummer) & "', '" & SqlText(Hash) & "');"
         Else
             ' Vorhandenen Datensatz aktualisieren

@@ -362,12 +362,12 @@ ByVal sFelder As String, ByVal WhereBediengung As String, ByVal Datenbank As alt
 
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("dpdpaketnummern", "Nummer", Nummer, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("dpdpaketnummern", "Nummer", Nummer, Datenbank)
         Dim mySQL As String = String.Empty
 
         If Not exists And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = (New altatec.Database.Database).ZählerID("dpdpaketnummern")
+                Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("dpdpaketnummern")
             End If
             mySQL = "INSERT INTO dpdpaketnummern(" & _
 "Nummer, " & _

@@ -332,12 +332,12 @@ Public Class druckerzuordnung
 
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim Exists As Boolean = altatec.Database.MySql.existsRecord("druckerzuordnung", "Nummer", Nummer, Nothing)
+        Dim Exists As Boolean = altatec.Database.MySql.existsRecord("druckerzuordnung", "Nummer", Nummer, Datenbank)
         Dim sStat As String = String.Empty
 
         If Exists = False And AnlegenWennNeu Then
             If Me.Nummer = -1 Then
-                Me.Nummer = New Database.Database().ZählerID("druckerzuordnung")
+                Me.Nummer = If(Datenbank, New Database.Database()).ZählerID("druckerzuordnung")
             End If
 
             sStat = "INSERT INTO druckerzuordnung(Nummer, ReportName, DruckerName, DruckerNameLang, Computername, AnzahlSeiten, Druckvorschau, Left, Top, Bottom, Right, Mandant, LST) VALUES (" & Nummer & ", '" & SqlText(ReportName) & "', '" & SqlText(DruckerName) & "', '" & SqlText(DruckerNameLang) & "', '" & SqlText(Computername) & "', " & AnzahlSeiten & ", " & Druckvorschau & ", " & Left & ", " & Top & ", " & Bottom & ", " & Right & ", '" & SqlText(Mandant) & "', " & LST & ");"

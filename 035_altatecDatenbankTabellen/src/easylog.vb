@@ -1201,11 +1201,11 @@ Public Class easylog
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim bStatus As Boolean = altatec.Database.MySql.existsRecord("easylog", "Nummer", Me.Nummer, Nothing)
+        Dim bStatus As Boolean = altatec.Database.MySql.existsRecord("easylog", "Nummer", Me.Nummer, Datenbank)
         '--- wenn Nummer nicht vorhanden, dann Kopie eititeren (Speichern unter) ---------------------------------
         Dim Command As String = String.Empty
         If Not bStatus And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = (New altatec.Database.Database).ZählerID("easylog")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("easylog")
 
             Command = "INSERT INTO easylog(" _
                 & "Nummer, SendungsRefNr, AbsRefNr, AbsBemerkung, MandRefNr, Verfahren, Teilnahme, Kostenstelle, Produkt, Serviceliste, NNWaehrung, TVWaehrung, EmpfRefNr, EmpfName1, EmpfName2, EmpfName3, EmpfPLZ, EmpfOrt, EmpfOrtsteil, EmpfStrasse, EmpfHausNr, EmpfTel, EmpfFax, EmpfAnPartner, EmpfBemerkung, UStUdNr, EmpfLand, Gewicht, Sendungsanzahl, Zollwarenart, Zollinhaltserklärung, VorausverfNat, Unzustellbarkeitsanzeige, VorausverfInt, Lagerfrist, Rücktransportart, VorausverfEUROPRE, VorausverfDHLEUROPACK, IdentitaetspruefungEmpf, AbWSendungen, AbWAuftragsnr, AbWAuftragsdat, AbWbbnNummer, IFfuerKolli, Zugangsnummer, Inhalt, Verwendungszweck, " _

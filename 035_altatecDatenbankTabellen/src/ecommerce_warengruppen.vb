@@ -186,10 +186,10 @@ Public Class ecommerce_warengruppen
     End Function
     
     Public Overloads Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim exist As Boolean = existsRecord("ecommerce_warengruppen", "Nummer", Nummer, Nothing)
+        Dim exist As Boolean = existsRecord("ecommerce_warengruppen", "Nummer", Nummer, Datenbank)
         Dim sql As String = String.Empty
         If exist = False And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("ecommerce_warengruppen")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("ecommerce_warengruppen")
             sql = "INSERT INTO ecommerce_warengruppen(Nummer, InterneArtikelNummer, AltatecWarengruppeID, AltatecWarengruppeName, ExternerProvider, ExterneID, ExternerName) VALUES (" & Nummer & ", " & InterneArtikelNummer & ", " & AltatecWarengruppeID & ", '" & SqlText(AltatecWarengruppeName) & "', '" & SqlText(ExternerProvider) & "', '" & SqlText(ExterneID) & "', '" & SqlText(ExternerName) & "');"
         Else
             sql = "UPDATE ecommerce_warengruppen SET Nummer = " & Nummer & ", InterneArtikelNummer = " & InterneArtikelNummer & ", AltatecWarengruppeID = " & AltatecWarengruppeID & ", AltatecWarengruppeName = '" & SqlText(AltatecWarengruppeName) & "', ExternerProvider = '" & SqlText(ExternerProvider) & "', ExterneID = '" & SqlText(ExterneID) & "', ExternerName = '" & SqlText(ExternerName) & "' WHERE Nummer = " & Nummer & ";"

@@ -427,11 +427,11 @@ NotifyPropertyChanged("ArtikelNummerIntern")
     ''' <param name="AnlegenWennNeu">True, prüft ob er existiert, falls nicht vorhanden, Insert selbst wir valide Daten vorhanden sind</param>
 public function Update (ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) as boolean
 
-        Dim ExistRecord As Boolean = altatec.Database.MySql.existsRecord("egis_warenkorb_tmp", "Nummer", Me.Nummer, Nothing) 
+        Dim ExistRecord As Boolean = altatec.Database.MySql.existsRecord("egis_warenkorb_tmp", "Nummer", Me.Nummer, Datenbank) 
         Dim SQL As String = string.empty            'Transaktions-SQL aufzeichnen
 
         If Not ExistRecord And AnlegenWennNeu Then                    'Insert der Werte
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("egis_warenkorb_tmp")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("egis_warenkorb_tmp")
             SQL &= "INSERT INTO egis_warenkorb_tmp(Nummer, ALTATECNummer, WarenkorbName, DistributorName, DistributorNummer, PCSNummer, DistributorArtikelNummer, HerstellerArtikelNummer, EANCode, Menge, MengeDateTime, Preis, PreisRSP, PreisCurrency, PreisDateTime, Kommentar, ArtikelNummerIntern) " & 
                             "VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & SqlText(WarenkorbName) & "', '" & SqlText(DistributorName) & "', '" & SqlText(DistributorNummer) & "', '" & SqlText(PCSNummer) & "', '" & SqlText(DistributorArtikelNummer) & "', '" & SqlText(HerstellerArtikelNummer) & "', '" & SqlText(EANCode) & "', " & SqlZahl(Menge) & ", '" & SqlDatum(MengeDateTime) & "', " & SqlZahl(Preis) & ", " & SqlZahl(PreisRSP) & ", '" & SqlText(PreisCurrency) & "', '" & SqlDatum(PreisDateTime) & "', '" & SqlText(Kommentar) & "', " & ArtikelNummerIntern & ");"
         Else                                        'Update der Werte

@@ -282,12 +282,12 @@ Public Class eigenekonten : Inherits altatec.MVVM.EntitieBase
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim RecordExists As Boolean = altatec.Database.MySql.existsRecord("eigenekonten", "Nummer", Nummer, Nothing)
+        Dim RecordExists As Boolean = altatec.Database.MySql.existsRecord("eigenekonten", "Nummer", Nummer, Datenbank)
         Dim strSQL As String = String.Empty
 
         If Not RecordExists And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Dim nDatenbank As New Database.Database
+                Dim nDatenbank As Database.Database = If(Datenbank, New Database.Database)
                 Nummer = nDatenbank.ZählerID("eigenekonten")
             End If
 

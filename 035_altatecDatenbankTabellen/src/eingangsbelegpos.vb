@@ -295,7 +295,7 @@ Public Function Update(Optional AnlegenWennNeu As Boolean = True, Optional Daten
   If Not bExists And AnlegenWennNeu Then
 
     If Nummer = -1 Then 
-      Nummer = New altatec.Database.Database().ZählerID("eingangsbelegpos")
+      Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("eingangsbelegpos")
     End If 
     sSQL = "INSERT INTO eingangsbelegpos(Nummer, KopfNummer, ArtikelNrI, ArtikelNrK, Artikelbezeichnung, Menge, EinzelPreis, GesamtPreis, MengeVPE, Rabatt, IBestellNo) VALUES (" & Nummer & ", " & KopfNummer & ", " & ArtikelNrI & ", '" & sArtikelNrK  & "', '" & sArtikelbezeichnung  & "', " & SqlZahl(Menge) & ", " & SqlZahl(EinzelPreis) & ", " & SqlZahl(GesamtPreis) & ", " & SqlZahl(MengeVPE) & ", " & SqlZahl(Rabatt) & ", " & IBestellNo & ");"
   Else

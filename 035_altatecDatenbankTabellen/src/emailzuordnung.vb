@@ -173,12 +173,12 @@ Public Class emailzuordnung
 
     Public Function Update(AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
 
-        Dim NeuerRecord As Boolean = altatec.Database.MySql.existsRecord("emailzuordnung", "Nummer", Me.Nummer, Nothing)
+        Dim NeuerRecord As Boolean = altatec.Database.MySql.existsRecord("emailzuordnung", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If NeuerRecord = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("emailzuordnung")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("emailzuordnung")
             End If
             sSQL = "INSERT INTO emailzuordnung(" & _
             "Nummer, ALTATECNummer, EMail, KZ, ASP, ASPNummer) " & _

@@ -285,12 +285,12 @@ Public Class emismail
 
     Public Function Update(AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
 
-        Dim NeuerRecord As Boolean = altatec.Database.MySql.existsRecord("emismail", "Nummer", Me.Nummer, Nothing)
+        Dim NeuerRecord As Boolean = altatec.Database.MySql.existsRecord("emismail", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If NeuerRecord = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("emismail")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("emismail")
             End If
             sSQL = "INSERT INTO emismail(" & _
             "Nummer, Username, SMTPServername, SMTPUsername, SMTPKennwort, SMTPAntwortAdresse, POP3Servername, POP3Username, POP3Kennwort, POP3Computer, KontoName, AktivJN, AufServerLoeschenJN) " & _

@@ -330,13 +330,13 @@ Public Class fernwartung
 
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim CheckID As Boolean = altatec.Database.MySql.existsRecord("fernwartung", "Nummer", Me.Nummer, Nothing)
+        Dim CheckID As Boolean = altatec.Database.MySql.existsRecord("fernwartung", "Nummer", Me.Nummer, Datenbank)
         Dim sBefehl As String = String.Empty
 
         If Not CheckID And AnlegenWennNeu Then
 
             'Neuen Zählerwert holen
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("fernwartung")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("fernwartung")
 
             'Befehl zusammenbauen
             sBefehl = "INSERT INTO fernwartung(Nummer, ALTATECNummer, FEWAArt, IPAdresse, Sort, Bemerkung, Bezeichnung, Kennwort, Username, ConsoleJN) VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & SqlText(FEWAArt) & "', '" & SqlText(IPAdresse) & "', " & Sort & ", '" & SqlText(Bemerkung) & "', '" & SqlText(Bezeichnung) & "', '" & SqlText(Kennwort) & "', '" & SqlText(Username) & "', " & ConsoleJN & ");"

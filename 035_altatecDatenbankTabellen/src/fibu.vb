@@ -154,13 +154,13 @@ Public Class fibu
 
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim CheckID As Boolean = altatec.Database.MySql.existsRecord("fibu", "Nummer", Me.Nummer, Nothing)
+        Dim CheckID As Boolean = altatec.Database.MySql.existsRecord("fibu", "Nummer", Me.Nummer, Datenbank)
         Dim sBefehl As String = String.Empty
 
         If Not CheckID And AnlegenWennNeu Then
 
             'Neuen Zählerwert holen
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("fibu")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("fibu")
 
             'Befehl zusammenbauen
             sBefehl = "INSERT INTO fibu(Nummer, Datum) VALUES (" & Nummer & ", '" & SqlDatum(Datum) & "');"

@@ -178,11 +178,11 @@ Public Class terminplanerdays
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 
-        Dim bNeuerEintrag As Boolean = altatec.Database.MySql.existsRecord("terminplanerdays", "Nummer", nummer)
+        Dim bNeuerEintrag As Boolean = altatec.Database.MySql.existsRecord("terminplanerdays", "Nummer", nummer, Datenbank)
         Dim mySQL As String = String.Empty
         If Not bNeuerEintrag And AnlegenWennNeu Then
 
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("terminplanerdays")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("terminplanerdays")
 
             mySQL = "INSERT INTO terminplanerdays(Nummer, User, Datum, Betreff) VALUES " & _
                      "(" & _
@@ -373,11 +373,11 @@ Public Class terminplanergruppen
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 
-        Dim bNeuerEintrag As Boolean = altatec.Database.MySql.existsRecord("terminplanergruppen", "Nummer", nummer)
+        Dim bNeuerEintrag As Boolean = altatec.Database.MySql.existsRecord("terminplanergruppen", "Nummer", nummer, Datenbank)
         Dim mySQL As String = String.Empty
         If Not bNeuerEintrag And AnlegenWennNeu Then
 
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("terminplanergruppen")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("terminplanergruppen")
 
             mySQL = "INSERT INTO terminplanergruppen(Nummer, GNummer, Kategorie) VALUES " & _
                      "(" & _

@@ -148,11 +148,11 @@ Public Class grafiken
 	End Function
 
 	Public Function Update(ByVal AnlegenWennNeu as Boolean, ByVal Datenbank As Database.Database) as Boolean
-		Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("grafiken", "ID", Me.ID, Nothing)
+		Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("grafiken", "ID", Me.ID, Datenbank)
            Dim Sql As String = String.Empty
 
 		If vorhanden = False And AnlegenWennNeu Then
-			if me.ID = -1 Then me.ID = New Database.Database().ZählerID("grafiken")
+			if me.ID = -1 Then me.ID = If(Datenbank, New Database.Database()).ZählerID("grafiken")
 			Sql = $"INSERT INTO grafiken(ID, Modul, ModulNummer, Datei) VALUES ({ID}, '{SqlText(Modul)}', {ModulNummer}, '{SqlText(Datei)}');"
 		else
                Sql = $"UPDATE grafiken SET ID = {ID}, Modul = '{SqlText(Modul)}', ModulNummer = {ModulNummer}, Datei = '{SqlText(Datei)}' WHERE ID = {ID};"

@@ -116,10 +116,10 @@ Partial Public Class haendelzuordnung
     ''' </summary>
     ''' <param name="AnlegenWennNeu">bei True wird geprüft ob Eintrag in der DB Existiert, wenn nein wird neu angelegt</param>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim Vorhanden As Boolean = altatec.Database.MySql.existsRecord("haendelzuordnung", "Nummer", Nummer, Nothing)
+        Dim Vorhanden As Boolean = altatec.Database.MySql.existsRecord("haendelzuordnung", "Nummer", Nummer, Datenbank)
         Dim SQL As String = String.Empty
         If Not Vorhanden And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("haendelzuordnung")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("haendelzuordnung")
             SQL = String.Format("INSERT INTO haendelzuordnung(Nummer, ALTATECNummer, Kunde, HaendlerNummer, Haendler, Seriennummer, Datum) VALUES ({0}, {1}, '{2}', {3}, '{4}', '{5}', '{6}');",
                                 Nummer, ALTATECNummer, MySqlHelper.EscapeString(If(Kunde, String.Empty)), HaendlerNummer, MySqlHelper.EscapeString(If(Haendler, String.Empty)), MySqlHelper.EscapeString(If(Seriennummer, String.Empty)), SqlDatum(Datum))
         Else

@@ -109,10 +109,10 @@ Partial Public Class he
     ''' </summary>
     ''' <param name="AnlegenWennNeu">bei True wird geprüft ob Eintrag in der DB Existiert, wenn nein wird neu angelegt</param>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim Vorhanden As Boolean = altatec.Database.MySql.existsRecord("he", "Nummer", Nummer, Nothing)
+        Dim Vorhanden As Boolean = altatec.Database.MySql.existsRecord("he", "Nummer", Nummer, Datenbank)
         Dim SQL As String = String.Empty
         If Not Vorhanden And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("he")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("he")
             SQL = String.Format("INSERT INTO he(Nummer, iAuftragsnummer, iArtikelnummer, Menge, Datum, User) VALUES ({0}, {1}, {2}, {3}, '{4}', '{5}');",
                                 Nummer, iAuftragsnummer, iArtikelnummer, SqlZahl(Menge), SqlDatum(Datum), MySqlHelper.EscapeString(If(User, String.Empty)))
         Else

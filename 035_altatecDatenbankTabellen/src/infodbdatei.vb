@@ -200,12 +200,12 @@ Public Class infodbdatei
                     ByVal Datenbank As Global.altatec.Database.Database) As Boolean
         'Datensatz speichern, sofern er geändert ist oder noch nicht in der DB enthalten ist und soll angelegt werden
 
-        Dim NeuerDatensatz As Boolean = Global.altatec.Database.MySql.existsRecord("infodbdatei", "Nummer", Me.Nummer, Nothing)
+        Dim NeuerDatensatz As Boolean = Global.altatec.Database.MySql.existsRecord("infodbdatei", "Nummer", Me.Nummer, Datenbank)
         Dim SQL As String = String.Empty
 
         If (Not NeuerDatensatz And AnlegenWennNeu) Then
             'ZählerClass wird nicht verwendet da es Probleme mit ungeradzahligen IDs geben könnte unter bestimmten Umständen ?
-            If Nummer = -1 Then Nummer = New Global.altatec.Database.Database().ZählerID("infodbdatei")
+            If Nummer = -1 Then Nummer = If(Datenbank, New Global.altatec.Database.Database()).ZählerID("infodbdatei")
             SQL = "INSERT INTO infodbdatei(" &
                     "Nummer, InfoDBNummer, Datei, IstImWAVVerzeichnis, IstImSCANNVerzeichnis) " &
                     "VALUES (" & Nummer & ", " & InfoDBNummer & ", '" & SqlText(Datei) & "', " & IstImWAVVerzeichnis & ", " & IstImSCANNVerzeichnis & ");"

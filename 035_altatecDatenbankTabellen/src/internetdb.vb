@@ -257,12 +257,12 @@ Public Class internetdb
                     ByVal Datenbank As Global.altatec.Database.Database) As Boolean
         'Datensatz speichern, sofern er geändert ist oder noch nicht in der DB enthalten ist und soll angelegt werden
 
-        Dim NeuerDatensatz As Boolean = Global.altatec.Database.MySql.existsRecord("internetdb", "Nummer", Me.Nummer, Nothing)
+        Dim NeuerDatensatz As Boolean = Global.altatec.Database.MySql.existsRecord("internetdb", "Nummer", Me.Nummer, Datenbank)
         Dim SQL As String = String.Empty
 
         If (Not NeuerDatensatz And AnlegenWennNeu) Then
             'ZählerClass wird nicht verwendet da es Probleme mit ungeradzahligen IDs geben könnte unter bestimmten Umständen ?
-            If Nummer = -1 Then Nummer = New Global.altatec.Database.Database().ZählerID("internetdb")
+            If Nummer = -1 Then Nummer = If(Datenbank, New Global.altatec.Database.Database()).ZählerID("internetdb")
             SQL = "INSERT INTO internetdb(" &
                     "Nummer, Kurzbeschreibung, Internetadresse, Beschreibung, Username, Computername, Datum, Kategorie) " &
                     "VALUES (" & Nummer & ", '" & SqlText(Kurzbeschreibung) & "', '" & SqlText(Internetadresse) & "', '" & SqlText(Beschreibung) & "', '" & SqlText(Username) & "', '" & SqlText(Computername) & "', '" & SqlDatum(Datum) & "', '" & SqlText(Kategorie) & "');"

@@ -237,7 +237,7 @@ Public Class inventurlog
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim existsRecord As Boolean = altatec.Database.MySql.existsRecord("inventurlog", "Nummer", Nummer, Nothing)
+        Dim existsRecord As Boolean = altatec.Database.MySql.existsRecord("inventurlog", "Nummer", Nummer, Datenbank)
 
         Dim r As Boolean = False
         Dim sSQL As String = String.Empty
@@ -248,7 +248,7 @@ Public Class inventurlog
             If Nummer = -1 Then
                 'Nummernvergabe durch den Server
                 'Die Vergabe erfolgt unabhängig von den bereits angelegten Nummern
-                Dim DB As New Database.Database
+                Dim DB As Database.Database = If(Datenbank, New Database.Database)
                 Nummer = DB.ZählerID("inventurlog")
             End If
 

@@ -532,11 +532,11 @@ Public Class kassenbuch : Inherits EntitieBase
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim recExists As Boolean = altatec.Database.MySql.existsRecord("kassenbuch", "Nummer", Me.Nummer, Nothing)
+        Dim recExists As Boolean = altatec.Database.MySql.existsRecord("kassenbuch", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If recExists = False And (AnlegenWennNeu = True) Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("kassenbuch")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("kassenbuch")
             sSQL = "INSERT INTO kassenbuch(Nummer, Datum, dblEinnahmenDM, dblAusgabenDM, dblBestandDM, dblEinnahmenEuro" & _
                 ", dblAusgabenEuro, dblBestandEuro, Rechnungsnummer, BelegNummer, BelegDatum, Belegart, Mandant, Bemerkung" & _
                 ", Gegenkonto, MwSt, Habenkonto, Ausbarverkauf, ProjektNummer, FIBU, Kostenstelle" & _

@@ -141,14 +141,14 @@ Public Class kasseschecknummer
 
 	Function Update(AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-		Dim Existiert As Boolean = existsRecord("kasseschecknummer", "Nummer", Nummer)
+		Dim Existiert As Boolean = existsRecord("kasseschecknummer", "Nummer", Nummer, Datenbank)
 
 		Dim SQL As String = String.Empty
 
 		If Not Existiert And AnlegenWennNeu Then
 
 			If Nummer = -1 Then
-				Dim oDB As New Database.Database()
+				Dim oDB As Database.Database = If(Datenbank, New Database.Database())
 				Nummer = oDB.ZählerID("kasseschecknummer")
 			End If
 

@@ -230,10 +230,10 @@ Public Class kilometergeld
     End Function
 
     Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim Vorhanden As Boolean = altatec.Database.MySql.existsRecord("kilometergeld", "Nummer", Nummer, Nothing)
+        Dim Vorhanden As Boolean = altatec.Database.MySql.existsRecord("kilometergeld", "Nummer", Nummer, Datenbank)
         Dim SQLUpdate As String = String.Empty
         If Not Vorhanden And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("kilometergeld")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("kilometergeld")
             SQLUpdate = "INSERT INTO kilometergeld(Nummer, Datum, Kilometer, Betrag, Ort, Kundennummer, Mitarbeiter, Beschreibung, Projektnummer, Gedruckt) VALUES (" & Nummer & ", '" & SqlDatum(Datum) & "', '" & SqlText(Kilometer) & "', " & SqlZahl(Betrag) & ", '" & SqlText(Ort) & "', " & Kundennummer & ", '" & SqlText(Mitarbeiter) & "', '" & SqlText(Beschreibung) & "', '" & SqlText(Projektnummer) & "', " & Gedruckt & ");"
         Else
             SQLUpdate = "UPDATE kilometergeld SET Nummer = " & Nummer & ", Datum = '" & SqlDatum(Datum) & "', Kilometer = '" & SqlText(Kilometer) & "', Betrag = " & SqlZahl(Betrag) & ", Ort = '" & SqlText(Ort) & "', Kundennummer = " & Kundennummer & ", Mitarbeiter = '" & SqlText(Mitarbeiter) & "', Beschreibung = '" & SqlText(Beschreibung) & "', Projektnummer = '" & SqlText(Projektnummer) & "', Gedruckt = " & Gedruckt & " WHERE Nummer = " & Nummer & ";"

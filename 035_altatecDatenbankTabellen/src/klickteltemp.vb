@@ -367,10 +367,10 @@ Public Class klickteltemp
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim existsRecord As Boolean = altatec.Database.MySql.existsRecord("klickteltemp", "Nummer", Nummer, Nothing)
+        Dim existsRecord As Boolean = altatec.Database.MySql.existsRecord("klickteltemp", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
         If Not existsRecord And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = (New Database.Database).ZählerID("klickteltemp")
+            If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database).ZählerID("klickteltemp")
             sSQL = "INSERT INTO klickteltemp(Nummer, Titel, Adel, NameVorsatz, NameZusatz, Anrede, Vorname, Name, Ortsteil, Strasse, Hausnummer, PLZ, Ort, Vorwahl, TelZusatz, Telefon, TelLong, Branchen, Zusatz, Computername) VALUES (" & Nummer & ", '" & EscapeSql(Titel) & "', '" & EscapeSql(Adel) & "', '" & EscapeSql(NameVorsatz) & "', '" & EscapeSql(NameZusatz) & "', '" & EscapeSql(Anrede) & "', '" & EscapeSql(Vorname) & "', '" & EscapeSql(Name) & "', '" & EscapeSql(Ortsteil) & "', '" & EscapeSql(Strasse) & "', '" & EscapeSql(Hausnummer) & "', '" & EscapeSql(PLZ) & "', '" & EscapeSql(Ort) & "', '" & EscapeSql(Vorwahl) & "', '" & EscapeSql(TelZusatz) & "', '" & EscapeSql(Telefon) & "', '" & EscapeSql(TelLong) & "', '" & EscapeSql(Branchen) & "', '" & EscapeSql(Zusatz) & "', '" & EscapeSql(Computername) & "');"
         Else
             sSQL = "UPDATE klickteltemp SET Nummer = " & Nummer & ", Titel = '" & EscapeSql(Titel) & "', Adel = '" & EscapeSql(Adel) & "', NameVorsatz = '" & EscapeSql(NameVorsatz) & "', NameZusatz = '" & EscapeSql(NameZusatz) & "', Anrede = '" & EscapeSql(Anrede) & "', Vorname = '" & EscapeSql(Vorname) & "', Name = '" & EscapeSql(Name) & "', Ortsteil = '" & EscapeSql(Ortsteil) & "', Strasse = '" & EscapeSql(Strasse) & "', Hausnummer = '" & EscapeSql(Hausnummer) & "', PLZ = '" & EscapeSql(PLZ) & "', Ort = '" & EscapeSql(Ort) & "', Vorwahl = '" & EscapeSql(Vorwahl) & "', TelZusatz = '" & EscapeSql(TelZusatz) & "', Telefon = '" & EscapeSql(Telefon) & "', TelLong = '" & EscapeSql(TelLong) & "', Branchen = '" & EscapeSql(Branchen) & "', Zusatz = '" & EscapeSql(Zusatz) & "', Computername = '" & EscapeSql(Computername) & "' WHERE Nummer = " & Nummer & ";"

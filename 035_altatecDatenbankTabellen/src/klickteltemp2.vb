@@ -116,11 +116,11 @@ Public Class klickteltemp2
     ''' </summary>
     ''' <param name="AnlegenWennNeu">Wenn auf True gesetzt wird, wird, wenn der Datensatz noch nicht in der DB vorhanden ist, ein neuer Datensatz angelegt, ansonsten wird lediglich ein Update auf einen bereits bestehenden Datensatz durchgeführt.</param>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("klickteltemp2", "Nummer", Me.Nummer, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("klickteltemp2", "Nummer", Me.Nummer, Datenbank)
         Dim strSQL As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
-                Me.Nummer = New altatec.Database.Database().ZählerID("klickteltemp2")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("klickteltemp2")
             End If
             strSQL = "INSERT INTO klickteltemp2(Nummer, Computername, Name, Strasse, PLZ, Ort, Telefon) VALUES (" & Me.Nummer & ", '" & SqlText(Me.Computername) & "', '" & SqlText(Me.Name) & "', '" & SqlText(Me.Strasse) & "', '" & SqlText(Me.PLZ) & "', '" & SqlText(Me.Ort) & "', '" & SqlText(Me.Telefon) & "');"
         Else

@@ -611,7 +611,7 @@ Public Class kundenumfrage
         Dim ExecuteString As String = String.Empty
         If recordexists = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("kundenumfrage")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("kundenumfrage")
             End If
             ExecuteString = "INSERT INTO kundenumfrage(Nummer, Notiz, ALTATECNummer, ASPNummer, ASPName, ZufriedenheitHASP, ZufriedenheitAlle, AnzahlUser, NLAngekommenJN, NLGelesenJN, Problem_TicketJN, ReferenzJN, InterviewJN, WeiterempfehlenJN, NLNotiz, TicketNotiz, Verbesserungen, Probleme, Anwender, Computer, Datum, SchulungJN, Reaktionszeit, Qualität) VALUES (" & Nummer & ", '" & SqlText(Notiz) & "', " & ALTATECNummer & ", " & ASPNummer & ", '" & SqlText(ASPName) & "', " & ZufriedenheitHASP & ", " & ZufriedenheitAlle & ", " & AnzahlUser & ", " & NLAngekommenJN & ", " & NLGelesenJN & ", " & Problem_TicketJN & ", " & ReferenzJN & ", " & InterviewJN & ", " & WeiterempfehlenJN & ", '" & SqlText(NLNotiz) & "', '" & SqlText(TicketNotiz) & "', '" & SqlText(Verbesserungen) & "', '" & SqlText(Probleme) & "', '" & SqlText(Anwender) & "', '" & SqlText(Computer) & "', '" & SqlDatum(Datum) & "', " & SchulungJN & ", " & Reaktionszeit & ", " & Qualität & ");"
         Else

@@ -230,11 +230,11 @@ Public Class kundenwgrabatt
 
 
         Dim Zaehler As Long = 0
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("kundenwgrabatt", "Nummer", Zaehler, Database)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("kundenwgrabatt", "Nummer", Zaehler, Datenbank)
         Dim sSql As String = String.Empty
 
         If exists = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = (New altatec.Database.Database()).ZählerID("kundenwgrabatt")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("kundenwgrabatt")
             sSql = "INSERT INTO kundenwgrabatt(Nummer, ALTATECNummer, Rabatt, Warengruppe, Warengruppe2, Warengruppe3, Warengruppe4, Warengruppe5) VALUES (" & Nummer & ", " & ALTATECNummer & ", " & Rabatt.ToString(Globalization.CultureInfo.InvariantCulture) & ", '" & SqlText(Warengruppe) & "', '" & SqlText(Warengruppe2) & "', '" & SqlText(Warengruppe3) & "', '" & SqlText(Warengruppe4) & "', '" & SqlText(Warengruppe5) & "');"
         Else
             sSql = "UPDATE kundenwgrabatt" & _

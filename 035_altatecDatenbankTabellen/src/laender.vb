@@ -170,11 +170,11 @@ Public Class laender
 
 
         Dim Zaehler As Long = 0
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("laender", "id", Zaehler, Database)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("laender", "id", Zaehler, Datenbank)
         Dim sSql As String = String.Empty
 
         If exists = False And AnlegenWennNeu = True Then
-            If id = -1 Then id = (New altatec.Database.Database()).ZählerID("laender")
+            If id = -1 Then id = If(Datenbank, New altatec.Database.Database()).ZählerID("laender")
             sSql = "INSERT INTO laender(id, ISO_Num, ISO_Long, ISO_2, ISO_3) VALUES (" & id & ", '" & SqlText(ISO_Num) & "', '" & SqlText(ISO_Long) & "', '" & SqlText(ISO_2) & "', '" & SqlText(ISO_3) & "');"
         Else
             sSql = "UPDATE laender" & _

@@ -348,12 +348,12 @@ Public Class lagerbewertung
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim Exist As Boolean = altatec.Database.MySql.existsRecord("lagerbewertung", "Nummer", Nummer)
+        Dim Exist As Boolean = altatec.Database.MySql.existsRecord("lagerbewertung", "Nummer", Nummer, Datenbank)
         Dim SQL As String = String.Empty
 
         If Exist = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
-                Me.Nummer = New altatec.Database.Database().ZählerID("lagerbewertung")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("lagerbewertung")
             End If
             SQL = "INSERT INTO lagerbewertung(Nummer, Artikelnummer, Datum, Minus, Jahr, Wert, EK, Bewertung, InventurPreisNeu, InventurPreisAlt, EinkaufsPreis, ReorgJN, LetzterZugang) " &
             "VALUES (" & Me.Nummer & ", " & Me.Artikelnummer & ", '" & SqlDatum(Me.Datum) & "', " & Me.Minus & ", " & Me.Jahr & ", " & SqlZahl(Me.Wert) & ", " & SqlZahl(Me.EK) & ", " & Me.Bewertung & ", " & SqlZahl(Me.InventurPreisNeu) & ", " & SqlZahl(Me.InventurPreisAlt) & ", " & SqlZahl(Me.EinkaufsPreis) & ", " & Me.ReorgJN & ", '" & SqlDatum(Me.LetzterZugang) & "');"

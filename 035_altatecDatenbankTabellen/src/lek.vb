@@ -175,9 +175,9 @@ Public Class lek
 
   Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
     Dim sSql As String = String.Empty
-    Dim bNeu As Boolean = altatec.Database.MySql.existsRecord("lek", "Nummer", Me.Nummer, Nothing)
+    Dim bNeu As Boolean = altatec.Database.MySql.existsRecord("lek", "Nummer", Me.Nummer, Datenbank)
     If bNeu = False And AnlegenWennNeu Then
-      If Me.Nummer = -1 Then Me.Nummer = New altatec.Database.Database().ZählerID("lek")
+      If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("lek")
       sSql = "INSERT INTO lek(Nummer, iArtNummer, Datum, dblMenge, dblEK, Anwender) VALUES (" & Me.Nummer & ", " & Me.iArtNummer & ", '" & SqlDatum(Me.Datum) & "', " & SqlZahl(Me.dblMenge) & ", " & SqlZahl(Me.dblEK) & ", '" & SqlText(Me.Anwender) & "');"
 
     Else

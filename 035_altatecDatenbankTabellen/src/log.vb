@@ -190,9 +190,9 @@ Public Class log
 
   Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
     Dim sSql As String = String.Empty
-    Dim bNeu As Boolean = altatec.Database.MySql.existsRecord("log", "Nummer", Me.Nummer, Nothing)
+    Dim bNeu As Boolean = altatec.Database.MySql.existsRecord("log", "Nummer", Me.Nummer, Datenbank)
     If bNeu = False And AnlegenWennNeu Then
-      If Me.Nummer = -1 Then Me.Nummer = New altatec.Database.Database().ZählerID("log")
+      If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("log")
       sSql = "INSERT INTO log(Nummer, ALTATECNummer, DSNummer, Tabelle, User_Computer, Beschreibung, Info) VALUES (" & Me.Nummer & ", " & Me.ALTATECNummer & ", " & Me.DSNummer & ", '" & SqlText(Me.Tabelle) & "', '" & SqlText(Me.User_Computer) & "', '" & SqlText(Me.Beschreibung) & "', '" & SqlText(Me.Info) & "');"
 
     Else

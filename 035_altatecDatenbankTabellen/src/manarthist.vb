@@ -246,11 +246,11 @@ Public Class manarthist
     ''' <returns>TRUE wenn der Vorgang erfolgreich war</returns>
     ''' <remarks>Bei einem neuen Datensatz wird der Schlüsselwert als ZählerID vergeben.</remarks>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim ExistsRec As Boolean = altatec.Database.MySql.existsRecord("manarthist", "Nummer", Me.Nummer, Nothing)
+        Dim ExistsRec As Boolean = altatec.Database.MySql.existsRecord("manarthist", "Nummer", Me.Nummer, Datenbank)
         Dim SQL As String = String.Empty
 
         If Not ExistsRec And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("manarthist")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("manarthist")
             SQL = "INSERT INTO manarthist(Nummer, ALTATECNummer, Artikelnr, Artikelbez, Mengeneinheit, RechnungsNr, EK, VK, Menge) VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & SqlText(Artikelnr) & "', '" & SqlText(Artikelbez) & "', '" & SqlText(Mengeneinheit) & "', '" & SqlText(RechnungsNr) & "', " & SqlZahl(EK) & ", " & SqlZahl(VK) & ", " & SqlZahl(Menge) & ");"
 
         Else

@@ -423,7 +423,7 @@ Public Class montageberichte
         Dim existsRecord = altatec.Database.MySql.existsRecord("montageberichte", "Nummer", Nummer, Datenbank)
         Dim SQL As String = String.Empty
         If Not existsRecord And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("montageberichte")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("montageberichte")
             SQL = "" & _
                "INSERT INTO montageberichte(" & _
                     "Nummer, Anwender, Arbeitstag, Fahrzeug, AuftragsNummer, MitarbeiterNummer, Mitarbeiter, " & _

@@ -124,11 +124,11 @@ Return Items
 End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank as altatec.Database.Database) As Boolean
-Dim bstatus As Boolean = altatec.Database.MySql.existsRecord("montageberichte_stunden","InterneNummer",Me.InterneNummer, Nothing)
+Dim bstatus As Boolean = altatec.Database.MySql.existsRecord("montageberichte_stunden","InterneNummer",Me.InterneNummer, Datenbank)
 Dim sBefehl As String = string.Empty
 If bStatus = False and AnlegenWennNeu = True then
 If Me.InterneNummer = -1 Then
-	Me.InterneNummer = new altatec.Database.Database().ZählerID("montageberichte_stunden")
+	Me.InterneNummer = If(Datenbank, new altatec.Database.Database()).ZählerID("montageberichte_stunden")
 End If
 sBefehl = "INSERT INTO montageberichte_stunden(InterneNummer, FehlendeStunden, EingetrageneStunden) VALUES (" & Me.InterneNummer & ", " & Me.FehlendeStunden.ToString(Globalization.CultureInfo.InvariantCulture) & ", " & Me.EingetrageneStunden.ToString(Globalization.CultureInfo.InvariantCulture) & ");"
 Else

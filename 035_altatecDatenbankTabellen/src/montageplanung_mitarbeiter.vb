@@ -152,11 +152,11 @@ Inherits altatec.MVVM.EntitieBase
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim insert As Boolean = altatec.Database.MySql.existsRecord("montageplanung_mitarbeiter", "Nummer", Me.Nummer, Nothing)
+        Dim insert As Boolean = altatec.Database.MySql.existsRecord("montageplanung_mitarbeiter", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If insert = False And AnlegenWennNeu = True Then 'insert
-            If Nummer = -1 Then Nummer = (New altatec.Database.Database).ZählerID("montageplanung_mitarbeiter")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("montageplanung_mitarbeiter")
             sSQL = "INSERT INTO montageplanung_mitarbeiter(Nummer, User, MontageTermin, CheckJN) VALUES (" & Nummer & ", '" & MySqlHelper.EscapeString(If(User, String.Empty)) & "', " & MontageTermin & ", " & CheckJN & ");"
         Else 'update
             sSQL = "UPDATE montageplanung_mitarbeiter SET Nummer = " & Nummer & _

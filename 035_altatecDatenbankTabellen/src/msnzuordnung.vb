@@ -169,11 +169,11 @@ Inherits altatec.MVVM.EntitieBase
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim insert As Boolean = altatec.Database.MySql.existsRecord("msnzuordnung", "Nummer", Me.Nummer, Nothing)
+        Dim insert As Boolean = altatec.Database.MySql.existsRecord("msnzuordnung", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If insert = False And AnlegenWennNeu = True Then 'insert
-            If Nummer = -1 Then Nummer = (New altatec.Database.Database).ZählerID("msnzuordnung")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("msnzuordnung")
             sSQL = "INSERT INTO msnzuordnung(Nummer, MSN, MSNEMISNummer, MSNName, Computer) VALUES (" & Nummer & ", '" & MySqlHelper.EscapeString(If(MSN, String.Empty)) & "', " & MSNEMISNummer & ", '" & MySqlHelper.EscapeString(If(MSNName, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(Computer, String.Empty)) & "');"
         Else 'update
             sSQL = "UPDATE msnzuordnung SET Nummer = " & Nummer & _

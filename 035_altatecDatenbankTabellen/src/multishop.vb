@@ -325,13 +325,13 @@ Public Class multishop
     Function Update(ByVal AnlegenWennNeu As Boolean, _
                               ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim ThisExist As Boolean = altatec.Database.MySql.existsRecord("multishop", "Nummer", Nummer)
+        Dim ThisExist As Boolean = altatec.Database.MySql.existsRecord("multishop", "Nummer", Nummer, Datenbank)
 
         Dim szSQL As String = String.Empty
 
         If Not ThisExist And AnlegenWennNeu Then
             'Das Datenobjekt wurde in der Datenbank nicht gefunden (anhand der ID) und soll angelegt werden
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("multishop")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("multishop")
 
             szSQL = "INSERT INTO multishop(Nummer, TabellenID, TabellenName, Shop1, Shop2, Shop3, Shop4, Shop5, Shop6, Shop7, Shop8, Shop9, Shop10, TimeStamp) VALUES (" & _
                          Nummer & ", " & _

@@ -206,13 +206,13 @@ Public Class nebenadressen
     Function Update(ByVal AnlegenWennNeu As Boolean, _
                               ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim ThisExist As Boolean = altatec.Database.MySql.existsRecord("nebenadressen", "Nummer", Nummer)
+        Dim ThisExist As Boolean = altatec.Database.MySql.existsRecord("nebenadressen", "Nummer", Nummer, Datenbank)
 
         Dim szSQL As String = String.Empty
 
         If Not ThisExist And AnlegenWennNeu Then
             'Das Datenobjekt wurde in der Datenbank nicht gefunden (anhand der ID) und soll angelegt werden
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("nebenadressen")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("nebenadressen")
 
             szSQL = "INSERT INTO nebenadressen(Nummer, ALTATECNummer, ALTATECNummerNAdr, Bezeichnung, BezeichnungHoch, Bemerkung) VALUES (" & _
                          Nummer & ", " & _

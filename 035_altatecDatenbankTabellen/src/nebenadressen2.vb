@@ -265,12 +265,12 @@ Public Class nebenadressen2
         Return back
     End Function
     Public Function Update(AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim existsRecord = altatec.Database.MySql.existsRecord("nebenadressen2", "Nummer", Me.Nummer, Nothing)
+        Dim existsRecord = altatec.Database.MySql.existsRecord("nebenadressen2", "Nummer", Me.Nummer, Datenbank)
         Dim sql As String = String.Empty
 
         If Not existsRecord And AnlegenWennNeu = True Then
 
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("nebenadressen2")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("nebenadressen2")
             sql = "INSERT INTO nebenadressen2(Nummer, ALTATECNummer, ALTATECNummerNAdr, Warengruppe1, Warengruppe2, Warengruppe3, Warengruppe4, Warengruppe5, Vertragsnummer, Anfangsdatum, Enddatum, Tage, AbgelaufenJN) VALUES (" _
                 & Nummer & ", " _
                 & ALTATECNummer & ", " _

@@ -212,11 +212,11 @@ Public Class packlistestruktur
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim NeuerSatz As Boolean = altatec.Database.MySql.existsRecord("packlistestruktur", "Nummer", Nummer, Nothing)
+        Dim NeuerSatz As Boolean = altatec.Database.MySql.existsRecord("packlistestruktur", "Nummer", Nummer, Datenbank)
         Dim sql As String = String.Empty
         Dim sMenge As String = Menge.ToString(Globalization.CultureInfo.InvariantCulture)
         If Not NeuerSatz And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("packlistestruktur")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("packlistestruktur")
             sql = "INSERT INTO packlistestruktur(Nummer, iAuftragsnummer, iArtikelnummer, Menge, Computername, ArtikelNummerDruck, SonstigesText1, Artikelbezeichnung) " & _
                     "VALUES (" & Nummer & ", " & iAuftragsnummer & ", " & iArtikelnummer & ", " & sMenge & ", '" & SqlText(Computername) & "', '" & SqlText(ArtikelNummerDruck) & "', '" & SqlText(SonstigesText1) & "', '" & SqlText(Artikelbezeichnung) & "');"
         Else

@@ -635,13 +635,13 @@ Public Class pakopf
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim ExistRecord As Boolean = altatec.Database.MySql.existsRecord("pakopf", "Nummer", Nummer, Nothing)
+        Dim ExistRecord As Boolean = altatec.Database.MySql.existsRecord("pakopf", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If ExistRecord = False And AnlegenWennNeu = True Then
 
             If Nummer = -1 Then
-                Nummer = (New altatec.Database.Database()).ZählerID("pakopf")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("pakopf")
             End If
 
             'INSERT

@@ -342,10 +342,10 @@ Public Class papos
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim Neu As Boolean = altatec.Database.MySql.existsRecord("papos", "Nummer", Me.Nummer, Nothing)
+        Dim Neu As Boolean = altatec.Database.MySql.existsRecord("papos", "Nummer", Me.Nummer, Datenbank)
         Dim sql As String = String.Empty
         If Not Neu And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New Database.Database().ZählerID("papos")
+            If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database()).ZählerID("papos")
             sql = "INSERT INTO papos(" & _
                   "Nummer, " & _
                   "InternePANummer, " & _

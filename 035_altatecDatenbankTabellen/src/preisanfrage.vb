@@ -290,14 +290,14 @@ Public Class preisanfrage
 		''' dieser angelegt werden, .</param>
 		Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
 
-			Dim bExists As Boolean = altatec.Database.MySql.existsRecord("preisanfrage", "Nummer", Nummer, Nothing)
+			Dim bExists As Boolean = altatec.Database.MySql.existsRecord("preisanfrage", "Nummer", Nummer, Datenbank)
 			Dim sSQL As String = String.Empty
 
 			'wenn der Record nicht exisitert und angelegt werden soll
 			If Not bExists And AnlegenWennNeu Then
 				'wenn die nummer nicht festgelegt ist, aus dem Zähler beziehen
 				If Nummer = -1 Then
-					Nummer = New Database.Database().ZählerID("preisanfrage")
+					Nummer = If(Datenbank, New Database.Database()).ZählerID("preisanfrage")
 				End If
 				sSQL = "INSERT INTO preisanfrage(Nummer, Beschreibung, AngelegtAm, AngelegtVon, GeaendertAm, GeaendertVon, AbgeschlossenJN, TextVor, TextNach, ProjektNummer) VALUES (" & Nummer & ", '" & SqlText(Beschreibung) & "', '" & SqlText(AngelegtAm) & "', '" & SqlText(AngelegtVon) & "', '" & SqlText(GeaendertAm) & "', '" & SqlText(GeaendertVon) & "', " & AbgeschlossenJN & ", '" & SqlText(TextVor) & "', '" & SqlText(TextNach) & "', '" & SqlText(ProjektNummer) & "');"
 			Else

@@ -382,7 +382,7 @@ Public Class preisanfrageposartikel
         If bAnlegen = False And AnlegenWennNeu = True Then
             'Neuer Datensatz
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("preisanfrageposartikel")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("preisanfrageposartikel")
             End If
             anweisung = "INSERT INTO preisanfrageposartikel(Nummer, PreisanfrageNummer, ArtikelNummerIntern, ArtikelNummerKunde, ArtikelBezeichnung, Menge, Mengeneinheit, AngelegtAm, AngelegtVon, AngebotsKopfnummer, AngebotsPOSnummer, BestellKopfNummer, BestellPOSNummer, EKPreis, ArtikelnummerLieferant) VALUES (" & Nummer & ", " & PreisanfrageNummer & ", " & ArtikelNummerIntern & ", '" & SqlText(ArtikelNummerKunde) & "', '" & SqlText(ArtikelBezeichnung) & "', '" & SqlText(Menge) & "', '" & SqlText(Mengeneinheit) & "', '" & SqlText(AngelegtAm) & "', '" & SqlText(AngelegtVon) & "', " & AngebotsKopfnummer & ", " & AngebotsPOSnummer & ", " & BestellKopfNummer & ", " & BestellPOSNummer & ", '" & SqlText(EKPreis) & "', '" & SqlText(ArtikelnummerLieferant) & "');"
         Else

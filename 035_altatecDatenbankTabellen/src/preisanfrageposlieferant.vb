@@ -400,7 +400,7 @@ Public Class preisanfrageposlieferant
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
         'Bool zur Prüfung ob Datensatz bereits existiert
-        Dim schonVorhanden As Boolean = altatec.Database.MySql.existsRecord("preisanfrageposlieferant", "Nummer", Me.Nummer, Nothing)
+        Dim schonVorhanden As Boolean = altatec.Database.MySql.existsRecord("preisanfrageposlieferant", "Nummer", Me.Nummer, Datenbank)
 
         'String mit SQL-Update Statement erzeugen
         Dim sql_insert As String = String.Empty
@@ -409,7 +409,7 @@ Public Class preisanfrageposlieferant
         If schonVorhanden = False And AnlegenWennNeu Then
 
             If Me.Nummer = -1 Then
-                Me.Nummer = New Database.Database().ZählerID("preisanfrageposlieferant")
+                Me.Nummer = If(Datenbank, New Database.Database()).ZählerID("preisanfrageposlieferant")
             End If
 
             sql_insert = "INSERT INTO preisanfrageposlieferant(Nummer, PreisanfrageNummer, ALTATECNummer, Anrede, Adresse, Email, Telefax, AngelegtAm, AngelegtVon, BestellKopfNummer, BestellPOSNummer, Telefon, ASPNummer) VALUES (" & CStr(Me.Nummer) & ", " & CStr(Me.PreisanfrageNummer) & ", " & CStr(Me.ALTATECNummer) & ", '" & SqlText(Me.Anrede) & "', '" & SqlText(Me.Adresse) & "', '" & SqlText(Me.Email) & "', '" & SqlText(Me.Telefax) & "', '" & SqlText(Me.AngelegtAm) & "', '" & SqlText(Me.AngelegtVon) & "', " & CStr(Me.BestellKopfNummer) & ", " & CStr(Me.BestellPOSNummer) & ", '" & SqlText(Me.Telefon) & "', " & CStr(Me.ASPNummer) & ");"

@@ -253,7 +253,7 @@ Public Class preisanfragezusatztext
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
         'Bool zur Prüfung ob Datensatz bereits existiert
-        Dim schonVorhanden As Boolean = altatec.Database.MySql.existsRecord("preisanfragezusatztext", "Nummer", Me.Nummer, Nothing)
+        Dim schonVorhanden As Boolean = altatec.Database.MySql.existsRecord("preisanfragezusatztext", "Nummer", Me.Nummer, Datenbank)
 
         'String mit SQL-Update Statement erzeugen
         Dim sql_insert As String = String.Empty
@@ -262,7 +262,7 @@ Public Class preisanfragezusatztext
         If schonVorhanden = False And AnlegenWennNeu Then
 
             If Me.Nummer = -1 Then
-                Me.Nummer = New Database.Database().ZählerID("preisanfragezusatztext")
+                Me.Nummer = If(Datenbank, New Database.Database()).ZählerID("preisanfragezusatztext")
             End If
 
             sql_insert = "INSERT INTO preisanfragezusatztext(Nummer, IPosNr, ZText1, ZText2, ZText3, ZText4) VALUES (" & CStr(Me.Nummer) & ", " & CStr(Me.IPosNr) & ", '" & SqlText(Me.ZText1) & "', '" & SqlText(Me.ZText2) & "', '" & SqlText(Me.ZText3) & "', '" & SqlText(Me.ZText4) & "');"

@@ -140,11 +140,11 @@ Public Class programmzuordnung
 	End Function
 
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-		Dim Existiert As Boolean = altatec.Database.MySql.existsRecord("programmzuordnung", "Nummer", Nummer)
+		Dim Existiert As Boolean = altatec.Database.MySql.existsRecord("programmzuordnung", "Nummer", Nummer, Datenbank)
 
 	Dim update_query As String = String.Empty
 	If Not Existiert And AnlegenWennNeu Then
-		If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("programmzuordnung")
+		If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("programmzuordnung")
 		update_query = "INSERT INTO programmzuordnung(Nummer, ProgrammName, Programmendung, ComputerName) VALUES (" & Nummer & ", " & "'" & EscapeSql(ProgrammName) & "', " & "'" & EscapeSql(Programmendung) & "', " & "'" & EscapeSql(ComputerName) & "');"
 	Else
 		update_query = "UPDATE programmzuordnung " & _

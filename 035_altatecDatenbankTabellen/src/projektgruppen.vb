@@ -1153,12 +1153,12 @@ Public Class projektgruppen
 	End Function
 
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-		Dim NummernkreisErhoehen As Boolean = existsRecord("projektgruppen", "Nummer", Me.Nummer, Nothing)
+		Dim NummernkreisErhoehen As Boolean = existsRecord("projektgruppen", "Nummer", Me.Nummer, Datenbank)
 		Dim sSQL As String = String.Empty
 		
 		If NummernkreisErhoehen = False And AnlegenWennNeu = True
 			If Me.Nummer = -1
-				Me.Nummer = New altatec.Database.Database().ZählerID("projektgruppen")
+				Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("projektgruppen")
 			End If
 			sSQL = "INSERT INTO projektgruppen(" & _
 				"Nummer, " & _

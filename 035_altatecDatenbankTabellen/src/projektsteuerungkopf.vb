@@ -419,7 +419,7 @@ Public Class projektsteuerungkopf
         Dim isNew As Boolean = altatec.Database.MySql.existsRecord("projektsteuerungkopf", "Nummer", Me.Nummer, Datenbank)
         Dim sqlString As String = String.Empty
         If Not isNew And AnlegenWennNeu Then
-            If Me.Nummer = -1 Then Me.Nummer = New altatec.Database.Database().ZählerID("projektsteuerungkopf")
+            If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("projektsteuerungkopf")
             sqlString = "INSERT INTO projektsteuerungkopf(" _
              & "Nummer, " _
              & "Projektnummer, " _

@@ -184,10 +184,10 @@ End Function
 
 Public Function Update(AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-Dim IstNeu As Boolean = altatec.Database.MySql.existsRecord("projektsteuerungpos_zeiten", "ID", Me.ID, Nothing)
+Dim IstNeu As Boolean = altatec.Database.MySql.existsRecord("projektsteuerungpos_zeiten", "ID", Me.ID, Datenbank)
 Dim sSQL As String = string.Empty
 If IstNeu = False And AnlegenWennNeu Then
-If Me.ID = -1 Then Me.ID = New altatec.Database.Database().ZählerID("projektsteuerungpos_zeiten")
+If Me.ID = -1 Then Me.ID = If(Datenbank, New altatec.Database.Database()).ZählerID("projektsteuerungpos_zeiten")
 
 sSQL = "INSERT INTO projektsteuerungpos_zeiten(ID, PSKopf, PSPos, Phase, Beginn, Ende) VALUES (" & Me.ID & ", " & Me.PSKopf & ", " & Me.PSPos & ", '" & MySqlHelper.EscapeString(If(Me.Phase, "")) & "', '" & SqlDatum(Me.Beginn) & "', '" & SqlDatum(Me.Ende) & "');"
 Else

@@ -150,10 +150,10 @@ End Function
 
 Public Function Update(AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-Dim IstNeu As Boolean = altatec.Database.MySql.existsRecord("projektsteuerungteilnehmer", "Nummer", Me.Nummer, Nothing)
+Dim IstNeu As Boolean = altatec.Database.MySql.existsRecord("projektsteuerungteilnehmer", "Nummer", Me.Nummer, Datenbank)
 Dim sSQL As String = string.Empty
 If IstNeu = False And AnlegenWennNeu Then
-If Me.Nummer = -1 Then Me.Nummer = New altatec.Database.Database().ZählerID("projektsteuerungteilnehmer")
+If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("projektsteuerungteilnehmer")
 
 sSQL = "INSERT INTO projektsteuerungteilnehmer(Nummer, KopfNummer, Anwender, JaNein) VALUES (" & Me.Nummer & ", " & Me.KopfNummer & ", '" & MySqlHelper.EscapeString(If(Me.Anwender, "")) & "', " & Me.JaNein & ");"
 Else

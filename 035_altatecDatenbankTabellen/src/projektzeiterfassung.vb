@@ -735,7 +735,7 @@ Public Class projektzeiterfassung
     Dim Rows As Boolean = altatec.Database.MySql.existsRecord("projektzeiterfassung", "Nummer", Nummer, Datenbank)
     Dim sSQL As String = String.Empty
     If Rows = False And AnlegenWennNeu Then
-      If Nummer = -1 Then Nummer = New Database.Database().ZählerID("projektzeiterfassung")
+      If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database()).ZählerID("projektzeiterfassung")
       sSQL = "INSERT INTO projektzeiterfassung(Nummer, Datum, Von, Bis, Minuten, Anwender, Projektnummer, Projekt, Tätigkeit, Kategorie, Bemerkung, BerechnenJN, Ue47, Ue48, Ue49, Ue50, ALTATECNummer, FB, ProjektnummerNeu, Auftragsnummer, Stundenlohn, Lohnkosten, Pause, Bearbeiter, ASP, Tätigkeitskategorie, Berechnen, Aufschlag, Andrucken, TicketNummer, AuftragsPos, AuftragsPosNummer) " &
              "VALUES (" & Nummer & ", '" & SqlDatum(Datum) & "', '" & SqlText(Von) & "', '" & SqlText(Bis) & "', " & Minuten & ", '" & SqlText(Anwender) & "', '" & SqlText(Projektnummer) & "', '" & SqlText(Projekt) & "', '" & SqlText(Tätigkeit) & "', '" & SqlText(Kategorie) & "', '" & SqlText(Bemerkung) & "', " & BerechnenJN & ", " & Ue47 & ", " & Ue48 & ", " & Ue49 & ", " & Ue50 & ", " & ALTATECNummer & ", '" & SqlText(FB) & "', '" & SqlText(ProjektnummerNeu) & "', " & Auftragsnummer & ", " & SqlZahl(Stundenlohn) & ", " & SqlZahl(Lohnkosten) & ", " & SqlZahl(Pause) & ", '" & SqlText(Bearbeiter) & "', '" & SqlText(ASP) & "', '" & SqlText(Tätigkeitskategorie) & "', '" & SqlText(Berechnen) & "', '" & SqlText(Aufschlag) & "', '" & SqlText(Andrucken) & "', " & TicketNummer & ", '" & SqlText(AuftragsPos) & "', " & AuftragsPosNummer & ");"
     Else

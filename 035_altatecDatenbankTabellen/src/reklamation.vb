@@ -581,12 +581,12 @@ Public Class reklamation
     End Function
     
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim fExists As Boolean = existsRecord("reklamation", "Nummer", Me.Nummer, Nothing)
+        Dim fExists As Boolean = existsRecord("reklamation", "Nummer", Me.Nummer, Datenbank)
         Dim strSQL As String = String.Empty
 
         If Not fExists And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("reklamation")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("reklamation")
             End If
             strSQL = "INSERT INTO reklamation(" &
             "Nummer, ArtikelnummerIntern, ArtikelnummerKunde, ArtikelnummerLieferant, Geändert_Von, Geändert_Am, Angelegt_Von, Angelegt_Am, Kundennummer, Kundenanschrift, Kundenanrede, Lieferantennummer, Lieferantenanschrift, Lieferantenanrede, LieferantenKundennummer, Menge, Mengeneinheit, Artikelbezeichnung, Bemerkungen, Ausdruck, ZurückKunde, VersandLieferant, ZurückLieferant, VersandKunde, Zusatzbemerkungen, Abgeschlossen, LieferscheinLieferant, LieferscheinKunde, Seriennummer, RMANummer, Rechnungsnummer, Lieferscheinnummer, Lieferdatum, WareneingangKunde, Status, FirmaNr" & _

@@ -352,11 +352,11 @@ End Function
 
 public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 
-Dim neu = Not altatec.Database.MySql.existsRecord("rma_ersatzartikel", "Nummer", Nummer, Nothing)
+Dim neu = Not altatec.Database.MySql.existsRecord("rma_ersatzartikel", "Nummer", Nummer, Datenbank)
 Dim SQL As String = String.Empty
 
 if neu and AnlegenWennNeu then
-If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("rma_ersatzartikel")
+If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("rma_ersatzartikel")
 
 SQL = "INSERT INTO rma_ersatzartikel(" & _
 "Nummer, RmaPosNummer, InterneArtikelNummer, ArtikelNummerKunde, ArtikelBezeichnung, Seriennummer, Menge, Mengeneinheit, Angelegt_Am, Angelegt_Von, Geaendert_Am, Geaendert_Von" & _ 

@@ -548,11 +548,11 @@ Public Class rma_kopf
 	''' <param name="AnlegenWennNeu">Wenn False wird versucht die Daten upzudaten auch wenn der Datensatz nicht vorhanden ist</param>
 	''' <returns>Boolean</returns>
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-		Dim isNeu As Boolean = altatec.Database.MySql.existsRecord("rma_kopf", "Nummer", Me.Nummer, Nothing)
+		Dim isNeu As Boolean = altatec.Database.MySql.existsRecord("rma_kopf", "Nummer", Me.Nummer, Datenbank)
 		Dim sSqlString As String = String.Empty
 		If isNeu = False And AnlegenWennNeu = True Then
 			If Me.Nummer = -1 Then
-				Dim DataBase As New altatec.Database.Database
+				Dim DataBase As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
 				Me.Nummer = DataBase.ZählerID("rma_kopf")
 			End If
 

@@ -1251,11 +1251,11 @@ Private Shared Function SqlText(ByVal value As String) As String
 End Function
 
 Public  Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) as Boolean
-    Dim bExists As Boolean = altatec.Database.MySql.existsRecord("rma_pos", "Nummer", Nummer, Nothing)
+    Dim bExists As Boolean = altatec.Database.MySql.existsRecord("rma_pos", "Nummer", Nummer, Datenbank)
     Dim Statment As String = String.empty
     If Not bExists And AnlegenWennNeu Then 'Neuen Datensatz einfügen
         If Nummer = -1 Then
-            Dim db As New altatec.Database.Database
+            Dim db As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
             Nummer = db.ZählerID("rma_pos")
         End If
         Statment = "INSERT INTO rma_pos(Nummer, RmaKopfNummer, RmaNummer, ALTATECNummerKunde, ASPNummer, Artikelnummer, " & _

@@ -486,12 +486,12 @@ Public Class rohstoffe
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
-        Dim exists As Boolean = existsRecord("rohstoffe", "Nummer", Nummer, Nothing)
+        Dim exists As Boolean = existsRecord("rohstoffe", "Nummer", Nummer, Datenbank)
         Dim Commandstring As String = String.Empty
 
         If exists = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("rohstoffe")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("rohstoffe")
             End If
             Commandstring = "INSERT INTO rohstoffe(Nummer, iArtikelNummer, dMenge, AngelegtAm, AngelegtVon, GeaendertAm, GeaendertVon, dTMenge, dTBreite, dTStaerke, dTLaenge, Bestellnummer, Bestelldatum, ALTATECNummer, Lieferant, dQM, GeloeschtAm, GeloeschtVon, dEK, Rohstoffe, GedrucktJN) VALUES (" & Nummer & ", " & iArtikelNummer & ", " & SqlZahl(dMenge) & ", '" & SqlText(AngelegtAm) & "', '" & SqlText(AngelegtVon) & "', '" & SqlText(GeaendertAm) & "', '" & SqlText(GeaendertVon) & "', " & SqlZahl(dTMenge) & ", " & SqlZahl(dTBreite) & ", " & SqlZahl(dTStaerke) & ", " & SqlZahl(dTLaenge) & ", " & Bestellnummer & ", '" & SqlText(Bestelldatum) & "', " & ALTATECNummer & ", '" & SqlText(Lieferant) & "', " & SqlZahl(dQM) & ", '" & SqlText(GeloeschtAm) & "', '" & SqlText(GeloeschtVon) & "', " & SqlZahl(dEK) & ", " & Rohstoffe & ", " & GedrucktJN & ");"
         Else

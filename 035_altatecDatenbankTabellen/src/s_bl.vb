@@ -135,11 +135,11 @@ Public Class s_bl
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("s_bl", "Nummer", Me.Nummer, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("s_bl", "Nummer", Me.Nummer, Datenbank)
         Dim myStatement As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
-                Me.Nummer = (New altatec.Database.Database).ZählerID("s_bl")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("s_bl")
             End If
             myStatement = "INSERT INTO s_bl(Nummer, PLZ, Bundesland, Land) " &
             "VALUES (" & Me.Nummer & ", '" & SqlText(Me.PLZ) & "', " & Me.Bundesland & ", '" & SqlText(Me.Land) & "');"

@@ -120,11 +120,11 @@ Public Class s_bl2
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("s_bl2", "Nummer", Me.Nummer, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("s_bl2", "Nummer", Me.Nummer, Datenbank)
         Dim myStatement As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
-                Me.Nummer = (New altatec.Database.Database).ZählerID("")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("")
             End If
             myStatement = "INSERT INTO s_bl2(Nummer, Bundesland, Land) " &
             "VALUES (" & Me.Nummer & ", '" & SqlText(Me.Bundesland) & "', '" & SqlText(Me.Land) & "');"

@@ -194,13 +194,13 @@ Public Class s_fftermine
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim b_exists As Boolean = altatec.Database.MySql.existsRecord("s_fftermine", "ID", CType(ID, Int32))
+        Dim b_exists As Boolean = altatec.Database.MySql.existsRecord("s_fftermine", "ID", CType(ID, Int32), Datenbank)
 
         Dim SQL As String = String.Empty
 
         If b_exists = False And AnlegenWennNeu = True Then
 
-            If ID = -1 Then ID = New altatec.Database.Database().ZählerID("s_fftermine")
+            If ID = -1 Then ID = If(Datenbank, New altatec.Database.Database()).ZählerID("s_fftermine")
 
             SQL = "INSERT INTO s_fftermine(ID, bundesland, jahr, beschreibung, datum, typ) VALUES (" & ID & ", '" & MySqlHelper.EscapeString(If(bundesland, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(jahr, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(beschreibung, String.Empty)) & "', '" & SqlDatum(datum) & "', " & typ & ");"
 

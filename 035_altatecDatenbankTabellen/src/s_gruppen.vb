@@ -130,13 +130,13 @@ Public Class s_gruppen
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim b_exists As Boolean = altatec.Database.MySql.existsRecord("s_gruppen", "Nummer", CType(Nummer, Int32))
+        Dim b_exists As Boolean = altatec.Database.MySql.existsRecord("s_gruppen", "Nummer", CType(Nummer, Int32), Datenbank)
 
         Dim SQL As String = String.Empty
 
         If b_exists = False And AnlegenWennNeu = True Then
 
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("s_gruppen")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("s_gruppen")
 
             SQL = "INSERT INTO s_gruppen(Nummer, Gruppe) VALUES (" & Nummer & ", '" & MySqlHelper.EscapeString(If(Gruppe, String.Empty)) & "');"
 

@@ -194,13 +194,13 @@ Public Class s_menue
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim b_exists As Boolean = altatec.Database.MySql.existsRecord("s_menue", "User", CType(User, Int32))
+        Dim b_exists As Boolean = altatec.Database.MySql.existsRecord("s_menue", "User", CType(User, Int32), Datenbank)
 
         Dim SQL As String = String.Empty
 
         If b_exists = False And AnlegenWennNeu = True Then
 
-            If User = -1 Then User = New altatec.Database.Database().ZählerID("s_menue")
+            If User = -1 Then User = If(Datenbank, New altatec.Database.Database()).ZählerID("s_menue")
 
             SQL = "INSERT INTO s_menue(User, Menue, Menuepunkt, Favorit, Aktiv, Hauptmenue) VALUES ('" & MySqlHelper.EscapeString(If(User, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(Menue, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(Menuepunkt, String.Empty)) & "', " & Favorit & ", " & Aktiv & ", " & Hauptmenue & ");"
 

@@ -143,11 +143,11 @@ Public Class s_plz
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
         Dim result As Boolean
-        Dim exists = altatec.Database.MySql.existsRecord("s_plz", "Nummer", Nummer)
+        Dim exists = altatec.Database.MySql.existsRecord("s_plz", "Nummer", Nummer, Datenbank)
         Dim sql As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("s_plz")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("s_plz")
             End If
             sql = "INSERT INTO s_plz(Nummer, NeuePLZ, Stadt, Stadtteil, Land) VALUES (" & Nummer & ", '" & SqlText(NeuePLZ) & "', '" & SqlText(Stadt) & "', '" & SqlText(Stadtteil) & "', '" & SqlText(Land) & "');"
         Else

@@ -101,11 +101,11 @@ Public Class s_region
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
         Dim result As Boolean
-        Dim exists = altatec.Database.MySql.existsRecord("s_region", "Nummer", Nummer)
+        Dim exists = altatec.Database.MySql.existsRecord("s_region", "Nummer", Nummer, Datenbank)
         Dim sql As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("s_region")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("s_region")
             End If
             sql = "INSERT INTO s_region(Nummer, Bundesland) VALUES (" & Nummer & ", '" & SqlText(Bundesland) & "');"
         Else

@@ -186,11 +186,11 @@ Public Class s_spesen
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
         Dim result As Boolean
-        Dim exists = altatec.Database.MySql.existsRecord("s_spesen", "Nummer", Nummer)
+        Dim exists = altatec.Database.MySql.existsRecord("s_spesen", "Nummer", Nummer, Datenbank)
         Dim sql As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("s_spesen")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("s_spesen")
             End If
             sql = "INSERT INTO s_spesen(Nummer, Land, Zahl24std, Zahl14std, Zahl8std, Nacht, AbzugEUR, AbzugProzent) VALUES (" & Nummer & ", '" & SqlText(Land) & "', " & SqlZahl(Zahl24std) & ", " & SqlZahl(Zahl14std) & ", " & SqlZahl(Zahl8std) & ", " & SqlZahl(Nacht) & ", " & SqlZahl(AbzugEUR) & ", " & SqlZahl(AbzugProzent) & ");"
         Else

@@ -8,13 +8,13 @@ Partial Public Class s_user
     Inherits altatec.MVVM.EntitieBase
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim record = altatec.Database.MySql.existsRecord("s_user", "Nummer", Nummer)
+        Dim record = altatec.Database.MySql.existsRecord("s_user", "Nummer", Nummer, Datenbank)
         Dim sCommand = String.Empty
         Dim esc As Func(Of String, String) = Function(s) MySqlHelper.EscapeString(If(s, String.Empty))
 
         If record = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
-                Me.Nummer = New Database.Database().ZählerID("s_user")
+                Me.Nummer = If(Datenbank, New Database.Database()).ZählerID("s_user")
             End If
 
 

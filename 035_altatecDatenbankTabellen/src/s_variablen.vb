@@ -271,11 +271,11 @@ Public Class s_variablen
     ''' <returns>True, wenn der Befehl Datensätze geändert hat</returns>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
-        Dim Exists As Boolean = altatec.Database.MySql.existsRecord("s_variablen", "Nummer", Me.Nummer, Nothing)
+        Dim Exists As Boolean = altatec.Database.MySql.existsRecord("s_variablen", "Nummer", Me.Nummer, Datenbank)
         Dim SQL As String = String.Empty
 
         If Exists = False And AnlegenWennNeu = True Then
-            If Me.Nummer = -1 Then Me.Nummer = New Database.Database().ZählerID("s_variablen")
+            If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New Database.Database()).ZählerID("s_variablen")
             SQL = "INSERT INTO s_variablen(Nummer, Name, Wert, StandardWert, Beschreibung, ComputerKonf, Computername, WertM) VALUES (" &
                   Me.Nummer & ", '" &
                   SqlText(Me.Name) & "', '" &

@@ -166,11 +166,11 @@ Public Class s_vornamen
     ''' <returns>True, wenn der Befehl Datensätze geändert hat</returns>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
-        Dim Exists As Boolean = altatec.Database.MySql.existsRecord("s_vornamen", "Nummer", Me.Nummer, Nothing)
+        Dim Exists As Boolean = altatec.Database.MySql.existsRecord("s_vornamen", "Nummer", Me.Nummer, Datenbank)
         Dim SQL As String = String.Empty
 
         If Exists = False And AnlegenWennNeu = True Then
-            If Me.Nummer = -1 Then Me.Nummer = New Database.Database().ZählerID("s_vornamen")
+            If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New Database.Database()).ZählerID("s_vornamen")
             SQL = "INSERT INTO s_vornamen(Nummer, Vorname, W_M) VALUES (" &
                   Me.Nummer & ", '" &
                   SqlText(Me.Vorname) & "', '" &

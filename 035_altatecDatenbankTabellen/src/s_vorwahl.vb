@@ -187,11 +187,11 @@ Public Class s_vorwahl
     ''' <returns>True, wenn der Befehl Datensätze geändert hat</returns>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
-        Dim Exists As Boolean = altatec.Database.MySql.existsRecord("s_vorwahl", "Nummer", Me.Nummer, Nothing)
+        Dim Exists As Boolean = altatec.Database.MySql.existsRecord("s_vorwahl", "Nummer", Me.Nummer, Datenbank)
         Dim SQL As String = String.Empty
 
         If Exists = False And AnlegenWennNeu = True Then
-            If Me.Nummer = -1 Then Me.Nummer = New Database.Database().ZählerID("s_vorwahl")
+            If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New Database.Database()).ZählerID("s_vorwahl")
             SQL = "INSERT INTO s_vorwahl(Nummer, PLZ, Ort, Vorwahl) VALUES (" &
                   Me.Nummer & ", '" &
                   SqlText(Me.PLZ) & "', '" &

@@ -139,7 +139,7 @@ Public Class s_vorwahl_ort
         SQL = String.Empty
         If (Not Vorhanden) And AnlegenWennNeu Then 'Wenn Datensatz nicht vorhanden, und anlegen erlaubt
             'Neue ID vergeben, wenn noch nicht gesetzt
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("s_vorwahl_ort")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("s_vorwahl_ort")
             'Insert
             SQL = "INSERT INTO s_vorwahl_ort(Nummer, Vorwahl, Ort) VALUES (" &
             Nummer & ", " & "'" & Maskieren(Vorwahl) & "'" & ", " & "'" & Maskieren(Ort) & "'" & ");"

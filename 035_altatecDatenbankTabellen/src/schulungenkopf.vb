@@ -460,11 +460,11 @@ Public Class schulungenkopf
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
         Dim sSQLCommand As String = String.Empty
-        Dim bExists As Boolean = altatec.Database.MySql.existsRecord("schulungenkopf", "Nummer", Me.Nummer, Nothing)
+        Dim bExists As Boolean = altatec.Database.MySql.existsRecord("schulungenkopf", "Nummer", Me.Nummer, Datenbank)
         'Prüfen, ob Insert oder Update ausgeführt werden muss.
         If bExists = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
-                Me.Nummer = New altatec.Database.Database().ZählerID("schulungenkopf")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("schulungenkopf")
             End If
             sSQLCommand = "INSERT INTO schulungenkopf(Nummer, Leiter, Datum, Von, Bis, PauseVon, PauseBis, Ort, Thema, Beschreibung, Kosten, AngelegtAm, AngelegtVon, GeändertAm, GeändertVon, InterneBemerkung, Veranstaltungsart, AnzTeilnehmer) VALUES (" & Nummer & ", '" & EscapeSql(Leiter) & "', '" & SqlDatum(Datum) & "', '" & EscapeSql(Von) & "', '" & EscapeSql(Bis) & "', '" & EscapeSql(PauseVon) & "', '" & EscapeSql(PauseBis) & "', '" & EscapeSql(Ort) & "', '" & EscapeSql(Thema) & "', '" & EscapeSql(Beschreibung) & "', '" & EscapeSql(Kosten) & "', '" & SqlDatum(AngelegtAm) & "', '" & EscapeSql(AngelegtVon) & "', '" & SqlDatum(GeändertAm) & "', '" & EscapeSql(GeändertVon) & "', '" & EscapeSql(InterneBemerkung) & "', '" & EscapeSql(Veranstaltungsart) & "', " & SqlZahl(AnzTeilnehmer) & ");"
             Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(sSQLCommand, Datenbank))

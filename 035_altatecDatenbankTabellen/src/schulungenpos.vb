@@ -463,11 +463,11 @@ End Sub
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim bVorhanden As Boolean = altatec.Database.MySql.existsRecord("schulungenpos", "Nummer", Nummer, Nothing)
+        Dim bVorhanden As Boolean = altatec.Database.MySql.existsRecord("schulungenpos", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
         If bVorhanden = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = (New altatec.Database.Database).ZählerID("schulungenpos")
+                Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("schulungenpos")
 
             End If
             sSQL = "INSERT INTO schulungenpos(Nummer, KopfNummer, ALTATECNummer, ASPNummer, Firma, ASPName, Telefon, Telefax, Email, BezahltJN, ZusageJN, TeilgenommenJN, EinladungGesendetJN, AngelegtAm, AngelegtVon, GeändertAm, GeändertVon, InterneBemerkung, Teilnahmebestätigung) VALUES (" & Nummer & ", " & KopfNummer & ", " & ALTATECNummer & ", " & ASPNummer & ", '" & SqlText(Firma) & "', '" & SqlText(ASPName) & "', '" & SqlText(Telefon) & "', '" & SqlText(Telefax) & "', '" & SqlText(Email) & "', " & BezahltJN & ", " & ZusageJN & ", " & TeilgenommenJN & ", " & EinladungGesendetJN & ", '" & SqlDatum(AngelegtAm) & "', '" & SqlText(AngelegtVon) & "', '" & SqlDatum(GeändertAm) & "', '" & SqlText(GeändertVon) & "', '" & SqlText(InterneBemerkung) & "', " & Teilnahmebestätigung & ");"

@@ -193,12 +193,12 @@ Public Class seriennummer_supportartikel
     ''' <param name="Datenbank">Database Object</param>
     ''' <returns>Boolean</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("seriennummer_supportartikel", "Nummer", Me.Nummer, Nothing)
+        Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("seriennummer_supportartikel", "Nummer", Me.Nummer, Datenbank)
         Dim strSQL As String = String.Empty
 
         If vorhanden = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Dim db As New altatec.Database.Database
+                Dim db As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
                 Nummer = db.ZählerID("seriennummer_supportartikel")
             End If
             strSQL = "INSERT INTO seriennummer_supportartikel(Nummer, InterneAuftragPosNummer, InterneArtikelNummer, Bemerkung, Seriennummer, Startdatum, Enddatum) VALUES (" & Nummer & ", " & InterneAuftragPosNummer & ", " & InterneArtikelNummer & ", '" & SqlText(Bemerkung) & "', '" & SqlText(Seriennummer) & "', '" & SqlDatum(Startdatum) & "', '" & SqlDatum(Enddatum) & "');"

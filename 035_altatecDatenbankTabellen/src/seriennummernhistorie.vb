@@ -223,12 +223,12 @@ Public Class seriennummernhistorie
     ''' <param name="Datenbank">Database Object</param>
     ''' <returns>Boolean</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("seriennummernhistorie", "Nummer", Me.Nummer, Nothing)
+        Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("seriennummernhistorie", "Nummer", Me.Nummer, Datenbank)
         Dim strSQL As String = String.Empty
 
         If vorhanden = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Dim db As New altatec.Database.Database
+                Dim db As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
                 Nummer = db.ZählerID("seriennummernhistorie")
             End If
             strSQL = "INSERT INTO seriennummernhistorie(Nummer, Seriennummer, Bemerkung, Datum, Anwender, ALTATECNummer, iArtikelNr, AufPosNummer, BestPosNummer) VALUES (" & Nummer & ", '" & SqlText(Seriennummer) & "', '" & SqlText(Bemerkung) & "', '" & SqlDatum(Datum) & "', '" & SqlText(Anwender) & "', " & ALTATECNummer & ", " & iArtikelNr & ", " & AufPosNummer & ", " & BestPosNummer & ");"

@@ -1189,13 +1189,13 @@ Public Class settings2
         Return MySqlHelper.EscapeString(value)
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim ex As Boolean = altatec.Database.MySql.existsRecord("settings2", "Nummer", Me.Nummer, Nothing)
+        Dim ex As Boolean = altatec.Database.MySql.existsRecord("settings2", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String
         sSQL = String.Empty
         If ex = False And AnlegenWennNeu = True Then
             'Insert
             If Nummer = -1 Then
-                Nummer = (New altatec.Database.Database).ZählerID("settings2")
+                Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("settings2")
             End If
             sSQL = "INSERT INTO settings2(Nummer, " &
 "FIBU_EmailAdresse, " &

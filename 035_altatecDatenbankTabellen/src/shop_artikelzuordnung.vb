@@ -160,10 +160,10 @@ Public Class shop_artikelzuordnung
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_artikelzuordnung", "ID", Me.ID, Nothing)
+        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_artikelzuordnung", "ID", Me.ID, Datenbank)
         Dim stmt As String = String.Empty
         If Not isNew And AnlegenWennNeu Then
-            If ID = -1 Then ID = New Database.Database().ZählerID("shop_artikelzuordnung")
+            If ID = -1 Then ID = If(Datenbank, New Database.Database()).ZählerID("shop_artikelzuordnung")
             stmt = String.Concat("INSERT INTO shop_artikelzuordnung(ID, WarengruppeID, KatalogID, ArtikelID, Mandant", ") VALUES (", ID, ", ", WarengruppeID, ", ", KatalogID, ", ", ArtikelID, ", ", Mandant, ");")
         Else
             stmt = String.Concat("UPDATE shop_artikelzuordnung SET ID = ", ID, ", WarengruppeID = ", WarengruppeID, ", KatalogID = ", KatalogID, ", ArtikelID = ", ArtikelID, ", Mandant = ", Mandant, " WHERE ID = ", ID, ";")

@@ -145,10 +145,10 @@ Public Class shop_kataloge
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_kataloge", "ID", Me.ID, Nothing)
+        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_kataloge", "ID", Me.ID, Datenbank)
         Dim stmt As String = String.Empty
         If Not isNew And AnlegenWennNeu Then
-            If ID = -1 Then ID = New Database.Database().ZählerID("shop_kataloge")
+            If ID = -1 Then ID = If(Datenbank, New Database.Database()).ZählerID("shop_kataloge")
             stmt = String.Concat("INSERT INTO shop_kataloge(ID, Name, Sort, Mandant", ") VALUES (", ID, ", '", MySqlHelper.EscapeString(If(Name, String.Empty)), "', ", Sort, ", ", Mandant, ");")
         Else
             stmt = String.Concat("UPDATE shop_kataloge SET ID = ", ID, ", Name = '", MySqlHelper.EscapeString(If(Name, String.Empty)), "', Sort = ", Sort, ", Mandant = ", Mandant, " WHERE ID = ", ID, ";")

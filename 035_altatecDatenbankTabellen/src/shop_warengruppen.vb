@@ -177,10 +177,10 @@ Public Class shop_warengruppen
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_warengruppen", "ID", Me.ID, Nothing)
+        Dim isNew As Boolean = altatec.Database.MySql.existsRecord("shop_warengruppen", "ID", Me.ID, Datenbank)
         Dim stmt As String = String.Empty
         If Not isNew And AnlegenWennNeu Then
-            If ID = -1 Then ID = New Database.Database().ZählerID("shop_warengruppen")
+            If ID = -1 Then ID = If(Datenbank, New Database.Database()).ZählerID("shop_warengruppen")
             stmt = String.Concat("INSERT INTO shop_warengruppen(ID, ParentID, KatalogID, Name, Sort, Mandant", ") VALUES (", ID, ", ", ParentID, ", ", KatalogID, ", '", MySqlHelper.EscapeString(If(Name, String.Empty)), "', ", Sort, ", ", Mandant, ");")
         Else
             stmt = String.Concat("UPDATE shop_warengruppen SET ID = ", ID, ", ParentID = ", ParentID, ", KatalogID = ", KatalogID, ", Name = '", MySqlHelper.EscapeString(If(Name, String.Empty)), "', Sort = ", Sort, ", Mandant = ", Mandant, " WHERE ID = ", ID, ";")

@@ -238,10 +238,10 @@ Public Class sms
         Return Wert.Replace("\", "\\").Replace("'", "''")
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim Neu As Boolean = altatec.Database.MySql.existsRecord("sms", "Nummer", Nummer, Nothing)
+        Dim Neu As Boolean = altatec.Database.MySql.existsRecord("sms", "Nummer", Nummer, Datenbank)
         Dim strUpdate As String = String.Empty
         If Not Neu And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("sms")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("sms")
             strUpdate = "INSERT INTO sms(Nummer, ALTATECNummer, Betreff, Uhrzeit, HandyNummer, Anwender, Status, ASPNummer, SMSAntwort, UserSMSUsername, UserSMSKennwort, Bestaetigung) VALUES (" & Nummer & ", " & ALTATECNummer & ", '" & SqlText(Betreff) & "', '" & SqlDatum(Uhrzeit) & "', '" & SqlText(HandyNummer) & "', '" & SqlText(Anwender) & "', '" & SqlText(Status) & "', " & ASPNummer & ", '" & SqlText(SMSAntwort) & "', '" & SqlText(UserSMSUsername) & "', '" & SqlText(UserSMSKennwort) & "', '" & SqlText(Bestaetigung) & "');"
         Else
             strUpdate = "UPDATE sms SET Nummer = " & Nummer & ", ALTATECNummer = " & ALTATECNummer & ", Betreff = '" & SqlText(Betreff) & "', Uhrzeit = '" & SqlDatum(Uhrzeit) & "', HandyNummer = '" & SqlText(HandyNummer) & "', Anwender = '" & SqlText(Anwender) & "', Status = '" & SqlText(Status) & "', ASPNummer = " & ASPNummer & ", SMSAntwort = '" & SqlText(SMSAntwort) & "', UserSMSUsername = '" & SqlText(UserSMSUsername) & "', UserSMSKennwort = '" & SqlText(UserSMSKennwort) & "', Bestaetigung = '" & SqlText(Bestaetigung) & "' WHERE Nummer = " & Nummer & ";"

@@ -362,11 +362,11 @@ Public Class spesen
     ''' <param name="Datenbank">Die Zieldatenbank</param>
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim existiert As Boolean = altatec.Database.MySql.existsRecord("spesen", "Nummer", Nummer, Nothing)
+        Dim existiert As Boolean = altatec.Database.MySql.existsRecord("spesen", "Nummer", Nummer, Datenbank)
         Dim sqlQuery As String = String.Empty
 
         If existiert = False And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("spesen")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("spesen")
             sqlQuery = "INSERT INTO spesen(Nummer, Datum, Von, Bis, Betrag, Ort, Kundennummer, Belegnummer, Belegart, Mitarbeiter, UebernachtungJN, FruehstueckJN, Land, dblUebernachtung, dblFruehstueck, dblFruehstueckProzent, Projektnummer, dblSpesen, dblFruehstueckWert, Gedruckt) VALUES (" & Nummer & ", '" & SqlDatum(Datum) & "', '" & SqlText(Von) & "', '" & SqlText(Bis) & "', " & SqlZahl(Betrag) & ", '" & SqlText(Ort) & "', " & Kundennummer & ", '" & SqlText(Belegnummer) & "', '" & SqlText(Belegart) & "', '" & SqlText(Mitarbeiter) & "', " & UebernachtungJN & ", " & FruehstueckJN & ", '" & SqlText(Land) & "', " & SqlZahl(dblUebernachtung) & ", " & SqlZahl(dblFruehstueck) & ", " & SqlZahl(dblFruehstueckProzent) & ", '" & SqlText(Projektnummer) & "', " & SqlZahl(dblSpesen) & ", " & SqlZahl(dblFruehstueckWert) & ", " & Gedruckt & ");"
         Else
             sqlQuery = "UPDATE spesen SET Nummer = " & Nummer & ", Datum = '" & SqlDatum(Datum) & "', Von = '" & SqlText(Von) & "', Bis = '" & SqlText(Bis) & "', Betrag = " & SqlZahl(Betrag) & ", Ort = '" & SqlText(Ort) & "', Kundennummer = " & Kundennummer & ", Belegnummer = '" & SqlText(Belegnummer) & "', Belegart = '" & SqlText(Belegart) & "', Mitarbeiter = '" & SqlText(Mitarbeiter) & "', UebernachtungJN = " & UebernachtungJN & ", FruehstueckJN = " & FruehstueckJN & ", Land = '" & SqlText(Land) & "', dblUebernachtung = " & SqlZahl(dblUebernachtung) & ", dblFruehstueck = " & SqlZahl(dblFruehstueck) & ", dblFruehstueckProzent = " & SqlZahl(dblFruehstueckProzent) & ", Projektnummer = '" & SqlText(Projektnummer) & "', dblSpesen = " & SqlZahl(dblSpesen) & ", dblFruehstueckWert = " & SqlZahl(dblFruehstueckWert) & ", Gedruckt = " & Gedruckt & " WHERE Nummer = " & Nummer & ";"

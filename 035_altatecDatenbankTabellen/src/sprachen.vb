@@ -264,10 +264,10 @@ Public Class sprachen
       Return ListtbSprachen
    End Function
    Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-      Dim bExists As Boolean = altatec.Database.MySql.existsRecord("sprachen", "Nummer", Nummer, Nothing)
+      Dim bExists As Boolean = altatec.Database.MySql.existsRecord("sprachen", "Nummer", Nummer, Datenbank)
       Dim sSql As String = String.Empty
       If Not bExists And AnlegenWennNeu Then
-         If Nummer = -1 Then Nummer = New Database.Database().ZählerID("sprachen")
+         If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database()).ZählerID("sprachen")
          sSql = "INSERT INTO sprachen(Nummer, Form, ControlName, ControlColumn, ControlIndex, CaptionDE, ToolTipDE, CaptionEN, ToolTipEN, SSDBGridJN, EXEProgramm, MsgBoxJN, UebersetztJN) VALUES (" & Nummer & ", '" & SqlText(Form) & "', '" & SqlText(ControlName) & "', '" & SqlText(ControlColumn) & "', " & ControlIndex & ", '" & SqlText(CaptionDE) & "', '" & SqlText(ToolTipDE) & "', '" & SqlText(CaptionEN) & "', '" & SqlText(ToolTipEN) & "', " & SSDBGridJN & ", '" & SqlText(EXEProgramm) & "', " & MsgBoxJN & ", " & UebersetztJN & ");"
       Else
          sSql = "UPDATE sprachen SET Nummer = " & Nummer & ", Form = '" & SqlText(Form) & "', ControlName = '" & SqlText(ControlName) & "', ControlColumn = '" & SqlText(ControlColumn) & "', ControlIndex = " & ControlIndex & ", CaptionDE = '" & SqlText(CaptionDE) & "', ToolTipDE = '" & SqlText(ToolTipDE) & "', CaptionEN = '" & SqlText(CaptionEN) & "', ToolTipEN = '" & SqlText(ToolTipEN) & "', SSDBGridJN = " & SSDBGridJN & ", EXEProgramm = '" & SqlText(EXEProgramm) & "', MsgBoxJN = " & MsgBoxJN & ", UebersetztJN = " & UebersetztJN & " WHERE Nummer = " & Nummer & ";"

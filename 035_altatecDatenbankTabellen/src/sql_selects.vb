@@ -114,10 +114,10 @@ Public Class sql_selects
       Return Listtbsql_selects
    End Function
    Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-      Dim bExists As Boolean = altatec.Database.MySql.existsRecord("sql_selects", "Nummer", Nummer, Nothing)
+      Dim bExists As Boolean = altatec.Database.MySql.existsRecord("sql_selects", "Nummer", Nummer, Datenbank)
       Dim sSql As String = String.Empty
       If Not bExists And AnlegenWennNeu Then
-         If Nummer = -1 Then Nummer = New Database.Database().ZählerID("sql_selects")
+         If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database()).ZählerID("sql_selects")
          sSql = "INSERT INTO sql_selects(Nummer, Beschreibung, SQL_Code) VALUES (" & Nummer & ", '" & SqlText(Beschreibung) & "', '" & SqlText(SQL_Code) & "');"
       Else
          sSql = "UPDATE sql_selects SET Nummer = " & Nummer & ", Beschreibung = '" & SqlText(Beschreibung) & "', SQL_Code = '" & SqlText(SQL_Code) & "' WHERE Nummer = " & Nummer & ";"

@@ -139,11 +139,11 @@ Public Class sql_selectsartikel
 	
 	''' <summary>Funktion zum speichern in die Datenbank.</summary>
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-		Dim existNummer As Boolean = altatec.Database.MySql.existsRecord("sql_selectsartikel", "Nummer", Me.Nummer, Nothing)
+		Dim existNummer As Boolean = altatec.Database.MySql.existsRecord("sql_selectsartikel", "Nummer", Me.Nummer, Datenbank)
 		Dim sQuery As String = String.Empty
 		If existNummer = False And AnlegenWennNeu = True Then
 			If Me.Nummer = -1 Then
-				Dim DB As New altatec.Database.Database
+				Dim DB As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
 				Me.Nummer = DB.ZählerID("sql_selectsartikel")
 			End If
 			sQuery = "INSERT INTO sql_selectsartikel(Nummer, Beschreibung, SQL_Code) VALUES (" & Nummer & ", '" & SqlText(Beschreibung) & "', '" & SqlText(SQL_Code) & "');"

@@ -253,11 +253,11 @@ Public Class staffelpreisewg
 	
 	''' <summary>Funktion zum speichern in die Datenbank.</summary>
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-		Dim existNummer As Boolean = altatec.Database.MySql.existsRecord("staffelpreisewg", "Nummer", Me.Nummer, Nothing)
+		Dim existNummer As Boolean = altatec.Database.MySql.existsRecord("staffelpreisewg", "Nummer", Me.Nummer, Datenbank)
 		Dim sQuery As String = String.Empty
 		If existNummer = False And AnlegenWennNeu = True Then
 			If Me.Nummer = -1 Then
-				Dim DB As New altatec.Database.Database
+				Dim DB As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
 				Me.Nummer = DB.ZählerID("staffelpreisewg")
 			End If
 			sQuery = "INSERT INTO staffelpreisewg(Nummer, Menge, Warengruppe, KdnArt1, KdnArt2, KdnArt3, KdnArt4, KdnArt5, KdnArt6) VALUES (" & Nummer & ", " & SqlZahl(Menge) & ", '" & SqlText(Warengruppe) & "', " & SqlZahl(KdnArt1) & ", " & SqlZahl(KdnArt2) & ", " & SqlZahl(KdnArt3) & ", " & SqlZahl(KdnArt4) & ", " & SqlZahl(KdnArt5) & ", " & SqlZahl(KdnArt6) & ");"

@@ -210,11 +210,11 @@ Public Class stammartikel
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim exists As Boolean = altatec.Database.MySql.existsRecord("stammartikel", "Nummer", Me.Nummer, Nothing)
+        Dim exists As Boolean = altatec.Database.MySql.existsRecord("stammartikel", "Nummer", Me.Nummer, Datenbank)
         Dim myStatement As String = String.Empty
         If exists = False And AnlegenWennNeu = True Then
             If Me.Nummer = -1 Then
-                Me.Nummer = (New altatec.Database.Database).ZählerID("stammartikel")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("stammartikel")
             End If
             myStatement = "INSERT INTO stammartikel(Nummer, StammArtikelNummer, TeilArtikelNummer, UnterartikelMenge, POS, Bemerkung, ArtbezTEMP, EK, dblEK) " &
             "VALUES (" & Me.Nummer & ", " & Me.StammArtikelNummer & ", " & Me.TeilArtikelNummer & ", " & SqlZahl(Me.UnterartikelMenge) & ", '" & SqlText(Me.POS) & "', '" & SqlText(Me.Bemerkung) & "', '" & SqlText(Me.ArtbezTEMP) & "', '" & SqlText(Me.EK) & "', " & SqlZahl(Me.dblEK) & ");"

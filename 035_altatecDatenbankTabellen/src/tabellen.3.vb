@@ -231,11 +231,11 @@ Public Class temproute
         Return olist
     End Function
     Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim ex As Boolean = altatec.Database.MySql.existsRecord("temproute", "Nummer", Nummer, Nothing)
+        Dim ex As Boolean = altatec.Database.MySql.existsRecord("temproute", "Nummer", Nummer, Datenbank)
         Dim SQL As String = String.Empty
         If ex = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("temproute")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("temproute")
             End If
             SQL = "INSERT INTO temproute(Nummer, FB1, Strasse, Hausnummer, PLZ, Ort, Land, Computername, Sort) VALUES (" & Nummer & ", '" & SqlText(FB1) & "', '" & SqlText(Strasse) & "', '" & SqlText(Hausnummer) & "', '" & SqlText(PLZ) & "', '" & SqlText(Ort) & "', '" & SqlText(Land) & "', '" & SqlText(Computername) & "', " & Sort & ");"
         Else
@@ -374,11 +374,11 @@ Public Class tempsbdruck
         Return olist
     End Function
     Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim ex As Boolean = altatec.Database.MySql.existsRecord("tempsbdruck", "Nummer", Nummer, Nothing)
+        Dim ex As Boolean = altatec.Database.MySql.existsRecord("tempsbdruck", "Nummer", Nummer, Datenbank)
         Dim SQL As String = String.Empty
         If ex = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("tempsbdruck")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("tempsbdruck")
             End If
             SQL = "INSERT INTO tempsbdruck(Nummer, ComputerName, ASPNummer) VALUES (" & Nummer & ", '" & SqlText(ComputerName) & "', " & ASPNummer & ");"
         Else

@@ -356,10 +356,10 @@ Public Class tagesabschluss
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim rowexists As Boolean = altatec.Database.MySql.existsRecord("tagesabschluss", "Nummer", Nummer, Nothing)
+        Dim rowexists As Boolean = altatec.Database.MySql.existsRecord("tagesabschluss", "Nummer", Nummer, Datenbank)
         Dim sql As String = String.Empty
         If Not rowexists And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("")
             sql = ("INSERT INTO tagesabschluss(" &
                    "Nummer, iAuftragsnummer, Auftragsnummer, Mandant, Rechnngsnummer, RechnungsDatum, Bezahlt_Am, ALTATECNummer, FB, Zahlart, BetragBrutto, Bemerkungen, ÜbertragenJN, GedruckJN, Computer, Anwender, MwSt, InKasseUebergebenJN" &
                    ") VALUES (" & Nummer & ", " & iAuftragsnummer & ", " & Auftragsnummer & ", '" & SqlText(Mandant) & "', '" & SqlText(Rechnngsnummer) & "', '" & SqlDatum(RechnungsDatum) & "', '" & SqlDatum(Bezahlt_Am) & "', " & ALTATECNummer & ", '" & SqlText(FB) & "', '" & SqlText(Zahlart) & "', " & SqlZahl(BetragBrutto) & ", '" & SqlText(Bemerkungen) & "', " & ÜbertragenJN & ", " & GedruckJN & ", '" & SqlText(Computer) & "', '" & SqlText(Anwender) & "', " & SqlZahl(MwSt) & ", " & InKasseUebergebenJN &

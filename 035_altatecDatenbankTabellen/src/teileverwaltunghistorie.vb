@@ -276,12 +276,12 @@ Public Class teileverwaltunghistorie
         Return OC
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim NeuerDatensatz As Boolean = existsRecord("teileverwaltunghistorie", "Nummer", Me.Nummer)
+        Dim NeuerDatensatz As Boolean = existsRecord("teileverwaltunghistorie", "Nummer", Me.Nummer, Datenbank)
         Dim xSql As String = String.Empty
 
         If NeuerDatensatz = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("teileverwaltunghistorie")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("teileverwaltunghistorie")
             End If
             xSql = "INSERT INTO teileverwaltunghistorie(Nummer, Teilenummer, ALTATECNummer, Status, Bemerkungen, GetestetAm, GetestetVon, AngelegtAm, AngelegtVon, GeaendertAm, GeaendertVon) VALUES (" & Nummer & ", " & Teilenummer & ", " & ALTATECNummer & ", '" & SqlText(Status) & "', '" & SqlText(Bemerkungen) & "', '" & SqlText(GetestetAm) & "', '" & SqlText(GetestetVon) & "', '" & SqlText(AngelegtAm) & "', '" & SqlText(AngelegtVon) & "', '" & SqlText(GeaendertAm) & "', '" & SqlText(GeaendertVon) & "');"
         Else

@@ -240,12 +240,12 @@ Public Class teileverwaltungkopf
         Return OC
     End Function
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim NeuerDatensatz As Boolean = existsRecord("teileverwaltungkopf", "Nummer", Me.Nummer)
+        Dim NeuerDatensatz As Boolean = existsRecord("teileverwaltungkopf", "Nummer", Me.Nummer, Datenbank)
         Dim xSql As String = String.Empty
 
         If NeuerDatensatz = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("teileverwaltungkopf")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("teileverwaltungkopf")
             End If
             xSql = "INSERT INTO teileverwaltungkopf(Nummer, TeileNummer, ArtikelnummerI, ArtikelnummerK, Seriennummer, AngelegtAm, AngelegtVon, GeaendertAm, GeaendertVon) VALUES (" & Nummer & ", '" & SqlText(TeileNummer) & "', " & ArtikelnummerI & ", '" & SqlText(ArtikelnummerK) & "', '" & SqlText(Seriennummer) & "', '" & SqlText(AngelegtAm) & "', '" & SqlText(AngelegtVon) & "', '" & SqlText(GeaendertAm) & "', '" & SqlText(GeaendertVon) & "');"
         Else

@@ -482,11 +482,11 @@ Public Class telefoneinheiten
   End Function
 
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-    Dim bNew As Boolean = altatec.Database.MySql.existsRecord("telefoneinheiten", "Zähler", Me.Zähler, Nothing)
+    Dim bNew As Boolean = altatec.Database.MySql.existsRecord("telefoneinheiten", "Zähler", Me.Zähler, Datenbank)
     Dim sAbfrage As String = String.Empty
     If Not bNew And AnlegenWennNeu Then
       If Me.Zähler = -1 Then
-        Me.Zähler = (New altatec.Database.Database).ZählerID("telefoneinheiten")
+        Me.Zähler = If(Datenbank, New altatec.Database.Database).ZählerID("telefoneinheiten")
       End If
       sAbfrage = "INSERT INTO telefoneinheiten(Zähler, Datum, Zeit, Nebenstelle, AL, Rufnummer, Einheiten, Preis, Bemerkung, ALTATECNummer, User, Kundenname, ASP, Ue48, Ue49, Ue50, BemerkungNeu, Notiz, Erledigt, ASPNummer) " _
                  & "VALUES (" _

@@ -177,11 +177,11 @@ Public Class telefonexport
 	''' <param name="Datenbank">Datenbank, in die geschrieben wird</param>
 	''' <returns>True, wenn erfolgreich; False, wenn fehlgeschlagen</returns>
 	Public Function Update( AnlegenWennNeu As Boolean, Datenbank As altatec.database.Database) As Boolean 
-		Dim Exists As Boolean = altatec.Database.MySql.existsRecord("telefonexport", "Nummer", Me.Nummer, Nothing)
+		Dim Exists As Boolean = altatec.Database.MySql.existsRecord("telefonexport", "Nummer", Me.Nummer, Datenbank)
 		Dim SQL As String = String.Empty
 
 		If Not Exists And AnlegenWennNeu Then
-			If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("telefonexport")
+			If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("telefonexport")
 			SQL = "INSERT INTO telefonexport(Nummer, Name, TNummer, MNummer, PTNummer, PMNummer) " &
 				  "VALUES (" & Nummer & ", " &
 				  "'" & SqlText(Name) & "', " &

@@ -131,7 +131,7 @@ Private _Mandant as string
         Dim mUpdateCMD As String = String.Empty
         Dim Exists As Boolean = altatec.Database.MySql.existsRecord("temp_etikett", "Nummer", Nummer, Datenbank)
             If Not Exists And AnlegenWennNeu Then
-                If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("temp_etikett")
+                If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("temp_etikett")
                 mUpdateCMD = "INSERT INTO temp_etikett(Nummer, Adresse, Mandant) VALUES (" & Nummer & ", '" & MySqlHelper.EscapeString(If(Adresse, "")) & "', '" & MySqlHelper.EscapeString(If(Mandant, "")) & "');"
             Else
                 mUpdateCMD = "UPDATE temp_etikett SET Nummer = " & Nummer & ", Adresse = '" & MySqlHelper.EscapeString(If(Adresse, "")) & "', Mandant = '" & MySqlHelper.EscapeString(If(Mandant, "")) & "' WHERE Nummer = " & Nummer & ";"

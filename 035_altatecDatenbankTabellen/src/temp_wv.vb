@@ -307,12 +307,12 @@ End Function
 
 Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
-Dim DatensatzExistiert As Boolean = existsRecord("temp_wv", "Nummer", Me.Nummer, Nothing)
+Dim DatensatzExistiert As Boolean = existsRecord("temp_wv", "Nummer", Me.Nummer, Datenbank)
 
 Dim sSQLBefehl As String =String.empty
 
 If DatensatzExistiert = False And AnlegenWennNeu = True Then
- If Nummer = -1 Then Nummer = (New altatec.Database.Database()).ZählerID("temp_wv")
+ If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("temp_wv")
 sSQLBefehl = "INSERT INTO temp_wv(" & _
 "Nummer, ComputerName, Anwender, User, DruckTyp, WVDatum, AktionKdn, AktionInt, EigeneKdn, EigeneInt, Uhrzeit" & _
 ") VALUES (" & _

@@ -222,11 +222,11 @@ Public Class tempartikeltop
 	''' <param name="Datenbank">Datenbank, in die geschrieben wird</param>
 	''' <returns>True, wenn erfolgreich; False, wenn fehlgeschlagen</returns>
 	Public Function Update( AnlegenWennNeu As Boolean, Datenbank As altatec.database.Database) As Boolean 
-		Dim Exists As Boolean = altatec.Database.MySql.existsRecord("tempartikeltop", "Nummer", Me.Nummer, Nothing)
+		Dim Exists As Boolean = altatec.Database.MySql.existsRecord("tempartikeltop", "Nummer", Me.Nummer, Datenbank)
 		Dim SQL As String = String.Empty
 
 		If Not Exists And AnlegenWennNeu Then
-			If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("tempartikeltop")
+			If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("tempartikeltop")
 			SQL = "INSERT INTO tempartikeltop(Nummer, InterneArtikelnummer, KundenArtikelnummer, MengeVerkauft, MengenEinheit, ArtikelBezeichnung, Umsatz, Titel, Beschreibung) " &
 				  "VALUES (" & Nummer & ", " &
 				  "" & InterneArtikelnummer & ", " &

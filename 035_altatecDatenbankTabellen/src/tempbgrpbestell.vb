@@ -242,13 +242,13 @@ Public Class tempbgrpbestell
   ''' <param name="Datenbank">Datenbank. [Optional, bei Angabe von NULL, wird die als Standard angemeldete Datenbank verwendet]</param>
   ''' <returns>True wenn Geklappt hat.</returns>
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-    Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("tempbgrpbestell", "Nummer", Me.Nummer, Nothing)
+    Dim vorhanden As Boolean = altatec.Database.MySql.existsRecord("tempbgrpbestell", "Nummer", Me.Nummer, Datenbank)
     Dim sSQL As String = String.Empty
     Dim sMenge As String = Menge.ToString(Globalization.CultureInfo.InvariantCulture)
 
     If Not vorhanden And AnlegenWennNeu Then
       If Nummer = -1 Then
-        Nummer = New altatec.Database.Database().ZählerID("")
+        Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("")
       End If
       sSQL = "INSERT INTO tempbgrpbestell(Nummer, ArtikelNrI, ArtikelNrK, Artikelbezeichnung, Menge, Anwender, BestelltJN, Hersteller, Herstellernummer, Warengruppe) VALUES (" & Nummer & ", " & ArtikelNrI & ", '" & SqlText(ArtikelNrK) & "', '" & SqlText(Artikelbezeichnung) & "', " & sMenge & ", '" & SqlText(Anwender) & "', " & BestelltJN & ", '" & SqlText(Hersteller) & "', '" & SqlText(Herstellernummer) & "', '" & SqlText(Warengruppe) & "');"
     Else

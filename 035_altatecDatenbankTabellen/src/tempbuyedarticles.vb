@@ -419,12 +419,12 @@ Public Class tempbuyedarticles
     ''' </summary>
     ''' <returns>True, wenn Aktion erfolgreich</returns>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim _Exists As Boolean = altatec.Database.MySql.existsRecord("tempbuyedarticles", "Nummer", Nummer, Nothing)
+        Dim _Exists As Boolean = altatec.Database.MySql.existsRecord("tempbuyedarticles", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If Not _Exists And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("tempbuyedarticles")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("tempbuyedarticles")
             End If
             sSQL = "INSERT INTO tempbuyedarticles(Nummer, Auftragsnummer, AufNummer, Liefertag, RngDruckDatum, Rechnungsnummer, Angelegt_Am, ArtikelNummerKunde, ArtNummer, ArtBezKurz, Artikelbezeichnung, dblEKEuro, dblRabatt, dblEinzelPreisEuro, dblTempMenge, Menge, Computer) VALUES (" & _
                     Nummer & ", " & _

@@ -320,11 +320,11 @@ Public Class tempjahr
                            Datenbank As altatec.Database.Database) As Boolean
         Dim result As Boolean
         Dim Actualizar As Boolean
-        Actualizar = altatec.Database.MySql.existsRecord("tempjahr", "Nummer", Me.Nummer, Nothing)
+        Actualizar = altatec.Database.MySql.existsRecord("tempjahr", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String = String.Empty
         'Select Statement dynamisch zusammensetzen
         If Not Actualizar And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("tempjahr")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("tempjahr")
             sSQL = "INSERT INTO tempjahr(Nummer, Jahr, M01, M02, M03, M04, M05, M06, M07, M08, M09, M10, M11, M12, Gesamt) " _
                 & "VALUES (" & Nummer & ", " & SqlZahl(Jahr) & ", " & SqlZahl(M01) & ", " & SqlZahl(M02) & ", " & SqlZahl(M03) & ", " & SqlZahl(M04) & ", " & SqlZahl(M05) & "" _
                 & ", " & SqlZahl(M06) & ", " & SqlZahl(M07) & ", " & SqlZahl(M08) & ", " & SqlZahl(M09) & ", " & SqlZahl(M10) & ", " & SqlZahl(M11) & ", " & SqlZahl(M12) & ", " & SqlZahl(Gesamt) & "" _

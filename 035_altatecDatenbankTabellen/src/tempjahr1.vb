@@ -279,13 +279,13 @@ Public Class tempjahr1
     ''' Speichert den Datensatz in der Tabelle (legt ihn bei Bedarf neu an).
     ''' </summary>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim Neu As Boolean = altatec.Database.MySql.existsRecord("tempjahr1", "Nummer", _Nummer, Nothing)
+        Dim Neu As Boolean = altatec.Database.MySql.existsRecord("tempjahr1", "Nummer", _Nummer, Datenbank)
 
         Dim sql As String = String.Empty
         Dim BezeichnungSql As String = If(_Bezeichnung Is Nothing, Nothing, Global.MySql.Data.MySqlClient.MySqlHelper.EscapeString(_Bezeichnung))
         If Not Neu And AnlegenWennNeu Then
             If _Nummer = -1 Then
-                Me.Nummer = New altatec.Database.Database().ZählerID("tempjahr1")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("tempjahr1")
             End If
             sql = "INSERT INTO tempjahr1(Nummer, Bezeichnung, Jahr1, Jahr2, Jahr3, Jahr4, Jahr5, Jahr6) " & _
             "VALUES (" & _

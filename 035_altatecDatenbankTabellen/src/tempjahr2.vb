@@ -263,12 +263,12 @@ Public Class tempjahr2
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim bExists As Boolean = altatec.Database.MySql.existsRecord("tempjahr2", "Nummer", Nummer, Nothing)
+        Dim bExists As Boolean = altatec.Database.MySql.existsRecord("tempjahr2", "Nummer", Nummer, Datenbank)
         Dim sSql As String = String.Empty
         Dim sBezeichnung As String = Replace(Replace(Bezeichnung, "\", "\\"), "'", "''")
 
         If Not bExists And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("tempjahr2")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("tempjahr2")
             sSql = "INSERT INTO tempjahr2(Nummer, Bezeichnung, Betrag1, Betrag2, Betrag3, Betrag4, Betrag5, Betrag6, Betrag7, Betrag8, Betrag9, Betrag10) VALUES (" & Nummer & ", '" & sBezeichnung & "', " & SqlZahl(Betrag1) & ", " & SqlZahl(Betrag2) & ", " & SqlZahl(Betrag3) & ", " & SqlZahl(Betrag4) & ", " & SqlZahl(Betrag5) & ", " & SqlZahl(Betrag6) & ", " & SqlZahl(Betrag7) & ", " & SqlZahl(Betrag8) & ", " & SqlZahl(Betrag9) & ", " & SqlZahl(Betrag10) & ");"
         Else
             sSql = "UPDATE tempjahr2 SET Nummer = " & Nummer & ", Bezeichnung = '" & sBezeichnung & "', Betrag1 = " & SqlZahl(Betrag1) & ", Betrag2 = " & SqlZahl(Betrag2) & ", Betrag3 = " & SqlZahl(Betrag3) & ", Betrag4 = " & SqlZahl(Betrag4) & ", Betrag5 = " & SqlZahl(Betrag5) & ", Betrag6 = " & SqlZahl(Betrag6) & ", Betrag7 = " & SqlZahl(Betrag7) & ", Betrag8 = " & SqlZahl(Betrag8) & ", Betrag9 = " & SqlZahl(Betrag9) & ", Betrag10 = " & SqlZahl(Betrag10) & " WHERE Nummer = " & Nummer & ";"

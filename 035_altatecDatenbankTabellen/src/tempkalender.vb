@@ -1164,12 +1164,12 @@ Public Class tempkalender
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
-        Dim Exist As Boolean = altatec.Database.MySql.existsRecord("tempkalender", "Nummer", Me.Nummer, Nothing)
+        Dim Exist As Boolean = altatec.Database.MySql.existsRecord("tempkalender", "Nummer", Me.Nummer, Datenbank)
         Dim sql As String = String.Empty
         If Exist = False And AnlegenWennNeu = True Then
 
             If Me.Nummer = -1 Then
-                Dim db As New altatec.Database.Database
+                Dim db As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
                 Me.Nummer = db.ZählerID("tempkalender")
             End If
             sql = "INSERT INTO tempkalender(Nummer, Datum, MA1, MA2, MA3, MA4, MA5, MA6, MA7, MA8, MA9, MA10, MA11, MA12, MA13, MA14, MA15, MA16, MA17, MA18, MA19, MA20, MA21, MA22, MA23, MA24, MA25, MA26, MA27, MA28, MA29, MA30, MA31, MA32, MA33, MA34, MA35, MA36, MA37, MA38, MA39, MA40, MA41, MA42, MA43, MA44, MA45, MA46, MA47, MA48, MA49, MA50) " _

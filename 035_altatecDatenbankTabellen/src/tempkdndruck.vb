@@ -125,11 +125,11 @@ Public Class tempkdndruck
         Return returnList
     End Function
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim vorhandeneDatensatz As Boolean = altatec.Database.MySql.existsRecord("tempkdndruck", "Nummer", Nummer, Nothing)
+        Dim vorhandeneDatensatz As Boolean = altatec.Database.MySql.existsRecord("tempkdndruck", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
         If Not vorhandeneDatensatz And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("")
             End If
 
             sSQL = "INSERT INTO tempkdndruck(Nummer, ALTATECNummer, FB1, User) VALUES (" & _

@@ -223,11 +223,11 @@ Public Class tempprojekt
         Return returnList
     End Function
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim vorhandeneDatensatz As Boolean = altatec.Database.MySql.existsRecord("tempprojekt", "Nummer", Nummer, Nothing)
+        Dim vorhandeneDatensatz As Boolean = altatec.Database.MySql.existsRecord("tempprojekt", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
         If Not vorhandeneDatensatz And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("tempprojekt")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("tempprojekt")
 
             End If
 

@@ -280,12 +280,12 @@ Public Class tempshtmlemail
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim Bestehend As Boolean = altatec.Database.MySql.existsRecord("tempshtmlemail", "Nummer", Me.Nummer, Nothing)
+        Dim Bestehend As Boolean = altatec.Database.MySql.existsRecord("tempshtmlemail", "Nummer", Me.Nummer, Datenbank)
         Dim SQL As String = String.Empty
 
         If Not Bestehend And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("")
             End If     'wenn nummer = -1
 
             SQL = "INSERT INTO tempshtmlemail(Nummer, ComputerName, Email, Anrede, ALTATECNummer, Gesendet, SMS, Username, SMSAntwortAdresse, SMSUser, SMSKennwort, ASPNummer) " & _

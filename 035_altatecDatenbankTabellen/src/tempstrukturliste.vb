@@ -217,12 +217,12 @@ Public Class tempstrukturliste
     End Function
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-        Dim Bestehend As Boolean = altatec.Database.MySql.existsRecord("tempstrukturliste", "Nummer", Me.Nummer, Nothing)
+        Dim Bestehend As Boolean = altatec.Database.MySql.existsRecord("tempstrukturliste", "Nummer", Me.Nummer, Datenbank)
         Dim SQL As String = String.Empty
 
         If Not Bestehend And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("")
             End If     'wenn nummer = -1
 
             SQL = "INSERT INTO tempstrukturliste(Nummer, Stufe, ArtikelnummerIntern, ArtikelnummerKunde, Artikelbezeichnung, Menge, EK, StammArtNo) " & _

@@ -278,11 +278,11 @@ Public Class tempstueckliste
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
-        Dim Found As Boolean = altatec.Database.MySql.existsRecord("tempstueckliste", "Nummer", Me.Nummer, Nothing)
+        Dim Found As Boolean = altatec.Database.MySql.existsRecord("tempstueckliste", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If Not Found And AnlegenWennNeu Then
-            If Me.Nummer = -1 Then Me.Nummer = New Database.Database().ZählerID("tempstueckliste")
+            If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New Database.Database()).ZählerID("tempstueckliste")
 
             sSQL = "INSERT INTO tempstueckliste(Nummer, IArtikelNo, ArtikelNo, ArtBez, dblMenge, dblBestand, Computername, Mengeneinheit, IHauptArtikelNo, ALTATECNo, POSNr) " & _
                    "VALUES (" & _

@@ -244,11 +244,11 @@ Public Class tempstuecklistedruck
 
     Public Function Update(ByVal AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
-        Dim Found As Boolean = altatec.Database.MySql.existsRecord("tempstuecklistedruck", "Nummer", Me.Nummer, Nothing)
+        Dim Found As Boolean = altatec.Database.MySql.existsRecord("tempstuecklistedruck", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If Not Found And AnlegenWennNeu Then
-            If Me.Nummer = -1 Then Me.Nummer = New Database.Database().ZählerID("tempstuecklistedruck")
+            If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New Database.Database()).ZählerID("tempstuecklistedruck")
 
             sSQL = "INSERT INTO tempstuecklistedruck(Nummer, iAuftragsPosNr, Artikelnummer, Mengenheinheit, WAS, Artikelbezeichnung, Seriennummern, dblMenge, dblPOS) " & _
                    "VALUES (" & _

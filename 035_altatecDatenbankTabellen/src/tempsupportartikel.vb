@@ -235,12 +235,12 @@ Inherits altatec.MVVM.EntitieBase
     Public Overloads Function Update(ByVal AnlegenWennNeu As Boolean, _
                                      ByVal Datenbank As altatec.Database.Database) As Boolean
 
-        Dim bExistiertBereits As Boolean = altatec.Database.MySql.existsRecord("tempsupportartikel", "Nummer", Me.Nummer, Nothing)
+        Dim bExistiertBereits As Boolean = altatec.Database.MySql.existsRecord("tempsupportartikel", "Nummer", Me.Nummer, Datenbank)
         Dim m_strSQL As String = String.Empty
         If Not bExistiertBereits And AnlegenWennNeu Then
             'Einfügen mit AutoIncrement-ID
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("tempsupportartikel")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("tempsupportartikel")
             End If
             m_strSQL = "INSERT INTO tempsupportartikel(" _
                      & "Nummer, " _

@@ -261,11 +261,11 @@ Public Class tempumsatzland
     ''' <param name="Datenbank"></param>
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
         Dim Erg As Boolean
-        Dim InsertOrUpdate As Boolean = altatec.Database.MySql.existsRecord("tempumsatzland", "Nummer", Me.Nummer, Nothing)
+        Dim InsertOrUpdate As Boolean = altatec.Database.MySql.existsRecord("tempumsatzland", "Nummer", Me.Nummer, Datenbank)
         Dim sql As String = String.Empty
 
         If InsertOrUpdate = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Nummer = New Database.Database().ZählerID("tempumsatzland")
+            If Nummer = -1 Then Nummer = If(Datenbank, New Database.Database()).ZählerID("tempumsatzland")
             '//Noch kein Datensatz vorhanden
             sql = "INSERT INTO tempumsatzland(Nummer, Land, Computername, dblUmsatz, dblUmsatzProzent) VALUES (" & Nummer & ", " & "'" & SqlText(_Land) & "'" & ", " & "'" & SqlText(_Computername) & "'" & ", " & SqlZahl(_dblUmsatz) & ", " & SqlZahl(_dblUmsatzProzent) & ");"
         Else

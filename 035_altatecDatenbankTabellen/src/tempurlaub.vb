@@ -952,12 +952,12 @@ Public Class tempurlaub
 	''' </summary>
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 
-		Dim existsRecord As Boolean = altatec.Database.MySql.existsRecord("tempurlaub", "Bez", 0, Nothing)
+		Dim existsRecord As Boolean = altatec.Database.MySql.existsRecord("tempurlaub", "Bez", 0, Datenbank)
 		Dim Abfrage As String = String.Empty
 
 		If Not existsRecord And AnlegenWennNeu Then
 			If Bez = -1 Then
-				Bez = New altatec.Database.Database().ZählerID("tempurlaub")
+				Bez = If(Datenbank, New altatec.Database.Database()).ZählerID("tempurlaub")
 			End If
 			Abfrage = "INSERT INTO tempurlaub(" & _
 			                      "Bez, T01, T02, T03, T04, T05, T06, T07, T08, T09, T10, T11, T12, T13, T14, T15, T16, T17, T18, " & _

@@ -1268,12 +1268,12 @@ Public Class ticket
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
         Dim _Return As Boolean = False
 
-        Dim existigerTicket As Boolean = altatec.Database.MySql.existsRecord("ticket", "Nummer", Me.Nummer, Nothing)
+        Dim existigerTicket As Boolean = altatec.Database.MySql.existsRecord("ticket", "Nummer", Me.Nummer, Datenbank)
 
         Dim QueryString As String = String.Empty
         If Not existigerTicket And AnlegenWennNeu Then
             If Me.Nummer = -1 Then
-                Me.Nummer = New altatec.Database.Database().ZählerID("ticket")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("ticket")
             End If
             QueryString = "INSERT INTO ticket(" &
                 "Nummer, ALTATECNummer, FB, ASP, EMail, Fax, TEL, Meldung, Loesung, Angelegt_Von, Angelegt_Am, Geaendert_Von, Geaendert_Am, Modul, Abgeschlossen, Status, Bearbeiter, ASPNummer, Betreff, Prio, Version, AnschreibenJN, AntwortJN, SonstigesJN01, SonstigesJN02, SonstigesJN03, SonstigesJN04, SonstigesJN05, Arbeitszeit, InterneBem, Pfad, Mobiltelefon, Bestellt_am, Termin_am, Abgeschlossen_VON, Abgeschlossen_AM, Express, UserID, AuftragsNummer, SelektionZurBerechnung, dblAnfahrten, ProjektNummer, Verantwortlicher, AbschlussTermin, TicketArt, TicketTyp, ParentTicket, AnzeigenAb, GeplanterZeitaufwand, Kundensystem, Log, BearbeitungsTermin, UpdateJN, FreigegebenJN, Einordnung" &

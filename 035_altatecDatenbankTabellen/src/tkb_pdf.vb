@@ -229,12 +229,12 @@ Public Class tkb_pdf
     End Function
 
         Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-            Dim bExists = altatec.Database.MySql.existsRecord("tkb_pdf", "id", id, Nothing)
+            Dim bExists = altatec.Database.MySql.existsRecord("tkb_pdf", "id", id, Datenbank)
             Dim strSQL As String = String.Empty
             If bExists = False And AnlegenWennNeu Then
                 If id = -1 Then
 
-                    id = (New altatec.Database.Database).ZählerID("")
+                    id = If(Datenbank, New altatec.Database.Database).ZählerID("")
                 End If
                 strSQL = "INSERT INTO tkb_pdf(id, bin_data, filename, filesize, filetype, WEB_ID) VALUES (" & id & ", '" & SqlText(bin_data) & "', '" & SqlText(filename) & "', '" & SqlText(filesize) & "', '" & SqlText(filetype) & "', " & WEB_ID & ");"
             Else

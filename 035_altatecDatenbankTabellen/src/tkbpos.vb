@@ -413,12 +413,12 @@ Public Class tkbpos
     End Function
 
         Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-            Dim bExists = altatec.Database.MySql.existsRecord("tkbpos", "Nummer", Nummer, Nothing)
+            Dim bExists = altatec.Database.MySql.existsRecord("tkbpos", "Nummer", Nummer, Datenbank)
             Dim strSQL As String = String.Empty
             If bExists = False And AnlegenWennNeu Then
                 If Nummer = -1 Then
 
-                    Nummer = (New altatec.Database.Database).ZählerID("tkbpos")
+                    Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("tkbpos")
                 End If
                 strSQL = "INSERT INTO tkbpos(Nummer, WEB_ID, Beginn, Ende, Stunden, Bemerkung, Gesamt, Kostenpflichtig, Menge, Artikelnummer, EinzelPreis, datum, Mengeneinheit, iArtNo) VALUES (" & Nummer & ", " & WEB_ID & ", '" & SqlText(Beginn) & "', '" & SqlText(Ende) & "', '" & SqlText(Stunden) & "', '" & SqlText(Bemerkung) & "', " & SqlZahl(Gesamt) & ", " & Kostenpflichtig & ", " & SqlZahl(Menge) & ", '" & SqlText(Artikelnummer) & "', " & SqlZahl(EinzelPreis) & ", '" & SqlDatum(datum) & "', '" & SqlText(Mengeneinheit) & "', " & iArtNo & ");"
             Else

@@ -254,10 +254,10 @@ Public Class urlaub
 #End Region
 #Region "Insert oder Update"
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-        Dim blnRecordExists As Boolean = altatec.Database.MySql.existsRecord("urlaub", "Nummer", Me.Nummer, Nothing)
+        Dim blnRecordExists As Boolean = altatec.Database.MySql.existsRecord("urlaub", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String = String.Empty
         If blnRecordExists = False And AnlegenWennNeu = True Then
-            If Nummer = -1 Then Me.Nummer = New Database.Database().ZählerID("urlaub") 'Primary über Zählertabelle versorgen
+            If Nummer = -1 Then Me.Nummer = If(Datenbank, New Database.Database()).ZählerID("urlaub") 'Primary über Zählertabelle versorgen
             Dim sB As String = "INSERT INTO urlaub(Nummer, Mitarbeiter, UrlaubVon, UrlaubBis, Tage, Sonderurlaub, Bemerkung, Genemigt, Genommen, DatumAngelegt, Status, Urlaubsanspruch, Art) VALUES ("
             sB &= Nummer & ", "
             sB &= "'" & SqlText(Mitarbeiter) & "', "

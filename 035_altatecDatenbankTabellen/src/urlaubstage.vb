@@ -792,12 +792,12 @@ Public Class urlaubstage
 	End Function
 
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
-		Dim DatensatzVorhanden As Boolean = altatec.Database.MySql.existsRecord("urlaubstage", "Nummer", Nummer)
+		Dim DatensatzVorhanden As Boolean = altatec.Database.MySql.existsRecord("urlaubstage", "Nummer", Nummer, Datenbank)
 		Dim SQLStr As String = String.Empty
 
 		If Not DatensatzVorhanden And AnlegenWennNeu Then
 			If Nummer = -1 Then
-				Nummer = (New Database.Database).ZählerID("urlaubstage")
+				Nummer = If(Datenbank, New Database.Database).ZählerID("urlaubstage")
 			End If
 			SQLStr = "INSERT INTO urlaubstage" &
 						  "(Nummer, Mitarbeiter, Jahr, Anspruch, Genommen, Rest, Sonderurlaub, Ausgezahlt, Verfallen, USJan, USFeb, USMar, USApr, USMai, USJun, USJul, USAug, USSep, USOkt, USNov, USDez, AnspruchProJahr, UeberstundenJan, UeberstundenFeb, UeberstundenMar, UeberstundenApr, UeberstundenMai, UeberstundenJun, UeberstundenJul, UeberstundenAug, UeberstundenSep, UeberstundenOkt, UeberstundenNov, UeberstundenDez, Freizeit, Uebertrag) " &

@@ -222,7 +222,7 @@ Public Class vertreterprovision
     ''' <returns>Der Pass aktuellen Datensatzes in der Datenbank</returns>
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
         Dim Neu As Boolean = False
-        Neu = altatec.Database.MySql.existsRecord("vertreterprovision", "Nummer", Me.Nummer, Nothing)
+        Neu = altatec.Database.MySql.existsRecord("vertreterprovision", "Nummer", Me.Nummer, Datenbank)
 
         Dim res As Boolean
         Dim strSQL As String = String.Empty
@@ -230,7 +230,7 @@ Public Class vertreterprovision
         Dim sProvision As String = Me.Provision.ToString(System.Globalization.CultureInfo.InvariantCulture)
         If Not Neu And AnlegenWennNeu Then
             If Me.Nummer = -1 Then
-                Me.Nummer = New altatec.Database.Database().ZählerID("vertreterprovision")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("vertreterprovision")
             End If
             strSQL = "INSERT INTO vertreterprovision(Nummer, AuftragsNrummer, AuftragsPosNummer, Vertreter, Provision, GedrucktJN, Menge) VALUES (" & Me.Nummer & ", " & Me.AuftragsNrummer & ", " & Me.AuftragsPosNummer & ", '" & sVertreter & "', " & sProvision & ", " & Me.GedrucktJN & ", " & Me.Menge & ");"
         Else

@@ -577,12 +577,12 @@ Public Class warengruppenrabatte
     Public Function Update( _
         ByVal AnlegenWennNeu As Boolean, _
         ByVal Datenbank As Database.Database) As Boolean
-        Dim bNeuerDatensatz As Boolean = altatec.Database.MySql.existsRecord("warengruppenrabatte", "Nummer", Me.Nummer, Nothing)
+        Dim bNeuerDatensatz As Boolean = altatec.Database.MySql.existsRecord("warengruppenrabatte", "Nummer", Me.Nummer, Datenbank)
         Dim sSQL As String = String.Empty
         If bNeuerDatensatz = False And AnlegenWennNeu = True Then
             'muss angelegt werden
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("warengruppenrabatte")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("warengruppenrabatte")
             End If
             sSQL = "INSERT INTO warengruppenrabatte(" & _
                 "Nummer, " & _

@@ -303,12 +303,12 @@ Public Class webauftragpos
     End Function
 
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
-        Dim bisvorhanden = existsRecord("webauftragpos", "Nummer", Me.Nummer, Nothing)
+        Dim bisvorhanden = existsRecord("webauftragpos", "Nummer", Me.Nummer, Datenbank)
         Dim sql = String.Empty
 
         If bisvorhanden = False And AnlegenWennNeu = True Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("webauftragpos")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("webauftragpos")
             End If
 
             sql = "INSERT INTO webauftragpos(Nummer, PosNummer, BestellNummer, Artikelnummer, VariantenNummer1, VariantenNummer2, ArtikelBezeichnung, Menge, Einzelpreis, Gesamtpreis, AuftragsNummer, VariantenNummer) " & _

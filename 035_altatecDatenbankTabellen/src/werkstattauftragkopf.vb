@@ -655,12 +655,12 @@ Public Class werkstattauftragkopf : Inherits altatec.MVVM.EntitieBase
 
        Public Function Update(ByVal AnlegenWennNeu As Boolean, _
                   ByVal Datenbank As altatec.Database.Database) As Boolean
-           Dim recordExists As Boolean = altatec.Database.MySql.existsRecord("werkstattauftragkopf", "Nummer", Me.Nummer, Nothing)
+           Dim recordExists As Boolean = altatec.Database.MySql.existsRecord("werkstattauftragkopf", "Nummer", Me.Nummer, Datenbank)
            Dim strSql As String = String.Empty
 
            If recordExists = False And AnlegenWennNeu = True Then
                If Me.Nummer = -1 Then
-                   Me.Nummer = New altatec.Database.Database().ZählerID("werkstattauftragkopf")
+                   Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("werkstattauftragkopf")
                End If
                strSql = "INSERT INTO werkstattauftragkopf(" _
                & "Nummer, " _

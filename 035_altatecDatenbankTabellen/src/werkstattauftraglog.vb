@@ -206,10 +206,10 @@ Public Class werkstattauftraglog
         Dim sql = String.Empty
         'prüfen ob Eintrag schon vorhanden ist
         'Wenn der Eintrag nicht vorhanden ist
-        Dim neu = altatec.Database.MySql.existsRecord("werkstattauftraglog", "Nummer", Nummer, Nothing)
+        Dim neu = altatec.Database.MySql.existsRecord("werkstattauftraglog", "Nummer", Nummer, Datenbank)
         If Not neu And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = New altatec.Database.Database().ZählerID("werkstattauftraglog")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("werkstattauftraglog")
             End If
             sql = $"INSERT INTO werkstattauftraglog(Nummer, KopfNummer, Text, Anwender, Computer, TStamp, Bearbeiter) VALUES ({Nummer}, {KopfNummer}, '{SqlText(Text)}', '{SqlText(Anwender)}', '{SqlText(Computer)}', '{TStamp:yyyy-MM-dd HH:mm:ss}', '{SqlText(Bearbeiter)}');"
         Else

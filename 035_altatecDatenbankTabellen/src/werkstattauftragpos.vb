@@ -388,11 +388,11 @@ Public Class werkstattauftragpos
     ''' </summary>
     Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 
-        Dim Neu = altatec.Database.MySql.existsRecord("werkstattauftragpos", "Nummer", Nummer)
+        Dim Neu = altatec.Database.MySql.existsRecord("werkstattauftragpos", "Nummer", Nummer, Datenbank)
         Dim sSQL As String = String.Empty
 
         If Not Neu And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("werkstattauftragpos")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("werkstattauftragpos")
 
             sSQL = "INSERT INTO werkstattauftragpos(Nummer, Kopfnummer, iArtikelnummer, Artikelnummer, Artikelbeschreibung, DauerMinuten, AngelegtAm, AngelegtVon, GeaendertAm, GeaendertVon, Mengeneinheit, Menge, EinzelPreis, Gesamt, ArtikelbeschreibungOben, ArtikelbeschreibungUnten) VALUES (" & Nummer & ", " & Kopfnummer & ", " & iArtikelnummer & ", '" & SqlText(Artikelnummer) & "', '" & SqlText(Artikelbeschreibung) & "', " & DauerMinuten & ", '" & SqlDatum(AngelegtAm) & "', '" & SqlText(AngelegtVon) & "', '" & SqlDatum(GeaendertAm) & "', '" & SqlText(GeaendertVon) & "', '" & SqlText(Mengeneinheit) & "', " & SqlZahl(Menge) & ", " & SqlZahl(EinzelPreis) & ", " & SqlZahl(Gesamt) & ", '" & SqlText(ArtikelbeschreibungOben) & "', '" & SqlText(ArtikelbeschreibungUnten) & "');"
 

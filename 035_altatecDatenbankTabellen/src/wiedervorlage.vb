@@ -786,11 +786,11 @@ Public Class wiedervorlage : Inherits altatec.MVVM.EntitieBase
         Return liste
     End Function
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean    'speichert das Objekt wiedervorlage
-        Dim JaNeinExist As Boolean = altatec.Database.MySql.existsRecord("wiedervorlage", "nummer", Me.nummer, Nothing)
+        Dim JaNeinExist As Boolean = altatec.Database.MySql.existsRecord("wiedervorlage", "nummer", Me.nummer, Datenbank)
         Dim strSQL As String = String.Empty
         If Not JaNeinExist And AnlegenWennNeu Then
 
-            If nummer = -1 Then nummer = New altatec.Database.Database().ZählerID("wiedervorlage")
+            If nummer = -1 Then nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("wiedervorlage")
 
             strSQL = "INSERT INTO wiedervorlage(nummer, von_mitarbeiter, an_mitarbeiter, datum, uhrzeit, text, erledigt, nichtmehr_erinnern, ALTATECNummer, Kunden_Name_1, errinnern_am, WAV, AuftragJN, Auftragsnummer, AuftragsMandantennummer, Projektnummer, TextM, ASP, Rueckmeldung, FaelligBis, Ue48, Ue49, Ue50, GeändertAm, TempZeit, AID, ASPNummer, PROJEKTSteuerungNr, GrpNr, TypWV, TypAdr, Vermerk, AktionsDokument, Erledigt_Von, dat_Gestartet, dat_Erledigt_Am, iArtikelNr, TypErledigt, Angebotsnummer) VALUES (" & nummer & ", '" & SqlText(von_mitarbeiter) & "', '" & SqlText(an_mitarbeiter) & "', '" & SqlDatum(datum) & "', '" & SqlDatum(uhrzeit) & "', '" & SqlText(text) & "', " & erledigt & ", " & nichtmehr_erinnern & ", " & ALTATECNummer & ", '" & SqlText(Kunden_Name_1) & "', '" & SqlDatum(errinnern_am) & "', '" & SqlText(WAV) & "', " & AuftragJN & ", '" & SqlText(Auftragsnummer) & "', '" & SqlText(AuftragsMandantennummer) & "', '" & SqlText(Projektnummer) & "', '" & SqlText(TextM) & "', '" & SqlText(ASP) & "', " & Rueckmeldung & ", '" & SqlDatum(FaelligBis) & "', " & Ue48 & ", " & Ue49 & ", " & Ue50 & ", '" & SqlDatum(GeändertAm) & "', '" & SqlText(TempZeit) & "', '" & SqlText(AID) & "', " & ASPNummer & ", " & PROJEKTSteuerungNr & ", " & GrpNr & ", '" & SqlText(TypWV) & "', '" & SqlText(TypAdr) & "', '" & SqlText(Vermerk) & "', '" & SqlText(AktionsDokument) & "', '" & SqlText(Erledigt_Von) & "', '" & SqlDatum(dat_Gestartet) & "', '" & SqlDatum(dat_Erledigt_Am) & "', " & iArtikelNr & ", '" & SqlText(TypErledigt) & "', " & Angebotsnummer & ");"
 

@@ -513,13 +513,13 @@ Public Class wkauftragkopf
     End Function
     Public Function Update(AnlegenWennNeu As Boolean, Datenbank As Database.Database) As Boolean
 
-        Dim entryExists = existsRecord("wkauftragkopf", "Nummer", Me.Nummer, Nothing)
+        Dim entryExists = existsRecord("wkauftragkopf", "Nummer", Me.Nummer, Datenbank)
         Dim sql = String.Empty
 
         If Not entryExists And AnlegenWennNeu Then
 
             If Nummer = -1 Then
-                Nummer = New Database.Database().ZählerID("wkauftragkopf")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("wkauftragkopf")
             End If
 
             sql = "INSERT INTO wkauftragkopf(Nummer, ALTATECNummer, ASPNummer, Lieferbedingungen, Lieferart, Zahlungsbedingungen, Auftragstext, Versandkosten, Intervall, FB, LetzterDruck, FaelligJN, Mandant, StSchl, MwSt, Rabatt1, Rabatt2, Rabatt3, Rabatt4, Kundenbestellnummer, BestellDatumKunde, IhreNachricht, Liefertag, Lieferwoche, Bearbeiter, Vertreter, Projektnummer, LiefAdresse, LiefAnrede, RechAdresse, RechAnrede, Adresse, Anrede, IhrZeichen) VALUES (" &

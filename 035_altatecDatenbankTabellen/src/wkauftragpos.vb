@@ -208,7 +208,7 @@ Partial Public Class wkauftragpos
 
         If existiert = False And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = (New altatec.Database.Database).ZählerID("wkauftragpos")
+                Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("wkauftragpos")
             End If
 
             sqlAbfrage = "INSERT INTO wkauftragpos(" &

@@ -118,7 +118,7 @@ Partial Public Class wordautotexte
 
         If existiert = False And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = (New altatec.Database.Database).ZählerID("wordautotexte")
+                Nummer = If(Datenbank, New altatec.Database.Database).ZählerID("wordautotexte")
             End If
 
             sqlAbfrage = "INSERT INTO wordautotexte(" &

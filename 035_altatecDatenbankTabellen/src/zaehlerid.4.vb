@@ -12,7 +12,7 @@ Partial Public Class zaehlerid : Inherits altatec.MVVM.EntitieBase
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As altatec.Database.Database) As Boolean
 
         Dim VorhandenZaehlerId As Boolean
-        VorhandenZaehlerId = altatec.Database.MySql.existsRecord("zaehlerid", "Nummer", Me.Nummer, Nothing)
+        VorhandenZaehlerId = altatec.Database.MySql.existsRecord("zaehlerid", "Nummer", Me.Nummer, Datenbank)
         ' Both branches below assign Sql, so this empty start value never reaches the database.
         Dim Sql As String = String.Empty
 
@@ -28,7 +28,7 @@ Partial Public Class zaehlerid : Inherits altatec.MVVM.EntitieBase
                 ' The new number is written to Me.Nummer before the SQL text is built, so the
                 ' INSERT carries it and the object keeps it after the call. It is requested
                 ' through a new Database instance rather than the Datenbank argument passed in.
-                Me.Nummer = New altatec.Database.Database().ZählerID("zaehlerid")
+                Me.Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("zaehlerid")
             End If
             ' The column list and the VALUES list are matched purely by position. Adding, removing
             ' or reordering a column means doing the same at the same position in both lists, and

@@ -401,11 +401,11 @@ Public Class zahlungsstatistik
   ''' Wenn dies der Fall ist, so wird der Eintrag aktualisiert, wenn nicht, so wird er eingefügt. Wenn AnlegenWennNeu false ist, wird nur der Update-Befehl ausgeführt
   ''' </summary>
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-      Dim b As Boolean = Global.altatec.Database.MySql.existsRecord("zahlungsstatistik", "Nummer", Nummer)
+      Dim b As Boolean = Global.altatec.Database.MySql.existsRecord("zahlungsstatistik", "Nummer", Nummer, Datenbank)
       Dim sSQL As String = String.Empty
       If b = False And AnlegenWennNeu = True Then
           If Nummer = -1 Then
-              Nummer = New Database.Database().ZählerID("")
+              Nummer = If(Datenbank, New Database.Database()).ZählerID("")
           End If
           sSQL = "INSERT INTO zahlungsstatistik(Nummer, iAuftragsnummer, Betreff, Rechnungsdatum, Betrag, TStamp, Gegenkonto, Konto, Belegfeld1, Belegfeld2, FIBU, Schluessel, Text, Datum, Mandantennummer) VALUES (" & Nummer & ", " & iAuftragsnummer & ", '" & MySqlHelper.EscapeString(If(Betreff, String.Empty)) & "', '" & SqlDatum(Rechnungsdatum) & "', " & SqlZahl(Betrag) & ", '" & SqlDatum(TStamp) & "', " & Gegenkonto & ", " & Konto & ", '" & MySqlHelper.EscapeString(If(Belegfeld1, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(Belegfeld2, String.Empty)) & "', " & FIBU & ", " & Schluessel & ", '" & MySqlHelper.EscapeString(If(Text, String.Empty)) & "', '" & SqlDatum(Datum) & "', " & Mandantennummer & ");"
       Else

@@ -149,7 +149,7 @@ Public Class zaltatraasp
         Dim Exists As Boolean = altatec.Database.MySql.existsRecord("zaltatraasp", "Nummer", Nummer, Datenbank)
         Dim Statement As String = String.Empty
         If Not Exists And AnlegenWennNeu Then
-            If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("zaltatraasp")
+            If Nummer = -1 Then Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("zaltatraasp")
             Statement = "INSERT INTO zaltatraasp(Nummer, ASPNummer, Test123) VALUES (" & _
                 Nummer & ", " & _
                 ASPNummer & ", '" & _

@@ -382,11 +382,11 @@ Public Class zeiterfassung
   End Function
 
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-    Dim SatzExistiert As Boolean = altatec.Database.MySql.existsRecord("zeiterfassung", "Nummer", Me.Nummer, Nothing)
+    Dim SatzExistiert As Boolean = altatec.Database.MySql.existsRecord("zeiterfassung", "Nummer", Me.Nummer, Datenbank)
     Dim SQLBefehl As String = String.Empty
     If SatzExistiert = False And AnlegenWennNeu = True Then
       If Nummer = -1 Then
-        Dim Datenhaltung As New Database.Database
+        Dim Datenhaltung As Database.Database = If(Datenbank, New Database.Database)
         Nummer = Datenhaltung.ZählerID("zeiterfassung")
       End If
       SQLBefehl = "INSERT INTO zeiterfassung(Nummer, Anwender, Kommen, Gehen, Datum, AnzahlMinuten, Kategorie, Betreff, pers_nr, Urlaubsnummer, HalberTag, VorNachmittag, SelectKey, EditJN, TKBNummer, Art) VALUES (" & Nummer & ", '" & SqlText(Anwender) & "', '" & SqlText(Kommen) & "', '" & SqlText(Gehen) & "', '" & SqlDatum(Datum) & "', " & SqlZahl(AnzahlMinuten) & ", '" & SqlText(Kategorie) & "', '" & SqlText(Betreff) & "', " & pers_nr & ", " & Urlaubsnummer & ", " & _

@@ -134,11 +134,11 @@ Public Class zentralefiliale
   End Function
 
   Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
-    Dim SatzExistiert As Boolean = altatec.Database.MySql.existsRecord("zentralefiliale", "ALTATECNummer1", Me.ALTATECNummer1, Nothing)
+    Dim SatzExistiert As Boolean = altatec.Database.MySql.existsRecord("zentralefiliale", "ALTATECNummer1", Me.ALTATECNummer1, Datenbank)
     Dim SQLBefehl As String = String.Empty
     If SatzExistiert = False And AnlegenWennNeu = True Then
       If ALTATECNummer1 = -1 Then
-        Dim Datenhaltung As New Database.Database
+        Dim Datenhaltung As Database.Database = If(Datenbank, New Database.Database)
         ALTATECNummer1 = Datenhaltung.ZählerID("zentralefiliale")
       End If
       SQLBefehl = "INSERT INTO zentralefiliale(ALTATECNummer1, ALTATECNummer2, Firmenbezeichnung) VALUES (" & ALTATECNummer1 & ", " & ALTATECNummer2 & ", '" & SqlText(Firmenbezeichnung) & "');"
