@@ -72,4 +72,21 @@ Public Class TabellenTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' A field list that names the contact's address number by its column name and a later column reads both:
+    ''' each asked field tests its own column for NULL, not the column at its place in the whole table.
+    ''' </summary>
+    <Fact>
+    Public Sub ContactReadByFieldListOfAddressNumberAndLastName()
+        Dim zähler As Long = 700000000 + New Random().Next(1000000)
+        altatec.Database.MySql.ExecuteNonQuery("INSERT INTO ansprechpartner(`Zähler`, ALTATECNummer, AnsprechpartnerNachname) VALUES (" & zähler & ", 4711, 'Meier');")
+        Try
+            Dim gelesen = New ansprechpartner().Getansprechpartner("ALTATECNummer, AnsprechpartnerNachname", "`Zähler` = " & zähler, Nothing).Single()
+            Assert.Equal(4711L, gelesen.ALTATECNummer)
+            Assert.Equal("Meier", gelesen.AnsprechpartnerNachname)
+        Finally
+            altatec.Database.MySql.ExecuteNonQuery("DELETE FROM ansprechpartner WHERE `Zähler` = " & zähler & ";")
+        End Try
+    End Sub
+
 End Class
