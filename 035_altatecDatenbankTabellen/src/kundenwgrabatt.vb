@@ -229,7 +229,7 @@ Public Class kundenwgrabatt
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
 
 
-        Dim Zaehler As Long = 0
+        Dim Zaehler As Long = Nummer
         Dim exists As Boolean = altatec.Database.MySql.existsRecord("kundenwgrabatt", "Nummer", Zaehler, Datenbank)
         Dim sSql As String = String.Empty
 

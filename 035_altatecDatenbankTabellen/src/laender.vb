@@ -169,7 +169,7 @@ Public Class laender
     Public Function Update(ByVal AnlegenWennNeu As Boolean, ByVal Datenbank As Database.Database) As Boolean
 
 
-        Dim Zaehler As Long = 0
+        Dim Zaehler As Long = id
         Dim exists As Boolean = altatec.Database.MySql.existsRecord("laender", "id", Zaehler, Datenbank)
         Dim sSql As String = String.Empty
 

@@ -952,7 +952,7 @@ Public Class tempurlaub
 	''' </summary>
 	Public Function Update(AnlegenWennNeu As Boolean, Datenbank As altatec.Database.Database) As Boolean
 
-		Dim existsRecord As Boolean = altatec.Database.MySql.existsRecord("tempurlaub", "Bez", 0, Datenbank)
+		Dim existsRecord As Boolean = altatec.Database.MySql.existsRecord("tempurlaub", {{"Bez", Bez}}, Datenbank)
 		Dim Abfrage As String = String.Empty
 
 		If Not existsRecord And AnlegenWennNeu Then
