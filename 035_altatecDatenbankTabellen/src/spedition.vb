@@ -845,13 +845,13 @@ Public Class spedition
     ''' <returns>Ergebnis der SQLKommandos.</returns>
     Public Function Update(Optional ByVal AnlegenWennNeu As Boolean = True) As Boolean
 
-        Dim fExists As Boolean = altatec.Database.MySql.existsRecord("spedition", "Nummer", Me.Nummer, Nothing)
+        Dim fExists As Boolean = altatec.Database.MySql.existsRecord("spedition", "Nummer", Me.Nummer, Database)
 
         Dim SQL As String = String.Empty
 
         If Not fExists And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Me.Nummer = New altatec.Database.Database().ZählerID("spedition")
+                Me.Nummer = If(Database, New altatec.Database.Database()).ZählerID("spedition")
             End If
             SQL = "INSERT INTO " & _
             "spedition(" & _

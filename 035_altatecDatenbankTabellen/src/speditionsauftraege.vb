@@ -508,10 +508,10 @@ End Using
 Return tl
 End Function
     Public Function Update(AnlegenWennNeu As Boolean) As Boolean
-Dim exists As Boolean = altatec.Database.MySql.existsRecord("speditionsauftraege","Nummer",Nummer,Nothing)
+Dim exists As Boolean = altatec.Database.MySql.existsRecord("speditionsauftraege","Nummer",Nummer,Database)
         Dim sSql As String = String.Empty 
 If Not exists And AnlegenWennNeu = True Then
-If Nummer = -1 Then Nummer = New altatec.Database.Database().ZählerID("speditionsauftraege")
+If Nummer = -1 Then Nummer = If(Database, New altatec.Database.Database()).ZählerID("speditionsauftraege")
  
 sSql = "INSERT INTO speditionsauftraege(Nummer, Versand_FB, Versand_Strasse, Versand_PLZ, Versand_Ort, Versand_Telefon, Versand_ALTATECNummer, Versand_Bemerkung, KassierenJN, Lieferdatum, Ladedatum, Ladezeit, Menge, AnzahlPaletten, Gewicht, Entfernung, Spedition_FB1, Spedition_FB2, Spedition_Strasse, Spedition_PLZ, Spedition_Ort, Spedition_Email, Spedition_Telefon, Spedition_Telefax, Spedition_ALTATECNummer, Spedition_EK, Spedition_VK, AuftragKopfNummer, AuftragPOSNummer, VersendetJN, AbgeschlossenJN) VALUES (" & Nummer & ", '" & SqlText(Versand_FB) & "', '" & SqlText(Versand_Strasse) & "', '" & SqlText(Versand_PLZ) & "', '" & SqlText(Versand_Ort) & "', '" & SqlText(Versand_Telefon) & "', " & Versand_ALTATECNummer & ", '" & SqlText(Versand_Bemerkung) & "', " & KassierenJN & ", '" & SqlDatum(Lieferdatum) & "', '" & SqlDatum(Ladedatum) & "', '" & SqlText(Ladezeit) & "', " & SqlZahl(Menge) & ", " & SqlZahl(AnzahlPaletten) & ", " & SqlZahl(Gewicht) & ", " & SqlZahl(Entfernung) & ", '" & SqlText(Spedition_FB1) & "', '" & SqlText(Spedition_FB2) & "', '" & SqlText(Spedition_Strasse) & "', '" & SqlText(Spedition_PLZ) & "', '" & SqlText(Spedition_Ort) & "', '" & SqlText(Spedition_Email) & "', '" & SqlText(Spedition_Telefon) & "', '" & SqlText(Spedition_Telefax) & "', " & Spedition_ALTATECNummer & ", " & SqlZahl(Spedition_EK) & ", " & SqlZahl(Spedition_VK) & ", " & AuftragKopfNummer & ", " & AuftragPOSNummer & ", " & VersendetJN & ", " & AbgeschlossenJN & ");"
 Else
