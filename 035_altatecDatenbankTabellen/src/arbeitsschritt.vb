@@ -506,7 +506,7 @@ Public Class arbeitsschritt
 		If Not existsArtikel And AnlegenWennNeu Then
 			If Nummer = -1 Then
 				Dim Dat As altatec.Database.Database = If(Datenbank, New altatec.Database.Database)
-				Nummer = Dat.ZählerID("")
+				Nummer = Dat.ZählerID("arbeitsschritt")
 			End If
 			strSQL = "INSERT INTO arbeitsschritt(Nummer, IAuftragsNummer, IAuftragsPosNummer, PosNummer, ArtikelNummer, BarCode, StartZeit, EndZeit, StartUser, EndUser, Status, Bemerkung1, Bemerkung2, Bemerkung3, AngelegtAm, AngelegtVon, Liefertermin, BarCode2, StammNr, WAS, VorPosOffen, Mitarbeiter) VALUES (" & Nummer & ", " & IAuftragsNummer & ", " & IAuftragsPosNummer & ", " & SqlZahl(PosNummer) & ", " & ArtikelNummer & ", '" & SqlText(BarCode) & "', '" & SqlText(StartZeit) & "', '" & SqlText(EndZeit) & "', '" & SqlText(StartUser) & "', '" & SqlText(EndUser) & "', " & Status & ", '" & SqlText(Bemerkung1) & "', '" & SqlText(Bemerkung2) & "', '" & SqlText(Bemerkung3) & "', '" & SqlText(AngelegtAm) & "', '" & SqlText(AngelegtVon) & "', '" & SqlDatum(Liefertermin) & "', '" & SqlText(BarCode2) & "', " & StammNr & ", '" & SqlText(WAS) & "', " & VorPosOffen & ", '" & SqlText(Mitarbeiter) & "');"
 		Else

@@ -215,7 +215,7 @@ End Property
 		Dim sSQL As String = String.Empty
 
 		If Not Neu And AnlegenWennNeu Then
-			If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New Global.altatec.Database.Database()).ZählerID("")
+			If Me.Nummer = -1 Then Me.Nummer = If(Datenbank, New Global.altatec.Database.Database()).ZählerID("arbeitsschrittartikel")
             sSQL = "INSERT INTO arbeitsschrittartikel(Nummer, PosNummer, ArtikelNummer, Bemerkung1, Bemerkung2, Bemerkung3, AngelegtAm, AngelegtVon, Mitarbeiter) VALUES (" & _
                     Me.Nummer & _
                     ", " & SqlZahl(Me.PosNummer) & _

@@ -251,7 +251,7 @@ Public Class kdngruppenzuordnung
         Dim sql As String = String.Empty
         If Not existiert And AnlegenWennNeu Then
             If Me.Nummer = -1 Then
-                Dim Zaehler As altatec.Database.Database = If(Datenbank, New altatec.Database.Database) : Me.Nummer = Zaehler.ZählerID("")
+                Dim Zaehler As altatec.Database.Database = If(Datenbank, New altatec.Database.Database) : Me.Nummer = Zaehler.ZählerID("kdngruppenzuordnung")
             End If
             sql = "INSERT INTO kdngruppenzuordnung(Nummer, ALTATECNummer, Gruppe, Feld1, Feld2, Feld3, Feld4, Feld5, Angelegt_Von, Angelegt_Am, Geaendert_Von, Geaendert_Am" & _
                   ") VALUES (" & Me.Nummer & ", " & Me.ALTATECNummer & ", '" & SqlText(Me.Gruppe) & "', '" & SqlText(Me.Feld1) & "', '" & SqlText(Me.Feld2) & "', '" & SqlText(Me.Feld3) & "', '" & SqlText(Me.Feld4) & "', '" & SqlText(Me.Feld5) & "', '" & SqlText(Me.Angelegt_Von) & "', '" & SqlDatum(Me.Angelegt_Am) & "', '" & SqlText(Me.Geaendert_Von) & "', '" & SqlDatum(Me.Geaendert_Am) & "');"

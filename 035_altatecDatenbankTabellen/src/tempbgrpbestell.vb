@@ -248,7 +248,7 @@ Public Class tempbgrpbestell
 
     If Not vorhanden And AnlegenWennNeu Then
       If Nummer = -1 Then
-        Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("")
+        Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("tempbgrpbestell")
       End If
       sSQL = "INSERT INTO tempbgrpbestell(Nummer, ArtikelNrI, ArtikelNrK, Artikelbezeichnung, Menge, Anwender, BestelltJN, Hersteller, Herstellernummer, Warengruppe) VALUES (" & Nummer & ", " & ArtikelNrI & ", '" & SqlText(ArtikelNrK) & "', '" & SqlText(Artikelbezeichnung) & "', " & sMenge & ", '" & SqlText(Anwender) & "', " & BestelltJN & ", '" & SqlText(Hersteller) & "', '" & SqlText(Herstellernummer) & "', '" & SqlText(Warengruppe) & "');"
     Else

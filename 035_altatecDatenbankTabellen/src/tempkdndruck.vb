@@ -129,7 +129,7 @@ Public Class tempkdndruck
         Dim sSQL As String = String.Empty
         If Not vorhandeneDatensatz And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("")
+                Nummer = If(Datenbank, New altatec.Database.Database()).ZählerID("tempkdndruck")
             End If
 
             sSQL = "INSERT INTO tempkdndruck(Nummer, ALTATECNummer, FB1, User) VALUES (" & _

@@ -285,7 +285,7 @@ Public Class tempshtmlemail
 
         If Not Bestehend And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = If(Datenbank, New Database.Database()).ZählerID("")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("tempshtmlemail")
             End If     'wenn nummer = -1
 
             SQL = "INSERT INTO tempshtmlemail(Nummer, ComputerName, Email, Anrede, ALTATECNummer, Gesendet, SMS, Username, SMSAntwortAdresse, SMSUser, SMSKennwort, ASPNummer) " & _

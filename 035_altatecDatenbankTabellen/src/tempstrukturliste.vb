@@ -222,7 +222,7 @@ Public Class tempstrukturliste
 
         If Not Bestehend And AnlegenWennNeu Then
             If Nummer = -1 Then
-                Nummer = If(Datenbank, New Database.Database()).ZählerID("")
+                Nummer = If(Datenbank, New Database.Database()).ZählerID("tempstrukturliste")
             End If     'wenn nummer = -1
 
             SQL = "INSERT INTO tempstrukturliste(Nummer, Stufe, ArtikelnummerIntern, ArtikelnummerKunde, Artikelbezeichnung, Menge, EK, StammArtNo) " & _

@@ -405,7 +405,7 @@ Public Class zahlungsstatistik
       Dim sSQL As String = String.Empty
       If b = False And AnlegenWennNeu = True Then
           If Nummer = -1 Then
-              Nummer = If(Datenbank, New Database.Database()).ZählerID("")
+              Nummer = If(Datenbank, New Database.Database()).ZählerID("zahlungsstatistik")
           End If
           sSQL = "INSERT INTO zahlungsstatistik(Nummer, iAuftragsnummer, Betreff, Rechnungsdatum, Betrag, TStamp, Gegenkonto, Konto, Belegfeld1, Belegfeld2, FIBU, Schluessel, Text, Datum, Mandantennummer) VALUES (" & Nummer & ", " & iAuftragsnummer & ", '" & MySqlHelper.EscapeString(If(Betreff, String.Empty)) & "', '" & SqlDatum(Rechnungsdatum) & "', " & SqlZahl(Betrag) & ", '" & SqlDatum(TStamp) & "', " & Gegenkonto & ", " & Konto & ", '" & MySqlHelper.EscapeString(If(Belegfeld1, String.Empty)) & "', '" & MySqlHelper.EscapeString(If(Belegfeld2, String.Empty)) & "', " & FIBU & ", " & Schluessel & ", '" & MySqlHelper.EscapeString(If(Text, String.Empty)) & "', '" & SqlDatum(Datum) & "', " & Mandantennummer & ");"
       Else
