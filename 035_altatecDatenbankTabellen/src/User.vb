@@ -597,10 +597,6 @@ Public Class s_userzusatz
         Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(aSQL, Datenbank))
     End Function
 
-    Private Shared Function SqlZahl(value As Double) As String
-        Return value.ToString(Global.System.Globalization.CultureInfo.InvariantCulture)
-    End Function
-
     ''' <summary>
     ''' Delete in DB der Klasse s_userzusatz
     ''' </summary>
