@@ -673,7 +673,7 @@ Public Class chargenhistorie
 					 SqlText(ArtikelNrKunde) & "', '" & _
 					 SqlText(Artikelbezeichnung) & "', '" & _
 					 SqlText(Mengeneinheit) & "', '" & _
-					 SqlDatum(Datum) & "', '" & _
+					 SqlDatum(TStamp) & "', '" & _
 					 SqlText(Lager) & "', " & _
 					 BestellnummerPOS & ", " & _
 					 AuftragsNummerPOS & ", " & _
