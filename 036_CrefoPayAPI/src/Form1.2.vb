@@ -119,9 +119,18 @@ Public Class FrmMain
             End Select
 
         Catch ex As Exception
-            ' Errors are logged and not rethrown. On failure the result registry values are not
-            ' written, so the caller reads whatever values were left there before.
+            ' Errors are logged and not rethrown. On failure the result registry values get the
+            ' error result "-1" (the result text holds the error message), so no earlier result is read.
             brinoFen.altatecClass.WriteErrLog(ex, "CrefoPay", cPara)
+            Try
+                If cPara = "" Then
+                    brinoFen.altatecClass.WriteReg("CrefoPayBoni_Result", "-1")
+                Else
+                    brinoFen.altatecClass.WriteReg("CrefoPay_ResultCode", "-1")
+                    brinoFen.altatecClass.WriteReg("CrefoPay_ResultText", ex.Message)
+                End If
+            Catch
+            End Try
         End Try
 
         ' Closing the main form from Load ends the process without ever showing a window. This
