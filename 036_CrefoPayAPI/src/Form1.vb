@@ -78,9 +78,10 @@ Public Class Form1
     End Sub
 
     Private Sub BtnCancelTransaction_Click(sender As Object, e As EventArgs) Handles btnCancelTransaction.Click
-        ' InputBox returns an empty string when the user cancels, and that value goes to
-        ' cancelTransaction unchecked, unlike the Start lookup.
+        ' InputBox returns an empty string when the user cancels, and then nothing is sent to
+        ' cancelTransaction, as in the Start lookup.
         Dim sOrderID As String = InputBox("Geben Sie die Order ID ein.", "Order ID Eingabe", "123456")
+        If sOrderID = "" Then Exit Sub
         Dim sRetour As String = ""
         Dim sAufruf As String = CrefoPay.cancelTransaction(sOrderID, sRetour)
         MessageBox.Show(sRetour & " sAufruf: " & sAufruf)
@@ -88,6 +89,7 @@ Public Class Form1
 
     Private Sub BtnFinishTransaction_Click(sender As Object, e As EventArgs) Handles btnFinishTransaction.Click
         Dim sOrderID As String = InputBox("Geben Sie die Order ID ein.", "Order ID Eingabe", "123456")
+        If sOrderID = "" Then Exit Sub
         Dim sRetour As String = ""
         Dim sAufruf As String = CrefoPay.finishTransaction(sOrderID, sRetour)
         MessageBox.Show(sRetour & " sAufruf: " & sAufruf)
@@ -95,11 +97,14 @@ Public Class Form1
     End Sub
 
     Private Sub BtnrefundTransaction_Click(sender As Object, e As EventArgs) Handles btnrefundTransaction.Click
-        ' Each of the three prompts may come back empty on Cancel, and all three go to
-        ' refundTransaction as text, without parsing.
+        ' Each of the three prompts may come back empty on Cancel, which stops the action; all
+        ' three go to refundTransaction as text once the amount is checked to be numeric.
         Dim sOrderID As String = InputBox("Geben Sie die Order ID ein.", "Order ID Eingabe", "123456")
+        If sOrderID = "" Then Exit Sub
         Dim sCaptureID As String = InputBox("Geben Sie die Capture ID ein.", "Capture ID Eingabe", "123456")
+        If sCaptureID = "" Then Exit Sub
         Dim samount As String = InputBox("Geben Sie den Betrag ein.", "amount Eingabe", "12366")
+        If samount = "" OrElse Not IsNumeric(samount) Then Exit Sub
         Dim sRetour As String = ""
         Dim sAufruf As String = CrefoPay.refundTransaction(sOrderID, sCaptureID, samount, sRetour)
         MessageBox.Show(sRetour & " sAufruf: " & sAufruf)
