@@ -98,25 +98,28 @@ Public Class frmCreateTransaction
         Dim response As HttpResponseMessage = Nothing
         Dim responseContent As String = ""
 
-        ' There is no Catch here. A timeout or network error leaves the handler as an
-        ' AggregateException from .Result, and Finally only releases the response. .Result blocks
-        ' the UI thread for up to the 300 s timeout.
+        ' A timeout or network error is shown by the Catch, and Finally releases the response and
+        ' the client. .Result blocks the UI thread for up to the 300 s timeout.
         Try
             response = client.SendAsync(request).Result
             responseContent = response.Content.ReadAsStringAsync().Result
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString())
+            Return
         Finally
             If (response IsNot Nothing) Then
                 response.Dispose()
             End If
+            client.Dispose()
         End Try
 
         Try
             Dim myJObject = DirectCast(JsonConvert.DeserializeObject(responseContent), JObject)
             Dim code As String = CStr(myJObject("resultCode"))
 
-            ' A body that is not a JSON object, or one without allowedPaymentMethods, throws here
-            ' or above. The Catch then shows the exception instead of the result code.
-            Dim contentAllowedPays As String = myJObject("allowedPaymentMethods").ToString()
+            ' A body that is not a JSON object throws above, and the Catch then shows the exception
+            ' instead of the result code. A reply without allowedPaymentMethods gives Nothing here.
+            Dim contentAllowedPays As String = myJObject("allowedPaymentMethods")?.ToString()
 
             ' A String compared with 0 compiles only with Option Strict Off. The string is
             ' converted for the comparison, so a non-numeric resultCode throws and is reported by
@@ -203,17 +206,21 @@ Public Class frmCreateTransaction
         Try
             resp = clie.SendAsync(requ).Result
             cont = resp.Content.ReadAsStringAsync().Result
+        Catch ex As Exception
+            MessageBox.Show(ex.ToString())
+            Return
         Finally
             If (resp IsNot Nothing) Then
                 resp.Dispose()
             End If
+            clie.Dispose()
         End Try
 
         Try
             Dim myJObject = DirectCast(JsonConvert.DeserializeObject(cont), JObject)
             Dim code As String = CStr(myJObject("resultCode"))
 
-            Dim contentAllowedPays As String = myJObject("allowedPaymentMethods").ToString()
+            Dim contentAllowedPays As String = myJObject("allowedPaymentMethods")?.ToString()
 
             If code = 0 Then
                 MessageBox.Show(contentAllowedPays)
@@ -316,18 +323,22 @@ Public Class frmCreateTransaction
             Try
                 response = client.SendAsync(request).Result
                 responseContent = response.Content.ReadAsStringAsync().Result
+            Catch ex As Exception
+                MessageBox.Show(ex.ToString())
+                Return
             Finally
                 If (response IsNot Nothing) Then
                     response.Dispose()
                 End If
+                client.Dispose()
             End Try
 
             Try
                 Dim myJObject = DirectCast(JsonConvert.DeserializeObject(responseContent), JObject)
                 Dim code As String = CStr(myJObject("resultCode"))
-                ' The Else below is reached only when the reply still carries
-                ' allowedPaymentMethods. A reply without it ends in the Catch.
-                Dim contentAllowedPays As String = myJObject("allowedPaymentMethods").ToString()
+                ' A reply without allowedPaymentMethods leaves contentAllowedPays as Nothing,
+                ' so the Else below is still reached for an error code.
+                Dim contentAllowedPays As String = myJObject("allowedPaymentMethods")?.ToString()
 
                 If code = 0 Then
                     MessageBox.Show(contentAllowedPays)
@@ -403,16 +414,20 @@ Public Class frmCreateTransaction
             Try
                 resp = clie.SendAsync(requ).Result
                 cont = resp.Content.ReadAsStringAsync().Result
+            Catch ex As Exception
+                MessageBox.Show(ex.ToString())
+                Return
             Finally
                 If (resp IsNot Nothing) Then
                     resp.Dispose()
                 End If
+                clie.Dispose()
             End Try
 
             Try
                 Dim myJObject = DirectCast(JsonConvert.DeserializeObject(cont), JObject)
                 Dim code As String = CStr(myJObject("resultCode"))
-                Dim contentAllowedPays As String = myJObject("allowedPaymentMethods").ToString()
+                Dim contentAllowedPays As String = myJObject("allowedPaymentMethods")?.ToString()
 
                 If code = 0 Then
                     MessageBox.Show(contentAllowedPays)
