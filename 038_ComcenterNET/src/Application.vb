@@ -47,7 +47,8 @@ Partial Public Class Application
 			ma.Show()
 
 		Catch ex As Exception
-
+			MessageBox.Show(ex.Message)
+			Me.Shutdown()
 		End Try
 	End Sub
 
