@@ -39,6 +39,7 @@ Partial Public Class MainWindow
         Me.tbxUser.Text = altatecClass.getREG("ODBCUser", "")
         Me.pwbPasswordDatabase.PasswortFeld.Password = altatecClass.Entschlüsseln(altatecClass.getREG("ODBCKennwort", ""), 1)
         Me.tbxPort.Text = altatecClass.getREG("ODBCPORT", "")
+        Me.tbxVPN.Text = altatecClass.getREG("VPNConnect", "")
 
         Me.pwbPasswordUser.PasswortFeld.Password = altatecClass.Entschlüsseln(altatecClass.getREG("StartPWD", ""), 1)
         altatecClass.Username = altatecClass.getREG("USERNAME_momentan", "")
@@ -108,9 +109,9 @@ Partial Public Class MainWindow
         Dim pswdb As String = altatecClass.getUserPWD(altatecClass.Username)
 
         If pwbPasswordUser.PasswortFeld.Password = pswdb Then
-            altatecClass.WriteReg("USERNAME_momentan", CType(tbxUser, FrameworkElement).Name)
+            altatecClass.WriteReg("USERNAME_momentan", Me.cbxUsernameUser.Text)
             altatecClass.WriteReg("StartPWD", altatecClass.Verschlüsseln(pwbPasswordUser.PasswortFeld.Password, 1))
-            altatecClass.Username = CType(tbxUser, FrameworkElement).Name
+            altatecClass.Username = Me.cbxUsernameUser.Text
         Else
             altatecClass.WriteReg("USERNAME_momentan", "")
             altatecClass.WriteReg("StartPWD", "")
@@ -134,7 +135,7 @@ Partial Public Class MainWindow
 #Region "Version"
     Private Sub btnVersion_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs) Handles btnVersion.Click
         Dim execAssembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        Dim assemblyName As System.Reflection.AssemblyName = System.Reflection.AssemblyName.GetAssemblyName(System.IO.Path.GetFileName(System.Reflection.Assembly.GetEntryAssembly().Location))
+        Dim assemblyName As System.Reflection.AssemblyName = System.Reflection.AssemblyName.GetAssemblyName(System.Reflection.Assembly.GetEntryAssembly().Location)
 
         Dim versionInfo As System.Version = assemblyName.Version
 
