@@ -56,7 +56,7 @@ Public Class LantelixHTMLEditor
 
     Public ReadOnly Property Code() As String
         Get
-            Return Me.RichTextBoxControl.Selection.Text = _Doc.documentElement.innerHTML
+            Return _Doc.documentElement.innerHTML
         End Get
     End Property
 
@@ -125,6 +125,7 @@ Public Class LantelixHTMLEditor
                 ' z-order, so the source view still draws on top.
                 GridControl.Children.Insert(0, newWeb)
                 GridControl.Children.Remove(Me.WebBrowserControl)
+                Me.WebBrowserControl.Dispose()
                 newWeb.NavigateToString(str)
                 Me.WebBrowserControl = newWeb
                 setDoc()
@@ -140,7 +141,7 @@ Public Class LantelixHTMLEditor
         Me.WebBrowserControl.Visibility = Windows.Visibility.Visible
         Me.RichTextBoxControl.Visibility = Windows.Visibility.Collapsed
 
-        _Doc.body.innerHTML = Me.RichTextBoxControl.Selection.Text
+        _Doc.body.innerHTML = New System.Windows.Documents.TextRange(Me.RichTextBoxControl.Document.ContentStart, Me.RichTextBoxControl.Document.ContentEnd).Text
 
     End Sub
 
@@ -150,7 +151,8 @@ Public Class LantelixHTMLEditor
         Me.RichTextBoxControl.Visibility = Windows.Visibility.Visible
 
         ' documentElement.innerHTML holds the head and body markup but not the outer html tag.
-        Me.RichTextBoxControl.Selection.Text = _Doc.documentElement.innerHTML
+        Dim source As New System.Windows.Documents.TextRange(Me.RichTextBoxControl.Document.ContentStart, Me.RichTextBoxControl.Document.ContentEnd)
+        source.Text = _Doc.documentElement.innerHTML
 
     End Sub
 
