@@ -18,10 +18,10 @@ Public Class Font
     End Sub
 
     ''' <summary>
-    ''' WPF Color.ToString gives "#AARRGGBB", for example opaque red becomes "#FFFF0000".
+    ''' The colour goes to foreColor as "#RRGGBB", the form HTML takes; its alpha channel is dropped.
     ''' </summary>
     Public Sub Color(color As System.Windows.Media.Color)
-        _Format.ApplyStyle(Command.foreColor, color.ToString)
+        _Format.ApplyStyle(Command.foreColor, String.Format("#{0:X2}{1:X2}{2:X2}", color.R, color.G, color.B))
     End Sub
 
     Public Sub Color(color As String)
