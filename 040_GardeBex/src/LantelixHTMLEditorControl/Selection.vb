@@ -104,10 +104,11 @@ Public Class Selection
     ''' </summary>
     Public Function GetFontSize() As Integer
 
-        Dim helper = DirectCast(Me.getParentElement.currentStyle.fontSize, mshtml.IHTMLCurrentStyle)
+        Dim helper = TryCast(Me.getParentElement.currentStyle, mshtml.IHTMLCurrentStyle)
 
         If helper IsNot Nothing Then
-            Return helper.fontSize
+            Dim size = CInt(Val(CStr(helper.fontSize)))
+            If size > 0 Then Return size
         End If
 
         Return -1
@@ -115,12 +116,12 @@ Public Class Selection
 
     Public Function GetFontColor() As Color
 
-        Dim helper = DirectCast(Me.getParentElement.currentStyle.color, mshtml.IHTMLCurrentStyle)
+        Dim helper = TryCast(Me.getParentElement.currentStyle, mshtml.IHTMLCurrentStyle)
 
         If helper IsNot Nothing Then
-            Dim c = helper.color
+            Dim c = TryCast(helper.color, String)
             If c Is Nothing Then Return Nothing
-            Return c
+            Return DirectCast(ColorConverter.ConvertFromString(c), Color)
         End If
 
         ' Black is the fallback when no style object is available.
