@@ -71,7 +71,9 @@ Public Class ThemeManager
             If [Enum].IsDefined(GetType(GardeBex.Theme), t) Then
                 Return [Enum].Parse(GetType(GardeBex.Theme), t)
             End If
-            Return IIf(String.IsNullOrEmpty(t), GardeBex.Theme.Office_Blue, t)
+            Dim parsed As GardeBex.Theme
+            If [Enum].TryParse(t, True, parsed) Then Return parsed
+            Return GardeBex.Theme.Office_Blue
 
         End Get
         Set(value As GardeBex.Theme)
