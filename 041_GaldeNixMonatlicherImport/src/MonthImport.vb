@@ -316,7 +316,7 @@ Public Class MonthImport
         If Not Me.IsBusy Then
 
             Me.IsBusy = True
-
+            Try
             If Me.RealContent IsNot Nothing Then
 
                 If Me.RealContent.Count > 0 Then
@@ -361,7 +361,7 @@ Public Class MonthImport
                     ' record starts at cell 22, and its Menge is cell 22 + 7 = 29.
                     For reihe = 11 To Me.RealContent.Count Step DELTA + 10
 
-                        If reihe >= Me.RealContent.Count - 1 Then
+                        If reihe + PROVISIONSSATZ_INDEX >= Me.RealContent.Count Then
                             Exit For
                         End If
 
@@ -440,13 +440,20 @@ Public Class MonthImport
                                         ' MatchCode gets the upper-cased name and FB1 the name as
                                         ' read. An unset Adressgruppe is concatenated as an empty
                                         ' string.
-                                        altatecClass.SQLExecute("INSERT INTO adressen (ALTATECNummer,MatchCode,Adressgruppe,Kundennummer,FB1,Land,PLZ,Ort,Angelegt_von,Angelegt_am) VALUES (" & altatecNummer & ",'" & MonthImportModel.SqlText(kundenname) & "','" & MonthImportModel.SqlText(Adressgruppe) & "'," & kundenNummer & ",'" & MonthImportModel.SqlText(RealContent(reihe + 1)) & "','DE','" & MonthImportModel.SqlText(plz) & "','" & MonthImportModel.SqlText(ort) & "','" & MonthImportModel.SqlText(altatecClass.Username) & "','" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "')", "")
+                                        importSQLErg = altatecClass.SQLExecute("INSERT INTO adressen (ALTATECNummer,MatchCode,Adressgruppe,Kundennummer,FB1,Land,PLZ,Ort,Angelegt_von,Angelegt_am) VALUES (" & altatecNummer & ",'" & MonthImportModel.SqlText(kundenname) & "','" & MonthImportModel.SqlText(Adressgruppe) & "'," & kundenNummer & ",'" & MonthImportModel.SqlText(RealContent(reihe + 1)) & "','DE','" & MonthImportModel.SqlText(plz) & "','" & MonthImportModel.SqlText(ort) & "','" & MonthImportModel.SqlText(altatecClass.Username) & "','" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "')", "")
 
-                                        'Gleich darauf ASP anwerfen
-                                        altatecSET_ASP.Instance.sALTATECNummer = altatecNummer
-                                        ' Runs only for addresses created here, not for ones found
-                                        ' by the lookup.
-                                        Call altatecSET_ASP.Instance.RunSaveASP()
+                                        If String.IsNullOrEmpty(importSQLErg) Then
+                                            'Gleich darauf ASP anwerfen
+                                            altatecSET_ASP.Instance.sALTATECNummer = altatecNummer
+                                            ' Runs only for addresses created here, not for ones found
+                                            ' by the lookup.
+                                            Call altatecSET_ASP.Instance.RunSaveASP()
+                                        Else
+                                            ' The row fails, and its retry below creates the address.
+                                            kundenNummerGültig = False
+                                        End If
+                                    Else
+                                        altatecNummer = "NULL"
                                     End If
                                 End If
                             End If
@@ -542,9 +549,9 @@ Public Class MonthImport
                                 .Artikelnummer = Me.RealContent(reihe + ARTIKELNUMMER_INDEX)
                                 .Artikelbezeichnung = Me.RealContent(reihe + ARTIKELBEZEICHNUNG_INDEX)
                                 ' CDbl reads with the current culture, unlike SqlZahl.
-                                .Menge = CDbl(menge)
-                                .VKNetto = CDbl(preis)
-                                .Provisionssatz = CDbl(provision)
+                                .Menge = If(IsNumeric(menge), CDbl(menge), 0)
+                                .VKNetto = If(IsNumeric(preis), CDbl(preis), 0)
+                                .Provisionssatz = If(IsNumeric(provision), CDbl(provision), 0)
 
                             End With
                             Me.ErrorObjects.Add(importFehler)
@@ -584,8 +591,10 @@ Public Class MonthImport
                 End If
             End If
 
+            Finally
             ' Raises FullImportFinished through the IsBusy setter.
             Me.IsBusy = False
+            End Try
 
         End If
 
