@@ -291,8 +291,10 @@ Public Class MonthImportModel
             dataTemp = Me.Kundenname.ToUpper
         End If
 
-        ' Unlike Start, the lookup runs for any stored number, including -999999.
-        dtemp = altatecClass.GetDataTable("SELECT ALTATECNummer,Kundennummer FROM adressen WHERE Kundennummer = " & Kundennummer, altatecClass.getDBConn(), "")
+        ' As in Start, the lookup is skipped for -999999, so no address is linked to it.
+        If Me.Kundennummer <> -999999 Then
+            dtemp = altatecClass.GetDataTable("SELECT ALTATECNummer,Kundennummer FROM adressen WHERE Kundennummer = " & Kundennummer, altatecClass.getDBConn(), "")
+        End If
         Try
             ' If no table comes back, the address number stays SQL NULL.
             If Not dtemp Is Nothing Then
@@ -305,12 +307,15 @@ Public Class MonthImportModel
                     If Not String.IsNullOrEmpty(altatecNummer) AndAlso altatecNummer <> "-1" AndAlso Not String.IsNullOrEmpty(altatecNummer) Then
                         ' Adressgruppe gets ImportName here, not the Adressgruppe property of
                         ' MonthImport. MatchCode is the upper-cased name.
-                        altatecClass.SQLExecute("INSERT INTO adressen (ALTATECNummer,MatchCode,Adressgruppe,Kundennummer,FB1,Land,PLZ,Ort,Angelegt_von,Angelegt_am) VALUES (" & altatecNummer & ",'" & SqlText(dataTemp) & "','" & SqlText(Me.ImportName) & "'," & Me.Kundennummer.ToString & ",'" & SqlText(Kundenname) & "','DE','" & SqlText(PLZ) & "','" & SqlText(Ort) & "','" & SqlText(altatecClass.Username) & "','" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "')", "")
+                        importSQLErg = altatecClass.SQLExecute("INSERT INTO adressen (ALTATECNummer,MatchCode,Adressgruppe,Kundennummer,FB1,Land,PLZ,Ort,Angelegt_von,Angelegt_am) VALUES (" & altatecNummer & ",'" & SqlText(dataTemp) & "','" & SqlText(Me.ImportName) & "'," & Me.Kundennummer.ToString & ",'" & SqlText(Kundenname) & "','DE','" & SqlText(PLZ) & "','" & SqlText(Ort) & "','" & SqlText(altatecClass.Username) & "','" & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss") & "')", "")
+                        If Not String.IsNullOrEmpty(importSQLErg) Then Return importSQLErg
 
                         'Gleich darauf ASP anwerfen
                         altatecSET_ASP.Instance.sALTATECNummer = altatecNummer
                         ' Runs only for an address created here.
                         Call altatecSET_ASP.Instance.RunSaveASP()
+                    Else
+                        altatecNummer = "NULL"
                     End If
                 End If
             End If
