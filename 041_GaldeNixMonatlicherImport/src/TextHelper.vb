@@ -7,7 +7,7 @@ Public Class TextHelper
         ' Read the BOM
         Dim bom As Byte() = New Byte(3) {}
         ' A file shorter than four bytes leaves the rest of bom at zero, so an empty file ends up
-        ' as ASCII.
+        ' with the system code page.
         Using file As New FileStream(filename, FileMode.Open, FileAccess.Read)
             file.Read(bom, 0, 4)
         End Using
@@ -26,9 +26,9 @@ Public Class TextHelper
             Return Encoding.BigEndianUnicode 'UTF-16BE
         End If
         If bom(0) = 0 AndAlso bom(1) = 0 AndAlso bom(2) = &HFE AndAlso bom(3) = &HFF Then
-            Return Encoding.UTF32
+            Return New UTF32Encoding(True, True) 'UTF-32BE
         End If
-        ' Without a recognised mark the file is taken as ASCII, not the system code page.
-        Return Encoding.ASCII
+        ' Without a recognised mark the file is taken in the system code page.
+        Return Encoding.Default
     End Function
 End Class
