@@ -278,7 +278,10 @@ Public Class Window1
     ''' </summary>
     Public Sub Altatec_QSsladen()
         'Instant Support in TVRest Implentation->Sample `
-        DoWorkAsync()
+        Try
+            DoWorkAsync().Wait()
+        Catch
+        End Try
         If Not QSData Is Nothing Then
             For Each varItem In QSData
                 If varItem.SessionState = "Open" And varItem.OnlineJN = "true" Then
@@ -529,8 +532,7 @@ Public Class Window1
                 Helper.Tools.Shell("IExplore.exe", sTeamViewerLink, True, ProcessWindowStyle.Hidden)
                 ' The 10 s pause gives the session window time to appear before QSWatcher starts
                 ' looking for it by title.
-                Threading.Thread.Sleep(10000)
-                QSWatcher(x_liData.TvSessionCode.Trim())
+                Task.Delay(10000).ContinueWith(Sub(t) QSWatcher(x_liData.TvSessionCode.Trim()), TaskScheduler.FromCurrentSynchronizationContext())
 
 
             Catch ex As Exception
@@ -538,7 +540,7 @@ Public Class Window1
             End Try
 
         Else
-            Dim x_liData As DirectoryListing
+            Dim x_liData As DirectoryListing = Nothing
             Dim sXName As String = ""
             Dim sXPasswort As String = ""
             ''CurrentDevice
@@ -547,7 +549,7 @@ Public Class Window1
                 x_liData = lbPCs.SelectedItem
                 clients_tvID = x_liData.TvRID
                 ' Characters from index 9 onward are the window name looked for later. A name
-                ' shorter than 9 characters throws and shows the selection message; exactly 9
+                ' shorter than 9 characters throws, and the error is shown and logged; exactly 9
                 ' gives "".
                 sXName = x_liData.XName.Substring(9).Trim() 'Ab zwei 'kommt' der Mitarbeitername
                 ' Passing Nothing for the password slot discards that value. Ticket, ASP number,
@@ -565,7 +567,12 @@ Public Class Window1
                 TeamViewerStart(pathx86, String.Format(arguments, clients_tvID, sXPasswort), sXName)
 
             Catch ex As Exception
-                brinoFen.altatecClass.MsgBox2("Wählen Sie erst einen Computer aus der Liste aus.", MessageBoxButton.OK, "Anwenderfehler", MessageBoxImage.Error)
+                If x_liData Is Nothing Then
+                    brinoFen.altatecClass.MsgBox2("Wählen Sie erst einen Computer aus der Liste aus.", MessageBoxButton.OK, "Anwenderfehler", MessageBoxImage.Error)
+                Else
+                    brinoFen.altatecClass.MsgBox2(ex.Message, MessageBoxButton.OK, "Fehler!", MessageBoxImage.Error)
+                    brinoFen.altatecClass.WriteErrLog(ex, "cytevia", "CallPC")
+                End If
             End Try
 
 
@@ -650,10 +657,10 @@ Public Class Window1
     ''' </summary>
     Public Sub GetAdrInfos(lTV_ID As String, ByRef sALTATECNummer As String, ByRef sASPNummer As String, ByRef sPasswort As String, ByRef sFirma As String, ByRef sASPName As String)
 
+        Dim var_tempInfoConn As New ADODB.Connection
         Try
 
             Dim var_tempInfo As New ADODB.Recordset
-            Dim var_tempInfoConn As New ADODB.Connection
 
             Dim var_sSQL As String
 
@@ -690,10 +697,13 @@ Public Class Window1
 
         Catch ex As Exception
             brinoFen.altatecClass.WriteErrLog(ex, "getAdrInfos", lTV_ID)
+            If var_tempInfoConn.State <> 0 Then var_tempInfoConn.Close()
 
             sALTATECNummer = ""
             sASPNummer = ""
             sPasswort = ""
+            sFirma = ""
+            sASPName = ""
         End Try
     End Sub
 
@@ -725,8 +735,7 @@ Public Class Window1
         AddHandler logdispatcherTimer.Tick, AddressOf TeamViewerStartWatcher
         logdispatcherTimer.Interval = New TimeSpan(0, 0, 15)
         ' With this pause and the 15 s interval, the first check runs about 25 s after launch.
-        Threading.Thread.Sleep(10000)
-        logdispatcherTimer.Start()
+        Task.Delay(10000).ContinueWith(Sub(t) logdispatcherTimer.Start(), TaskScheduler.FromCurrentSynchronizationContext())
 
 
     End Sub
@@ -762,13 +771,13 @@ Public Class Window1
         LOGUhrzeitvon = ""
         stvlog_Bemerkung = ""
         LOGUhrzeitvon = DateTime.Now().ToString("yyyy-MM-dd HH:mm:ss")
+        dVideoZeit = LOGUhrzeitvon
         TVFensterName = QSFName 'Logdispatcher
         stvlog_Bemerkung = "TeamViewer QuickSupport ID: " & clients_tvID & " | PC Name: " & QSFName
 
         AddHandler logdispatcherTimerQS.Tick, AddressOf TeamViewerStartWatcherQS
         logdispatcherTimerQS.Interval = New TimeSpan(0, 0, 10)
-        Threading.Thread.Sleep(10000)
-        logdispatcherTimerQS.Start()
+        Task.Delay(10000).ContinueWith(Sub(t) logdispatcherTimerQS.Start(), TaskScheduler.FromCurrentSynchronizationContext())
 
     End Sub
 
