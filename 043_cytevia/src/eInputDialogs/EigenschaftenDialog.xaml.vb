@@ -54,6 +54,8 @@ Partial Public Class EigenschaftenDialog
             cnn2.Close()
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "cytevia", "reader.read")
+            If sel.State <> 0 Then sel.Close()
+            If cnn2.State <> 0 Then cnn2.Close()
         End Try
         Try
             ' An empty ID means no row was found or the read failed. A row holding only tv_id is
@@ -109,9 +111,9 @@ Partial Public Class EigenschaftenDialog
             If Me.txtALTATECNr.Text = "" Then Me.txtALTATECNr.Text = "999999999"
             If Me.txtALTATECNr.Text = "0" Then Me.txtALTATECNr.Text = "999999999"
             If Me.txtASPNr.Text = "" Then Me.txtASPNr.Text = "0"
+            Dim cnn As New ADODB.Connection
             Try
                 Dim upd As New ADODB.Recordset
-                Dim cnn As New ADODB.Connection
                 Dim strsel As String = ""
                 ' Each step number is written to the error log, so a failure can be traced to the
                 ' step that threw.
@@ -146,6 +148,7 @@ Partial Public Class EigenschaftenDialog
                 cnn.Close()
             Catch ex As Exception
                 altatecClass.WriteErrLog(ex, "cytevia", "Zeile: " & logstext)
+                If cnn.State <> 0 Then cnn.Close()
             End Try
             Try
                 ' When the origin is "Alle" the combo text starts empty, so a move is attempted.
