@@ -23,7 +23,7 @@ Partial Public Class MainWindow
             If Not System.IO.File.Exists(ianhang.Trim) Then
                 Continue For
             End If
-            Me.addAttachment(New ListBoxAttachmentItem(FileAssociation.GetImageFromFile(Application.Current, ianhang, True, False), ianhang))
+            Me.addAttachment(New ListBoxAttachmentItem(FileAssociation.GetImageFromFile(Application.Current, ianhang.Trim, True, False), ianhang.Trim))
         Next
         Me.addPredefinedDocument(getREG("SendEmail_EMailArt").Trim)
         Dim ToEnabledFalse As String = getREG("SendEmail_ToEnabledFalse", "0")
@@ -50,12 +50,12 @@ Partial Public Class MainWindow
         End If
 
         ' A preset time is used once and then cleared. Otherwise the current time is written with
-        ' "hh", the 12-hour hour, so 14:05 shows as 02:05.
+        ' "HH", the 24-hour hour.
         If IsDate(getREG("SendEmail_Uhrzeit")) Then
             Me.tbxSendTime.Text = getREG("SendEmail_Uhrzeit")
             WriteReg("SendEmail_Uhrzeit", "")
         Else
-            Me.tbxSendTime.Text = Format(Now, "hh:mm")
+            Me.tbxSendTime.Text = Format(Now, "HH:mm")
         End If
 
         Dim infoPV As String = getREG("SendEmail_Sicherheitsstufe")
@@ -115,6 +115,7 @@ Partial Public Class MainWindow
             If Maske.Abgebrochen Then
                 Me.forceQuite = True
                 Application.Current.Shutdown()
+                Exit Sub
             End If
             gALTATECNummer = Maske.ALTATECNummer
             gASPNummer = Maske.ASPNummer
@@ -268,7 +269,7 @@ Partial Public Class MainWindow
             End If
             If String.IsNullOrEmpty(_mfg.Trim) Then
                 If myMFGBefehl Then
-                    gAnrede = gMFGText
+                    _mfg = gMFGText
                 End If
             End If
             nSprache = 4
@@ -360,7 +361,7 @@ Partial Public Class MainWindow
 
             ' Every occurrence of the greeting is wrapped in a FONT tag with id "testID", so the
             ' caret can be placed after it.
-            cText = cText.Replace(gAnrede, "<FONT id=""testID"" face=" & _FontName & ">" & gAnrede)
+            cText = cText.Replace(gAnrede, "<FONT id=""testID"" face=""" & _FontName & """>" & gAnrede)
         End If
 
         Me._WBO.Editor.Styling.Clear()
@@ -490,14 +491,16 @@ Partial Public Class MainWindow
         mailTimeStr = (Me.tbxSendTime.Text & ":59")
 
         Dim mailTime As Date
-        mailTime = Date.Parse(mailTimeStr)
+        If Not Date.TryParse(mailTimeStr, mailTime) Then
+            mailTime = Date.MinValue
+        End If
         If mailTime = Date.MinValue Then
 
             altatecClass.MsgBox2("Die angegebene Uhrzeit zum Verschicken der E-Mail ist falsch formatiert.", MessageBoxButton.OK, "Information!", MessageBoxImage.Information)
             Return False
 
         Else
-            If mailTime.Hour < Me._DateNow.Hour And mailTime.Minute + 1 < Me._DateNow.Minute Then
+            If Date.Compare(mailDate.Date.Add(mailTime.TimeOfDay).AddMinutes(1), Me._DateNow) < 0 Then
                 altatecClass.MsgBox2("Die angegebene Uhrzeit zum Verschicken der E-Mail darf nicht in der Vergangenheit liegen.", MessageBoxButton.OK, "Information!", MessageBoxImage.Information)
                 Return False
             End If
