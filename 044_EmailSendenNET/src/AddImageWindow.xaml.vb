@@ -81,12 +81,13 @@ Public Class AddImagesWindow
             _NewImageSource = dialog.FileName
 
             'Get Image Dimensions
-            Dim bitmap As System.Drawing.Bitmap = New System.Drawing.Bitmap(dialog.FileName)
+            Using bitmap As System.Drawing.Bitmap = New System.Drawing.Bitmap(dialog.FileName)
 
-            ' The picked file's size fills in the boxes, and the user may overwrite it before
-            ' adding.
-            tbxHeight.Text = bitmap.Height
-            tbxWidth.Text = bitmap.Width
+                ' The picked file's size fills in the boxes, and the user may overwrite it before
+                ' adding.
+                tbxHeight.Text = bitmap.Height
+                tbxWidth.Text = bitmap.Width
+            End Using
         End If
     End Sub
     Private Sub lbxImageList_SelectionChanged(sender As Object, e As SelectionChangedEventArgs)
