@@ -139,6 +139,25 @@ Public Class CrefoPayAPITests
     End Sub
 
     <Fact>
+    Public Sub ARefundThatCannotReachCrefoPayLeavesNoEarlierResult()
+        Credentials()
+        Dim url As String
+        Using receiver As New CrefoPayReceiver()
+            url = receiver.Url
+        End Using
+        ' The result of an earlier refund that went through is still in the settings.
+        Dim home = NewHome(New Dictionary(Of String, String) From {
+            {"CrefoPay_OrderID", "T036-3"}, {"CrefoPay_CaptureID", "C1"}, {"CrefoPay_Amount", "500"},
+            {"CrefoPay_ResultCode", "0"}, {"CrefoPay_ResultText", "Vorgang abgeschlossen."}})
+        PointAtReceiver(home, url)
+
+        RunFrmMain(home, "RefundTransaction")
+
+        Assert.Equal("-1", Setting(home, "CrefoPay_ResultCode"))
+        Assert.NotEqual("Vorgang abgeschlossen.", Setting(home, "CrefoPay_ResultText"))
+    End Sub
+
+    <Fact>
     Public Sub Form1AsksForTheMissingIds()
         Using receiver As New CrefoPayReceiver()
             CrefoPay.getTransactionStatusURI = receiver.Url & "getTransactionStatus"
