@@ -65,4 +65,36 @@ Public Class MonthImportTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub RowWithTextInQuantity_IsReportedAndTheRestOfTheMonthIsImported()
+        Dim kunde = Kd + 3
+        Dim nr As Long = altatecClass.getZählerID("Adressenzaehler") + 1000000
+        Sql("INSERT INTO adressen (ALTATECNummer, Kundennummer, FB1) VALUES (@p0, @p1, 'Zähl KG')", nr, kunde)
+        Dim csv = Path.Combine(Path.GetTempPath(), "monatfehler" & Kd & ".csv")
+        ' The first record's Menge holds text; the second record is in order.
+        File.WriteAllText(csv, String.Join(vbCrLf, {
+            "Kundennummer;Kunde;PLZ Ort;Rechnung;Datum;Artikel;Bezeichnung;Menge;VK;Provision;",
+            kunde & ";Zähl KG;89073 Ulm;R" & Kd & "c;2026-11-17;A3;Scheibe;zwei;1;2;",
+            kunde & ";Zähl KG;89073 Ulm;R" & Kd & "d;2026-11-18;A4;Niete;4;2,5;1;"}) & vbCrLf, Text.Encoding.Default)
+        Try
+            Dim import As New MonthImport(csv) With {.Adressgruppe = "Import" & Kd}
+            Dim fertig As Boolean = False
+            AddHandler import.FullImportFinished, Sub() fertig = True
+            import.Start()
+
+            Assert.True(fertig)
+            Assert.False(import.IsBusy)
+            Assert.Equal("R" & Kd & "c", Assert.Single(import.ErrorObjects).Rechnungsnummer)
+            Dim d = Tabelle("SELECT * FROM gruppen WHERE Gruppe='Betriebsverwaltung Import' AND SonstigesMemo02=@p0", "R" & Kd & "d")
+            Assert.Equal(1, d.Rows.Count)
+            Assert.Equal(nr, CLng(d.Rows(0)("Gruppennummer3")))
+            Assert.Equal(4.0, CDbl(d.Rows(0)("dblSonstiges01")))
+            Assert.Equal(2.5, CDbl(d.Rows(0)("dblSonstiges02")))
+        Finally
+            File.Delete(csv)
+            Sql("DELETE FROM gruppen WHERE Gruppennummer=@p0", CStr(kunde))
+            Sql("DELETE FROM adressen WHERE Kundennummer=@p0", kunde)
+        End Try
+    End Sub
+
 End Class
