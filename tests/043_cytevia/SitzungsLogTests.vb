@@ -81,4 +81,50 @@ Public Class SitzungsLogTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub QuickSupport_Sitzung_nimmt_das_Video_der_naechsten_Minute()
+        Dim code As String = "s" & New Random().Next(10000000, 99999999).ToString()
+        Dim ordner As String = IO.Path.Combine(IO.Path.GetTempPath(), "t043-" & code) & IO.Path.DirectorySeparatorChar
+        IO.Directory.CreateDirectory(ordner)
+        Try
+            cytevia.Application.sParam_TicketNummer = ""
+            Dim w = CType(FormatterServices.GetUninitializedObject(GetType(cytevia.Window1)), cytevia.Window1)
+            Feld(w, "clients_tvID", code)
+            Feld(w, "sVideoPfadComputer", ordner)
+            Feld(w, "logdispatcherTimerQS", New System.Windows.Threading.DispatcherTimer())
+            w.QSWatcher(code)
+            ' The recording is stamped with the minute after the session's start.
+            Dim von As Date = CDate(GetType(cytevia.Window1).GetField("LOGUhrzeitvon", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(w))
+            Dim video As String = code & "_" & von.AddMinutes(1).ToString("yyyy-MM-dd HH.mm") & ".tvs"
+            IO.File.WriteAllText(ordner & video, "")
+            Feld(w, "LOGUhrzeitbis", von.AddMinutes(5).ToString("yyyy-MM-dd HH:mm:ss"))
+
+            w.TeamViewerLogEintragerstellen(True)
+            Assert.Equal(video, ErsterWert("SELECT VideoPfad FROM teamviewer_log WHERE TeamViewerID = @p0", code))
+        Finally
+            Sql("DELETE FROM teamviewer_log WHERE TeamViewerID = @p0", code)
+            IO.Directory.Delete(ordner, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Kundendaten_bleiben_nicht_vom_vorigen_Computer_stehen()
+        Dim tvID As String = New Random().Next(500000000, 900000000).ToString()
+        Dim verbindung As String = altatecClass.mySQL_ConnString
+        Try
+            Sql("INSERT INTO teamviewer (tv_id, emisnummer, aspnummer, Firma, Ansprechpartner) VALUES (@p0, 4711, 12, 'Musterbau GmbH', 'Erika Muster')", tvID)
+            Dim w = CType(FormatterServices.GetUninitializedObject(GetType(cytevia.Window1)), cytevia.Window1)
+            Dim nr As String = "", asp As String = "", pw As String = "", firma As String = "", name As String = ""
+            w.GetAdrInfos(tvID, nr, asp, pw, firma, name)
+
+            ' The database can't be reached for the next computer of the list.
+            altatecClass.mySQL_ConnString = Text.RegularExpressions.Regex.Replace(verbindung, "PORT=\d+", "PORT=1")
+            w.GetAdrInfos("1" & tvID, nr, asp, pw, firma, name)
+            Assert.Equal({"", "", "", "", ""}, {nr, asp, pw, firma, name})
+        Finally
+            altatecClass.mySQL_ConnString = verbindung
+            Sql("DELETE FROM teamviewer WHERE tv_id = @p0", tvID)
+        End Try
+    End Sub
+
 End Class
