@@ -175,7 +175,7 @@ Partial Public Class MainWindow
         ' The default "0" is not an existing file, so an unset attachment setting adds nothing.
         For Each anhang As String In altatecClass.getREG("SendEmail_Anhang", "0").Split("|"c)
             If IO.File.Exists(anhang.Trim()) Then
-                addAttachment(New ListBoxAttachmentItem(FileAssociation.GetImageFromFile(System.Windows.Application.Current, anhang, True, False), anhang))
+                addAttachment(New ListBoxAttachmentItem(FileAssociation.GetImageFromFile(System.Windows.Application.Current, anhang.Trim(), True, False), anhang.Trim()))
             End If
         Next
 
@@ -262,6 +262,7 @@ Partial Public Class MainWindow
             If asd1.Abgebrochen Then
                 forceQuite = True
                 System.Windows.Application.Current.Shutdown()
+                Return
             End If
             altatecClass.gALTATECNummer = asd1.ALTATECNummer
             altatecClass.gASPNummer = asd1.ASPNummer
