@@ -135,6 +135,7 @@ Partial Public Class CleverReachWindow
         tbxUser.Text = getREG("ODBCUser", "")
         pwbPasswordDatabase.PasswortFeld.Password = Entschlüsseln(getREG("ODBCKennwort", ""), 1)
         tbxPort.Text = getREG("ODBCPORT", "")
+        tbxVPN.Text = getREG("VPNConnect", "")
         pwbPasswordUser.PasswortFeld.Password = Entschlüsseln(getREG("StartPWD", ""), 1)
         Username = getREG("USERNAME_momentan", "")
     End Sub

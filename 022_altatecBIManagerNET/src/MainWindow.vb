@@ -298,6 +298,7 @@ Partial Public Class MainWindow
 		' stored password cannot be read back.
 		Me.pwbPasswordDatabase.PasswortFeld.Password = Entschlüsseln(getREG("ODBCKennwort", ""), 1)
 		Me.tbxPort.Text = getREG("ODBCPORT", "")
+		Me.tbxVPN.Text = getREG("VPNConnect", "")
 
 		Me.pwbPasswordUser.PasswortFeld.Password = Entschlüsseln(getREG("StartPWD", ""), 1)
 		' Username comes from the registry. btnSaveConnection_Click checks the typed user

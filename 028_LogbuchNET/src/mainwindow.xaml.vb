@@ -89,6 +89,7 @@ Public Class MainWindow
 		' value, 1, that Verschlüsseln uses when saving.
 		pwbPasswordDatabase.PasswortFeld.Password = Entschlüsseln(getREG("ODBCKennwort", ""), 1)
 		tbxPort.Text = getREG("ODBCPORT", "")
+		tbxVPN.Text = getREG("VPNConnect", "")
 		pwbPasswordUser.PasswortFeld.Password = Entschlüsseln(getREG("StartPWD", ""), 1)
 		Username = getREG("USERNAME_momentan", "")
 	End Sub

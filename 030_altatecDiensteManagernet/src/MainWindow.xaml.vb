@@ -174,6 +174,7 @@ Partial Public Class MainWindow
         ' Key 1 must match the Verschlüsseln(..., 1) used when saving in btnSaveConnection_Click.
         Me.pwbPasswordDatabase.PasswortFeld.Password = Entschlüsseln(getREG("ODBCKennwort", ""), 1)
         Me.tbxPort.Text = getREG("ODBCPORT", "")
+        Me.tbxVPN.Text = getREG("VPNConnect", "")
 
         Me.pwbPasswordUser.PasswortFeld.Password = Entschlüsseln(getREG("StartPWD", ""), 1)
         Username = getREG("USERNAME_momentan", "")

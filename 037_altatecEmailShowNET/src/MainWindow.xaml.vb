@@ -256,6 +256,7 @@ Partial Public Class MainWindow
       tbxUser.Text = altatecClass.getREG("ODBCUser", "")
       pwbPasswordDatabase.PasswortFeld.Password = altatecClass.Entschlüsseln((altatecClass.getREG("ODBCKennwort", "")), 1)
       tbxPort.Text = altatecClass.getREG("ODBCPORT", "")
+      tbxVPN.Text = altatecClass.getREG("VPNConnect", "")
 
       pwbPasswordUser.PasswortFeld.Password = altatecClass.Entschlüsseln(altatecClass.getREG("USERPWD_momentan", ""), 1)
       altatecClass.Username = altatecClass.getREG("USERNAME_momentan", "")

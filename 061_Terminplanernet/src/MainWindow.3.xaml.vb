@@ -486,6 +486,7 @@ Partial Public Class MainWindow : Inherits Window : Implements INotifyPropertyCh
         ' Both passwords are stored encrypted in the registry and decrypted before they are shown.
         Text_PWD.Password = altatecClass.Entschlüsseln(altatecClass.getREG("ODBCKennwort", ""), 1)
         Text_Port.Text = altatecClass.getREG("ODBCPORT", "")
+        Text_VPN.Text = altatecClass.getREG("VPNConnect", "")
         Text_AnwenderPWD.Password = altatecClass.Entschlüsseln(altatecClass.getREG("USERPWD_momentan", ""), 1)
         altatecClass.Username = anwenderName
     End Sub

@@ -92,6 +92,7 @@ Partial Public Class MainWindow
         ' calls in btnSaveConnection_Click, or saved passwords will not read back.
         pwbPasswordDatabase.PasswortFeld.Password = altatecClass.Entschlüsseln(altatecClass.getREG("ODBCKennwort", ""), 1)
         tbxPort.Text = altatecClass.getREG("ODBCPORT", "")
+        tbxVPN.Text = altatecClass.getREG("VPNConnect", "")
         pwbPasswordUser.PasswortFeld.Password = altatecClass.Entschlüsseln(altatecClass.getREG("USERPWD_momentan", ""), 1)
         altatecClass.Username = altatecClass.getREG("USERNAME_momentan", "")
     End Sub

@@ -171,6 +171,7 @@ Partial Public Class MainWindow
             ' passes to Verschlüsseln.
             pwbPasswordDatabase.PasswortFeld.Password = Entschlüsseln(getREG("ODBCKennwort", ""), 1)
             tbxPort.Text = getREG("ODBCPORT", "")
+            tbxVPN.Text = getREG("VPNConnect", "")
             pwbPasswordUser.PasswortFeld.Password = Entschlüsseln(getREG("StartPWD", ""), 1)
             Username = getREG("USERNAME_momentan", "")
         Catch ex As Exception
