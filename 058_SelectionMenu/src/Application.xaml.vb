@@ -12,14 +12,15 @@ Class Application
     Private Sub Application_Startup(sender As Object, e As StartupEventArgs)
         Try
             Application._Singleton = New brinoFen.Singleton(Application._GUID)
-            ' A window opens only when Check returns False. Any startup exception is swallowed,
-            ' which also leaves no window.
+            ' A window opens only when Check returns False. A startup exception is shown, then the
+            ' application ends.
             If Not Application._Singleton.Check Then
                 Dim win As New MainWindow
                 win.Show()
             End If
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message)
+            Shutdown()
         End Try
 
     End Sub

@@ -95,8 +95,9 @@ Partial Public Class Application
                 window.Show()
             End If
         Catch ex As Exception
-            ' Any startup failure is only logged, and the window may then never be shown.
+            ' A startup failure is logged, then the application shuts down without showing a window.
             brinoFen.altatecClass.WriteErrLog(ex, "Application_Startup", "")
+            Shutdown()
         End Try
     End Sub
     Private Sub Application_Exit(ByVal sender As Object, ByVal e As ExitEventArgs)
