@@ -214,7 +214,7 @@ Partial Public Class CleverReachWindow
 
     Private Sub btnVersion_Click(sender As Object, e As RoutedEventArgs)
         Dim currentAssembly As Reflection.Assembly = Reflection.Assembly.GetExecutingAssembly()
-        Dim currentName As Reflection.AssemblyName = Reflection.AssemblyName.GetAssemblyName(Path.GetFileName(Reflection.Assembly.GetEntryAssembly().Location))
+        Dim currentName As Reflection.AssemblyName = Reflection.AssemblyName.GetAssemblyName(Reflection.Assembly.GetEntryAssembly().Location)
         MsgBox2($"Version: {currentName.Version}", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
     End Sub
 

@@ -423,8 +423,7 @@ Partial Public Class MainWindow
 	''' <param name="e">The <see cref="RoutedEventArgs"/> instance containing the event data.</param>
 	Private Sub btnVersion_Click(sender As Object, e As RoutedEventArgs)
 		Dim executingAssembly As Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-		' The version is read from the entry assembly's file, looked up by file name only.
-		Dim myAssemblyName As AssemblyName = AssemblyName.GetAssemblyName(Path.GetFileName(Assembly.GetEntryAssembly().Location))
+		Dim myAssemblyName As AssemblyName = AssemblyName.GetAssemblyName(Assembly.GetEntryAssembly().Location)
 
 		Call MsgBox2(String.Format("Version: {0}", myAssemblyName.Version), MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
 	End Sub

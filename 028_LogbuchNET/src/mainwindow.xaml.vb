@@ -169,7 +169,7 @@ Public Class MainWindow
 
 	Private Sub btnVersion_Click(sender As Object, e As RoutedEventArgs)
 		System.Reflection.Assembly.GetExecutingAssembly()
-		Dim Version As Version = System.Reflection.AssemblyName.GetAssemblyName(IO.Path.GetFileName(System.Reflection.Assembly.GetEntryAssembly.Location)).Version
+		Dim Version As Version = System.Reflection.AssemblyName.GetAssemblyName(System.Reflection.Assembly.GetEntryAssembly.Location).Version
 		altatecClass.MsgBox2(String.Format("Version: {0}", Version), MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
 	End Sub
 

@@ -264,7 +264,7 @@ Partial Public Class MainWindow
         Dim asm As System.Reflection.Assembly
         asm = System.Reflection.Assembly.GetExecutingAssembly()
         ' The version comes from the entry assembly's file, not from the executing assembly.
-        Dim asmName As System.Reflection.AssemblyName = System.Reflection.AssemblyName.GetAssemblyName(System.IO.Path.GetFileName(System.Reflection.Assembly.GetEntryAssembly().Location))
+        Dim asmName As System.Reflection.AssemblyName = System.Reflection.AssemblyName.GetAssemblyName(System.Reflection.Assembly.GetEntryAssembly().Location)
         Dim _vers As Version = asmName.Version
         MsgBox2(String.Format("Version:  {0}", _vers), MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
     End Sub

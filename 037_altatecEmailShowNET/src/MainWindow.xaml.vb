@@ -343,7 +343,7 @@ Partial Public Class MainWindow
   Private Sub btnVersion_Click(sender As Object, e As RoutedEventArgs)
     Try
       Dim assembly = System.Reflection.Assembly.GetExecutingAssembly()
-      Dim entryAssemblyName As String = IO.Path.GetFileName(System.Reflection.Assembly.GetEntryAssembly().Location)
+      Dim entryAssemblyName As String = System.Reflection.Assembly.GetEntryAssembly().Location
       Dim myVersion As Version = System.Reflection.AssemblyName.GetAssemblyName(entryAssemblyName).Version
 
       altatecClass.MsgBox2(myVersion.ToString, MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)

@@ -166,8 +166,7 @@ Partial Public Class MainWindow
 
     Private Sub btnVersion_Click(sender As Object, e As RoutedEventArgs)
         Dim asm As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly()
-        ' The file name alone is resolved against the current directory.
-        Dim fileName As String = System.IO.Path.GetFileName(System.Reflection.Assembly.GetEntryAssembly().Location)
+        Dim fileName As String = System.Reflection.Assembly.GetEntryAssembly().Location
         Dim v As Version = System.Reflection.AssemblyName.GetAssemblyName(fileName).Version
 
         altatecClass.MsgBox2(v.ToString(), MessageBoxButton.OK, "Information!", Windows.MessageBoxImage.Information, MessageBoxOptions.None)

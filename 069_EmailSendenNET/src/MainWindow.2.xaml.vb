@@ -400,7 +400,7 @@ Partial Public Class MainWindow
 
     Private Sub btnVersion_Click(sender As Object, e As RoutedEventArgs)
         Dim assembly As System.Reflection.Assembly = System.Reflection.Assembly.GetExecutingAssembly
-        Dim assembName As System.Reflection.AssemblyName = System.Reflection.AssemblyName.GetAssemblyName(Path.GetFileName(System.Reflection.Assembly.GetEntryAssembly().Location))
+        Dim assembName As System.Reflection.AssemblyName = System.Reflection.AssemblyName.GetAssemblyName(System.Reflection.Assembly.GetEntryAssembly().Location)
         altatecClass.MsgBox2(assembName.Version.ToString, MessageBoxButton.OK, "Information!", MessageBoxImage.Information)
     End Sub
 

@@ -563,9 +563,7 @@ Partial Public Class MainWindow
         Try
             Dim MyAsm As Assembly = System.Reflection.Assembly.GetExecutingAssembly
 
-            ' Reads the version from the entry assembly's file by bare file name, so the path
-            ' resolves against the current working directory.
-            Dim MyName As AssemblyName = AssemblyName.GetAssemblyName(IO.Path.GetFileName(Assembly.GetEntryAssembly.Location))
+            Dim MyName As AssemblyName = AssemblyName.GetAssemblyName(Assembly.GetEntryAssembly.Location)
             Dim MyVersion As System.Version = MyName.Version
 
             MsgBox2(String.Format("Version: {0}", MyVersion), vbOKOnly, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
