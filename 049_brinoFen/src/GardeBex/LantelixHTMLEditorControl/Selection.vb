@@ -69,10 +69,10 @@ Public Class Selection
 
     Public Function GetFontSize() As Integer
 
-        Dim element As IHTMLCurrentStyle = getParentElement.currentStyle.fontSize
+        Dim element As IHTMLCurrentStyle = getParentElement.currentStyle
 
-        If element IsNot Nothing Then
-            Return element.fontSize
+        If element IsNot Nothing AndAlso Val(CStr(element.fontSize)) > 0 Then
+            Return CInt(Val(CStr(element.fontSize)))
         Else
             Return -1
         End If
@@ -81,10 +81,10 @@ Public Class Selection
 
     Public Function GetFontColor() As System.Windows.Media.Color
 
-        Dim element As IHTMLCurrentStyle = getParentElement.currentStyle.color
+        Dim element As IHTMLCurrentStyle = getParentElement.currentStyle
 
-        If element IsNot Nothing Then
-            Return element.color
+        If element IsNot Nothing AndAlso TypeOf element.color Is String Then
+            Return System.Windows.Media.ColorConverter.ConvertFromString(element.color)
         Else
             Return System.Windows.Media.Color.FromRgb(0, 0, 0)
         End If
