@@ -101,6 +101,7 @@ Public Class CrefoPay
             AnswerString = response.Content.ReadAsStringAsync().Result
         Finally
             If response IsNot Nothing Then response.Dispose()
+            client.Dispose()
         End Try
 
         ' An empty body or a non-object JSON response throws here. Nothing in this method catches
@@ -187,6 +188,7 @@ Public Class CrefoPay
             AnswerString = response.Content.ReadAsStringAsync().Result
         Finally
             If response IsNot Nothing Then response.Dispose()
+            client.Dispose()
         End Try
 
         Dim json As JObject = CType(JsonConvert.DeserializeObject(AnswerString), JObject)
@@ -365,6 +367,7 @@ Public Class CrefoPay
             sResult = response.Content.ReadAsStringAsync().Result
         Finally
             If response IsNot Nothing Then response.Dispose()
+            client.Dispose()
         End Try
 
         ' Parse errors here are outside the Try, so they reach the caller instead of turning into
@@ -372,9 +375,9 @@ Public Class CrefoPay
         Dim json As JObject = CType(JsonConvert.DeserializeObject(sResult), JObject)
         Try
             Dim resultCode As String = json("resultCode")
-            ' If allowedPaymentMethods is absent, ToString throws and the method returns "-1" even
-            ' when resultCode carries an error code.
-            Dim allowedPaymentMethods As String = json("allowedPaymentMethods").ToString
+            ' A reply without allowedPaymentMethods (as an error reply) leaves it Nothing, so the
+            ' error code is still returned.
+            Dim allowedPaymentMethods As String = json("allowedPaymentMethods")?.ToString
             If resultCode = 0 Then
                 Return allowedPaymentMethods
             Else
@@ -409,6 +412,7 @@ Public Class CrefoPay
             AnswerString = response.Content.ReadAsStringAsync().Result
         Finally
             If response IsNot Nothing Then response.Dispose()
+            client.Dispose()
         End Try
 
         Dim json As JObject = CType(JsonConvert.DeserializeObject(AnswerString), JObject)
@@ -459,6 +463,7 @@ Public Class CrefoPay
             AnswerString = response.Content.ReadAsStringAsync().Result
         Finally
             If response IsNot Nothing Then response.Dispose()
+            client.Dispose()
         End Try
 
         Dim json As JObject = CType(JsonConvert.DeserializeObject(AnswerString), JObject)
@@ -515,6 +520,7 @@ Public Class CrefoPay
             AnswerString = response.Content.ReadAsStringAsync().Result
         Finally
             If response IsNot Nothing Then response.Dispose()
+            client.Dispose()
         End Try
 
         Dim json As JObject = CType(JsonConvert.DeserializeObject(AnswerString), JObject)
