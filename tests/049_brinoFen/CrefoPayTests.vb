@@ -56,4 +56,31 @@ Public Class CrefoPayTests
             Assert.Equal(Hex("geheim", "M174711S1"), fields("mac"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub GetBonitätGivesTheResultCodeOfAnErrorReply()
+        TestDatabase.Konfig()
+        Dim url = "http://127.0.0.1:" & FreePort() & "/2.0/"
+        Using listener As New HttpListener()
+            listener.Prefixes.Add(url)
+            listener.Start()
+            Dim server = Task.Run(Sub()
+                                      Dim ctx = listener.GetContext()
+                                      Using r As New IO.StreamReader(ctx.Request.InputStream)
+                                          r.ReadToEnd()
+                                      End Using
+                                      ' An error reply carries no allowedPaymentMethods.
+                                      Dim answer = Text.Encoding.UTF8.GetBytes("{""resultCode"":1002,""message"":""Validation error""}")
+                                      ctx.Response.ContentType = "application/json"
+                                      ctx.Response.OutputStream.Write(answer, 0, answer.Length)
+                                      ctx.Response.Close()
+                                  End Sub)
+            altatecClass.SetSVariable("crefopay_api_url", url)
+
+            Dim result = CrefoPay.GetBonität("M", "Willy", "Testermann", "willy@test.example", "1980-07-03", "Teststr. 6", "Testhausen", "54321", "DE", "DE", "PRIVATE")
+
+            server.Wait(10000)
+            Assert.Equal("Fehlercode: 1002", result)
+        End Using
+    End Sub
 End Class
