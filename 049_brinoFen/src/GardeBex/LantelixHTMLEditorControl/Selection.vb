@@ -71,11 +71,11 @@ Public Class Selection
 
         Dim element As IHTMLCurrentStyle = getParentElement.currentStyle
 
-        If element IsNot Nothing AndAlso Val(CStr(element.fontSize)) > 0 Then
-            Return CInt(Val(CStr(element.fontSize)))
-        Else
-            Return -1
+        If element IsNot Nothing Then
+            Dim size As Double = Val(CStr(element.fontSize))
+            If size > 0 Then Return CInt(size)
         End If
+        Return -1
 
     End Function
 
