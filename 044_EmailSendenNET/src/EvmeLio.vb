@@ -89,7 +89,7 @@ Public Class EvmeLio
         Try
             Dim iPos As Integer = mail.IndexOf(";")
             If iPos > -1 Then
-                mail = mail.Substring(0, iPos - 1)
+                mail = mail.Substring(0, iPos)
             End If
 
             If Not mail.Contains("@") Then
@@ -119,10 +119,10 @@ Public Class EvmeLio
                             'Eindeutig keine ASP Nummer möglich, Emailadresse wurde schon für ein ALTATECNummer verwendet!
                             Return False
                         Else
-                            ' Contact number 0 is stored with the ALTATECNummer of the first
+                            ' The contact counter is stored with the ALTATECNummer of the first
                             ' joined row. With several matches, which row that is depends on the
                             ' query order.
-                            altatecClass.WriteReg("SendEmail_ASPNummer", "0")
+                            altatecClass.WriteReg("SendEmail_ASPNummer", dt_Y(0)(altatecClass.DBFelderUmlauteConverter("Zähler")).ToString)
 
                             Dim altatecNummer As String = dt_Y(0)("ALTATECNummer").ToString
                             altatecClass.WriteReg("SendEmail_ALTATECNummer", altatecNummer)
@@ -503,7 +503,7 @@ Public Class EvmeLio
                 sb = sb & "+"
             Else
                 'Insert the char as hex, precede it with %
-                sb = sb & "%" & Hex(Asc(Mid(data, i, 1)))
+                sb = sb & "%" & Hex(Asc(Mid(data, i, 1))).PadLeft(2, "0"c)
             End If
         Next
 
@@ -543,6 +543,11 @@ Public Class EvmeLio
                         backupRow("ALTATECNummer") = -99999999
                         backupRow("Anwender") = altatecClass.Username
                         dt.Rows.Add(backupRow)
+                        ' The new backup row is stored at once; the update below fills it.
+                        Using con As New MySql.Data.MySqlClient.MySqlConnection(altatecClass.DB_ConnString), cmd As New MySql.Data.MySqlClient.MySqlCommand("INSERT INTO korrespondenz (Nummer, ALTATECNummer, Anwender) VALUES (@n, -99999999, @u);", con)
+                            cmd.Parameters.AddWithValue("@n", backupRow("Nummer")) : cmd.Parameters.AddWithValue("@u", altatecClass.Username)
+                            con.Open() : cmd.ExecuteNonQuery()
+                        End Using
                     Else
                         backupRow = dt(0)
                     End If
@@ -570,9 +575,9 @@ Public Class EvmeLio
                     altatecClass.MakeSQLSubString("T", "ASP", asp),
                     altatecClass.MakeSQLSubString("T", "ASPNr", altatecClass.gASPNummer)}
 
-                ' The update always targets the first row of the result, which is the oldest
-                ' backup by Uhrzeit.
-                Dim nummer As String = CStr(dt(0)("Nummer"))
+                ' The update targets the prepared row, or the oldest backup by Uhrzeit when that
+                ' one is reused.
+                Dim nummer As String = CStr(backupRow("Nummer"))
                 altatecClass.SQLExecute(altatecClass.MakeUpdateString("korrespondenz", values, "Nummer", nummer), "", False)
             End Using
         Catch ex As Exception
@@ -743,13 +748,13 @@ Public Class EvmeLio
                     Using dt_Y As DataTable = altatecClass.getDataTable(sSQL, sError, "")
                         If Not dt_Y Is Nothing Then
                             If dt_Y.Rows.Count > 0 Then
-                                sOrt = dt_Y(0)("Ort")
+                                sOrt = dt_Y(0)("Ort").ToString
                             End If
                         End If
                     End Using
 
                     sSQL = "SELECT Gruppenname From gruppen WHERE "
-                    sSQL = sSQL & "Gruppe='" & "MFG-Texte" & "' AND "
+                    sSQL = sSQL & "Gruppe='" & "MFG-Texte" & "' AND ("
                     sSQL = sSQL & "Name1='" & "Immer" & "' Or "
                     ' The 'Immer mit Ort' texts are offered only for a city longer than three
                     ' characters that differs from gFirmaOrt.
@@ -869,7 +874,7 @@ Public Class EvmeLio
                     ' before the statement is closed.
                     If Right(sSQL, 4) = " Or " Then sSQL = Left(sSQL, Len(sSQL) - 4)
 
-                    sSQL = sSQL & ";"
+                    sSQL = sSQL & ");"
 
                     Using dt_Y As DataTable = altatecClass.getDataTable(sSQL, sError, "")
                         If Not dt_Y Is Nothing Then
@@ -974,9 +979,10 @@ Public Class EvmeLio
                 End If
             End Using
 
-            ' The body is placed only into this template, so if no signature is found the result
-            ' is empty unless html is blank.
+            ' The body is placed into this template. A template without the text placeholder,
+            ' or a missing one, gets the body in front of it.
             sFertiger_Text = sSignature1
+            If InStr(1, sFertiger_Text, "@#@Text@#@", CompareMethod.Binary) = 0 Then sFertiger_Text = "@#@Text@#@" & sFertiger_Text
 
             Select Case gAnpassungsnummer
                 Case "LANTELIX"
@@ -1021,7 +1027,7 @@ Public Class EvmeLio
 
             ' cid:myident1 to cid:myident20 are pointed at local files HTMLEmail<n> in sMemo1,
             ' trying .jpg, .bmp, .tif and then .gif. Without a file, the cid is left as it is.
-            For i = 1 To 20
+            For i = 20 To 1 Step -1
                 If InStr(1, E_View2, "cid:myident" & i, CompareMethod.Binary) <> 0 Then
                     If altatecClass.FileExists(sMemo1 & "HTMLEmail" & i & ".jpg") Then
                         E_View2 = Replace(E_View2, "cid:myident" & i, sMemo1 & "HTMLEmail" & i & ".jpg", 1, -1, CompareMethod.Binary)
@@ -1170,6 +1176,7 @@ Public Class EvmeLio
             ' The value starts right after 'SRC="' (the four characters of SRC= plus the opening
             ' quote) and runs to the next double quote, so only double-quoted src attributes are
             ' picked up. For src="C:\img\a b.jpg" this gives C:\img\a b.jpg.
+            If Mid(MsgBody, InStr(i, UCase(MsgBody), "SRC=", CompareMethod.Binary) + 4, 1) = Chr(34) Then
             sTemp = Right(MsgBody, Len(MsgBody) - InStr(i, UCase(MsgBody), "SRC=", CompareMethod.Binary) - 4)
             sTemp = Left(sTemp, InStr(1, sTemp, Chr(34), CompareMethod.Binary) - 1)
 
@@ -1210,6 +1217,7 @@ Public Class EvmeLio
                 sTemp = Right(sTemp, Len(sTemp) - InStrRev(sTemp, "/", -1, CompareMethod.Binary))
                 sNewHTML = Replace(sNewHTML, sTemp, Replace(sTemp, "%20", "_"), 1, -1, CompareMethod.Binary)
                 sTemp = Replace(sTemp, "/", "\")
+            End If
             End If
             ' InStr counts from 1 and IndexOf from 0, so adding 1 moves the next search past the
             ' current match. A match at InStr 10 is IndexOf 9, and the next IndexOf then starts at
@@ -1561,7 +1569,8 @@ Public Class EvmeLio
                             sql.Mode = ExecutionMode.Update
                         Else
                             sql.Mode = ExecutionMode.Add
-                            sql.Add("L", "Nummer", getZählerID("korrespondenz", ""))
+                            mail.CorrespondenceNumber = getZählerID("korrespondenz", "")
+                            sql.Add("L", "Nummer", mail.CorrespondenceNumber)
                         End If
                     End If
                 End Using
