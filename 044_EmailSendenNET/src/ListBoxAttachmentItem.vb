@@ -39,6 +39,7 @@ Public Class ListBoxAttachmentItem
             ' Always 32 characters wide: a 40-character name becomes its first 29 plus "...", and
             ' a 10-character name gets 22 trailing spaces.
             Dim s As String = ""
+            If FileName Is Nothing Then Return String.Format("{0,-32}", "")
             Dim len As Integer = FileName.Length
             If len > 32 Then
                 s = FileName.Substring(0, 29) & "..."
