@@ -211,6 +211,7 @@ Partial Public Class MainWindow
                                         File.Copy(sImage, sImageTarget)
                                     End If
                                     mStandard.HTML = mStandard.HTML.Replace(sImage, sImageTarget)
+                                    sHtmlcode = sHtmlcode.Replace(sImage, sImageTarget)
                                 End If
                             End If
                         End If
@@ -230,8 +231,8 @@ Partial Public Class MainWindow
                 Dim lAttachmentPosition As Integer = 0
                 Dim bAttachmentRecorded As Boolean = False
                 Dim sSQLString44 As String = ""
+                Dim strAttachmentTarget As New Text.StringBuilder()
                 Try
-                    Dim strAttachmentTarget As New Text.StringBuilder()
                     ' Each attachment is copied into the archive folder unless a file with its
                     ' FileName is already there, and the copy overwrites. Position counts from 1
                     ' in list order.
@@ -262,9 +263,8 @@ Partial Public Class MainWindow
                     mStandard.Attachment = strAttachmentTarget.ToString
                 Catch ex As Exception
                     WriteLineToDBLog("Zeile: 16100" & vbNewLine & altatecClass.getErr(ex), CStr(mStandard.CorrespondenceNumber), "Fehler", "SendMail", Username, True, False, "", "", 0L)
-                    If gAnpassungsnummer = "LANTELIX" Then
-                        MsgBox2(getErr(ex), MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
-                    End If
+                    mStandard.Attachment = strAttachmentTarget.ToString
+                    MsgBox2(getErr(ex), MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
                 End Try
 
                 Try
@@ -276,9 +276,10 @@ Partial Public Class MainWindow
                     EvmeLio.AddEmailAddi(Check_Email_Adress2(tbxAddresseeBCC.Text))
                 Catch ex As Exception
                     WriteLineToDBLog("Zeile: 16200" & vbNewLine & altatecClass.getErr(ex), CStr(mStandard.CorrespondenceNumber), "Fehler", "SendMail", Username, True, False, "", "", 0L)
-                    If gAnpassungsnummer = "LANTELIX" Then
-                        MsgBox2(getErr(ex), MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
-                    End If
+                    MsgBox2(getErr(ex), MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
+                    btnSend.IsEnabled = True
+                    btnSend2.IsEnabled = True
+                    Return
                 End Try
 
                 If bAttachmentRecorded Then
@@ -317,8 +318,9 @@ Partial Public Class MainWindow
     ''' fails. A non-numeric sID is looked up as 0.
     ''' </summary>
     Function OpenConnectToExchange(sID As String) As Boolean
+        Dim adoRS As ADODB.Recordset = Nothing
         Try
-            Dim adoRS = New ADODB.Recordset()
+            adoRS = New ADODB.Recordset()
             Dim sSQL = "SELECT Anwender, Emailadresse, PWD, Domain, URL, ExchangeVersion, DateianhaengePosteingang, EMailsLoeschen, EMLFilePosteingang, Trace, DefaultCredentials, FSchluessel FROM s_exchange_sync WHERE Nummer=" & CLng(Val(sID)) & ";"
             adoRS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             adoRS.Open(sSQL, mySQL_ConnString, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
@@ -357,6 +359,8 @@ Partial Public Class MainWindow
         Catch ex As Exception
             MsgBox2("'OpenConnectToExchange 3' " & vbNewLine & getErr(ex), MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
             Return False
+        Finally
+            If adoRS IsNot Nothing AndAlso adoRS.State = ADODB.ObjectStateEnum.adStateOpen Then adoRS.Close()
         End Try
         Return True
     End Function
