@@ -393,7 +393,9 @@ Partial Public Class MainWindow
             enc.Frames.Add(System.Windows.Media.Imaging.BitmapFrame.Create(bitmapsource))
             ' The image is encoded as BMP into memory so that System.Drawing can read it back.
             enc.Save(outStream)
-            bitmap = New System.Drawing.Bitmap(outStream)
+            Using streamBitmap As New System.Drawing.Bitmap(outStream)
+                bitmap = New System.Drawing.Bitmap(streamBitmap)
+            End Using
 
         End Using
         Return bitmap
