@@ -294,7 +294,7 @@ Partial Public Class MainWindow
             End If
         ElseIf e.Key = Key.Up Then
             ' Up stops at the first entry, and Down stops at the last.
-            If lbxAddresses.SelectedIndex = 0 Then
+            If lbxAddresses.SelectedIndex <= 0 Then
                 Return
             End If
             lbxAddresses.SelectedIndex -= 1
@@ -403,7 +403,7 @@ Partial Public Class MainWindow
 
     Private Function appendSemicolon(text As String) As String
         If text.Length > 0 Then
-            text = text.Trim & IIf(text(text.Length - 1) = ";"c, "", "; ")
+            text = text.Trim & IIf(text.TrimEnd().EndsWith(";"), "", "; ")
         End If
         Return text
     End Function
