@@ -10,6 +10,7 @@ Public Class SpellChecker
         prozess.Start()
         ' Blocks the calling thread until the checker exits, so the read below sees its result.
         prozess.WaitForExit()
+        prozess.Dispose()
         Return brinoFen.altatecClass.getREG("ABCRechtschreibung", text)
     End Function
     ReadOnly Property Result As String
