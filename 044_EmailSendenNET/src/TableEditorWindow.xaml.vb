@@ -240,6 +240,7 @@ Public Class TableEditorWindow
         'Reihen und Spalten werden vom String zu einer Ganzahl konvertiert.
         If Not Integer.TryParse(tbxTableRows.Text, intRows) Then
             tbxTableRows.Text = 1
+            Return
         End If
 
         ' A failed parse leaves 0 here. The column text box itself is corrected in
