@@ -10,14 +10,15 @@ Public Class TableInfo
         Dim s As String = ""
         Using dt As DataTable = getDataTable(q, s, "")
             For x As Integer = 0 To dt.Rows.Count - 1
-                Dim typeDef As String = CStr(dt(x)("Type"))
+                Dim typeDef As String = CStr(dt.Rows(x)("Type"))
                 Dim open As Integer = typeDef.IndexOf("(")
                 ' Types without parentheses, such as text or datetime, get no entry.
                 If open <> -1 Then
                     ' For "varchar(50)" this takes "50".
                     Dim typeLength As String = typeDef.Substring(open + 1, (typeDef.IndexOf(")") - open - 1))
-                    Dim fieldName As String = CStr(dt(x)("Field"))
-                    retVal.Add(fieldName, CInt(typeLength))
+                    Dim fieldName As String = CStr(dt.Rows(x)("Field"))
+                    Dim length As Integer
+                    If Integer.TryParse(typeLength, length) Then retVal.Add(fieldName, length)
                 End If
             Next
         End Using
