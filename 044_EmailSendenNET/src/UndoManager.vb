@@ -24,7 +24,11 @@ Public Class UndoManager
         ' _Doc must implement UCOMIServiceProvider; otherwise this conversion throws.
         Dim IServiceProv As UCOMIServiceProvider = _Doc
         Dim IntPnt As IntPtr = IServiceProv.QueryService(SID_SOleUndoManager, IID_IOleUndoManager)
-        oleUndoManager = Marshal.GetObjectForIUnknown(IntPnt)
+        Try
+            oleUndoManager = Marshal.GetObjectForIUnknown(IntPnt)
+        Finally
+            Marshal.Release(IntPnt)
+        End Try
 
         Return oleUndoManager
     End Function
