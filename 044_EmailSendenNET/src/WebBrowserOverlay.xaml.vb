@@ -197,7 +197,7 @@ Partial Public Class WebBrowserOverlay
             Dim pos As Integer = 0
             ' Tag offsets are searched in d, which the loop leaves unchanged, so replacements in
             ' ress do not shift them.
-            While ress.IndexOf(startP, pos) > 0
+            While ress.IndexOf(startP, pos) > -1
                 Dim _start As Integer = d.IndexOf(startP, pos)
                 Dim _end As Integer
 
@@ -275,7 +275,7 @@ Partial Public Class WebBrowserOverlay
                 End If
 
                 If Not String.IsNullOrEmpty(res_Family) Then
-                    newStyle &= "font-face: " & res_Family & ";"
+                    newStyle &= "font-family: " & res_Family & ";"
                 End If
 
                 Dim newHTML As String = "<SPAN style=""" & newStyle & """>"
@@ -286,7 +286,7 @@ Partial Public Class WebBrowserOverlay
                 pos = _start + startP.Length
             End While
 
-            d = d.Replace("</font>", "</span>")
+            ress = ress.Replace("</font>", "</span>")
 
             kheMail.Write(ress)
         Else
@@ -362,8 +362,8 @@ Partial Public Class WebBrowserOverlay
                                 _PasteAutoText = True
                             Else
                                 _AutoText = New StringBuilder()
-                                _AutoText.Append(keyChar)
-                                _AutoText.Append(keyChar)
+                                _AutoText.Append("#"c)
+                                _AutoText.Append("#"c)
                             End If
                         ElseIf keyChar = "#" Then
                             ' "#" at full length restarts the buffer as "##".
@@ -529,6 +529,7 @@ Partial Public Class WebBrowserOverlay
                 If UndoList.Count > 2 Then
                     If IsNothing(Editor.Doc.body) Or String.IsNullOrEmpty(Editor.Doc.body.innerHTML) Then
                         Editor.Format.Redo()
+                        _Undo = False
                     Else
                         If Not IsNothing(Editor.Doc.getElementById("selection")) Then
                             manageUndo()
@@ -599,7 +600,7 @@ Partial Public Class WebBrowserOverlay
 
         If e.Uri.IsFile Then
             Dim filePath As String = e.Uri.AbsolutePath
-            Dim ext As String = Path.GetExtension(filePath).Remove(0, 1)
+            Dim ext As String = Path.GetExtension(filePath).TrimStart("."c)
 
             If [Enum].IsDefined(GetType(SupportedImages), ext.ToUpper) Then
                 Editor.Styling.Image(filePath)
@@ -634,11 +635,11 @@ Partial Public Class WebBrowserOverlay
             End If
         ElseIf e.Key = Key.Tab Then
             'For blank
-            If Keyboard.IsKeyToggled(Key.LeftCtrl) Then
+            If Keyboard.IsKeyDown(Key.LeftCtrl) Then
                 ' Space entities stand in for a tab character. The key is handled so focus stays
                 ' in the editor.
                 kheMail.Write("&thinsp;")
-            ElseIf Keyboard.IsKeyToggled(Key.LeftShift) Then
+            ElseIf Keyboard.IsKeyDown(Key.LeftShift) Then
                 kheMail.Write("&emsp;")
             Else
                 kheMail.Write("&ensp;")
