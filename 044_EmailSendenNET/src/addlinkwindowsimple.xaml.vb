@@ -16,7 +16,7 @@ Partial Public Class AddLinkWindow
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        tbxLink.Focus()
+        AddHandler Loaded, Sub() tbxLink.Focus()
 
 
     End Sub
