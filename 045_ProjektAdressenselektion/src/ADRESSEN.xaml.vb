@@ -604,7 +604,7 @@ Partial Public Class AddressSelectionWindow
                     Sortieren2.ItemsSource = Sortlist
                     Sortieren3.ItemsSource = Sortlist
                 Case "TelefonJN", "webkundejn"
-                    sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag10 & " From adressen ORDER BY " & Comboeintrag10 & " ASC "
+                    sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag10 & " From ansprechpartner ORDER BY " & Comboeintrag10 & " ASC "
                     Try
                         If Sortlist.Contains("Adressgruppe 2") = True Then
                             Sortieren1.ItemsSource = Nothing
@@ -633,7 +633,7 @@ Partial Public Class AddressSelectionWindow
                 Case Else
                     ' Here the selected name itself serves as both column name and result field
                     ' name, so it must match a column in adressen exactly.
-                    sSQLString = "Select DISTINCT " & Comboeintrag10 & " From adressen ORDER BY " & Comboeintrag10 & " ASC "
+                    sSQLString = "Select DISTINCT `" & Comboeintrag10 & "` From adressen ORDER BY `" & Comboeintrag10 & "` ASC "
                     Try
                         If Sortlist.Contains("Adressgruppe 2") = True Then
                             Sortieren1.ItemsSource = Nothing
