@@ -605,7 +605,7 @@ Partial Public Class AddressSelectionWindow
                 ' Comboeintrag3 is not reassigned here, so it still holds the selected value from
                 ' the start of the method.
                 Case Is = "TelefonJN", "webkundejn"
-                    sSQLString = "Select DISTINCT ansprechpartner." + Comboeintrag3 + " From adressen" + " ORDER BY " + Comboeintrag3 + " ASC "
+                    sSQLString = "Select DISTINCT ansprechpartner." + Comboeintrag3 + " From ansprechpartner" + " ORDER BY " + Comboeintrag3 + " ASC "
                     Try
                         If Sortlist.Contains("Adressgruppe 2") Then
                             Sortieren1.ItemsSource = Nothing
@@ -633,9 +633,9 @@ Partial Public Class AddressSelectionWindow
                     Sortieren3.ItemsSource = Sortlist
                 Case Else
                     ' The selected value goes straight into the query as the column name and is
-                    ' also the field name read back. A field whose name is not a plain identifier
-                    ' needs its own quoted branch, as E-Mail has.
-                    sSQLString = "Select DISTINCT " + Comboeintrag3 + " From adressen" + " ORDER BY " + Comboeintrag3 + " ASC "
+                    ' also the field name read back. It is backquoted so names with spaces or dots
+                    ' are read as one column.
+                    sSQLString = "Select DISTINCT `" + Comboeintrag3 + "` From adressen" + " ORDER BY `" + Comboeintrag3 + "` ASC "
                     Try
                         If Sortlist.Contains("Adressgruppe 2") Then
                             Sortieren1.ItemsSource = Nothing
