@@ -655,7 +655,7 @@ Partial Public Class AddressSelectionWindow
                     Me.Sortieren2.ItemsSource = Sortlist
                     Me.Sortieren3.ItemsSource = Sortlist
                 Case "TelefonJN", "webkundejn"
-                    sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag6 & " From adressen ORDER BY " & Comboeintrag6 & " ASC "
+                    sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag6 & " From ansprechpartner ORDER BY " & Comboeintrag6 & " ASC "
                     Try
                         If Sortlist.Contains("Adressgruppe 2") Then
                             Me.Sortieren1.ItemsSource = Nothing
@@ -685,7 +685,7 @@ Partial Public Class AddressSelectionWindow
                 Case Else
                     ' The display name is used unchanged as the column name, both in the query and
                     ' when reading the value back.
-                    sSQLString = "Select DISTINCT " & Comboeintrag6 & " From adressen ORDER BY " & Comboeintrag6 & " ASC "
+                    sSQLString = "Select DISTINCT `" & Comboeintrag6 & "` From adressen ORDER BY `" & Comboeintrag6 & "` ASC "
                     Try
                         If Sortlist.Contains("Adressgruppe 2") Then
                             Me.Sortieren1.ItemsSource = Nothing
