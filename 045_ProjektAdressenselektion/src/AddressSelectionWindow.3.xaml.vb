@@ -139,7 +139,7 @@ Partial Public Class AddressSelectionWindow
                     Exit Sub
 
                 End If
-            Case FieldCombo7.Items.IsEmpty
+            Case FieldCombo7.Visibility = Visibility.Visible
                 Select Case Nothing
                     Case Criterion7Value.SelectedItem
                         dWhereCase = "0"
@@ -165,7 +165,7 @@ Partial Public Class AddressSelectionWindow
 
                 End If
 
-            Case FieldCombo6.Items.IsEmpty
+            Case FieldCombo6.Visibility = Visibility.Visible
                 Select Case Nothing
                     Case Criterion6Value.SelectedItem
                         dWhereCase = "0"
@@ -289,8 +289,7 @@ Partial Public Class AddressSelectionWindow
             MessageBox.Show("Selektion ist nicht korrekt!", "Achtung!")
         Else
 
-            ' Any exception from the checks below is swallowed, and execution goes on to open the
-            ' list.
+            ' Any exception from the checks below ends the click without opening the list.
             Try
                 If FieldCombo2.Visibility = Visibility.Visible Then
 
@@ -340,6 +339,8 @@ Partial Public Class AddressSelectionWindow
                     End If
                 End If
             Catch
+                MessageBox.Show("Daten anzeigen Fehlgeschlagen!", "Anzeige Fehlgeschlagen!", MessageBoxButton.OK, MessageBoxImage.Information)
+                Exit Sub
             End Try
 
             ' Runs before the modal list opens, once the checks above have not exited.
@@ -378,8 +379,9 @@ Partial Public Class AddressSelectionWindow
                 myRecord.Open(myCmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 
                 ' If several rows share the description, the SQL_Code of the last row is kept.
-                ' sqlcode is a class field and is not cleared first, so when no row matches it
-                ' still holds the code from an earlier lookup.
+                ' sqlcode is a class field and is cleared first, so when no row matches it is
+                ' empty.
+                sqlcode = ""
                 While myRecord.EOF = False
                     sqlcode = myRecord.Fields("SQL_Code").Value.ToString
                     myRecord.MoveNext()
@@ -485,6 +487,9 @@ Partial Public Class AddressSelectionWindow
             UeRow = ""
             MsgBox2("Bitte ein Datensatz aus der Tabelle auswählen.", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
 
+        Finally
+            If myRecord.State <> ADODB.ObjectStateEnum.adStateClosed Then myRecord.Close()
+            If myConn.State <> ADODB.ObjectStateEnum.adStateClosed Then myConn.Close()
         End Try
     End Sub
     ''' <summary>
@@ -512,10 +517,10 @@ Partial Public Class AddressSelectionWindow
                 MessageBox.Show("Keine gespeicherte Selektion vorhanden!", "Achtung!", MessageBoxButton.OK, MessageBoxImage.Information)
                 Exit Sub
             Else
+                Dim myRecord As New ADODB.Recordset
+                Dim myConn As New ADODB.Connection
                 Try
 
-                    Dim myRecord As New ADODB.Recordset
-                    Dim myConn As New ADODB.Connection
                     Dim sSearch As String = ""
                     Dim sGetRCode As String = ""
 
@@ -571,6 +576,9 @@ Partial Public Class AddressSelectionWindow
                     MessageBox.Show("Bitte ein Datensatz aus der Tabelle auswählen.")
                     Exit Sub
 
+                Finally
+                    If myRecord.State <> ADODB.ObjectStateEnum.adStateClosed Then myRecord.Close()
+                    If myConn.State <> ADODB.ObjectStateEnum.adStateClosed Then myConn.Close()
                 End Try
             End If
         Catch
