@@ -162,12 +162,12 @@ Partial Public Class AddressSelectionWindow
 
                     Case "TelefonJN", "webkundejn"
                         ' Comboeintrag9 is still the selected field name here.
-                        sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag9 & " From adressen ORDER BY " & Comboeintrag9 & " ASC "
+                        sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag9 & " From ansprechpartner ORDER BY " & Comboeintrag9 & " ASC "
 
                     Case Else
                         ' The selected field name goes unchanged into both SELECT and ORDER BY, so
                         ' it must be a column of adressen.
-                        sSQLString = "Select DISTINCT " & Comboeintrag9 & " From adressen ORDER BY " & Comboeintrag9 & " ASC "
+                        sSQLString = "Select DISTINCT `" & Comboeintrag9 & "` From adressen ORDER BY `" & Comboeintrag9 & "` ASC "
 
                 End Select
 
@@ -239,8 +239,8 @@ Partial Public Class AddressSelectionWindow
                 ' On any failure the error is shown and the value list keeps whatever was loaded
                 ' before the failure.
                 MessageBox.Show(ex.ToString)
-                oRs.Close()
-                oConn.Close()
+                If oRs.State = ADODB.ObjectStateEnum.adStateOpen Then oRs.Close()
+                If oConn.State = ADODB.ObjectStateEnum.adStateOpen Then oConn.Close()
             End Try
 
             ' Remove takes the first matching entry, which is the placeholder at index 0, so only
