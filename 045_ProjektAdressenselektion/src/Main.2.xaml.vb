@@ -107,8 +107,8 @@ Partial Public Class AddressSelectionWindow
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
-            sdatenbank_rs.Close()
-            sdatenbank_cn.Close()
+            If sdatenbank_rs.State <> ObjectStateEnum.adStateClosed Then sdatenbank_rs.Close()
+            If sdatenbank_cn.State <> ObjectStateEnum.adStateClosed Then sdatenbank_cn.Close()
         End Try
         ' List.Remove drops only the first match and does nothing when the name is absent. A
         ' column missing from the schema therefore causes no error, and a name listed twice costs
@@ -461,8 +461,8 @@ Partial Public Class AddressSelectionWindow
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
-            sdatenbank_rs.Close()
-            sdatenbank_cn.Close()
+            If sdatenbank_rs.State <> ObjectStateEnum.adStateClosed Then sdatenbank_rs.Close()
+            If sdatenbank_cn.State <> ObjectStateEnum.adStateClosed Then sdatenbank_cn.Close()
         End Try
 
         ' The icon and the enabled state are switched together so that an empty description list
