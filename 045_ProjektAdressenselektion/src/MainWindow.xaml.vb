@@ -138,7 +138,7 @@ Partial Public Class AddressSelectionWindow
                         Exit Sub
                     End If
 
-                Case FieldCombo7.Items.IsEmpty
+                Case FieldCombo7.Visibility = Visibility.Visible
                     Select Case Nothing
                         Case Criterion7Value.SelectedItem
                             sCheck = "0"
@@ -162,7 +162,7 @@ Partial Public Class AddressSelectionWindow
                         Exit Sub
                     End If
 
-                Case FieldCombo6.Items.IsEmpty
+                Case FieldCombo6.Visibility = Visibility.Visible
                     Select Case Nothing
                         Case Criterion6Value.SelectedItem
                             sCheck = "0"
@@ -287,6 +287,7 @@ Partial Public Class AddressSelectionWindow
                 Dim existCommand As New ADODB.Command
 
                 con.Open(altatecClass.mySQL_ConnString) 'mysql
+                Try
                 cmd.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                 existCommand.ActiveConnection = con
                 existCommand.CommandText = EXIST
@@ -355,9 +356,11 @@ Partial Public Class AddressSelectionWindow
                     End If
                 End If
 
-                ' Recordset and connection are closed only after the save decision has been made.
-                cmd.Close()
-                con.Close()
+                ' Recordset and connection are closed after the save decision, also when the handler leaves early.
+                Finally
+                    If cmd.State = ADODB.ObjectStateEnum.adStateOpen Then cmd.Close()
+                    con.Close()
+                End Try
             End If
 
 
@@ -464,6 +467,14 @@ Partial Public Class AddressSelectionWindow
                                 altatecClass.WriteReg("SelectReturnString", sSQLvonMain)
                                 Me.Close()
                             End If
+                        Case Else
+                            If SQLCheck(DatenGibSQL()) = False Then
+                                MessageBox.Show("Übergabe Fehlgeschlagen!", "Übergabe Fehlgeschlagen!", MessageBoxButton.OK, MessageBoxImage.Information)
+                                Exit Sub
+                            Else : Call Mainaenderung()
+                                altatecClass.WriteReg("SelectReturnString", sSQLvonMain)
+                                Me.Close()
+                            End If
                     End Select
                 Else
                     If SQLCheck(DatenGibSQL()) = False Then
@@ -479,6 +490,7 @@ Partial Public Class AddressSelectionWindow
                 Call Aufheben()
 
             Catch
+                MessageBox.Show("Übergabe Fehlgeschlagen!", "Übergabe Fehlgeschlagen!", MessageBoxButton.OK, MessageBoxImage.Information)
             End Try
 
         End If
@@ -505,6 +517,7 @@ Partial Public Class AddressSelectionWindow
 
                     sqlCommand = "Select SQL_Code FROM sql_selects WHERE Beschreibung=? "
                     con.Open(altatecClass.mySQL_ConnString) 'mysql
+                    Try
                     cmd.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     Dim selectCommand As New ADODB.Command
                     selectCommand.ActiveConnection = con
@@ -517,6 +530,10 @@ Partial Public Class AddressSelectionWindow
                     ' below then clears UeRow and asks for a table row, so it also handles the
                     ' case where nothing is selected.
                     sEigeneSelektionStringTemp = cmd.Fields("SQL_Code").Value.ToString
+                    Finally
+                        If cmd.State = ADODB.ObjectStateEnum.adStateOpen Then cmd.Close()
+                        con.Close()
+                    End Try
                     If Selection.Save = "1" Then
                         If sEigeneSelektionStringTemp.Contains("") Then
                             sEigeneSelektionStringTemp = sEigeneSelektionStringTemp.Replace("", "")
