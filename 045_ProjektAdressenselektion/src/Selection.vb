@@ -47,7 +47,7 @@ Public Class Selection
                     'A3-Gruppe erstellen
                     Select Case Speicherstring
                         Case ""
-                        Case "Adressgruppe2"
+                        Case "Adressgruppe3"
                             'A2 wählen
                             Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\bAdressgruppe3\b", "aspgruppenzuordnung.Gruppe")
                     End Select
@@ -56,7 +56,7 @@ Public Class Selection
                     'Artikelnummer erstellen
                     Select Case Speicherstring
                         Case ""
-                        Case "Adressgruppe2"
+                        Case "ArtikelNR"
                             'A2 wählen
                             Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\bArtikelNR\b", "artikel.ArtikelNummerKunde")
                     End Select
@@ -74,7 +74,7 @@ Public Class Selection
                             Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\bAdressgruppe3\b", "Adressengruppe3")
                         Case Else
                             'Wert vor dem Punkt wird ausgeblendet
-                            Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\b" & Speicherstring & "\b", "A2." & Speicherstring)
+                            Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\b" & RegularExpressions.Regex.Escape(Speicherstring) & "\b", "A2." & Speicherstring)
                     End Select
                     If Zusatz.Contains("temporaer.") Then Zusatz = Zusatz.Replace("temporaer.", "adressen.")
                     If Speicherstring.Contains("A2.") Then Speicherstring = Speicherstring.Replace("A2.", "")
@@ -98,7 +98,7 @@ Public Class Selection
                             Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\bAdressgruppe3\b", "Adressengruppe3")
                         Case Else
                             'Wert vor dem Punkt wird ausgeblendet
-                            Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\b" & Speicherstring & "\b", "A3." & Speicherstring)
+                            Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\b" & RegularExpressions.Regex.Escape(Speicherstring) & "\b", "A3." & Speicherstring)
                     End Select
                     If Zusatz.Contains("temporaer") Then Zusatz = Zusatz.Replace("temporaer", "adressen")
                     If Speicherstring.Contains("A3.") Then Speicherstring = Speicherstring.Replace("A3.", "")
@@ -122,7 +122,7 @@ Public Class Selection
                             Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\bAdressgruppe2\b", "Adressengruppe2")
                         Case Else
                             'Wert vor dem Punkt wird ausgeblendet
-                            Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\b" & Speicherstring & "\b", "Artikelnummer." & Speicherstring)
+                            Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\b" & RegularExpressions.Regex.Escape(Speicherstring) & "\b", "Artikelnummer." & Speicherstring)
                     End Select
                     If Zusatz.Contains("temporaer") Then Zusatz = Zusatz.Replace("temporaer", "adressen")
                     If Speicherstring.Contains("Artikelnummer.") Then Speicherstring = Speicherstring.Replace("Artikelnummer.", "")
@@ -146,7 +146,7 @@ Public Class Selection
                                 Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\bAdressgruppe3\b", "Adressengruppe3")
                             Case Else
                                 'Wert vor dem Punkt wird ausgeblendet
-                                Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\b" & Speicherstring & "\b", "A2." & Speicherstring)
+                                Speicherstring = RegularExpressions.Regex.Replace(Speicherstring, "\b" & RegularExpressions.Regex.Escape(Speicherstring) & "\b", "A2." & Speicherstring)
                         End Select
                     End If
                     If Zusatz.Contains("temporaer.") Then Zusatz = Zusatz.Replace("temporaer.", "adressen.")
@@ -181,6 +181,9 @@ Public Class Selection
                 End If
             Catch ex As Exception
                 Return False
+            Finally
+                If Adrag2.State = ADODB.ObjectStateEnum.adStateOpen Then Adrag2.Close()
+                If myConn.State = ADODB.ObjectStateEnum.adStateOpen Then myConn.Close()
             End Try
         End If
     End Function
@@ -272,8 +275,8 @@ Public Class Selection
 
             Catch ex As Exception
                 MessageBox.Show(ex.ToString())
-                RSSelection.Close()
-                conn.Close()
+                If RSSelection.State = ADODB.ObjectStateEnum.adStateOpen Then RSSelection.Close()
+                If conn.State = ADODB.ObjectStateEnum.adStateOpen Then conn.Close()
             End Try
 
             Zusatz = "temporaer.ALTATECNummer, temporaer.SStufe As SStufe, temporaer.ABC, temporaer.ABCKunde, temporaer.ABEmailAdresse, temporaer.ABViaEmailJN, temporaer.Adressart, temporaer.Adressgruppe, temporaer.DMOffen, "
@@ -329,8 +332,21 @@ Public Class Selection
         Else
             query = ""
             query = "DELETE From sql_selects Where Beschreibung ='" & SqlText(sBeschreibung) & "' "
-            brinoFen.altatecClass.SQLExecute(query, "", False)
-            brinoFen.altatecClass.SQLExecute("INSERT INTO sql_selects (Nummer, Beschreibung, SQL_Code) VALUES (" & Number & ", '" & SqlText(txtName.Text) & "', '" & SqlText(Speicherstring) & "')", "", False)
+            Try
+                myConn.Open(brinoFen.altatecClass.mySQL_ConnString)
+                myConn.BeginTrans()
+                myConn.Execute(query)
+                myConn.Execute("INSERT INTO sql_selects (Nummer, Beschreibung, SQL_Code) VALUES (" & Number & ", '" & SqlText(txtName.Text) & "', '" & SqlText(Speicherstring) & "')")
+                myConn.CommitTrans()
+                myConn.Close()
+            Catch ex As Exception
+                If myConn.State = ADODB.ObjectStateEnum.adStateOpen Then
+                    myConn.RollbackTrans()
+                    myConn.Close()
+                End If
+                MessageBox.Show(ex.ToString())
+                Exit Sub
+            End Try
             Call aktuallisieren()
             Me.Hide()
         End If
@@ -340,7 +356,10 @@ Public Class Selection
         Dim RST As New ADODB.Recordset
         Dim myConn As New ADODB.Connection
         Dim query As String = ""
-        Dim Select_MainWindow As New AddressSelectionWindow
+        Dim Select_MainWindow As AddressSelectionWindow = Nothing
+        For Each offenesFenster As Window In Application.Current.Windows
+            If TypeOf offenesFenster Is AddressSelectionWindow Then Select_MainWindow = CType(offenesFenster, AddressSelectionWindow)
+        Next
 
         Try
             query = "SELECT Beschreibung FROM sql_selects;"
@@ -354,15 +373,15 @@ Public Class Selection
                 RST.MoveNext()
             Loop
 
-            Select_MainWindow.DataGrid.ItemsSource = AddressSelectionWindow.sListBeschreibung
+            If Select_MainWindow IsNot Nothing Then Select_MainWindow.DataGrid.ItemsSource = AddressSelectionWindow.sListBeschreibung
 
             RST.Close()
             myConn.Close()
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString())
-            RST.Close()
-            myConn.Close()
+            If RST.State = ADODB.ObjectStateEnum.adStateOpen Then RST.Close()
+            If myConn.State = ADODB.ObjectStateEnum.adStateOpen Then myConn.Close()
         End Try
     End Sub
 

@@ -15,6 +15,7 @@ namespace ADODB
     public class Connection
     {
         internal DbConnection Db;
+        internal DbTransaction Tx;
 
         public string ConnectionString { get; set; } = "";
         public CursorLocationEnum CursorLocation { get; set; } = CursorLocationEnum.adUseServer;
@@ -32,7 +33,16 @@ namespace ADODB
         public void Close()
         {
             if (Db != null) { Db.Close(); Db.Dispose(); Db = null; }
+            Tx = null;
         }
+
+        public int BeginTrans() { Tx = Db.BeginTransaction(); return 1; }
+        public void CommitTrans() { Tx.Commit(); Tx = null; }
+        public void RollbackTrans() { Tx.Rollback(); Tx = null; }
+
+        /// <summary>Runs a statement on this connection (inside its transaction, if one is begun).</summary>
+        public Recordset Execute(string CommandText, object RecordsAffected = null, int Options = -1) =>
+            new Command { ActiveConnection = this, CommandText = CommandText }.Execute();
 
         internal bool IsMySql => Db is MySqlConnection;
 
@@ -45,6 +55,7 @@ namespace ADODB
         {
             var cmd = Db.CreateCommand();
             cmd.CommandText = sql;
+            cmd.Transaction = Tx;
             return cmd;
         }
 
