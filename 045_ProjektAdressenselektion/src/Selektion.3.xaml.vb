@@ -631,7 +631,7 @@ Partial Public Class AddressSelectionWindow
                         Sortieren3.ItemsSource = Sortlist
 
                     Case "TelefonJN", "webkundejn"
-                        sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag4 & " From adressen ORDER BY " & Comboeintrag4 & " ASC "
+                        sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag4 & " From ansprechpartner ORDER BY " & Comboeintrag4 & " ASC "
                         Try
                             If Sortlist.Contains("Adressgruppe 2") Then
                                 Sortieren1.ItemsSource = Nothing
@@ -660,9 +660,9 @@ Partial Public Class AddressSelectionWindow
 
 
                     Case Else
-                        ' Worked example: "Ort" gives "Select DISTINCT Ort From adressen ORDER BY
-                        ' Ort ASC ". The display name is used directly as the column name.
-                        sSQLString = "Select DISTINCT " & Comboeintrag4 & " From adressen ORDER BY " & Comboeintrag4 & " ASC "
+                        ' Worked example: "Ort" gives "Select DISTINCT `Ort` From adressen ORDER BY
+                        ' `Ort` ASC ". The display name is used directly as the column name.
+                        sSQLString = "Select DISTINCT `" & Comboeintrag4 & "` From adressen ORDER BY `" & Comboeintrag4 & "` ASC "
                         Try
                             If Sortlist.Contains("Adressgruppe 2") Then
                                 Sortieren1.ItemsSource = Nothing
