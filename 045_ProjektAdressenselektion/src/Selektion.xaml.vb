@@ -21,6 +21,7 @@ Partial Public Class AddressSelectionWindow
         Else
 
             Connection5.Open(brinoFen.altatecClass.mySQL_ConnString)
+            Try
 
             rSimulation.CursorLocation = CursorLocationEnum.adUseClient
 
@@ -515,6 +516,10 @@ Partial Public Class AddressSelectionWindow
                 End If
             Catch ex As Exception
                 Return False
+            End Try
+            Finally
+                If rSimulation.State <> ObjectStateEnum.adStateClosed Then rSimulation.Close()
+                If Connection5.State <> ObjectStateEnum.adStateClosed Then Connection5.Close()
             End Try
 
 
