@@ -650,7 +650,7 @@ Partial Public Class AddressSelectionWindow
                 Case "TelefonJN", "webkundejn"
                     ' Comboeintrag2 is not renamed here, so the raw selected value is both the
                     ' quoted column name and the field read from the recordset.
-                    sSQLString = "Select DISTINCT ansprechpartner.`" & Replace(Comboeintrag2, "`", "``") & "` From adressen " & _
+                    sSQLString = "Select DISTINCT ansprechpartner.`" & Replace(Comboeintrag2, "`", "``") & "` From ansprechpartner " & _
                         "ORDER BY `" & Replace(Comboeintrag2, "`", "``") & "` ASC "
                     Try
                         If Sortlist.Contains("Adressgruppe 2") Then
