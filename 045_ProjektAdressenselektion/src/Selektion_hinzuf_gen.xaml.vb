@@ -93,8 +93,8 @@ Partial Public Class AddressSelectionWindow
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString)
-            MyRec.Close()
-            CN.Close()
+            If MyRec.State = ObjectStateEnum.adStateOpen Then MyRec.Close()
+            If CN.State = ObjectStateEnum.adStateOpen Then CN.Close()
         End Try
         ' This runs even after a failed load, so the grid may be empty here.
         Call Me.DataGrid.ScrollIndexIntoView(0)
