@@ -482,6 +482,7 @@ Partial Public Class AddressSelectionWindow
             Sortieren3.SelectedItem = Nothing
             Richtung3.SelectedItem = Nothing
             Richtung2.SelectedItem = Nothing
+            sortabfragen = 0
         End If
     End Sub
     ''' <summary>
@@ -498,6 +499,7 @@ Partial Public Class AddressSelectionWindow
             Richtung3.Visibility = Visibility.Hidden
 
             Richtung3.SelectedItem = Nothing
+            sortabfragen = 1
         End If
     End Sub
 
