@@ -84,15 +84,15 @@ Public Class Umkreissuche
         Me.Hide()
     End Sub
     Sub Umkreis()
-        ' A non-numeric postcode sets no filter, yet both callers still hide the dialog.
-        If IsNumeric(txtPLZ.Text.Trim) Then
+        ' A blank postcode sets no filter, yet both callers still hide the dialog.
+        If txtPLZ.Text.Trim <> "" Then
             WGS84Point.AllePLZimUmkreisVonKM(txtPLZ.Text.Trim, comboLand.SelectedItem, txtkm.Text)
             ' Only a non-empty list replaces the filter; otherwise any earlier value of Umkreis
             ' stays.
             If WGS84Point.sPLZList <> "" Then
                 ' The fragment starts and ends with AND so it can sit between other conditions of
-                ' the address query.
-                AddressSelectionWindow.Umkreis = "AND PLZ IN (" & WGS84Point.sPLZList & ") AND "
+                ' the address query. Each code is quoted, since a postcode may hold letters.
+                AddressSelectionWindow.Umkreis = "AND PLZ IN ('" & WGS84Point.sPLZList.Replace("\", "\\").Replace("'", "''").Replace(",", "','") & "') AND "
             End If
         End If
 
