@@ -601,7 +601,7 @@ Partial Public Class AddressSelectionWindow
                 Case "TelefonJN", "webkundejn"
                     ' These two keep the selected value as both the column and the field name read
                     ' back.
-                    sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag5 & " From adressen ORDER BY " & Comboeintrag5 & " ASC "
+                    sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag5 & " From ansprechpartner ORDER BY " & Comboeintrag5 & " ASC "
                     Try
                         If Sortlist.Contains("Adressgruppe 2") Then
                             Sortieren1.ItemsSource = Nothing
@@ -629,10 +629,10 @@ Partial Public Class AddressSelectionWindow
                     Sortieren3.ItemsSource = Sortlist
 
                 Case Else
-                    ' The selected value goes into the query unquoted, as both the column and the
-                    ' sort key, so it must be a plain column name of adressen. For "Ort" this
-                    ' gives "Select DISTINCT Ort From adressen ORDER BY Ort ASC ".
-                    sSQLString = "Select DISTINCT " & Comboeintrag5 & " From adressen ORDER BY " & Comboeintrag5 & " ASC "
+                    ' The selected value goes into the query in backquotes, as both the column and
+                    ' the sort key, so it must be a column name of adressen. For "Ort" this
+                    ' gives "Select DISTINCT `Ort` From adressen ORDER BY `Ort` ASC ".
+                    sSQLString = "Select DISTINCT `" & Comboeintrag5 & "` From adressen ORDER BY `" & Comboeintrag5 & "` ASC "
                     Try
                         If Sortlist.Contains("Adressgruppe 2") Then
                             Sortieren1.ItemsSource = Nothing
