@@ -11,6 +11,8 @@ Partial Public Class MainWindow
 
     Private bSchonGeladenJN As Boolean
 
+    Private bLaeuftJN As Boolean
+
     ''' <summary>
     ''' Beim Aktivieren des Fensters - Wenn das passiert, sind die Einstellungen aus dem AppData bereist geladen worden 
     ''' </summary>
@@ -79,6 +81,10 @@ Partial Public Class MainWindow
     End Sub
 
     Sub Start()
+        If bLaeuftJN Then Exit Sub
+        bLaeuftJN = True
+        Dim cn As OleDbConnection = New OleDbConnection()
+        Dim reader As OleDbDataReader = Nothing
         Try
 
             'Begin Punkt Eins: Alle ACCDB Tabellen in einer Schleife durchlaufen, alle Datensätze durch den Programmcode in die MDB importieren
@@ -100,7 +106,6 @@ Partial Public Class MainWindow
 
 
             'Leerdefinitionen
-            Dim cn As OleDbConnection = New OleDbConnection()
             Dim cmd As OleDbCommand = New OleDbCommand()
             Dim sSQL As String = ""
             Dim anzRowsACCDB As Long = 0
@@ -140,7 +145,6 @@ Partial Public Class MainWindow
             Dim sVK_PreisE As String = ""
 
             'Reader Definition
-            Dim reader As OleDbDataReader
 
             'Löschen
             SQLExecute("Delete From Kunden;", sPfadMDB)
@@ -410,6 +414,10 @@ Partial Public Class MainWindow
 
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If reader IsNot Nothing Then reader.Close()
+            cn.Close()
+            bLaeuftJN = False
         End Try
     End Sub
 
@@ -470,6 +478,9 @@ Partial Public Class MainWindow
             ' Errors are shown rather than thrown. The calling loop goes on with the next row, and
             ' in unattended mode the run waits until each message box is closed.
             MsgBox(ex.Message)
+        Finally
+            cmd.Dispose()
+            cn.Dispose()
         End Try
     End Sub 'SQLExecute
 
