@@ -29,11 +29,11 @@ Public Class AddASP
             ' Each list loads in its own Try, so a failed query leaves only that list empty and
             ' the dialog still opens.
             Call ComboFuellen("SELECT Gruppenname As ComboFeld FROM gruppen WHERE Gruppe='Anrede' Order By Gruppennummer;", Txt_Anrede, False)
-            ' These sit in the same Try as the query, so if ComboFuellen throws, Frau and Herr are
-            ' not offered either.
+        Catch ex As Exception
+        Finally
+            ' These sit in the Finally, so Frau and Herr are offered even if ComboFuellen throws.
             Txt_Anrede.Items.Add("Frau")
             Txt_Anrede.Items.Add("Herr")
-        Catch ex As Exception
         End Try
         Try
             Call ComboFuellen("SELECT Gruppenname As ComboFeld FROM gruppen WHERE Gruppe='Abteilung' Order By Gruppennummer;", Txt_Abteilung, False)
@@ -45,9 +45,12 @@ Public Class AddASP
         End Try
         Try
             Txt_ALTATECNummer.Text = gALTATECNummer
-            ' CLng throws on a non-numeric customer number, which skips the remaining resets and
-            ' the initial focus.
-            Txt_FB.Text = getFirmaName(CLng(gALTATECNummer), "", "")
+            ' CLng throws on a non-numeric customer number; the lookup has its own Try so the
+            ' remaining resets and the initial focus still run.
+            Try
+                Txt_FB.Text = getFirmaName(CLng(gALTATECNummer), "", "")
+            Catch ex1 As Exception
+            End Try
             Txt_Vorname.Text = ""
             Txt_Anrede.Text = ""
             Txt_Nachname.Text = ""
