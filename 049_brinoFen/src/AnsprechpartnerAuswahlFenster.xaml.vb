@@ -154,12 +154,14 @@ Public Class AnsprechpartnerAuswahlFenster
 
         Catch ex As Exception
             Dim msg As String = ex.Message
+            WriteErrLog(ex, "LoadData", "")
+            MsgBox2(msg, MessageBoxButton.OK, My.Resources.altatecResources.MsgAchtungTitel, MessageBoxImage.Error, MessageBoxOptions.None)
         End Try
     End Sub
 #End Region
 
     Private Sub tabelle_RowLoaded(ByVal sender As Object, ByVal e As Telerik.Windows.Controls.GridView.RowLoadedEventArgs) Handles tabelle.RowLoaded
-        If Not (e.GetType() = GetType(GridViewHeaderRow) And e.GetType() = GetType(GridViewNewRow)) Then
+        If Not (TypeOf e.Row Is GridViewHeaderRow OrElse TypeOf e.Row Is GridViewNewRow) Then
             Dim bindingSel As New MultiBinding
             Dim converter As New HaupstAnsprechpartnerBackgroundConverter
             ' The row's own background is handed to the converter before the binding replaces it.
@@ -256,16 +258,16 @@ Public Class AnsprechpartnerAuswahlFenster
             tmpAspCollection.Add(asp)
         Next
 
-        If Me.tmpAspCollection.Count = 1 Then
-            Me.tabelle.SelectedItem = Me.tmpAspCollection.First
-        End If
-
         Me.tabelle.ItemsSource = Nothing
         ' No hit falls back to the full list instead of an empty grid.
         If Me.tmpAspCollection.Count > 0 Then
             Me.tabelle.ItemsSource = Me.tmpAspCollection
         Else
             Me.tabelle.ItemsSource = Me.aspCollection
+        End If
+
+        If Me.tmpAspCollection.Count = 1 Then
+            Me.tabelle.SelectedItem = Me.tmpAspCollection.First
         End If
     End Sub
     Private Sub fensterSpeichernMI_Click(sender As Object, e As Telerik.Windows.RadRoutedEventArgs) Handles fensterSpeichernMI.Click
