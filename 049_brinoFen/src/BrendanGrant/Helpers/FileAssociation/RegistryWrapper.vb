@@ -19,11 +19,17 @@ Namespace BrendanGrant.Helpers.FileAssociation
             If subKeyNames Is Nothing OrElse subKeyNames.Length = 0 Then Return Nothing
 
             For i As Integer = 0 To subKeyNames.Length - 1
+                Dim parentKey As RegistryKey = thisKey
                 thisKey = thisKey.OpenSubKey(subKeyNames(i))
+                If i > 0 Then parentKey.Close()
 
                 If thisKey Is Nothing Then Return Nothing
 
-                If i = subKeyNames.Length - 1 Then Return thisKey.GetValue(valueName, Nothing, RegistryValueOptions.DoNotExpandEnvironmentNames)
+                If i = subKeyNames.Length - 1 Then
+                    Dim result As Object = thisKey.GetValue(valueName, Nothing, RegistryValueOptions.DoNotExpandEnvironmentNames)
+                    thisKey.Close()
+                    Return result
+                End If
             Next
 
             Return Nothing
@@ -83,6 +89,7 @@ Namespace BrendanGrant.Helpers.FileAssociation
 
                 ' CreateSubKey works relative to the previous key, so the parent for the next
                 ' segment is tracked here.
+                If i > 0 Then prevKey.Close()
                 prevKey = thisKey
             Next
 
@@ -101,12 +108,16 @@ Namespace BrendanGrant.Helpers.FileAssociation
             If subKeyNames Is Nothing OrElse subKeyNames.Length = 0 Then Return
 
             For i As Integer = 0 To subKeyNames.Length - 1
+                Dim parentKey As RegistryKey = thisKey
                 thisKey = thisKey.OpenSubKey(subKeyNames(i), True)
+                If i > 0 Then parentKey.Close()
 
                 If thisKey Is Nothing Then Exit Sub
 
                 If i = subKeyNames.Length - 1 Then thisKey.DeleteValue(valueName, False)
             Next
+
+            If thisKey IsNot Nothing Then thisKey.Close()
         End Sub
     End Class
 End Namespace
