@@ -51,6 +51,7 @@ Class BrowserApplicationProcess
         p.StartInfo.FileName = URL
         Return Sub()
                    p.Start()
+                   p.Close()
                End Sub
     End Function
 
