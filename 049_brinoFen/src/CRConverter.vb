@@ -14,6 +14,7 @@ Public Class CRConverter
         _ExportOptions.ExportDestinationType = ExportDestinationType.DiskFile
         _ExportOptions.ExportDestinationOptions = _DiskFileDestinationOptions
         _PdfFormatOptions.CreateBookmarksFromGroupTree = True
+        _ExportOptions.ExportFormatOptions = _PdfFormatOptions
     End Sub
 
     Public Sub Convert(ByVal source As String, ByVal destination As String)
