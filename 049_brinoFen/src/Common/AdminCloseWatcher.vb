@@ -51,6 +51,7 @@ Public Class AdminCloseWatcher
 
     Private _tryCountFileLock As Integer = 0
     Private Const TRY_COUNT_FILE_LOCK_MAX As Integer = 3
+    Private Const TRY_DELAY_FILE_LOCK_MS As Integer = 500
 
     Private Sub OnFileChanged(sender As Object, e As FileSystemEventArgs)
         If e.Name.ToLower() = _fileName.ToLower() Then
@@ -58,13 +59,15 @@ Public Class AdminCloseWatcher
 
 
                 CheckFile()
+                _tryCountFileLock = 0
             Catch ex As Exception
                 If _tryCountFileLock < TRY_COUNT_FILE_LOCK_MAX Then
                     _tryCountFileLock += 1
+                    System.Threading.Thread.Sleep(TRY_DELAY_FILE_LOCK_MS)
                     OnFileChanged(sender, e)
-                End If
-                If _tryCountFileLock + 1 > TRY_COUNT_FILE_LOCK_MAX Then
+                Else
                     _tryCountFileLock = 0
+                    System.Diagnostics.Trace.TraceError(ex.ToString())
                 End If
 
             End Try
