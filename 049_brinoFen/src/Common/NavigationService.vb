@@ -107,12 +107,7 @@ Namespace Common
             SyncLock History
                 With History.ToList
                     .Reverse()
-                    .ForEach(Sub(replica As T)
-                                 If replica.Equals(obj) Then
-                                     .Remove(replica)
-                                 End If
-                             End Sub
-                    )
+                    .RemoveAll(Function(replica As T) replica.Equals(obj))
                     History.Clear()
 
                     .ForEach(Sub(itm) History.Push(itm))
