@@ -113,12 +113,14 @@ Namespace Common
         End Sub
 
         Public Sub Add(work As Action, message As String) Implements IProgressable.Add
-            If Not Started Then
-                WorkItems.Enqueue(New WorkItem(work, message))
-                MaxItems = WorkItems.Count
-            Else
-                _tempList.Enqueue(New WorkItem(work, message))
-            End If
+            SyncLock _tempList
+                If Not Started Then
+                    WorkItems.Enqueue(New WorkItem(work, message))
+                    MaxItems = WorkItems.Count
+                Else
+                    _tempList.Enqueue(New WorkItem(work, message))
+                End If
+            End SyncLock
         End Sub
 
         ''' <summary>
