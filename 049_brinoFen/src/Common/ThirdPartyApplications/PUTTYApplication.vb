@@ -29,11 +29,32 @@ Friend Class PUTTYApplication
             End If
             .Add(ip)
             If Not String.IsNullOrEmpty(Password) Then
-                .Add("-pw " & Password)
+                .Add("-pw " & QuoteArgument(Password))
             End If
         End With
 
         Return String.Join(" ", cmd.ToArray())
+    End Function
+
+    Private Shared Function QuoteArgument(value As String) As String
+        Dim sb As New System.Text.StringBuilder("""")
+        Dim backslashes As Integer = 0
+        For Each c As Char In value
+            If c = "\"c Then
+                backslashes += 1
+                Continue For
+            End If
+            If c = """"c Then
+                sb.Append("\"c, backslashes * 2 + 1)
+            Else
+                sb.Append("\"c, backslashes)
+            End If
+            sb.Append(c)
+            backslashes = 0
+        Next
+        sb.Append("\"c, backslashes * 2)
+        sb.Append(""""c)
+        Return sb.ToString()
     End Function
 
     Public Function GetAction() As Action Implements IProcess.GetAction
