@@ -33,7 +33,7 @@ Namespace Common.ThirdPartyApplications
         ''' </summary>
         Public ReadOnly Property IsEmpty As Boolean
             Get
-                If _properties Is Nothing Then
+                If _properties Is Nothing OrElse _properties.Count = 0 Then
                     Return True
                 Else
                     If _properties.Count = 1 Then
