@@ -39,7 +39,7 @@ Namespace Common.ThirdPartyApplications
         ''' does not wait for cmdkey to finish.
         ''' </summary>
         Private Sub PrepareUserPassword()
-            Dim pc As New Process
+            Using pc As New Process
 
             pc.StartInfo.FileName = Environment.ExpandEnvironmentVariables("%SystemRoot%\system32\cmdkey.exe") '"C:\Windows\System32\cmdkey.exe"
 
@@ -50,6 +50,7 @@ Namespace Common.ThirdPartyApplications
             End If
 
             pc.Start()
+            End Using
 
         End Sub
 
@@ -79,13 +80,13 @@ Namespace Common.ThirdPartyApplications
                 target.StartInfo = startinfo
             End If
 
-            If FEDIID = 0 And Not Server.ToLower.Contains(".rdp") Then
+            If FEDIID = 0 AndAlso Not (Server IsNot Nothing AndAlso Server.ToLower.Contains(".rdp")) Then
 
                 target.StartInfo.FileName = "mstsc"
                 target.StartInfo.Arguments = GetParams()
             Else
                 Dim FilePath As String
-                If Server.ToLower.Contains(".rdp") Then
+                If Server IsNot Nothing AndAlso Server.ToLower.Contains(".rdp") Then
                     FilePath = System.IO.Path.Combine(altatecClass.gWAVPfad, Server)
                 Else
                     FilePath = System.IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", CStr(FEDIID) & ".RDP")
