@@ -30,7 +30,7 @@ Namespace Common.ThirdPartyApplications
             Try
                 Dim regPath As String =
                     If(Environment.Is64BitOperatingSystem, TEAMVIEWER_REGPATH_64, TEAMVIEWER_REGPATH_32)
-                Dim regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(regPath)
+                Using regKey As RegistryKey = Registry.LocalMachine.OpenSubKey(regPath)
 
 
                 If Not regKey Is Nothing Then
@@ -39,7 +39,9 @@ Namespace Common.ThirdPartyApplications
                     If String.IsNullOrEmpty(res) Then
                         'no default Install location found in Registry
                         For Each subkey As String In regKey.GetSubKeyNames.Reverse()
-                            res = CStr(regKey.OpenSubKey(subkey).GetValue("InstallationDirectory"))
+                            Using subKeyHandle As RegistryKey = regKey.OpenSubKey(subkey)
+                                res = CStr(subKeyHandle.GetValue("InstallationDirectory"))
+                            End Using
                             If Not res Is Nothing Then
                                 Exit For
                             End If
@@ -48,6 +50,7 @@ Namespace Common.ThirdPartyApplications
                     End If
 
                 End If
+                End Using
 
                 Dim tvString As String = "teamviewer.exe*"
                 Dim tvFile As FileInfo
@@ -103,16 +106,23 @@ Namespace Common.ThirdPartyApplications
 
             With res
                 If Not String.IsNullOrEmpty(ID) Then
-                    .Add("-i " & ID)
+                    .Add("-i " & QuoteArg(ID))
                 End If
 
                 If Not String.IsNullOrEmpty(Password) Then
-                    .Add("--Password " & Password)
+                    .Add("--Password " & QuoteArg(Password))
                 End If
 
             End With
 
             Return String.Join(" ", res.ToArray())
+        End Function
+
+        Private Shared Function QuoteArg(value As String) As String
+            If value.IndexOfAny({" "c, ControlChars.Tab, """"c}) < 0 Then Return value
+            Dim escaped As String = Text.RegularExpressions.Regex.Replace(value, "(\\*)""", "$1$1\""")
+            escaped = Text.RegularExpressions.Regex.Replace(escaped, "(\\+)$", "$1$1")
+            Return """" & escaped & """"
         End Function
     End Class
 
