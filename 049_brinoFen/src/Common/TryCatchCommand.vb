@@ -44,11 +44,11 @@ Namespace Common
         End Sub
 
         Public Function Execute() As Boolean Implements ICommand(Of TARG, TRESULT).Execute
+            _caughtException = Nothing
             Try
                 SafeExecute()
             Catch ex As Exception
-                ' The exception is never reset, so after one failure ExecutedSuccessfully stays
-                ' False on later runs.
+                ' The exception is kept until the next run, which clears it before starting.
                 _caughtException = ex
             End Try
 
