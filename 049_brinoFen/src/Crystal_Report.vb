@@ -17,8 +17,8 @@ Imports brinoFen.altatecClass
 Public Class Crystal_Report
 
     ''' <summary>
-    ''' This is the slot the next SetSortFieldContents call overwrites. It is shared by every report
-    ''' handled in the process and advances by one per call that does not throw.
+    ''' This is the slot the next SetSortFieldContents call overwrites. CR_Drucken resets it to 0 for
+    ''' each report, and it advances by one per call that does not throw.
     ''' </summary>
     Public Shared mSortIndex As Integer = 0
 
@@ -375,6 +375,7 @@ Public Class Crystal_Report
                 '--- Sort Field ------------------------------------
                 sZeileNummer = "4040"
                 If sSortField.Trim <> "" Then
+                    mSortIndex = 0
                     ' Sort fields come as "Table.Field" joined by "|", and the table part may
                     ' carry a leading "+" or "-". Each call takes the next sort slot through
                     ' mSortIndex. A part without "." throws, and the Catch then skips the report
@@ -544,7 +545,7 @@ Public Class Crystal_Report
                     Next i
 
                     mTables.Dispose()
-                    mTable.Dispose()
+                    If mTable IsNot Nothing Then mTable.Dispose()
 
                 End If
 
@@ -1135,8 +1136,8 @@ GS_OK:
     End Sub
 
     ''' <summary>
-    ''' A leading "+" or "-" on TableName selects the direction and is then removed; TableName is
-    ''' used for nothing else except the log. Only sort fields already defined in the report are
+    ''' A leading "+" or "-" on TableName selects the direction and is then removed; TableName then
+    ''' names the table the field is taken from. Only sort fields already defined in the report are
     ''' changed. When the report has no slot at mSortIndex, nothing changes, but the index still
     ''' advances.
     ''' </summary>
@@ -1161,7 +1162,7 @@ GS_OK:
 
             If Report.DataDefinition.SortFields.Count > mSortIndex Then
                 Dim oSortField As FieldDefinition = Report.DataDefinition.SortFields(mSortIndex).Field
-                aFD = Report.Database.Tables(mSortIndex).Fields(FieldName)
+                aFD = Report.Database.Tables(TableName).Fields(FieldName)
                 Report.DataDefinition.SortFields(mSortIndex).Field = aFD
 
                 If bSortDirection = True Then
@@ -1208,13 +1209,13 @@ GS_OK:
                                         Optional ByVal Direktdrucken As Boolean = False, Optional ByVal AufDublikatePruefen As Boolean = False)
 
 
+        Dim rsDruckspooler As New ADODB.Recordset
+        Dim cnDruckspooler As New ADODB.Connection
+
         Try
             ' "=" is stored as "~" because CR_Drucken splits each entry at "=". ReportFormula and
             ' the subreport formulas are stored as given, so callers must already use "~" there.
             SelectionFormula = Replace(SelectionFormula, "=", "~")
-
-            Dim rsDruckspooler As New ADODB.Recordset
-            Dim cnDruckspooler As New ADODB.Connection
 
             Dim _SQL As String = ""
 
@@ -1272,6 +1273,12 @@ GS_OK:
 
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 0, True, "0", "", "", "AddToDruckspooler", False, True, False, "", "", 0L)
+
+            Try
+                If cnDruckspooler.State <> ADODB.ObjectStateEnum.adStateClosed Then cnDruckspooler.Close()
+                If rsDruckspooler.State <> ADODB.ObjectStateEnum.adStateClosed Then rsDruckspooler.Close()
+            Catch exClose As Exception
+            End Try
 
         End Try
 
