@@ -113,8 +113,8 @@ Public Class DatabaseCommandArgs
                         End If
 
                         If col.DATA_TYPE.ToLower.Contains("char") Or col.DATA_TYPE.ToLower.Contains("text") AndAlso Not isnull Then
-                            If col.DATA_TYPE.ToLower.Contains("varchar") And value.Length > col.CHARACTER_MAXIMUM_LENGTH Then
-                                value = "'" & value.Substring(0, col.CHARACTER_MAXIMUM_LENGTH - 1) & "'"
+                            If col.DATA_TYPE.ToLower.Contains("varchar") And If(Data(pair), "").Length > col.CHARACTER_MAXIMUM_LENGTH Then
+                                value = "'" & Data(pair).Substring(0, col.CHARACTER_MAXIMUM_LENGTH).Replace("'", "''").Replace("\", "\\") & "'"
                             Else
                                 value = "'" & value & "'"
                             End If
@@ -136,6 +136,8 @@ Public Class DatabaseCommandArgs
                                     If ContainsInvalidMinDate(value) Then
                                         If value.Length > 10 Then
                                             value = "'1899-12-30" & value.Substring(10, value.Length - 10) & "'"
+                                        Else
+                                            value = "'" & MIN_DATE_TIME_STRING & "'"
                                         End If
                                     Else
                                         value = "'" & Date.Parse(value).ToString("yyyy-MM-dd HH:mm:ss") & "'"
@@ -172,6 +174,11 @@ Public Class DatabaseCommandArgs
                             If String.IsNullOrEmpty(value) And Not String.IsNullOrEmpty(col.COLUMN_DEFAULT) Then
                                 value = col.COLUMN_DEFAULT
                             End If
+                        End If
+
+                        Dim numericValue As Double
+                        If Not (col.DATA_TYPE.ToLower.Contains("char") Or col.DATA_TYPE.ToLower.Contains("text") Or col.DATA_TYPE.ToLower.Contains("date") Or col.DATA_TYPE.ToLower.Contains("timestamp") Or col.DATA_TYPE.ToLower.Contains("blob")) AndAlso value <> "NULL" AndAlso value <> "True" AndAlso value <> "False" AndAlso Not Double.TryParse(value, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, numericValue) Then
+                            value = "'" & value & "'"
                         End If
 
                         returnValue.Add(col.COLUMN_NAME, value)
