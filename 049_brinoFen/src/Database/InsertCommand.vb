@@ -14,6 +14,8 @@ Public Class InsertCommand
                 Dim execution = altatecClass.SQLExecute(result.Result, "", False) ' ist leer wenn kein fehler aufgetreten ist.
                 If String.IsNullOrEmpty(execution) Then
                     AddResult(newID)
+                Else
+                    Throw New Exception(execution)
                 End If
             End If
 
@@ -24,7 +26,7 @@ Public Class InsertCommand
 
     Private Function CreateCommand() As CreateCommands.CreateInsertCommand
         Dim attr() As Object = Args.GetType.GetCustomAttributes(GetType(Attributes.TableAttribute), True)
-        If attr IsNot Nothing Then
+        If attr IsNot Nothing AndAlso attr.Length > 0 Then
 
             Dim props = Args.GetType.GetProperties
             Dim data As New Dictionary(Of String, String)
