@@ -22,7 +22,7 @@ Public NotInheritable Class Mapper
         Get
             If Not Tables.ContainsKey(tableName) Then
                 AddOrUpdateTable(tableName)
-                If Not Mapper.Instance.Tables.ContainsKey(tableName) Then
+                If Not Tables.ContainsKey(tableName) Then
                     Throw New Exception("Mapper Daten für " & tableName & " kann nicht erstellt werden, da Mapper keinen Eintrag für " & tableName & " registrieren kann")
                 End If
             Else
