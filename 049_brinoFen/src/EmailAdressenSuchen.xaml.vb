@@ -679,7 +679,7 @@ Public Class EmailAdressenSuchen
 
         ' Text Firmenbezeichnung 1:
         If String.IsNullOrWhiteSpace(txtFirBe1.Text) = False Then
-            suchbedingungen.Add("TRIM(LOWER(FB1)) like '%" & SqlText(txtFirBe1.Text) & "%'")
+            suchbedingungen.Add("TRIM(LOWER(FB1)) like '%" & SqlText(txtFirBe1.Text.ToLower.Trim) & "%'")
         End If
 
         ' Text Firmenbezeichnung 2:
