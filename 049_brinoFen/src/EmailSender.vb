@@ -19,13 +19,13 @@ Public Class EmailSender
         sICS = sICS & "BEGIN:VEVENT" & vbCrLf
         sICS = sICS & "CATEGORIES:" & sKategorie & vbCrLf
         sICS = sICS & "CLASS:PUBLIC" & vbCrLf
-        sICS = sICS & "CREATED:" & ICSDatumZeit(Date.Now) & "T" & vbCrLf
+        sICS = sICS & "CREATED:" & ICSDatumZeit(Date.Now) & vbCrLf
         ' Line breaks become the iCalendar escape \n so the text stays on one property line.
         sICS = sICS & "DESCRIPTION:" & Replace(sBemerkung, vbCrLf, "\n") & vbCrLf
         sICS = sICS & "DTEND:" & ICSDatumZeit(sDatumBis) & vbCrLf
-        sICS = sICS & "DTSTAMP:" & ICSDatumZeit(Date.Now) & "T" & vbCrLf
+        sICS = sICS & "DTSTAMP:" & ICSDatumZeit(Date.Now) & vbCrLf
         sICS = sICS & "DTSTART:" & ICSDatumZeit(sDatumVon) & vbCrLf
-        sICS = sICS & "LAST-MODIFIED:" & ICSDatumZeit(Date.Now) & "T" & vbCrLf
+        sICS = sICS & "LAST-MODIFIED:" & ICSDatumZeit(Date.Now) & vbCrLf
         sICS = sICS & "LOCATION:" & sOrt & vbCrLf
         sICS = sICS & "ORGANIZER;CN=" & Chr(34) & username & Chr(34) & ":mailto:" & altatecClass.gUserEMail & vbCrLf
         sICS = sICS & "SUMMARY:" & sBetreff & vbCrLf
@@ -69,27 +69,28 @@ Public Class EmailSender
     Function TBVar(ByVal startDatum As Date, ByVal endDatum As Date, ByVal ort As String, ByVal fuerMA As String, ByVal altatecNummer As Long) As String
         Dim bIstDeutsch As Boolean = checkDeutsch(altatecNummer)
         Dim sBestaetigung = GibBestaetigungsText(bIstDeutsch)
-        ' Only the day of month is compared to decide multi-day.
-        Dim bistMultiDate As Boolean = startDatum.Day <> endDatum.Day
+        ' Only the calendar date is compared to decide multi-day.
+        Dim bistMultiDate As Boolean = startDatum.Date <> endDatum.Date
         Dim sTagFormat As String = "dd.MM.yyyy"
         Dim sZeitformat As String = "HH:mm"
         If Not bIstDeutsch Then
             ' The escaped slash stays literal whatever the culture's date separator; hh is a
-            ' 12-hour clock.
+            ' 12-hour clock, and the times are written with the invariant culture so that tt
+            ' gives AM or PM.
             sTagFormat = "MM\/dd\/yyyy"
-            sZeitformat = "hh:mm"
+            sZeitformat = "hh:mm tt"
         End If
 
         ' A failing replacement is skipped and its placeholder stays in the text.
         On Error Resume Next
         sBestaetigung = Replace(sBestaetigung, "@@Tag1@@", Format(startDatum, sTagFormat))
         sBestaetigung = Replace(sBestaetigung, "@@Tag2@@", Format(endDatum, sTagFormat))
-        sBestaetigung = Replace(sBestaetigung, "@@Zeit1@@", Format(startDatum, sZeitformat))
+        sBestaetigung = Replace(sBestaetigung, "@@Zeit1@@", startDatum.ToString(sZeitformat, Globalization.CultureInfo.InvariantCulture))
         If Not bistMultiDate Then
-            sBestaetigung = Replace(sBestaetigung, "@@Zeit2@@", Format(endDatum, sZeitformat))
+            sBestaetigung = Replace(sBestaetigung, "@@Zeit2@@", endDatum.ToString(sZeitformat, Globalization.CultureInfo.InvariantCulture))
         Else
             ' Across days the end placeholder carries the end date as well as the time.
-            sBestaetigung = Replace(sBestaetigung, "@@Zeit2@@", Format(endDatum, sTagFormat) & " um " & Format(endDatum, sZeitformat))
+            sBestaetigung = Replace(sBestaetigung, "@@Zeit2@@", Format(endDatum, sTagFormat) & If(bIstDeutsch, " um ", " at ") & endDatum.ToString(sZeitformat, Globalization.CultureInfo.InvariantCulture))
         End If
 
 
