@@ -243,10 +243,15 @@ Namespace Entities
                 ' Example: ID 42 and "scan.pdf" gives target gScannPfad\DA42\scan.pdf.
                 Dim directoryName As String = "DA" & anhang.ID
                 Dim target As String = System.IO.Path.Combine(gScannPfad, directoryName, dateiname)
-                If Not DirExists(target, False) Then Directory.CreateDirectory(System.IO.Path.Combine(gScannPfad, "DA" & anhang.ID))
-                ' A file with the same name already in the folder is overwritten. Exceptions from
-                ' Copy leave Register.
-                File.Copy(filePath, target, True)
+                Try
+                    If Not DirExists(target, False) Then Directory.CreateDirectory(System.IO.Path.Combine(gScannPfad, "DA" & anhang.ID))
+                    ' A file with the same name already in the folder is overwritten. Exceptions from
+                    ' Copy delete the row just written and then leave Register.
+                    File.Copy(filePath, target, True)
+                Catch
+                    anhang.Delete(True)
+                    Throw
+                End Try
 
                 If FileExists(target) Then
                     ' WriteMode is switched before Datei is assigned, so the assignment is made in
