@@ -199,6 +199,8 @@ Namespace Entities
 
                 Me(name) = x.GetDataContainer()(name)
             End If
+
+            Return GetValue(Of T)(name)
         End Function
 
 
@@ -311,7 +313,7 @@ Namespace Entities
                             ' A missing numeric field is stored as Int64 -1. -1 is also the
                             ' primary-key value that Exists() treats as not yet stored.
                             Data.Add(name, Convert.ToInt64(-1))
-                            Return DirectCast(Data(name), T)
+                            Return DirectCast(Convert.ChangeType(Data(name), type), T)
                     End Select
 
 
@@ -355,18 +357,19 @@ Namespace Entities
                 End If
             Else
 
-                ' A new key sets db_value to my_value, both Nothing, so adding a field never sets
-                ' Changed.
+                ' A new key sets db_value to my_value, both Nothing, so adding a field sets
+                ' Changed directly.
                 Data.Add(name, value)
                 db_value = my_value
+                Me.Changed = True
             End If
 
             ' The enum's underlying value is compared directly. A mode with value 0 writes the
             ' whole entity through ToDatabase on every assignment; any other mode only records
             ' whether the value differs.
             If _writeMode <> 0 Then
-                If (IsDBNull(db_value) Xor IsDBNull(my_value)) Then
-                    'One Value is DBNULL
+                If (IsDBNull(db_value) Or IsDBNull(my_value)) Then
+                    'At least one Value is DBNULL
 
                     If (IsDBNull(db_value)) Then
                         db_value = Nothing
@@ -431,10 +434,8 @@ Namespace Entities
         Public Sub ReloadRow(data As DataRow) Implements IEntity.ReloadRow
             For Each col As DataColumn In data.Table.Columns
 
-                ' Add throws on a duplicate key, so this overload expects an empty container, as
-                ' the constructor provides.
-                _data _
-                    .Add(col.ColumnName, data(col.ColumnName))
+                ' Existing keys are overwritten and missing keys are added.
+                _data(col.ColumnName) = data(col.ColumnName)
             Next
 
             Changed = False
@@ -740,7 +741,9 @@ Namespace Entities
             Dim pkSource = other.GetPrimaryKey()
 
 
-            If Not pkTarget.Name = pkSource.Name Or Not pkTarget.Value = pkSource.Value Then Return False
+            If (pkTarget Is Nothing) <> (pkSource Is Nothing) Then Return False
+
+            If pkTarget IsNot Nothing AndAlso (Not pkTarget.Name = pkSource.Name Or Not pkTarget.Value = pkSource.Value) Then Return False
 
             ' Keys and values must match pairwise. Values are compared with Equals, so a boxed
             ' Integer 5 and a Long 5 count as different.
@@ -754,11 +757,12 @@ Namespace Entities
         ''' Distinct instances with the same table, key and field values compare equal.
         ''' </summary>
         Public Shared Operator =(ByVal x As EntityBase, ByVal y As EntityBase) As Boolean
+            If x Is Nothing Then Return y Is Nothing
             Return x.Equals(y)
         End Operator
 
         Public Shared Operator <>(ByVal x As EntityBase, ByVal y As EntityBase) As Boolean
-            Return Not x.Equals(y)
+            Return Not (x = y)
         End Operator
 
 #End Region ' Equality Members
