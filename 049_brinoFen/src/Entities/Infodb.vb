@@ -138,7 +138,7 @@ Public Class Infodb
         End Get
         Set(value As String)
             SetValue(Of String)("Beschreibung", value)
-            OnPropertyChanged("Kurzbeschreibung")
+            OnPropertyChanged("Content")
         End Set
     End Property
 
