@@ -237,6 +237,7 @@ Namespace Entities
                 Dim strImg As String = ""
                 If ALTATECNummer > 0 And ALTATECNummer < 999999999 And ParentID = 0 Then
                     strImg = "company.png"
+                    Image = CType((New ImageConverter).Convert(Nothing, Nothing, strImg, Nothing), BitmapImage)
                     Exit Sub
                 End If
                 ' A later match overrides an earlier one. Any name that matches none of them gets
@@ -307,7 +308,7 @@ Namespace Entities
             ' a write happens only when it differs.
             If ALTATECNummer > 0 And ALTATECNummer <> 999999999 And ParentID = 0 And ID > -1 Then
                 Dim adresse As Adressen = EntitySelection(Of Adressen).GetSingleEntity(ALTATECNummer)
-                If adresse.ToString <> Name Then
+                If adresse IsNot Nothing AndAlso adresse.ToString <> Name Then
                     Name = adresse.ToString
                     ToDatabase()
                 End If
@@ -363,7 +364,7 @@ Namespace Entities
                 If rootOrdner.ToDatabase() Then
                     'Root-Ordner erhält die ID 0
                     SQLExecute("UPDATE ordner SET ID = 0 WHERE ParentID = -1", "", False)
-                    Return rootOrdner
+                    Return (New EntitySelection(Of Ordner)("WHERE ParentID = -1", True, "")).First()
                 Else
                     Return Nothing
                 End If
