@@ -48,7 +48,6 @@ Public NotInheritable Class GroupProvider
     Public Sub AddOrUpdateGroupAsync(ByVal groupName As String)
         Dim t As New System.Threading.Thread(AddressOf Me.AddOrUpdateGroup) With {.IsBackground = True}
         t.Start(groupName)
-        AddOrUpdateGroup(groupName)
     End Sub
 End Class
 End Namespace
