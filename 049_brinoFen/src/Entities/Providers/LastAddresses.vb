@@ -30,12 +30,12 @@ Public Class LastAddresses
     ''' </summary>
     Public ReadOnly Property Items As EntitySelection(Of Adressen)
         Get
-            If Not _items Is Nothing Then
+            If Not _items Is Nothing AndAlso _items.Count > 0 Then
                 Return New EntitySelection(Of Adressen)("WHERE ALTATECNummer IN(" &
                                                         String.Join(",", _items.Select(Function(g) g.Gruppennummer)) &
                                                         ") ORDER BY ALTATECNummer")
             Else
-                Return New EntitySelection(Of Adressen)(CStr(Nothing))
+                Return New EntitySelection(Of Adressen)(New List(Of Adressen))
             End If
         End Get
     End Property
@@ -65,7 +65,7 @@ Public Class LastAddresses
 
         If dic.ContainsKey(SelectedUser.Username) Then
             Dim items = dic(SelectedUser.Username).ToList
-            items.ForEach(Sub(grp)
+            items.ToList.ForEach(Sub(grp)
                               'Prüft auf Doppeleinträge, Wenn vorhanden, dann löscht der ForEach
                               'den Gruppeneintrag aus den Items
                               If (items.FindAll(Function(g) g.Gruppennummer = grp.Gruppennummer).Count > 1) Then
@@ -108,7 +108,7 @@ Public Class LastAddresses
     ''' front.
     ''' </summary>
     Public Sub Add(adr As Adressen)
-        If Not adr Is Nothing Then
+        If Not adr Is Nothing AndAlso Not SelectedUser Is Nothing Then
             'Prüfen ob Adresse bereits in Liste ist
             Dim entity = EntitySelection(Of Gruppen).GetSingleEntity("WHERE Gruppe = '" & LastAddresses.GROUP_NAME &
                                                                "' AND Gruppennummer = " & adr.ALTATECNummer &
