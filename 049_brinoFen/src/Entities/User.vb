@@ -88,6 +88,7 @@ Public Class User
         End Get
         Set(value As Integer)
             SetValue(Of Integer)("Sicherheitsstufe", value)
+            OnPropertyChanged("Sicherheitsstufe")
         End Set
     End Property
 
