@@ -14,8 +14,8 @@ Partial Public Class FENVAVEL
     ''' </summary>
     Public Shared Sub FENVAVEL_ImportAddAnsprechpartner(ByVal gCS1 As ADODB.Connection, ByVal sALTATECNummer As String, ByVal sASP123 As String, ByVal FENVAVEL_Kunden_Zusatzinformationen As ADODB.Recordset, ByVal sSprache As String)
 
+        Dim rs1 As New ADODB.Recordset
         Try
-            Dim rs1 As New ADODB.Recordset
 
             Dim xSQL1 As String = ""
             Dim sZähler1 As String = ""
@@ -100,6 +100,14 @@ Partial Public Class FENVAVEL
             ' Errors are logged and not rethrown, so the caller cannot tell whether a contact was
             ' added.
             Call altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_ImportAddAnsprechpartner", False, True, False, "", "", 0L)
+        Finally
+            If (rs1.State And ObjectStateEnum.adStateOpen) <> 0 Then
+                Try
+                    If Not rs1.EOF AndAlso rs1.EditMode <> EditModeEnum.adEditNone Then rs1.CancelUpdate()
+                    rs1.Close()
+                Catch
+                End Try
+            End If
         End Try
     End Sub
 
