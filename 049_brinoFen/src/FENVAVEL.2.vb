@@ -26,11 +26,11 @@ Partial Public Class FENVAVEL
         End Try
     End Sub
     Public Shared Sub FENVAVEL_NAV_INT3ASP(Data_INT2() As String, sALTATECNummer As String, sSprache As String)
+        Dim ADODB As New ADODB.Connection
         Try
             Dim oRecordset As New ADODB.Recordset
             Dim SQL As String = ""
             Dim NewZähler As String = ""
-            Dim ADODB As New ADODB.Connection
 
             Call ADODB.Open(mySQL_ConnString)
             ' The recordset is used only for AddNew. The -1 filter keeps existing contacts from
@@ -109,6 +109,8 @@ Partial Public Class FENVAVEL
             End If
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, "0", "", "", "FENVAVEL_ImportAddAnsprechpartner", False, True, False, "", "", 0)
+        Finally
+            If ADODB.State <> ObjectStateEnum.adStateClosed Then ADODB.Close()
         End Try
     End Sub
     ''' <summary>
@@ -116,10 +118,10 @@ Partial Public Class FENVAVEL
     ''' line.
     ''' </summary>
     Public Shared Sub FENVAVEL_NAV_Lieferanten_Statistik()
+        Dim oRecordset As New ADODB.Recordset
+        Dim ADODB As New ADODB.Connection
         Try
             Dim sStartzeit = Now.ToString
-            Dim oRecordset As New ADODB.Recordset
-            Dim ADODB As New ADODB.Connection
             Dim SQL As String = ""
             Dim CodePage As Integer = 850
 
@@ -184,7 +186,7 @@ Partial Public Class FENVAVEL
                     ' Keeps the Windows Forms UI responsive during long imports.
                     System.Windows.Forms.Application.DoEvents()
                 Catch ex As Exception
-                    altatecWriteLine(getErr(ex) & " | Loop" & vbCrLf & "Lieferant: " & Daten(0) & ", Artikelnr.: " & Daten(1), "rot", 600, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Statistik", False, True, False, "", "", 0)
+                    altatecWriteLine(getErr(ex) & " | Loop" & vbCrLf & "Lieferant: " & FeldOderLeer(Daten, 0) & ", Artikelnr.: " & FeldOderLeer(Daten, 1), "rot", 600, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Statistik", False, True, False, "", "", 0)
                 End Try
             Next
 
@@ -197,6 +199,12 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import ExportVendorStatistic.TXT ('" & gFENVAVEL_NaviExportVendorStatisticPfad & "'). Dauer: " & DateDiff("n", sStartzeit, Now.ToString) & " Minuten.", "cyan", 5000, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Statistik", False, True, False, "", "", 0)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Statistik", False, True, False, "", "", 0)
+        Finally
+            If oRecordset.State <> ObjectStateEnum.adStateClosed Then
+                If Not oRecordset.EOF AndAlso oRecordset.EditMode <> EditModeEnum.adEditNone Then oRecordset.CancelUpdate()
+                oRecordset.Close()
+            End If
+            If ADODB.State <> ObjectStateEnum.adStateClosed Then ADODB.Close()
         End Try
     End Sub
     ''' <summary>
@@ -258,7 +266,8 @@ Partial Public Class FENVAVEL
                     oRecordset.Update()
                     System.Windows.Forms.Application.DoEvents()
                 Catch ex As Exception
-                    altatecWriteLine(getErr(ex) + vbCrLf & "Bestrellnr.: " & Daten(1) & ", Artikelnr.: " & Daten(3) & ", Kreditorennr.: " & Daten(0), "rot", 600, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Order", False, True, False, "", "", 0)
+                    If Not oRecordset.EOF AndAlso oRecordset.EditMode = EditModeEnum.adEditAdd Then oRecordset.CancelUpdate()
+                    altatecWriteLine(getErr(ex) + vbCrLf & "Bestrellnr.: " & FeldOderLeer(Daten, 1) & ", Artikelnr.: " & FeldOderLeer(Daten, 3) & ", Kreditorennr.: " & FeldOderLeer(Daten, 0), "rot", 600, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Order", False, True, False, "", "", 0)
                 End Try
             Next
 
@@ -300,10 +309,10 @@ Partial Public Class FENVAVEL
     ''' are logged and only this line is lost.
     ''' </summary>
     Public Shared Sub FENVAVEL_NAV_Lieferanten_altatec2(Daten As String())
+        Dim oRecordset As New ADODB.Recordset
+        Dim ADODB As New ADODB.Connection
         Try
             Dim LKZ As String = ""
-            Dim oRecordset As New ADODB.Recordset
-            Dim ADODB As New ADODB.Connection
             Dim SQL As String = ""
             Dim ALTATECNummer As String = ""
             Dim PLZ_Ort As String = ""
@@ -384,6 +393,12 @@ Partial Public Class FENVAVEL
             ADODB.Close()
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_altatec2", False, True, False, "", "", 0)
+        Finally
+            If oRecordset.State <> ObjectStateEnum.adStateClosed Then
+                If oRecordset.EditMode <> EditModeEnum.adEditNone Then oRecordset.CancelUpdate()
+                oRecordset.Close()
+            End If
+            If ADODB.State <> ObjectStateEnum.adStateClosed Then ADODB.Close()
         End Try
     End Sub
     Public Shared Sub FENVAVEL_NAV_Kunden_altatec()
@@ -409,5 +424,10 @@ Partial Public Class FENVAVEL
             altatecWriteLine(getErr(ex), "rot", 6000, True, "0", "", "", "FENVAVEL_NAV_Kunden_altatec", False, True, False, "", "", 0)
         End Try
     End Sub
+
+    Private Shared Function FeldOderLeer(Daten() As String, Index As Integer) As String
+        If Index < Daten.Length Then Return Daten(Index)
+        Return ""
+    End Function
 
 End Class
