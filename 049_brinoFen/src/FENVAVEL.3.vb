@@ -21,11 +21,11 @@ Partial Public Class FENVAVEL
     ''' written.
     ''' </summary>
     Public Shared Sub FENVAVEL_NAV_Kunden_altatec2(Daten As String())
+        Dim gConnection As New ADODB.Connection
         Try
             Dim sBasis As String = ""
 
             Dim gRSKunden As New ADODB.Recordset
-            Dim gConnection As New ADODB.Connection
             Dim sSQL As String = ""
             Dim MatchCode As String = ""
 
@@ -151,6 +151,7 @@ Partial Public Class FENVAVEL
             ' Errors are logged with the customer number and not rethrown, so the caller can carry
             ' on with the next line.
             altatecWriteLine(getErr(ex) & vbCrLf & "Kundennummer: " & Daten(0), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_NAV_Kunden_altatec2", False, True, False, "", "", 0)
+            If (gConnection.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then gConnection.Close()
         End Try
 
     End Sub
@@ -197,9 +198,9 @@ Partial Public Class FENVAVEL
         ' This step marker is written into the error log, so a failure shows which statement it
         ' stopped at.
         Dim sZeile As String = "1000"
+        Dim gConnection As New ADODB.Connection
         Try
             Dim gRSKunden As New ADODB.Recordset
-            Dim gConnection As New ADODB.Connection
             Dim sSQL As String = ""
             gConnection.Open(mySQL_ConnString)
             sSQL = "SELECT ALTATECNummer, Kontakt, SonstigesText06, SonstigesText07, SonstigesJN01, SonstigesJN02 FROM Adressen Where ALTATECNummer='" & DBNullConverterString(gRSAdrZusatz.Fields("ALTATECNummer").Value).Replace("\", "\\").Replace("'", "''") & "';"
@@ -233,11 +234,11 @@ Partial Public Class FENVAVEL
                 End If
                 sZeile = "1070"
 
-                If gRSKunden.Fields("SonstigesJN01").Value <> DBNullConverterBoolean(gRSAdrZusatz.Fields("referenz_kunde").Value) Then
+                If IsDBNull(gRSKunden.Fields("SonstigesJN01").Value) OrElse gRSKunden.Fields("SonstigesJN01").Value <> DBNullConverterBoolean(gRSAdrZusatz.Fields("referenz_kunde").Value) Then
                     gRSKunden.Fields("SonstigesJN01").Value = DBNullConverterBoolean(gRSAdrZusatz.Fields("referenz_kunde").Value)
                 End If
                 sZeile = "1080"
-                If gRSKunden.Fields("SonstigesJN02").Value <> DBNullConverterBoolean(gRSAdrZusatz.Fields("inlandskunde").Value) Then
+                If IsDBNull(gRSKunden.Fields("SonstigesJN02").Value) OrElse gRSKunden.Fields("SonstigesJN02").Value <> DBNullConverterBoolean(gRSAdrZusatz.Fields("inlandskunde").Value) Then
                     gRSKunden.Fields("SonstigesJN02").Value = DBNullConverterBoolean(gRSAdrZusatz.Fields("inlandskunde").Value)
                 End If
 
@@ -253,6 +254,7 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecWriteLine(getErr(ex) & vbCrLf & "ALTATECNummer: " & gRSAdrZusatz.Fields("ALTATECNummer").Value & vbCrLf & "sZeile: " & sZeile, "rot", 6000, True, CStr(0), "", "", "FENVAVEL_NAV_Kunden_altatec_SB2", False, True, False, "", "", 0)
+            If (gConnection.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then gConnection.Close()
         End Try
 
     End Sub
@@ -263,9 +265,9 @@ Partial Public Class FENVAVEL
     ''' for an existing customer.
     ''' </summary>
     Public Shared Sub FENVAVEL_NAV_Kunden_altatec3(Daten As String())
+        Dim gConnection As New ADODB.Connection
         Try
             Dim gRSKunden As New ADODB.Recordset
-            Dim gConnection As New ADODB.Connection
             Dim sSQL As String = ""
 
             gConnection.Open(mySQL_ConnString)
@@ -322,6 +324,7 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecWriteLine(getErr(ex) & vbCrLf & "Kundennummer: " & Daten(0), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_NAV_Kunden_altatec3", False, True, False, "", "", 0)
+            If (gConnection.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then gConnection.Close()
         End Try
     End Sub
 
