@@ -7,14 +7,14 @@ Partial Public Class FENVAVEL
 
 
     Public Shared Sub FENVAVEL_NAV_Kunden()
+        Dim myRecordset As New ADODB.Recordset
+        Dim myConnection As New ADODB.Connection
         Try
 
             ' The start time is kept as text and parsed back by DateDiff. This needs the same
             ' culture on both ends. The duration has whole-second resolution: 10:00:05 to 10:02:10
             ' gives 125.
             Dim d1 As String = Now.ToString
-            Dim myRecordset As New ADODB.Recordset
-            Dim myConnection As New ADODB.Connection
             Dim strSql As String = ""
             Dim aCount As Integer = 0
             ' Code page 850 is the DOS Latin-1 OEM page. Reading with any other encoding garbles
@@ -202,16 +202,17 @@ Partial Public Class FENVAVEL
             ' Batches already written by UpdateBatch stay in the table. Rows added since the last
             ' batch are lost.
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_NAV_Kunden", False, True, False, "", "", 0L)
+            CloseImportObjects(myRecordset, myConnection)
         End Try
 
     End Sub
 
     Public Shared Sub FENVAVEL_NAV_Lieferanten()
+        Dim myRecordset As New ADODB.Recordset
+        Dim myConnection As New ADODB.Connection
         Try
 
             Dim d1 As String = Now.ToString
-            Dim myRecordset As New ADODB.Recordset
-            Dim myConnection As New ADODB.Connection
             Dim strSql As String = ""
             Dim aCount As Integer = 0
             Dim iCodePage As Integer = 850
@@ -302,8 +303,20 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_NAV_Lieferanten", False, True, False, "", "", 0L)
+            CloseImportObjects(myRecordset, myConnection)
         End Try
 
+    End Sub
+
+    Private Shared Sub CloseImportObjects(ByVal rs As ADODB.Recordset, ByVal conn As ADODB.Connection)
+        Try
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+        Catch
+        End Try
+        Try
+            If conn.State <> ADODB.ObjectStateEnum.adStateClosed Then conn.Close()
+        Catch
+        End Try
     End Sub
 
 End Class
