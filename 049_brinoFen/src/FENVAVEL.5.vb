@@ -28,15 +28,29 @@ Partial Public Class FENVAVEL
         rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, lockType)
     End Sub
 
+    Private Shared Sub CloseQuietly(rs As ADODB.Recordset, con As ADODB.Connection)
+        Try
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
+        Catch
+        End Try
+        Try
+            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+        Catch
+        End Try
+    End Sub
+
     ''' <summary>
     ''' gRSArtikel must be open, updatable and positioned on the article. Nothing changes when no
     ''' extra-info row matches, and only the first match is edited.
     ''' </summary>
     Public Shared Sub FENVAVEL_Artikel_Zusatzinformationen2(gRSArtikel As ADODB.Recordset)
         ' Artikel gemäß Angaben in fenvavel_artikel_zusatzinformationen nachziehen
+        Dim rsArbeit As New ADODB.Recordset
+        Dim conLokal As New ADODB.Connection
         Try
-            Dim rsArbeit As New ADODB.Recordset
-            Dim conLokal As New ADODB.Connection
             Dim mysqlStr As String = ""
 
             conLokal.Open(mySQL_ConnString)
@@ -115,15 +129,17 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_Artikel_Zusatzinformationen2", False, True, False, "", "", 0)
+        Finally
+            CloseQuietly(rsArbeit, conLokal)
         End Try
     End Sub
 
     Public Shared Sub FENVAVEL_Artikel_altatec()
         ' Artikel gemäß Angaben in FENVAVEL Datei analysieren und nachziehen
+        Dim rsArbeit As New ADODB.Recordset
+        Dim conLokal As New ADODB.Connection
         Try
             Dim dtStart As String = Now.ToString
-            Dim rsArbeit As New ADODB.Recordset
-            Dim conLokal As New ADODB.Connection
             Dim mysqlStr As String = ""
             Dim MyArray() As String
 
@@ -187,6 +203,8 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_Artikel_altatec", False, True, False, "", "", 0)
+        Finally
+            CloseQuietly(rsArbeit, conLokal)
         End Try
     End Sub
 
@@ -275,7 +293,7 @@ Partial Public Class FENVAVEL
             ' meets a Null BarverkaufPreis.
             strReturn = SQLExecute("UPDATE FENVAVEL_ArtikelPreise SET BarverkaufPreis=0 WHERE BarverkaufPreis Is Null;", "", False)
             If strReturn.Trim <> "" Then altatecWriteLine("SQLExecute 1" & vbCrLf & strReturn, "rot", 6000, True, CStr(0), "", "", "FENVAVEL_Artikel_ReOrg2", False, True, False, "", "", 0)
-            strReturn = SQLExecute("UPDATE FENVAVEL_ArtikelPreise SET PreisPL1=0 WHERE BarverkaufPreis Is Null;", "", False)
+            strReturn = SQLExecute("UPDATE FENVAVEL_ArtikelPreise SET PreisPL1=0 WHERE PreisPL1 Is Null;", "", False)
             If strReturn.Trim <> "" Then altatecWriteLine("SQLExecute 2" & vbCrLf & strReturn, "rot", 6000, True, CStr(0), "", "", "FENVAVEL_Artikel_ReOrg2", False, True, False, "", "", 0)
 
 
