@@ -184,10 +184,10 @@ Partial Public Class FENVAVEL
     ''' import and is only logged, leaving just the batches already written since the truncate.
     ''' </summary>
     Public Shared Sub FENVAVEL_Artikel_Gebinde()
+        Dim mySQL_RS As New ADODB.Recordset
+        Dim mySQL_Connection As New ADODB.Connection
         Try
             Dim IMP_start As String = Now.ToString
-            Dim mySQL_RS As New ADODB.Recordset
-            Dim mySQL_Connection As New ADODB.Connection
             Dim mySQL_String As String = ""
             Dim count As Integer = 0
             Dim FENVAVEL_Encoding As Integer = 850 'DOS/850
@@ -260,6 +260,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviGebinde.TXT ('" & gFENVAVEL_NaviGebindePfad & "'). Dauer: " & DateDiff("n", IMP_start, Now.ToString) & " Minuten.", "cyan", 5000, True, CStr(0), "", "", "fenvavel_Artikel_Gebinde", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "fenvavel_Artikel_Gebinde", False, True, False, "", "", 0L)
+            CloseImportObjects(mySQL_RS, mySQL_Connection)
         End Try
     End Sub
 
@@ -272,10 +273,10 @@ Partial Public Class FENVAVEL
     ''' size and failure behaviour as FENVAVEL_Artikel_Gebinde.
     ''' </summary>
     Public Shared Sub FENVAVEL_Artikel_Preise()
+        Dim mySQL_RS As New ADODB.Recordset     'Lager-Bestand
+        Dim mySQL_Connection As New ADODB.Connection
         Try
             Dim IMP_start As String = Now.ToString
-            Dim mySQL_RS As New ADODB.Recordset     'Lager-Bestand
-            Dim mySQL_Connection As New ADODB.Connection
             Dim mySQL_String As String = ""
             Dim count As Integer = 0
             Dim FENVAVEL_Encoding As Integer = 850 'DOS/850
@@ -337,6 +338,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviPreise.TXT ('" & gFENVAVEL_NaviPreisePfad & "'). Dauer: " & DateDiff("n", IMP_start, Now.ToString) & " Minuten.", "cyan", 5000, True, CStr(0), "", "", "fenvavel_Artikel_Preise", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "fenvavel_Artikel_Preise", False, True, False, "", "", 0L)
+            CloseImportObjects(mySQL_RS, mySQL_Connection)
         End Try
     End Sub
 
@@ -350,10 +352,10 @@ Partial Public Class FENVAVEL
     ''' moves on to the next line.
     ''' </summary>
     Public Shared Sub FENVAVEL_RechHist()
+        Dim mySQL_RS As New ADODB.Recordset
+        Dim mySQL_Connection As New ADODB.Connection
         Try
             Dim IMP_start As String = Now.ToString
-            Dim mySQL_RS As New ADODB.Recordset
-            Dim mySQL_Connection As New ADODB.Connection
             Dim mySQL_String As String = ""
             Dim FENVAVEL_Encoding As Integer = 850 'DOS/850
 
@@ -435,7 +437,12 @@ Partial Public Class FENVAVEL
                     mySQL_RS.Update()
 
                 Catch ex As Exception
-                    altatecWriteLine(getErr(ex) & vbNewLine & "Kunde: '" & values(gFENVAVEL_Rech_Hist.RHI_Kundennummer) & "', Artikel: '" & values(gFENVAVEL_Rech_Hist.RHI_Artikelnummer) & " " & Left(values(gFENVAVEL_Rech_Hist.RHI_Artikelbezeichnung1), 70), "rot", 600, True, CStr(0), "", "", "FENVAVEL_RechHist", False, True, False, "", "", 0L)
+                    If Not mySQL_RS.EOF AndAlso mySQL_RS.EditMode <> ADODB.EditModeEnum.adEditNone Then mySQL_RS.CancelUpdate()
+                    If values.Length > gFENVAVEL_Rech_Hist.RHI_Artikelbezeichnung1 Then
+                        altatecWriteLine(getErr(ex) & vbNewLine & "Kunde: '" & values(gFENVAVEL_Rech_Hist.RHI_Kundennummer) & "', Artikel: '" & values(gFENVAVEL_Rech_Hist.RHI_Artikelnummer) & " " & Left(values(gFENVAVEL_Rech_Hist.RHI_Artikelbezeichnung1), 70), "rot", 600, True, CStr(0), "", "", "FENVAVEL_RechHist", False, True, False, "", "", 0L)
+                    Else
+                        altatecWriteLine(getErr(ex) & vbNewLine & "Zeile: '" & myLine & "'", "rot", 600, True, CStr(0), "", "", "FENVAVEL_RechHist", False, True, False, "", "", 0L)
+                    End If
                 End Try
 
             Next
@@ -447,6 +454,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviReHistorie.TXT ('" & gFENVAVEL_NaviReHistoriePfad & "'). Dauer: " & DateDiff("n", IMP_start, Now.ToString) & " Minuten.", "cyan", 5000, True, CStr(0), "", "", "FENVAVEL_RechHist", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_RechHist", False, True, False, "", "", 0L)
+            CloseImportObjects(mySQL_RS, mySQL_Connection)
         End Try
     End Sub
 
@@ -459,10 +467,10 @@ Partial Public Class FENVAVEL
     ''' writes like the article imports, so one bad line ends the whole import after the truncate.
     ''' </summary>
     Public Shared Sub FENVAVEL_AuftrBest()
+        Dim mySQL_RS As New ADODB.Recordset
+        Dim mySQL_Connection As New ADODB.Connection
         Try
             Dim IMP_start As String = Now.ToString
-            Dim mySQL_RS As New ADODB.Recordset
-            Dim mySQL_Connection As New ADODB.Connection
             Dim mySQL_String As String = ""
             Dim count As Integer = 0
             Dim FENVAVEL_Encoding As Integer = 850 'DOS/850
@@ -528,6 +536,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviAuftrBest.TXT ('" & gFENVAVEL_NaviAuftrBestPfad & "'). Dauer: " & DateDiff("n", IMP_start, Now.ToString) & " Minuten.", "cyan", 5000, True, CStr(0), "", "", "FENVAVEL_AuftrBest", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_AuftrBest", False, True, False, "", "", 0L)
+            CloseImportObjects(mySQL_RS, mySQL_Connection)
         End Try
     End Sub
 
@@ -540,10 +549,10 @@ Partial Public Class FENVAVEL
     ''' same failure behaviour as FENVAVEL_AuftrBest.
     ''' </summary>
     Public Shared Sub FENVAVEL_Statistik()
+        Dim mySQL_RS As New ADODB.Recordset
+        Dim mySQL_Connection As New ADODB.Connection
         Try
             Dim IMP_start As String = Now.ToString
-            Dim mySQL_RS As New ADODB.Recordset
-            Dim mySQL_Connection As New ADODB.Connection
             Dim mySQL_String As String = ""
             Dim count As Integer = 0
             Dim FENVAVEL_Encoding As Integer = 850 'DOS/850
@@ -620,6 +629,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviStatistik.TXT ('" & gFENVAVEL_NaviStatistikPfad & "'). Dauer: " & DateDiff("n", IMP_start, Now.ToString) & " Minuten.", "cyan", 5000, True, CStr(0), "", "", "FENVAVEL_Statistik", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_Statistik", False, True, False, "", "", 0L)
+            CloseImportObjects(mySQL_RS, mySQL_Connection)
         End Try
     End Sub
 
