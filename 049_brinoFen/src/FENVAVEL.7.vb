@@ -13,18 +13,23 @@ Partial Public Class FENVAVEL
     ''' </summary>
     Public Shared Sub FENVAVEL_Lieferadressen()
 
+        Dim tblLieferadressen As New ADODB.Recordset
+        Dim connRW As New ADODB.Connection
+
         Try
 
             Dim ImportTime As String = Now.ToString
 
-            Dim tblLieferadressen As New ADODB.Recordset
-            Dim connRW As New ADODB.Connection
             Dim strSQL As String = ""
             Dim zähler As Integer = 0
             Dim CodePage As Integer = 850
 
 
             altatecWriteLine("Start Import NavKundenLA.TXT ('" & gFENVAVEL_NaviKundenLAPfad & "')...", "cyan", 0, True, CStr(0), "", "", "FENVAVEL_Lieferadressen", False, True, False, "", "", 0L)
+
+            Dim enc As Encoding = System.Text.Encoding.GetEncoding(CodePage)
+
+            Dim data As String() = System.IO.File.ReadAllLines(gFENVAVEL_NaviKundenLAPfad, enc)
 
             '** Lieferadressen löschen
             SQLExecute("TRUNCATE `fenvavel_lieferadressen`;", "", False)
@@ -37,16 +42,12 @@ Partial Public Class FENVAVEL
             ' UpdateBatch.
             tblLieferadressen.Open(strSQL, connRW, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockBatchOptimistic)
 
-            Dim enc As Encoding = System.Text.Encoding.GetEncoding(CodePage)
-
-            Dim data As String() = System.IO.File.ReadAllLines(gFENVAVEL_NaviKundenLAPfad, enc)
-
             For Each zeile As String In data
 
                 ' The fields below go up to index 30, so every line needs at least 31 fields. A
-                ' shorter or empty line throws, and the outer Catch ends the import. Batches
-                ' already written stay in the table.
+                ' shorter or empty line is skipped.
                 Dim daten() As String = zeile.Split(";"c)
+                If daten.Length < 31 Then Continue For
 
                 Console.WriteLine("  Kunde: '" & daten(0) & "', '" & Trim(daten(2) & " " & daten(3)) & "'...")
 
@@ -122,6 +123,10 @@ Partial Public Class FENVAVEL
 
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_Lieferadressen", False, True, False, "", "", 0L)
 
+        Finally
+
+            If connRW.State <> ObjectStateEnum.adStateClosed Then connRW.Close()
+
         End Try
 
     End Sub
@@ -184,11 +189,12 @@ Partial Public Class FENVAVEL
     ''' </summary>
     Public Shared Sub FENVAVEL_PersonalAddAdresse(ByVal FENVAVEL_Personal As ADODB.Recordset)
 
+        Dim tblAdressen As New ADODB.Recordset
+        Dim connRW As New ADODB.Connection
+
         Try
 
 
-            Dim tblAdressen As New ADODB.Recordset
-            Dim connRW As New ADODB.Connection
             Dim strSQL As String = ""
 
             Dim cvPLZ As String = ""
@@ -378,6 +384,10 @@ Partial Public Class FENVAVEL
         Catch ex As System.Exception
 
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_PersonalAddAdresse", False, True, False, "", "", 0L)
+
+        Finally
+
+            If connRW.State <> ObjectStateEnum.adStateClosed Then connRW.Close()
 
         End Try
 
