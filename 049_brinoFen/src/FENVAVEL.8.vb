@@ -19,10 +19,11 @@ Partial Public Class FENVAVEL
 #Region "Konvertierung: HR  -  altatec"
     Public Shared Sub FENVAVEL_PersonalAddS_User(ByVal FENVAVEL_Personal As ADODB.Recordset)
 
-        Try
-            Dim rsMySQL As New ADODB.Recordset
+        Dim rsMySQL As New ADODB.Recordset
 
-            Dim cnMySQL As New ADODB.Connection
+        Dim cnMySQL As New ADODB.Connection
+
+        Try
 
             'Variablen
             Dim sSQL As String = ""
@@ -191,6 +192,14 @@ Partial Public Class FENVAVEL
         Catch ex As Exception
             ' Any error is logged, and this record is skipped.
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_PersonalAddAdresse", False, True, False, "", "", 0L)
+            Try
+                If rsMySQL.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                    If rsMySQL.EditMode <> ADODB.EditModeEnum.adEditNone Then rsMySQL.CancelUpdate()
+                    rsMySQL.Close()
+                End If
+            Catch
+            End Try
+            If cnMySQL.State <> ADODB.ObjectStateEnum.adStateClosed Then cnMySQL.Close()
             Exit Sub
         End Try
     End Sub
