@@ -422,7 +422,7 @@ Partial Public Class FENVAVEL
                 sReturn = "XK"
                 sBasisNr = "Englisch"
             Case "SERBIEN"
-                sReturn = "XS"
+                sReturn = "RS"
                 sBasisNr = "Englisch"
             Case "SÜDAFRIKA"
                 sReturn = "ZA"
