@@ -70,9 +70,8 @@ Partial Public Class FENVAVEL
 
             altatecWriteLine("Start Export '" & gFENVAVEL_NaviExportVISSSB & "'...", "cyan", 0, True, CStr(0), "", "", "FENVAVEL_KundenDatenExport", False, True, False, "", "", 0L)
             adocon.Open(mySQL_ConnString, "", "", -1)
-            ' The OR still lets Kundennummer 0 through. A NULL row fails both tests, so only NULL
-            ' customer numbers are left out.
-            sSQL = "SELECT ALTATECNummer, Kundennummer FROM adressen WHERE (Kundennummer IS NOT NULL OR Kundennummer <> 0);"
+            ' Addresses whose customer number is NULL or 0 are left out.
+            sSQL = "SELECT ALTATECNummer, Kundennummer FROM adressen WHERE (Kundennummer IS NOT NULL AND Kundennummer <> 0);"
             adoAdressen.CursorLocation = 3
             adoAdressen.Open(sSQL, adocon, 2, 1)
 
@@ -144,10 +143,10 @@ Partial Public Class FENVAVEL
         End Try
 #End Region
 
+        Dim adoHauptSQL As New ADODB.Recordset
+        Dim adocon As New ADODB.Connection
         Try
             Dim stime As String = Now.ToString
-            Dim adoHauptSQL As New ADODB.Recordset
-            Dim adocon As New ADODB.Connection
 
             ' Reset so the summary at the end counts only this run.
             gNewInfoBlatt_adressen = 0
@@ -169,7 +168,7 @@ Partial Public Class FENVAVEL
 
             ' A custom query must return ALTATECNummer and Kundennummer without NULL Kundennummer.
             ' The call below converts it to String, which throws on NULL and ends the whole run.
-            If sSQL.Trim = "" Then sSQL = "SELECT ALTATECNummer, Kundennummer FROM adressen WHERE (Kundennummer IS NOT NULL OR Kundennummer <> 0);"
+            If sSQL.Trim = "" Then sSQL = "SELECT ALTATECNummer, Kundennummer FROM adressen WHERE (Kundennummer IS NOT NULL AND Kundennummer <> 0);"
             adoHauptSQL.CursorLocation = 3
             adoHauptSQL.Open(sSQL, adocon, 2, 1)
 
@@ -198,6 +197,8 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_KundenInfoblatt", False, True, False, "", "", 0L)
+            If adoHauptSQL.State <> ADODB.ObjectStateEnum.adStateClosed Then adoHauptSQL.Close()
+            If adocon.State <> ADODB.ObjectStateEnum.adStateClosed Then adocon.Close()
         End Try
 
     End Sub
@@ -232,10 +233,10 @@ Partial Public Class FENVAVEL
 
     Public Shared Sub FENVAVEL_NAV_Lieferanten_PL()
 
+        Dim adoLieferant As New ADODB.Recordset
+        Dim adocon As New ADODB.Connection
         Try
             Dim dDATE_ As String = Now.ToString
-            Dim adoLieferant As New ADODB.Recordset
-            Dim adocon As New ADODB.Connection
 
             Dim sSQL As String = ""
 
@@ -293,6 +294,7 @@ Partial Public Class FENVAVEL
                     ' Split always yields at least one element, so Data_PL(0) exists. Field 1 is
                     ' guarded because an empty line has only one element.
                     altatecWriteLine(getErr(ex) & vbNewLine & "Artikelnr.: " & Data_PL(0) & ", Kreditorennr.: " & If(Data_PL.Length > 1, Data_PL(1), ""), "rot", 600, True, CStr(0), "", "", "FENVAVEL_NAV_Lieferanten_PL", False, True, False, "", "", 0L)
+                    If Not adoLieferant.EOF AndAlso adoLieferant.EditMode = ADODB.EditModeEnum.adEditAdd Then adoLieferant.CancelUpdate()
                 End Try
 
             Next
@@ -303,6 +305,8 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_NAV_Lieferanten_PL", False, True, False, "", "", 0L)
+            If adoLieferant.State <> ADODB.ObjectStateEnum.adStateClosed Then adoLieferant.Close()
+            If adocon.State <> ADODB.ObjectStateEnum.adStateClosed Then adocon.Close()
         End Try
 
 
