@@ -12,11 +12,11 @@ Partial Public Class FENVAVEL
     Public Shared Sub FENVAVEL_RechHist_Lieferanten()
         ' Zeile is a step marker written into the error logs to show which assignment failed.
         Dim Zeile As String = "1000"
+        Dim oRs_RechHist As New ADODB.Recordset
+        Dim oCn As New ADODB.Connection
 
         Try
             Dim sTimeStart As String = Now.ToString
-            Dim oRs_RechHist As New ADODB.Recordset
-            Dim oCn As New ADODB.Connection
             Dim sSQL As String = ""
             Dim codePageDefault As Integer = 850
             Dim myEncodingDefault As System.Text.Encoding
@@ -148,7 +148,14 @@ Partial Public Class FENVAVEL
                 ' The row is saved whenever the field-count check passed. If a later field
                 ' assignment throws, the row is still written with the fields set before the
                 ' failure.
-                If Not bError Then oRs_RechHist.Update()
+                If Not bError Then
+                    Try
+                        oRs_RechHist.Update()
+                    Catch ex As Exception
+                        oRs_RechHist.CancelUpdate()
+                        altatecWriteLine(getErr(ex) & vbNewLine & "Data(0): " & sData0 & vbNewLine & "Data(4): " & sData4 & vbNewLine & "Zeile: " & Zeile & vbNewLine & "Datei: " & gFENVAVEL_NaviReHisKredPfad, "rot", 600, True, "0", "", "", "FENVAVEL_RechHist_Lieferanten", False, True, False, "", "", 0L)
+                    End Try
+                End If
             Next
 
             Zeile = "1400"
@@ -162,6 +169,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviReHisKred.TXT ('" & gFENVAVEL_NaviReHisKredPfad & "'). Dauer: " & DateDiff("n", sTimeStart, Now.ToString()) & " Minuten.", "cyan", 5000, True, "0", "", "", "FENVAVEL_RechHist_Lieferanten", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex) & vbNewLine & "Zeile: " & Zeile & vbNewLine & "Datei: " & gFENVAVEL_NaviReHisKredPfad, "rot", 6000, True, "0", "", "", "FENVAVEL_RechHist_Lieferanten", False, True, False, "", "", 0L)
+            If oCn.State <> ADODB.ObjectStateEnum.adStateClosed Then oCn.Close()
         End Try
     End Sub
 
@@ -235,12 +243,12 @@ Partial Public Class FENVAVEL
     ''' </summary>
     Public Shared Function FENVAVEL_KundenAuftragsBestand2(ByVal Kundennummer As String) As Double
         Dim sWert As String = "0"
+        Dim oRs As New ADODB.Recordset
+        Dim oCn As New ADODB.Connection
         Try
             ' The number is concatenated into the HAVING clause, so only numeric input reaches the
             ' SQL.
             If Kundennummer.Trim <> "" AndAlso IsNumeric(Kundennummer) Then
-                Dim oRs As New ADODB.Recordset
-                Dim oCn As New ADODB.Connection
                 Dim sSQL As String = ""
                 oCn.Open(mySQL_ConnString)
                 ' Open value is the sum of price times ordered quantity, e.g. 10,00 × 3 + 5,00 × 2
@@ -251,7 +259,7 @@ Partial Public Class FENVAVEL
                 sSQL &= "HAVING Kundennummer=" & Kundennummer & ";"
                 oRs.CursorLocation = CursorLocationEnum.adUseServer
                 oRs.Open(sSQL, oCn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
-                If oRs.RecordCount Then
+                If Not oRs.EOF Then
                     sWert = DBNullConverterDouble(oRs.Fields("SummeVonPreisMW").Value)
                 Else
                     sWert = "0"
@@ -262,6 +270,7 @@ Partial Public Class FENVAVEL
             End If
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, "0", "", "", "FENVAVEL_Artikel_Zusatzinformationen2", False, True, False, "", "", 0L)
+            If oCn.State <> ADODB.ObjectStateEnum.adStateClosed Then oCn.Close()
         End Try
         Return CDbl(sWert)
     End Function
@@ -303,7 +312,7 @@ Partial Public Class FENVAVEL
                     oRs.Fields("MEinheit").Value = Left(Data(7), 50)
                     oRs.Update()
                 Catch ex As Exception
-                    altatecWriteLine(getErr(ex) & vbNewLine & "Artikel: " & Data(0) & " / " & Data(1), "rot", 600, True, "0", "", "", "FENVAVEL_Artikel", False, True, False, "", "", 0L)
+                    altatecWriteLine(getErr(ex) & vbNewLine & "Artikel: " & Data(0) & " / " & If(Data.Length > 1, Data(1), ""), "rot", 600, True, "0", "", "", "FENVAVEL_Artikel", False, True, False, "", "", 0L)
                 End Try
             Next
             oRs.UpdateBatch()
@@ -336,7 +345,7 @@ Partial Public Class FENVAVEL
             oCmd.Parameters.Append(oCmd.CreateParameter("artikelnummer", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(sArtikelnummer)), If(sArtikelnummer, "")))
             oRs.CursorLocation = CursorLocationEnum.adUseServer
             oRs.Open(oCmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
-            If oRs.RecordCount Then
+            If Not oRs.EOF Then
                 sBezeichnung = Left(DBNullConverterString(oRs.Fields("artikelbezeichnung1").Value) & " " & DBNullConverterString(oRs.Fields("artikelbezeichnung2").Value), 50)
             End If
             oRs.Close()
