@@ -47,9 +47,13 @@ Public Class FileAssociation
                 Return bmpImage
 
             End If
+            Return Nothing
         End Try
-        Dim bitmap = largeIcon.ToBitmap()
-        Return Imaging.CreateBitmapSourceFromBitmap(application, bitmap)
+        Using largeIcon
+            Using bitmap = largeIcon.ToBitmap()
+                Return Imaging.CreateBitmapSourceFromBitmap(application, bitmap)
+            End Using
+        End Using
     End Function
 End Class
 
