@@ -214,16 +214,19 @@ Public Class Gilde
                         lStellplatzNo = rs2.Fields("Nummer").Value
                         rs2.Fields("Besand").Value = rs2.Fields("Besand").Value + dIST_Menge
                         rs2.Update()
+                    Else
+                        bBoolean = False
                     End If
 
                     rs2.Close()
                     cn2.Close()
                 Catch ex As Exception
                     'Fehler
+                    bBoolean = False
                     altatecWriteLine("GildeBestellPosEinlesen2 | 1 " & getErr(ex) & vbNewLine & "sSQL: " & sSQL & vbNewLine & "lStellplatzNo: " & lStellplatzNo, "drot", 5000, True, 0, "", "", "GildeConnect(GildeBestellPosEinlesen2)", False, True, False, "", "", 0)
                 End Try
 
-                AddToLagerbewegung(lStellplatzNo, sArtikelNummer, 0, 0, sBestellkopf_ID, sBestellPOSNummer, dIST_Menge * -1, "", "ZL", "Gilde", "Bestellung Nr.: " & sBestellkopf_ID & " / Bestellung (Lagerzugang)", mySQL_ConnString)
+                If bBoolean Then AddToLagerbewegung(lStellplatzNo, sArtikelNummer, 0, 0, sBestellkopf_ID, sBestellPOSNummer, dIST_Menge * -1, "", "ZL", "Gilde", "Bestellung Nr.: " & sBestellkopf_ID & " / Bestellung (Lagerzugang)", mySQL_ConnString)
 
                 altatecWriteLine(" Geliefertemenge wurde eingelesen!", "gelb", 0, False, 0, "", "", "GildeConnect(GildeBestellPosEinlesen2)", False, True, False, "", "", 0)
 
@@ -377,7 +380,7 @@ Public Class Gilde
             cn.Open(sGildeConnectString)
             rs.CursorLocation = 3
 
-            sSQL = "SELECT auftrag_pos_ID, Auftragskopf_ID_Ext, Auftragsposition_ID_Ext, pick_menge, gilde_kurznummer From auftrag_positionen Where auftrag_ID=" & sAuftrag_ID & ";"
+            sSQL = "SELECT auftrag_pos_ID, Auftragskopf_ID_Ext, Auftragsposition_ID_Ext, pick_menge, gilde_kurznummer From auftrag_positionen Where auftrag_ID=" & sAuftrag_ID & " And (status_ID IS NULL Or status_ID<>6);"
 
             rs.Open(sSQL, cn, 2, 1)
             If rs.RecordCount <> 0 Then
@@ -1012,7 +1015,7 @@ Public Class Gilde
                     'Datei aus DB herausschreiben
                     sFilename = WriteFileFromDB(sAvisDokID, sFilename, sGildeConnectString)
 
-                    If GildeBestellungDokument2(iBestellnummer, sFilename, sAvisDokID, sDokumentID) Then
+                    If sFilename <> "" AndAlso GildeBestellungDokument2(iBestellnummer, sFilename, sAvisDokID, sDokumentID) Then
                         SQLServerExecute(sGildeConnectString.Replace("driver={SQL Server};", ""), "UPDATE avis_dokumente SET status_ID=6 WHERE avis_dokument_id=" & sAvisDokID & ";")
                     End If
 
@@ -1122,8 +1125,8 @@ Public Class Gilde
         Dim conn As System.Data.SqlClient.SqlConnection = Nothing
         Dim cmd As System.Data.SqlClient.SqlCommand = Nothing
         Dim rdr As System.Data.SqlClient.SqlDataReader = Nothing
-        Dim fs As System.IO.FileStream
-        Dim bw As System.IO.BinaryWriter
+        Dim fs As System.IO.FileStream = Nothing
+        Dim bw As System.IO.BinaryWriter = Nothing
 
         Dim bufferSize As Integer = 100
         'The size of the BLOB buffer.
@@ -1198,6 +1201,11 @@ Public Class Gilde
         Catch ex As Exception
             sReturn = ""
             Dim Msg As String = ex.Message
+        Finally
+            If bw IsNot Nothing Then bw.Close()
+            If fs IsNot Nothing Then fs.Close()
+            If rdr IsNot Nothing Then rdr.Close()
+            If conn IsNot Nothing Then conn.Dispose()
         End Try
 
         Return sReturn
@@ -1722,21 +1730,25 @@ Public Class Gilde
                     sKZ = rs.Fields("KZ").Value
                     sZeit = rs.Fields("Uhrzeit").Value
 
+                    Dim cn2 As SqlConnection = Nothing
+                    Dim fs As System.IO.FileStream = Nothing
                     Try
                         'dbo.auftrag_dokumente
                         sSQL = "Select auftrag_dokumente_ID, auftrag_ID, status_ID, dokument_ID, dokument, filename, angelegt, letzte_aktualisierung "
-                        sSQL = sSQL & "From dbo.auftrag_dokumente Where auftrag_dokumente_ID=-1;"
+                        sSQL = sSQL & "From dbo.auftrag_dokumente Where auftrag_ID=@auftrag_ID And filename=@filename;"
 
-                        Dim cn2 As New SqlConnection(sGildeConnectString.Replace("driver={SQL Server};", ""))
+                        cn2 = New SqlConnection(sGildeConnectString.Replace("driver={SQL Server};", ""))
                         Dim da As New SqlDataAdapter(sSQL, cn2)
+                        da.SelectCommand.Parameters.AddWithValue("@auftrag_ID", auftrag_ID)
+                        da.SelectCommand.Parameters.AddWithValue("@filename", sFilename)
                         Dim cb As New SqlCommandBuilder(da)
 
                         Dim ds As New DataSet()
 
                         da.MissingSchemaAction = MissingSchemaAction.AddWithKey
 
-                        Dim fs As New System.IO.FileStream(gWAVPfad & "Kopien\" & sFilename, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
-                        Dim barrImage(fs.Length) As Byte
+                        fs = New System.IO.FileStream(gWAVPfad & "Kopien\" & sFilename, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+                        Dim barrImage(CInt(fs.Length) - 1) As Byte
                         fs.Read(barrImage, 0, CInt(fs.Length))
                         fs.Close()
                         cn2.Open()
@@ -1765,8 +1777,10 @@ Public Class Gilde
                         row("letzte_aktualisierung") = sZeit
                         row("dokument") = barrImage
 
-                        ds.Tables("auftrag_dokumente").Rows.Add(row)
-                        da.Update(ds, "auftrag_dokumente")
+                        If ds.Tables("auftrag_dokumente").Rows.Count = 0 Then
+                            ds.Tables("auftrag_dokumente").Rows.Add(row)
+                            da.Update(ds, "auftrag_dokumente")
+                        End If
 
                         fs = Nothing
                         ds = Nothing
@@ -1781,6 +1795,9 @@ Public Class Gilde
                         bBoolean = False
                         altatecWriteLine("GildeAuftragDokument2 2 | " & getErr(ex), "drot", 15000, True, 0, "", "", "GildeConnect(GildeAuftragDokument2)", False, True, False, "", "", 0)
                         MakeNachricht("Es ist ein Fehler (GildeAuftragDokument2-01) aufgetreten! (Interne Auftragsnummer: '" & siAuftragsnummer & "')!" & vbNewLine & "Bitte wenden Sie sich an den altatec-Support!" & vbNewLine & vbNewLine & getErr(ex), "")
+                    Finally
+                        If fs IsNot Nothing Then fs.Close()
+                        If cn2 IsNot Nothing Then cn2.Close()
                     End Try
 
                     System.Windows.Forms.Application.DoEvents()
@@ -2217,10 +2234,12 @@ Public Class Gilde
 
     Public Shared Function SQLServerExecute(sConn As String, sSQL As String) As Boolean
         Dim bBoolean As Boolean = True
+        Dim cn As SqlClient.SqlConnection = Nothing
+        Dim cmd As SqlClient.SqlCommand = Nothing
         Try
-            Dim cn As SqlClient.SqlConnection = New SqlClient.SqlConnection(sConn)
+            cn = New SqlClient.SqlConnection(sConn)
             cn.Open()
-            Dim cmd As SqlClient.SqlCommand = cn.CreateCommand()
+            cmd = cn.CreateCommand()
             cmd.CommandText = sSQL
             cmd.ExecuteNonQuery()
             cmd.Dispose()
@@ -2228,6 +2247,10 @@ Public Class Gilde
         Catch ex As Exception
             bBoolean = False
             System.Console.Write(ex.Message)
+            altatecWriteLine("SQLServerExecute | " & getErr(ex), "drot", 5000, False, 0, "", "", "SQLServerExecute", False, True, False, "", "", 0)
+        Finally
+            If cmd IsNot Nothing Then cmd.Dispose()
+            If cn IsNot Nothing Then cn.Dispose()
         End Try
 
         Return bBoolean
