@@ -118,7 +118,7 @@ Friend Class GrafikenDownloader
     Try
       While Not Finished
         Using con As New MySqlConnection(DB_ConnString)
-          Dim q As New MySqlCommand("SELECT ID, ModulNummer, Modul, Datei FROM `grafiken` WHERE LOWER(Modul) IN ('adressen','ansprechpartner','s_user') LIMIT " & Cursor & "," & Limit, con)
+          Dim q As New MySqlCommand("SELECT ID, ModulNummer, Modul, Datei FROM `grafiken` WHERE LOWER(Modul) IN ('adressen','ansprechpartner','s_user') ORDER BY ID LIMIT " & Cursor & "," & Limit, con)
           con.Open()
           Using da As New MySqlDataAdapter(q)
             Dim ds As New DataSet
@@ -147,9 +147,9 @@ Friend Class GrafikenDownloader
 
                   End Try
                 End If
+                cC += 1
                 Dim arg As New GrafikenDownloaderEventArgs(GrafikenDownloaderStatus.Running, New Exception) With {.Counter = cC & " / " & Count}
                 RaiseEvent GiveProgess(arg)
-                cC += 1
               Next
               Cursor += Limit
             Else
