@@ -185,11 +185,11 @@ Public Class ImageHelper
 
     ''' <summary>
     ''' Keys have the form "first last emisnummer", the same form NutzerBildLaden builds, e.g. "A B
-    ''' 1234". Add throws on a duplicate key, and nothing here catches it.
+    ''' 1234". Names that differ only in outer spaces give one key; the first row is kept.
     ''' </summary>
     Private Sub PrepareASPNameToNrDict()
         aspNameToNrD = New Dictionary(Of String, Long)
-        Dim aktDt As DataTable = altatecClass.getDataTable("select concat(ansprechpartner.AnsprechpartnerVorname, ' ', ansprechpartner.AnsprechpartnerNachname) as name, " & altatecClass.DBFelderUmlauteConverter("Zähler") & ", emisnummer from ansprechpartner group by name", s, "")
+        Dim aktDt As DataTable = altatecClass.getDataTable("select concat(ansprechpartner.AnsprechpartnerVorname, ' ', ansprechpartner.AnsprechpartnerNachname) as name, " & altatecClass.DBFelderUmlauteConverter("Zähler") & ", emisnummer from ansprechpartner group by name, emisnummer", s, "")
 
 
         If (Not aktDt Is Nothing) Then
@@ -199,9 +199,9 @@ Public Class ImageHelper
                 If IsDBNull(nm) Or String.IsNullOrEmpty(nm) Then
                     nm = ""
                 Else
-                    nm.Trim()
+                    nm = nm.Trim()
                 End If
-                aspNameToNrD.Add(nm, row(1))
+                If Not aspNameToNrD.ContainsKey(nm) Then aspNameToNrD.Add(nm, row(1))
             Next
         End If
 
@@ -225,7 +225,7 @@ Public Class ImageHelper
     Public Function NutzerBildLaden(nm As String, isUser As Boolean, altatecNr As Long) As BitmapImage
         Dim genderParam As Integer = 10
         Dim namechecke As String
-        If nm.ToLower.StartsWith("herr") Or nm.ToLower.StartsWith("frau") Then
+        If nm.ToLower.StartsWith("herr ") Or nm.ToLower.StartsWith("frau ") Then
             namechecke = nm.Substring(4).Trim()
             If "Frau".ToLower().Equals(nm.Substring(0, 4).ToLower()) Then
                 genderParam = 1
