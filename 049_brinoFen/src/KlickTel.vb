@@ -151,6 +151,8 @@ Public Class KlickTel
             tcpClient.Connect(sHost, 5000)
 
             networkStream = tcpClient.GetStream()
+            bufPos = 0
+            bufLen = 0
 
         Catch ex As SocketException
             WriteLog("Fehler", "Host '" & sHost & ":" & 5000 & "' nicht gefunden.", "KTSQuery 1", True)
@@ -185,6 +187,7 @@ Public Class KlickTel
             If line.StartsWith("E:") Then
                 WriteLog("Fehler", "Suche wurde mit Fehler: " & line & " beendet.", "KTSQuery 1", True)
                 'ERROR_CODE: 8 -- ERROR_MESSAGE: The query syntax is invalid.
+                tcpClient.Close()
                 Exit Sub
             End If
 
