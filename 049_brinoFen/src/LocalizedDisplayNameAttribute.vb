@@ -6,7 +6,7 @@ Public Class LocalizedDisplayNameAttribute
     Inherits DisplayNameAttribute
 
     Public Sub New(ByVal resourceId As String)
-        MyBase.New()
+        MyBase.New(GetMessageFromResource(resourceId))
     End Sub
 
     ''' <summary>
