@@ -22,12 +22,19 @@ Class MicrosoftVPNProcess
         p.StartInfo.FileName = ExecutatbleName
         p.StartInfo.Arguments = GetParams()
         Return Sub()
-                   p.Start()
+                   Using p
+                       p.Start()
+                   End Using
                End Sub
     End Function
 
     Public Function GetParams() As String Implements Common.IProcess.GetParams
-        Return Name & " " & Address & " " & Password
+        Return QuoteArg(Name) & " " & QuoteArg(Address) & " " & QuoteArg(Password)
+    End Function
+
+    Private Shared Function QuoteArg(value As String) As String
+        If value IsNot Nothing AndAlso value.Contains(" ") Then Return """" & value & """"
+        Return value
     End Function
 
 
