@@ -12,7 +12,7 @@ Public Class MySqlQuery
   Public Property Reader As MySqlDataReader
     Get
       ' The command runs on the first read of Reader, and later reads return that same reader.
-      ' Dispose reads Reader too, which runs the command if it had not run yet.
+      ' Dispose only closes a reader that already exists and never runs the command.
       If _reader Is Nothing And _commandObject IsNot Nothing Then
         _reader = _commandObject.ExecuteReader()
       End If
@@ -66,7 +66,13 @@ Public Class MySqlQuery
   Private Overloads Sub Init()
     Connection = New MySqlConnection(ConnectionString)
     If Connection IsNot Nothing Then
-      Connection.Open()
+      Try
+        Connection.Open()
+      Catch
+        Connection.Dispose()
+        Connection = Nothing
+        Throw
+      End Try
     End If
     CommandObject = New MySqlCommand(SqlString, Connection)
   End Sub
@@ -89,7 +95,7 @@ Public Class MySqlQuery
   Protected Overridable Sub Dispose(disposing As Boolean)
     If Not Me.disposedValue Then
       If disposing Then
-        If Reader IsNot Nothing Then
+        If _reader IsNot Nothing Then
           ' Close errors are ignored so the command and connection are still disposed.
           Try
             Reader.Close()
