@@ -19,15 +19,16 @@ Friend NotInheritable Class Native
         Public y As Integer
     End Class
     ''' <summary>
-    ''' Structures default to sequential layout, so the field order left, top, right, bottom is
-    ''' the memory order. Do not reorder the fields.
+    ''' Sequential layout makes the field order left, top, right, bottom the memory order, and as
+    ''' a class it is passed to native code as a pointer. Do not reorder the fields.
     ''' </summary>
-    Friend Structure COMRECT
+    <StructLayout(LayoutKind.Sequential)> _
+    Friend Class COMRECT
         Public left As Integer
         Public top As Integer
         Public right As Integer
         Public bottom As Integer
-    End Structure
+    End Class
     ''' <summary>
     ''' The two IntPtr fields are pointer-sized, so this structure's size differs between 32-bit
     ''' and 64-bit processes.
