@@ -49,7 +49,7 @@ Partial Public Class POP3ReaderClass
             End If
 
             step1 = "0032"
-            If eText Is Nothing AndAlso eText.Trim() = "" Then
+            If eText Is Nothing OrElse eText.Trim() = "" Then
                 eText = email.GetTextFromHtml.Trim
             End If
 
@@ -121,7 +121,7 @@ Partial Public Class POP3ReaderClass
                 _Fax_Nummer = Replace(Betreff.ToUpper, sOnlinefax_Betreff_Faxeingang.ToUpper, "", 1, -1, CompareMethod.Text)
 
                 Dim t As Integer = 0
-                For t = 1 To _Fax_Nummer.Length - 1
+                For t = 0 To _Fax_Nummer.Length - 1
                     If IsNumeric(_Fax_Nummer.Substring(t, 1)) = True Then
                         Exit For
                     End If
