@@ -321,8 +321,8 @@ Partial Public Class POP3ReaderClass
             sEintrag = sMailID & "|" & sAnwendername
         End If
 
+        Dim oMyCon As New MySqlConnection
         Try
-            Dim oMyCon As New MySqlConnection
             oMyCon.ConnectionString = altatecClass.DB_ConnString
             oMyCon.Open()
             Using cmd As New MySqlCommand(sSQL, oMyCon)
@@ -346,6 +346,7 @@ Partial Public Class POP3ReaderClass
             oMyCon.Dispose()
 
         Catch ex As Exception
+            oMyCon.Dispose()
             altatecClass.altatecWriteLine("MSGIDExists | " & altatecClass.getErr(ex), "drot", 15000, True, 0, "", "", "MSGIDExists", False, True, False, "", "", 0)
             ' A failed lookup reports the message as already existing, so a database error never
             ' reads as "new message".
@@ -372,8 +373,8 @@ Partial Public Class POP3ReaderClass
             sMSGID = sMailID
         End If
 
+        Dim oMyCon As New MySqlConnection
         Try
-            Dim oMyCon As New MySqlConnection
             oMyCon.ConnectionString = altatecClass.DB_ConnString
             oMyCon.Open()
             Using cmd As New MySqlCommand(sSQL, oMyCon)
@@ -397,6 +398,7 @@ Partial Public Class POP3ReaderClass
             oMyCon.Dispose()
 
         Catch ex As Exception
+            oMyCon.Dispose()
             altatecClass.altatecWriteLine("MSGIDExists2 | " & altatecClass.getErr(ex), "drot", 15000, True, 0, "", "", "MSGIDExists2", False, True, False, "", "", 0)
             ' As in MSGIDExists, an exception returns True, so a failed lookup is treated the same
             ' as a found message.
@@ -430,8 +432,8 @@ Partial Public Class POP3ReaderClass
         Dim sSQL As String = "SELECT Uhrzeit FROM Korrespondenz Where MSGID=@MSGID And Anwender=@Anwender;"
         Dim sUhrzeit As Date = Nothing
 
+        Dim oMyCon As New MySqlConnection
         Try
-            Dim oMyCon As New MySqlConnection
             oMyCon.ConnectionString = altatecClass.DB_ConnString
             oMyCon.Open()
             Using cmd As New MySqlCommand(sSQL, oMyCon)
@@ -457,6 +459,7 @@ Partial Public Class POP3ReaderClass
             oMyCon.Dispose()
 
         Catch ex As Exception
+            oMyCon.Dispose()
             altatecClass.altatecWriteLine("getDatumFromKorr | " & altatecClass.getErr(ex), "drot", 15000, True, 0, "", "", "getDatumFromKorr", False, True, False, "", "", 0)
             Return Nothing
         End Try
