@@ -109,9 +109,9 @@ Partial Public Class POP3ReaderClass
             If InStr(Inputtext, "Åž") <> 0 Then Inputtext = Replace(Inputtext, "Åž", "ª")
             If InStr(Inputtext, "ÅŸ") <> 0 Then Inputtext = Replace(Inputtext, "ÅŸ", "º")
             If InStr(Inputtext, "Ã³") <> 0 Then Inputtext = Replace(Inputtext, "Ã³", "ó")
-            ' A lone "Å" matches every pair above that starts with it. This line must stay after
-            ' all of them, or those pairs would be turned into "Š" plus a leftover character.
-            If InStr(Inputtext, "Å") <> 0 Then Inputtext = Replace(Inputtext, "Å", "Š")
+            ' A "Å" followed by a non-breaking space is the wrongly decoded form of "Š"; a "Å"
+            ' on its own is left as it is.
+            If InStr(Inputtext, "Å" & ChrW(160), CompareMethod.Binary) <> 0 Then Inputtext = Replace(Inputtext, "Å" & ChrW(160), "Š", , , CompareMethod.Binary)
             ' Removes the "Â" together with the non-breaking space that follows it.
             If InStr(Inputtext, "Â" & ChrW(160)) <> 0 Then Inputtext = Replace(Inputtext, "Â" & ChrW(160), "")
             If InStr(Inputtext, "â˜Ž") <> 0 Then Inputtext = Replace(Inputtext, "â˜Ž", "")
