@@ -86,8 +86,8 @@ Partial Public Class POP3ReaderClass
                                         ReDim chkDummy(0)
                                         chkDummy(0) = MailCc
                                     End If
-                                    If chkDummy(dummy).Length <> 0 Then
-                                        For dummy = 0 To UBound(chkDummy) - 1
+                                    If chkDummy(0).Length <> 0 Then
+                                        For dummy = 0 To UBound(chkDummy)
                                             If Right(chkDummy(dummy), Len(MailRules(idx).CheckString)) = MailRules(idx).CheckString Then
                                                 MailFolder = MailRules(idx).MailFolder
                                             End If
@@ -215,7 +215,7 @@ Partial Public Class POP3ReaderClass
             ssSQL = "SELECT Weiterleiten, URL, Gruppennummer2, Gruppennummer3, Gruppennummer4, "
             ssSQL = ssSQL & "Gruppennummer5, Name1, Name2, Strasse FROM gruppen "
             ssSQL = ssSQL & "WHERE Gruppe='Regelassistent' AND GruppennameE=@UserName Order By Gruppennummer;"
-            Dim DB_Connection As New MySqlConnection With {.ConnectionString = DB_ConnString}
+            Using DB_Connection As New MySqlConnection With {.ConnectionString = DB_ConnString}
             DB_Connection.Open()
             Using DB_Command = New MySqlCommand(ssSQL, DB_Connection)
                 DB_Command.Parameters.AddWithValue("@UserName", If(UserName, ""))
@@ -256,6 +256,7 @@ Partial Public Class POP3ReaderClass
                 DB_Command.Connection.Dispose()
                 DB_Command.Dispose()
             End Using
+            End Using
         Catch ex As Exception
             altatecWriteLine("LoadMailRules | " & getErr(ex), "drot")
         End Try
@@ -269,7 +270,7 @@ Partial Public Class POP3ReaderClass
         Dim idxx As Integer = 0
         Try
             sSQL = "SELECT UserEMail FROM S_User;"
-            Dim DB_Connection As New MySqlConnection With {.ConnectionString = DB_ConnString}
+            Using DB_Connection As New MySqlConnection With {.ConnectionString = DB_ConnString}
             DB_Connection.Open()
             Using DB_Command = New MySqlCommand(sSQL, DB_Connection)
                 Using DB_Reader = DB_Command.ExecuteReader
@@ -300,6 +301,7 @@ Partial Public Class POP3ReaderClass
             End Using
             DB_Connection.Close()
             DB_Connection.Dispose()
+            End Using
         Catch ex As Exception
             altatecWriteLine("LoadEigeneEmailAdressen | " & getErr(ex), "drot")
         End Try
@@ -331,7 +333,7 @@ Partial Public Class POP3ReaderClass
     Public Shared Function LoadAttachments(ssSQL As String) As String
         LoadAttachments = ""
         Try
-            Dim DB_Connection As New MySqlConnection With {.ConnectionString = DB_ConnString}
+            Using DB_Connection As New MySqlConnection With {.ConnectionString = DB_ConnString}
             DB_Connection.Open()
             Using DB_Command = New MySqlCommand(ssSQL, DB_Connection)
                 Using DB_Reader = DB_Command.ExecuteReader
@@ -349,6 +351,7 @@ Partial Public Class POP3ReaderClass
             End Using
             DB_Connection.Close()
             DB_Connection.Dispose()
+            End Using
         Catch ex As Exception
             altatecWriteLine("LoadAttachments | " & getErr(ex), "drot")
         End Try
@@ -414,7 +417,8 @@ Partial Public Class POP3ReaderClass
                 Loop Until TextLine Is Nothing
                 VorhandeneTelefonate.Close()
                 ' The stored count is added to Anzahl. Example: file "3", Anzahl 2 writes 5. A
-                ' missing file or a non-numeric first line resets the count to 1, ignoring Anzahl.
+                ' non-numeric first line resets the count to 1, ignoring Anzahl. A missing file
+                ' starts the count at Anzahl.
                 If IsNumeric(AnzahlText) Then
                     Anzahl = Anzahl + CLng(AnzahlText)
                 Else
@@ -428,8 +432,6 @@ Partial Public Class POP3ReaderClass
                 Catch ex As Exception
                     getErr(ex)
                 End Try
-            Else
-                Anzahl = 1
             End If
 
             Try
