@@ -42,7 +42,7 @@ Partial Public Class POP3ReaderClass
 
         ' Every stage has its own Try block. A failure is logged with its block number and the
         ' last step marker in sZeile, and the method then carries on with whatever values the
-        ' earlier stages left behind.
+        ' earlier stages left behind, except that a failed address save ends it.
         Try
 
 
@@ -51,7 +51,7 @@ Partial Public Class POP3ReaderClass
             ' mail line instead, so a failure while parsing logs the offending line.
             sData = Split(sEmailText, vbNewLine)
 
-            For i = 0 To UBound(sData) - 1
+            For i = 0 To UBound(sData)
                 sZeile = sData(i)
                 ' Each key is matched case-insensitively anywhere in the line, and only the text
                 ' between the first and second ": " is kept. If a key appears on several lines,
@@ -141,12 +141,13 @@ Partial Public Class POP3ReaderClass
 
             sZeile = "1080"
             ' The address number returned here is the prospect's login name in the mails and the
-            ' suffix of the demo database name. If the save throws, it stays "" for every later
-            ' step.
+            ' suffix of the demo database name. If the save throws, the method returns "" at
+            ' once.
             sALTATECNummer = altatecSET_ADR.Instance.RunSaveADR()
             sZeile = "1090"
         Catch ex As Exception
             altatecClass.altatecWriteLine("DemoUserAnlegen | 2!" & vbNewLine & "Zeile: " & sZeile & vbNewLine & altatecClass.getErr(ex), "drot", 5000, True, sKorrID, "", ssAnwender, "StartPOP3Reader", False, True, False, "", "", 0L)
+            Return sALTATECNummer
         End Try
 
         Try
@@ -361,7 +362,7 @@ Partial Public Class POP3ReaderClass
                 altatecSET_WV.Instance.bAuftragJN = False
                 altatecSET_WV.Instance.sKundenName = "Beispiel Software AG"
                 altatecSET_WV.Instance.sUhrzeit = "10:00:00"
-                altatecSET_WV.Instance.sBetreff = "Fehler beim Anlegen einer DEMO-DB"""
+                altatecSET_WV.Instance.sBetreff = "Fehler beim Anlegen einer DEMO-DB"
 
                 sZeile = "1400"
                 altatecSET_WV.Instance.RunSaveWV()
@@ -411,7 +412,7 @@ Partial Public Class POP3ReaderClass
                 altatecSET_WV.Instance.bAuftragJN = False
                 altatecSET_WV.Instance.sKundenName = "Beispiel Software AG"
                 altatecSET_WV.Instance.sUhrzeit = "10:00:00"
-                altatecSET_WV.Instance.sBetreff = "Fehler beim Anlegen einer DEMO-DB"""
+                altatecSET_WV.Instance.sBetreff = "Fehler beim Anlegen einer DEMO-DB"
 
                 sZeile = "1460"
                 altatecSET_WV.Instance.RunSaveWV()
@@ -459,7 +460,7 @@ Partial Public Class POP3ReaderClass
                 altatecSET_WV.Instance.bAuftragJN = False
                 altatecSET_WV.Instance.sKundenName = "Beispiel Software AG"
                 altatecSET_WV.Instance.sUhrzeit = "10:00:00"
-                altatecSET_WV.Instance.sBetreff = "Fehler beim Anlegen einer DEMO-DB"""
+                altatecSET_WV.Instance.sBetreff = "Fehler beim Anlegen einer DEMO-DB"
 
                 sZeile = "1520"
                 altatecSET_WV.Instance.RunSaveWV()
@@ -498,7 +499,7 @@ Partial Public Class POP3ReaderClass
                 altatecSET_WV.Instance.bAuftragJN = False
                 altatecSET_WV.Instance.sKundenName = "Beispiel Software AG"
                 altatecSET_WV.Instance.sUhrzeit = "10:00:00"
-                altatecSET_WV.Instance.sBetreff = "Fehler beim Anlegen einer DEMO-DB"""
+                altatecSET_WV.Instance.sBetreff = "Fehler beim Anlegen einer DEMO-DB"
 
                 sZeile = "1580"
                 altatecSET_WV.Instance.RunSaveWV()
