@@ -72,12 +72,11 @@ Partial Public Class POP3ReaderClass
         Dim sLine As String = ""
         Dim sBemerkung As String = ""
         Try
-            ' Only CrLf separates lines. Text that uses bare LF gives a single element, and with
-            ' the loop bound below that element is never examined.
-            strAllLines = Split(sEmailText, vbCrLf)
-            ' The last element after splitting is never examined. When the text ends with CrLf,
-            ' that element is the empty remainder.
-            For i = 0 To UBound(strAllLines) - 1
+            ' CrLf and bare LF both separate lines.
+            Dim sText As String = Replace(sEmailText, vbCrLf, vbLf)
+            strAllLines = Split(sText, vbLf)
+            ' When the text ends with a line break, the empty remainder after it is not examined.
+            For i = 0 To UBound(strAllLines) - If(Right(sText, 1) = vbLf, 1, 0)
                 sLine = strAllLines(i)
                 ' Each label may appear anywhere in a line and is matched ignoring case. The
                 ' checks are independent, so a later matching line overwrites an earlier value.
