@@ -434,6 +434,8 @@ Partial Public Class POP3ReaderClass
                                            sALTATECNummer = NullConverter(dr, "ALTATECNummer")
                                            sASPNummer = NullConverter(dr, "ASPNummer")
                                            dr.Close()
+                                           dbcon.Close()
+                                           dbcon.Dispose()
                                            Exit For
                                        End If
 
@@ -456,6 +458,8 @@ Partial Public Class POP3ReaderClass
                                            ' it.
                                            sASPNummer = 0
                                            dr.Close()
+                                           dbcon.Close()
+                                           dbcon.Dispose()
                                            Exit For
                                        End If
 
