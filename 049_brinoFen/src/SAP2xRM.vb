@@ -48,7 +48,7 @@ Public Class SAP2xRMClass
             If sErr = "" Then
                 sAnalyse &= "Datenbankverbindung zur SAP Datenbank:    OK!" & vbNewLine
             Else
-                sAnalyse &= "Datenbankverbindung zur SAP Datenbank:    Nicht OK!"
+                sAnalyse &= "Datenbankverbindung zur SAP Datenbank:    Nicht OK!" & vbNewLine
                 sAnalyse &= sErr & vbNewLine
             End If
 
@@ -230,7 +230,7 @@ Public Class SAP2xRMClass
         Dim reader As SqlDataReader = Nothing
         Dim command As SqlCommand = Nothing
         Dim sSQL As String = "SELECT count(*) AS Anz FROM " & sTabelle
-        Dim OleDBConnection As SqlClient.SqlConnection
+        Dim OleDBConnection As SqlClient.SqlConnection = Nothing
 
         Try
             OleDBConnection = New SqlClient.SqlConnection(SAP_DB_ConnString)
@@ -260,6 +260,10 @@ Public Class SAP2xRMClass
                 Console.WriteLine(getErr(ex))
                 Console.ForegroundColor = ConsoleColor.White
             End If
+        Finally
+            If reader IsNot Nothing Then reader.Dispose()
+            If command IsNot Nothing Then command.Dispose()
+            If OleDBConnection IsNot Nothing Then OleDBConnection.Dispose()
         End Try
         Return lAnz
     End Function
@@ -303,9 +307,9 @@ Public Class SAP2xRMClass
         Finally
             ' State is a ConnectionState value used as a Boolean. Closed is 0 and reads as False,
             ' so Close runs for any other state.
-            If OleDBConnection.State Then OleDBConnection.Close()
+            If OleDBConnection IsNot Nothing AndAlso OleDBConnection.State Then OleDBConnection.Close()
         End Try
-        OleDBConnection.Dispose()
+        If OleDBConnection IsNot Nothing Then OleDBConnection.Dispose()
         Return sErr
     End Function
 
@@ -488,6 +492,7 @@ Public Class SAP2xRMClass
             command.Dispose()
         Catch ex As Exception
             Dim sFehler As String = getErr(ex)
+            altatecWriteLine(sFehler, "rot", 15000, True, 0, "", "", "Ansprechpartner", False, True, False, "", "", 0)
         Finally
             If OleDBConnection.State Then OleDBConnection.Close()
         End Try
