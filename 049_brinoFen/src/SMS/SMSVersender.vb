@@ -40,20 +40,21 @@ Public Class SMSVersender
         Dim bytes() As Byte = System.Text.Encoding.UTF8.GetBytes(PostString)
         objrequest.ContentLength = bytes.Length
         datastrm = objrequest.GetRequestStream()
-        datastrm.Write(bytes, 0, bytes.Length)
-        datastrm.Close()
-
-        Dim objresponse As HttpWebResponse = objrequest.GetResponse()
-        datastrm = objresponse.GetResponseStream()
-
-        Dim reader As New StreamReader(datastrm)
+        Try
+            datastrm.Write(bytes, 0, bytes.Length)
+        Finally
+            datastrm.Close()
+        End Try
 
         Dim returnString As String
 
-        returnString = reader.ReadToEnd()
-        reader.Close()
-        datastrm.Close()
-        objresponse.Close()
+        Using objresponse As HttpWebResponse = objrequest.GetResponse()
+            datastrm = objresponse.GetResponseStream()
+
+            Using reader As New StreamReader(datastrm)
+                returnString = reader.ReadToEnd()
+            End Using
+        End Using
 
         Return returnString
     End Function
@@ -67,7 +68,7 @@ Public Class SMSVersender
             .sALTATECNummer = altatecNr
             .sBetreff = betreff
             .sBemerkungen = bemerkung
-            .sUhrzeit = String.Format(uhrzeit, "yyyy-MM-dd HH:mm:ss")
+            .sUhrzeit = uhrzeit.ToString("yyyy-MM-dd HH:mm:ss")
             .sWordPfad_TelefaxNummer = zielHandyNr
             .sAnwender = Username
             .sePfad = "SMS"
@@ -128,7 +129,7 @@ Public Class SMSVersender
         Dim sqlStr As String = "SELECT ALTATECNummer FROM ansprechpartner WHERE `E-Mail` = '" & MySqlHelper.EscapeString(If(gUserEMail, "")) & "'"
         Dim s As String = ""
         Dim dtt As DataTable = getDataTable(sqlStr, s)
-        getALTATECNr = If((dtt IsNot Nothing AndAlso dtt.Rows.Count > 0), dtt(0)(0), 999999999)
+        getALTATECNr = If((dtt IsNot Nothing AndAlso dtt.Rows.Count > 0), dtt.Rows(0)(0), 999999999)
     End Function
 End Class
 End Namespace
