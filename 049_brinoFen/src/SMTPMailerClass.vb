@@ -267,15 +267,16 @@ Public Class SMTPMailerClass
         Dim sSQL As String
         getPortFromSMTPUsername = ""
         Dim bNotFound As Boolean = False
+        Dim sErr As String = ""
 
         If PortAusINIDatei.Trim = "" Then
             Try
                 ' First match on both Anwender (TEMP) and the SMTP address. Only when that query
-                ' returns no rows does the second query match on the address alone. If this query
-                ' throws, bNotFound stays False and the fallback is not tried.
+                ' returns no rows or reports an error does the second query match on the address
+                ' alone. If this query throws, bNotFound stays False and the fallback is not tried.
                 sSQL = "Select Gruppennummer10, dblSonstigesP04, Emailname from Gruppen where `Gruppe` = 'POP3' And TEMP='" & MySqlHelper.EscapeString(If(SMTPUsername, "")) & "' And SMTPUsername='" & MySqlHelper.EscapeString(If(SMTPEmailAdr, "")) & "';"
-                Using dtErr As DataTable = getDataTable(sSQL, getPortFromSMTPUsername)
-                    If dtErr.Rows.Count = 0 Then
+                Using dtErr As DataTable = getDataTable(sSQL, sErr)
+                    If sErr <> "" OrElse dtErr.Rows.Count = 0 Then
                         bNotFound = True
                     Else
                         getPortFromSMTPUsername = dtErr(0).Item("Gruppennummer10").ToString
@@ -292,8 +293,9 @@ Public Class SMTPMailerClass
             If bNotFound Then
                 Try
                     sSQL = "Select Gruppennummer10, dblSonstigesP04, Emailname from Gruppen where `Gruppe` = 'POP3' And SMTPUsername='" & MySqlHelper.EscapeString(If(SMTPEmailAdr, "")) & "';"
-                    Using dtErr As DataTable = getDataTable(sSQL, getPortFromSMTPUsername)
-                        If dtErr.Rows.Count <> 0 Then
+                    sErr = ""
+                    Using dtErr As DataTable = getDataTable(sSQL, sErr)
+                        If sErr = "" AndAlso dtErr.Rows.Count <> 0 Then
                             getPortFromSMTPUsername = dtErr(0).Item("Gruppennummer10").ToString
                             Protokolart = CInt(dtErr(0).Item("dblSonstigesP04").ToString)
                             sAlias = dtErr(0).Item("Emailname").ToString
@@ -602,7 +604,7 @@ Public Class SMTPMailerClass
         Try
             sSQL = "SELECT SendeFehler FROM korrespondenz WHERE Nummer=@Nummer;"
 
-            Dim sqlConI As New MySqlConnection
+            Using sqlConI As New MySqlConnection
             sqlConI.ConnectionString = DB_ConnString
             sqlConI.Open()
 
@@ -636,6 +638,7 @@ Public Class SMTPMailerClass
 
             sqlConI.Close()
             sqlConI.Dispose()
+            End Using
 
         Catch ex As Exception
 
