@@ -60,7 +60,7 @@ Partial Public Class ServerClass
                     Try
                         Dim myFileStream As New FileStream(SRPfadDateiName, FileMode.Open, FileAccess.Read)
                         Dim myFileLength As UInt32 = CUInt(myFileStream.Length)
-                        Dim myData(myFileLength) As Byte
+                        Dim myData(CInt(myFileLength) - 1) As Byte
                         myFileStream.Read(myData, 0, myFileLength)
                         myFileStream.Close()
 
@@ -103,7 +103,7 @@ Partial Public Class ServerClass
 
                             Using dt As DataTable = getDataTable(SQLQuery, errAsString, "")
                                 If dt.Rows.Count <> 0 Then
-                                    mandant = dt(0).Item("MandantenNummer").ToString
+                                    mandant = dt.Rows(0).Item("MandantenNummer").ToString
                                 End If
                             End Using
                         End If
@@ -119,11 +119,11 @@ Partial Public Class ServerClass
                         SQLQuery = "Select Email, Bearbeiter, ALTATECNummer, ASPNr, ErstelltVon From tkb Where Nummer=@nummer;"
                         Using dtx As DataTable = SRAbfrageTabelle(SQLQuery, New MySqlParameter("@nummer", SRNummer))
                             If dtx.Rows.Count <> 0 Then
-                                bearbeiter = dtx(0).Item("Bearbeiter").ToString
-                                erstelltvon = dtx(0).Item("ErstelltVon").ToString
-                                emailEmpfaenger = dtx(0).Item("Email").ToString
-                                mitarbeiterSToringKLZ = dtx(0).Item("ALTATECNummer").ToString
-                                tkbNr = dtx(0).Item("ASPNr").ToString
+                                bearbeiter = dtx.Rows(0).Item("Bearbeiter").ToString
+                                erstelltvon = dtx.Rows(0).Item("ErstelltVon").ToString
+                                emailEmpfaenger = dtx.Rows(0).Item("Email").ToString
+                                mitarbeiterSToringKLZ = dtx.Rows(0).Item("ALTATECNummer").ToString
+                                tkbNr = dtx.Rows(0).Item("ASPNr").ToString
                             Else
                                 'Servicereport wurde gelöscht und Gruppeneintrag soll entfernt werden
                                 Try
