@@ -338,7 +338,7 @@ Partial Public Class ServerClass
         Try
             Dim request As FtpWebRequest = WebRequest.Create(sFTPURL)
             request.Method = "RENAME"
-            request.RenameTo = Right(sFTPURL, Len(sFTPURL) - (InStrRev(sFTPURL, "/"))).Replace(".csv", ".old")
+            request.RenameTo = Strings.Replace(Right(sFTPURL, Len(sFTPURL) - (InStrRev(sFTPURL, "/"))), ".csv", ".old", 1, -1, CompareMethod.Text)
             request.UseBinary = True
             request.Credentials = New NetworkCredential(sFTPUser, sFTPPWD)
             Dim response As FtpWebResponse = request.GetResponse
