@@ -15,8 +15,9 @@ Public Class ServerClass
     ''' contact, and type 1 rows also become an order.
     ''' </summary>
     Public Shared Sub RALMELIN_TP_CSV_Einlesen_Importieren(sDateiname As String, sConnStr As String)
+        Dim parser As Microsoft.VisualBasic.FileIO.TextFieldParser = Nothing
         Try
-            Dim parser As New Microsoft.VisualBasic.FileIO.TextFieldParser(sDateiname)
+            parser = New Microsoft.VisualBasic.FileIO.TextFieldParser(sDateiname)
             parser.TextFieldType = FileIO.FieldType.Delimited
             parser.Delimiters = New String() {";"}
             While Not parser.EndOfData
@@ -38,6 +39,10 @@ Public Class ServerClass
                     ' even if the address later fails.
                     Dim sALTATECNummer As String = RALMELIN_getZaehlerID("ADR", sConnStr)
                     Dim sASPNummer As String = RALMELIN_getZaehlerID("ASP", sConnStr)
+                    If sALTATECNummer = "-1" Or sASPNummer = "-1" Then
+                        altatecClass.altatecWriteLine("Adresse '" & currentRow(0) & " " & currentRow(1) & "': keine gültige ALTATEC- bzw. ASP-Nummer erhalten, Zeile wird übersprungen!", "rot", 0, False, 0, "", "", "RALMELIN_TP_CSV_Einlesen_Importieren", False, True, False, "", "", 0L)
+                        Continue While
+                    End If
 
                     altatecClass.altatecWriteLine("Neue Adresse '" & currentRow(0) & " " & currentRow(1) & "' mit ALTATEC-Nummer '" & sALTATECNummer & "' anlegen...", "gelb", 0, False, 0, "", "", "RALMELIN_TP_CSV_Einlesen_Importieren", False, True, False, "", "", 0L)
 
@@ -78,6 +83,7 @@ Public Class ServerClass
             End If
         Catch ex As Exception
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 6000, True, 0, "", "", "RALMELIN_TP_CSV_Einlesen_Importieren", False, True, False, "", "", 0L)
+            If parser IsNot Nothing Then parser.Dispose()
         End Try
     End Sub
 
@@ -88,9 +94,11 @@ Public Class ServerClass
     ''' </summary>
     Public Shared Function RALMELIN_getZaehlerID(sTabelle As String, sConnStr As String) As Long
         Dim lResult As Long = -1
+        Dim rs As Recordset = Nothing
+        Dim cn As Connection = Nothing
         Try
-            Dim rs As New Recordset
-            Dim cn As New Connection
+            rs = New Recordset
+            cn = New Connection
             Dim strQry As String = "SELECT getZaehlerID_" & sTabelle & "()"
             cn.Open(sConnStr)
             rs.CursorLocation = CursorLocationEnum.adUseClient
@@ -100,9 +108,21 @@ Public Class ServerClass
             cn.Close()
         Catch ex As Exception
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 600, True, 0, "", "", "RALMELIN_getZaehlerID", False, True, False, "", "", 0L)
+            RALMELIN_Schliessen(rs, cn)
         End Try
         Return lResult
     End Function
+
+    Private Shared Sub RALMELIN_Schliessen(rs As Recordset, cn As Connection)
+        Try
+            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
+        Catch
+        End Try
+        Try
+            If cn IsNot Nothing AndAlso cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
+        Catch
+        End Try
+    End Sub
 
     ''' <summary>
     ''' Writes one new row into adressen or ansprechpartner from a CSV row. Fields 0-7 are first
@@ -114,6 +134,8 @@ Public Class ServerClass
         Dim bErgebnis As Boolean = False
         Dim iCounter As Integer = 0
         Dim iZaehler As Integer = 9
+        Dim rs_upd As Recordset = Nothing
+        Dim cn_upd As Connection = Nothing
 
         Try
             ' Bemerkung Start
@@ -157,8 +179,8 @@ Public Class ServerClass
             ' ========================================================================================
 
             If sTabelle = "adressen" Then
-                Dim rs_upd As New Recordset
-                Dim cn_upd As New Connection
+                rs_upd = New Recordset
+                cn_upd = New Connection
                 Dim strQry_upd As String = ""
                 cn_upd.Open(sConnStr)
 
@@ -205,8 +227,8 @@ Public Class ServerClass
             End If
             ' ===============================================================================
             If sTabelle = "ansprechpartner" Then
-                Dim rs_upd As New Recordset
-                Dim cn_upd As New Connection
+                rs_upd = New Recordset
+                cn_upd = New Connection
                 Dim strQry_upd As String = ""
                 cn_upd.Open(sConnStr)
 
@@ -254,6 +276,7 @@ Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 600, True, 0, "", "", "RALMELIN_Erstelle", False, True, False, "", "", 0L)
+            RALMELIN_Schliessen(rs_upd, cn_upd)
             Return False
         End Try
         Return bErgebnis
@@ -267,6 +290,8 @@ Public Class ServerClass
         Dim bErgebnis As Boolean = True
         Dim iCounter As Integer = 0
         Dim iZaehler As Integer = 9
+        Dim rs_upd As Recordset = Nothing
+        Dim cn_upd As Connection = Nothing
 
         Try
             ' ========================================================================================
@@ -309,8 +334,8 @@ Public Class ServerClass
                     End If
                 End If
                 '=======================================================================================
-                Dim rs_upd As New Recordset
-                Dim cn_upd As New Connection
+                rs_upd = New Recordset
+                cn_upd = New Connection
                 Dim strQry_upd As String = ""
                 ' The order id is drawn before the connection opens. The order number is drawn
                 ' separately while the record is filled.
@@ -409,6 +434,7 @@ Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 600, True, 0, "", "", "RALMELIN_Erstelle", False, True, False, "", "", 0L)
+            RALMELIN_Schliessen(rs_upd, cn_upd)
             Return False
         End Try
         Return bErgebnis
