@@ -206,6 +206,7 @@ Partial Public Class ServerClass
                 Dim cn As New ADODB.Connection
 
                 cn.Open(altatecClass.mySQL_ConnString)
+                Try
                 ' A client-side cursor loads the whole article result into memory before the loop
                 ' starts.
                 rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -271,6 +272,7 @@ Partial Public Class ServerClass
                     Dim cn2 As New ADODB.Connection
 
                     cn2.Open(altatecClass.mySQL_ConnString)
+                    Try
                     rs2.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                     rs2.Open(sSQLRS, cn2, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 
@@ -307,8 +309,10 @@ Partial Public Class ServerClass
                         iUArt += 1
                     Loop
 
-                    rs2.Close()
+                    Finally
+                    If rs2.State = ADODB.ObjectStateEnum.adStateOpen Then rs2.Close()
                     cn2.Close()
+                    End Try
 
                     s &= vbNewLine
 
@@ -322,8 +326,10 @@ Partial Public Class ServerClass
                     rs.MoveNext()
                 Loop
 
-                rs.Close()
+                Finally
+                If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
                 cn.Close()
+                End Try
 
                 ' The header is prepended only after all rows are built. Setting
                 ' cekom_header_export_jn to False produces a file of data rows only.
@@ -367,13 +373,14 @@ Partial Public Class ServerClass
 
             ' The reset sits outside the directory check. In EK mode it therefore also runs when
             ' the directory was not found or the upload failed. It is skipped only when an earlier
-            ' step threw into the outer Catch. Errors from the reset itself are swallowed.
+            ' step threw into the outer Catch. Errors from the reset itself are logged.
             Try
                 If bEKletzterEKBerechnungJN = True Then
-                    altatecClass.SQLExecute("UPDATE artikel SET dblLegierungszuschlag=0 WHERE dblLegierungszuschlag<>0;", "", False)
+                    Dim sErr As String = altatecClass.SQLExecute("UPDATE artikel SET dblLegierungszuschlag=0 WHERE dblLegierungszuschlag<>0;", "", False)
+                    If sErr <> "" Then altatecClass.altatecWriteLine(sErr, "rot", 6000, True, "0", "", "", "Cardio_cekom", False, True, False, "", "", 0L)
                 End If
             Catch ex As Exception
-
+                altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 6000, True, "0", "", "", "Cardio_cekom", False, True, False, "", "", 0L)
             End Try
 
         Catch ex As Exception
