@@ -8,6 +8,8 @@ Imports MySql.Data.MySqlClient
 Partial Public Class ServerClass
 
     Public Shared Sub EmailsNochmalsZuordnen(ByVal sKZ As String)
+        Dim rsKorr As New ADODB.Recordset
+        Dim cnKorr As New ADODB.Connection
         Try
 
             Dim lCount As Long = 0
@@ -15,8 +17,6 @@ Partial Public Class ServerClass
 
             Dim sSQL As String
 
-            Dim rsKorr As New ADODB.Recordset
-            Dim cnKorr As New ADODB.Connection
             cnKorr.Open(altatecClass.mySQL_ConnString)
             rsKorr.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
@@ -88,16 +88,28 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "EmailsNochmalsZuordnen (" & sKZ & ")", "")
+            ADOSchliessen(rsKorr, cnKorr)
+        End Try
+    End Sub
+
+    Private Shared Sub ADOSchliessen(rs As ADODB.Recordset, cn As ADODB.Connection)
+        Try
+            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
+        Catch
+        End Try
+        Try
+            If cn.State <> ADODB.ObjectStateEnum.adStateClosed Then cn.Close()
+        Catch
         End Try
     End Sub
 
     Public Shared Sub VerwaisteFirmenlogosUndAnsprechpartnerBilderDEL(sWAS As String)
         Dim sSQL As String
+        Dim rs As New ADODB.Recordset
+        Dim cn As New ADODB.Connection
 
         Try
             altatecClass.altatecWriteLine("Start VerwaisteFirmenlogosUndAnsprechpartnerBilderDEL (" & sWAS & ") ...", "cyan", 200, False, CStr(0), "", "", "SQL_Sheduler", False, True, False, "", "", 0)
-            Dim rs As New ADODB.Recordset
-            Dim cn As New ADODB.Connection
             Dim lCount As Long = 0
             cn.Open(altatecClass.mySQL_ConnString)
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -150,16 +162,17 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "VerwaisteFirmenlogosUndAnsprechpartnerBilderDEL (" & sWAS & ")", "")
+            ADOSchliessen(rs, cn)
         End Try
     End Sub
 
     Public Shared Sub VerwaisteEmailzuordnungenDEL(sWas As String)
         Dim sSQL As String
+        Dim rs As New ADODB.Recordset
+        Dim cn As New ADODB.Connection
         Try
 
             altatecClass.altatecWriteLine("Start VerwaisteEmailzuordnungenDEL (" & sWas & ") ...", "cyan", 200, False, CStr(0), "", "", "SQL_Sheduler", False, True, False, "", "", 0)
-            Dim rs As New ADODB.Recordset
-            Dim cn As New ADODB.Connection
             Dim lCount As Long = 0
             cn.Open(altatecClass.mySQL_ConnString)
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
@@ -193,7 +206,7 @@ Partial Public Class ServerClass
                     ' "ALTATECNummer" deletes the assignment row itself.
                     Case "ALTATECNummer"
                         'Emailzuordnungen, deren ALTATECNummer nicht mehr in der adressen vorhanden ist, löschen:
-                        If Not altatecClass.DatensaetzeVorhandenJN(CLng(rs.Fields("ALTATECNummer").Value), "Adressen", "ALTATECNummer", "ALTATECNummer", "") Then
+                        If Not altatecClass.DatensaetzeVorhandenJN(altatecClass.DBNullConverterLong(rs.Fields("ALTATECNummer").Value), "Adressen", "ALTATECNummer", "ALTATECNummer", "") Then
                             altatecClass.SQLExecute("DELETE From emailzuordnung Where Nummer=" & rs.Fields("Nummer").Value & ";", "", False)
                             lCount += 1
                         End If
@@ -208,6 +221,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "VerwaisteEmailzuordnungenDEL (" & sWas & ")", "")
+            ADOSchliessen(rs, cn)
         End Try
     End Sub
 
