@@ -2,6 +2,8 @@
 // Works like a client-side cursor: Open reads the rows of the query, Update writes the current row back
 // (INSERT for AddNew, else UPDATE by the primary key), with the values as parameters. With
 // adLockBatchOptimistic, Update only marks the row and UpdateBatch writes all marked rows.
+// EditMode tells whether the current row has pending changes (like ADO, it fails without a current row);
+// CancelUpdate drops them, and a row from AddNew is removed again.
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -32,7 +34,7 @@ namespace ADODB
 
         internal List<Column> Columns = new List<Column>();
         internal List<Row> Rows = new List<Row>();
-        private int pos;
+        private int pos, beforeAdd;
         private Connection con;
         private bool ownConnection;
         private LockTypeEnum lockType;
@@ -111,6 +113,7 @@ namespace ADODB
         {
             Updatable();
             Flush();
+            beforeAdd = pos;
             var values = Enumerable.Repeat((object)DBNull.Value, Columns.Count).ToArray();
             Rows.Add(new Row { Values = values, Original = (object[])values.Clone(), IsNew = true });
             pos = Rows.Count - 1;
@@ -119,6 +122,31 @@ namespace ADODB
         public void Update()
         {
             if (lockType != LockTypeEnum.adLockBatchOptimistic) Write(Current());
+        }
+
+        public EditModeEnum EditMode
+        {
+            get
+            {
+                Row r = Current();
+                return r.IsNew ? EditModeEnum.adEditAdd : r.Changed.Count > 0 ? EditModeEnum.adEditInProgress : EditModeEnum.adEditNone;
+            }
+        }
+
+        public void CancelUpdate()
+        {
+            if (State != ObjectStateEnum.adStateOpen || pos < 0 || pos >= Rows.Count) return;
+            Row r = Rows[pos];
+            if (r.IsNew)
+            {
+                Rows.RemoveAt(pos);
+                pos = Math.Min(beforeAdd, Rows.Count);
+            }
+            else
+            {
+                r.Values = (object[])r.Original.Clone();
+                r.Changed.Clear();
+            }
         }
 
         public void UpdateBatch()
