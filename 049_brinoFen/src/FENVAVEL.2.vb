@@ -186,6 +186,7 @@ Partial Public Class FENVAVEL
                     ' Keeps the Windows Forms UI responsive during long imports.
                     System.Windows.Forms.Application.DoEvents()
                 Catch ex As Exception
+                    If Not oRecordset.EOF AndAlso oRecordset.EditMode = EditModeEnum.adEditAdd Then oRecordset.CancelUpdate()
                     altatecWriteLine(getErr(ex) & " | Loop" & vbCrLf & "Lieferant: " & FeldOderLeer(Daten, 0) & ", Artikelnr.: " & FeldOderLeer(Daten, 1), "rot", 600, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Statistik", False, True, False, "", "", 0)
                 End Try
             Next

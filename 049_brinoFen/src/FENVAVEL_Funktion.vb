@@ -312,6 +312,7 @@ Partial Public Class FENVAVEL
                     oRs.Fields("MEinheit").Value = Left(Data(7), 50)
                     oRs.Update()
                 Catch ex As Exception
+                    If Not oRs.EOF AndAlso oRs.EditMode = ADODB.EditModeEnum.adEditAdd Then oRs.CancelUpdate()
                     altatecWriteLine(getErr(ex) & vbNewLine & "Artikel: " & Data(0) & " / " & If(Data.Length > 1, Data(1), ""), "rot", 600, True, "0", "", "", "FENVAVEL_Artikel", False, True, False, "", "", 0L)
                 End Try
             Next
