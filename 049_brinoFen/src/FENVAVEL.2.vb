@@ -213,10 +213,10 @@ Partial Public Class FENVAVEL
     ''' </summary>
     Public Shared Sub FENVAVEL_NAV_Lieferanten_Order()
         ' NaviKredOrder.TXT
+        Dim ADODB As New ADODB.Connection
         Try
             Dim sStartzeit = Now.ToString
             Dim oRecordset As New ADODB.Recordset
-            Dim ADODB As New ADODB.Connection
             Dim SQL As String = ""
             Dim CodePage As Integer = 850
 
@@ -279,6 +279,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviKredOrder.TXT ('" & gFENVAVEL_NaviKredOrderPfad & "'). Dauer: " & DateDiff("s", sStartzeit, Now.ToString) & " Sekunden.", "cyan", 5000, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Order", False, True, False, "", "", 0)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Order", False, True, False, "", "", 0)
+            If ADODB.State <> ObjectStateEnum.adStateClosed Then ADODB.Close()
         End Try
     End Sub
     Public Shared Sub FENVAVEL_NAV_Lieferanten_altatec()

@@ -366,9 +366,9 @@ Partial Public Class FENVAVEL
     End Sub
 
     Public Shared Sub FENVAVEL_NAV_Kunden_GeAenderte(KundenLieferrantenNummer As String)
+        Dim gConnection As New ADODB.Connection
         Try
             Dim gRSAdrNav As New ADODB.Recordset
-            Dim gConnection As New ADODB.Connection
             Dim sSQL As String = ""
 
             gConnection.Open(mySQL_ConnString)
@@ -400,6 +400,7 @@ Partial Public Class FENVAVEL
             gConnection.Close()
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_NAV_Kunden_GeAenderte", False, True, False, "", "", 0)
+            If (gConnection.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then gConnection.Close()
         End Try
     End Sub
 

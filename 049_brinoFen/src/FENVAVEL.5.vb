@@ -246,9 +246,9 @@ Partial Public Class FENVAVEL
     ''' Existing rows are never changed. ProdNo is a Long, so it goes straight into the SQL text.
     ''' </summary>
     Public Shared Sub DS_Vorhanden_JN_ArtikelPreise2(ArtikelNo As String, ProdNo As Long)
+        Dim rsArbeit As New ADODB.Recordset
+        Dim conLokal As New ADODB.Connection
         Try
-            Dim rsArbeit As New ADODB.Recordset
-            Dim conLokal As New ADODB.Connection
             Dim mysqlStr As String = ""
 
             conLokal.Open(mySQL_ConnString)
@@ -270,6 +270,8 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "DS_Vorhanden_JN_ArtikelPreise2", False, True, False, "", "", 0)
+        Finally
+            CloseQuietly(rsArbeit, conLokal)
         End Try
     End Sub
 

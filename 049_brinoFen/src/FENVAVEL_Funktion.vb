@@ -277,10 +277,10 @@ Partial Public Class FENVAVEL
 
 
     Public Shared Sub FENVAVEL_Artikel()
+        Dim oCn As New ADODB.Connection
         Try
             Dim sTimeStart As String = Now.ToString
             Dim oRs As New ADODB.Recordset
-            Dim oCn As New ADODB.Connection
             Dim sSQL As String = ""
             Dim codePageDefault As Integer = 850
             Dim myEncodingDefault As System.Text.Encoding
@@ -323,6 +323,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviArtikel.TXT ('" & gFENVAVEL_NaviArtikelPfad & "'). Dauer: " & DateDiff("s", sTimeStart, Now.ToString()) & " Sekunden.", "cyan", 5000, True, "0", "", "", "FENVAVEL_Artikel", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, "0", "", "", "FENVAVEL_Artikel", False, True, False, "", "", 0L)
+            If oCn.State <> ADODB.ObjectStateEnum.adStateClosed Then oCn.Close()
         End Try
     End Sub
 
