@@ -127,8 +127,10 @@ Partial Public Class FENVAVEL
 
             altatecWriteLine("Start Import ExportVendorStatistic.TXT ('" & gFENVAVEL_NaviExportVendorStatisticPfad & "')...", "cyan", 0, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Statistik", False, True, False, "", "", 0)
 
-            ' The table is emptied before the file is read. If reading the file fails, the outer
-            ' Catch logs it and the table stays empty until the next run.
+            ' The file is read before the table is emptied. If reading the file fails, the outer
+            ' Catch logs it and the table keeps the rows of the last run.
+            Dim oEncoding As Encoding = Encoding.GetEncoding(CodePage)
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviExportVendorStatisticPfad, oEncoding)
             SQLExecute("TRUNCATE `fenvavel_kredstatistik`;", "", False)
 
             Call ADODB.Open(mySQL_ConnString)
@@ -136,11 +138,10 @@ Partial Public Class FENVAVEL
 
             oRecordset.CursorLocation = CursorLocationEnum.adUseClient
             Call oRecordset.Open(SQL, ADODB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-            Dim oEncoding As Encoding = Encoding.GetEncoding(CodePage)
 
             ' Code page 850 is the DOS Western European encoding. The whole file is read into
             ' memory before any row is written.
-            For Each Data As String In System.IO.File.ReadAllLines(gFENVAVEL_NaviExportVendorStatisticPfad, oEncoding)
+            For Each Data As String In allLines
                 Dim Daten() As String = Data.Split(";"c)
                 ' Each line has its own Try, so a failing line is logged and the loop carries on
                 ' with the next line.
@@ -222,8 +223,10 @@ Partial Public Class FENVAVEL
 
             altatecWriteLine("Start Import NaviKredOrder.TXT ('" & gFENVAVEL_NaviKredOrderPfad & "')...", "cyan", 0, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Order", False, True, False, "", "", 0)
 
-            ' Same full-replace rule as the statistics import: the truncate runs before the file
-            ' is read, so a read failure leaves fenvavel_kredorder empty.
+            ' Same full-replace rule as the statistics import: the file is read before the
+            ' truncate, so a read failure leaves fenvavel_kredorder as it was.
+            Dim oEncoding As Encoding = Encoding.GetEncoding(CodePage)
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviKredOrderPfad, oEncoding)
             SQLExecute("TRUNCATE `fenvavel_kredorder`;", "", False)
 
             Call ADODB.Open(mySQL_ConnString)
@@ -231,9 +234,8 @@ Partial Public Class FENVAVEL
 
             oRecordset.CursorLocation = CursorLocationEnum.adUseClient
             Call oRecordset.Open(SQL, ADODB, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
-            Dim oEncoding As Encoding = Encoding.GetEncoding(CodePage)
 
-            For Each Data As String In System.IO.File.ReadAllLines(gFENVAVEL_NaviKredOrderPfad, oEncoding)
+            For Each Data As String In allLines
                 Dim Daten() As String = Data.Split(";"c)
                 Try
                     Console.WriteLine("  Bestrellnr.: " & Daten(1) & ", Artikelnr.: " & Daten(3) & ", Kreditorennr.: " & Daten(0) & "...")

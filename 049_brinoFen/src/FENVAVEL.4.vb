@@ -24,9 +24,11 @@ Partial Public Class FENVAVEL
 
             altatecClass.altatecWriteLine("Start Import NaviKunden.TXT ('" & gFENVAVEL_NaviKundenPfad & "')...", "cyan", 0, True, CStr(0), "", "", "FENVAVEL_NAV_Kunden", False, True, False, "", "", 0L)
 
-            ' The table is emptied before the file is opened, so if the file is missing or
-            ' unreadable the error is logged and the table stays empty. Rows that were not
-            ' imported are not kept from the previous run.
+            ' The file is read before the table is emptied, so if the file is missing or
+            ' unreadable the error is logged and the table keeps the previous run's rows. After
+            ' the truncate, rows that were not imported are not kept from the previous run.
+            Dim oEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(iCodePage)
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviKundenPfad, oEncoding)
             altatecClass.SQLExecute("TRUNCATE `fenvavel_navikunden`;", "", False)
 
             myConnection.Open(altatecClass.mySQL_ConnString)
@@ -38,11 +40,9 @@ Partial Public Class FENVAVEL
             myRecordset.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             myRecordset.Open(strSql, myConnection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
-            Dim oEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(iCodePage)
-
             ' ReadAllLines loads the whole file into memory first. It returns no extra empty entry
             ' for a final line break.
-            For Each aLine As String In System.IO.File.ReadAllLines(gFENVAVEL_NaviKundenPfad, oEncoding)
+            For Each aLine As String In allLines
                 ' The line is split on every semicolon with no quoting, so a semicolon inside a
                 ' name shifts all later fields. A line with fewer than 46 fields (index 45 is the
                 ' last one read) throws. An empty line throws too, because it yields a single
@@ -220,6 +220,8 @@ Partial Public Class FENVAVEL
 
             altatecClass.altatecWriteLine("Start Import NaviKred.TXT ('" & gFENVAVEL_NaviKredPfad & "')...", "cyan", 0, True, CStr(0), "", "", "FENVAVEL_NAV_Lieferanten", False, True, False, "", "", 0L)
 
+            Dim oEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(iCodePage)
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviKredPfad, oEncoding)
             altatecClass.SQLExecute("TRUNCATE `fenvavel_navikred`;", "", False)
 
             myConnection.Open(altatecClass.mySQL_ConnString)
@@ -228,9 +230,7 @@ Partial Public Class FENVAVEL
             myRecordset.Open(strSql, myConnection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
 
-            Dim oEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(iCodePage)
-
-            For Each aLine As String In System.IO.File.ReadAllLines(gFENVAVEL_NaviKredPfad, oEncoding)
+            For Each aLine As String In allLines
                 ' Same splitting rule as the customer import, but only 37 fields are needed here
                 ' (index 36 is the last one read).
                 Dim aFields() As String = aLine.Split(";"c)

@@ -194,6 +194,10 @@ Partial Public Class FENVAVEL
 
             altatecWriteLine("Start Import NaviGebinde.TXT ('" & gFENVAVEL_NaviGebindePfad & "')...", "cyan", 0, True, CStr(0), "", "", "fenvavel_Artikel_Gebinde", False, True, False, "", "", 0L)
 
+            'Encoding
+            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(FENVAVEL_Encoding)
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviGebindePfad, enc)
+
             'Artikel (Gebindegröße) löschen
             SQLExecute("TRUNCATE `fenvavel_artikelmenge`;", "", False)
 
@@ -206,11 +210,8 @@ Partial Public Class FENVAVEL
             ' recordset until UpdateBatch sends them.
             mySQL_RS.Open(mySQL_String, mySQL_Connection, 2, 4)
 
-            'Encoding
-            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(FENVAVEL_Encoding)
-
             'TextDatei einlesen und jede Zeile splitten
-            For Each myLine As String In System.IO.File.ReadAllLines(gFENVAVEL_NaviGebindePfad, enc)
+            For Each myLine As String In allLines
                 ' The whole file is already in memory, decoded as code page 850, and every line, a
                 ' first one included, is treated as data. The plain split has no quote handling,
                 ' so a ';' inside a field shifts later columns. An empty or short line throws
@@ -283,6 +284,10 @@ Partial Public Class FENVAVEL
 
             altatecWriteLine("Start Import NaviPreise.TXT ('" & gFENVAVEL_NaviPreisePfad & "')...", "cyan", 0, True, CStr(0), "", "", "fenvavel_Artikel_Preise", False, True, False, "", "", 0L)
 
+            'Encoding
+            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(FENVAVEL_Encoding)
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviPreisePfad, enc)
+
             'Artikel (Lager und Preise) löschen
             SQLExecute("TRUNCATE `fenvavel_artikelpreise`;", "", False)
 
@@ -291,11 +296,8 @@ Partial Public Class FENVAVEL
             mySQL_RS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             mySQL_RS.Open(mySQL_String, mySQL_Connection, 2, 4)
 
-            'Encoding
-            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(FENVAVEL_Encoding)
-
             'TextDatei einlesen und jede Zeile splitten
-            For Each myLine As String In System.IO.File.ReadAllLines(gFENVAVEL_NaviPreisePfad, enc)
+            For Each myLine As String In allLines
                 Dim values As String() = myLine.Split(";")
 
                 System.Console.WriteLine("  Artikel (Preise): " & values(gFENVAVEL_Artikel_Preise.PRS_Artikelnummer) & "...")
@@ -361,6 +363,10 @@ Partial Public Class FENVAVEL
 
             altatecWriteLine("Start Import NaviReHistorie.TXT ('" & gFENVAVEL_NaviReHistoriePfad & "')...", "cyan", 0, True, CStr(0), "", "", "FENVAVEL_RechHist", False, True, False, "", "", 0L)
 
+            'Encoding
+            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(FENVAVEL_Encoding)
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviReHistoriePfad, enc)
+
             'alle Datensätze löschen
             SQLExecute("TRUNCATE `fenvavel_rechnungshistorie`;", "", False)
 
@@ -371,11 +377,8 @@ Partial Public Class FENVAVEL
             ' so no UpdateBatch follows the loop.
             mySQL_RS.Open(mySQL_String, mySQL_Connection, 2, 3)
 
-            'Encoding
-            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(FENVAVEL_Encoding)
-
             'TextDatei einlesen und jede Zeile splitten
-            For Each myLine As String In System.IO.File.ReadAllLines(gFENVAVEL_NaviReHistoriePfad, enc)
+            For Each myLine As String In allLines
                 Dim values As String() = myLine.Split(";")
 
                 Try
@@ -478,6 +481,10 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Start Import NaviAuftrBest.TXT ('" & gFENVAVEL_NaviAuftrBestPfad & "')...", "cyan", 0, True, CStr(0), "", "", "FENVAVEL_AuftrBest", False, True, False, "", "", 0L)
 
 
+            'Encoding
+            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(FENVAVEL_Encoding)
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviAuftrBestPfad, enc)
+
             'alle Datensätze löschen
             SQLExecute("TRUNCATE `fenvavel_auftragsbestand`;", "", False)
 
@@ -486,11 +493,8 @@ Partial Public Class FENVAVEL
             mySQL_RS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             mySQL_RS.Open(mySQL_String, mySQL_Connection, 2, 4)
 
-            'Encoding
-            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(FENVAVEL_Encoding)
-
             'TextDatei einlesen und jede Zeile splitten
-            For Each myLine As String In System.IO.File.ReadAllLines(gFENVAVEL_NaviAuftrBestPfad, enc)
+            For Each myLine As String In allLines
                 Dim values As String() = myLine.Split(";")
 
                 System.Console.WriteLine("  Kunde: '" & values(gFENVAVEL_Auftr_Bestand.ABT_KundenNummer) & "', Artikel: '" & values(gFENVAVEL_Auftr_Bestand.ABT_ArtikelNummer) & " " & Left(values(gFENVAVEL_Auftr_Bestand.ABT_ArtikelBezeichnung), 70) & "'...")
@@ -560,6 +564,10 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Start Import NaviStatistik.TXT ('" & gFENVAVEL_NaviStatistikPfad & "')...", "cyan", 0, True, CStr(0), "", "", "FENVAVEL_Statistik", False, True, False, "", "", 0L)
 
 
+            'Encoding
+            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(FENVAVEL_Encoding)
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviStatistikPfad, enc)
+
             'alle Datensätze löschen
             SQLExecute("TRUNCATE `fenvavel_statistik`;", "", False)
 
@@ -568,11 +576,8 @@ Partial Public Class FENVAVEL
             mySQL_RS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             mySQL_RS.Open(mySQL_String, mySQL_Connection, 2, 4)
 
-            'Encoding
-            Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding(FENVAVEL_Encoding)
-
             'TextDatei einlesen und jede Zeile splitten
-            For Each myLine As String In System.IO.File.ReadAllLines(gFENVAVEL_NaviStatistikPfad, enc)
+            For Each myLine As String In allLines
                 Dim values As String() = myLine.Split(";")
 
                 System.Console.WriteLine("  Kunde: '" & values(gFENVAVEL_Statistik.STA_KundenNummer) & "', Artikel: '" & values(gFENVAVEL_Statistik.STA_ArtikelNummer) & " " & values(gFENVAVEL_Statistik.STA_ArtikelBezeichnung1) & "'...")

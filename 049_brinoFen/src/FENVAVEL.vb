@@ -244,8 +244,12 @@ Partial Public Class FENVAVEL
 
             altatecWriteLine("Start Import NaviKredPL.TXT ('" & gFENVAVEL_NaviKredPLPfad & "')...", "cyan", 0, True, CStr(0), "", "", "FENVAVEL_NAV_Lieferanten_PL", False, True, False, "", "", 0L)
 
-            ' The table is emptied before the file is read. If reading fails, fenvavel_kredpl stays
-            ' empty until the next successful import.
+            Dim enc = System.Text.Encoding.GetEncoding(CodePage)
+            ' Code page 850 is the OEM Western European DOS encoding. Every line is imported as
+            ' data, including a possible header line. The file is read before the table is
+            ' emptied, so an unreadable file leaves fenvavel_kredpl as it was.
+            Dim allData() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviKredPLPfad, enc)
+
             SQLExecute("TRUNCATE `fenvavel_kredpl`;", "", False)
 
             adocon.Open(mySQL_ConnString, "", "", -1)
@@ -254,11 +258,6 @@ Partial Public Class FENVAVEL
             ' Optimistic locking with a client cursor on the just-truncated table. The recordset
             ' starts empty and each Update writes one row.
             adoLieferant.Open(sSQL, adocon, 2, 3)
-
-            Dim enc = System.Text.Encoding.GetEncoding(CodePage)
-            ' Code page 850 is the OEM Western European DOS encoding. Every line is imported as
-            ' data, including a possible header line.
-            Dim allData() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviKredPLPfad, enc)
 
             For Each sHeaderArr As String In allData
 

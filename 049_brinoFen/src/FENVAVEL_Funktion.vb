@@ -26,6 +26,8 @@ Partial Public Class FENVAVEL
             Dim bError As Boolean = False
             altatecWriteLine("Start Import NaviReHisKred.TXT ('" & gFENVAVEL_NaviReHisKredPfad & "')...", "cyan", 0, True, "0", "", "", "FENVAVEL_RechHist_Lieferanten", False, True, False, "", "", 0L)
             Zeile = "1010"
+            myEncodingDefault = System.Text.Encoding.GetEncoding(codePageDefault)
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviReHisKredPfad, myEncodingDefault)
             ' Each run replaces the whole table rather than appending to it. The recordset below
             ' therefore opens on an empty table and only receives rows from this file.
             SQLExecute("TRUNCATE `fenvavel_rechhist_kreditor`;", "", False)
@@ -39,10 +41,9 @@ Partial Public Class FENVAVEL
             oRs_RechHist.Open(sSQL, oCn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             Zeile = "1030"
-            myEncodingDefault = System.Text.Encoding.GetEncoding(codePageDefault)
             ' Code page 850 is the DOS multilingual code page used for the export file.
-            ' ReadAllLines loads the entire file into memory before the loop starts.
-            For Each sLine In System.IO.File.ReadAllLines(gFENVAVEL_NaviReHisKredPfad, myEncodingDefault)
+            ' ReadAllLines loaded the entire file into memory before the table was emptied.
+            For Each sLine In allLines
                 Try
                     Try
                         Zeile = "1100"
@@ -285,15 +286,16 @@ Partial Public Class FENVAVEL
             Dim codePageDefault As Integer = 850
             Dim myEncodingDefault As System.Text.Encoding
             altatecWriteLine("Start Import NaviArtikel.TXT ('" & gFENVAVEL_NaviArtikelPfad & "')...", "cyan", 0, True, "0", "", "", "FENVAVEL_Artikel", False, True, False, "", "", 0L)
+            myEncodingDefault = System.Text.Encoding.GetEncoding(codePageDefault)
+            ' Use System.Text.Encoding.GetEncoding(codePageDefault) in order to ensure that all characters are processed
+            Dim allLines() As String = System.IO.File.ReadAllLines(gFENVAVEL_NaviArtikelPfad, myEncodingDefault)
             SQLExecute("TRUNCATE `fenvavel_artikel`;", "", False)
             oCn.Open(mySQL_ConnString)
             sSQL = "SELECT * FROM fenvavel_artikel;"
             oRs.CursorLocation = CursorLocationEnum.adUseServer
             oRs.Open(sSQL, oCn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
-            myEncodingDefault = System.Text.Encoding.GetEncoding(codePageDefault)
 
-            ' Use System.Text.Encoding.GetEncoding(codePageDefault) in order to ensure that all characters are processed
-            For Each sLine As String In System.IO.File.ReadAllLines(gFENVAVEL_NaviArtikelPfad, myEncodingDefault)
+            For Each sLine As String In allLines
                 ' The split happens outside the Try. A failed line is logged and the loop
                 ' continues with the next one.
                 Dim Data() As String = sLine.Split(";"c)
