@@ -337,9 +337,11 @@ Public Class ServerClass
                 rs_upd = New Recordset
                 cn_upd = New Connection
                 Dim strQry_upd As String = ""
-                ' The order id is drawn before the connection opens. The order number is drawn
-                ' separately while the record is filled.
+                ' The order id and the order number are drawn before the connection opens. If
+                ' either counter fails (-1), no order is written.
                 Dim lNewAUFKNummer As Long = RALMELIN_getZaehlerID("AUFKId", sConnStr)
+                Dim lNewAUFKNr As Long = RALMELIN_getZaehlerID("AUFKNr", sConnStr)
+                If lNewAUFKNummer = -1 Or lNewAUFKNr = -1 Then Return False
 
                 cn_upd.Open(sConnStr)
 
@@ -350,7 +352,7 @@ Public Class ServerClass
                 rs_upd.Open(strQry_upd, cn_upd, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
                 rs_upd.AddNew()
                 rs_upd.Fields("Nummer").Value = lNewAUFKNummer
-                rs_upd.Fields("Auftragsnummer").Value = RALMELIN_getZaehlerID("AUFKNr", sConnStr)
+                rs_upd.Fields("Auftragsnummer").Value = lNewAUFKNr
                 rs_upd.Fields("Abholer").Value = sAbholer
                 rs_upd.Fields("BestellDatumKunde").Value = Now
                 rs_upd.Fields("Mahnstufe").Value = "0"
