@@ -333,10 +333,10 @@ Partial Public Class ServerClass
     End Sub
 
     Public Shared Sub CrefoPayAuftragsstatusAbfragen()
+        Dim rs As New ADODB.Recordset
+        Dim cn As New ADODB.Connection
         Try
             Dim sSQL As String = ""
-            Dim rs As New ADODB.Recordset
-            Dim cn As New ADODB.Connection
             Dim sStatusText As String = ""
             Dim sStatus As String = ""
             Dim sInfo As String = ""
@@ -387,6 +387,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("CrefoPayAuftragsstatusAbfragen 2 | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "CrefoPay", False, True, False, "", "", 0)
+            ADOSchliessen(rs, cn)
         End Try
     End Sub
 
