@@ -648,7 +648,7 @@ Partial Public Class AddressSelectionWindow
                 Case "TelefonJN", "webkundejn"
                     ' Comboeintrag7 keeps the selected value here, so that value names the column
                     ' in both the SELECT and the ORDER BY.
-                    sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag7 & " From adressen ORDER BY " & Comboeintrag7 & " ASC "
+                    sSQLString = "Select DISTINCT ansprechpartner." & Comboeintrag7 & " From ansprechpartner ORDER BY " & Comboeintrag7 & " ASC "
                     '[ Oberfläche ]--------------------------------------------------------------------------------------
                     Try
                         If (Sortlist.Contains("Adressgruppe 2")) Then
@@ -680,9 +680,9 @@ Partial Public Class AddressSelectionWindow
                     '----------------------------------------------------------------------------------------------------
                 Case Else
                     ' Comboeintrag7 still holds the selected value here and goes straight into
-                    ' both the SELECT and the ORDER BY. That value must therefore be a plain
+                    ' both the SELECT and the ORDER BY, in backquotes. That value must therefore be a
                     ' column name of adressen, and it is also the field name read back below.
-                    sSQLString = "Select DISTINCT " & Comboeintrag7 & " From adressen ORDER BY " & Comboeintrag7 & " ASC "
+                    sSQLString = "Select DISTINCT `" & Comboeintrag7 & "` From adressen ORDER BY `" & Comboeintrag7 & "` ASC "
                     '[ Oberfläche ]--------------------------------------------------------------------------------------
                     Try
                         If (Sortlist.Contains("Adressgruppe 2")) Then

@@ -589,7 +589,7 @@ Partial Public Class AddressSelectionWindow
                     Sortieren2.ItemsSource = Sortlist
                     Sortieren3.ItemsSource = Sortlist
                 Case "TelefonJN", "webkundejn"
-                    sSQLString = "Select DISTINCT ansprechpartner.`" & Comboeintrag8.Replace("`", "``") & "` From adressen ORDER BY `" & Comboeintrag8.Replace("`", "``") & "` ASC "
+                    sSQLString = "Select DISTINCT ansprechpartner.`" & Comboeintrag8.Replace("`", "``") & "` From ansprechpartner ORDER BY `" & Comboeintrag8.Replace("`", "``") & "` ASC "
                     Try
                         If Sortlist.Contains("Adressgruppe 2") Then
                             Sortieren1.ItemsSource = Nothing
