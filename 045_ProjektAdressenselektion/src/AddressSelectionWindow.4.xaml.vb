@@ -122,9 +122,7 @@ Partial Public Class AddressSelectionWindow
                     MessageBox.Show("Unvollständige Selektion!" & vbNewLine + "Bitte überprüfen Sie Ihre Angaben.", "Fehlerhafte Selektion", MessageBoxButton.OK, MessageBoxImage.Asterisk)
                     Exit Sub
                 End If
-            ' These two Cases test Items.IsEmpty rather than Visibility, so they match on a
-            ' different condition from the rows around them.
-            Case FieldCombo7.Items.IsEmpty
+            Case FieldCombo7.Visibility = Visibility.Visible
                 Select Case Nothing
                     Case Criterion7Value.SelectedItem
                         LoeschCheck = "0"
@@ -145,7 +143,7 @@ Partial Public Class AddressSelectionWindow
                     MessageBox.Show("Unvollständige Selektion!" & vbNewLine + "Bitte überprüfen Sie Ihre Angaben.", "Fehlerhafte Selektion", MessageBoxButton.OK, MessageBoxImage.Asterisk)
                     Exit Sub
                 End If
-            Case FieldCombo6.Items.IsEmpty
+            Case FieldCombo6.Visibility = Visibility.Visible
                 Select Case Nothing
                     Case Criterion6Value.SelectedItem
                         LoeschCheck = "0"
