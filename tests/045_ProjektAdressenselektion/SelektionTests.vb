@@ -163,6 +163,15 @@ Public Class SelektionTests
         Assert.Equal(erwartet, GetSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", "SelectReturnString"))
     End Sub
 
+    <Fact>
+    Public Sub Gespeicherte_Selektion_mit_Plus_im_Gruppennamen_wird_geprueft()
+        ' The edit dialog (Selection) checks a saved selection over groups 2 and 3 before saving it; the group
+        ' name holds "C++". Its load left the column list Zusatz of the helper tables.
+        Dim s = CType(FormatterServices.GetUninitializedObject(GetType(Selection)), Selection)
+        GetType(Selection).GetField("Zusatz", Alle).SetValue(s, "temporaer.ALTATECNummer, temporaer.SStufe As SStufe, temporaer.Ort ")
+        Assert.True(s.SqlChecksave("SELECT DISTINCT * FROM A2, A3 WHERE ((Adressengruppe2 LIKE '%C++ Entwickler%') AND (Adressengruppe3 LIKE '%Einkauf%')) AND (SStufe <=3)"))
+    End Sub
+
     Private Shared Function Nummern(ByVal sSQL As String) As Integer()
         Return Tabelle(sSQL).Rows.Cast(Of DataRow).Select(Function(r) CInt(r("ALTATECNummer"))).ToArray()
     End Function
