@@ -47,4 +47,27 @@ Public Class AdminCloseWatcherTests
             altatecClass.gWAVPfad = TestDatabase.RunFolder() & "/"
         End Try
     End Sub
+
+    <Fact>
+    Public Sub WatcherWaitsWhileTheWriterStillHoldsTheFile()
+        Dim dir = Folder()
+        altatecClass.gWAVPfad = dir & "/"
+        Dim requested As New ManualResetEventSlim(False)
+        Try
+            Dim watcher As New Common.AdminCloseWatcher()
+            AddHandler watcher.ExitRequest, Sub() requested.Set()
+
+            ' The writer keeps the file locked for a moment after the change event fires.
+            Using writer As New IO.FileStream(IO.Path.Combine(dir, "ADMINCLOSE.INI"), IO.FileMode.Create, IO.FileAccess.Write, IO.FileShare.None)
+                Dim bytes = Text.Encoding.ASCII.GetBytes("1" & vbCrLf)
+                writer.Write(bytes, 0, bytes.Length)
+                writer.Flush()
+                Thread.Sleep(300)
+            End Using
+
+            Assert.True(requested.Wait(10000))
+        Finally
+            altatecClass.gWAVPfad = TestDatabase.RunFolder() & "/"
+        End Try
+    End Sub
 End Class
