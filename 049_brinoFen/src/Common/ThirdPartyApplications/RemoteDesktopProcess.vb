@@ -110,7 +110,11 @@ Namespace Common.ThirdPartyApplications
             End If
 
             ' The process starts only when the returned action is invoked.
-            Return Sub() target.Start()
+            Return Sub()
+                       Using target
+                           target.Start()
+                       End Using
+                   End Sub
 
         End Function
 
