@@ -33,7 +33,7 @@ Public Class LastAddresses
             If Not _items Is Nothing AndAlso _items.Count > 0 Then
                 Return New EntitySelection(Of Adressen)("WHERE ALTATECNummer IN(" &
                                                         String.Join(",", _items.Select(Function(g) g.Gruppennummer)) &
-                                                        ") ORDER BY ALTATECNummer")
+                                                        ") ORDER BY ALTATECNummer", True, "")
             Else
                 Return New EntitySelection(Of Adressen)(New List(Of Adressen))
             End If
