@@ -155,10 +155,9 @@ Partial Public Class MainWindow
             Return
         End If
 
-        altatecClass.WriteReg("USERNAME_momentan", Me.tbxUser.Name)
+        altatecClass.WriteReg("USERNAME_momentan", altatecClass.Username)
         altatecClass.WriteReg("USERPWD_momentan", altatecClass.Verschlüsseln(pwbPasswordUser.PasswortFeld.Password, 1))
 
-        altatecClass.Username = Me.tbxUser.Name
         altatecClass.getDBConn()
 
         altatecClass.MsgBox2("Ihre Einstellungen wurden erfolgreich gespeichert." & vbNewLine & "Diese werden beim Neustart aktiv!", MessageBoxButton.OK, "Information!", Windows.MessageBoxImage.Information, MessageBoxOptions.None)
