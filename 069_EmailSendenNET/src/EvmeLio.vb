@@ -102,7 +102,7 @@ Public Class EvmeLio
 		Try
 			Dim i As Integer = mail.IndexOf(";")
 			If i > -1 Then
-				mail = mail.Substring(0, i - 1)
+				mail = mail.Substring(0, i)
 			End If
 			If Not mail.Contains("@") Then
 				Return False
@@ -126,7 +126,7 @@ Public Class EvmeLio
 							If dr1 IsNot Nothing AndAlso dr1.Rows.Count > 0 Then
 								Return False
 							Else
-								altatecClass.WriteReg("SendEmail_ASPNummer", "0")
+								altatecClass.WriteReg("SendEmail_ASPNummer", dr(0)(altatecClass.DBFelderUmlauteConverter("Zähler")).ToString)
 								Dim altatecNummer As String = ""
 								altatecNummer = dr(0)("ALTATECNummer").ToString
 								altatecClass.WriteReg("SendEmail_ALTATECNummer", altatecNummer)
@@ -509,7 +509,7 @@ Public Class EvmeLio
 
 			Else
 
-				safe &= "%" & Hex(Asc(Mid(data, i, 1)))
+				safe &= "%" & Hex(Asc(Mid(data, i, 1))).PadLeft(2, "0"c)
 
 			End If
 		Next
@@ -826,12 +826,12 @@ Public Class EvmeLio
 
 							If Not dr Is Nothing Then
 								If dr.Rows.Count > 0 Then
-									tmpOrt = dr(0)("Ort")
+									tmpOrt = dr(0)("Ort").ToString
 								End If
 							End If
 						End Using
 						strSQL = "SELECT Gruppenname From gruppen WHERE "
-						strSQL &= "Gruppe='MFG-Texte' AND "
+						strSQL &= "Gruppe='MFG-Texte' AND ("
 						strSQL &= "Name1='Immer' Or "
 						' The town-based greeting is offered only for a town longer than three
 						' characters that differs, ignoring case, from the company's own town.
@@ -879,7 +879,7 @@ Public Class EvmeLio
 						If Right(strSQL, 4) = " Or " Then
 							strSQL = Left(strSQL, Len(strSQL) - 4)
 						End If
-						strSQL &= ";"
+						strSQL &= ");"
 						Using dr As DataTable = altatecClass.getDataTable(strSQL, fehler)
 							If Not dr Is Nothing Then
 								If dr.Rows.Count > 0 Then
@@ -986,6 +986,8 @@ Public Class EvmeLio
 					End If
 				End If
 			End Using
+			' A template without the text placeholder, or a missing one, gets the body in front of it.
+			If InStr(1, sTemp0, "@#@Text@#@", CompareMethod.Binary) = 0 Then sTemp0 = "@#@Text@#@" & sTemp0
 			Select Case altatecClass.gAnpassungsnummer
 				Case "LANTELIX"
 					' Random.Next(1, 9) excludes 9, so the logo reference becomes one of
@@ -1031,7 +1033,7 @@ Public Class EvmeLio
 			' Placeholders cid:myident1 to cid:myident20 become local file paths in the profile
 			' folder. The extensions jpg, bmp, tif and gif are tried in that order. A number with
 			' no matching file keeps its placeholder.
-			For i = 1 To 20
+			For i = 20 To 1 Step -1
 				If InStr(1, tmpText, "cid:myident" & i) Then
 					If altatecClass.FileExists(Standardprofil & "HTMLEmail" & i & ".jpg") = True Then
 						tmpText = Replace(tmpText, "cid:myident" & i, Standardprofil & "HTMLEmail" & i & ".jpg", , , vbBinaryCompare)
@@ -1155,6 +1157,8 @@ Public Class EvmeLio
 			ImageCount = ImageCount + 1
 			' Caps the scan at 1000 src attributes.
 			If ImageCount > 1000 Then Exit While
+			' Only a double-quoted src is read; a single-quoted or unquoted one is skipped.
+			If Mid(imageString, InStr(position, UCase(imageString), "SRC=") + 4, 1) = Chr(34) Then
 			STRSRC = Right(imageString, Len(imageString) - InStr(position, UCase(imageString), "SRC=") - 4)
 			STRSRC = Left(STRSRC, InStr(1, STRSRC, Chr(34)) - 1)
 			If Left(STRSRC, 2) = ".." Then STRSRC = "Z:" & Right(STRSRC, Len(STRSRC) - 2)
@@ -1187,6 +1191,7 @@ Public Class EvmeLio
 				STRSRC = Right(STRSRC, Len(STRSRC) - InStrRev(STRSRC, "/"))
 				HTMLText1 = Replace(HTMLText1, STRSRC, Replace(STRSRC, "%20", "_"))
 				STRSRC = Replace(STRSRC, "/", "\")
+			End If
 			End If
 			position = InStr(position, UCase(imageString), "SRC=") + 1
 		End While
@@ -1576,7 +1581,8 @@ Public Class EvmeLio
 					Else
 						' Satz neu anlegen
 						sql.Mode = ExecutionMode.Insert
-						sql.Add("L", "Nummer", altatecClass.getZählerID("korrespondenz"))
+						mail.CorrespondenceNumber = altatecClass.getZählerID("korrespondenz")
+						sql.Add("L", "Nummer", mail.CorrespondenceNumber)
 					End If
 				End If
 			End Using
@@ -1792,7 +1798,8 @@ Public Class EvmeLio
 						Else
 							' Satz neu anlegen
 							sql.Mode = ExecutionMode.Insert
-							sql.Add("L", "Nummer", altatecClass.getZählerID("korrespondenz"))
+							mail.CorrespondenceNumber = altatecClass.getZählerID("korrespondenz")
+							sql.Add("L", "Nummer", mail.CorrespondenceNumber)
 						End If
 					End If
 				End Using
