@@ -53,6 +53,22 @@ Public Class MailQueueTests
     End Sub
 
     <Fact>
+    Public Sub SendMail_SavesANewDraftUnderANumberThatTheNextSaveUpdates()
+        Dim mail = NewMail("Entwurf " & Stamp)
+        mail.IsDraft = True
+        EvmeLio.SendMail(mail)
+        Dim nummer = mail.CorrespondenceNumber
+        Assert.NotEqual(0L, nummer)
+        Assert.Equal("Entwurf", ReadRow(nummer)("STATUS"))
+
+        mail.Subject = "Entwurf 2 " & Stamp
+        EvmeLio.SendMail(mail)
+
+        Assert.Equal(nummer, mail.CorrespondenceNumber)
+        Assert.Equal("Entwurf 2 " & Stamp, ReadRow(nummer)("Betreff"))
+    End Sub
+
+    <Fact>
     Public Sub SendICSTerminMail_QueuesTheInvitationFromTheSendEmailSettings_AndMarksTheAnsweredMail()
         ' The mail it answers; the caller (e.g. the calendar) hands the invitation over in the SendEmail_* settings.
         Dim beantwortet = altatecClass.getZählerID("korrespondenz", "")

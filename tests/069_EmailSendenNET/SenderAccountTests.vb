@@ -54,4 +54,12 @@ Public Class SenderAccountTests
         Assert.StartsWith("<div lang=en>Dear Mrs K., <BR><BR> Text<BR><BR>", enText)
         Assert.EndsWith("</div>Erika Beispiel, Sales", enText)
     End Sub
+
+    <Fact>
+    Public Sub E_View2_WithoutATemplateForTheAccount_KeepsTheText()
+        Dim account = _user & "-plain@example.test"
+        AddAccount(account, "", 1)
+
+        Assert.Equal("Guten Tag<BR><BR>Mit freundlichen Grüßen", EvmeLio.E_View2("Guten Tag", account, "", 1))
+    End Sub
 End Class
