@@ -291,6 +291,7 @@ Partial Public Class MainWindow
                                 If IO.File.Exists(_target) = False Then IO.File.Copy(zz, _target)
 
                                 Mail.HTML = Mail.HTML.Replace(zz, _target)
+                                mailHtml = mailHtml.Replace(zz, _target)
                             End If
                         End If
 
@@ -316,8 +317,8 @@ Partial Public Class MainWindow
                 Dim hasAttachments = False
                 Dim sql As String = ""
 
+                Dim sb = New System.Text.StringBuilder()
                 Try
-                    Dim sb = New System.Text.StringBuilder()
 
                     ' Each attachment is copied into the mail folder unless a file named
                     ' item.FileName is already there. Each one also gets a database row.
@@ -359,9 +360,8 @@ Partial Public Class MainWindow
 
                 Catch ex As Exception
                     altatecClass.WriteLineToDBLog("Zeile: " & e & vbNewLine & altatecClass.getErr(ex), Mail.CorrespondenceNumber)
-                    If altatecClass.Username = "Erika Beispiel" Then
-                        altatecClass.MsgBox2(altatecClass.getErr(ex), MessageBoxButton.OK, "SendMail 4", MessageBoxImage.Asterisk)
-                    End If
+                    Mail.Attachment = sb.ToString()
+                    altatecClass.MsgBox2(altatecClass.getErr(ex), MessageBoxButton.OK, "SendMail 4", MessageBoxImage.Asterisk)
                 End Try
                 e = "6986080"
 
@@ -375,9 +375,10 @@ Partial Public Class MainWindow
 
                 Catch ex As Exception
                     altatecClass.WriteLineToDBLog("Zeile: " & e & vbNewLine & altatecClass.getErr(ex), Mail.CorrespondenceNumber)
-                    If altatecClass.Username = "Erika Beispiel" Then
-                        altatecClass.MsgBox2(altatecClass.getErr(ex), MessageBoxButton.OK, "SendMail 5", MessageBoxImage.Asterisk)
-                    End If
+                    altatecClass.MsgBox2(altatecClass.getErr(ex), MessageBoxButton.OK, "SendMail 5", MessageBoxImage.Asterisk)
+                    Me.btnSend.IsEnabled = True
+                    Me.btnSend2.IsEnabled = True
+                    Exit Sub
 
                 End Try
 
