@@ -21,8 +21,8 @@ Partial Public Class MainWindow
 
 
     Public Function OpenConnectToExchange(ByVal sID As String) As Boolean
+        Dim rs1 As New ADODB.Recordset
         Try
-            Dim rs1 As New ADODB.Recordset
             ' Backslashes are doubled first and single quotes second, because a MySQL string
             ' literal treats both characters as special.
             Dim SQL1 As String = "SELECT Anwender, Emailadresse, PWD, Domain, URL, ExchangeVersion, DateianhaengePosteingang, EMailsLoeschen, EMLFilePosteingang, Trace, DefaultCredentials, FSchluessel FROM s_exchange_sync WHERE Nummer='" & Replace(Replace(sID, "\", "\\"), "'", "''") & "';"
@@ -66,6 +66,8 @@ Partial Public Class MainWindow
         Catch ex As Exception
             MsgBox2("'OpenConnectToExchange 3' " & vbNewLine & getErr(ex), MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
             Return False
+        Finally
+            If rs1.State = ADODB.ObjectStateEnum.adStateOpen Then rs1.Close()
         End Try
         ' With an explicit URL no request is sent here, so wrong credentials appear only at the
         ' first service call.
