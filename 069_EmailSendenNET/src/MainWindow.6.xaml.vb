@@ -571,7 +571,9 @@ Partial Public Class MainWindow
             Dim enc As System.Windows.Media.Imaging.BmpBitmapEncoder = New System.Windows.Media.Imaging.BmpBitmapEncoder()
             enc.Frames.Add(System.Windows.Media.Imaging.BitmapFrame.Create(bitmapsource))
             enc.Save(outStream)
-            bitmap = New System.Drawing.Bitmap(outStream)
+            Using streamBitmap As New System.Drawing.Bitmap(outStream)
+                bitmap = New System.Drawing.Bitmap(streamBitmap)
+            End Using
         End Using
         Return bitmap
     End Function
