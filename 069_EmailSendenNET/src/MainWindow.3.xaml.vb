@@ -530,7 +530,7 @@ Partial Public Class MainWindow
             End If
         ElseIf e.Key = Key.Up Then
             'arrow up in toolbox / go up in popup
-            If lbxAddresses.SelectedIndex <> 0 Then
+            If lbxAddresses.SelectedIndex > 0 Then
                 lbxAddresses.SelectedIndex -= 1
                 Return
             End If
