@@ -115,7 +115,7 @@ Partial Public Class MainWindow
 
     Private Function appendSemicolon(ByVal text As String) As String
         If (text.Length > 0) Then
-            text = text.Trim() & IIf(text.Last() = ";", "", "; ")
+            text = text.Trim() & IIf(text.TrimEnd().EndsWith(";"), "", "; ")
         End If
         Return text
     End Function
