@@ -38,6 +38,7 @@ Public Class ListBoxAttachmentItem
     Public Property FileNameDisplay() As String
         Get
             Dim tmp As String = ""
+            If FileName Is Nothing Then Return String.Format("{0,-32}", "")
             ' The getter is computed from FileName and ignores the stored _FileNameDisplay value.
             Dim l As Integer = FileName.Length
             ' Names longer than 32 characters are cut to 29 characters plus "...", so the result
