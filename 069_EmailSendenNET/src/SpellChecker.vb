@@ -21,6 +21,7 @@ Public Class SpellChecker
         p.Start()
         ' Blocks the calling thread until the checker process exits.
         p.WaitForExit()
+        p.Dispose()
         ' If no value is stored, the original text is returned.
         Return altatecClass.getREG("ABCRechtschreibung", text)
     End Function
