@@ -22,7 +22,8 @@ Public Class TableInfo
                     Dim name As String = dt.Rows(i)("Field")
                     ' Add throws on a repeated key, which relies on SHOW COLUMNS listing each
                     ' field once.
-                    _result.Add(name, CType(lcounter, Integer))
+                    Dim length As Integer
+                    If Integer.TryParse(lcounter, length) Then _result.Add(name, length)
                 End If
             Next
         End Using
