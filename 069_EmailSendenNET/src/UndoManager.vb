@@ -44,7 +44,12 @@ Public Class UndoManager
     ''' <returns></returns>
     Private Function GetUndoManager() As IOleUndoManager
         ' doc must implement UCOMIServiceProvider, or DirectCast throws InvalidCastException.
-        Return DirectCast(System.Runtime.InteropServices.Marshal.GetObjectForIUnknown(DirectCast(Me._Doc, UCOMIServiceProvider).QueryService(SID_SOleUndoManager, IID_IOleUndoManager)), IOleUndoManager)
+        Dim pointer As IntPtr = DirectCast(Me._Doc, UCOMIServiceProvider).QueryService(SID_SOleUndoManager, IID_IOleUndoManager)
+        Try
+            Return DirectCast(System.Runtime.InteropServices.Marshal.GetObjectForIUnknown(pointer), IOleUndoManager)
+        Finally
+            System.Runtime.InteropServices.Marshal.Release(pointer)
+        End Try
     End Function
 
 #End Region
