@@ -494,9 +494,9 @@ Public Class SAP2xRMClass
             Dim sFehler As String = getErr(ex)
             altatecWriteLine(sFehler, "rot", 15000, True, 0, "", "", "Ansprechpartner", False, True, False, "", "", 0)
         Finally
-            If OleDBConnection.State Then OleDBConnection.Close()
+            If OleDBConnection IsNot Nothing AndAlso OleDBConnection.State Then OleDBConnection.Close()
         End Try
-        OleDBConnection.Dispose()
+        If OleDBConnection IsNot Nothing Then OleDBConnection.Dispose()
         Console.SetCursorPosition(0, Console.CursorTop)
         Console.Write("Ansprechpartner Fertig. Es wurden " & lCounter.ToString & " Datensätze angelegt.")
     End Sub
