@@ -40,8 +40,8 @@ Public Class CrefoPay
     End Sub
     ''' <summary>
     ''' This overwrites the same shared fields that InitCrefopay fills. The other methods only
-    ''' reload credentials while MerchantID is empty, so after a credit check they keep using this
-    ''' set until InitCrefopay runs again.
+    ''' reload credentials while MerchantID is empty, so GetBonität empties it once its request is
+    ''' signed, and the next call loads the payment credentials again.
     ''' </summary>
     Public Shared Sub InitCrefopayBoni()
         Try
@@ -355,6 +355,8 @@ Public Class CrefoPay
                 New KeyValuePair(Of String, String)("mac", mac)
             })
         End If
+        ' The credit-check set must not sign the later status, cancel, finish or refund calls.
+        MerchantID = ""
 
         Dim RequestMessage As New HttpRequestMessage(HttpMethod.Post, createTransactionURI) With {.Content = Request}
         Dim client As New HttpClient With {
