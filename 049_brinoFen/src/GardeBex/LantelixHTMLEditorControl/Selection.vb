@@ -64,12 +64,12 @@ Public Class Selection
 
 
     Public Function GetFontName(doc As mshtml.HTMLDocument) As String
-        Return getParentElement.currentStyle.fontFamily
+        Return getParentElement?.currentStyle.fontFamily
     End Function
 
     Public Function GetFontSize() As Integer
 
-        Dim element As IHTMLCurrentStyle = getParentElement.currentStyle
+        Dim element As IHTMLCurrentStyle = getParentElement?.currentStyle
 
         If element IsNot Nothing Then
             Dim size As Double = Val(CStr(element.fontSize))
@@ -81,7 +81,7 @@ Public Class Selection
 
     Public Function GetFontColor() As System.Windows.Media.Color
 
-        Dim element As IHTMLCurrentStyle = getParentElement.currentStyle
+        Dim element As IHTMLCurrentStyle = getParentElement?.currentStyle
 
         If element IsNot Nothing AndAlso TypeOf element.color Is String Then
             Return System.Windows.Media.ColorConverter.ConvertFromString(element.color)
