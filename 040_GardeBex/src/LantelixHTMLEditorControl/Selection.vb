@@ -80,8 +80,8 @@ Public Class Selection
     End Sub
 
     ''' <summary>
-    ''' Returns Nothing unless the last TrySelect found a text range. The Get functions below use
-    ''' the result directly, so call them only after a text selection.
+    ''' Returns Nothing unless the last TrySelect found a text range. The Get functions below then
+    ''' give Nothing, -1 or black.
     ''' </summary>
     Private Function getParentElement() As mshtml.IHTMLElement2
 
@@ -95,7 +95,7 @@ Public Class Selection
 
     Public Function GetFontName(doc As mshtml.HTMLDocument) As String
 
-        Return Me.getParentElement.currentStyle.fontFamily
+        Return Me.getParentElement?.currentStyle.fontFamily
 
     End Function
 
@@ -104,7 +104,7 @@ Public Class Selection
     ''' </summary>
     Public Function GetFontSize() As Integer
 
-        Dim helper = TryCast(Me.getParentElement.currentStyle, mshtml.IHTMLCurrentStyle)
+        Dim helper = TryCast(Me.getParentElement?.currentStyle, mshtml.IHTMLCurrentStyle)
 
         If helper IsNot Nothing Then
             Dim size = CInt(Val(CStr(helper.fontSize)))
@@ -116,7 +116,7 @@ Public Class Selection
 
     Public Function GetFontColor() As Color
 
-        Dim helper = TryCast(Me.getParentElement.currentStyle, mshtml.IHTMLCurrentStyle)
+        Dim helper = TryCast(Me.getParentElement?.currentStyle, mshtml.IHTMLCurrentStyle)
 
         If helper IsNot Nothing Then
             Dim c = TryCast(helper.color, String)
