@@ -202,7 +202,7 @@ Partial Public Class FENVAVEL
             ' Batches already written by UpdateBatch stay in the table. Rows added since the last
             ' batch are lost.
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_NAV_Kunden", False, True, False, "", "", 0L)
-            CloseImportObjects(myRecordset, myConnection)
+            CloseQuietly(myRecordset, myConnection)
         End Try
 
     End Sub
@@ -303,20 +303,9 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_NAV_Lieferanten", False, True, False, "", "", 0L)
-            CloseImportObjects(myRecordset, myConnection)
+            CloseQuietly(myRecordset, myConnection)
         End Try
 
-    End Sub
-
-    Private Shared Sub CloseImportObjects(ByVal rs As ADODB.Recordset, ByVal conn As ADODB.Connection)
-        Try
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-        Catch
-        End Try
-        Try
-            If conn.State <> ADODB.ObjectStateEnum.adStateClosed Then conn.Close()
-        Catch
-        End Try
     End Sub
 
 End Class

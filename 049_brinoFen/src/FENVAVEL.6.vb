@@ -261,7 +261,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviGebinde.TXT ('" & gFENVAVEL_NaviGebindePfad & "'). Dauer: " & DateDiff("n", IMP_start, Now.ToString) & " Minuten.", "cyan", 5000, True, CStr(0), "", "", "fenvavel_Artikel_Gebinde", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "fenvavel_Artikel_Gebinde", False, True, False, "", "", 0L)
-            CloseImportObjects(mySQL_RS, mySQL_Connection)
+            CloseQuietly(mySQL_RS, mySQL_Connection)
         End Try
     End Sub
 
@@ -340,7 +340,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviPreise.TXT ('" & gFENVAVEL_NaviPreisePfad & "'). Dauer: " & DateDiff("n", IMP_start, Now.ToString) & " Minuten.", "cyan", 5000, True, CStr(0), "", "", "fenvavel_Artikel_Preise", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "fenvavel_Artikel_Preise", False, True, False, "", "", 0L)
-            CloseImportObjects(mySQL_RS, mySQL_Connection)
+            CloseQuietly(mySQL_RS, mySQL_Connection)
         End Try
     End Sub
 
@@ -457,7 +457,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviReHistorie.TXT ('" & gFENVAVEL_NaviReHistoriePfad & "'). Dauer: " & DateDiff("n", IMP_start, Now.ToString) & " Minuten.", "cyan", 5000, True, CStr(0), "", "", "FENVAVEL_RechHist", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_RechHist", False, True, False, "", "", 0L)
-            CloseImportObjects(mySQL_RS, mySQL_Connection)
+            CloseQuietly(mySQL_RS, mySQL_Connection)
         End Try
     End Sub
 
@@ -540,7 +540,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviAuftrBest.TXT ('" & gFENVAVEL_NaviAuftrBestPfad & "'). Dauer: " & DateDiff("n", IMP_start, Now.ToString) & " Minuten.", "cyan", 5000, True, CStr(0), "", "", "FENVAVEL_AuftrBest", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_AuftrBest", False, True, False, "", "", 0L)
-            CloseImportObjects(mySQL_RS, mySQL_Connection)
+            CloseQuietly(mySQL_RS, mySQL_Connection)
         End Try
     End Sub
 
@@ -634,7 +634,7 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende Import NaviStatistik.TXT ('" & gFENVAVEL_NaviStatistikPfad & "'). Dauer: " & DateDiff("n", IMP_start, Now.ToString) & " Minuten.", "cyan", 5000, True, CStr(0), "", "", "FENVAVEL_Statistik", False, True, False, "", "", 0L)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_Statistik", False, True, False, "", "", 0L)
-            CloseImportObjects(mySQL_RS, mySQL_Connection)
+            CloseQuietly(mySQL_RS, mySQL_Connection)
         End Try
     End Sub
 

@@ -192,14 +192,7 @@ Partial Public Class FENVAVEL
         Catch ex As Exception
             ' Any error is logged, and this record is skipped.
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_PersonalAddAdresse", False, True, False, "", "", 0L)
-            Try
-                If rsMySQL.State <> ADODB.ObjectStateEnum.adStateClosed Then
-                    If rsMySQL.EditMode <> ADODB.EditModeEnum.adEditNone Then rsMySQL.CancelUpdate()
-                    rsMySQL.Close()
-                End If
-            Catch
-            End Try
-            If cnMySQL.State <> ADODB.ObjectStateEnum.adStateClosed Then cnMySQL.Close()
+            CloseQuietly(rsMySQL, cnMySQL)
             Exit Sub
         End Try
     End Sub

@@ -88,18 +88,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "EmailsNochmalsZuordnen (" & sKZ & ")", "")
-            ADOSchliessen(rsKorr, cnKorr)
-        End Try
-    End Sub
-
-    Private Shared Sub ADOSchliessen(rs As ADODB.Recordset, cn As ADODB.Connection)
-        Try
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then rs.Close()
-        Catch
-        End Try
-        Try
-            If cn.State <> ADODB.ObjectStateEnum.adStateClosed Then cn.Close()
-        Catch
+            RALMELIN_Schliessen(rsKorr, cnKorr)
         End Try
     End Sub
 
@@ -162,7 +151,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "VerwaisteFirmenlogosUndAnsprechpartnerBilderDEL (" & sWAS & ")", "")
-            ADOSchliessen(rs, cn)
+            RALMELIN_Schliessen(rs, cn)
         End Try
     End Sub
 
@@ -221,7 +210,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "VerwaisteEmailzuordnungenDEL (" & sWas & ")", "")
-            ADOSchliessen(rs, cn)
+            RALMELIN_Schliessen(rs, cn)
         End Try
     End Sub
 
@@ -387,7 +376,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("CrefoPayAuftragsstatusAbfragen 2 | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "CrefoPay", False, True, False, "", "", 0)
-            ADOSchliessen(rs, cn)
+            RALMELIN_Schliessen(rs, cn)
         End Try
     End Sub
 
