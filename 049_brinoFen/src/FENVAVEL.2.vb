@@ -202,11 +202,7 @@ Partial Public Class FENVAVEL
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_Statistik", False, True, False, "", "", 0)
         Finally
-            If oRecordset.State <> ObjectStateEnum.adStateClosed Then
-                If Not oRecordset.EOF AndAlso oRecordset.EditMode <> EditModeEnum.adEditNone Then oRecordset.CancelUpdate()
-                oRecordset.Close()
-            End If
-            If ADODB.State <> ObjectStateEnum.adStateClosed Then ADODB.Close()
+            CloseQuietly(oRecordset, ADODB)
         End Try
     End Sub
     ''' <summary>
@@ -398,11 +394,7 @@ Partial Public Class FENVAVEL
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, "0", "", "", "FENVAVEL_NAV_Lieferanten_altatec2", False, True, False, "", "", 0)
         Finally
-            If oRecordset.State <> ObjectStateEnum.adStateClosed Then
-                If oRecordset.EditMode <> EditModeEnum.adEditNone Then oRecordset.CancelUpdate()
-                oRecordset.Close()
-            End If
-            If ADODB.State <> ObjectStateEnum.adStateClosed Then ADODB.Close()
+            CloseQuietly(oRecordset, ADODB)
         End Try
     End Sub
     Public Shared Sub FENVAVEL_NAV_Kunden_altatec()

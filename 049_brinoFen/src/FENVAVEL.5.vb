@@ -31,7 +31,7 @@ Partial Public Class FENVAVEL
     Private Shared Sub CloseQuietly(rs As ADODB.Recordset, con As ADODB.Connection)
         Try
             If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then
-                If rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                If Not rs.EOF AndAlso rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
                 rs.Close()
             End If
         Catch

@@ -197,8 +197,7 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_KundenInfoblatt", False, True, False, "", "", 0L)
-            If adoHauptSQL.State <> ADODB.ObjectStateEnum.adStateClosed Then adoHauptSQL.Close()
-            If adocon.State <> ADODB.ObjectStateEnum.adStateClosed Then adocon.Close()
+            CloseQuietly(adoHauptSQL, adocon)
         End Try
 
     End Sub
@@ -304,8 +303,7 @@ Partial Public Class FENVAVEL
 
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_NAV_Lieferanten_PL", False, True, False, "", "", 0L)
-            If adoLieferant.State <> ADODB.ObjectStateEnum.adStateClosed Then adoLieferant.Close()
-            If adocon.State <> ADODB.ObjectStateEnum.adStateClosed Then adocon.Close()
+            CloseQuietly(adoLieferant, adocon)
         End Try
 
 
