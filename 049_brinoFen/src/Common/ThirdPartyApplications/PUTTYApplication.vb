@@ -36,7 +36,7 @@ Friend Class PUTTYApplication
         Return String.Join(" ", cmd.ToArray())
     End Function
 
-    Private Shared Function QuoteArgument(value As String) As String
+    Friend Shared Function QuoteArgument(value As String) As String
         Dim sb As New System.Text.StringBuilder("""")
         Dim backslashes As Integer = 0
         For Each c As Char In value

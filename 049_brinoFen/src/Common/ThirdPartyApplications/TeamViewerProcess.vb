@@ -120,9 +120,7 @@ Namespace Common.ThirdPartyApplications
 
         Private Shared Function QuoteArg(value As String) As String
             If value.IndexOfAny({" "c, ControlChars.Tab, """"c}) < 0 Then Return value
-            Dim escaped As String = Text.RegularExpressions.Regex.Replace(value, "(\\*)""", "$1$1\""")
-            escaped = Text.RegularExpressions.Regex.Replace(escaped, "(\\+)$", "$1$1")
-            Return """" & escaped & """"
+            Return PUTTYApplication.QuoteArgument(value)
         End Function
     End Class
 
