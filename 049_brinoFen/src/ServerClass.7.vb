@@ -36,10 +36,10 @@ Partial Public Class ServerClass
         ' case-insensitive, so "TRUE" also enables the save. The clearing switches below work the
         ' same way.
         If getSVariable("DSGVO_ASP_DatenSpeichern_JN", "DSGVO Einstellungen", "true", altatecClass.e_altatec_return_type.rt_string, False, False, "", False) = "true" Then
+            Dim rsANSPRECHPARTNER As New ADODB.Recordset
+            Dim clnALTATEC As New ADODB.Connection
             Try
                 Dim sSQL As String = ""
-                Dim rsANSPRECHPARTNER As New ADODB.Recordset
-                Dim clnALTATEC As New ADODB.Connection
                 clnALTATEC.Open(mySQL_ConnString)
                 ' A client-side cursor makes RecordCount return the real row count; a server-side
                 ' cursor can report -1.
@@ -186,6 +186,12 @@ Partial Public Class ServerClass
             Catch ex As Exception
                 bErr = True
                 altatecWriteLine("DSGVOImport3ASP_DatenSpeichern | " & getErr(ex), "drot", 5000, True, "0", "", "", "DSGVOImport", False, True, False, "", "", 0L)
+            Finally
+                If rsANSPRECHPARTNER.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                    If Not (rsANSPRECHPARTNER.BOF OrElse rsANSPRECHPARTNER.EOF) AndAlso rsANSPRECHPARTNER.EditMode <> ADODB.EditModeEnum.adEditNone Then rsANSPRECHPARTNER.CancelUpdate()
+                    rsANSPRECHPARTNER.Close()
+                End If
+                If clnALTATEC.State <> ADODB.ObjectStateEnum.adStateClosed Then clnALTATEC.Close()
             End Try
         End If
 
