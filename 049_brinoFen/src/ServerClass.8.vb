@@ -54,6 +54,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Auftragsstatistiken 'AuftraggeberID' | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
+            SchliesseVerbindung(rst, Conn)
 
         End Try
 
@@ -68,7 +69,8 @@ Partial Public Class ServerClass
             SQLString = "SELECT Sum(dblDruckNettoEuro) AS SummeWert From Auftrag0 WHERE "
 
             ' The period runs from 1 January to today at 23:59:59; the query at 76 uses the same
-            ' month and day of the previous year. Month and day are zero-padded to two digits.
+            ' month and day of the previous year, or 28 February when today is 29 February.
+            ' Month and day are zero-padded to two digits.
             SQLString += "RngDruckDatum Between '" & Date.Now.Year & "-01-01 00:00:00' And '" & Date.Now.Year & "-" & Date.Now.Month.ToString("00") & "-" & Date.Now.Day.ToString("00") & " 23:59:59' And "
             SQLString += "Berechnet=-1;"
             Conn.Open(altatecClass.mySQL_ConnString, "", "", -1)
@@ -84,7 +86,7 @@ Partial Public Class ServerClass
 
             SQLString = "SELECT Sum(dblDruckNettoEuro) AS SummeWert From Auftrag0 WHERE "
 
-            SQLString += "RngDruckDatum Between '" & Date.Now.Year - 1 & "-01-01 00:00:00' And '" & Date.Now.Year - 1 & "-" & Date.Now.Month.ToString("00") & "-" & Date.Now.Day.ToString("00") & " 23:59:59' And "
+            SQLString += "RngDruckDatum Between '" & Date.Now.Year - 1 & "-01-01 00:00:00' And '" & Date.Now.Year - 1 & "-" & Date.Now.AddYears(-1).Month.ToString("00") & "-" & Date.Now.AddYears(-1).Day.ToString("00") & " 23:59:59' And "
             SQLString += "Berechnet=-1;"
 
             Conn.Open(altatecClass.mySQL_ConnString, "", "", -1)
@@ -107,6 +109,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Auftragsstatistiken 'Netto Umsatz' | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
+            SchliesseVerbindung(rst, Conn)
         End Try
 
         'Einnahmen--------------------------------------------------------------------------------------
@@ -158,6 +161,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Auftragsstatistiken 'Einnahmen' | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
+            SchliesseVerbindung(rst, Conn)
         End Try
 
         'Ausgaben---------------------------------------------------------------------------------------
@@ -209,6 +213,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Auftragsstatistiken 'Ausgaben' | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
+            SchliesseVerbindung(rst, Conn)
         End Try
 
         'Kontostand-------------------------------------------------------------------------------------
@@ -265,8 +270,20 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Auftragsstatistiken 'Kontostand' | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
+            SchliesseVerbindung(rst, Conn)
         End Try
 
+    End Sub
+
+    Private Shared Sub SchliesseVerbindung(rst As Recordset, Conn As Connection)
+        Try
+            If rst.State <> CInt(ObjectStateEnum.adStateClosed) Then rst.Close()
+        Catch
+        End Try
+        Try
+            If Conn.State <> CInt(ObjectStateEnum.adStateClosed) Then Conn.Close()
+        Catch
+        End Try
     End Sub
 
 
@@ -307,9 +324,9 @@ Partial Public Class ServerClass
                                                                    "'" & dWert1.ToString("C2", System.Globalization.CultureInfo.CreateSpecificCulture("de")) & "', " &
                                                                    "'" & dWert2.ToString("C2", System.Globalization.CultureInfo.CreateSpecificCulture("de")) & "', " &
                                                                    "'" & dWert3.ToString("C2", System.Globalization.CultureInfo.CreateSpecificCulture("de")) & "', " &
-                                                                   "'" & dWert1 & "', " &
-                                                                   "'" & dWert2 & "', " &
-                                                                   "'" & dWert3 & "');", "", False)
+                                                                   "'" & dWert1.ToString(System.Globalization.CultureInfo.InvariantCulture) & "', " &
+                                                                   "'" & dWert2.ToString(System.Globalization.CultureInfo.InvariantCulture) & "', " &
+                                                                   "'" & dWert3.ToString(System.Globalization.CultureInfo.InvariantCulture) & "');", "", False)
             If GruppeNeu.Trim <> "" Then
                 altatecClass.altatecWriteLine("Auftragsstatistiken 'WriteToGruppenDB' | " & GruppeNeu, "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
             End If
