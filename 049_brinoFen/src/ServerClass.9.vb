@@ -117,11 +117,12 @@ Partial Public Class ServerClass
         Dim sSQL As String = ""
         ' sZeile marks the last step reached, so the error log shows where the failure happened.
         Dim sZeile As String = "1000"
+        Dim myConn As Connection = Nothing
 
         Try
             Dim recSet As New Recordset
             Dim recSet2 As New Recordset
-            Dim myConn As New Connection
+            myConn = New Connection
             myConn.Open(altatecClass.mySQL_ConnString)
             ' A client-side cursor lets RecordCount return the real row count for the progress
             ' line.
@@ -162,9 +163,16 @@ Partial Public Class ServerClass
             recSet.Close()
             myConn.Close()
             sZeile = "1090"
-            Console.CursorLeft = 0
+            Try
+                Console.CursorLeft = 0
+            Catch ex As Exception
+            End Try
         Catch ex As Exception
             altatecClass.altatecWriteLine("ArtikelDurchschnitt_VK2 | " & altatecClass.getErr(ex) & vbCrLf & "Zeile: " & sZeile & vbCrLf & "SQL: " & sSQL, "drot", 5000, True, CStr(0), "", "", "ArtikelDurchschnitt_VK", False, True, False, "", "", 0L)
+        Finally
+            If myConn IsNot Nothing AndAlso myConn.State <> ObjectStateEnum.adStateClosed Then
+                myConn.Close()
+            End If
         End Try
 
     End Sub
@@ -215,10 +223,11 @@ Partial Public Class ServerClass
     ''' </summary>
     Public Shared Sub ArtikelEANCodeReOrg()
 
+        Dim myConn As Connection = Nothing
         Try
             Dim sSQL As String = ""
             Dim recSet As New Recordset
-            Dim myConn As New Connection
+            myConn = New Connection
             Dim sEANCode As String = ""
 
             myConn.Open(altatecClass.mySQL_ConnString)
@@ -259,6 +268,10 @@ Partial Public Class ServerClass
             myConn.Close()
         Catch ex As Exception
             altatecClass.altatecWriteLine("ArtikelEANCodeReOrg 2 | " & altatecClass.getErr(ex), "drot", 15000, True, CStr(0), "", "", "ArtikelEANCodeReOrg", False, True, False, "", "", 0L)
+        Finally
+            If myConn IsNot Nothing AndAlso myConn.State <> ObjectStateEnum.adStateClosed Then
+                myConn.Close()
+            End If
         End Try
     End Sub
 
