@@ -179,7 +179,8 @@ Partial Public Class ServerClass
 
         Else
             ' Zero-padded 24-hour time, e.g. 2:16 am gives "02:16", so it matches the cases below.
-            Dim sZeitpunkt As String = Format(Now.Hour, "00") & ":" & Format(Now.Minute, "00")
+            Dim dJetzt As DateTime = Now
+            Dim sZeitpunkt As String = Format(dJetzt.Hour, "00") & ":" & Format(dJetzt.Minute, "00")
 
             Select Case sZeitpunkt
                 Case "02:16"
@@ -277,7 +278,7 @@ Partial Public Class ServerClass
 
             ' The minute as a two-digit string, e.g. minute 1 gives "01". This block runs in
             ' addition to the fixed-time block above, so 05:03 also reaches the "03" case.
-            Select Case Format(Format(Now.Minute, "00"), "")
+            Select Case Format(Format(dJetzt.Minute, "00"), "")
                 ' At minute 1, 11, …, 51, which is every ten minutes.
                 Case "01", "11", "21", "31", "41", "51"
                     altatecClass.GetNewsContent()
@@ -298,7 +299,7 @@ Partial Public Class ServerClass
             ' Takes only the last digit of the two-digit minute, e.g. minute 47 gives "7". Case
             ' "0" therefore runs every ten minutes, and "2"/"7" every five minutes (:02, :07, :12,
             ' …).
-            sMinutenZuo = Format(Format(Now.Minute, "00"), "").Substring(1).ToString
+            sMinutenZuo = Format(Format(dJetzt.Minute, "00"), "").Substring(1).ToString
 
             Select Case sMinutenZuo
                 Case "0"
