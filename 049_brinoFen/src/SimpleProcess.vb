@@ -10,11 +10,14 @@ Public Class SimpleProcess
         Return Arguments
     End Function
     Public Function GetAction() As System.Action Implements Common.IProcess.GetAction
-        Dim p As New Process()
-        p.StartInfo.FileName = FileName
-        p.StartInfo.Arguments = Arguments
+        Dim fn As String = FileName
+        Dim args As String = Arguments
         Return Sub()
-                   p.Start()
+                   Using p As New Process()
+                       p.StartInfo.FileName = fn
+                       p.StartInfo.Arguments = args
+                       p.Start()
+                   End Using
                End Sub
     End Function
 
