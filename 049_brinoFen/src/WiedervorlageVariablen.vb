@@ -32,7 +32,7 @@ Public Class WiedervorlageVariablen
             Insert_Update = "Update"
             IDNummer = WVID
             Try
-                Dim MyProvider As New MySql.Data.MySqlClient.MySqlConnection
+                Using MyProvider As New MySql.Data.MySqlClient.MySqlConnection
                 MyProvider.ConnectionString = DB_ConnString
                 MyProvider.Open()
                 Using MyCommand = New MySql.Data.MySqlClient.MySqlCommand(SQLSTR, MyProvider)
@@ -44,15 +44,17 @@ Public Class WiedervorlageVariablen
                         If MyReader.HasRows Then
                             sBetreff = NullConverter(MyReader, "text").Trim
                             Dim ErinnernAmUm As String = NullConverter(MyReader, "errinnern_am").Trim
-                            ' Characters 0 to 9 are the date and 11 to 15 the time. A value of 11
-                            ' to 15 characters makes Substring throw, which ends the load in the
-                            ' empty catch. Under 10 characters, both fields keep their old values.
+                            ' Characters 0 to 9 are the date and from 11 on the time, at most 5
+                            ' characters. Under 10 characters, both fields are cleared.
                             If ErinnernAmUm.Length > 10 Then
                                 sErinnernAm = ErinnernAmUm.Substring(0, 10)
-                                sErinnernUm = ErinnernAmUm.Substring(11, 5)
+                                sErinnernUm = ErinnernAmUm.Substring(11, Math.Min(5, ErinnernAmUm.Length - 11))
                             ElseIf ErinnernAmUm.Length = 10 Then
                                 sErinnernAm = ErinnernAmUm
                                 sErinnernUm = "12:00"
+                            Else
+                                sErinnernAm = ""
+                                sErinnernUm = ""
                             End If
                             sFaelligAm = NullConverter(MyReader, "FaelligBis").Trim
                             sBemerkung = NullConverter(MyReader, "TextM").Trim
@@ -62,9 +64,10 @@ Public Class WiedervorlageVariablen
                             sFirmenbezeichnung = NullConverter(MyReader, "Kunden_Name_1").Trim
                             sProjektbeschreibung = ""
                             sProjektNr = NullConverter(MyReader, "Projektnummer").Trim
-                            ' Converted implicitly to Int32. Text that is not a number throws and
-                            ' stops the load.
-                            sPrio = NullConverter(MyReader, "Ue50").Trim
+                            ' Converted implicitly to Int32. Text that is not a number gives the
+                            ' default of 2.
+                            Dim Prio As String = NullConverter(MyReader, "Ue50").Trim
+                            If IsNumeric(Prio) Then sPrio = Prio Else sPrio = 2
                             sVonMA = NullConverter(MyReader, "von_mitarbeiter").Trim
                             sAnMA = NullConverter(MyReader, "an_mitarbeiter").Trim
                         Else
@@ -72,7 +75,9 @@ Public Class WiedervorlageVariablen
                         End If
                     End Using
                 End Using
+                End Using
             Catch ex As Exception
+                MsgBox2(ex.Message, MessageBoxButton.OK, "Fehler!", MessageBoxImage.Error, MessageBoxOptions.None)
             End Try
         Catch ex As Exception
             Dim Fehler As String = ex.Message
