@@ -25,6 +25,7 @@ Public Class WiedervorlagenErstellFenster
     ''' not each query the appointments.
     ''' </summary>
     Dim mGeladenJN As Boolean = False
+    Dim mWVFehler As Boolean = False
 
     ''' <summary>
     ''' DataContext is set before InitializeComponent, so bindings without an explicit source
@@ -131,6 +132,9 @@ Public Class WiedervorlagenErstellFenster
             If WiedervorlageVariablen.sAnMA.Trim = "" Then anMitarbRCB.Text = altatecClass.Username
         Catch ex As Exception
             Dim s As String = ex.Message
+            vonMitarbRCB.ItemsSource = New ObservableCollection(Of UserSelectionItem)
+            anMitarbRCB.ItemsSource = New ObservableCollection(Of UserSelectionItem)
+            MsgBox2("Die Mitarbeiterliste konnte nicht geladen werden!", MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
         End Try
 
         Try
@@ -336,8 +340,8 @@ Public Class WiedervorlagenErstellFenster
 
     ''' <summary>
     ''' Returns -1 when no entry is selected, the name contains " und ", or no row matches, because
-    ''' every exception is swallowed. "Anna Müller" is split into Vorname "Anna" and Nachname
-    ''' "Müller" and looked up together with the customer number.
+    ''' every exception is swallowed. The entry's Vorname and Nachname are looked up together
+    ''' with the customer number.
     ''' </summary>
     Private Function getASPNummer() As Long
         Dim ret As Integer = -1
@@ -352,8 +356,8 @@ Public Class WiedervorlagenErstellFenster
                 Vorname = sASP.Split(",")(1).Trim
                 Nachname = sASP.Split(",")(0).Trim
             Else
-                Vorname = sASP.Split(" ")(0).Trim
-                Nachname = sASP.Split(" ")(1).Trim
+                Vorname = CType(ASPRCB.SelectedItem, ASPEintrag2).Vorname.Trim
+                Nachname = CType(ASPRCB.SelectedItem, ASPEintrag2).Nachname.Trim
             End If
 
             ret = getDataTable("select " & DBFelderUmlauteConverter("Zähler") & " from ansprechpartner where " &
@@ -373,8 +377,8 @@ Public Class WiedervorlagenErstellFenster
     Private Sub WVAnlegen()
         altatecSET_WV.Instance.sDatum = ""
         altatecSET_WV.Instance.sUhrzeit = ""
-        altatecSET_WV.Instance.sVonMitarbeiter = CType(vonMitarbRCB.SelectedItem, UserSelectionItem).Name
-        altatecSET_WV.Instance.sAnMitarbeiter = CType(anMitarbRCB.SelectedItem, UserSelectionItem).Name
+        altatecSET_WV.Instance.sVonMitarbeiter = If(vonMitarbRCB.SelectedItem Is Nothing, vonMitarbRCB.Text, CType(vonMitarbRCB.SelectedItem, UserSelectionItem).Name)
+        altatecSET_WV.Instance.sAnMitarbeiter = If(anMitarbRCB.SelectedItem Is Nothing, anMitarbRCB.Text, CType(anMitarbRCB.SelectedItem, UserSelectionItem).Name)
         altatecSET_WV.Instance.sASP = ASPRCB.Text
         altatecSET_WV.Instance.sASPNummer = getASPNummer()
         altatecSET_WV.Instance.sBetreff = BetreffTB.Text
@@ -415,8 +419,10 @@ Public Class WiedervorlagenErstellFenster
 
         Try
             Dim sAbf As String = MakeUpdateString("wiedervorlage", sAbfrage, "Nummer", WiedervorlageVariablen.IDNummer)
-            SQLExecute(sAbf, "", False)
+            Dim sErr As String = SQLExecute(sAbf, "", False)
+            If sErr <> "" Then Throw New Exception(sErr)
         Catch ex As Exception
+            mWVFehler = True
             ' The message depends only on whether any network is available. Nothing is retried.
             If My.Computer.Network.IsAvailable = True Then
                 MsgBox2("SQL Fehler oder falsche Verbindungsdaten", MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
@@ -496,11 +502,13 @@ Public Class WiedervorlagenErstellFenster
         ' An update with an ID overwrites that row, and an update without one only shows a
         ' message. A new entry with an ID also overwrites that row, and only a new entry without
         ' one is inserted.
+        mWVFehler = False
         If WiedervorlageVariablen.Insert_Update = "Update" Then
             If WiedervorlageVariablen.IDNummer <> "" And WiedervorlageVariablen.IDNummer <> "0" Then
                 WVSpeichern()
             Else
                 MsgBox2("WV-ID nicht vorhanden!", MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
+                Return False
             End If
         Else
             If WiedervorlageVariablen.IDNummer <> "" And WiedervorlageVariablen.IDNummer <> "0" Then
@@ -509,6 +517,7 @@ Public Class WiedervorlagenErstellFenster
                 WVAnlegen()
             End If
         End If
+        If mWVFehler Then Return False
 
         Try
             ' Disabled after saving. Any later edit re-enables it through something_Changed.
