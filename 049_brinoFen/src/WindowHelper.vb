@@ -24,9 +24,10 @@ Public Class WindowHelper
         _window = window
     End Sub
     Public Sub CenterSubWindow(ByVal window As Window)
-        ' Sets only Left: owner's left plus half the owner's width plus this window's width. Owner
-        ' Left 100, Width 800, own Width 300 gives 800. Owner must be set.
-        window.Left = window.Owner.Left + window.Owner.Width / 2 + window.Width
+        ' Centers the window over its owner: Left and Top are set so both centers match. Owner
+        ' Left 100, Width 800, own Width 300 gives 350. Owner must be set.
+        window.Left = window.Owner.Left + (window.Owner.Width - window.Width) / 2
+        window.Top = window.Owner.Top + (window.Owner.Height - window.Height) / 2
     End Sub
     Public Sub setStandardSetting(width As Integer, height As Integer, x As Integer, y As Integer, state As WindowState)
         _x = x
@@ -34,7 +35,7 @@ Public Class WindowHelper
         _width = width
         _height = height
         _state = state
-        standardSetting = String.Format("{0},{1},{2},{3}~{4}", width, height, x, y, state)
+        standardSetting = String.Format("{0};{1};{2};{3}~{4}", width, height, x, y, state)
     End Sub
     Public Sub FensterWiederherstellen(Optional ByVal forceNoMaximize As Boolean = False, Optional ByVal KeepWindowDefinition As Boolean = False)
         Dim params As String = getREG(regKeyName, If(forceNoMaximize = False, standardSetting, standardSetting2))
@@ -51,8 +52,8 @@ Public Class WindowHelper
             Dim winState As String = params.Split(DELIMIT_2)(1)
             If winState IsNot Nothing Then
                 ' String.Equals is case-sensitive, so any state other than exactly "Normal" gives
-                ' Maximized.
-                If "Normal".Equals(winState) Then
+                ' Maximized, unless forceNoMaximize is set.
+                If "Normal".Equals(winState) OrElse forceNoMaximize Then
                     _window.WindowState = WindowState.Normal
                 Else
                     _window.WindowState = WindowState.Maximized
