@@ -70,6 +70,7 @@ Public Class ZugFeRD
 
 
         Catch ex As Exception
+            bErfolg = False
             WriteErrLog(ex, "ZugFeRD", "StartZugFeRD")
         End Try
 
@@ -79,7 +80,10 @@ Public Class ZugFeRD
     Public Shared Function getCountryCode(sLand As String) As com.neovisionaries.i18n.CountryCode
         Dim zCountryCode As com.neovisionaries.i18n.CountryCode = com.neovisionaries.i18n.CountryCode.DE
         Try
-            zCountryCode = com.neovisionaries.i18n.CountryCode.getByCode(sLand)
+            Dim zGefunden As com.neovisionaries.i18n.CountryCode = com.neovisionaries.i18n.CountryCode.getByCode(sLand)
+            If zGefunden IsNot Nothing Then
+                zCountryCode = zGefunden
+            End If
         Catch exHundN As Exception
             WriteErrLog(exHundN, "ZugFeRD", "getCountryCode, sLand=" & sLand)
         End Try
@@ -89,8 +93,8 @@ Public Class ZugFeRD
     End Function
 
     ''' <summary>
-    ''' sIAuftragsnummer is the ID passed to StartZugFeRD. The result is Nothing only when the
-    ''' failure happens before the Invoice is constructed.
+    ''' sIAuftragsnummer is the ID passed to StartZugFeRD. The result is Nothing when any
+    ''' failure occurs.
     ''' </summary>
     Public Shared Function CreateInvoice(WAS As String,
                                          sBelegart As String,
@@ -208,6 +212,7 @@ Public Class ZugFeRD
 
 
         Catch ex As Exception
+            zInvoice = Nothing
             WriteErrLog(ex, "ZugFeRD", "CreateInvoice")
         End Try
         Return zInvoice
@@ -291,6 +296,9 @@ Public Class ZugFeRD
 
         Catch ex As Exception
             WriteErrLog(ex, "ZugFeRD", "GetPositionen" & ", IAuftragsnummer: " & sIAuftragsnummer & ", WAS: " & WAS)
+        Finally
+            If (oRS.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then oRS.Close()
+            If (oCN.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then oCN.Close()
         End Try
     End Sub
 
@@ -302,16 +310,22 @@ Public Class ZugFeRD
     Public Shared Function attachInvoiceToPdf(invoice As Invoice, Quelle As String, Ziel As String) As Boolean
 
         attachInvoiceToPdf = True
+        Dim input As InputStream = Nothing
+        Dim output As OutputStream = Nothing
         Try
 
             Dim pdfHandler As New io.konik.PdfHandler()
-            Dim input As InputStream = New FileInputStream(Quelle)
-            Dim output As OutputStream = New FileOutputStream(Ziel)
+            input = New FileInputStream(Quelle)
+            output = New FileOutputStream(Ziel)
             pdfHandler.appendInvoice(invoice, input, output)
+            output.close()
 
         Catch ex As Exception
             attachInvoiceToPdf = False
             WriteErrLog(ex, "ZugFeRD", "attachInvoiceToPdf")
+        Finally
+            If output IsNot Nothing Then output.close()
+            If input IsNot Nothing Then input.close()
         End Try
 
     End Function
