@@ -19,11 +19,11 @@ Imports Newtonsoft.Json
 Partial Public Class ServerClass
 
     Public Shared Sub altatecLoginStatistikFirmen3(ByVal iAnzahl As String, ByVal lALTATECNummer As String, ByVal sFB As String, ByVal iTage As Integer)
+        Dim RS As New ADODB.Recordset
+
+        Dim CON As New ADODB.Connection
+
         Try
-            Dim RS As New ADODB.Recordset
-
-            Dim CON As New ADODB.Connection
-
             CON.Open(mySQL_ConnString)
             RS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
@@ -62,6 +62,18 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecWriteLine("altatecLoginStatistikFirmen3 | " & getErr(ex), "drot", 15000, True, CStr(0), "", "", "altatecLoginStatistik", False, True, False, "", "", 0L)
+        Finally
+            Try
+                If RS.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                    If RS.EditMode <> ADODB.EditModeEnum.adEditNone Then RS.CancelUpdate()
+                    RS.Close()
+                End If
+            Catch
+            End Try
+            Try
+                If CON.State <> ADODB.ObjectStateEnum.adStateClosed Then CON.Close()
+            Catch
+            End Try
         End Try
     End Sub
 
