@@ -102,7 +102,7 @@ Public Class altatecAnwenderComboListe
         End Try
 
         Using conn As New MySqlConnection
-            ' Connection and query errors are swallowed and leave the list empty or partly filled.
+            ' Connection and query errors are shown to the user and leave the list empty or partly filled.
             Try
                 conn.ConnectionString = altatecClass.DB_ConnString
                 conn.Open()
@@ -119,6 +119,7 @@ Public Class altatecAnwenderComboListe
                 End While
 
             Catch ex As Exception
+                MessageBox.Show(ex.Message, Label, MessageBoxButton.OK, MessageBoxImage.Warning)
             End Try
         End Using
         ' A previous selection is restored only if that name is still among the active users.
