@@ -115,7 +115,7 @@ Partial Public Class altatecAnwenderComboBox
 
             _users.Clear()
 
-            Dim lstUser As ObservableCollection(Of altatecUser) = Nothing
+            Dim lstUser As New ObservableCollection(Of altatecUser)
             Try
                 Dim sBM As String = ""
                 Dim dbTabU As DataTable =
@@ -131,7 +131,7 @@ Partial Public Class altatecAnwenderComboBox
                     End If
                 Next
             Catch ex As Exception
-
+                System.Diagnostics.Debug.WriteLine(ex.ToString())
             End Try
 
             Users = lstUser
