@@ -46,4 +46,9 @@ Partial Public Class altatecButton
         RemoveHandler altatecRadButton.Click, AddressOf ButtonOnClick
     End Sub
 
+    Private Sub ButtonOnLoad(sender As Object, e As RoutedEventArgs) Handles altatecRadButton.Loaded
+        RemoveHandler altatecRadButton.Click, AddressOf ButtonOnClick
+        AddHandler altatecRadButton.Click, AddressOf ButtonOnClick
+    End Sub
+
 End Class
