@@ -115,6 +115,9 @@ Partial Public Class altatecExchangeSyncStart
                                                                          NullConverterZahl3(rs.Fields("Ue50").Value),
                                                                          NullConverterZahl3(rs.Fields("erledigt").Value),
                                                                          sTeamMailboxEmailAdress)
+                Else
+                    strSQL = "DELETE FROM s_exchange_sync_spooler WHERE Nummer=" & rs_spooler.Fields("Nummer").Value & ";"
+                    altatecClass.SQLExecute(strSQL, "", False)
                 End If
                 rs.Close()
                 conn_bestand.Close()
@@ -136,16 +139,20 @@ Partial Public Class altatecExchangeSyncStart
             Dim fFolder As New Microsoft.Exchange.WebServices.Data.FolderId(Microsoft.Exchange.WebServices.Data.WellKnownFolderName.Tasks, sTeamMailboxEmailAdress)
             Dim iview As New Microsoft.Exchange.WebServices.Data.ItemView(5000)
             Dim foundItems As FindItemsResults(Of Microsoft.Exchange.WebServices.Data.Item) = Nothing
-            foundItems = service.FindItems(fFolder, iview)
             Dim Counter As Long = 0
-            For Counter = 0 To foundItems.Count - 1
-                If foundItems.Items(Counter).Id.UniqueId = sOLID Then
-                    foundItems.Items(Counter).Delete(Microsoft.Exchange.WebServices.Data.DeleteMode.MoveToDeletedItems)
-                End If
-            Next
+            Do
+                foundItems = service.FindItems(fFolder, iview)
+                For Counter = 0 To foundItems.Count - 1
+                    If foundItems.Items(Counter).Id.UniqueId = sOLID Then
+                        foundItems.Items(Counter).Delete(Microsoft.Exchange.WebServices.Data.DeleteMode.MoveToDeletedItems)
+                    End If
+                Next
+                iview.Offset += foundItems.Items.Count
+            Loop While foundItems.MoreAvailable
         Catch ex As Exception
             If ex.Message <> "The specified object was not found in the store." Then
                 altatecClass.altatecWriteLine("AufgabenInOLDEL | " & altatecClass.getErr(ex), "drot", 15000, True, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0L) ' OK
+                Exit Sub
             End If
         End Try
         Try
@@ -270,6 +277,7 @@ Partial Public Class altatecExchangeSyncStart
                         Catch ex As Exception
                             If ex.Message <> "One or more recipients are invalid." Then
                                 altatecClass.altatecWriteLine("AufgabenAufgabeInOLAnlegenEdit(2) | " & altatecClass.getErr(ex), "drot", 15000, True, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0L)
+                                Exit Sub
                             End If
                         End Try
                         apt = folderItems.Items(iCounter)
@@ -284,6 +292,7 @@ Partial Public Class altatecExchangeSyncStart
             End If
         Catch ex As Exception
             altatecClass.altatecWriteLine("AufgabenAufgabeInOLAnlegenEdit | " & altatecClass.getErr(ex), "drot", 15000, True, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0L) ' OK
+            Exit Sub
         End Try
         Try
             altatecClass.SQLExecute("DELETE From s_exchange_sync_spooler Where Nummer=" + sSpoolerNummer + ";", "", False)
