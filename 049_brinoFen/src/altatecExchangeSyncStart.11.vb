@@ -130,6 +130,7 @@ Partial Public Class altatecExchangeSyncStart
             End If
 
         Catch ex As Exception
+            bError = True
             altatecClass.altatecWriteLine("SchreibeMailInKorrespondenz | " & getErr(ex), "drot", 15000, True, 0, "", sAnwender, "SchreibeMailInKorrespondenz", False, True, False, "", "", 0L)
         End Try
         Return bError
@@ -164,8 +165,9 @@ Partial Public Class altatecExchangeSyncStart
             connMySQL.Close()
             connMySQL.Dispose()
         Catch ex As Exception
-            ' If the lookup throws, the result stays False and the insert below is still
-            ' attempted.
+            ' If the lookup throws, the result is True, so the entry is neither recorded nor
+            ' imported on this run.
+            OLEntryIDVorhandenJN = True
             Dim sMeldung As String = ex.Message
         End Try
 
@@ -192,19 +194,12 @@ Partial Public Class altatecExchangeSyncStart
         Try
             service.Credentials = New WebCredentials(sEmailadresse, sPWD, sDomain)
 
-            service.Url = New Uri(sURL)
-
-            ' This call only checks that the URL and credentials reach the server. At most 10
-            ' folders are asked for, and the result is not used.
-            service.FindFolders(WellKnownFolderName.Root, New SearchFilter.IsGreaterThan(FolderSchema.TotalCount, 0), New FolderView(10))
-
         Catch ex As Exception
             getExchangesConnectionOK_JN = getErr(ex)
             Exit Function
         End Try
 
-        ' These settings are applied only after the probe above has succeeded, so the probe runs
-        ' without them.
+        ' These settings are applied before the probe below, so the probe runs with them.
         If bDefaultCredentials Then
             service.UseDefaultCredentials = True
         End If
@@ -220,6 +215,10 @@ Partial Public Class altatecExchangeSyncStart
             Else
                 service.Url = New Uri(sURL)
             End If
+
+            ' This call only checks that the URL and credentials reach the server. At most 10
+            ' folders are asked for, and the result is not used.
+            service.FindFolders(WellKnownFolderName.Root, New SearchFilter.IsGreaterThan(FolderSchema.TotalCount, 0), New FolderView(10))
         Catch ex As Exception
             getExchangesConnectionOK_JN = getErr(ex)
             Exit Function
