@@ -244,12 +244,14 @@ Partial Public Class altatecExchangeSyncStart
                             ' The .eml file is named after the correspondence number.
                             ' FileMode.Create overwrites an existing file of the same name.
                             Dim fi As New System.IO.FileStream(sPfad & sKorrNummer & ".eml", System.IO.FileMode.Create)
+                            Try
+                                sZeile = "1350"
+                                fi.Write(mc.Content, 0, mc.Content.Length)
 
-                            sZeile = "1350"
-                            fi.Write(mc.Content, 0, mc.Content.Length)
-
-                            sZeile = "1360"
-                            fi.Close()
+                                sZeile = "1360"
+                            Finally
+                                fi.Close()
+                            End Try
 
                             sZeile = "1370"
                             ' The .eml file is added to the list only if it was actually
@@ -336,9 +338,9 @@ Partial Public Class altatecExchangeSyncStart
 
         altatecClass.altatecWriteLine("altatecExchangeSync 'Gesendete Elemente' wurde gestartet!", "", 0, True, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)
 
+        Dim rs As New ADODB.Recordset
+        Dim conn As New ADODB.Connection()
         Try
-            Dim rs As New ADODB.Recordset
-            Dim conn As New ADODB.Connection()
 
             conn.Open(mySQL_ConnString, "", "", -1)
 
@@ -388,7 +390,7 @@ Partial Public Class altatecExchangeSyncStart
                     Try
                         ' An empty URL means the endpoint is found by Autodiscover, with
                         ' redirections passed through RedirectionUrlValidationCallback.
-                        If rs.Fields("URL").Value.Trim = "" Then
+                        If DBNullConverterString(rs.Fields("URL").Value).Trim = "" Then
                             service.AutodiscoverUrl(rs.Fields("Emailadresse").Value, AddressOf RedirectionUrlValidationCallback)
                         Else
                             service.Url = New Uri(rs.Fields("URL").Value)
@@ -428,6 +430,9 @@ Partial Public Class altatecExchangeSyncStart
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("EmailsGesendeteElemente_altatecExchangeSyncStarten(3) | " & altatecClass.getErr(ex), "drot", 15000, True, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)
+        Finally
+            If (rs.State And ADODB.ObjectStateEnum.adStateOpen) = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            If (conn.State And ADODB.ObjectStateEnum.adStateOpen) = ADODB.ObjectStateEnum.adStateOpen Then conn.Close()
         End Try
 
         altatecClass.altatecWriteLine("altatecExchangeSync 'Gesendete Elemente' wird beendet!", "", 1000, False, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)
