@@ -169,10 +169,11 @@ Partial Public Class altatecExchangeSyncStart
                             ' FileMode.Create overwrites an existing file of the same name. The
                             ' .eml is named after the correspondence number, so it is unique per
                             ' record.
-                            Dim dataInputStream As New FileStream(sKorrnummerPath & sKorrnummer & ".eml", FileMode.Create)
+                            Using dataInputStream As New FileStream(sKorrnummerPath & sKorrnummer & ".eml", FileMode.Create)
 
-                            dataInputStream.Write(ms.Content, 0, ms.Content.Length)
-                            dataInputStream.Close()
+                                dataInputStream.Write(ms.Content, 0, ms.Content.Length)
+                                dataInputStream.Close()
+                            End Using
 
                             If altatecClass.FileExists(sKorrnummerPath & sKorrnummer & ".eml") Then
                                 altatecClass.altatecWriteLine(" - Attachment: '" & sKorrnummer & ".eml'", "grau", 0, True, sKorrnummer, sUniqueId, sAnwender, "altatecExchangeSync", False, False, False, "", "", 0)
@@ -242,10 +243,11 @@ Partial Public Class altatecExchangeSyncStart
 
         '########################## StartWindow ##################################
 
+        Dim rs As New ADODB.Recordset
+        Dim cn As New ADODB.Connection
+
         Try
 
-            Dim rs As New ADODB.Recordset
-            Dim cn As New ADODB.Connection
 
             'Open a connection. 
             cn.Open(altatecClass.mySQL_ConnString)
@@ -353,6 +355,9 @@ Partial Public Class altatecExchangeSyncStart
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Adressen_altatecExchangeSyncStarten(3) | " & altatecClass.getErr(ex), "drot", 15000, True, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)
+        Finally
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
 
         altatecClass.altatecWriteLine("altatecExchangeSync 'Adressen' wird beendet!", "", 200, False, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)
@@ -365,10 +370,11 @@ Partial Public Class altatecExchangeSyncStart
     ''' </summary>
     Public Shared Sub AdressenNeueInOLAnlegenEditDEL(ByVal sAnwender As String, ByVal service As Microsoft.Exchange.WebServices.Data.ExchangeService, ByVal iExchangeVersion As Integer, ByVal bBilderAnlegen As Boolean, ByVal sTeamMailboxEmailAdress As String)
 
+        Dim rs As New ADODB.Recordset
+        Dim cn As New ADODB.Connection
+
         Try
 
-            Dim rs As New ADODB.Recordset
-            Dim cn As New ADODB.Connection
 
             'Open a connection. 
             cn.Open(altatecClass.mySQL_ConnString)
@@ -417,6 +423,9 @@ Partial Public Class altatecExchangeSyncStart
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("AdressenNeueInOLAnlegenEditDEL | " & altatecClass.getErr(ex), "drot", 15000, True, "0", "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
+        Finally
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
 
     End Sub
