@@ -75,8 +75,8 @@ Partial Class altatecExchangeSyncStart
 
             Dim CalendarId As New FolderId(WellKnownFolderName.Contacts, New Mailbox(sTeamMailboxEmailAdress))
 
-            ' One page of up to 5000 items is searched; a stored OL_GUID whose contact lies
-            ' outside this page is treated as not found and a new contact is created.
+            ' Items are searched in pages of up to 5000; a stored OL_GUID whose contact is not
+            ' found in any page is treated as not found and a new contact is created.
             Dim view As New ItemView(5000)
             Dim findResults As FindItemsResults(Of Item) = Nothing
             findResults = service.FindItems(CalendarId, view)
@@ -84,6 +84,7 @@ Partial Class altatecExchangeSyncStart
             Try
                 If altatecClass.NullConverter3(gRS1.Fields("OL_GUID").Value).Trim <> "" Then
                     Dim i1 As Long = 0
+                    Do
                     For i1 = 0 To findResults.Count - 1
                         If findResults.Items(i1).Id.UniqueId = gRS1.Fields("OL_GUID").Value Then
                             Dim item1 As Contact = findResults.Items(i1)
@@ -99,12 +100,17 @@ Partial Class altatecExchangeSyncStart
                             item1.Update(ConflictResolutionMode.AlwaysOverwrite)
                         End If
                     Next
+                    If b1 OrElse Not findResults.MoreAvailable Then Exit Do
+                    view.Offset += findResults.Items.Count
+                    findResults = service.FindItems(CalendarId, view)
+                    Loop
                 End If
 
             Catch ex As Exception
-                ' An error in the lookup or the update is caught here and nothing is logged. The
+                ' An error in the lookup or the update is caught and logged here. The
                 ' b1 rule above then decides whether a new contact is created.
                 Dim sErrorInfo = ex.Message
+                altatecClass.altatecWriteLine("AdresseInOLAnlegenEdit(1) | " & altatecClass.getErr(ex), "drot", 15000, True, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
             End Try
             If Not b1 Then
                 Try
@@ -157,7 +163,7 @@ Partial Class altatecExchangeSyncStart
 
             item1.JobTitle = altatecClass.NullConverter3(gRS1.Fields("Funktion").Value)
             ' Subject holds the contact person number taken from ASPASPNummer.
-            item1.Subject = gRS1.Fields("ASPASPNummer").Value
+            item1.Subject = altatecClass.NullConverter3(gRS1.Fields("ASPASPNummer").Value)
             item1.Body = Bem
 
             If altatecClass.NullConverter3(gRS1.Fields("SkypeAdresse").Value).Length > 0 Then
@@ -173,7 +179,7 @@ Partial Class altatecExchangeSyncStart
 
             ' FB1 and FB2 are joined and trimmed, then FB3 is appended after a space. Example:
             ' "Müller", "", "GmbH" gives "Müller GmbH".
-            If ((altatecClass.NullConverter3(gRS1.Fields("FB1").Value) & " " & altatecClass.NullConverter3(gRS1.Fields("FB2").Value)).Trim & " " & altatecClass.NullConverter3(gRS1.Fields("FB3").Value).Trim).Length > 0 Then
+            If ((altatecClass.NullConverter3(gRS1.Fields("FB1").Value) & " " & altatecClass.NullConverter3(gRS1.Fields("FB2").Value)).Trim & " " & altatecClass.NullConverter3(gRS1.Fields("FB3").Value).Trim).Trim.Length > 0 Then
                 item1.CompanyName = (altatecClass.NullConverter3(gRS1.Fields("FB1").Value) & " " & altatecClass.NullConverter3(gRS1.Fields("FB2").Value)).Trim & " " & altatecClass.NullConverter3(gRS1.Fields("FB3").Value).Trim
             End If
             If altatecClass.NullConverter3(gRS1.Fields("Abteilung").Value).Length > 0 Then
@@ -255,7 +261,7 @@ Partial Class altatecExchangeSyncStart
                     ' Ansprechpartner 0 is queried if ASPASPNummer cannot be parsed as a number.
                     Dim sImgFile = GetPic("SELECT ID, ModulNummer, Modul, Datei FROM `grafiken` WHERE Modul = 'ansprechpartner' And ModulNummer = " & nASPNummer & ";", System.IO.Path.GetTempPath(), sAnwender)
 
-                    ' With no stored picture, the first four characters of the upper-cased
+                    ' With no stored picture, the leading characters of the upper-cased
                     ' salutation choose male.bmp or female.bmp from UserHome\ICO under gWAVPfad;
                     ' any other salutation gets no picture.
                     If (sImgFile.Trim = "") Then
@@ -265,7 +271,7 @@ Partial Class altatecExchangeSyncStart
                         If Left(gRS1.Fields("Anrede").Value.ToString.ToUpper.Trim, 4) = "FRAU" Then
                             sImgFile = "female.bmp"
                         End If
-                        If Left(gRS1.Fields("Anrede").Value.ToString.ToUpper.Trim, 4) = "MR." Then
+                        If Left(gRS1.Fields("Anrede").Value.ToString.ToUpper.Trim, 3) = "MR." Then
                             sImgFile = "male.bmp"
                         End If
                         If Left(gRS1.Fields("Anrede").Value.ToString.ToUpper.Trim, 4) = "MRS." Then
@@ -329,6 +335,10 @@ Partial Class altatecExchangeSyncStart
                                 File.WriteAllBytes(localFilePath, ds.Tables(0).Rows(0).Item("Datei"))
                             Catch f As Exception
                             End Try
+                        Else
+                            If altatecClass.FileExists(localFilePath) Then
+                                File.Delete(localFilePath)
+                            End If
                         End If
                     End If
                 End Using
