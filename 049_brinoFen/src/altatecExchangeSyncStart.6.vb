@@ -63,13 +63,14 @@ Partial Public Class altatecExchangeSyncStart
                     Dim service As New ExchangeService(lExchangeVersion)
 
                     Try
-                        ' An exception here, or in the URL step below, leaves the whole Sub. The
-                        ' remaining users are not synchronised in this run.
+                        ' An exception here, or in the URL step below, skips this user. The
+                        ' remaining users are still synchronised in this run.
                         service.Credentials = New WebCredentials(NullConverter3(gRS1.Fields("Emailadresse").Value), Entschlüsseln(NullConverter3(gRS1.Fields("PWD").Value), 1), NullConverter3(gRS1.Fields("Domain").Value))
                     Catch ex As Exception
                         altatecWriteLine("Termine_altatecExchangeSyncStarten(1) | " & getErr(ex), "drot", 15000, True, "0", "", gRS1.Fields("Anwender").Value, "altatecExchangeSync", False, True, False, "", "", 0)
 
-                        Exit Sub
+                        gRS1.MoveNext()
+                        Continue While
                     End Try
 
                     ' Setting UseDefaultCredentials makes the service authenticate as the Windows
@@ -86,14 +87,15 @@ Partial Public Class altatecExchangeSyncStart
                     Try
                         ' With no URL configured, autodiscover is run for the user's own address,
                         ' even when a team mailbox is used.
-                        If gRS1.Fields("URL").Value.Trim = "" Then
+                        If DBNullConverterString(gRS1.Fields("URL").Value).Trim = "" Then
                             service.AutodiscoverUrl(gRS1.Fields("Emailadresse").Value, AddressOf RedirectionUrlValidationCallback)
                         Else
                             service.Url = New Uri(gRS1.Fields("URL").Value)
                         End If
                     Catch ex As Exception
                         altatecWriteLine("Termine_altatecExchangeSyncStarten(2) | " & getErr(ex), "drot", 15000, True, "0", "", gRS1.Fields("Anwender").Value, "altatecExchangeSync", False, True, False, "", "", 0)
-                        Exit Sub
+                        gRS1.MoveNext()
+                        Continue While
                     End Try
 
                     ' This value becomes the mailbox for every FolderId below. A team mailbox's
@@ -181,10 +183,10 @@ Partial Public Class altatecExchangeSyncStart
             End Try
         End If
 
+        Dim gRS1 As New ADODB.Recordset
+        Dim mySQL_gConn As New ADODB.Connection
         Try
 
-            Dim gRS1 As New ADODB.Recordset
-            Dim mySQL_gConn As New ADODB.Connection
             Dim sSQL As String = ""
 
             Dim folderId As FolderId = New FolderId(Microsoft.Exchange.WebServices.Data.WellKnownFolderName.Calendar, sTeamMailboxEmailAdress)
@@ -331,6 +333,8 @@ Partial Public Class altatecExchangeSyncStart
 
         Catch ex As Exception
             altatecWriteLine("TermineNeueInALTATECAnlegenEditDEL(3) | " & getErr(ex), "drot", 15000, True, "0", "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
+            If (gRS1.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then gRS1.Close()
+            If (mySQL_gConn.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mySQL_gConn.Close()
             Exit Sub
         End Try
 
