@@ -44,9 +44,8 @@ Partial Public Class altatecExchangeSyncStart
             altatecSET_TP.Instance.sBemerkung = sBody
             altatecSET_TP.Instance.sOrt = sLocation
             altatecSET_TP.Instance.sKategorie = "1"
-            ' This only ever sets the flag to True; otherwise bHervorhebenJN keeps whatever the
-            ' shared instance held before.
-            If sImportance = "2" Then altatecSET_TP.Instance.bHervorhebenJN = True
+            ' The flag is True only for high importance ("2") and is set on every call.
+            altatecSET_TP.Instance.bHervorhebenJN = (sImportance = "2")
 
             altatecSET_TP.Instance.bErinnern = bIsReminderSet
             If bIsReminderSet = True Then
@@ -113,11 +112,11 @@ Partial Public Class altatecExchangeSyncStart
     ''' rest wait for a later run. Any error aborts the remaining passes and is logged.
     ''' </summary>
     Public Shared Sub TermineNeueInOLAnlegenEditDEL(sAnwender As String, service As ExchangeService, iExchangeVersion As Integer, sTeamMailboxEmailAdress As String, bLoeschen As Boolean)
+        Dim rs1 As New Recordset
+        Dim rs2 As New Recordset
+        Dim cn1 As New Connection
+        Dim cn2 As New Connection
         Try
-            Dim rs1 As New Recordset
-            Dim rs2 As New Recordset
-            Dim cn1 As New Connection
-            Dim cn2 As New Connection
             Dim sSQL As String
 
 
@@ -217,6 +216,11 @@ Partial Public Class altatecExchangeSyncStart
 
         Catch ex As Exception
             altatecWriteLine("TermineNeueInOLAnlegenEditDEL | " & getErr(ex), "drot", 15000, True, 0, "", sAnwender, "altatecExchangeSync")
+        Finally
+            If (rs2.State And CInt(ObjectStateEnum.adStateOpen)) <> 0 Then rs2.Close()
+            If (rs1.State And CInt(ObjectStateEnum.adStateOpen)) <> 0 Then rs1.Close()
+            If (cn2.State And CInt(ObjectStateEnum.adStateOpen)) <> 0 Then cn2.Close()
+            If (cn1.State And CInt(ObjectStateEnum.adStateOpen)) <> 0 Then cn1.Close()
         End Try
     End Sub
 
