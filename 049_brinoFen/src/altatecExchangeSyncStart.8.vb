@@ -135,9 +135,9 @@ Partial Public Class altatecExchangeSyncStart
 
         altatecWriteLine("altatecExchangeSync 'Wiedervorlagen' wurde gestartet!", , , , , , , "altatecExchangeSync")
 
+        Dim Recordset As New ADODB.Recordset
+        Dim Connection As New ADODB.Connection
         Try
-            Dim Recordset As New ADODB.Recordset
-            Dim Connection As New ADODB.Connection
             Connection.Open(mySQL_ConnString)
             Dim mySQL As String = "" & _
                                   "SELECT Nummer, " & _
@@ -174,7 +174,8 @@ Partial Public Class altatecExchangeSyncStart
                         service.Credentials = New Microsoft.Exchange.WebServices.Data.WebCredentials(NullConverter3(Recordset.Fields("Emailadresse").Value), Entschlüsseln(NullConverter3(Recordset.Fields("PWD").Value), 1), NullConverter3(Recordset.Fields("Domain").Value))
                     Catch ex As Exception
                         altatecWriteLine("Aufgaben_altatecExchangeSyncStarten(1) | " & getErr(ex), "drot", 15000, True, , "", Recordset.Fields("Anwender").Value, "altatecExchangeSync")
-                        Exit Sub
+                        Recordset.MoveNext()
+                        Continue Do
                     End Try
                     If Recordset.Fields("DefaultCredentials").Value = True Then service.UseDefaultCredentials = True
                     If Recordset.Fields("Trace").Value = True Then
@@ -189,7 +190,8 @@ Partial Public Class altatecExchangeSyncStart
                         End If
                     Catch ex As Exception
                         altatecWriteLine("Aufgaben_altatecExchangeSyncStarten(2) | " & getErr(ex), "drot", 15000, True, , "", Recordset.Fields("Anwender").Value, "altatecExchangeSync")
-                        Exit Sub
+                        Recordset.MoveNext()
+                        Continue Do
                     End Try
 
 
@@ -213,6 +215,9 @@ Partial Public Class altatecExchangeSyncStart
             Connection.Close()
         Catch ex As Exception
             altatecWriteLine("Aufgaben_altatecExchangeSyncStarten(3) | " & getErr(ex), "drot", 15000, True, , "", , "altatecExchangeSync")
+        Finally
+            If Recordset.State <> ObjectStateEnum.adStateClosed Then Recordset.Close()
+            If Connection.State <> ObjectStateEnum.adStateClosed Then Connection.Close()
         End Try
 
         altatecWriteLine("altatecExchangeSync 'Wiedervorlagen' wird beendet!", , 200, False, , , , "altatecExchangeSync")
