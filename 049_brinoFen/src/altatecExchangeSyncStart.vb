@@ -226,6 +226,7 @@ Partial Public Class altatecExchangeSyncStart
 
             Catch ex As Exception
                 altatecWriteLine("midano_ImportOrdner (4) | " + getErr(ex), "drot", 15000, True, CStr(0), "", sUsername, "altatecExchangeSync", False, True, False, "", "", 0L)
+                Exit Sub
             End Try
 
             Dim RS As New ADODB.Recordset
@@ -286,7 +287,7 @@ Partial Public Class altatecExchangeSyncStart
 
                     RS2.Open(sSQL, CN, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 
-                    If RS2.RecordCount <> 0 Then
+                    If RS2.EOF = False Then
 
                         altatecWriteLine(" Email (" & lCount & ") '" & Left(DBNullConverterString(RS2.Fields("Betreff").Value), 50) &
                                       "' wird von altatec nach Outlook übertragen...",
@@ -318,6 +319,9 @@ Partial Public Class altatecExchangeSyncStart
 
             Catch ex As Exception
                 altatecWriteLine("midano_ImportOrdner (Lauf 1) | " + getErr(ex), "drot", 15000, True, CStr(0), "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0L)
+                If RS2.State <> ADODB.ObjectStateEnum.adStateClosed Then RS2.Close()
+                If RS.State <> ADODB.ObjectStateEnum.adStateClosed Then RS.Close()
+                If CN.State <> ADODB.ObjectStateEnum.adStateClosed Then CN.Close()
             End Try
 
             Try
