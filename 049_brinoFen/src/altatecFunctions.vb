@@ -42,10 +42,10 @@ Public Class WGS84Point
         Dim LngA As Double = p_Pointlongitude
         Dim LatB As Double = 0
         Dim LngB As Double = 0
-        ' Example: a 10 km radius gives 10 / 111.136 ≈ 0.090° of latitude and 10 / 71.426 ≈ 0.140°
-        ' of longitude.
+        ' Example: a 10 km radius gives 10 / 111.136 ≈ 0.090° of latitude and at least 10 / 71.426
+        ' ≈ 0.140° of longitude, widened where a degree of longitude is shorter at high latitudes.
         LatB = p_Radius / WGS84_FACTOR_LAT
-        LngB = p_Radius / WGS84_FACTOR_LNG
+        LngB = p_Radius / Math.Min(WGS84_FACTOR_LNG, WGS84_FACTOR_LAT * Math.Cos(toRadian(LatA)))
 
         Dim p_from_latitude As Double = 0
         Dim p_from_longitude As Double = 0
@@ -105,6 +105,8 @@ Public Class WGS84Point
                 rs.MoveNext()
             Next
         End If
+        rs.Close()
+        cnn.Close()
 
         ' The searched code is always listed, even if it has no row in the box. Contains is a
         ' substring test, so a code found inside a longer listed code counts as present, and an
@@ -145,6 +147,8 @@ Public Class WGS84Point
             dLatitude = DBNullConverterDouble(rs.Fields.Item("LATITUDE").Value.ToString.Replace(".", ","))
             dLongitude = DBNullConverterDouble(rs.Fields.Item("LONGITUDE").Value.ToString.Replace(".", ","))
         End If
+        rs.Close()
+        cnn.Close()
         ' A pair of zeros is treated as "no coordinates", covering both a missing row and stored
         ' zero values.
         If dLatitude = 0 And dLongitude = 0 Then
