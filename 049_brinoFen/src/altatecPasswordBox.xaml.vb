@@ -30,7 +30,7 @@ Partial Public Class altatecPasswordBox
         End Get
         Set(value As PasswordBox)
             altatecTextfeld = value
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("altatecTextfeld"))
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("PasswortFeld"))
         End Set
     End Property
 
@@ -197,23 +197,23 @@ Partial Public Class altatecPasswordBox
     End Property
 
     ''' <summary>
-    ''' Unlike the TextBoxBackground setter, this writes the inner field's Foreground directly and
+    ''' Unlike the TextBoxBackground setter, this writes the inner field's Background directly and
     ''' leaves TextBoxBackgroundProperty unchanged. GetBackgroundColor therefore still reflects the
     ''' stored property, not the argument.
     ''' </summary>
     Sub SetBackgroundColor(back As altatecBackground)
         Select Case back
             Case altatecBackground.Blau
-                altatecTextfeld.Foreground = altatecStyles.Blau
+                altatecTextfeld.Background = altatecStyles.Blau
 
             Case altatecBackground.Gelb
-                altatecTextfeld.Foreground = altatecStyles.Gelb
+                altatecTextfeld.Background = altatecStyles.Gelb
 
             Case altatecBackground.Grau
-                altatecTextfeld.Foreground = altatecStyles.Grau
+                altatecTextfeld.Background = altatecStyles.Grau
 
             Case Else
-                altatecTextfeld.Foreground = altatecStyles.Weiss
+                altatecTextfeld.Background = altatecStyles.Weiss
         End Select
 
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("GetBackgroundColor"))
