@@ -14,10 +14,10 @@ Public Class altatecSET_BB
     Public sBemerkung As String = ""
     Public sSicherheitsStufe As String = "2"
     ''' <summary>
-    ''' This is set once, when the shared instance is created. The reset after a save leaves it
-    ''' unchanged.
+    ''' This is empty unless set. The current time is used when it is empty, and the reset after a
+    ''' save clears it.
     ''' </summary>
-    Public sUhrzeit As String = Now()
+    Public sUhrzeit As String = ""
     Public sProjektnummer As String = ""
     Public sBesucht_Am As String = ""
 
@@ -85,13 +85,13 @@ Public Class altatecSET_BB
             sBetreff = Left(Replace(sBemerkung, vbCrLf, " "), 200)
         End If
 
-        ' The number is drawn before the insert. It is therefore returned even if the insert fails
-        ' and the error is only logged.
+        ' The number is drawn before the insert. If the insert fails, the error is logged and "0"
+        ' is returned.
         RunSaveBB = getZählerID("besuchsbericht", "")
 
+        Dim rec As New Recordset
+        Dim myConn As New Connection
         Try
-            Dim rec As New Recordset
-            Dim myConn As New Connection
             Dim mySQL As String = ""
             myConn.Open(mySQL_ConnString)
             mySQL = "SELECT * from besuchsbericht Where Nummer=-1;"
@@ -123,6 +123,13 @@ Public Class altatecSET_BB
 
         Catch ex As Exception
             WriteErrLog(ex, "RunSaveBB", "")
+            RunSaveBB = "0"
+        Finally
+            If rec.State <> ObjectStateEnum.adStateClosed Then
+                If rec.EditMode <> EditModeEnum.adEditNone Then rec.CancelUpdate()
+                rec.Close()
+            End If
+            If myConn.State <> ObjectStateEnum.adStateClosed Then myConn.Close()
         End Try
 
 
@@ -137,6 +144,7 @@ Public Class altatecSET_BB
         sBesucht_Am = ""
         sBemerkung = ""
         sProjektnummer = ""
+        sUhrzeit = ""
 
     End Function
 
