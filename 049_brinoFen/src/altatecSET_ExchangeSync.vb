@@ -85,8 +85,9 @@ Public Function RunSaveExchangeSync() As String
     ' Nummer is not in the list, so the insert supplies no value for that column.
     SQLExecute(MakeInsertString("s_exchange_sync", sSQL1), "", False)
     ' Runs after the statement is executed, so the values written are the ones set by the caller.
+    Dim sResult As String = sNummer
     Clear()
-    Return sNummer
+    Return sResult
 End Function
 
 Public Function RunUpdateExchangeSync() As String
@@ -123,8 +124,9 @@ Public Function RunUpdateExchangeSync() As String
     ' The row is matched on Nummer, so sNummer must be set before calling or no intended row is
     ' targeted.
     SQLExecute(MakeUpdateString("s_exchange_sync", sSQL1, "Nummer", sNummer), "", False)
+    Dim sResult As String = sNummer
     Clear()
-    Return sNummer
+    Return sResult
 End Function
 
 Public Sub New()
