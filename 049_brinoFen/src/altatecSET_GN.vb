@@ -12,10 +12,9 @@ Public Class altatecSET_GN
     Public sBetreff As String = ""
     Public sSicherheitsStufe As String = "2"
     ''' <summary>
-    ''' This is set once, when the shared instance is created. The reset after a save leaves it
-    ''' unchanged.
+    ''' When empty or not a date, the time of the save is used. The reset after a save empties it.
     ''' </summary>
-    Public sUhrzeit As String = Now()
+    Public sUhrzeit As String = ""
     Public sASP As String = ""
     Public sArtDesAnrufs As String = ""
     Public sBemerkung As String = ""
@@ -81,13 +80,15 @@ Public Class altatecSET_GN
             sBetreff = Left(Replace(sBemerkung, vbCrLf, " "), 200)
         End If
 
-        ' The number is drawn before the insert. It is therefore returned even if the insert fails
-        ' and the error is only logged.
+        ' The number is drawn before the insert. If the insert fails, the error is logged and
+        ' "0" is returned.
         RunSaveGN = getZählerID("g_notizen", "")
 
+        Dim rec As Recordset = Nothing
+        Dim myConn As Connection = Nothing
         Try
-            Dim rec As New Recordset
-            Dim myConn As New Connection
+            rec = New Recordset
+            myConn = New Connection
             Dim mySQL As String = ""
             myConn.Open(mySQL_ConnString)
             ' The filter Nummer=-1 is meant to match no rows, because the recordset only serves to
@@ -117,7 +118,16 @@ Public Class altatecSET_GN
             myConn.Close()
 
         Catch ex As Exception
+            RunSaveGN = "0"
             WriteErrLog(ex, "RunSaveGN", "")
+        Finally
+            If rec IsNot Nothing AndAlso (rec.State And ObjectStateEnum.adStateOpen) <> 0 Then
+                If rec.EditMode <> EditModeEnum.adEditNone Then rec.CancelUpdate()
+                rec.Close()
+            End If
+            If myConn IsNot Nothing AndAlso (myConn.State And ObjectStateEnum.adStateOpen) <> 0 Then
+                myConn.Close()
+            End If
         End Try
 
 
@@ -126,6 +136,7 @@ Public Class altatecSET_GN
         sAnwender = ""
         sBetreff = ""
         sSicherheitsStufe = "2"
+        sUhrzeit = ""
         sASP = ""
         sArtDesAnrufs = ""
         sBemerkung = ""
