@@ -71,6 +71,7 @@ Public Class altatecSET_GRP
         lGruppennummer = 0
         sGruppenname = ""
         sGruppennameE = ""
+        sName1 = ""
 
 
     End Function
