@@ -22,8 +22,8 @@ Public Class altatecSET_InfoDBDatei
         Dim sDateiName As String = ""
         Dim sDateiPfadComplete As String = ""
 
-        ' The number is drawn before the checks, so it is used up and returned even when the copy
-        ' or insert fails.
+        ' The number is drawn before the checks, so it is used up even when the copy fails and
+        ' returned even when the insert fails.
         Dim sNewNummer As String = getZählerID("InfoDBDatei")
 
         Try
@@ -48,6 +48,7 @@ Public Class altatecSET_InfoDBDatei
                 FileCopy(sQuellDatei, sDateiPfadComplete)
             Catch ex As Exception
                 MsgBox2(getErr(ex), MessageBoxButton.OK, "RunSaveDokument-1", MessageBoxImage.Information)
+                Return ""
             End Try
 
             ' Datei takes the part after the last backslash, "IDB12_plan.pdf".
