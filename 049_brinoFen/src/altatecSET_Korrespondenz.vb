@@ -72,10 +72,10 @@ Public Class altatecSET_Korrespondenz
         Dim sNewNummer As String = ""
 
         ' This check runs before trimming. Nothing compares equal to "" here, but a value of only
-        ' blanks passes. The early return skips the reset at the end, so all fields keep their
-        ' values.
+        ' blanks passes. The early exit still goes through the reset at the end.
         If sALTATECNummer = "0" Or sALTATECNummer = "" Then
-            Return "-1"
+            sNewNummer = "-1"
+            GoTo ResetFields
         End If
 
         ' Nothing becomes "" so that Trim and Left below never see a null string.
@@ -247,7 +247,7 @@ Public Class altatecSET_Korrespondenz
                 & "255" _
                 ,"J" & C _
                 & "EMAIL_HTML_JN" & C _
-                & "-1" & C _
+                & CInt(bHTML_JN) & C _
                 & "" _
                 ,"J" & C _
                 & "UnGelesenJN" & C _
@@ -420,7 +420,7 @@ Public Class altatecSET_Korrespondenz
 
             sValues(34) = "J" & C _
                 & "EMAIL_HTML_JN" & C _
-                & "-1" & C _
+                & CInt(bHTML_JN) & C _
                 & ""
 
             sValues(35) = "J" & C _
@@ -481,8 +481,8 @@ Public Class altatecSET_Korrespondenz
 
         End If
 
-        ' This resets the shared instance for the next caller. sProjektnummer and lAspNr are not
-        ' reset and carry over to the next call.
+        ' This resets the shared instance for the next caller.
+ResetFields:
         sNummer = ""
         sALTATECNummer = ""
         sBetreff = ""
@@ -516,6 +516,8 @@ Public Class altatecSET_Korrespondenz
         sAnwender_Telefax = ""
         sAnwender_Zeichen = ""
         sSpamPrio = 0
+        sProjektnummer = ""
+        lAspNr = -1
         bHTML_JN = False
 
         ' This is also returned when both inserts failed, so the value alone does not show
