@@ -63,7 +63,7 @@ Public Class altatecSET_TP
     ''' <summary>
     ''' Inserts a new appointment when lTerminPrimaryNummer is 0, otherwise updates the row whose
     ''' Nummer equals it. Returns the number used, or "0" if tidying failed before a number was
-    ''' obtained.
+    ''' obtained or the statement could not be built or executed.
     ''' </summary>
     Function RunSaveTP() As String
 
@@ -132,7 +132,11 @@ Public Class altatecSET_TP
             Else
                 sTaetigkeit = sTaetigkeit.Trim
             End If
-            sLOG = sLOG.Trim
+            If sLOG Is Nothing Then
+                sLOG = ""
+            Else
+                sLOG = sLOG.Trim
+            End If
 
             If sAngelegtVon Is Nothing Then
                 sAngelegtVon = ""
@@ -264,7 +268,8 @@ Public Class altatecSET_TP
             WriteErrLog(ex, "RunSaveTP", "sFeld Intialisierung")
         End Try
 
-        ' Each stage runs in its own Try, so an error is logged and the next stage still runs.
+        ' Each stage runs in its own Try; an error building or executing the statement is logged
+        ' and ends the save with "0", leaving the entered fields in place.
         Try
 
 
@@ -276,14 +281,16 @@ Public Class altatecSET_TP
 
         Catch ex As Exception
             WriteErrLog(ex, "RunSaveTP/makeInsertString", "lTerminPrimaryNummer=" & lTerminPrimaryNummer)
+            Return "0"
         End Try
 
         Try
 
-            SQLExecute(sqlString, "", False)
+            If SQLExecute(sqlString, "", False) <> "" Then Return "0"
 
         Catch ex As Exception
             WriteErrLog(ex, "RunSaveTP/SQLExecute", "")
+            Return "0"
         End Try
 
 
