@@ -39,7 +39,7 @@ Public Class altatecSET_ZE
 
     ''' <summary>
     ''' Always inserts a new row and never updates. Returns the number drawn from the Zeiterfassung
-    ''' counter, or "0" if drawing it failed.
+    ''' counter, or "0" if drawing it or the insert failed.
     ''' </summary>
     Function RunSaveZE() As String
 
@@ -126,10 +126,11 @@ Public Class altatecSET_ZE
         End Try
 
         Try
-            SQLExecute(sqlString, "", False)
+            If SQLExecute(sqlString, "", False) <> "" Then Return "0"
 
         Catch ex As Exception
             WriteErrLog(ex, "RunSaveZE 3", "")
+            Return "0"
         End Try
 
         ' iArt returns to myArt.manuell, its declared default, so a following entry counts as
