@@ -44,8 +44,8 @@ Partial Public Class altatecTextbox
         End Get
         Set(ByVal value As TextBox)
             altatecTextfeld = value
-            ' The notification carries the name "altatecTextfeld", not "TextFeld".
-            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("altatecTextfeld"))
+            ' The notification carries the name "TextFeld".
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("TextFeld"))
         End Set
     End Property
 #End Region
@@ -229,26 +229,27 @@ Partial Public Class altatecTextbox
     End Property
 
     ''' <summary>
-    ''' back is not stored in TextBoxBackground. The notification below makes bound readers re-run
-    ''' GetBackgroundColor, which sets IsReadOnly again from the stored TextBoxBackground rather
-    ''' than from back.
+    ''' back is stored in TextBoxBackground. The notification below makes bound readers re-run
+    ''' GetBackgroundColor, which sets IsReadOnly again from the stored TextBoxBackground, now
+    ''' equal to back.
     ''' </summary>
     Public Sub SetBackgroundColor(back As altatecBackground)
         Select Case back
             Case altatecBackground.Blau
                 Me.altatecTextfeld.IsReadOnly = False
-                Me.altatecTextfeld.Foreground = altatecStyles.Blau
+                Me.altatecTextfeld.Background = altatecStyles.Blau
             Case altatecBackground.Gelb
                 Me.altatecTextfeld.IsReadOnly = False
-                Me.altatecTextfeld.Foreground = altatecStyles.Gelb
+                Me.altatecTextfeld.Background = altatecStyles.Gelb
             Case altatecBackground.Grau
                 Me.altatecTextfeld.IsReadOnly = True
-                Me.altatecTextfeld.Foreground = altatecStyles.Grau
+                Me.altatecTextfeld.Background = altatecStyles.Grau
             Case Else
                 'altatecBackground.Weiss
                 Me.altatecTextfeld.IsReadOnly = False
-                Me.altatecTextfeld.Foreground = altatecStyles.Weiss
+                Me.altatecTextfeld.Background = altatecStyles.Weiss
         End Select
+        SetValue(TextBoxBackgroundProperty, back)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("GetBackgroundColor"))
     End Sub
 #End Region
@@ -305,7 +306,7 @@ Partial Public Class altatecTextbox
 
                     ElseIf Me.TextFormat = TextFormatTypes.Email Then
                     ElseIf Me.TextFormat = TextFormatTypes.WWW Then
-                        If Not Me.altatecTextfeld.Text.Contains("http://") And Not Me.altatecTextfeld.Text.Contains("https://") Then Me.altatecTextfeld.Text = "http://" & Me.altatecTextfeld.Text
+                        If Me.altatecTextfeld.Text.IndexOf("http://", StringComparison.OrdinalIgnoreCase) < 0 AndAlso Me.altatecTextfeld.Text.IndexOf("https://", StringComparison.OrdinalIgnoreCase) < 0 AndAlso Not "http://".StartsWith(Me.altatecTextfeld.Text, StringComparison.OrdinalIgnoreCase) AndAlso Not "https://".StartsWith(Me.altatecTextfeld.Text, StringComparison.OrdinalIgnoreCase) Then Me.altatecTextfeld.Text = "http://" & Me.altatecTextfeld.Text
                     ElseIf Me.TextFormat = TextFormatTypes.Datum Then
 
                     ElseIf Me.TextFormat = TextFormatTypes.Keine Then
