@@ -390,6 +390,10 @@ Public Class altatecSET_ASP
         sFunktion = ""
         sAbteilung = ""
         sTitel = ""
+        sTelefonPrivat = ""
+        sGeburtstag = ""
+        sGeaendetAm = ""
+        sUe50 = ""
 
 
         Return sZähler
@@ -514,9 +518,7 @@ Public Class altatecSET_Ticket
 
         Try
 
-            Dim myConnection As MySqlConnection
-
-            myConnection = New MySqlConnection() With {.ConnectionString = DB_ConnString}
+            Using myConnection As New MySqlConnection() With {.ConnectionString = DB_ConnString}
             myConnection.Open()
             Using myCommand As MySqlCommand = New MySqlCommand(sSQL, myConnection)
                 ' A timeout of 0 lets the command wait without limit.
@@ -553,6 +555,7 @@ Public Class altatecSET_Ticket
 
             myConnection.Close()
             myConnection.Dispose()
+            End Using
 
         Catch ex As Exception
 
