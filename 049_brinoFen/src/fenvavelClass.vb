@@ -144,9 +144,9 @@ Partial Public Class FENVAVEL
 
     Public Shared Sub NAVKundendatenHolen(ByVal sSQL_ConnString As String)
         altatecWriteLine("Hole Kundendaten aus NAV...", "grau")
+        Dim rsNAV As New ADODB.Recordset
+        Dim cnNAV As New ADODB.Connection
         Try
-            Dim rsNAV As New ADODB.Recordset
-            Dim cnNAV As New ADODB.Connection
             Dim sSQL As String = ""
             Dim sNAV_Kundennummer As String = ""
 
@@ -198,6 +198,9 @@ Partial Public Class FENVAVEL
             cnNAV.Close()
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True)
+        Finally
+            If rsNAV.State = ADODB.ObjectStateEnum.adStateOpen Then rsNAV.Close()
+            If cnNAV.State = ADODB.ObjectStateEnum.adStateOpen Then cnNAV.Close()
         End Try
     End Sub
 
@@ -355,11 +358,11 @@ Partial Public Class FENVAVEL
     ''' goes into the UPDATE unquoted, so it must be numeric.
     ''' </summary>
     Public Shared Sub FENVAVEL_AG_Zuordnung2(ByVal sSQL As String, ByVal sAG As String)
+        Dim rs As New ADODB.Recordset
+        Dim cn As New ADODB.Connection
         Try
             Dim start As String = Now.ToString
 
-            Dim rs As New ADODB.Recordset
-            Dim cn As New ADODB.Connection
 
             cn.Open(mySQL_ConnString)
 
@@ -386,6 +389,9 @@ Partial Public Class FENVAVEL
         Catch ex As Exception
             ' Group and query are logged so the failing configuration row can be found.
             altatecWriteLine(getErr(ex) & vbNewLine & "sAG: " & sAG & vbNewLine & "sSQL: " & sSQL, "rot", 6000, True)
+        Finally
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
     End Sub
 
@@ -422,7 +428,7 @@ Partial Public Class FENVAVEL
             cn.Open(mySQL_ConnString)
 
             If sSQL.Trim = "" Then
-                sSQL = "SELECT ALTATECNummer, Lieferantennummer FROM adressen WHERE (Lieferantennummer IS NOT NULL OR Lieferantennummer <> 0);"
+                sSQL = "SELECT ALTATECNummer, Lieferantennummer FROM adressen WHERE (Lieferantennummer IS NOT NULL AND Lieferantennummer <> 0);"
             End If
 
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
