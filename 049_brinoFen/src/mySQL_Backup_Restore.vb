@@ -217,7 +217,7 @@ Module mySQL_Backup_Restore
 
             If getREG("mysql_dump_command_string_copy_to_clipboard", "0") = "1" Then
                 System.Windows.Clipboard.Clear()
-                System.Windows.Clipboard.SetText(sPfad & "mysqldump.exe " & sCommand)
+                System.Windows.Clipboard.SetText(Environ("COMSPEC") & " " & sCommand)
 
             End If
 
@@ -278,8 +278,8 @@ Module mySQL_Backup_Restore
 
 
         Else
-            altatecWriteLine("Fehler! Vermutlich keine Schreibrechte im Ziel ('" & sMysqlVariablen & "')!", "rot", 6000, True, 0, "", "", "mySQLBackup", False, True, False, "", "", sSpoolerID)
-            SicherungsMeldungSenden("Vermutlich keine Schreibrechte im Ziel ('" & sMysqlVariablen & "')!" & vbNewLine & vbNewLine & "Sicherungsauftrag: '" & sBezeichnung & "'", sAnwender_fuer_WVBenachrichtigung, sEmail_fuer_Benachrichtigung, sEmail_fuer_Benachrichtigung_Cc, sSpoolerID, "Fehler bei der altatec-Datensicherung!", True)
+            altatecWriteLine("Fehler! Vermutlich keine Schreibrechte im Ziel ('" & sSicherungsDatei & "')!", "rot", 6000, True, 0, "", "", "mySQLBackup", False, True, False, "", "", sSpoolerID)
+            SicherungsMeldungSenden("Vermutlich keine Schreibrechte im Ziel ('" & sSicherungsDatei & "')!" & vbNewLine & vbNewLine & "Sicherungsauftrag: '" & sBezeichnung & "'", sAnwender_fuer_WVBenachrichtigung, sEmail_fuer_Benachrichtigung, sEmail_fuer_Benachrichtigung_Cc, sSpoolerID, "Fehler bei der altatec-Datensicherung!", True)
         End If
 
         Try
@@ -389,7 +389,7 @@ Module mySQL_Backup_Restore
                 altatecWriteLine("Starte Rücksicherung von '" & sSicherungsDatei & "' nach '" & sDB_Datenbank & "'!", "weiss", 0, True, 0, "", "", "mySQLRestore", False, True, False, "", "", sSpoolerID)
 
                 Dim proString As String
-                proString = String.Format("server={0};user id={1}; password={2}; port={3}; pooling=false; Connect Timeout=1000;", sDB_Server, sDB_User, Entschlüsseln(sDB_PWD, 1), sDB_Port)
+                proString = String.Format("server={0};user id={1}; password={2}; port={3}; pooling=false; Connect Timeout=1000;", sDB_Server, sDB_User, If(bPWDEntschluesselnJN, Entschlüsseln(sDB_PWD, 1), sDB_PWD), sDB_Port)
 
                 Try
                     ' A failed drop, e.g. when the database does not exist, is ignored. Backticks
