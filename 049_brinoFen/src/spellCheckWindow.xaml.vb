@@ -339,8 +339,9 @@ Partial Public Class spellCheckWindow
             Dim fromIndex1 As Integer = txtSpelling.CaretIndex
             If Not htmlRangeHandler Is Nothing Then
                 txtSpelling.Text = htmlRangeHandler.ReplaceAll(txtSpelling.Text, txtSpelling.SelectedText, ListviewFehlerliste.SelectedValue)
-            Else
-                txtSpelling.Text = txtSpelling.Text.Replace(txtSpelling.SelectedText, CType(ListviewFehlerliste.SelectedValue, String))
+            ElseIf txtSpelling.SelectedText.Length > 0 Then
+                Dim ersatz As String = CType(ListviewFehlerliste.SelectedValue, String)
+                txtSpelling.Text = System.Text.RegularExpressions.Regex.Replace(txtSpelling.Text, "\b" & System.Text.RegularExpressions.Regex.Escape(txtSpelling.SelectedText) & "\b", Function(m As System.Text.RegularExpressions.Match) ersatz)
             End If
 
             'Gehe zum nächsten Fehler
