@@ -15,7 +15,7 @@ Module modGlobal
     Public Const MySQLODBCVersionDriver As String = "MySQL ODBC 5.1 Driver"
 
     Public eReg As New IO.eRegistry
+    Public eDB As New cyveDor.Database.eDatenbank
     Public ePath As New cyveDor.Database.ePfade(String.Empty, eDB)
     Public eKonfig As New cyveDor.eConfig
-    Public eDB As New cyveDor.Database.eDatenbank
 End Module
