@@ -76,9 +76,10 @@ Public Class MainWindow
                 brinoFen.altatecClass.MsgBox2("Konnte Verzeichnis '" & sVERZEICHNIS & "' nicht finden. Bitte Stellen Sie den Pfad in den Einstellungen ein.", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, System.Windows.MessageBoxOptions.None)
             End If
         Catch ex As Exception
-            ' Any failure while setting up the watcher leaves the tool without one, and no message
+            ' Any failure while setting up the watcher leaves the tool without one, and a message
             ' is shown.
             Dim msg As String = ex.Message
+            brinoFen.altatecClass.MsgBox2("Das Verzeichnis '" & sVERZEICHNIS & "' konnte nicht überwacht werden: " & msg, MessageBoxButton.OK, "Achtung!", MessageBoxImage.Warning, System.Windows.MessageBoxOptions.None)
         End Try
     End Sub
 
@@ -140,6 +141,10 @@ Public Class MainWindow
     ''' the window, then rebuilds the list.
     ''' </summary>
     Public Sub DSneu(ByVal source As Object, ByVal e As System.IO.FileSystemEventArgs)
+        If Not Dispatcher.CheckAccess() Then
+            Dispatcher.Invoke(New Action(Sub() DSneu(source, e)))
+            Return
+        End If
         ' Waits 200 ms before using the new file, because the watcher can signal before the
         ' writing program has finished.
         System.Threading.Thread.Sleep(200)
@@ -246,9 +251,9 @@ Public Class MainWindow
                                 End If
                             End If
 
-                            ' Cancel in InputBox returns an empty string, which is passed on
-                            ' unchanged as the subject.
+                            ' Cancel in InputBox returns an empty string, which ends the action.
                             name = InputBox("Bitte geben Sie ein Betreff!", "Abfrage!", name)
+                            If name = "" Then Exit Try
 
                             art = brinoFen.altatecClass.getREG("SUCHE", "")
                             ' Drops the last 13 characters of the SUCHE registry value and appends
@@ -409,7 +414,8 @@ Public Class MainWindow
                         Else
                             brinoFen.altatecClass.MsgBox2("Bitte wählen Sie zuerst eine Datei aus.", MessageBoxButton.OK, "Achtung!", MessageBoxImage.Information, System.Windows.MessageBoxOptions.None)
                         End If
-                    Catch
+                    Catch ex As Exception
+                        brinoFen.altatecClass.MsgBox2("Die Datei konnte nicht abgelegt werden: " & ex.Message, MessageBoxButton.OK, "Achtung!", MessageBoxImage.Warning, System.Windows.MessageBoxOptions.None)
                     End Try
                 Case "Speichern unter"
                     Try
@@ -508,7 +514,11 @@ Public Class MainWindow
             mainWindowViewModel.IsFocused = True
             izLoaded = True
             ' The list is rebuilt before the preview so the preview uses the current selection.
-            Datei_Liste()
+            Try
+                Datei_Liste()
+            Catch ex As Exception
+                brinoFen.altatecClass.MsgBox2("Konnte Verzeichnis '" & sVERZEICHNIS & "' nicht lesen. Bitte Stellen Sie den Pfad in den Einstellungen ein.", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, System.Windows.MessageBoxOptions.None)
+            End Try
             AusgewaehltePDFoeffnen()
         End If
     End Sub
