@@ -40,9 +40,9 @@ Public Class SettingsManager
 #Region "Methods"
     Private Sub deserialize(filename As String)
         ' A malformed XML file makes Deserialize throw, and that exception leaves the constructor.
-        Dim fs As New System.IO.FileStream(filename, FileMode.Open, FileAccess.Read)
-        Me.MenuSettings = DirectCast(_Serializer.Deserialize(fs), MenuSettings)
-        fs.Close()
+        Using fs As New System.IO.FileStream(filename, FileMode.Open, FileAccess.Read)
+            Me.MenuSettings = DirectCast(_Serializer.Deserialize(fs), MenuSettings)
+        End Using
     End Sub
 
     Public Sub LoadSettings()
@@ -51,9 +51,9 @@ Public Class SettingsManager
 
     Private Sub serialize(filename As String)
         ' StreamWriter overwrites an existing file completely.
-        Dim writer As TextWriter = New StreamWriter(filename)
-        _Serializer.Serialize(writer, Me.MenuSettings)
-        writer.Close()
+        Using writer As TextWriter = New StreamWriter(filename)
+            _Serializer.Serialize(writer, Me.MenuSettings)
+        End Using
     End Sub
 
     Public Sub SaveSettings()
