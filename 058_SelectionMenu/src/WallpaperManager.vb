@@ -122,12 +122,11 @@ Public Class WallpaperManager
     End Sub
 
     Sub SetIntervalInSec(sec As Integer)
-        ' The product is Integer arithmetic: 214 seconds gives 2,140,000,000, while 215 exceeds
-        ' Integer.MaxValue and throws OverflowException.
-        Interval = sec * 1000 * 1000 * 10
+        ' The product is Long arithmetic, so intervals beyond Integer.MaxValue ticks are allowed.
+        Interval = CLng(sec) * 1000 * 1000 * 10
     End Sub
     Sub SetPreviewIntervalInSec(sec As Integer)
-        PreviewInterval = sec * 1000 * 1000 * 10
+        PreviewInterval = CLng(sec) * 1000 * 1000 * 10
     End Sub
     ''' <summary>
     ''' Starts the WallpaperManager.
@@ -137,6 +136,7 @@ Public Class WallpaperManager
             Throw New Exception("Interval not set.", New Exception("WallpaperManager"))
         End If
 
+        _Counter = 0
         _Timer.IsEnabled = True
         _PreviewTimer.IsEnabled = True
     End Sub
@@ -150,7 +150,7 @@ Public Class WallpaperManager
 
     Private Sub Timer_Tick()
         ' After the last wallpaper the index returns to 0.
-        If _Index = Wallpapers.Count - 1 Then
+        If _Index >= Wallpapers.Count - 1 Then
             _Index = 0
         Else
             _Index += 1
@@ -163,7 +163,7 @@ Public Class WallpaperManager
     Private Sub PreviewTimer_Tick()
         _Counter += 1
         ' With a 10-second interval, the 5th tick raises PreviewChange and the 10th resets the
-        ' count. Stop does not reset _Counter, so the count continues after a restart.
+        ' count. Start resets _Counter, so the count begins again after a restart.
         If _Counter = (IntervalInSec - 5) Then
             RaiseEvent PreviewChange()
         End If
