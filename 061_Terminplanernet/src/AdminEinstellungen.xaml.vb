@@ -45,17 +45,19 @@ Public Class AdminEinstellungen
             End If
             Dim numbers() As Integer = New Integer() {1, 2, 3, 4, 5, 6, 7, 8, 9}
             If brinoFen.altatecClass.gAnpassungsnummer = "PELVETOR" Then
-                numbers = New Integer() {1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 20, 21}
+                numbers = New Integer() {1, 2, 3, 4, 5, 6, 7, 8, 9, 12, 13, 14, 15, 16, 17, 18, 19, 20, 22}
             End If
             If dt.Rows.Count > 0 Then
                 Dim i As Integer = 0
-                ' Rows fill the boxes by position in gNummer order, not by their gNummer value.
-                ' Once i passes the last box, the assignment throws and the Catch skips that row.
+                ' Each row fills the box whose position in numbers matches its gNummer value.
+                ' Rows whose gNummer has no box are skipped.
                 For Each row As DataRow In dt.Rows
                     Try
-                        textBoxarr(i).Text = row(0)
-                        katList(0) = row(0)
-                        i += 1
+                        i = Array.IndexOf(numbers, CInt(row(1)))
+                        If i >= 0 Then
+                            textBoxarr(i).Text = row(0)
+                            katList(0) = row(0)
+                        End If
                     Catch ex As Exception
 
                     End Try
