@@ -164,10 +164,11 @@ Public Class RadCalendarBehavior
 
     Private Shared Sub OnSpecialDaysChanged(d As DependencyObject, e As DependencyPropertyChangedEventArgs)
         Dim calendar As Telerik.Windows.Controls.RadCalendar = TryCast(d, Telerik.Windows.Controls.RadCalendar)
-        If e.NewValue IsNot Nothing Then
-            ' The list itself is never read. Any non-null value installs a new selector whose
-            ' template properties are not set here.
-            calendar.DayTemplateSelector = New EventDayTemplateSelector()
+        If e.NewValue IsNot Nothing AndAlso calendar.DayTemplateSelector Is Nothing Then
+            ' The list itself is never read. A non-null value installs a selector only when the
+            ' calendar has none, using the special day template.
+            calendar.DayTemplateSelector = New EventDayTemplateSelector() With {
+                .EventTemplate = GetSpecialDayTemplate(d)}
         End If
     End Sub
 
