@@ -61,7 +61,7 @@ Public Class CustomDragDropBehavior
         ' old appointment.
         Dim termOrg = Termin.copyAppointment(term)
         ' Travel entries are saved without asking.
-        If ("Fahrt").Equals(term.Category.CategoryName) Then
+        If term.Category IsNot Nothing AndAlso ("Fahrt").Equals(term.Category.CategoryName) Then
             'Fahrt
         Else
             Dim MBResult = brinoFen.altatecClass.MsgBox2(My.Resources.MsgBoxes.MsgAenderungSpeichern, MessageBoxButton.YesNo, My.Resources.MainWindowResources.MsgAchtungTitel, MessageBoxImage.Information, MessageBoxOptions.None)
@@ -88,12 +88,13 @@ Public Class CustomDragDropBehavior
 
             ' One copy is reused, and Nummer and User are overwritten for each colleague. The
             ' entry for term.User is skipped so the own appointment is not saved twice.
+            TermineModel.FahrzeitenAktualisieren(aktTermin)
             For Each kollege In trmNrn.Keys
-                TermineModel.FahrzeitenAktualisieren(aktTermin)
                 If Not kollege.Equals(term.User) Then
                     aktTermin.Nummer = trmNrn(kollege)
                     aktTermin.User = kollege
                     TermineModel.speichereTermin(aktTermin, False)
+                    TermineModel.FahrzeitenAktualisieren(aktTermin)
                 End If
             Next
             MyBase.Resize(state)
@@ -132,12 +133,13 @@ Public Class CustomDragDropBehavior
         ' moving to another staff member.
         If (term.Resources.Count > 0) Then
             'wurde auf einen anderen Bearbeiter kopiert
-            If Not term.User.Equals(zZelle.Resources.FirstOrDefault.ToString) Then
+            If zZelle.Resources.Count > 0 AndAlso Not term.User.Equals(zZelle.Resources.FirstOrDefault.ToString) Then
                 andererBearbeiter = zZelle.Resources.FirstOrDefault.ToString
             End If
         End If
 
         MainWindow.statAppointment = Termin.copyAppointment(term)
+        Dim orgResources = term.Resources.ToList()
         term.Start = zZelle.Start
         term.End = zZelle.End
         ' The slot's first resource replaces all resources, and User is then taken from its
@@ -184,6 +186,14 @@ Public Class CustomDragDropBehavior
             MyBase.Drop(state)
         Else
             ' Saving failed, so the base Drop and DragDropCompleted are not called.
+            term.Start = termOrg.Start
+            term.End = termOrg.End
+            term.User = termOrg.User
+            term.Url = termOrg.Url
+            term.Resources.Clear()
+            For Each res In orgResources
+                term.Resources.Add(res)
+            Next
             term = termOrg
         End If
 
