@@ -45,6 +45,8 @@ Public Class EntryPoint
 
         Catch ex As Exception
             Dim errTitel As String = ex.Message
+            WriteErrLog(ex, "EntryPoint/Main")
+            System.Windows.MessageBox.Show(ex.ToString(), errTitel, System.Windows.MessageBoxButton.OK, System.Windows.MessageBoxImage.Error)
         End Try
 
     End Sub
