@@ -14,7 +14,7 @@ Public Class FahrzeitConverter
     Public Function Convert(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.Convert
         Dim strGesamt As String = CType(value, String)
         ' A string without a space yields 0. Only the first two space-separated parts are used.
-        If Not (strGesamt.Contains(" ")) Then Return 0
+        If strGesamt Is Nothing OrElse Not (strGesamt.Contains(" ")) Then Return 0
         Dim z1 = strGesamt.Split(Chr(&H20))(0)
         'Zeit als Menge
         Dim z2 = strGesamt.Split(Chr(&H20))(1)
@@ -48,7 +48,7 @@ Public Class FahrzeitConverter
 
         ElseIf z2.Contains(My.Resources.TerminAnlegenFenster.StringFahrzeitTag) Then
             'Tage
-            Return CInt(z1) * 60 * 24
+            Return CInt(CDbl(z1) * 60 * 24)
         End If
         ' Units matched nowhere above, including minutes or hours without the trailing period,
         ' give 0. Day units are matched by containment and give z1 × 1440.
@@ -65,7 +65,7 @@ Public Class FahrzeitConverter
 
     Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.ConvertBack
         ' Null, empty and DBNull all give the fixed text "0 Min.".
-        If String.IsNullOrEmpty(value) Or IsDBNull(value) Then
+        If IsDBNull(value) OrElse String.IsNullOrEmpty(value) Then
             Return "0 Min."
         End If
         Dim MinutenGesamt As Integer = CInt(value)
