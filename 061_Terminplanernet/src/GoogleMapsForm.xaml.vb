@@ -32,25 +32,28 @@ Public Class GoogleMapsForm
     '   Selbsterklärend
     '-------------------------------------------------------------------------------
     Private Sub datenHolen()
-        ' SaveB_Click stores street and number as one value, so the last space-separated word is
+        ' SaveB_Click stores street and number as one value, so a numeric last space-separated word is
         ' taken as the house number: "Hauptstraße 12" gives "Hauptstraße" and "12".
         Dim t As String = altatecClass.getREG("FirmaStrasse", "")
         Dim s() As String = t.Split(" "c)
         Dim s1 As String = s(s.Length - 1)
+        Dim letztes As Integer = s.Length - 2
 
         If IsNumeric(s1) Then
             HausNrTB.Text = s1
+        Else
+            letztes = s.Length - 1
         End If
 
         t = ""
-        ' The street is rebuilt from every word but the last. An empty setting gives one empty
+        ' The street is rebuilt from every word but a numeric last one. An empty setting gives one empty
         ' word, so both boxes stay empty.
-        For i = 0 To s.Length - 2
+        For i = 0 To letztes
             If i > 0 Then t &= " "
             t &= s(i)
         Next
 
-        StrasseTB.Text = t
+        StrasseTB.Text = t.Trim
 
 
         PLZTB.Text = altatecClass.getREG("FirmaPLZ", "")
