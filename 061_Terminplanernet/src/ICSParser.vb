@@ -41,7 +41,7 @@ Public Class ICSParser
     ''' <summary>
     ''' Matches a property name such as "DTEND:" or "DTSTART;" that begins the next line.
     ''' </summary>
-    Private valueRegex As Regex = New Regex("[A-Z]+[:;]")
+    Private valueRegex As Regex = New Regex("\r?\n[A-Z-]+[:;]")
 
     Public Sub New(nutzerName As String, wavPfad As String)
         username = nutzerName
@@ -57,17 +57,15 @@ Public Class ICSParser
                     Return _file
                 End If
             End If
-            ' Removes the old copy first, because File.Copy without overwrite fails when the
-            ' target exists.
-            Me.Dispose()
-            url &= "ferien_"
+            ' File.Copy with overwrite replaces the old copy, and keeps it when the copy fails.
+            url = Path.Combine(altatecClass.gWAVPfad) & "ferien_"
             ' Bayern and year 2024 give "ferien_bayern_2024.ics". ToLower also lowers the base
             ' folder part of the path.
             url &= bundesland.Replace("ü", "ue") & "_" & jahr & ".ics"
             _jahr = jahr
             url = url.ToLower
             Try
-                File.Copy(url, _file)
+                File.Copy(url, _file, True)
             Catch ex As Exception
                 ' Failures are only logged. The path is still returned, possibly to a file that
                 ' does not exist.
@@ -76,6 +74,7 @@ Public Class ICSParser
         End If
 
         ' Also set when an existing file was kept, so nextValue then cuts SUMMARY at the year.
+        _jahr = jahr
         isFromSchulferienORG = True
         Return _file
     End Function
@@ -168,13 +167,14 @@ Public Class ICSParser
     End Function
 
     ''' <summary>
-    ''' Searches the whole remaining text, not only the current event, so a property missing from
-    ''' one event is taken from a later one, and a code name inside an earlier value also matches.
+    ''' Searches only up to the end of the current event, but a code name inside an earlier value
+    ''' also matches.
     ''' </summary>
     Private Function nextValue(ByVal str As String, ByVal atValue As ICSCodes)
         If String.IsNullOrEmpty(str) Then Return ""
         Dim index As Integer = str.IndexOf(atValue.ToString)
-        If index = -1 Then Return ""
+        Dim eventEnd As Integer = str.IndexOf("END:VEVENT")
+        If index = -1 OrElse (eventEnd <> -1 AndAlso index > eventEnd) Then Return ""
         str = str.Substring(index, str.Length - index)
 
         Select Case atValue
@@ -184,18 +184,16 @@ Public Class ICSParser
             Case ICSCodes.SUMMARY
                 index = str.IndexOf(":")
                 str = str.Substring(index + 1, str.Length - index - 1)
-                If isFromSchulferienORG Then
+                If isFromSchulferienORG AndAlso str.IndexOf(_jahr & "") <> -1 Then
                     ' Keeps the text up to and including the year: "Sommerferien 2024 Bayern" with
-                    ' year 2024 gives "Sommerferien 2024". If the year is absent, IndexOf gives
-                    ' -1, so only three characters remain. _jahr is 0 unless getFerienICSFile
-                    ' copied a file.
+                    ' year 2024 gives "Sommerferien 2024". If the year is absent, the summary is
+                    ' cut like the other values.
                     index = str.IndexOf(_jahr & "") + 4
                     str = str.Substring(0, index)
                     Return str
                 End If
-                ' Cuts at the next uppercase word ending in ':' or ';'. "Raum\r\nDTSTART:..."
-                ' gives "Raum\r\n": the line break stays, and an uppercase word with a colon
-                ' inside the value also ends it.
+                ' Cuts at the next line that begins with an uppercase word ending in ':' or ';'.
+                ' "Raum\r\nDTSTART:..." gives "Raum".
                 Dim firstStrangValue As String = valueRegex.Match(str).Value
                 If Not String.IsNullOrEmpty(firstStrangValue) Then
                     index = str.IndexOf(firstStrangValue)
@@ -290,7 +288,7 @@ Public Class ICSParser
     Public Function SaveToICSFile(ByVal terminListe As List(Of Dictionary(Of Integer, String)), Optional ByVal _path As String = Nothing) As String
         If _path Is Nothing Then
             Dim fbd As System.Windows.Forms.FolderBrowserDialog = New System.Windows.Forms.FolderBrowserDialog()
-            fbd.ShowDialog()
+            If fbd.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Return Nothing
             _path = fbd.SelectedPath & "/"
         End If
 
@@ -308,8 +306,8 @@ Public Class ICSParser
 
     ''' <summary>
     ''' Keys: 0 UID, 1 DTSTAMP, 2 DTSTART, 3 DTEND, 4 SUMMARY, 5 LOCATION, 6 DESCRIPTION, 7
-    ''' CATEGORIES. A missing key throws. Values are written unescaped, so line breaks or uppercase
-    ''' words with a colon get cut when read back.
+    ''' CATEGORIES. A missing key throws. Values are written unescaped, so a line break followed by
+    ''' an uppercase word with a colon gets cut when read back.
     ''' </summary>
     Private Function writeICSContent(ByVal terminListe As List(Of Dictionary(Of Integer, String)))
         Dim content As String = "BEGIN:VCALENDAR" & vbCrLf
