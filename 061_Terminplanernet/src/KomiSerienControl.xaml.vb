@@ -133,11 +133,15 @@ Public Class KomiSerienControl
         BisRTP.SelectedValue = Model.Endzeit
     End Sub
     Private Sub startRDTP_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles startRDTP.SelectionChanged
-        Model.StartDatum = startRDTP.SelectedValue.Value
+        If startRDTP.SelectedValue.HasValue Then
+            Model.StartDatum = startRDTP.SelectedValue.Value
+        End If
     End Sub
 
     Private Sub endeRDTP_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles endeRDTP.SelectionChanged
-        Model.EndDatum = endeRDTP.SelectedValue.Value
+        If endeRDTP.SelectedValue.HasValue Then
+            Model.EndDatum = endeRDTP.SelectedValue.Value
+        End If
     End Sub
     ''' <summary>
     ''' Rebuilds Model.Tage from the checked boxes. It does nothing when Tage is Nothing.
@@ -188,7 +192,7 @@ Public Class KomiSerienControl
                     _specialDays.RemoveEvent(Kalender.SelectedDate.Value, "Tag")
                 End If
             Case Key.F3
-                CType(Me.Parent, Window).Close()
+                Window.GetWindow(Me).Close()
             Case Key.F4
                 Weiter()
             Case Key.F5
