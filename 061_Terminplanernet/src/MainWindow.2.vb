@@ -216,7 +216,7 @@ Partial Public Class MainWindow
             gruppenMitglieder.Clear()
             ' With no rows, the member list stays empty and the reload below is skipped. A later
             ' load then falls back to the current user.
-            If dt.Rows.Count = 0 Then
+            If dt Is Nothing OrElse dt.Rows.Count = 0 Then
                 'keine Berechtigung
                 Return
             Else
