@@ -258,6 +258,7 @@ Partial Public Class MainWindow : Inherits Window : Implements INotifyPropertyCh
         If (Not scheduleView.SelectedSlot Is Nothing And scheduleView.SelectedAppointment Is Nothing) Or menuOnHeader Then
             Dim itmNeu As New MenuItem With {.Header = My.Resources.MainWindowResources.itmNeuerTermin}
             AddHandler itmNeu.Click, Sub()
+                                         If scheduleView.SelectedSlot Is Nothing Then Exit Sub
                                          Dim newAppointment As Termin = New Termin
                                          newAppointment.Start = (scheduleView.SelectedSlot).Start
                                          newAppointment.[End] = (scheduleView.SelectedSlot).[End]
@@ -462,6 +463,7 @@ Partial Public Class MainWindow : Inherits Window : Implements INotifyPropertyCh
                 ' After a cell height reset the extent is replaced by "*".
                 If IsCellHeightReset Then
                     newconfig &= header(0) & Chr(7) & header(1) & Chr(7) & header(2) & Chr(7) & "*"
+                    altatecClass.WriteReg("TPConfig", newconfig)
                 Else
                     newconfig &= header(0) & Chr(7) & header(1) & Chr(7) & header(2) & Chr(7) & MinTimeRulerExtent
                     If (IsNumeric(MinTimeRulerExtent)) Then
