@@ -108,7 +108,7 @@ Partial Public Class MainWindow
                 terminTabelle.MaxHeight = scheduleView.Height - 20
             End If
         Catch ex As Exception
-
+            altatecClass.WriteErrLog(ex, "MainWindow/scheduleHoeheAnpassen", "")
         End Try
 
     End Sub
@@ -328,7 +328,7 @@ Partial Public Class MainWindow
             ' before dt, and lastDay is the last day of the second month after dt's month. For a
             ' date mid-month M, the window runs from the 1st of M-3 to the end of M+2.
             firstDay = dt.AddDays(-(dt.Day - 1)).AddMonths(-3)
-            lastDay = dt.AddMonths(3).AddDays(-dt.Day)
+            lastDay = dt.AddDays(-(dt.Day - 1)).AddMonths(3).AddDays(-1)
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "MainWindow/initFirstAndLastDay", "")
         End Try
@@ -356,9 +356,9 @@ Partial Public Class MainWindow
 
             If e.RemovedDate.HasValue And e.AddedDate.HasValue Then
                 If e.RemovedDate.HasValue And e.AddedDate.HasValue Then
-                    ' Only a jump of more than two month numbers reloads the window here. Smaller
+                    ' Only a jump of more than two months reloads the window here. Smaller
                     ' steps come through OnClickRepeatButton, which reloads on its own.
-                    If Math.Abs(e.RemovedDate.Value.Month - e.AddedDate.Value.Month) > 2 Then
+                    If Math.Abs((e.RemovedDate.Value.Year * 12 + e.RemovedDate.Value.Month) - (e.AddedDate.Value.Year * 12 + e.AddedDate.Value.Month)) > 2 Then
                         ignoreSelectedDate = True
                         initFirstAndLastDay(e.AddedDate.Value)
                         InitSpecialDays(1000)
