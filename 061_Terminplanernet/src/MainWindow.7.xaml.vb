@@ -24,6 +24,7 @@ Partial Public Class MainWindow
     Private Sub TermineNachladen()
         Dim startTime As DateTime = DateTime.Now
         isUpdating = True
+        Try
         ' Builds a list of the non-zero Nummer values in the visible range, e.g. 12, 0, 40
         ' gives "(12,40)". If none qualify, the result is "()".
         Dim ids As String = "("
@@ -50,7 +51,9 @@ Partial Public Class MainWindow
             terminDB.TermineAuslesen(cs, selectedUsername, _gruppe, gruppenMitglieder, Karl.SelectedDate.Value, Karl.SelectedDate.Value.AddDays(7), ids)
         End If
 
-        isUpdating = False
+        Finally
+            isUpdating = False
+        End Try
     End Sub
 
     Private Function istAusgewaehlterUser(itm As brinoFen.UserSelectionItem) As Boolean
@@ -398,6 +401,7 @@ Partial Public Class MainWindow
                                                        ' guards against overlap with a reload that is
                                                        ' already running on the dispatcher.
                                                        Fenster.isUpdating = True
+                                                       Try
                                                        Dim ids As String = "("
 
                                                        For Each app As PAppointment In Fenster.model.EventsCollection.Where(Function(t As PAppointment) t.Date >= Fenster.scheduleView.VisibleRange.Start And t.Date <= Fenster.scheduleView.VisibleRange.End)
@@ -418,7 +422,9 @@ Partial Public Class MainWindow
                                                            Fenster.terminDB.TermineAuslesen(Fenster.cs, Fenster.selectedUsername, Fenster._gruppe, Fenster.gruppenMitglieder, Fenster.Karl.SelectedDate.Value, Fenster.Karl.SelectedDate.Value.AddDays(7), ids)
                                                        End If
 
-                                                       Fenster.isUpdating = False
+                                                       Finally
+                                                           Fenster.isUpdating = False
+                                                       End Try
                                                    End Sub, New Object() {})
 
                 End If
