@@ -265,8 +265,8 @@ Partial Public Class MainWindow
         Dim ret = New ObservableCollection(Of Category)
         Dim convert = New BrushConverter()
 
-        ' Without a result table the returned collection stays empty.
-        If dt IsNot Nothing Then
+        ' Without a result table, or with fewer than nine group ids read, the returned collection stays empty.
+        If dt IsNot Nothing AndAlso gruppenListe.Count > 8 Then
             ret = New ObservableCollection(Of Category)
 
             ' Colours are bound to position: the n-th group in gNummer order always gets the n-th
