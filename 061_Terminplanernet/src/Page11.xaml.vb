@@ -124,7 +124,7 @@ Public Class Page11
         Dim erTrefferMon As Boolean = True
         With Model
             For i As Integer = .StartDatum.Year To .EndDatum.Year
-                For j As Integer = .StartDatum.Month To .EndDatum.Month
+                For j As Integer = If(i = .StartDatum.Year, .StartDatum.Month, 1) To If(i = .EndDatum.Year, .EndDatum.Month, 12)
                     ' Builds a year-month-day string for each month and keeps the result only if
                     ' every one parses. Example: day 31 from January to April 2024 gives
                     ' "2024-2-31", which fails, so the result is False.
@@ -297,6 +297,8 @@ Public Class Page11
             Else
                 Call altatecClass.MsgBox2(My.Resources.Serientermine.MsgZahlwert, MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
             End If
+        Else
+            Model.AlleXTage = 0
         End If
     End Sub
 
