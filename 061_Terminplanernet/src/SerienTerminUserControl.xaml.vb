@@ -74,9 +74,8 @@ Public Class SerienTerminUserControl
             altatecClass.MsgBox2(My.Resources.Serientermine.MsgBetreff, System.Windows.MessageBoxButton.OK, "Information!", System.Windows.MessageBoxImage.Asterisk, System.Windows.MessageBoxOptions.None)
         Else
             serientermineSpeichern()
-            ' The control must sit directly in a RadWindow; otherwise this cast throws after
-            ' saving.
-            CType(Me.Parent, RadWindow).Close()
+            ' Closes the window that hosts the control (a StackPanel in SerienterminSwitcher).
+            Window.GetWindow(Me).Close()
         End If
     End Sub
     ''' <summary>
@@ -98,10 +97,11 @@ Public Class SerienTerminUserControl
 
                 Dim nextDate As Date
                 If Not Model.LetzterMonatsTag Then
-                    ' The first date lies in the start month even if that day comes before
-                    ' StartDatum's day. TermineAmMonatsTag must exist in the start month, or the
+                    ' The first date lies in the start month, or in the next month if that day comes
+                    ' before StartDatum's day. TermineAmMonatsTag must exist in the start month, or the
                     ' Date constructor throws, e.g. day 31 with a start in April.
                     nextDate = New Date(Model.StartDatum.Year, Model.StartDatum.Month, Model.TermineAmMonatsTag)
+                    If nextDate < Model.StartDatum.Date Then nextDate = nextDate.AddMonths(1)
                 Else
                     nextDate = getLastDayWithIncreasingMonth(New Date(Model.StartDatum.Year, Model.StartDatum.Month, 1))
                 End If
@@ -124,9 +124,10 @@ Public Class SerienTerminUserControl
                 setzeSeriennummer()
             Case 2
                 setzeSeriennummer()
-                ' Starts in StartDatum's year even if that date has already passed. A 29 February
+                ' Starts in StartDatum's year, or the next year if that date has already passed. A 29 February
                 ' start throws in a non-leap year.
                 Dim nextDate As New Date(Model.StartDatum.Year, Model.TermineImMonat, Model.TermineAmMonatsTag)
+                If nextDate < Model.StartDatum.Date Then nextDate = nextDate.AddYears(1)
                 While nextDate <= Model.EndDatum
                     prepareAndSave(nextDate)
                     ' AddYears turns 29 February into 28 February in non-leap years.
