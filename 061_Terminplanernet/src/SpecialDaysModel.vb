@@ -86,7 +86,7 @@ Public Class SpecialDaysModel
         ' Without a stored Bundesland, no holidays are loaded and the list stays empty after the
         ' Clear above.
         If brinoFen.altatecClass.getREG("Bundesland", "").Trim <> "" Then
-            icsFile = ics.getFerienICSFile(Date.Now.Year, "Baden-Wuerttemberg", False, True)
+            icsFile = ics.getFerienICSFile(Date.Now.Year, brinoFen.altatecClass.getREG("Bundesland", "Baden-Württemberg"), False, True)
             ' The year stamp lets the second getFerienICSFile call run at most once per calendar
             ' year, unless the file is missing. The default "1999" forces it on first use.
             If brinoFen.altatecClass.getREG("FerienJahrEingelesen", "1999") <> Date.Now.Year Or Not brinoFen.altatecClass.FileExists(icsFile) Then
