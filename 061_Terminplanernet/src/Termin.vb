@@ -33,10 +33,11 @@ Public Class Termin : Inherits Telerik.Windows.Controls.ScheduleView.Appointment
         End Get
         Set(value As String)
             Dim storage = MyBase.Storage(Of Termin)()
+            Dim geaendert As Boolean = storage.AltatecNummer <> value
             _altatecNr = value
             ' The storage copy is updated and the change reported only when the value differs.
             ' This also stops the storage instance from recursing into itself.
-            If storage.AltatecNummer <> value Then
+            If geaendert Then
                 storage.AltatecNummer = value
                 OnPropertyChanged("AltatecNummer")
             End If
@@ -215,11 +216,12 @@ Public Class Termin : Inherits Telerik.Windows.Controls.ScheduleView.Appointment
             Return _fahrzeit
         End Get
         Set(ByVal value As String)
-            _fahrzeit = value
             Dim storage = MyBase.Storage(Of Termin)()
+            Dim geaendert As Boolean = storage.Fahrzeit <> value
+            _fahrzeit = value
             ' Own field is always set. The storage copy and the notifications change only when the
             ' storage value differs.
-            If storage.Fahrzeit <> value Then
+            If geaendert Then
                 storage.Fahrzeit = value
                 OnPropertyChanged("Fahrzeit")
                 OnPropertyChanged("FahrzeitX")
@@ -255,9 +257,10 @@ Public Class Termin : Inherits Telerik.Windows.Controls.ScheduleView.Appointment
             Return _fromServer
         End Get
         Set(ByVal value As Boolean)
-            _fromServer = value
             Dim storage = MyBase.Storage(Of Termin)()
-            If storage.FromServer <> value Then
+            Dim geaendert As Boolean = storage.FromServer <> value
+            _fromServer = value
+            If geaendert Then
                 storage.FromServer = value
                 OnPropertyChanged("FromServer")
                 ' IsLocal is the negation of FromServer and is reported with it.
@@ -435,9 +438,10 @@ Public Class Termin : Inherits Telerik.Windows.Controls.ScheduleView.Appointment
         Set(value)
             ' Privat is untyped, so any value is stored. PrivatX shows Visible for any value that
             ' converts to True.
-            _privat = value
             Dim storage = MyBase.Storage(Of Termin)()
-            If Not storage.Privat = value Then
+            Dim geaendert As Boolean = Not storage.Privat = value
+            _privat = value
+            If geaendert Then
                 storage.Privat = value
                 OnPropertyChanged("Privat")
             End If
