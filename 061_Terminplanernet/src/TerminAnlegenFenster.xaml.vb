@@ -142,7 +142,7 @@ Partial Public Class TerminAnlegenFenster
             Dim AltatecNummerString = ""
             Dim dt = altatecClass.getDataTable("SELECT Telefon FROM Ansprechpartner " +
                                               "WHERE Zähler = " + CStr(CLng(aspNummerStr)) + ";", AltatecNummerString, "")
-            If dt IsNot Nothing Then
+            If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
                 Dim rowCount = dt.Rows.Count
                 If Not IsDBNull(dt.Rows(0)(0)) Then
                     Dim phoneNumber As String = dt.Rows(0)(0)
@@ -187,7 +187,7 @@ Partial Public Class TerminAnlegenFenster
                                                agaCB.ItemsSource = nutzer
                                                ' This lookup needs the user's key in userBoxMap,
                                                ' which initTerminTestFenster adds during Loaded.
-                                               agaCB.SelectedIndex = userBoxMap(_termin.User)
+                                               If userBoxMap.ContainsKey(_termin.User) Then agaCB.SelectedIndex = userBoxMap(_termin.User)
                                            End Sub, New Object() {})
                   End Sub), 4)
         someThread.Start()
@@ -261,7 +261,7 @@ Partial Public Class TerminAnlegenFenster
         If Not term.User Is Nothing AndAlso (term.Privat And Not term.User.Equals(MainWindow.anwenderName)) Then
             altatecClass.MsgBox2(My.Resources.TerminAnlegenFenster.MsgPrivat,
                               MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
-            Me.Close()
+            AddHandler Me.Loaded, Sub(o As Object, args As RoutedEventArgs) Me.Close()
         End If
         If isNewAppointment AndAlso "00:00:00".Equals(Format(_termin.End, "HH:mm:ss")) Then _termin.End = _termin.End.AddMinutes(-1)
         ' Ticket appointments show the ticket button instead of the SMS button.
@@ -340,6 +340,9 @@ Partial Public Class TerminAnlegenFenster
             End If
         Catch ex As Exception
             MsgBox(getErr(ex))
+        Finally
+            If rst IsNot Nothing AndAlso (rst.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then rst.Close()
+            If cnWV IsNot Nothing AndAlso (cnWV.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then cnWV.Close()
         End Try
 
     End Sub
@@ -601,7 +604,7 @@ Partial Public Class TerminAnlegenFenster
                 ' continues.
                 Try
 
-                    SQLExecute("UPDATE tkb SET FestGeplantTerminiertDatum=" + getSQLDatumMitUhrzeit(CStr(_termin.Start) + " 00:00:00") +
+                    SQLExecute("UPDATE tkb SET FestGeplantTerminiertDatum=" + getSQLDatumMitUhrzeit(CStr(_termin.Start.Date) + " 00:00:00") +
                                " WHERE Nummer=" + CStr(CLng(ServicePlanNummer)) + ";", "", False)
 
                 Catch ex As Exception
