@@ -67,7 +67,7 @@ Partial Public Class TerminbestaetigungsTextFenster
       If i < 10 Then
         lfdNummer += "0" & i
       Else
-        lfdNummer += i
+        lfdNummer &= i
       End If
       regText = getREG(sprache & lfdNummer, "")
       textZeilen.Add(New TextZeile() With {.MeinText = regText})
@@ -112,7 +112,7 @@ Partial Public Class TerminbestaetigungsTextFenster
       If j < 10 Then
         lfdNummer += "0" & j
       Else
-        lfdNummer += j
+        lfdNummer &= j
       End If
       WriteReg(sprache & lfdNummer, zeile.MeinText)
       j += 1
@@ -185,7 +185,7 @@ Partial Public Class TerminbestaetigungsTextFenster
       If i < 10 Then
         lfdNummer += "0" & i
       Else
-        lfdNummer += i
+        lfdNummer &= i
       End If
       WriteReg("TBT" & lfdNummer, item)
       i += 1
@@ -226,7 +226,7 @@ Partial Public Class TerminbestaetigungsTextFenster
       If i < 10 Then
         lfdNummer += "0" & i
       Else
-        lfdNummer += i
+        lfdNummer &= i
       End If
       WriteReg("ETBT" & lfdNummer, item)
       i += 1
