@@ -187,7 +187,7 @@ Public Class TagTitelConverter
                                                          ' Nothing and the plain title format is used for
                                                          ' good.
                                                          If Data IsNot Nothing Then
-                                                             _feiertage = New Dictionary(Of DateTime, String)
+                                                             Dim _geladen As New Dictionary(Of DateTime, String)
 
                                                              For Each wsRow As DataRow In Data.Rows
                                                                  Dim tmpDate As DateTime
@@ -196,13 +196,14 @@ Public Class TagTitelConverter
                                                                  ' Lookups use midnight dates, so only entries stored
                                                                  ' without a time of day match.
                                                                  If Not IsDBNull(wsRow(1)) And DateTime.TryParse(CStr(wsRow(0)), tmpDate) Then
-                                                                     If Not _feiertage.ContainsKey(tmpDate) Then
+                                                                     If Not _geladen.ContainsKey(tmpDate) Then
                                                                          ' Double quotes are stripped from the holiday name.
-                                                                         _feiertage.Add(tmpDate, wsRow(1).ToString.Replace("""", ""))
+                                                                         _geladen.Add(tmpDate, wsRow(1).ToString.Replace("""", ""))
                                                                      End If
                                                                  End If
                                                              Next
 
+                                                             _feiertage = _geladen
                                                          End If
                                                      End Sub)
 
