@@ -106,10 +106,12 @@ Public Class MainMenu
                 Case "xX"
                     model.MenuIndex = 3
                     Switcher.Switch(New Page11(3), model)
-                ' Free and combined dates leave MenuIndex at its previous value.
+                ' Free and combined dates store indexes 4 and 5.
                 Case "chkFrei"
+                    model.MenuIndex = 4
                     Switcher.Switch(New KalenderFenster(New List(Of Date)()), model)
                 Case "chkKombi"
+                    model.MenuIndex = 5
                     Switcher.Switch(New KomiSerienControl(), model)
             End Select
         End If
