@@ -7,6 +7,7 @@ Public Class StartEndDatumAuswahl
     Private Sub btnOk_Click(sender As Object, e As RoutedEventArgs) Handles btnOk.Click
 
         'ICS Datei erzeugen
+        If Not dateVon.SelectedDate.HasValue OrElse Not dateBis.SelectedDate.HasValue Then Return
 
         Dim icsB = New ICSParser(Username, gWAVPfad)
 
@@ -66,6 +67,7 @@ Public Class StartEndDatumAuswahl
                 Me.Close()
             Case System.Windows.Input.Key.F4
                 ' Same export as btnOk_Click; keep the two in step.
+                If Not dateVon.SelectedDate.HasValue OrElse Not dateBis.SelectedDate.HasValue Then Return
                 Dim icsB = New ICSParser(Username, gWAVPfad)
 
                 Dim data = TermineModel.GibTermine(dateVon.SelectedDate.Value, dateBis.SelectedDate.Value)
