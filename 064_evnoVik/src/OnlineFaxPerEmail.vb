@@ -16,8 +16,8 @@ Public Class OnlineFaxPerEmail
     End Sub
 
     ''' <summary>
-    ''' Recipients go only into Bcc. Each string is added only when all of it matches the
-    ''' single-address pattern, so a semicolon-separated list is not added. The function returns
+    ''' Recipients go only into Bcc. The fax address is added only when all of it matches the
+    ''' single-address pattern; the Bcc list is split at semicolons and each matching address is added. The function returns
     ''' False only when Send throws; errors from building the sender address or the attachment reach
     ''' the caller.
     ''' </summary>
@@ -33,19 +33,24 @@ Public Class OnlineFaxPerEmail
 
         '@25942 / BugID 2242 - Allow more than one recipent 
         If System.Text.RegularExpressions.Regex.IsMatch(faxAdr, pattern) Then mail.Bcc.Add(faxAdr)
-        If System.Text.RegularExpressions.Regex.IsMatch(sBCC, pattern) Then mail.Bcc.Add(sBCC)
+        For Each sAdr As String In sBCC.Split(";"c)
+            If System.Text.RegularExpressions.Regex.IsMatch(Trim(sAdr), pattern) Then mail.Bcc.Add(Trim(sAdr))
+        Next
 
         mail.Subject = betreff
         mail.Body = body
         mail.Attachments.Add(New Attachment(faxFile))
         Dim SmtpServer As New SmtpClient(mailServer)
-        SmtpServer.Credentials = New Net.NetworkCredential(mailFrom, password)
+        SmtpServer.Credentials = New Net.NetworkCredential(If(String.IsNullOrEmpty(sUser), mailFrom, sUser), password)
         Try
             SmtpServer.Send(mail)
 
             Return True
         Catch ex As Exception
             Return False
+        Finally
+            mail.Dispose()
+            SmtpServer.Dispose()
         End Try
 
     End Function
@@ -166,9 +171,11 @@ Public Class OnlineFaxPerEmail
 
         Dim SaveDoc As String
         SaveDoc = dokument.Name
-        ' The setting holds the printer name before ";;". Without ";;", InStr gives 0 and Left
-        ' gets length -1, which throws. This runs before the empty-number check.
-        Dim strPrinter As String = Left(getREG("Drucker_Telefax", ""), InStr(1, getREG("Drucker_Telefax", ""), ";;", vbTextCompare) - 1)
+        ' The setting holds the printer name before ";;". Without ";;", the whole setting is
+        ' used. This runs before the empty-number check.
+        Dim sDruckerReg As String = getREG("Drucker_Telefax", "")
+        Dim iTrenner As Integer = InStr(1, sDruckerReg, ";;", vbTextCompare)
+        Dim strPrinter As String = If(iTrenner > 0, Left(sDruckerReg, iTrenner - 1), sDruckerReg)
         Dim SendTime As String
 
         If toFaxNo = "" Then
