@@ -29,8 +29,8 @@ Public Class Screenshots
         images.Add(New BitmapImage(New Uri("Screenshots/screenshot_08.png", UriKind.Relative)))
         images.Add(New BitmapImage(New Uri("Screenshots/screenshot_09.png", UriKind.Relative)))
 
-        ' Which image is next
-        nextImageIndex = 2
+        ' One before the image that is next
+        nextImageIndex = 1
     End Sub
 
     Private Sub Storyboard1_Completed(ByVal sender As Object, ByVal e As EventArgs)
