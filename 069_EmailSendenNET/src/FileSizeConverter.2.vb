@@ -36,8 +36,8 @@ Public Class FileSizeConverter
                 Exit Select
         End Select
 
-        ' "#.##" rounds to at most two decimals; 1536 bytes formats as "1.5".
-        Dim Result As Double = pB.ToString("#.##")
+        ' "0.##" rounds to at most two decimals; 1536 bytes formats as "1.5".
+        Dim Result As Double = pB.ToString("0.##")
         ' The N format adds group separators and two decimals in the current culture, so 1.5
         ' becomes "1.50 kB".
         Return String.Format("{0:N} {1}", Result, suffix)
