@@ -147,7 +147,7 @@ Partial Public Class MainWindow
         Dim r As String = getREG("TranslationZiel", "")
         ' The result is plain text inserted as HTML, so line breaks must become <BR> or they
         ' collapse.
-        wpfHtmlEditor1.Content.InsertHtml(r.Replace(vbNewLine, "<BR>"), False)
+        wpfHtmlEditor1.Content.InsertHtml(System.Net.WebUtility.HtmlEncode(r).Replace(vbNewLine, "<BR>"), False)
     End Sub
 
     Function getSelektierterTextFromWebbrowser(ByVal WB As WebBrowser) As String
