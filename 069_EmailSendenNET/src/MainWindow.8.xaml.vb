@@ -9,7 +9,8 @@ Partial Public Class MainWindow
 
     ''' <summary>
     ''' Sends the calendar mail built from stored settings and always ends by shutting the
-    ''' application down. Each inner Try only shows a message and lets the following steps run.
+    ''' application down. The inner Try blocks for steps 05 and 06 show a message and then end the
+    ''' application without sending; the others only show a message and let the following steps run.
     ''' </summary>
     Public Sub SendICSTerminMail()
         Dim mErrString As String = ""
@@ -98,8 +99,8 @@ Partial Public Class MainWindow
             Dim mPfad As String = ""
             Try
                 ' The result is <user home>\Email\OUT\<yyyy_MM>\<KorrNummer>. For example, number
-                ' 1234 gives ...\OUT\<yyyy_MM>\1234. If this fails, mPfad can stay partial or
-                ' empty, and the copies below still use it.
+                ' 1234 gives ...\OUT\<yyyy_MM>\1234. If this fails, nothing is copied or sent
+                ' and the application ends.
                 mPfad = Path.Combine(altatecClass.getUserHome(altatecClass.Username), "Email", "OUT")
                 mPfad = Path.Combine(mPfad, DateTime.Now.ToString("yyyy_MM"))
                 If Not Directory.Exists(mPfad) Then
@@ -111,6 +112,8 @@ Partial Public Class MainWindow
                 End If
             Catch ex As Exception
                 altatecClass.MsgBox2(altatecClass.getErr(ex), MessageBoxButton.OK, "SendICSTerminMail 2", MessageBoxImage.Asterisk, MessageBoxOptions.None)
+                Application.Current.Shutdown()
+                Return
             End Try
 
             mErrString = "06"
@@ -148,6 +151,8 @@ Partial Public Class MainWindow
                 neueEmail.Attachment = sBuilder.ToString
             Catch ex As Exception
                 altatecClass.MsgBox2(altatecClass.getErr(ex), MessageBoxButton.OK, "SendICSTerminMail 3", MessageBoxImage.Asterisk, MessageBoxOptions.None)
+                Application.Current.Shutdown()
+                Return
             End Try
 
             '// --- Email versenden ---
