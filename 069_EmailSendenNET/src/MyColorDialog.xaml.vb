@@ -127,7 +127,7 @@ Partial Public Class MyColorDialog
         B.Value = col.B
 
         ' Value is a String, so each channel is stored as text and parsed back by CByte.
-        SelectedColor = Color.FromArgb(0, CByte(R.Value), CByte(G.Value), CByte(B.Value))
+        SelectedColor = Color.FromArgb(col.A, CByte(R.Value), CByte(G.Value), CByte(B.Value))
     End Sub
 
     Private Sub rainbowCanvas_MouseEnter()
@@ -144,7 +144,7 @@ Partial Public Class MyColorDialog
             G.Value = col.G
             B.Value = col.B
 
-            SelectedColor = Color.FromArgb(0, CByte(R.Value), CByte(G.Value), CByte(B.Value))
+            SelectedColor = Color.FromArgb(col.A, CByte(R.Value), CByte(G.Value), CByte(B.Value))
         End If
     End Sub
 
