@@ -15,13 +15,13 @@ Public Class SpellChecker
         ' the same value.
         altatecClass.WriteReg("ABCRechtschreibung", text)
         altatecClass.WriteReg("ABCRechtschreibungHTMLJN", IIf(useHTML, 1, 0))
-        Dim p As New Process()
-        Dim path = System.IO.Path.Combine(altatecClass.gWAVPfad, "RenleFen.exe")
-        p.StartInfo = New ProcessStartInfo(path)
-        p.Start()
-        ' Blocks the calling thread until the checker process exits.
-        p.WaitForExit()
-        p.Dispose()
+        Using p As New Process()
+            Dim path = System.IO.Path.Combine(altatecClass.gWAVPfad, "RenleFen.exe")
+            p.StartInfo = New ProcessStartInfo(path)
+            p.Start()
+            ' Blocks the calling thread until the checker process exits.
+            p.WaitForExit()
+        End Using
         ' If no value is stored, the original text is returned.
         Return altatecClass.getREG("ABCRechtschreibung", text)
     End Function
