@@ -74,9 +74,9 @@ Public Class Win32
         ' struct.
         Dim inputs As INPUT() = New INPUT(0) {}
         inputs(0).type = INPUT_KEYBOARD
-        inputs(0).ki.wVk = bKey
+        inputs(0).u.ki.wVk = bKey
         ' Pass 0 for key down or KEYEVENTF_KEYUP for key up.
-        inputs(0).ki.dwFlags = keyevent
+        inputs(0).u.ki.dwFlags = keyevent
         SendInput(1, inputs, Marshal.SizeOf(GetType(INPUT)))
 
     End Sub
@@ -122,6 +122,7 @@ Public Class Win32
     ''' </summary>
     Public Shared Sub PressBack()
         PressKey(VK_BACK, False)
+        PressKey(VK_BACK, True)
     End Sub
 
     ''' <summary>
@@ -267,15 +268,20 @@ Public Class Win32
     End Structure
 
     ''' <summary>
-    ''' Explicit layout overlays the mouse, keyboard and hardware structs as a union after the type
-    ''' field.
+    ''' The type field is followed by a union of the mouse, keyboard and hardware structs, aligned
+    ''' for the platform.
     ''' </summary>
-    <StructLayout(LayoutKind.Explicit)> _
+    <StructLayout(LayoutKind.Sequential)> _
     Private Structure INPUT
-        <FieldOffset(0)> Public [type] As Integer
-        <FieldOffset(4)> Public mi As MOUSEINPUT
-        <FieldOffset(4)> Public ki As KEYBDINPUT
-        <FieldOffset(4)> Public hi As HARDWAREINPUT
+        Public [type] As Integer
+        Public u As INPUTUNION
+    End Structure
+
+    <StructLayout(LayoutKind.Explicit)> _
+    Private Structure INPUTUNION
+        <FieldOffset(0)> Public mi As MOUSEINPUT
+        <FieldOffset(0)> Public ki As KEYBDINPUT
+        <FieldOffset(0)> Public hi As HARDWAREINPUT
     End Structure
 
     Const INPUT_MOUSE As Integer = 0
