@@ -16,7 +16,7 @@ Namespace altatec.Database
             Using dt As DataTable = altatecClass.getDataTable(SQL, errMSG, "")
 
                 If dt IsNot Nothing AndAlso dt.Rows.Count > 0 Then
-                    Return dt(0)("Text").ToString
+                    Return dt.Rows(0)("Text").ToString
 
                 End If
             End Using
