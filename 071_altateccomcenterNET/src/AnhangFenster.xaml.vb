@@ -35,7 +35,7 @@ Public Class AnhangFenster
                     ListBoxAnhang.Items.Add(A(A.Length - 1))
                     ' This is reassigned on every pass, so the folder of the last entry serves all
                     ' items. Every attachment is assumed to sit in that one folder.
-                    sPfad = sFile.Replace(A(A.Length - 1), "")
+                    sPfad = sFile.Substring(0, sFile.Length - A(A.Length - 1).Length)
                 End If
             Next
 
@@ -91,7 +91,7 @@ Public Class AnhangFenster
 
             Dim strTempDatei As String = $"{sPfad}{ListBoxAnhang.SelectedItem}"
 
-            If Not strTempDatei = "" Then
+            If ListBoxAnhang.SelectedItem IsNot Nothing Then
                 ' Only the folder is checked here, not the file itself.
                 If IO.Directory.Exists(sPfad) = False Then
                     altatecClass.MsgBox2($"Der Pfad '{sPfad}' konnte nicht gefunden werden!", MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
