@@ -10,9 +10,9 @@ Public Class Anhangdatei
     Public ReadOnly Property Path As String
         Get
             Try
-                ' Every occurrence of the file name is removed from the full path. For example,
+                ' The file name is removed from the end of the full path. For example,
                 ' "C:\Temp\a.txt" becomes "C:\Temp\", keeping the trailing backslash.
-                Path = Fullname.Replace(Filename, String.Empty)
+                Path = Fullname.Substring(0, Fullname.Length - Filename.Length)
                 Return Path
             Catch ex As Exception
                 Call WriteErrLog(ex, "Path", "")
