@@ -14,13 +14,16 @@ Public Class BildbreiteSingleton
 
     Public Shared Property Breite As Double
         Get
-            ' The instance is created on first read through Breite.
+            ' The instance is created on first access through Breite.
             If _instance Is Nothing Then
                 _instance = New BildbreiteSingleton
             End If
             Return _instance.BildBreite
         End Get
         Set(value As Double)
+            If _instance Is Nothing Then
+                _instance = New BildbreiteSingleton
+            End If
             _instance.BildBreite = value
         End Set
     End Property
@@ -35,7 +38,7 @@ Public Class BildbreiteSingleton
             Try
                 If _bildBreite = -1 Then
                     Dim BildBreiteReg As String = getREG("comcenterBildbreite", "-2")
-                    If IsNumeric(BildBreiteReg) And CDbl(BildBreiteReg) <> -2 Then
+                    If IsNumeric(BildBreiteReg) AndAlso CDbl(BildBreiteReg) <> -2 Then
                         _bildBreite = CDbl(BildBreiteReg)
                     Else
                         _bildBreite = 40
