@@ -381,11 +381,11 @@ Public Class EmailItem
             Return _uhrzeit
         End Get
         Set(value As Nullable(Of DateTime))
-            If IsDBNull(value) Then
+            If IsDBNull(value) OrElse Not value.HasValue Then
                 value = Date.MinValue
                 Exit Property
             End If
-            ' A value must be given, because value.Value throws on an empty Nullable. Every
+            ' An empty value is skipped above, because value.Value throws on an empty Nullable. Every
             ' assigned time also recomputes Zeitgruppe through RelativeDateValueConverter, and
             ' Zeitgruppe itself raises no change notification.
             _uhrzeit = value.Value
