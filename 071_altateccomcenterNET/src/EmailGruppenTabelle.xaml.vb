@@ -443,8 +443,7 @@ Public Class EmailGruppenTabelle
             EmailgruppenPanel.SuppressUpdate = True
             ' Every command first saves the comments of all selected items. Commands ending in
             ' Exit For act once for the whole selection; the others run once per selected item.
-            ' Antworten, Allen antworten, Weiterleiten and the read markers take no item, so with
-            ' three rows selected they run three times.
+            ' The read markers take no item, so with three rows selected they run three times.
             For Each email As EmailItem In SelectedItems
                 SaveComments(email)
                 Select Case Command
@@ -478,10 +477,13 @@ Public Class EmailGruppenTabelle
                         End If
                     Case "Antworten"
                         hauptfenster.Antworten()
+                        Exit For
                     Case "Allen antworten"
                         hauptfenster.AllenAntworten()
+                        Exit For
                     Case "Weiterleiten"
                         hauptfenster.Weiterleiten()
+                        Exit For
                     Case "Drucken"
                         email.PrintCommand.Execute(Nothing)
                     Case "Löschen"
@@ -496,12 +498,13 @@ Public Class EmailGruppenTabelle
                             Next
 
                             ' Rows leave the grid only when the database delete reports success.
-                            ' Any exception in this block is swallowed without being logged.
+                            ' Any exception in this block is logged.
                             If ComcenterSQL.LoescheEmail(emailList, MainWindow.SelectedUsername) Then
                                 DeleteSelectedItems()
 
                             End If
                         Catch ex As Exception
+                            brinoFen.altatecClass.WriteErrLog(ex, "_lviewMacroActionsContextMenu_ItemClick/Löschen")
                         End Try
                         Exit For
 
