@@ -28,11 +28,12 @@ Public Class EmailListSerializer
 
             ' Writes "myEmails" (no extension) on the desktop. SerializeEmailList2 uses the same
             ' path, so the last call decides the file's format.
-            Dim writer As XmlWriter = System.Xml.XmlWriter.Create(IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.Desktop, "myEmails"), settings)
+            Using writer As XmlWriter = System.Xml.XmlWriter.Create(IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.Desktop, "myEmails"), settings)
 
-            ser.Serialize(writer, list)
-            writer.Flush()
-            writer.Close()
+                ser.Serialize(writer, list)
+                writer.Flush()
+                writer.Close()
+            End Using
 
         Catch ex As Exception
             brinoFen.altatecClass.WriteErrLog(ex, "SerializeEmailList", "")
