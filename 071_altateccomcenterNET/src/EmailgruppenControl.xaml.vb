@@ -898,7 +898,7 @@ Public Class EmailgruppenControl
                     ' The database delete runs before the rows leave the list, so if LoescheEmail
                     ' throws, the list stays unchanged. SuppressUpdate is reset outside the inner
                     ' Try, so it is cleared even in that case.
-                    ComcenterSQL.LoescheEmail(CType(Me.emailListBox.SelectedItems, IEnumerable(Of EmailItem)), MainWindow.SelectedUsername)
+                    ComcenterSQL.LoescheEmail(Me.emailListBox.SelectedItems.Cast(Of EmailItem)().ToList(), MainWindow.SelectedUsername)
                     DeleteSelectedItems()
                 Catch ex As Exception
                     brinoFen.altatecClass.WriteErrLog(ex, "emailListBox_KeyDown", "")
