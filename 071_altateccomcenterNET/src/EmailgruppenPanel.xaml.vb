@@ -333,6 +333,7 @@ Public Class EmailgruppenPanel
                         End If
 
                     Next
+                    block = False
 
                     ' Counted again because the selection changed after the other groups were
                     ' unselected.
