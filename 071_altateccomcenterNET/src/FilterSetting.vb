@@ -143,8 +143,9 @@ Public Class FilterSetting
             Return Me._nachAnhangSuchen
         End Get
         Set(ByVal value As Boolean)
-            ' Raises no PropertyChanged, so listeners do not learn of changes made in code.
+            ' Raises PropertyChanged, so listeners also learn of changes made in code.
             Me._nachAnhangSuchen = value
+            RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("nachAnhangSuchen"))
         End Set
     End Property
 
