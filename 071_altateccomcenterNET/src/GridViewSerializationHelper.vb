@@ -12,6 +12,7 @@ Public Class GridViewSerializationHelper
         Try
             stream = New Telerik.Windows.Persistence.PersistenceManager().Save(gridView)
         Catch ex As Exception
+            stream = Nothing
             brinoFen.altatecClass.WriteErrLog(ex, "SaveGridViewSettings", "")
         End Try
     End Sub
@@ -42,6 +43,7 @@ Public Class GridViewSerializationHelper
     Public Shared Sub SaveStream(gridView As RadGridView, fileName As String)
         Try
             SaveGridViewSettings(gridView)
+            If stream Is Nothing Then Return
             ' One folder per user under the home folder, created on first save.
             Dim directory As String = System.IO.Path.Combine(brinoFen.altatecClass.getUserHome(brinoFen.altatecClass.Username), "GridViewSettings")
             If Not IO.Directory.Exists(directory) Then
@@ -54,7 +56,7 @@ Public Class GridViewSerializationHelper
         Catch ex As Exception
             brinoFen.altatecClass.WriteErrLog(ex, "Comcenter/SaveStream", "")
         Finally
-            stream.Dispose()
+            If stream IsNot Nothing Then stream.Dispose()
         End Try
     End Sub
 
