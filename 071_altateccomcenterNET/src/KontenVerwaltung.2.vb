@@ -456,6 +456,7 @@ Public Class TreeViewDropHighlighter
         EventManager.RegisterClassHandler(GetType(TreeViewItem), UIElement.PreviewDragEnterEvent, New DragEventHandler(AddressOf OnDragEvent), True)
         EventManager.RegisterClassHandler(GetType(TreeViewItem), UIElement.PreviewDragLeaveEvent, New DragEventHandler(AddressOf OnDragLeave), True)
         EventManager.RegisterClassHandler(GetType(TreeViewItem), UIElement.PreviewDragOverEvent, New DragEventHandler(AddressOf OnDragEvent), True)
+        EventManager.RegisterClassHandler(GetType(TreeViewItem), UIElement.PreviewDropEvent, New DragEventHandler(AddressOf OnDragDrop), True)
     End Sub
 
     Public Shared Sub OnDragEvent(ByVal sender As Object, ByVal args As DragEventArgs)
