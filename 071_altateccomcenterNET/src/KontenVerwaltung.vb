@@ -77,7 +77,8 @@ Public Class KontenVerwaltung
     ''' is filled in each Konto.
     ''' </summary>
     Public Shared Function GibSperrendeAnwender() As List(Of Konto)
-        Dim sql As String = $"SELECT Gruppen.Name1 FROM Gruppen WHERE (((Gruppen.Gruppenname)='{altatecClass.Username}') AND ((Gruppen.Gruppe)='KontenSperren') AND ((Gruppen.Gruppennummer3)=1));"
+        Dim anwenderName As String = If(altatecClass.Username, String.Empty).Replace("'", "''")
+        Dim sql As String = $"SELECT Gruppen.Name1 FROM Gruppen WHERE (((Gruppen.Gruppenname)='{anwenderName}') AND ((Gruppen.Gruppe)='KontenSperren') AND ((Gruppen.Gruppennummer3)=1));"
         Dim Result As String = String.Empty
         Dim table = altatecClass.getDataTable(sql, Result)
         Dim Konten As List(Of Konto) = New List(Of Konto)()
@@ -110,6 +111,7 @@ Public Class KontenVerwaltung
 
     Public Shared Sub CleareKonten()
         Konten.Clear()
+        abgefrageterAnwender = String.Empty
     End Sub
 
 End Class
