@@ -86,8 +86,8 @@ Public Class ListBoxDragDropBehavior
 
     Private Shared Function GetAttachedBehavior(ByVal listBox As System.Windows.Controls.ListBox) As ListBoxDragDropBehavior
         Try
-            ' Each ListBox keeps its behavior for the rest of the process, so enabling it again
-            ' reuses the same instance.
+            ' Each ListBox keeps its behavior until it is disabled, so enabling it again while
+            ' enabled reuses the same instance.
             If Not instances.ContainsKey(listBox) Then
                 instances(listBox) = New ListBoxDragDropBehavior()
                 instances(listBox).AssociatedObject = listBox
@@ -117,6 +117,7 @@ Public Class ListBoxDragDropBehavior
     Protected Overridable Sub CleanUp()
         Try
             UnsubscribeFromDragDropEvents()
+            instances.Remove(AssociatedObject)
         Catch ex As Exception
             Call WriteErrLog(ex, "CleanUp", "")
         End Try
@@ -189,10 +190,13 @@ Public Class ListBoxDragDropBehavior
         Try
             Dim draggedItem As Object = DragDropPayloadManager.GetDataFromObject(e.Data, "DraggedData")
 
-            ' The source removes the item only if the target accepted the drop with an effect
+            ' The source removes the dragged items only if the target accepted the drop with an effect
             ' other than None. This makes an accepted drag a move.
             If e.Effects <> DragDropEffects.None Then
-                TryCast((TryCast(sender, System.Windows.Controls.ListBox)).ItemsSource, IList).Remove(draggedItem)
+                Dim sourceList As IList = TryCast((TryCast(sender, System.Windows.Controls.ListBox)).ItemsSource, IList)
+                For Each item As Object In TryCast(draggedItem, IEnumerable)
+                    sourceList.Remove(item)
+                Next
             End If
         Catch ex As Exception
             Call WriteErrLog(ex, "OnDragDropCompleted", "")
