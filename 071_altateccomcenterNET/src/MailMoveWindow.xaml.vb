@@ -71,11 +71,11 @@ Public Class MailMoveWindow
     Private Sub LadeOrdner()
         Try
             Dim Ordner = OrdnerLader.gibOrdner(MainWindow.SelectedUsername, False, False, False, False)
+            Tree.ItemsSource = Ordner
             If Tree.Items.Count > 0 Then
                 Tree.SelectedItem = Tree.Items(0)
 
             End If
-            Tree.ItemsSource = Ordner
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "LadeOrdner", "")
         End Try
@@ -85,11 +85,11 @@ Public Class MailMoveWindow
     Private Sub LadeEigenenOrdner()
         Try
             Dim Ordner = OrdnerLader.gibOrdner(MainWindow.SelectedUsername, False, False, True, False)
+            Tree.ItemsSource = Ordner
             If Tree.Items.Count > 0 Then
                 Tree.SelectedItem = Tree.Items(0)
 
             End If
-            Tree.ItemsSource = Ordner
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "LadeEigenenOrdner", "")
         End Try
