@@ -26,8 +26,8 @@ Partial Public Class MainWindow
             Dim menuItem As RadMenuItem = TryCast(DirectCast(e, Telerik.Windows.RadRoutedEventArgs).OriginalSource, RadMenuItem)
             Dim header As String = menuItem.Header
 
-            ' The branch is chosen by the clicked item, but the actions below use the tree's
-            ' selected item.
+            ' The branch is chosen by the clicked item, and the actions below use the tree's
+            ' selected item, which RadContextMenu_Opened sets to the clicked item.
             Dim selectedItem As TreeViewModel.Basis = TreeOrdner.SelectedItem
             ' clickedElement comes from RadContextMenu_Opened. If no tree item was under the click
             ' it is Nothing, and the exception is caught and logged below.
@@ -77,9 +77,14 @@ Partial Public Class MainWindow
                             window.ShowDialog()
 
                             If Not String.IsNullOrEmpty(window.EingegebenerString) Then
-                                ' The stored path joins the parent's Name and the new name. The
-                                ' current list contents are passed along as the folder's mails.
-                                Dim CompleteName = selectedArchiv.Parent.Name & "\" & window.EingegebenerString
+                                ' The stored path joins the parent's name, with the same SMS prefix
+                                ' rule as at creation, and the new name. The current list contents
+                                ' are passed along as the folder's mails.
+                                Dim ParentName = selectedArchiv.Parent.Name
+                                If ParentName.StartsWith("SMS") Then
+                                    ParentName = ParentName.Substring(0, 3)
+                                End If
+                                Dim CompleteName = ParentName & "\" & window.EingegebenerString
                                 ComcenterSQL.OrdnerUmbenennen(selectedArchiv.DB_Index, CompleteName, listEmails.ItemsSource.ToList())
 
                                 selectedArchiv.Name = window.EingegebenerString
@@ -366,6 +371,9 @@ Partial Public Class MainWindow
         Try
             ' Stored for OnContextMenuClick, which decides by the type of this item.
             clickedElement = TryCast(sender, RadContextMenu).GetClickedElement(Of RadTreeViewItem)()
+            If clickedElement IsNot Nothing Then
+                clickedElement.IsSelected = True
+            End If
         Catch ex As Exception
             WriteErrLog(ex, "RadContextMenu_Opened", "")
         End Try
@@ -395,8 +403,8 @@ Partial Public Class MainWindow
     ''' </summary>
     Private Sub HandleKeyEvent(e As KeyEventArgs)
         Try
-            ' Set for the whole key handling. The reset sits after the Try block, so an exception
-            ' that is caught and logged does not leave it set.
+            ' Set for the whole key handling. The reset sits in the Finally block, so neither a
+            ' caught exception nor an early Return leaves it set.
             EmailgruppenPanel.SuppressUpdate = True
             If e.Key = Key.Enter Then
                 ' Enter is left unhandled so it keeps routing to the focused control, and no
@@ -507,8 +515,9 @@ Partial Public Class MainWindow
             End Select
         Catch ex As Exception
             WriteErrLog(ex, "HandleKeyEvent", "")
+        Finally
+            EmailgruppenPanel.SuppressUpdate = False
         End Try
-        EmailgruppenPanel.SuppressUpdate = False
     End Sub
 
 
