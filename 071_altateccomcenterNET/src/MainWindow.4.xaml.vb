@@ -56,6 +56,7 @@ Partial Public Class MainWindow
             blockWhileNavigating = True
 
             If setting Is Nothing Then
+                blockWhileNavigating = False
                 Exit Sub
             End If
 
@@ -297,7 +298,7 @@ Partial Public Class MainWindow
                     Date.Now,
                     Date.Now,
                     Format$(Date.Now, "HH:mm"),
-                    Format$(Date.Now, "HH: mm"),
+                    Format$(Date.Now, "HH:mm"),
                     itm.Betreff,
                     itm.AnsprechpartnerNummer,
                     itm.ALTATECNummer,
@@ -428,7 +429,7 @@ Partial Public Class MainWindow
                     If Not CC.EndsWith(";") Then
                         CC &= ";"
                     End If
-                    itm.eTo = ComcenterSQL.getToAlleAntworten(itm.eTo, itm.CC)
+                    CC &= ComcenterSQL.getToAlleAntworten(itm.eTo, "")
 
                     WriteReg("SendEmail_EmailAktionArt", "1")
                     brinoFen.altatecClass.EmailVersenden(itm.ALTATECNummer, itm.AnsprechpartnerNummer, itm.Projektnummer,
