@@ -36,6 +36,8 @@ Public Class NochmalsZuordnen
     End Sub
 
     Private Sub Start()
+        Dim MyRecordset As New ADODB.Recordset
+        Dim MyConnection As New ADODB.Connection
         Try
             If Me.cboKZ.Text.Trim = "" Then
                 altatecClass.MsgBox2("Bitte 'Kez:' ausfüllen!", MessageBoxButton.OK, "Achtung!", MessageBoxImage.Information, MessageBoxOptions.None)
@@ -47,8 +49,6 @@ Public Class NochmalsZuordnen
             End If
 
 
-            Dim MyRecordset As New ADODB.Recordset
-            Dim MyConnection As New ADODB.Connection
             Dim Stmt As String = ""
             MyConnection.Open(altatecClass.mySQL_ConnString)
             Dim MyCommand As New ADODB.Command
@@ -100,6 +100,9 @@ Public Class NochmalsZuordnen
             txtStatus.Text = "Fertig!"
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "Start", "")
+        Finally
+            If MyRecordset.State <> ADODB.ObjectStateEnum.adStateClosed Then MyRecordset.Close()
+            If MyConnection.State <> ADODB.ObjectStateEnum.adStateClosed Then MyConnection.Close()
         End Try
     End Sub
 
