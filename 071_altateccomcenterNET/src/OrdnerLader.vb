@@ -40,7 +40,7 @@ Public Class OrdnerLader
                     _tmp.Expanded = True
                 End If
                 _tmp = gibOrdnerFuerAnwender(_tmp, mitFax, mitArchiv, mitSMS)
-                anwenderliste.Add(_tmp)
+                If _tmp IsNot Nothing Then anwenderliste.Add(_tmp)
             Next
             ' This runs after every node is built, so the current user lands at index 0 whatever
             ' order GibAnwender returned.
