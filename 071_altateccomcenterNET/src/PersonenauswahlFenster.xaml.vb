@@ -60,13 +60,13 @@ Public Class PersonenauswahlFenster
         Case Enums.Theme.Dunkel
           hintergrund = AltatecFarben.EMISFC.Clone()
         Case Enums.Theme.Hell
-          hintergrund = AltatecFarben.EMISFC
+          hintergrund = AltatecFarben.EMISFC.Clone()
         Case Enums.Theme.Gruen
-          hintergrund = AltatecFarben.EMISFC
+          hintergrund = AltatecFarben.EMISFC.Clone()
         Case Enums.Theme.Blau
-          hintergrund = AltatecFarben.EMISFC
+          hintergrund = AltatecFarben.EMISFC.Clone()
         Case Else
-          hintergrund = AltatecFarben.EMISFC
+          hintergrund = AltatecFarben.EMISFC.Clone()
       End Select
       hintergrund.Opacity = 0.25
       Return hintergrund
