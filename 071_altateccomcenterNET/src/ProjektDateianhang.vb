@@ -38,6 +38,7 @@ Public Class ProjektDateianhang
 
             Return False
         Catch ex As Exception
+            WriteErrLog(ex, "MapEmailAnhangToProject", "")
             Return False
         End Try
     End Function
