@@ -173,7 +173,7 @@ Partial Public Class QuabelorAdressImporter
                             ' ignore or log
                         Case Else
                             ' Unknown group lines are joined with a bare CR, without LF.
-                            If tempBemerkung.Length > 0 Then
+                            If Not String.IsNullOrEmpty(tempBemerkung) Then
                                 tempBemerkung = String.Format("{0}" & Chr(13) & "{1}", tempBemerkung, newLine)
                             Else
                                 tempBemerkung = newLine
