@@ -47,7 +47,7 @@ Public Class ShowEmailFunctions
                     'EMAIL ALTATEC.exe Öffnen
                     Dim eMISexePfad = ""
                     ' The local copy of the viewer is preferred, with gWAVPfad as the fallback.
-                    If FileExists(Trim(gLocalEXEPfad) & "altatec.EmailShow.NET.exe") Then
+                    If FileExists(Trim(gLocalEXEPfad) & If(Right(Trim(gLocalEXEPfad), 1) = "\", "", "\") & "altatec.EmailShow.NET.exe") Then
                         eMISexePfad = gLocalEXEPfad
                     Else
                         eMISexePfad = gWAVPfad
