@@ -143,7 +143,7 @@ Partial Public Class ServerClass
                 SQLString += "Gruppennummer3=" & MandantenNummern(Nummer) & " AND "
                 SQLString += "Gruppe='SKR18' AND "
 
-                SQLString += "Datum Between '" & Date.Now.Year - 1 & "-01-01 00:00:00' And '" & Date.Now.Year - 1 & "-" & Date.Now.Month.ToString("00") & "-" & Date.Now.Day.ToString("00") & " 23:59:59';"
+                SQLString += "Datum Between '" & Date.Now.Year - 1 & "-01-01 00:00:00' And '" & Date.Now.Year - 1 & "-" & Date.Now.AddYears(-1).Month.ToString("00") & "-" & Date.Now.AddYears(-1).Day.ToString("00") & " 23:59:59';"
 
                 Conn.Open(altatecClass.mySQL_ConnString, "", "", -1)
                 rst.CursorLocation = CursorLocationEnum.adUseClient
@@ -193,7 +193,7 @@ Partial Public Class ServerClass
                 SQLString += "Gruppennummer3=" & MandantenNummern(Nummer) & " AND "
                 SQLString += "Gruppe='SKR18' AND "
 
-                SQLString += "Datum Between '" & Date.Now.Year - 1 & "-01-01 00:00:00' And '" & Date.Now.Year - 1 & "-" & Date.Now.Month.ToString("00") & "-" & Date.Now.Day.ToString("00") & " 23:59:59';"
+                SQLString += "Datum Between '" & Date.Now.Year - 1 & "-01-01 00:00:00' And '" & Date.Now.Year - 1 & "-" & Date.Now.AddYears(-1).Month.ToString("00") & "-" & Date.Now.AddYears(-1).Day.ToString("00") & " 23:59:59';"
 
                 Conn.Open(altatecClass.mySQL_ConnString, "", "", -1)
                 rst.CursorLocation = CursorLocationEnum.adUseClient
@@ -251,8 +251,8 @@ Partial Public Class ServerClass
                 SQLString += MandantenNummern(Nummer)
                 SQLString += " And Datum<= '"
                 SQLString += Date.Now.Year - 1 & "-"
-                SQLString += Date.Now.Month & "-"
-                SQLString += Date.Now.Day & "' ORDER BY Datum DESC Limit 1;"
+                SQLString += Date.Now.AddYears(-1).Month & "-"
+                SQLString += Date.Now.AddYears(-1).Day & "' ORDER BY Datum DESC Limit 1;"
 
                 Conn.Open(altatecClass.mySQL_ConnString, "", "", -1)
                 rst.CursorLocation = CursorLocationEnum.adUseClient
