@@ -210,9 +210,9 @@ Partial Public Class FENVAVEL
     ''' </summary>
     Public Shared Sub NAVLieferantendatenHolen(ByVal sSQL_ConnString As String)
         altatecWriteLine("Hole Lieferantendaten aus NAV...", "grau")
+        Dim rsNAV As New ADODB.Recordset
+        Dim cnNAV As New ADODB.Connection
         Try
-            Dim rsNAV As New ADODB.Recordset
-            Dim cnNAV As New ADODB.Connection
             Dim sSQL As String = ""
             Dim sNAV_Lieferantennummer As String = ""
 
@@ -256,6 +256,9 @@ Partial Public Class FENVAVEL
             cnNAV.Close()
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True)
+        Finally
+            If rsNAV.State = ADODB.ObjectStateEnum.adStateOpen Then rsNAV.Close()
+            If cnNAV.State = ADODB.ObjectStateEnum.adStateOpen Then cnNAV.Close()
         End Try
     End Sub
 
@@ -268,9 +271,9 @@ Partial Public Class FENVAVEL
         ' "-1" marks a connection that opened but did not find the test customer. It is turned
         ' into success below.
         Dim ret As String = "-1"
+        Dim rsNAV As New ADODB.Recordset
+        Dim cnNAV As New ADODB.Connection
         Try
-            Dim rsNAV As New ADODB.Recordset
-            Dim cnNAV As New ADODB.Connection
             Dim sSQL As String = ""
 
             cnNAV.Open(sSQL_ConnString)
@@ -288,6 +291,9 @@ Partial Public Class FENVAVEL
             cnNAV.Close()
         Catch ex As Exception
             ret = getErr(ex)
+        Finally
+            If rsNAV.State = ADODB.ObjectStateEnum.adStateOpen Then rsNAV.Close()
+            If cnNAV.State = ADODB.ObjectStateEnum.adStateOpen Then cnNAV.Close()
         End Try
 
         Select Case ret
@@ -315,11 +321,11 @@ Partial Public Class FENVAVEL
     ''' </summary>
     Public Shared Sub FENVAVEL_AG_Zuordnung()
 
+        Dim rs As New ADODB.Recordset
+        Dim cn As New ADODB.Connection
         Try
             Dim start As String = Now.ToString
 
-            Dim rs As New ADODB.Recordset
-            Dim cn As New ADODB.Connection
             Dim sSQL As String = ""
 
             altatecWriteLine("Start AG-Zuordnung...", "cyan", 0, True)
@@ -348,6 +354,9 @@ Partial Public Class FENVAVEL
             altatecWriteLine("Ende AG-Zuordnung. Dauer: " & DateDiff("s", start, Now.ToString) & " Sekunden.", "cyan", 5000, True)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True)
+        Finally
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
 
 
@@ -401,11 +410,11 @@ Partial Public Class FENVAVEL
     ''' default set, and a custom query must return ALTATECNummer and Lieferantennummer.
     ''' </summary>
     Public Shared Sub FENVAVEL_LieferantenInfoblatt(sSQL As String, PDFLoeschenJN As Boolean)
+        Dim rs As New ADODB.Recordset
+        Dim cn As New ADODB.Connection
         Try
             Dim start As String = Now.ToString
 
-            Dim rs As New ADODB.Recordset
-            Dim cn As New ADODB.Connection
 
             ' The shared counters are reset here, so the closing summary covers only this run.
             gNewInfoBlatt_adressen = 0
@@ -455,6 +464,9 @@ Partial Public Class FENVAVEL
                                    & vbCrLf & "Dauer: " & DateDiff("s", start, Now.ToString) & " Sekunden.", "cyan", 5000, True)
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True)
+        Finally
+            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
+            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
         End Try
     End Sub
 
