@@ -565,9 +565,7 @@ Public Class altatecSET_Ticket
         sSQL = "Select Anrede, AnsprechpartnerVorname, AnsprechpartnerNachname, Telefon, Telefax, Mobiltelefon, `E-Mail` As Email From ansprechpartner where " & DBFelderUmlauteConverter("Zähler") & "=@ASPNummer;"
         Try
 
-            Dim myConnection As MySqlConnection
-
-            myConnection = New MySqlConnection() With {.ConnectionString = DB_ConnString}
+            Using myConnection As New MySqlConnection() With {.ConnectionString = DB_ConnString}
             myConnection.Open()
             Using myCommand As MySqlCommand = New MySqlCommand(sSQL, myConnection)
                 myCommand.CommandTimeout = 0
@@ -615,6 +613,7 @@ Public Class altatecSET_Ticket
 
             myConnection.Close()
             myConnection.Dispose()
+            End Using
 
         Catch ex As Exception
 
