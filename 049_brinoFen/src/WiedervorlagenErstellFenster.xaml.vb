@@ -405,8 +405,8 @@ Public Class WiedervorlagenErstellFenster
         sAbfrage(0) = "T" & Chr(7) & "text" & Chr(7) & BetreffTB.Text
         sAbfrage(1) = "M" & Chr(7) & "TextM" & Chr(7) & BemerkTB.Text
         sAbfrage(2) = "L" & Chr(7) & "AltatecNummer" & Chr(7) & AltatecNrTB.Value
-        sAbfrage(3) = "T" & Chr(7) & "von_mitarbeiter" & Chr(7) & CType(vonMitarbRCB.SelectedItem, UserSelectionItem).Name
-        sAbfrage(4) = "T" & Chr(7) & "an_mitarbeiter" & Chr(7) & CType(anMitarbRCB.SelectedItem, UserSelectionItem).Name
+        sAbfrage(3) = "T" & Chr(7) & "von_mitarbeiter" & Chr(7) & If(vonMitarbRCB.SelectedItem Is Nothing, vonMitarbRCB.Text, CType(vonMitarbRCB.SelectedItem, UserSelectionItem).Name)
+        sAbfrage(4) = "T" & Chr(7) & "an_mitarbeiter" & Chr(7) & If(anMitarbRCB.SelectedItem Is Nothing, anMitarbRCB.Text, CType(anMitarbRCB.SelectedItem, UserSelectionItem).Name)
         sAbfrage(5) = "DZ" & Chr(7) & "errinnern_am" & Chr(7) & ErinnernRDTP.Text & " " & ErinnernZeitRDTP.Text
         sAbfrage(6) = "DZ" & Chr(7) & "FaelligBis" & Chr(7) & FaelligRDTP.Text
         sAbfrage(7) = "T" & Chr(7) & "Projektnummer" & Chr(7) & ProNrTB.Text
