@@ -337,7 +337,7 @@ Partial Public Class spellCheckWindow
         Else
             'ALLE Aendern
             Dim fromIndex1 As Integer = txtSpelling.CaretIndex
-            If Not htmlRangeHandler Is Nothing Then
+            If Not htmlRangeHandler Is Nothing AndAlso txtSpelling.SelectedText.Length > 0 Then
                 txtSpelling.Text = htmlRangeHandler.ReplaceAll(txtSpelling.Text, txtSpelling.SelectedText, ListviewFehlerliste.SelectedValue)
             ElseIf txtSpelling.SelectedText.Length > 0 Then
                 Dim ersatz As String = CType(ListviewFehlerliste.SelectedValue, String)
