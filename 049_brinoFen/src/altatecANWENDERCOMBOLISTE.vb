@@ -68,18 +68,18 @@ Public Class altatecAnwenderComboListe
     End Property
 
     ''' <summary>
-    ''' This changes only the combo's Foreground and leaves ComboBoxBackground as it was.
+    ''' This changes only the combo's Background and leaves ComboBoxBackground as it was.
     ''' </summary>
     Public Sub SetBackgroundColor(ByVal back As altatecBackground)
         Select Case back
             Case altatecBackground.Blau
-                ComboUser.Foreground = altatecStyles.Blau
+                ComboUser.Background = altatecStyles.Blau
             Case altatecBackground.Gelb
-                ComboUser.Foreground = altatecStyles.Gelb
+                ComboUser.Background = altatecStyles.Gelb
             Case altatecBackground.Grau
-                ComboUser.Foreground = altatecStyles.Grau
+                ComboUser.Background = altatecStyles.Grau
             Case Else
-                ComboUser.Foreground = altatecStyles.Weiss
+                ComboUser.Background = altatecStyles.Weiss
         End Select
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs("GetBackgroundColor"))
     End Sub
