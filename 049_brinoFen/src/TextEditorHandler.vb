@@ -267,13 +267,14 @@ Public Class RangeHandler
     End Function
 
     Private Function RemoveHTMLTags(text As String) As String
-        text = text.Replace("&amp;", "&")
-        text = text.Replace("&nbsp;", " ")
+        text = System.Text.RegularExpressions.Regex.Replace(text, "&amp;(?!#?\w+;)", "&")
+        text = text.Replace("&nbsp;", ChrW(160).ToString())
         Return text
     End Function
 
     Private Function ReplaceWithHTMLTags(text As String) As String
-        text = text.Replace("&", "&amp;")
+        text = System.Text.RegularExpressions.Regex.Replace(text, "&(?!#?\w+;)", "&amp;")
+        text = text.Replace(ChrW(160).ToString(), "&nbsp;")
         Return text
     End Function
 End Class
