@@ -219,13 +219,13 @@ Public Class RangeHandler
     End Function
 
     ''' <summary>
-    ''' Ersetzt alle vorkommen von Wort mit neuesWort ohne die Position zu beachten.
+    ''' Ersetzt alle vorkommen von Wort als ganzes Wort mit neuesWort ohne die Position zu beachten.
     ''' </summary>
     Public Function ReplaceAll(text As String, wort As String, neuesWort As String) As String
         Dim offset As Integer = neuesWort.Length - wort.Length
         Dim i As Integer = 0
 
-        Dim s As New System.Text.RegularExpressions.Regex(System.Text.RegularExpressions.Regex.Escape(wort))
+        Dim s As New System.Text.RegularExpressions.Regex("\b" & System.Text.RegularExpressions.Regex.Escape(wort) & "\b")
 
         For Each m As System.Text.RegularExpressions.Match In s.Matches(text)
             InsertedByCode = True
@@ -233,7 +233,7 @@ Public Class RangeHandler
 
             i += 1
         Next
-        reducedString = reducedString.Replace(wort, neuesWort)
+        reducedString = s.Replace(reducedString, Function(m As System.Text.RegularExpressions.Match) neuesWort)
         ignoreChanges = True
 
         Return reducedString
