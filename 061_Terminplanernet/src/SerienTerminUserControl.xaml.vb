@@ -438,7 +438,7 @@ Public Class SerienTerminUserControl
     Private Sub serWin_KeyUp(sender As Object, e As KeyEventArgs) Handles serWin.KeyUp
         Select Case e.Key
             Case Key.F3
-                CType(Me.Parent, RadWindow).Close()
+                Window.GetWindow(Me).Close()
             Case Key.F4
                 ' F4 runs the same check and save as the save button.
                 okButton_Click()
