@@ -327,9 +327,7 @@ Public Class Page11
     Private Sub window11_KeyUp(sender As Object, e As System.Windows.Input.KeyEventArgs) Handles window11.KeyUp
         Select Case e.Key
             Case Input.Key.F3
-                Dim win As RadWindow
-                win = CType(Me.Parent, RadWindow)
-                win.Close()
+                Window.GetWindow(Me).Close()
             Case Input.Key.F4
                 okButton_Click()
         End Select
