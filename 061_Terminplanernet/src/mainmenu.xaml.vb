@@ -134,9 +134,7 @@ Public Class MainMenu
     Private Sub UserControl_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs)
         Select Case e.Key
             Case Key.F3
-                ' Requires the control to sit directly in a RadWindow; any other parent makes the
-                ' cast fail.
-                CType(Parent, RadWindow).Close()
+                Window.GetWindow(Me).Close()
             Case Key.F4
                 Call okButton_Click()
         End Select
