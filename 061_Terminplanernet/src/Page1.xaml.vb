@@ -178,8 +178,7 @@ Public Class Page1
     Private Sub UserControl_KeyUp(sender As Object, e As KeyEventArgs)
         Select Case e.Key
             Case Key.F3
-                ' This assumes the page is hosted directly in a RadWindow.
-                CType(Parent, RadWindow).Close()
+                Window.GetWindow(Me).Close()
             Case Key.F4
                 ' F4 takes the same checks as the OK path.
                 okButton_Click()
