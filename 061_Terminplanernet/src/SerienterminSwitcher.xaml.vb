@@ -180,8 +180,8 @@ Public Class SerienterminSwitcher
                 model.MenuIndex = 3
                 Switcher.Switch(New Page11(3), model)
 
-            ' MenuIndex is not set for Combined, so it keeps whatever value the model already had.
             Case Serientermin.MenuItem.Combined
+                model.MenuIndex = 5
                 Switcher.Switch(New KomiSerienControl, model)
         End Select
 
