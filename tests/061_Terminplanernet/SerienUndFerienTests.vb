@@ -70,6 +70,21 @@ Public Class SerienUndFerienTests
     End Sub
 
     <Fact>
+    Public Sub Jeder_Termin_der_ICS_Datei_behaelt_seinen_eigenen_Ort()
+        Dim datei As String = IO.Path.Combine(altatecClass.gWAVPfad, "orte.ics")
+        IO.File.WriteAllText(datei, String.Join(vbCrLf, {
+            "BEGIN:VCALENDAR", "VERSION:2.0", "PRODID:test",
+            "BEGIN:VEVENT", "DTSTART:20310414T090000", "DTEND:20310414T100000", "SUMMARY:Ausflug", "END:VEVENT",
+            "BEGIN:VEVENT", "DTSTART:20310415T090000", "DTEND:20310415T100000", "SUMMARY:Messe", "LOCATION:Halle 3", "END:VEVENT",
+            "END:VCALENDAR"}))
+
+        Dim termine = New ICSParser("t061", altatecClass.gWAVPfad).ParseFromICS(datei)
+
+        Assert.Equal({"Ausflug", "Messe"}, termine.Select(Function(t) t.Name).ToArray())
+        Assert.Equal({"", "Halle 3"}, termine.Select(Function(t) t.Ort).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub Feiertage_landen_beim_angemeldeten_Anwender()
         Dim a As String = Anwender("t061f")
         Dim vorher As String = altatecClass.Username

@@ -96,4 +96,22 @@ Public Class TermineModelTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub Fahrzeit_aus_leerem_Feld_und_in_anderthalb_Tagen()
+        Dim umrechner As New FahrzeitConverter()
+        ' An empty ue49 field (NULL) reads as no travel time.
+        Assert.Equal("0 Min.", umrechner.ConvertBack(DBNull.Value, Nothing, Nothing, Nothing))
+        ' 2160 minutes are shown as one and a half days and read back unchanged.
+        Assert.Equal(2160, umrechner.Convert(umrechner.ConvertBack(2160, Nothing, Nothing, Nothing)))
+    End Sub
+
+    <Fact>
+    Public Sub Neue_Fahrzeit_wird_der_Ansicht_gemeldet()
+        Dim termin As New Termin
+        Dim gemeldet As New List(Of String)
+        AddHandler termin.PropertyChanged, Sub(s, e) gemeldet.Add(e.PropertyName)
+        termin.Fahrzeit = "30 Min."
+        Assert.Contains("Fahrzeit", gemeldet)
+    End Sub
+
 End Class
