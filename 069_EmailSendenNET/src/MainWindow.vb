@@ -428,6 +428,7 @@ Partial Public Class MainWindow
             preferedFont = "Arial"
         End If
 
+        If Not String.IsNullOrEmpty(altatecClass.gAnrede) And sMailtext2 IsNot Nothing Then sMailtext2 = sMailtext2.Replace(altatecClass.gAnrede, "<FONT id=""testID"" face=" & preferedFont & ">" & altatecClass.gAnrede)
         wpfHtmlEditor1.Content.InsertHtml(sMailtext2, False)
 
         wpfHtmlEditor1.Caret.SetCaretAtLineBeginning()
@@ -456,12 +457,11 @@ Partial Public Class MainWindow
         End If
 
         Dim airy = New ImageHelper()
-        ' Both numbers must be numeric strings here; CLng of an empty string throws.
-        imgLogo.Source = airy.getASPPic(CLng(altatecClass.gASPNummer), 10, CLng(altatecClass.gALTATECNummer), True)
+        ' An empty contact number is read as 0; the company number must be a numeric string here.
+        imgLogo.Source = airy.getASPPic(CLng(Val(altatecClass.gASPNummer)), 10, CLng(altatecClass.gALTATECNummer), True)
 
         dtpSendDate.DateTimeText = DateTime.Now.ToString("dd.MM.yyyy")
 
-        If Not String.IsNullOrEmpty(altatecClass.gAnrede) And sMailtext2 IsNot Nothing Then sMailtext2 = sMailtext2.Replace(altatecClass.gAnrede, "<FONT id=""testID"" face=" & preferedFont & ">" & altatecClass.gAnrede)
         ' The send flag is reset before sending so that a restart does not send the mail a second
         ' time. "24" sends a calendar invitation and "1" sends the mail.
         If GleichSendenJN = "24" Then
