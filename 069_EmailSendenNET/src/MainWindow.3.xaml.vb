@@ -64,7 +64,7 @@ Partial Public Class MainWindow
         End Try
         altatecClass.WriteReg("WVTEXT", Text)
         altatecClass.WriteReg("WVBETREFF", "Email: " & tbxSubject.Text)
-        Dim G As Long = altatecClass.gASPNummer
+        Dim G As Long = CLng(Val(altatecClass.gASPNummer))
         Const CV1 As Long = 0
         altatecClass.WriteReg("WVASP", altatecClass.getASPName(G, CV1, ""))
 
