@@ -198,7 +198,7 @@ Partial Public Class MainWindow
                     End If
 
                     Mail.CorrespondenceNumber = NeueKorrNummer
-                    Mail.CorrespondenceName = altatecClass.getASPName(CLng(altatecClass.gASPNummer))
+                    Mail.CorrespondenceName = altatecClass.getASPName(CLng(Val(altatecClass.gASPNummer)))
                     Mail.ProjectNumber = _ProjectNumber
 
                     Dim _date = DateTime.Parse(dtpSendDate.DateTimeText)
