@@ -78,7 +78,7 @@ Partial Public Class MainWindow
                     ' so later calls reuse it.
                     If NeueKorrNummer = "" Then NeueKorrNummer = altatecClass.getZählerID("korrespondenz", "")
                     .CorrespondenceNumber = NeueKorrNummer
-                    .CorrespondenceName = altatecClass.getASPName(altatecClass.gASPNummer, 0, "")
+                    .CorrespondenceName = altatecClass.getASPName(CLng(Val(altatecClass.gASPNummer)), 0, "")
                     .ProjectNumber = Me._ProjectNumber
                     Dim mDate1 = DateTime.Parse(dtpSendDate.DateTimeText)
                     Dim mTime1 = DateTime.Parse(tbxSendTime.Text)
