@@ -258,7 +258,8 @@ Partial Public Class MainWindow
                         zz3 = zz3 + 1
                         If zz3 > 1000 Then Exit Do
                         zz = Strings.Right(myCompareHtml, Strings.Len(myCompareHtml) - Strings.InStr(vStartpos, UCase(myCompareHtml), "SRC=") - 4)
-                        zz = Strings.Left(zz, Strings.InStr(1, zz, """") - 1)
+                        zz = Strings.Left(zz, Math.Max(Strings.InStr(1, zz, """") - 1, 0))
+                        Dim srcText As String = zz
                         ' A path starting with ".." is mapped onto drive Z, so "../img/a.jpg"
                         ' becomes "Z:/img/a.jpg".
                         If Strings.Left(zz, 2) = ".." Then
@@ -291,7 +292,7 @@ Partial Public Class MainWindow
                                 If IO.File.Exists(_target) = False Then IO.File.Copy(zz, _target)
 
                                 Mail.HTML = Mail.HTML.Replace(zz, _target)
-                                mailHtml = mailHtml.Replace(zz, _target)
+                                mailHtml = mailHtml.Replace(srcText, _target)
                             End If
                         End If
 
