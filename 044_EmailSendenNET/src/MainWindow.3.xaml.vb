@@ -173,10 +173,10 @@ Partial Public Class MainWindow
                         ' Stops after 1000 passes, so the loop cannot run forever.
                         If lCancel > 1000 Then Exit Do
                         ' Takes the text after SRC=" up to the next quote. For src="C:\a b.jpg"
-                        ' that gives C:\a b.jpg. A src without a closing quote throws, and the
-                        ' Catch below ends the scan.
+                        ' that gives C:\a b.jpg. A src without a closing quote gives "" and is skipped.
                         sImage = Right(sHTML, Len(sHTML) - InStr(lStartPosition, UCase(sHTML), "SRC=") - 4)
-                        sImage = Strings.Left(sImage, InStr(1, sImage, """") - 1)
+                        sImage = Strings.Left(sImage, Math.Max(InStr(1, sImage, """") - 1, 0))
+                        Dim sSrcText As String = sImage
                         ' A relative path starting with ".." is mapped onto drive Z:.
                         If Strings.Left(sImage, 2) = ".." Then
                             sImage = "Z:" & Right(sImage, Len(sImage) - 2)
@@ -211,7 +211,7 @@ Partial Public Class MainWindow
                                         File.Copy(sImage, sImageTarget)
                                     End If
                                     mStandard.HTML = mStandard.HTML.Replace(sImage, sImageTarget)
-                                    sHtmlcode = sHtmlcode.Replace(sImage, sImageTarget)
+                                    sHtmlcode = sHtmlcode.Replace(sSrcText, sImageTarget)
                                 End If
                             End If
                         End If
