@@ -351,7 +351,7 @@ Partial Public Class MainWindow
         End If
 
         Dim imgHelper As New ImageHelper
-        Me.imgLogo.Source = imgHelper.getASPPic(gASPNummer, 10, gALTATECNummer)
+        Me.imgLogo.Source = imgHelper.getASPPic(CLng(Val(gASPNummer)), 10, gALTATECNummer)
 
         Me.dtpSendDate.DateTimeText = Date.Now.ToString("dd.MM.yyyy")
 
