@@ -497,7 +497,7 @@ Partial Public Class MainWindow
         End If
         altatecClass.WriteReg("WVTEXT", _WBO.Editor.Doc.body.innerText)
         altatecClass.WriteReg("WVBETREFF", "Email: " & tbxSubject.Text)
-        altatecClass.WriteReg("WVASP", altatecClass.getASPName(altatecClass.gASPNummer))
+        altatecClass.WriteReg("WVASP", altatecClass.getASPName(CLng(Val(altatecClass.gASPNummer))))
         altatecClass.WriteReg("WVTYP", "email")
         altatecClass.WriteReg("WVDSNUMMER", CStr(altatecClass.getZählerID("korrespondenz", "")))
 
