@@ -114,7 +114,7 @@ Partial Public Class MainWindow
                     ' for the attachmentjn update. If this block fails before this line, the
                     ' number keeps its default value.
                     mStandard.CorrespondenceNumber = getZählerID("Korrespondenz", "")
-                    mStandard.CorrespondenceName = getASPName(CLng(gASPNummer))
+                    mStandard.CorrespondenceName = getASPName(CLng(Val(gASPNummer)))
                     mStandard.ProjectNumber = CInt(_ProjectNumber)
                     mStandard.PermissionLevel = cbxPermissionLevel.SelectedValue
                     ' The calendar day comes from the picker, and the hour and minute come from
