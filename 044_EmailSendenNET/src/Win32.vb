@@ -77,18 +77,24 @@ Public Class Win32
         MAPVK_VSC_TO_VK_EX = &H3
     End Enum
 
-    <StructLayout(LayoutKind.Explicit)>
+    <StructLayout(LayoutKind.Sequential)>
     Private Structure INPUT
+        Public type As Integer
         ''' <summary>
-        ''' All three members share offset 4, so only the one matching type holds meaningful data.
+        ''' Union of the three members, aligned for the platform; only the one matching type holds
+        ''' meaningful data.
         ''' </summary>
-        <FieldOffset(0)> Public type As Integer
+        Public u As INPUTUNION
+    End Structure
+
+    <StructLayout(LayoutKind.Explicit)>
+    Private Structure INPUTUNION
         ' > MOUSEINPUT mi in windows header file for c++
-        <FieldOffset(4)> Public mi As MOUSEINPUT
+        <FieldOffset(0)> Public mi As MOUSEINPUT
         ' > KEYBDINPUT ki in windows header file for c++
-        <FieldOffset(4)> Public ki As KEYBDINPUT
+        <FieldOffset(0)> Public ki As KEYBDINPUT
         ' > HARDWAREINPUT hi in windows header file for c++
-        <FieldOffset(4)> Public hi As HARDWAREINPUT
+        <FieldOffset(0)> Public hi As HARDWAREINPUT
     End Structure
 
     Private Structure KEYBDINPUT
@@ -192,8 +198,8 @@ Public Class Win32
         ' keyevent becomes dwFlags: 0 presses the key and KEYEVENTF_KEYUP releases it.
         inputs(0).type = INPUT_KEYBOARD
 
-        inputs(0).ki.wVk = bKey
-        inputs(0).ki.dwFlags = keyevent
+        inputs(0).u.ki.wVk = bKey
+        inputs(0).u.ki.dwFlags = keyevent
 
         ' cbSize must equal the marshalled size of INPUT or SendInput rejects the call.
         Dim result As Integer = SendInput(1, inputs, Marshal.SizeOf(GetType(INPUT)))
@@ -225,6 +231,7 @@ Public Class Win32
 
     Public Shared Sub PressBack()
         PressKey(VK_BACK, False)
+        PressKey(VK_BACK, True)
     End Sub
 
     Public Shared Sub PressDelete()
