@@ -127,6 +127,31 @@ Public Class MailQueueTests
     End Sub
 
     <Fact>
+    Public Sub SendICSTerminMail_WithoutAContactNumber_KeepsTheProjectNumber()
+        ' SendEmail_ASPNummer is empty (its default) while the address number is set.
+        altatecClass.gASPNummer = ""
+        altatecClass.Username = Stamp
+        altatecClass.gConsoleJN = True
+        Dim w = CType(FormatterServices.GetUninitializedObject(GetType(MainWindow)), MainWindow)
+        Dim felder = GetType(MainWindow)
+        felder.GetField("_MailAccount", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(w, Stamp & "@example.test")
+        felder.GetField("_ProjectNumber", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(w, "P-9")
+        felder.GetField("_cbxPermissionLevel", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(w, New ComboBox())
+        For Each name In {"_tbxSendTime", "_tbxAddresseeTo", "_tbxAddresseeCC", "_tbxAddresseeBCC"}
+            felder.GetField(name, BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(w, New TextBox())
+        Next
+        w.Attachment = New Collections.ObjectModel.ObservableCollection(Of ListBoxAttachmentItem)
+        Try
+            Assert.Throws(Of NullReferenceException)(Sub() w.SendICSTerminMail())
+
+            Assert.Equal("P-9", ReadRow(CLng(w.NeueKorrNummer))("Projektnummer"))
+        Finally
+            Sql("DELETE FROM korrespondenz WHERE Nummer=@p0", If(w.NeueKorrNummer, "0"))
+            If IO.Directory.Exists(altatecClass.getUserHome(Stamp)) Then IO.Directory.Delete(altatecClass.getUserHome(Stamp), True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SendMail_WithOutlook_SendsAtOnceThroughOutlook()
         Dim outbox = IO.Path.Combine(IO.Path.GetTempPath(), Stamp & "-outlook")
         Environment.SetEnvironmentVariable("OUTLOOK_STANDIN_DIR", outbox)
