@@ -433,7 +433,8 @@ Public Class MainWindow
                         Else
                             brinoFen.altatecClass.MsgBox2("Bitte wählen Sie zuerst eine Datei aus.", MessageBoxButton.OK, "Achtung!", MessageBoxImage.Information, System.Windows.MessageBoxOptions.None)
                         End If
-                    Catch
+                    Catch ex As Exception
+                        brinoFen.altatecClass.MsgBox2("Die Datei konnte nicht gespeichert werden: " & ex.Message, MessageBoxButton.OK, "Achtung!", MessageBoxImage.Warning, System.Windows.MessageBoxOptions.None)
                     End Try
                 Case "Löschen"
                     Try
