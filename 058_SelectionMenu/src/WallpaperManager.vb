@@ -137,6 +137,7 @@ Public Class WallpaperManager
         End If
 
         _Counter = 0
+        If _Index >= Wallpapers.Count Then _Index = 0
         _Timer.IsEnabled = True
         _PreviewTimer.IsEnabled = True
     End Sub
