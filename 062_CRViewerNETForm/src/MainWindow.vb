@@ -133,6 +133,7 @@ Public Class MainWindow
             Catch ex As Exception
                 brinoFen.altatecClass.WriteErrLog(ex, "MainWindow_Initialized-1", "")
                 Me.Close()
+                Exit Sub
             End Try
 
             Try
@@ -241,6 +242,7 @@ Public Class MainWindow
             edit &= "Die CommandLine wurde in die Zwischenablage kopiert!"
             MsgBox(edit)
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
