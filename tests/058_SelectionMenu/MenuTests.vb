@@ -113,4 +113,29 @@ Public Class MenuTests
         Assert.Equal(42, ziel.MenuSettings.WallpaperSettings.DiashowChangeInterval)
         Assert.Equal({"/tmp/bild-" & Benutzer & ".jpg"}, ziel.MenuSettings.WallpaperSettings.DiashowImages.ToArray())
     End Sub
+
+    <Fact>
+    Public Sub DiashowIntervalOfFiveMinutesCanBeSet()
+        Dim manager As New WallpaperManager()
+        manager.SetIntervalInSec(300)
+        manager.SetPreviewIntervalInSec(30)
+
+        Assert.Equal(300, manager.IntervalInSec)
+        Assert.Equal(300000000L, manager.PreviewInterval)
+    End Sub
+
+    <Fact>
+    Public Sub RemovingTheShownWallpaperStartsAgainAtTheFirst()
+        Dim manager As New WallpaperManager()
+        manager.Wallpapers = New ObjectModel.ObservableCollection(Of String) From {"/tmp/a.jpg", "/tmp/b.jpg", "/tmp/c.jpg"}
+        Dim tick = GetType(WallpaperManager).GetMethod("Timer_Tick", Alle)
+        tick.Invoke(manager, Nothing)
+        tick.Invoke(manager, Nothing)
+        Assert.Equal("/tmp/c.jpg", manager.CurrentWallpaper)
+
+        ' The shown (last) image is removed, as "Bild entfernen" does: the rotation goes on with the first.
+        manager.Wallpapers.RemoveAt(2)
+        tick.Invoke(manager, Nothing)
+        Assert.Equal("/tmp/a.jpg", manager.CurrentWallpaper)
+    End Sub
 End Class
