@@ -131,4 +131,21 @@ Public Class OnlineFaxTests
         Assert.Empty(mails)
     End Sub
 
+    <Fact>
+    Public Sub Onlinefax_Kopie_an_mehrere_Bcc_Adressen()
+        Dim fax As New OnlineFaxPerEmail()
+        Dim faxNummer = "0" & Nr & "8"
+        Dim werte = Einstellungen("true")
+        werte("onlinefax_bcc_adresse") = "kopie@test064.example; buero@test064.example"
+
+        Dim ok As Boolean
+        Dim mails = Empfangen(Function() MitEinstellungen(werte, Function() fax.MakeOnlineFax(faxNummer, Pdf(), "Brief", "", "", "", "", "0")), ok)
+
+        Assert.True(ok)
+        Dim mail = Assert.Single(mails)
+        Assert.Contains("<" & faxNummer & "@fax.test064.example>", mail.Item1)
+        Assert.Contains("<kopie@test064.example>", mail.Item1)
+        Assert.Contains("<buero@test064.example>", mail.Item1)
+    End Sub
+
 End Class
