@@ -245,6 +245,7 @@ Partial Public Class MainWindow
                                 End If
 
                                 oMail.HTML = oMail.HTML.Replace(temp, outputDirectory)
+                                strOutlook = strOutlook.Replace(temp, outputDirectory)
 
                             End If
 
@@ -281,6 +282,7 @@ Partial Public Class MainWindow
                 Dim AttachmentsAsString As New Text.StringBuilder
 
                 For Each tmpattachment As Anhangdatei In Attachments
+                  Try
                     Dim tmpFileInfo As New FileInfo(tmpattachment.Fullname)
                     Dim FileNameAttach As String = Path.Combine(xFileFrom, tmpFileInfo.Name)
 
@@ -311,6 +313,9 @@ Partial Public Class MainWindow
                     ' The attachment list uses "|" as separator and keeps a trailing one, e.g.
                     ' "...\a.pdf|...\b.pdf|".
                     AttachmentsAsString.Append(FileNameAttach & "|")
+                  Catch exAnhang As System.Exception
+                    WriteLineToDBLog("Zeile: 16100" & vbNewLine & getErr(exAnhang), oMail.CorrespondenceNumber, "Fehler", "SendMail", Username, True, False, "", "", 0)
+                  End Try
                 Next
 
                 oMail.Attachment = AttachmentsAsString.ToString
@@ -463,30 +468,30 @@ Partial Public Class MainWindow
 
                 strPrintHeader &= "<tr>"
                 strPrintHeader &= "<td><b>Betreff:</b></td>"
-                strPrintHeader &= String.Format("<td><b>{0}</b></td>", mail.Betreff)
+                strPrintHeader &= String.Format("<td><b>{0}</b></td>", System.Net.WebUtility.HtmlEncode(mail.Betreff))
                 strPrintHeader &= "</tr>"
 
                 strPrintHeader &= "<tr>"
                 strPrintHeader &= "<td>Von:</td>"
-                strPrintHeader &= String.Format("<td>{0}</td>", mail.eFrom)
+                strPrintHeader &= String.Format("<td>{0}</td>", System.Net.WebUtility.HtmlEncode(mail.eFrom))
                 strPrintHeader &= "</tr>"
 
                 strPrintHeader &= "<tr>"
                 strPrintHeader &= "<td>An:</td>"
-                strPrintHeader &= String.Format("<td>{0}</td>", mail.eTo)
+                strPrintHeader &= String.Format("<td>{0}</td>", System.Net.WebUtility.HtmlEncode(mail.eTo))
                 strPrintHeader &= "</tr>"
                 ' CC, wenn vorhanden
                 If Not String.IsNullOrEmpty(mail.CC) Then
                     strPrintHeader &= "<tr>"
                     strPrintHeader &= "<td>Cc:</td>"
-                    strPrintHeader &= String.Format("<td>{0}</td>", mail.CC)
+                    strPrintHeader &= String.Format("<td>{0}</td>", System.Net.WebUtility.HtmlEncode(mail.CC))
                     strPrintHeader &= "</tr>"
                 End If
                 ' Bcc, wenn vorhanden
                 If Not String.IsNullOrEmpty(mail.BCC) Then
                     strPrintHeader &= "<tr>"
                     strPrintHeader &= "<td>Bcc:</td>"
-                    strPrintHeader &= String.Format("<td>{0}</td>", mail.BCC)
+                    strPrintHeader &= String.Format("<td>{0}</td>", System.Net.WebUtility.HtmlEncode(mail.BCC))
                     strPrintHeader &= "</tr>"
                 End If
 
