@@ -218,6 +218,7 @@ Partial Public Class altatecExchangeSyncStart
                 Dim iView As New Microsoft.Exchange.WebServices.Data.ItemView(5000)
                 folderItems = Nothing
                 Dim iCounter As Long = 0
+                Do
                 folderItems = service.FindItems(Folder, iView)
                 For iCounter = 0 To folderItems.Count - 1
                     If folderItems.Items(iCounter).Id.UniqueId = myAppointment.Id.UniqueId Then
@@ -234,12 +235,15 @@ Partial Public Class altatecExchangeSyncStart
                                                          "WHERE Nummer=" + sNummer + ";", "", False)
                     End If
                 Next
+                iView.Offset += folderItems.Items.Count
+                Loop While folderItems.MoreAvailable
             Else
                 Dim Folder As New Microsoft.Exchange.WebServices.Data.FolderId(Microsoft.Exchange.WebServices.Data.WellKnownFolderName.Tasks, sTeamMailboxEmailAdress)
                 Dim iView As New Microsoft.Exchange.WebServices.Data.ItemView(5000)
                 Dim folderItems As FindItemsResults(Of Microsoft.Exchange.WebServices.Data.Item) = Nothing
-                folderItems = service.FindItems(Folder, iView)
                 Dim iCounter As Integer = 0
+                Do
+                folderItems = service.FindItems(Folder, iView)
                 'Neuen Eintrag matchen
                 For iCounter = 0 To folderItems.Count - 1
                     If folderItems.Items(iCounter).Id.UniqueId = sOLID Then
@@ -289,6 +293,8 @@ Partial Public Class altatecExchangeSyncStart
                         altatecClass.SQLExecute("DELETE From s_exchange_sync_spooler Where Aktion='U' And OutlookID= binary '" + sOLID + "';", "", False)
                     End If
                 Next
+                iView.Offset += folderItems.Items.Count
+                Loop While folderItems.MoreAvailable
             End If
         Catch ex As Exception
             altatecClass.altatecWriteLine("AufgabenAufgabeInOLAnlegenEdit | " & altatecClass.getErr(ex), "drot", 15000, True, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0L) ' OK
