@@ -300,7 +300,7 @@ Partial Public Class altatecExchangeSyncStart
                     Try
                         ' An empty URL falls back to autodiscovery, with redirections checked by
                         ' the callback.
-                        If rs.Fields("URL").Value.Trim = "" Then
+                        If DBNullConverterString(rs.Fields("URL").Value).Trim = "" Then
                             exchangeService.AutodiscoverUrl(rs.Fields("Emailadresse").Value, AddressOf RedirectionUrlValidationCallback)
                         Else
                             exchangeService.Url = New Uri(rs.Fields("URL").Value)
