@@ -310,7 +310,7 @@ Partial Public Class altatecExchangeSyncStart
                     Try
                         ' An empty URL means the endpoint is found by autodiscover from the
                         ' account address.
-                        If rs.Fields("URL").Value.Trim = "" Then
+                        If altatecClass.DBNullConverterString(rs.Fields("URL").Value).Trim = "" Then
 
                             'https://msdn.microsoft.com/en-us/library/office/dn567668(v=exchg.150).aspx
                             service.AutodiscoverUrl(rs.Fields("Emailadresse").Value, AddressOf RedirectionUrlValidationCallback)
