@@ -183,7 +183,7 @@ Partial Public Class altatecExchangeSyncStart
                         service.TraceFlags = TraceFlags.All
                     End If
                     Try
-                        If Recordset.Fields("URL").Value.Trim = "" Then
+                        If DBNullConverterString(Recordset.Fields("URL").Value).Trim = "" Then
                             service.AutodiscoverUrl(Recordset.Fields("Emailadresse").Value, AddressOf RedirectionUrlValidationCallback)
                         Else
                             service.Url = New Uri(Recordset.Fields("URL").Value)
