@@ -34,8 +34,8 @@ Public Class altatecSET_Dokument
         Dim sDateiName As String = ""
         Dim sDateiPfadComplete As String = ""
 
-        ' The counter value is drawn before any check, so it is used up and returned even when a
-        ' later step fails.
+        ' The counter value is drawn before any check, so it is used up even when the copy fails
+        ' and returned even when a later step fails.
         Dim sNewNummer As String = getZählerID("dateianhang")
 
         Try
@@ -48,7 +48,7 @@ Public Class altatecSET_Dokument
             End If
 
             ' A missing file is only reported. FileCopy below then fails into its own message, and
-            ' the row is still inserted.
+            ' no row is inserted.
             If FileExists(sQuellDatei) = False Then
                 MsgBox2("Konnte Datei '" & sQuellDatei & "' nicht finden!", MessageBoxButton.OK, "Achtung!", MessageBoxImage.Information)
             End If
@@ -95,6 +95,7 @@ Public Class altatecSET_Dokument
                 FileCopy(sQuellDatei, sDateiPfadComplete)
             Catch ex As Exception
                 MsgBox2(getErr(ex), MessageBoxButton.OK, "RunSaveDokument-1", MessageBoxImage.Information)
+                Return ""
             End Try
 
             ' Each entry is type code, column, value and, for T entries, a length, joined with C.
