@@ -31,12 +31,13 @@ Public Class altatecSET_TP
     Public sAngelegtVon As String = ""
     Public sFahrzeit As String = "0 Min."
     Public lPrimInstanz As Long = 0
-    Public dAngelegtAm As DateTime = Now
+    Public dAngelegtAm As DateTime = Nothing
     ''' <summary>
     ''' Field initializers run in declaration order, so these take the date from dDatum above, which
     ''' is today at construction. The reset at the end of RunSaveTP leaves them, lVorwarnzeit,
-    ''' sFahrzeit, lPrimInstanz, laspNummer, sAngelegtVon, dAngelegtAm and bLOGSpeichernJN
-    ''' unchanged, so they carry over to the next save.
+    ''' sFahrzeit, lPrimInstanz, laspNummer, sAngelegtVon and bLOGSpeichernJN unchanged, so they
+    ''' carry over to the next save. dAngelegtAm is emptied, and an empty one is saved as the time
+    ''' of the save.
     ''' </summary>
     Public dDatumVon As DateTime = dDatum.Date
     Public dDatumBis As DateTime = dDatum.Date
@@ -69,6 +70,7 @@ Public Class altatecSET_TP
 
         Dim sATermFelderWerte(31) As String
         RunSaveTP = "0"
+        If dAngelegtAm = Nothing Then dAngelegtAm = Now
 
         Try
             If sALTATECNummer Is Nothing Then
@@ -319,6 +321,7 @@ Public Class altatecSET_TP
             bHervorhebenJN = False
             lSerienNummer = 0
             lTerminPrimaryNummer = 0
+            dAngelegtAm = Nothing
         Catch ex As Exception
             WriteErrLog(ex, "RunSaveTP/Ende", "")
         End Try
