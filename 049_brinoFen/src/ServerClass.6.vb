@@ -83,7 +83,7 @@ Partial Public Class ServerClass
                 ' Fertig...
                 altatecWriteLine(" DSGVO Fertig!", "blau", 2000, False, "0", "", "", "DSGVOImport", False, True, False, "", "", 0L)
             Catch ex As Exception
-                DSGVOClose(RS0, Conn0)
+                RALMELIN_Schliessen(RS0, Conn0)
                 altatecWriteLine("DSGVOImport | " & getErr(ex), "drot", 5000, True, "0", "", "", "DSGVOImport", False, True, False, "", "", 0L)
             End Try
         End If
@@ -205,7 +205,7 @@ Partial Public Class ServerClass
         Catch ex As Exception
             ' Any error keeps the server record so it is processed again. The local row may
             ' already have been inserted at this point.
-            DSGVOClose(RS0, Conn0)
+            RALMELIN_Schliessen(RS0, Conn0)
             DSGVOImport2 = True
             altatecWriteLine("DSGVOImport2 | " & getErr(ex), "drot", 5000, True, "0", "", "", "DSGVOImport", False, True, False, "", "", 0L)
         End Try
@@ -367,7 +367,7 @@ Partial Public Class ServerClass
                 RS0.Close()
                 Conn0.Close()
             Catch ex As Exception
-                DSGVOClose(RS0, Conn0)
+                RALMELIN_Schliessen(RS0, Conn0)
                 ' This error code is treated like success: the result stays False and the server
                 ' record is deleted. An exception that is not an ExternalException makes this cast
                 ' throw, which leaves the function and is caught in DSGVOImport2, which returns
@@ -383,19 +383,5 @@ Partial Public Class ServerClass
         End If
         Return Ergebnis
     End Function
-
-    Private Shared Sub DSGVOClose(ByVal RS0 As ADODB.Recordset, ByVal Conn0 As ADODB.Connection)
-        Try
-            If RS0.State <> ADODB.ObjectStateEnum.adStateClosed Then
-                If RS0.EditMode <> ADODB.EditModeEnum.adEditNone Then RS0.CancelUpdate()
-                RS0.Close()
-            End If
-        Catch
-        End Try
-        Try
-            If Conn0.State <> ADODB.ObjectStateEnum.adStateClosed Then Conn0.Close()
-        Catch
-        End Try
-    End Sub
 
 End Class

@@ -187,11 +187,7 @@ Partial Public Class ServerClass
                 bErr = True
                 altatecWriteLine("DSGVOImport3ASP_DatenSpeichern | " & getErr(ex), "drot", 5000, True, "0", "", "", "DSGVOImport", False, True, False, "", "", 0L)
             Finally
-                If rsANSPRECHPARTNER.State <> ADODB.ObjectStateEnum.adStateClosed Then
-                    If Not (rsANSPRECHPARTNER.BOF OrElse rsANSPRECHPARTNER.EOF) AndAlso rsANSPRECHPARTNER.EditMode <> ADODB.EditModeEnum.adEditNone Then rsANSPRECHPARTNER.CancelUpdate()
-                    rsANSPRECHPARTNER.Close()
-                End If
-                If clnALTATEC.State <> ADODB.ObjectStateEnum.adStateClosed Then clnALTATEC.Close()
+                RALMELIN_Schliessen(rsANSPRECHPARTNER, clnALTATEC)
             End Try
         End If
 

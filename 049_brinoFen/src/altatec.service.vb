@@ -63,17 +63,7 @@ Partial Public Class ServerClass
         Catch ex As Exception
             altatecWriteLine("altatecLoginStatistikFirmen3 | " & getErr(ex), "drot", 15000, True, CStr(0), "", "", "altatecLoginStatistik", False, True, False, "", "", 0L)
         Finally
-            Try
-                If RS.State <> ADODB.ObjectStateEnum.adStateClosed Then
-                    If RS.EditMode <> ADODB.EditModeEnum.adEditNone Then RS.CancelUpdate()
-                    RS.Close()
-                End If
-            Catch
-            End Try
-            Try
-                If CON.State <> ADODB.ObjectStateEnum.adStateClosed Then CON.Close()
-            Catch
-            End Try
+            RALMELIN_Schliessen(RS, CON)
         End Try
     End Sub
 

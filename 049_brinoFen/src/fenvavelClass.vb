@@ -199,8 +199,7 @@ Partial Public Class FENVAVEL
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True)
         Finally
-            If rsNAV.State = ADODB.ObjectStateEnum.adStateOpen Then rsNAV.Close()
-            If cnNAV.State = ADODB.ObjectStateEnum.adStateOpen Then cnNAV.Close()
+            CloseQuietly(rsNAV, cnNAV)
         End Try
     End Sub
 
@@ -257,8 +256,7 @@ Partial Public Class FENVAVEL
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True)
         Finally
-            If rsNAV.State = ADODB.ObjectStateEnum.adStateOpen Then rsNAV.Close()
-            If cnNAV.State = ADODB.ObjectStateEnum.adStateOpen Then cnNAV.Close()
+            CloseQuietly(rsNAV, cnNAV)
         End Try
     End Sub
 
@@ -292,8 +290,7 @@ Partial Public Class FENVAVEL
         Catch ex As Exception
             ret = getErr(ex)
         Finally
-            If rsNAV.State = ADODB.ObjectStateEnum.adStateOpen Then rsNAV.Close()
-            If cnNAV.State = ADODB.ObjectStateEnum.adStateOpen Then cnNAV.Close()
+            CloseQuietly(rsNAV, cnNAV)
         End Try
 
         Select Case ret
@@ -355,8 +352,7 @@ Partial Public Class FENVAVEL
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True)
         Finally
-            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
+            CloseQuietly(rs, cn)
         End Try
 
 
@@ -399,8 +395,7 @@ Partial Public Class FENVAVEL
             ' Group and query are logged so the failing configuration row can be found.
             altatecWriteLine(getErr(ex) & vbNewLine & "sAG: " & sAG & vbNewLine & "sSQL: " & sSQL, "rot", 6000, True)
         Finally
-            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
+            CloseQuietly(rs, cn)
         End Try
     End Sub
 
@@ -465,8 +460,7 @@ Partial Public Class FENVAVEL
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 6000, True)
         Finally
-            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
+            CloseQuietly(rs, cn)
         End Try
     End Sub
 
