@@ -75,7 +75,7 @@ namespace Microsoft.Exchange.WebServices.Data
             lock (Store.Sync)
             {
                 List<Item> all = Store.Folder(this, parentFolderId).Items;
-                return new FindItemsResults<Item>(all.Skip(view.Offset).Take(view.PageSize), all.Count);
+                return new FindItemsResults<Item>(all.Skip(view.Offset).Take(view.PageSize), all.Count, view.Offset);
             }
         }
 
@@ -89,7 +89,7 @@ namespace Microsoft.Exchange.WebServices.Data
             {
                 Store.FolderData parent = Store.Folder(this, parentFolderId);
                 List<Folder> found = Store.Children(parent).Select(d => new Folder(this, d)).Where(f => searchFilter == null || searchFilter.Matches(f)).ToList();
-                return new FindFoldersResults(found.Skip(view.Offset).Take(view.PageSize), found.Count);
+                return new FindFoldersResults(found.Skip(view.Offset).Take(view.PageSize), found.Count, view.Offset);
             }
         }
 
@@ -175,28 +175,32 @@ namespace Microsoft.Exchange.WebServices.Data
 
     public sealed class FindItemsResults<TItem> : IEnumerable<TItem> where TItem : Item
     {
-        internal FindItemsResults(IEnumerable<TItem> items, int totalCount)
+        private readonly int offset;
+        internal FindItemsResults(IEnumerable<TItem> items, int totalCount, int offset)
         {
             Items = new Collection<TItem>(items.ToList());
             TotalCount = totalCount;
+            this.offset = offset;
         }
         public Collection<TItem> Items { get; }
         public int TotalCount { get; }
-        public bool MoreAvailable => TotalCount > Items.Count;
+        public bool MoreAvailable => TotalCount > offset + Items.Count;
         public IEnumerator<TItem> GetEnumerator() => Items.GetEnumerator();
         System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() => GetEnumerator();
     }
 
     public sealed class FindFoldersResults : IEnumerable<Folder>
     {
-        internal FindFoldersResults(IEnumerable<Folder> folders, int totalCount)
+        private readonly int offset;
+        internal FindFoldersResults(IEnumerable<Folder> folders, int totalCount, int offset)
         {
             Folders = new Collection<Folder>(folders.ToList());
             TotalCount = totalCount;
+            this.offset = offset;
         }
         public Collection<Folder> Folders { get; }
         public int TotalCount { get; }
-        public bool MoreAvailable => TotalCount > Folders.Count;
+        public bool MoreAvailable => TotalCount > offset + Folders.Count;
         public IEnumerator<Folder> GetEnumerator() => Folders.GetEnumerator();
         System.Collections.IEnumerator System.Collections.IEnumerable.GetEnumerator() => GetEnumerator();
     }
