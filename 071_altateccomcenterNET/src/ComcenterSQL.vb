@@ -1962,7 +1962,7 @@ Public Class ComcenterSQL
 
             'alle pop3-Konten holen
             For Each row In tabelle.Rows
-                sEmpfaenger = Replace(sEmpfaenger, row("TEMP"), row("URL"))
+                sEmpfaenger = Replace(sEmpfaenger, row("TEMP").ToString, row("URL").ToString)
             Next
 
             tabelle = Nothing
@@ -1970,7 +1970,7 @@ Public Class ComcenterSQL
             tabelle = altatecClass.getDataTable("SELECT URL From gruppen WHERE Gruppe='pop3' And TEMP='" & SqlText(Username) & "';", sInfo) 'aktueller Rechner-User
 
             For Each row In tabelle.Rows
-                sEmpfaenger = Replace(sEmpfaenger, row("URL"), "")
+                sEmpfaenger = Replace(sEmpfaenger, row("URL").ToString, "")
             Next
 
             tabelle = Nothing
@@ -2019,7 +2019,7 @@ Public Class ComcenterSQL
 
             sSQL = Nothing
 
-
+            Return sEmpfaenger
         Catch ex As Exception
             WriteErrLog(ex, "getToAlleAntworten", "")
         End Try

@@ -28,6 +28,7 @@ Public Class ComcenterSQLTests
     Private Shared Sub Aufraeumen()
         Sql("DELETE FROM korrespondenz WHERE Nummer BETWEEN @p0 AND @p1;", Basis, Basis + 99)
         Sql("DELETE FROM gruppen WHERE GruppennameE = @p0 AND Gruppe IN ('Emailordner', 'Regelassistent');", Anwender)
+        Sql("DELETE FROM gruppen WHERE Gruppe = 'pop3' AND TEMP = @p0;", Anwender)
     End Sub
 
     Private Shared Sub Mail(nr As Integer, pfad As String, Optional kz As String = "EE", Optional ungelesen As Boolean = False,
@@ -152,6 +153,12 @@ Public Class ComcenterSQLTests
         Assert.True(ComcenterSQL.LoescheEmail({Email(1)}, Anwender))
         Assert.Null(Email(1))
         Assert.False(ComcenterSQL.LoescheEmail(New EmailItem() {}, Anwender))
+    End Sub
+
+    <Fact>
+    Public Sub ReplyAll_KeepsTheOtherRecipientsAndLeavesOutTheOwnAccount()
+        Sql("INSERT INTO gruppen (Gruppe, TEMP, URL) VALUES ('pop3', @p0, 'ich@firma.test');", Anwender)
+        Assert.Equal("kunde@kunde.test; kollegin@firma.test", ComcenterSQL.getToAlleAntworten("ich@firma.test; kunde@kunde.test, kollegin@firma.test", ""))
     End Sub
 
     <Fact>
