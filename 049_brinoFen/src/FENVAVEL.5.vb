@@ -28,20 +28,6 @@ Partial Public Class FENVAVEL
         rs.Open(cmd, , ADODB.CursorTypeEnum.adOpenDynamic, lockType)
     End Sub
 
-    Private Shared Sub CloseQuietly(rs As ADODB.Recordset, con As ADODB.Connection)
-        Try
-            If rs.State <> ADODB.ObjectStateEnum.adStateClosed Then
-                If Not rs.EOF AndAlso rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
-                rs.Close()
-            End If
-        Catch
-        End Try
-        Try
-            If con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
-        Catch
-        End Try
-    End Sub
-
     ''' <summary>
     ''' gRSArtikel must be open, updatable and positioned on the article. Nothing changes when no
     ''' extra-info row matches, and only the first match is edited.

@@ -108,21 +108,10 @@ Public Class ServerClass
             cn.Close()
         Catch ex As Exception
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 600, True, 0, "", "", "RALMELIN_getZaehlerID", False, True, False, "", "", 0L)
-            RALMELIN_Schliessen(rs, cn)
+            CloseQuietly(rs, cn)
         End Try
         Return lResult
     End Function
-
-    Private Shared Sub RALMELIN_Schliessen(rs As Recordset, cn As Connection)
-        Try
-            If rs IsNot Nothing AndAlso rs.State = ObjectStateEnum.adStateOpen Then rs.Close()
-        Catch
-        End Try
-        Try
-            If cn IsNot Nothing AndAlso cn.State = ObjectStateEnum.adStateOpen Then cn.Close()
-        Catch
-        End Try
-    End Sub
 
     ''' <summary>
     ''' Writes one new row into adressen or ansprechpartner from a CSV row. Fields 0-7 are first
@@ -276,7 +265,7 @@ Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 600, True, 0, "", "", "RALMELIN_Erstelle", False, True, False, "", "", 0L)
-            RALMELIN_Schliessen(rs_upd, cn_upd)
+            CloseQuietly(rs_upd, cn_upd)
             Return False
         End Try
         Return bErgebnis
@@ -436,7 +425,7 @@ Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 600, True, 0, "", "", "RALMELIN_Erstelle", False, True, False, "", "", 0L)
-            RALMELIN_Schliessen(rs_upd, cn_upd)
+            CloseQuietly(rs_upd, cn_upd)
             Return False
         End Try
         Return bErgebnis

@@ -88,7 +88,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "EmailsNochmalsZuordnen (" & sKZ & ")", "")
-            RALMELIN_Schliessen(rsKorr, cnKorr)
+            CloseQuietly(rsKorr, cnKorr)
         End Try
     End Sub
 
@@ -151,7 +151,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "VerwaisteFirmenlogosUndAnsprechpartnerBilderDEL (" & sWAS & ")", "")
-            RALMELIN_Schliessen(rs, cn)
+            CloseQuietly(rs, cn)
         End Try
     End Sub
 
@@ -210,7 +210,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.WriteErrLog(ex, "VerwaisteEmailzuordnungenDEL (" & sWas & ")", "")
-            RALMELIN_Schliessen(rs, cn)
+            CloseQuietly(rs, cn)
         End Try
     End Sub
 
@@ -376,7 +376,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("CrefoPayAuftragsstatusAbfragen 2 | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "CrefoPay", False, True, False, "", "", 0)
-            RALMELIN_Schliessen(rs, cn)
+            CloseQuietly(rs, cn)
         End Try
     End Sub
 

@@ -83,7 +83,7 @@ Partial Public Class ServerClass
                 ' Fertig...
                 altatecWriteLine(" DSGVO Fertig!", "blau", 2000, False, "0", "", "", "DSGVOImport", False, True, False, "", "", 0L)
             Catch ex As Exception
-                RALMELIN_Schliessen(RS0, Conn0)
+                CloseQuietly(RS0, Conn0)
                 altatecWriteLine("DSGVOImport | " & getErr(ex), "drot", 5000, True, "0", "", "", "DSGVOImport", False, True, False, "", "", 0L)
             End Try
         End If
@@ -205,7 +205,7 @@ Partial Public Class ServerClass
         Catch ex As Exception
             ' Any error keeps the server record so it is processed again. The local row may
             ' already have been inserted at this point.
-            RALMELIN_Schliessen(RS0, Conn0)
+            CloseQuietly(RS0, Conn0)
             DSGVOImport2 = True
             altatecWriteLine("DSGVOImport2 | " & getErr(ex), "drot", 5000, True, "0", "", "", "DSGVOImport", False, True, False, "", "", 0L)
         End Try
@@ -367,7 +367,7 @@ Partial Public Class ServerClass
                 RS0.Close()
                 Conn0.Close()
             Catch ex As Exception
-                RALMELIN_Schliessen(RS0, Conn0)
+                CloseQuietly(RS0, Conn0)
                 ' This error code is treated like success: the result stays False and the server
                 ' record is deleted. An exception that is not an ExternalException makes this cast
                 ' throw, which leaves the function and is caught in DSGVOImport2, which returns

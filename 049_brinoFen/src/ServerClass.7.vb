@@ -187,7 +187,7 @@ Partial Public Class ServerClass
                 bErr = True
                 altatecWriteLine("DSGVOImport3ASP_DatenSpeichern | " & getErr(ex), "drot", 5000, True, "0", "", "", "DSGVOImport", False, True, False, "", "", 0L)
             Finally
-                RALMELIN_Schliessen(rsANSPRECHPARTNER, clnALTATEC)
+                CloseQuietly(rsANSPRECHPARTNER, clnALTATEC)
             End Try
         End If
 

@@ -54,7 +54,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Auftragsstatistiken 'AuftraggeberID' | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
-            RALMELIN_Schliessen(rst, Conn)
+            CloseQuietly(rst, Conn)
 
         End Try
 
@@ -109,7 +109,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Auftragsstatistiken 'Netto Umsatz' | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
-            RALMELIN_Schliessen(rst, Conn)
+            CloseQuietly(rst, Conn)
         End Try
 
         'Einnahmen--------------------------------------------------------------------------------------
@@ -161,7 +161,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Auftragsstatistiken 'Einnahmen' | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
-            RALMELIN_Schliessen(rst, Conn)
+            CloseQuietly(rst, Conn)
         End Try
 
         'Ausgaben---------------------------------------------------------------------------------------
@@ -213,7 +213,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Auftragsstatistiken 'Ausgaben' | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
-            RALMELIN_Schliessen(rst, Conn)
+            CloseQuietly(rst, Conn)
         End Try
 
         'Kontostand-------------------------------------------------------------------------------------
@@ -270,7 +270,7 @@ Partial Public Class ServerClass
 
         Catch ex As Exception
             altatecClass.altatecWriteLine("Auftragsstatistiken 'Kontostand' | " & altatecClass.getErr(ex), "drot", 5000, True, CStr(0), "", "", "Auftragsstatistiken", False, True, False, "", "", 0L)
-            RALMELIN_Schliessen(rst, Conn)
+            CloseQuietly(rst, Conn)
         End Try
 
     End Sub

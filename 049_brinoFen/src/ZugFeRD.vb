@@ -297,8 +297,7 @@ Public Class ZugFeRD
         Catch ex As Exception
             WriteErrLog(ex, "ZugFeRD", "GetPositionen" & ", IAuftragsnummer: " & sIAuftragsnummer & ", WAS: " & WAS)
         Finally
-            If (oRS.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then oRS.Close()
-            If (oCN.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then oCN.Close()
+            CloseQuietly(oRS, oCN)
         End Try
     End Sub
 

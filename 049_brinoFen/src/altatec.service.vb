@@ -63,7 +63,7 @@ Partial Public Class ServerClass
         Catch ex As Exception
             altatecWriteLine("altatecLoginStatistikFirmen3 | " & getErr(ex), "drot", 15000, True, CStr(0), "", "", "altatecLoginStatistik", False, True, False, "", "", 0L)
         Finally
-            RALMELIN_Schliessen(RS, CON)
+            CloseQuietly(RS, CON)
         End Try
     End Sub
 

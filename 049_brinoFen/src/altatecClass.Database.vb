@@ -199,6 +199,24 @@ Partial Public Class altatecClass
         Next
     End Sub
 
+    ''' <summary>
+    ''' Closes what a failed step left open, without throwing: a pending new or edited row is
+    ''' cancelled first, then the recordset and the connection are closed. Either may be Nothing.
+    ''' </summary>
+    Friend Shared Sub CloseQuietly(rs As ADODB.Recordset, con As ADODB.Connection)
+        Try
+            If rs IsNot Nothing AndAlso rs.State <> ADODB.ObjectStateEnum.adStateClosed Then
+                If Not rs.EOF AndAlso rs.EditMode <> ADODB.EditModeEnum.adEditNone Then rs.CancelUpdate()
+                rs.Close()
+            End If
+        Catch
+        End Try
+        Try
+            If con IsNot Nothing AndAlso con.State <> ADODB.ObjectStateEnum.adStateClosed Then con.Close()
+        Catch
+        End Try
+    End Sub
+
 #End Region
 
 #Region "INSERT/UPDATE from Chr(7) entries"

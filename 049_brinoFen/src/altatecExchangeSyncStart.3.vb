@@ -431,8 +431,7 @@ Partial Public Class altatecExchangeSyncStart
         Catch ex As Exception
             altatecClass.altatecWriteLine("EmailsGesendeteElemente_altatecExchangeSyncStarten(3) | " & altatecClass.getErr(ex), "drot", 15000, True, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)
         Finally
-            If (rs.State And ADODB.ObjectStateEnum.adStateOpen) = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-            If (conn.State And ADODB.ObjectStateEnum.adStateOpen) = ADODB.ObjectStateEnum.adStateOpen Then conn.Close()
+            CloseQuietly(rs, conn)
         End Try
 
         altatecClass.altatecWriteLine("altatecExchangeSync 'Gesendete Elemente' wird beendet!", "", 1000, False, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)

@@ -356,8 +356,7 @@ Partial Public Class altatecExchangeSyncStart
         Catch ex As Exception
             altatecClass.altatecWriteLine("Adressen_altatecExchangeSyncStarten(3) | " & altatecClass.getErr(ex), "drot", 15000, True, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)
         Finally
-            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
+            CloseQuietly(rs, cn)
         End Try
 
         altatecClass.altatecWriteLine("altatecExchangeSync 'Adressen' wird beendet!", "", 200, False, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)
@@ -424,8 +423,7 @@ Partial Public Class altatecExchangeSyncStart
         Catch ex As Exception
             altatecClass.altatecWriteLine("AdressenNeueInOLAnlegenEditDEL | " & altatecClass.getErr(ex), "drot", 15000, True, "0", "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
         Finally
-            If rs.State = ADODB.ObjectStateEnum.adStateOpen Then rs.Close()
-            If cn.State = ADODB.ObjectStateEnum.adStateOpen Then cn.Close()
+            CloseQuietly(rs, cn)
         End Try
 
     End Sub

@@ -333,8 +333,7 @@ Partial Public Class altatecExchangeSyncStart
 
         Catch ex As Exception
             altatecWriteLine("TermineNeueInALTATECAnlegenEditDEL(3) | " & getErr(ex), "drot", 15000, True, "0", "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
-            If (gRS1.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then gRS1.Close()
-            If (mySQL_gConn.State And ADODB.ObjectStateEnum.adStateOpen) <> 0 Then mySQL_gConn.Close()
+            CloseQuietly(gRS1, mySQL_gConn)
             Exit Sub
         End Try
 

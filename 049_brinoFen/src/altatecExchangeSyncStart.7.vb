@@ -217,10 +217,8 @@ Partial Public Class altatecExchangeSyncStart
         Catch ex As Exception
             altatecWriteLine("TermineNeueInOLAnlegenEditDEL | " & getErr(ex), "drot", 15000, True, 0, "", sAnwender, "altatecExchangeSync")
         Finally
-            If (rs2.State And CInt(ObjectStateEnum.adStateOpen)) <> 0 Then rs2.Close()
-            If (rs1.State And CInt(ObjectStateEnum.adStateOpen)) <> 0 Then rs1.Close()
-            If (cn2.State And CInt(ObjectStateEnum.adStateOpen)) <> 0 Then cn2.Close()
-            If (cn1.State And CInt(ObjectStateEnum.adStateOpen)) <> 0 Then cn1.Close()
+            CloseQuietly(rs2, cn2)
+            CloseQuietly(rs1, cn1)
         End Try
     End Sub
 

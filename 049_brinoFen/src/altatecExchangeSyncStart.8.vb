@@ -216,8 +216,7 @@ Partial Public Class altatecExchangeSyncStart
         Catch ex As Exception
             altatecWriteLine("Aufgaben_altatecExchangeSyncStarten(3) | " & getErr(ex), "drot", 15000, True, , "", , "altatecExchangeSync")
         Finally
-            If Recordset.State <> ObjectStateEnum.adStateClosed Then Recordset.Close()
-            If Connection.State <> ObjectStateEnum.adStateClosed Then Connection.Close()
+            CloseQuietly(Recordset, Connection)
         End Try
 
         altatecWriteLine("altatecExchangeSync 'Wiedervorlagen' wird beendet!", , 200, False, , , , "altatecExchangeSync")

@@ -319,9 +319,8 @@ Partial Public Class altatecExchangeSyncStart
 
             Catch ex As Exception
                 altatecWriteLine("midano_ImportOrdner (Lauf 1) | " + getErr(ex), "drot", 15000, True, CStr(0), "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0L)
-                If RS2.State <> ADODB.ObjectStateEnum.adStateClosed Then RS2.Close()
-                If RS.State <> ADODB.ObjectStateEnum.adStateClosed Then RS.Close()
-                If CN.State <> ADODB.ObjectStateEnum.adStateClosed Then CN.Close()
+                CloseQuietly(RS2, Nothing)
+                CloseQuietly(RS, CN)
             End Try
 
             Try

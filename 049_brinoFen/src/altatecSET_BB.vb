@@ -125,11 +125,7 @@ Public Class altatecSET_BB
             WriteErrLog(ex, "RunSaveBB", "")
             RunSaveBB = "0"
         Finally
-            If rec.State <> ObjectStateEnum.adStateClosed Then
-                If rec.EditMode <> EditModeEnum.adEditNone Then rec.CancelUpdate()
-                rec.Close()
-            End If
-            If myConn.State <> ObjectStateEnum.adStateClosed Then myConn.Close()
+            CloseQuietly(rec, myConn)
         End Try
 
 

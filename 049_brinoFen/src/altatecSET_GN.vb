@@ -84,11 +84,9 @@ Public Class altatecSET_GN
         ' "0" is returned.
         RunSaveGN = getZählerID("g_notizen", "")
 
-        Dim rec As Recordset = Nothing
-        Dim myConn As Connection = Nothing
+        Dim rec As New Recordset
+        Dim myConn As New Connection
         Try
-            rec = New Recordset
-            myConn = New Connection
             Dim mySQL As String = ""
             myConn.Open(mySQL_ConnString)
             ' The filter Nummer=-1 is meant to match no rows, because the recordset only serves to
@@ -121,13 +119,7 @@ Public Class altatecSET_GN
             RunSaveGN = "0"
             WriteErrLog(ex, "RunSaveGN", "")
         Finally
-            If rec IsNot Nothing AndAlso (rec.State And ObjectStateEnum.adStateOpen) <> 0 Then
-                If rec.EditMode <> EditModeEnum.adEditNone Then rec.CancelUpdate()
-                rec.Close()
-            End If
-            If myConn IsNot Nothing AndAlso (myConn.State And ObjectStateEnum.adStateOpen) <> 0 Then
-                myConn.Close()
-            End If
+            CloseQuietly(rec, myConn)
         End Try
 
 
