@@ -270,8 +270,8 @@ Public Class altatecSET_TP
             WriteErrLog(ex, "RunSaveTP", "sFeld Intialisierung")
         End Try
 
-        ' Each stage runs in its own Try; an error building or executing the statement is logged
-        ' and ends the save with "0", leaving the entered fields in place.
+        ' Each stage runs in its own Try; an error building the statement is logged. It, or a failed
+        ' execution, ends the save with "0", leaving the entered fields in place.
         Try
 
 
@@ -292,7 +292,6 @@ Public Class altatecSET_TP
 
         Catch ex As Exception
             WriteErrLog(ex, "RunSaveTP/SQLExecute", "")
-            Return "0"
         End Try
 
 

@@ -130,7 +130,6 @@ Public Class altatecSET_ZE
 
         Catch ex As Exception
             WriteErrLog(ex, "RunSaveZE 3", "")
-            Return "0"
         End Try
 
         ' iArt returns to myArt.manuell, its declared default, so a following entry counts as
