@@ -293,7 +293,6 @@ Public Class SMTPMailerClass
             If bNotFound Then
                 Try
                     sSQL = "Select Gruppennummer10, dblSonstigesP04, Emailname from Gruppen where `Gruppe` = 'POP3' And SMTPUsername='" & MySqlHelper.EscapeString(If(SMTPEmailAdr, "")) & "';"
-                    sErr = ""
                     Using dtErr As DataTable = getDataTable(sSQL, sErr)
                         If sErr = "" AndAlso dtErr.Rows.Count <> 0 Then
                             getPortFromSMTPUsername = dtErr(0).Item("Gruppennummer10").ToString
