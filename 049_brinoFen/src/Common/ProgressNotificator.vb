@@ -114,12 +114,7 @@ Namespace Common
 
         Public Sub Add(work As Action, message As String) Implements IProgressable.Add
             SyncLock _tempList
-                If Not Started Then
-                    WorkItems.Enqueue(New WorkItem(work, message))
-                    MaxItems = WorkItems.Count
-                Else
-                    _tempList.Enqueue(New WorkItem(work, message))
-                End If
+                AddWork(New WorkItem(work, message))
             End SyncLock
         End Sub
 
