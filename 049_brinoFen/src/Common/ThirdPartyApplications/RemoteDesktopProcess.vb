@@ -80,13 +80,14 @@ Namespace Common.ThirdPartyApplications
                 target.StartInfo = startinfo
             End If
 
-            If FEDIID = 0 AndAlso Not (Server IsNot Nothing AndAlso Server.ToLower.Contains(".rdp")) Then
+            Dim isRdpFile As Boolean = Server IsNot Nothing AndAlso Server.ToLower.Contains(".rdp")
+            If FEDIID = 0 AndAlso Not isRdpFile Then
 
                 target.StartInfo.FileName = "mstsc"
                 target.StartInfo.Arguments = GetParams()
             Else
                 Dim FilePath As String
-                If Server IsNot Nothing AndAlso Server.ToLower.Contains(".rdp") Then
+                If isRdpFile Then
                     FilePath = System.IO.Path.Combine(altatecClass.gWAVPfad, Server)
                 Else
                     FilePath = System.IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", CStr(FEDIID) & ".RDP")
