@@ -372,13 +372,20 @@ Public Class WiedervorlagenErstellFenster
     End Function
 
     ''' <summary>
+    ''' The selected employee's name, or the typed text when nothing is selected.
+    ''' </summary>
+    Private Shared Function MitarbeiterName(combo As RadComboBox) As String
+        Return If(combo.SelectedItem Is Nothing, combo.Text, CType(combo.SelectedItem, UserSelectionItem).Name)
+    End Function
+
+    ''' <summary>
     ''' altatecSET_WV.Instance is shared, so every field it saves is set here before RunSaveWV.
     ''' </summary>
     Private Sub WVAnlegen()
         altatecSET_WV.Instance.sDatum = ""
         altatecSET_WV.Instance.sUhrzeit = ""
-        altatecSET_WV.Instance.sVonMitarbeiter = If(vonMitarbRCB.SelectedItem Is Nothing, vonMitarbRCB.Text, CType(vonMitarbRCB.SelectedItem, UserSelectionItem).Name)
-        altatecSET_WV.Instance.sAnMitarbeiter = If(anMitarbRCB.SelectedItem Is Nothing, anMitarbRCB.Text, CType(anMitarbRCB.SelectedItem, UserSelectionItem).Name)
+        altatecSET_WV.Instance.sVonMitarbeiter = MitarbeiterName(vonMitarbRCB)
+        altatecSET_WV.Instance.sAnMitarbeiter = MitarbeiterName(anMitarbRCB)
         altatecSET_WV.Instance.sASP = ASPRCB.Text
         altatecSET_WV.Instance.sASPNummer = getASPNummer()
         altatecSET_WV.Instance.sBetreff = BetreffTB.Text
@@ -405,8 +412,8 @@ Public Class WiedervorlagenErstellFenster
         sAbfrage(0) = "T" & Chr(7) & "text" & Chr(7) & BetreffTB.Text
         sAbfrage(1) = "M" & Chr(7) & "TextM" & Chr(7) & BemerkTB.Text
         sAbfrage(2) = "L" & Chr(7) & "AltatecNummer" & Chr(7) & AltatecNrTB.Value
-        sAbfrage(3) = "T" & Chr(7) & "von_mitarbeiter" & Chr(7) & If(vonMitarbRCB.SelectedItem Is Nothing, vonMitarbRCB.Text, CType(vonMitarbRCB.SelectedItem, UserSelectionItem).Name)
-        sAbfrage(4) = "T" & Chr(7) & "an_mitarbeiter" & Chr(7) & If(anMitarbRCB.SelectedItem Is Nothing, anMitarbRCB.Text, CType(anMitarbRCB.SelectedItem, UserSelectionItem).Name)
+        sAbfrage(3) = "T" & Chr(7) & "von_mitarbeiter" & Chr(7) & MitarbeiterName(vonMitarbRCB)
+        sAbfrage(4) = "T" & Chr(7) & "an_mitarbeiter" & Chr(7) & MitarbeiterName(anMitarbRCB)
         sAbfrage(5) = "DZ" & Chr(7) & "errinnern_am" & Chr(7) & ErinnernRDTP.Text & " " & ErinnernZeitRDTP.Text
         sAbfrage(6) = "DZ" & Chr(7) & "FaelligBis" & Chr(7) & FaelligRDTP.Text
         sAbfrage(7) = "T" & Chr(7) & "Projektnummer" & Chr(7) & ProNrTB.Text
