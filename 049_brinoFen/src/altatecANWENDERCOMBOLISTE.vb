@@ -119,7 +119,7 @@ Public Class altatecAnwenderComboListe
                 End While
 
             Catch ex As Exception
-                MessageBox.Show(ex.Message, Label, MessageBoxButton.OK, MessageBoxImage.Warning)
+                MsgBox2(ex.Message, MessageBoxButton.OK, Label, MessageBoxImage.Warning)
             End Try
         End Using
         ' A previous selection is restored only if that name is still among the active users.
