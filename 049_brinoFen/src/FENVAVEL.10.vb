@@ -101,13 +101,7 @@ Partial Public Class FENVAVEL
             ' added.
             Call altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 6000, True, CStr(0), "", "", "FENVAVEL_ImportAddAnsprechpartner", False, True, False, "", "", 0L)
         Finally
-            If (rs1.State And ObjectStateEnum.adStateOpen) <> 0 Then
-                Try
-                    If Not rs1.EOF AndAlso rs1.EditMode <> EditModeEnum.adEditNone Then rs1.CancelUpdate()
-                    rs1.Close()
-                Catch
-                End Try
-            End If
+            CloseQuietly(rs1, Nothing)
         End Try
     End Sub
 
