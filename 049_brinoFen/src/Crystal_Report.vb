@@ -1274,11 +1274,7 @@ GS_OK:
         Catch ex As Exception
             altatecWriteLine(getErr(ex), "rot", 0, True, "0", "", "", "AddToDruckspooler", False, True, False, "", "", 0L)
 
-            Try
-                If cnDruckspooler.State <> ADODB.ObjectStateEnum.adStateClosed Then cnDruckspooler.Close()
-                If rsDruckspooler.State <> ADODB.ObjectStateEnum.adStateClosed Then rsDruckspooler.Close()
-            Catch exClose As Exception
-            End Try
+            CloseQuietly(rsDruckspooler, cnDruckspooler)
 
         End Try
 
