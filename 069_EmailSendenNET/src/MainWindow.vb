@@ -428,7 +428,7 @@ Partial Public Class MainWindow
             preferedFont = "Arial"
         End If
 
-        If Not String.IsNullOrEmpty(altatecClass.gAnrede) And sMailtext2 IsNot Nothing Then sMailtext2 = sMailtext2.Replace(altatecClass.gAnrede, "<FONT id=""testID"" face=" & preferedFont & ">" & altatecClass.gAnrede)
+        If Not String.IsNullOrEmpty(altatecClass.gAnrede) And sMailtext2 IsNot Nothing Then sMailtext2 = sMailtext2.Replace(altatecClass.gAnrede, "<FONT id=""testID"" face=""" & preferedFont & """>" & altatecClass.gAnrede)
         wpfHtmlEditor1.Content.InsertHtml(sMailtext2, False)
 
         wpfHtmlEditor1.Caret.SetCaretAtLineBeginning()
