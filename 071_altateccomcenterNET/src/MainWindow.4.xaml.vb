@@ -429,7 +429,7 @@ Partial Public Class MainWindow
                     If Not CC.EndsWith(";") Then
                         CC &= ";"
                     End If
-                    CC &= ComcenterSQL.getToAlleAntworten(itm.eTo, "")
+                    CC = ComcenterSQL.getToAlleAntworten(itm.eTo, CC)
 
                     WriteReg("SendEmail_EmailAktionArt", "1")
                     brinoFen.altatecClass.EmailVersenden(itm.ALTATECNummer, itm.AnsprechpartnerNummer, itm.Projektnummer,
