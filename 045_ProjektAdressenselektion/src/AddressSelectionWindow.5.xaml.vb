@@ -19,12 +19,10 @@ Partial Public Class AddressSelectionWindow
             MessageBox.Show("Keine gespeicherte Selektion vorhanden!", "Achtung!", MessageBoxButton.OK, MessageBoxImage.Information)
             Exit Sub
         End If
-        Dim myDoc As ADODB.Recordset = Nothing
-        Dim myConn As ADODB.Connection = Nothing
+        Dim myDoc As ADODB.Recordset = New ADODB.Recordset
+        Dim myConn As ADODB.Connection = New ADODB.Connection
         Try
             Dim SicherCheck As String = altatecClass.gSicherheitsStufe
-            myDoc = New ADODB.Recordset
-            myConn = New ADODB.Connection
             Dim mySelect As String = ""
             Dim mySQLCode As String = ""
             mySelect = "Select SQL_Code FROM sql_selects WHERE Beschreibung=? "
@@ -61,8 +59,8 @@ Partial Public Class AddressSelectionWindow
             UeRow = "" 'so kann das Makro am Anfang abbrechen !!!
             altatecClass.MsgBox2("Bitte ein Datensatz aus der Tabelle auswählen.", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
         Finally
-            If myDoc IsNot Nothing AndAlso myDoc.State <> ObjectStateEnum.adStateClosed Then myDoc.Close()
-            If myConn IsNot Nothing AndAlso myConn.State <> ObjectStateEnum.adStateClosed Then myConn.Close()
+            If myDoc.State <> ObjectStateEnum.adStateClosed Then myDoc.Close()
+            If myConn.State <> ObjectStateEnum.adStateClosed Then myConn.Close()
         End Try
 
     End Sub
