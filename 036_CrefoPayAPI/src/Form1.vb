@@ -104,7 +104,7 @@ Public Class Form1
         Dim sCaptureID As String = InputBox("Geben Sie die Capture ID ein.", "Capture ID Eingabe", "123456")
         If sCaptureID = "" Then Exit Sub
         Dim samount As String = InputBox("Geben Sie den Betrag ein.", "amount Eingabe", "12366")
-        If samount = "" OrElse Not IsNumeric(samount) Then Exit Sub
+        If Not IsNumeric(samount) Then Exit Sub
         Dim sRetour As String = ""
         Dim sAufruf As String = CrefoPay.refundTransaction(sOrderID, sCaptureID, samount, sRetour)
         MessageBox.Show(sRetour & " sAufruf: " & sAufruf)
