@@ -104,7 +104,7 @@ Public Class Selection
     ''' </summary>
     Public Function GetFontSize() As Integer
 
-        Dim helper = TryCast(Me.getParentElement?.currentStyle, mshtml.IHTMLCurrentStyle)
+        Dim helper = Me.getParentElement?.currentStyle
 
         If helper IsNot Nothing Then
             Dim size = CInt(Val(CStr(helper.fontSize)))
@@ -116,7 +116,7 @@ Public Class Selection
 
     Public Function GetFontColor() As Color
 
-        Dim helper = TryCast(Me.getParentElement?.currentStyle, mshtml.IHTMLCurrentStyle)
+        Dim helper = Me.getParentElement?.currentStyle
 
         If helper IsNot Nothing Then
             Dim c = TryCast(helper.color, String)
