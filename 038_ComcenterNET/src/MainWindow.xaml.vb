@@ -109,9 +109,9 @@ Partial Public Class MainWindow
         Dim pswdb As String = altatecClass.getUserPWD(altatecClass.Username)
 
         If pwbPasswordUser.PasswortFeld.Password = pswdb Then
-            altatecClass.WriteReg("USERNAME_momentan", Me.cbxUsernameUser.Text)
+            altatecClass.WriteReg("USERNAME_momentan", Me.cbxUsernameUser.Name)
             altatecClass.WriteReg("StartPWD", altatecClass.Verschlüsseln(pwbPasswordUser.PasswortFeld.Password, 1))
-            altatecClass.Username = Me.cbxUsernameUser.Text
+            altatecClass.Username = Me.cbxUsernameUser.Name
         Else
             altatecClass.WriteReg("USERNAME_momentan", "")
             altatecClass.WriteReg("StartPWD", "")
