@@ -25,9 +25,9 @@ Partial Public Class altatecExchangeSyncStart
 
         altatecWriteLine("altatecExchangeSync 'Termine' wurde gestartet!", "", 0, True, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)
 
+        Dim gRS1 As New ADODB.Recordset
+        Dim mySQL_gConn As New ADODB.Connection
         Try
-            Dim gRS1 As New ADODB.Recordset
-            Dim mySQL_gConn As New ADODB.Connection
 
             mySQL_gConn.Open(mySQL_ConnString)
 
@@ -134,6 +134,8 @@ Partial Public Class altatecExchangeSyncStart
         Catch ex As Exception
             ' An error here ends processing for all remaining users.
             altatecWriteLine("Termine_altatecExchangeSyncStarten(3) | " & getErr(ex), "drot", 15000, True, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)
+        Finally
+            CloseQuietly(gRS1, mySQL_gConn)
         End Try
 
         altatecWriteLine("altatecExchangeSync 'Termine' wird beendet!", "", 200, False, "0", "", "", "altatecExchangeSync", False, True, False, "", "", 0)

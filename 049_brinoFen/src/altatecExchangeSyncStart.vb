@@ -378,6 +378,7 @@ Partial Public Class altatecExchangeSyncStart
 
             Catch ex As Exception
                 altatecWriteLine("midano_ImportOrdner (Lauf 2) | " + getErr(ex), "drot", 15000, True, CStr(0), "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0L)
+                CloseQuietly(RS, CN)
             End Try
 
         Catch ex As Exception
