@@ -616,14 +616,14 @@ Public Class EmailGruppenTabelle
     Private Sub RadMenuItem_Loaded(sender As Object, e As RoutedEventArgs)
         Try
             Dim parentItem As RadMenuItem = DirectCast((sender), RadMenuItem)
-            Dim kwp As ImageHelper = New ImageHelper
+            Dim imgHelper As ImageHelper = New ImageHelper
             ' Loaded fires each time the menu is shown. The Items.Count guard builds the account
             ' sub-items, and attaches their handlers, only on the first load.
             If parentItem.Items.Count = 0 Then
                 Dim hauptfenster As MainWindow = Me.ParentOfType(Of MainWindow)()
                 For Each anwenderKonto As Konto In KontenVerwaltung.GibListeDerHinZuVerschiebendenAnwender()
                     Dim adressen As New RadMenuItem With {.Header = anwenderKonto.Name1,
-                         .Icon = New Image() With {.Source = kwp.getUserPic(anwenderKonto.Name1)}, .DataContext = anwenderKonto}
+                         .Icon = New Image() With {.Source = imgHelper.getUserPic(anwenderKonto.Name1)}, .DataContext = anwenderKonto}
                     parentItem.Items.Add(adressen)
                     ' Clicks on the sub-items bubble up to parentItem, which gets one handler per
                     ' account. Each handler acts only when the clicked header equals its own
@@ -658,14 +658,14 @@ Public Class EmailGruppenTabelle
     Private Sub menuitmKopieren_Loaded(sender As Object, e As RoutedEventArgs) Handles menuitmKopieren.Loaded
         Try
             Dim parentItem As RadMenuItem = DirectCast((sender), RadMenuItem)
-            Dim kwp As ImageHelper = New ImageHelper
+            Dim imgHelper As ImageHelper = New ImageHelper
             ' Built only on the first Loaded. Without this guard, every opening would add another
             ' set of handlers, and one click would copy an email several times.
             If parentItem.Items.Count = 0 Then
                 Dim hauptfenster As MainWindow = Me.ParentOfType(Of MainWindow)()
                 For Each anwenderKonto As Konto In KontenVerwaltung.GibListeDerHinZuVerschiebendenAnwender()
                     Dim adressen As New RadMenuItem With {.Header = anwenderKonto.Name1,
-                         .Icon = New Image() With {.Source = kwp.getUserPic(anwenderKonto.Name1)}, .DataContext = anwenderKonto}
+                         .Icon = New Image() With {.Source = imgHelper.getUserPic(anwenderKonto.Name1)}, .DataContext = anwenderKonto}
                     parentItem.Items.Add(adressen)
                     AddHandler parentItem.Click,
                         Sub(sender1 As Object, e1 As RoutedEventArgs)
@@ -998,8 +998,8 @@ Public Class EmailGruppenTabelle
 
     Private Sub numericUpDownBerechtigung_FocusLost(sender As Object, e As RoutedEventArgs)
         Try
-            Dim noab As RadNumericUpDown = DirectCast(DirectCast((sender), RadNumericUpDown), RadNumericUpDown)
-            Dim email As EmailItem = DirectCast((noab.DataContext), EmailItem)
+            Dim numericUpDown As RadNumericUpDown = DirectCast((sender), RadNumericUpDown)
+            Dim email As EmailItem = DirectCast((numericUpDown.DataContext), EmailItem)
             ' The two-way binding has already written the new Sicherheitsstufe into the item, and
             ' this only persists it.
             ComcenterSQL.SetzeSicherheitsStufe(email)
@@ -1020,10 +1020,10 @@ Public Class EmailGruppenTabelle
     Private Sub numericUpDownBerechtigung_Loaded(sender As Object, e As RoutedEventArgs)
         Try
 
-            Dim noab As RadNumericUpDown = DirectCast(DirectCast((sender), RadNumericUpDown), RadNumericUpDown)
+            Dim numericUpDown As RadNumericUpDown = DirectCast((sender), RadNumericUpDown)
             ' A user cannot raise a message above their own level. The lower bound of 0 is set in
             ' XAML.
-            noab.Maximum = MainWindow.Sicherheitsstufe
+            numericUpDown.Maximum = MainWindow.Sicherheitsstufe
         Catch ex As Exception
             brinoFen.altatecClass.WriteErrLog(ex, "numericUpDownBerechtigung_Loaded")
         End Try

@@ -61,15 +61,15 @@ Public Class OrdnerLader
             If neuerAnwender.Name <> "Faxeingang" And neuerAnwender.Name <> "Faxausgang" Then
                 ' Posteingang, Gesendete Objekte and the two fax folders take mitArchiv as third
                 ' argument. The remaining folders always pass True.
-                Dim _k As New TreeViewModel.Ordner("Posteingang", neuerAnwender.Name, mitArchiv)
-                _k.Parent = neuerAnwender
+                Dim posteingang As New TreeViewModel.Ordner("Posteingang", neuerAnwender.Name, mitArchiv)
+                posteingang.Parent = neuerAnwender
                 ' nur beim aktiven User ist der Posteingang aufgeklappt und ausgewählt
                 If neuerAnwender.Name = brinoFen.altatecClass.Username Then
-                    _k.Expanded = True
-                    _k.Selected = True
+                    posteingang.Expanded = True
+                    posteingang.Selected = True
                 End If
                 ' Subfolders appear in Unterordner in the order of these Add calls.
-                neuerAnwender.Unterordner.Add(_k)
+                neuerAnwender.Unterordner.Add(posteingang)
                 Dim gelColl As New TreeViewModel.Ordner("Gelöschte Objekte", neuerAnwender.Name, True)
                 gelColl.Parent = neuerAnwender
                 neuerAnwender.Unterordner.Add(gelColl)
