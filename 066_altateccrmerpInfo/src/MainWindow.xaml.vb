@@ -5,7 +5,7 @@ Partial Public Class MainWindow
   ''' Number of the last clicked picture, or 0 when none is selected. Pictures use 1 to 25, so the
   ''' starting 0 never matches a click.
   ''' </summary>
-  Dim xKlickAnzahl As Integer
+  Dim letzteBildNummer As Integer
 
   Public Sub New()
 
@@ -119,7 +119,7 @@ Partial Public Class MainWindow
   Sub LadeVideo(ByVal Nummer As Integer)
     ' A click on a different picture only moves the selection to it and leaves the background
     ' media playing.
-    If xKlickAnzahl <> Nummer Then xKlickAnzahl = Nummer : Exit Sub
+    If letzteBildNummer <> Nummer Then letzteBildNummer = Nummer : Exit Sub
 
     ' The background media is stopped so it does not play under the tutorial.
     Media1.Stop()
@@ -158,7 +158,7 @@ Partial Public Class MainWindow
     Media1.Play()
     ' Clearing the selection means the next video again needs two clicks, even on the same
     ' picture.
-    xKlickAnzahl = 0
+    letzteBildNummer = 0
   End Sub
 
   ''' <summary>
