@@ -109,10 +109,10 @@ Public Class Kalendersuche
                 ' backcount is 8, and indices 0 to 7 hold the first snapshot. Undo never removes
                 ' entries, so pressing it again restores the same snapshot.
                 Dim backcount As Integer = sList.Count - 8
-                Dim variable As Integer = 1
+                Dim feldNummer As Integer = 1
 
                 For Each item In sList
-                    Select Case variable
+                    Select Case feldNummer
                         Case 1
                             squery = sList(backcount - 8)
                         Case 2
@@ -130,7 +130,7 @@ Public Class Kalendersuche
                         Case 8
                             sbetreff = sList(backcount - 1)
                     End Select
-                    variable = variable + 1
+                    feldNummer = feldNummer + 1
                 Next
 
             End If
