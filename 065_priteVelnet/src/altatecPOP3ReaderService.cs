@@ -58,12 +58,10 @@ namespace priteVel.net
             if (xMinuten1 == 0)
                 xMinuten1 = 10000 * 61;
 
-            var tcb = new TimerCallback(OnTimedEvent1);
-            oTimer1 = new Timer(tcb, null, xMinuten1, xMinuten1);
+            oTimer1 = new Timer(new TimerCallback(OnTimedEvent1), null, xMinuten1, xMinuten1);
 
             // Erstelle Timer 2: Admin beenden, wenn eine Updateinstallaton vorliegt
-            var tcb2 = new TimerCallback(OnTimedEvent2);
-            oTimer2 = new Timer(tcb2, null, xMinuten2, xMinuten2);
+            oTimer2 = new Timer(new TimerCallback(OnTimedEvent2), null, xMinuten2, xMinuten2);
             brinoFen.altatecClass.gConsoleJN = false;
             brinoFen.altatecClass.altatecWriteLine("POP3Reader.NET wurde gestartet!", "rot", 0, false, "0", "", "", "StartPOP3Reader", true, true, false, "", "", 0L);
         }
