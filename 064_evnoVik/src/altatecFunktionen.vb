@@ -80,7 +80,6 @@ Partial Public Class altatecFunktionen
 
 
         Catch ex As Exception
-            Dim hallo = ex.Message
         End Try
 
         ' Controls without an image, and lookup errors, return Nothing.
@@ -471,7 +470,7 @@ Partial Public Class altatecFunktionen
     Private istSBGesetzt As Boolean = False
 
 
-#Region "puf"
+#Region "PDF-Export"
 
     Private Function ExportToPDF(doc As Document) As String
         Dim result As String = altatecClass.gWAVPfad & "\Kopien\AltatecDokument.pdf"
