@@ -24,14 +24,13 @@ Public Class OnlineFaxPerEmail
     Public Function sendMail(ByVal mailFrom As String, ByVal mailServer As String, ByVal sUser As String, ByVal password As String, ByVal faxAdr As String, sBCC As String, ByVal betreff As String,
                              ByVal body As String, ByVal faxFile As String) As Boolean
 
-        '@25942 / BugID 2242 - Allow more than one recipent 
         Dim pattern As String = "^([0-9a-zA-Z]([-\.\w]*[0-9a-zA-Z])*@([0-9a-zA-Z][-\w]*[0-9a-zA-Z]\.)+[a-zA-Z]{2,9})$"
 
         Dim mail As Mail.MailMessage
         mail = New MailMessage()
         mail.From = New MailAddress(mailFrom)
 
-        '@25942 / BugID 2242 - Allow more than one recipent 
+        ' More than one recipient is allowed: the fax address and each address of the Bcc list.
         If System.Text.RegularExpressions.Regex.IsMatch(faxAdr, pattern) Then mail.Bcc.Add(faxAdr)
         For Each sAdr As String In sBCC.Split(";"c)
             If System.Text.RegularExpressions.Regex.IsMatch(Trim(sAdr), pattern) Then mail.Bcc.Add(Trim(sAdr))
