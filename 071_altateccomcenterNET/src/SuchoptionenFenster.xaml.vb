@@ -33,15 +33,15 @@ Public Class SuchoptionenFenster
             DataContext = Setting
 
             If Setting.nachBetreffSuchen Then
-                rad1.IsChecked = True
+                chkBetreff.IsChecked = True
             End If
 
             If Setting.nachEmailadresseSuchen Then
-                rad2.IsChecked = True
+                chkEmailadresse.IsChecked = True
             End If
 
             If Setting.nachEmailTextSuchen Then
-                rad3.IsChecked = True
+                chkEmailText.IsChecked = True
             End If
 
 
@@ -228,7 +228,7 @@ Public Class SuchoptionenFenster
             Setting.ALTATECNummer = Nothing
 
             ' After a reset, only the message text is searched.
-            rad3.IsChecked = True
+            chkEmailText.IsChecked = True
 
             Setting.nachFirmenbezeichnungSuchen = False
 
