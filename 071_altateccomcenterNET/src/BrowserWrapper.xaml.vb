@@ -37,7 +37,7 @@ Public Class BrowserWrapper
     Dim document As mshtml.IHTMLDocument2 = Nothing
     Dim origBody As String = String.Empty
     Try
-      Dim format2 As New Guid("DE4BA900-59CA-11CF-9592-444553540000")
+      Dim htmlCommandID As New Guid("DE4BA900-59CA-11CF-9592-444553540000")
       Dim keyPathApp As String = "Software\Microsoft\Internet Explorer\PageSetup"
       ' If the PageSetup key is missing, OpenSubKey returns Nothing and the next line throws. The
       ' error is then shown and nothing is printed.
@@ -92,7 +92,7 @@ Public Class BrowserWrapper
           myHead &= String.Format("<br><hr><br>{0}</body></html>", document.body.innerHTML)
           document.body.innerHTML = myHead
         ' Runs while the header and footer are cleared and the header table is in the body.
-        DirectCast(document, IOleCommandTarget).Exec(format2, 2003UI, 0UI, IntPtr.Zero, IntPtr.Zero)
+        DirectCast(document, IOleCommandTarget).Exec(htmlCommandID, 2003UI, 0UI, IntPtr.Zero, IntPtr.Zero)
         ' The saved header and footer are written back only once IsApplicationActive returns True.
         ' This is checked every 10 ms on the UI dispatcher.
         Dim myThread = New Thread(Sub()
