@@ -8,7 +8,7 @@ Imports Telerik.Windows
 ''' Import routines for web carpet cleaning requests. Each database step opens and closes its own
 ''' connection.
 ''' </summary>
-Public Class ServerClass
+Partial Public Class ServerClass
 
     ''' <summary>
     ''' Imports every row of the semicolon-separated file. Each row becomes an address and a
