@@ -18,9 +18,9 @@ Partial Public Class ServerClass
             Dim mandant As String = ""
             Dim bearbeiter As String = ""
             Dim erstelltvon As String = ""
-            Dim tkbNr As String = ""
+            Dim aspNummer As String = ""
             Dim emailText As String = ""
-            Dim mitarbeiterSToringKLZ As String = ""
+            Dim altatecNummer As String = ""
             Dim aspName As String = ""
             Dim emailEmpfaenger As String = ""
             Dim errAsString As String = ""
@@ -122,8 +122,8 @@ Partial Public Class ServerClass
                                 bearbeiter = dtx.Rows(0).Item("Bearbeiter").ToString
                                 erstelltvon = dtx.Rows(0).Item("ErstelltVon").ToString
                                 emailEmpfaenger = dtx.Rows(0).Item("Email").ToString
-                                mitarbeiterSToringKLZ = dtx.Rows(0).Item("ALTATECNummer").ToString
-                                tkbNr = dtx.Rows(0).Item("ASPNr").ToString
+                                altatecNummer = dtx.Rows(0).Item("ALTATECNummer").ToString
+                                aspNummer = dtx.Rows(0).Item("ASPNr").ToString
                             Else
                                 'Servicereport wurde gelöscht und Gruppeneintrag soll entfernt werden
                                 Try
@@ -142,17 +142,17 @@ Partial Public Class ServerClass
 
                         ' Non-numeric values are replaced so that the CLng calls that follow
                         ' cannot throw. An empty ASPNr becomes 0.
-                        If IsNumeric(tkbNr) = False Then
-                            tkbNr = 0
+                        If IsNumeric(aspNummer) = False Then
+                            aspNummer = 0
                         End If
 
                         ' A missing or non-numeric ALTATECNummer falls back to the fixed value
                         ' 999999999.
-                        If IsNumeric(mitarbeiterSToringKLZ) = False Then
-                            mitarbeiterSToringKLZ = 999999999
+                        If IsNumeric(altatecNummer) = False Then
+                            altatecNummer = 999999999
                         End If
 
-                        aspName = getASPName(CLng(tkbNr), 0, anpassungsnummer)
+                        aspName = getASPName(CLng(aspNummer), 0, anpassungsnummer)
 
                         'MandantenNummer in TKB schreiben
                         SRAbfrageAusfuehren("UPDATE tkb SET MandantNr=@mandant WHERE Nummer=@nummer;", New MySqlParameter("@mandant", mandant), New MySqlParameter("@nummer", SRNummer))
@@ -171,9 +171,9 @@ Partial Public Class ServerClass
                     End Try
 
                     Try
-                        ' The greeting is built from tkbNr. If tkbNr is still "", CLng throws and
+                        ' The greeting is built from aspNummer. If aspNummer is still "", CLng throws and
                         ' only this block's error is logged, leaving emailText empty.
-                        emailText = Anrede_Zusammenbasteln(CLng(tkbNr), "-1") & vbNewLine & vbNewLine
+                        emailText = Anrede_Zusammenbasteln(CLng(aspNummer), "-1") & vbNewLine & vbNewLine
                         emailText &= "anbei erhalten Sie unseren Servicereport " & SRNummer & " im Anhang als PDF-Datei." & vbNewLine & vbNewLine
                         emailText &= "Mit freundlichen Grüßen" & vbNewLine
                         emailText &= "" & bearbeiter
@@ -187,14 +187,14 @@ Partial Public Class ServerClass
                     ' from gAnpassungsnummer replaces whatever getASPName left in
                     ' anpassungsnummer.
                     If anpassungsnummer = "LANTELIX" Then
-                        ' CLng needs tkbNr and mitarbeiterSToringKLZ to be numeric. If reading tkb
+                        ' CLng needs aspNummer and altatecNummer to be numeric. If reading tkb
                         ' failed before the numeric checks, they are still "", so this throws into
                         ' the outer handler and the group entry below is not removed.
-                        Make_SMTP_Eintrag(CLng(mitarbeiterSToringKLZ), CLng(tkbNr), emailEmpfaenger, "", "techniker@kunde-eins.example", "Servicereport Nr.: " & SRNummer, emailText, emailText, emailText, SRPfadDateiName & "|", True, False, "info@kunde-eins.example", "Standardprofil", "", "2", "N", False, False, False, "", "", 0, aspName, Now(), bearbeiter, False, False, 0, False, 0, "")
+                        Make_SMTP_Eintrag(CLng(altatecNummer), CLng(aspNummer), emailEmpfaenger, "", "techniker@kunde-eins.example", "Servicereport Nr.: " & SRNummer, emailText, emailText, emailText, SRPfadDateiName & "|", True, False, "info@kunde-eins.example", "Standardprofil", "", "2", "N", False, False, False, "", "", 0, aspName, Now(), bearbeiter, False, False, 0, False, 0, "")
                     ElseIf anpassungsnummer = "DRAVOVIK" Then
-                        Make_SMTP_Eintrag(CLng(mitarbeiterSToringKLZ), CLng(tkbNr), emailEmpfaenger, "", "service@kunde-zwei.example", "Servicereport Nr.: " & SRNummer, emailText, emailText, emailText, SRPfadDateiName & "|", True, False, "service@kunde-zwei-eu.example", "Standardprofil", "", "2", "N", False, False, False, "", "", 0, aspName, Now(), "Service", False, False, 0, False, 0, bearbeiter)
+                        Make_SMTP_Eintrag(CLng(altatecNummer), CLng(aspNummer), emailEmpfaenger, "", "service@kunde-zwei.example", "Servicereport Nr.: " & SRNummer, emailText, emailText, emailText, SRPfadDateiName & "|", True, False, "service@kunde-zwei-eu.example", "Standardprofil", "", "2", "N", False, False, False, "", "", 0, aspName, Now(), "Service", False, False, 0, False, 0, bearbeiter)
                     Else
-                        Make_SMTP_Eintrag(CLng(mitarbeiterSToringKLZ), CLng(tkbNr), emailEmpfaenger, "", "", "Servicereport Nr.: " & SRNummer, emailText, emailText, emailText, SRPfadDateiName & "|", True, False, "", "Standardprofil", "", "2", "N", False, False, False, "", "", 0, aspName, Now(), bearbeiter, False, False, 0, False, 0, "")
+                        Make_SMTP_Eintrag(CLng(altatecNummer), CLng(aspNummer), emailEmpfaenger, "", "", "Servicereport Nr.: " & SRNummer, emailText, emailText, emailText, SRPfadDateiName & "|", True, False, "", "Standardprofil", "", "2", "N", False, False, False, "", "", 0, aspName, Now(), bearbeiter, False, False, 0, False, 0, "")
                     End If
                     Call altatecWriteLine(" E-Mail an '" & emailEmpfaenger & "' wurde an den SMTPMailer übergeben.", "gelb", 0, False, 0, "", "", "SRVersenden", False, False, False, "", "", 0)
                     ' Each step above has its own error handler, so a failed PDF insert or a
