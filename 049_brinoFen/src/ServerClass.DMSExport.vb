@@ -24,7 +24,7 @@ Partial Public Class ServerClass
         Dim sDruckart As String = ""
         Dim sZeit As String = ""
         Dim sDatum As String = ""
-        Dim sTemp8 As String = ""
+        Dim sBetrag As String = ""
 
         Dim sKorrNummer2 As String = ""
         Dim sPfad As String = ""
@@ -179,7 +179,7 @@ Partial Public Class ServerClass
                                     s = "10300"
                                     sBetreff = .Rows(0).Item("Auftragstext1").ToString
                                     s = "10310"
-                                    sTemp8 = .Rows(0).Item("dblDruckNettoEuro").ToString
+                                    sBetrag = .Rows(0).Item("dblDruckNettoEuro").ToString
                                     s = "10320"
                                 End If
                             End With
@@ -220,7 +220,7 @@ Partial Public Class ServerClass
                                     s = "10370"
                                     sBetreff = .Rows(0).Item("AuftragstextIntern").ToString
                                     s = "10380"
-                                    sTemp8 = .Rows(0).Item("dblNettoEuro").ToString
+                                    sBetrag = .Rows(0).Item("dblNettoEuro").ToString
                                     s = "10390"
                                 End If
                             End With
@@ -243,7 +243,7 @@ Partial Public Class ServerClass
                                     s = "10440"
                                     sBetreff = .Rows(0).Item("Beschreibung").ToString
                                     s = "10450"
-                                    sTemp8 = .Rows(0).Item("dblNettoEuro").ToString
+                                    sBetrag = .Rows(0).Item("dblNettoEuro").ToString
                                     s = "10460"
                                 End If
                             End With
@@ -321,7 +321,7 @@ Partial Public Class ServerClass
                 ' A rejected record is logged and its queue entry is deleted.
                 If ok Then
                     s = "10600"
-                    Export_DMS3(sDMSNummer, sKorrNummer2, sKorrNummer3, sDatum, sKurzzeichen, kNummer, sFirmaName, sProjekt, sZuweisung, sKorrNummer, sBetreff, sStatus, sTemp8, sASP, sAnwender, sSicherheitsStufe, sFirma2, sSeriennummern, False)
+                    Export_DMS3(sDMSNummer, sKorrNummer2, sKorrNummer3, sDatum, sKurzzeichen, kNummer, sFirmaName, sProjekt, sZuweisung, sKorrNummer, sBetreff, sStatus, sBetrag, sASP, sAnwender, sSicherheitsStufe, sFirma2, sSeriennummern, False)
                     s = "10610"
                 Else
                     s = "10620"
