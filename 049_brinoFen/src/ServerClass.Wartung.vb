@@ -26,19 +26,19 @@ Partial Public Class ServerClass
             Do Until rsKorr.EOF
                 Dim bWas As Boolean = False
 
-                Dim lCANr As Long = 0
+                Dim lASPNummer As Long = 0
                 Dim lALTATECNummer As Long = 999999999
-                Dim sCA As String = ""
+                Dim sASPName As String = ""
 
                 ' With "EE" the sender address is matched; for any other code the recipient
                 ' address is used.
                 If sKZ = "EE" Then
                     If altatecClass.DBNullConverterString(rsKorr.Fields("eFrom").Value).Trim <> "" Then
-                        lALTATECNummer = altatecClass.getALTATECNummerFromEmailFax(rsKorr.Fields("eFrom").Value, lCANr, sCA, "E", True)
+                        lALTATECNummer = altatecClass.getALTATECNummerFromEmailFax(rsKorr.Fields("eFrom").Value, lASPNummer, sASPName, "E", True)
                     End If
                 Else
                     If altatecClass.DBNullConverterString(rsKorr.Fields("eTo").Value).Trim <> "" Then
-                        lALTATECNummer = altatecClass.getALTATECNummerFromEmailFax(rsKorr.Fields("eTo").Value, lCANr, sCA, "E", True)
+                        lALTATECNummer = altatecClass.getALTATECNummerFromEmailFax(rsKorr.Fields("eTo").Value, lASPNummer, sASPName, "E", True)
                     End If
                 End If
 
@@ -49,20 +49,20 @@ Partial Public Class ServerClass
                     rsKorr.Fields("ALTATECNummer").Value = lALTATECNummer
                     bWas = True
                 End If
-                If lCANr <> altatecClass.DBNullConverterLong(rsKorr.Fields("ASPNr").Value & "") Then
-                    rsKorr.Fields("ASPNr").Value = lCANr
+                If lASPNummer <> altatecClass.DBNullConverterLong(rsKorr.Fields("ASPNr").Value & "") Then
+                    rsKorr.Fields("ASPNr").Value = lASPNummer
                     bWas = True
                 End If
 
                 ' Without a contact name the generic salutation is stored.
-                If sCA.Trim = "" Then
+                If sASPName.Trim = "" Then
                     If altatecClass.DBNullConverterString(rsKorr.Fields("ASP").Value) <> "Damen und Herren" Then
                         rsKorr.Fields("ASP").Value = "Damen und Herren"
                         bWas = True
                     End If
                 Else
-                    If sCA <> Trim(altatecClass.DBNullConverterString(rsKorr.Fields("ASP").Value & "")) Then
-                        rsKorr.Fields("ASP").Value = sCA
+                    If sASPName <> Trim(altatecClass.DBNullConverterString(rsKorr.Fields("ASP").Value & "")) Then
+                        rsKorr.Fields("ASP").Value = sASPName
                         bWas = True
                     End If
                 End If
