@@ -24,7 +24,7 @@ Public Class KlickTel
         Dim sZIP_CODE As String = ""
         Dim sCITY As String = ""
         Dim sSTREET As String = ""
-        Dim sKLICKTEL_RECHERCHIEREN_THRESHOLD As String = ""
+        Dim sTelefon As String = ""
         Dim sCOMP As String = ""
 
         Dim sSQL As String = ""
@@ -47,13 +47,13 @@ Public Class KlickTel
                 sCITY = dt(0)("Ort").ToString()
                 sSTREET = dt(0)("Strasse").ToString()
                 ' Gruppenname carries the phone number and is passed on as sTelefon.
-                sKLICKTEL_RECHERCHIEREN_THRESHOLD = dt(0)("Gruppenname").ToString()
+                sTelefon = dt(0)("Gruppenname").ToString()
                 ' Name3 holds the workstation name, which scopes both the temp rows and the
                 ' cleanup.
                 sCOMP = dt(0)("Name3").ToString()
 
                 'Jetzt suchen
-                KlickTelStarten2(sFIRST_NAME, sLAST_NAME, sZIP_CODE, sCITY, sSTREET, sKLICKTEL_RECHERCHIEREN_THRESHOLD, sCOMP)
+                KlickTelStarten2(sFIRST_NAME, sLAST_NAME, sZIP_CODE, sCITY, sSTREET, sTelefon, sCOMP)
 
             End Using
         Catch ex As Exception
