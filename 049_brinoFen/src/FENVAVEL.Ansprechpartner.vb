@@ -17,7 +17,7 @@ Partial Public Class FENVAVEL
         Dim rs1 As New ADODB.Recordset
         Try
 
-            Dim xSQL1 As String = ""
+            Dim sSQL As String = ""
             Dim sZähler1 As String = ""
 
             ' A blank or whitespace-only contact name inserts nothing.
@@ -26,9 +26,9 @@ Partial Public Class FENVAVEL
 
                 ' ALTATECNummer=-1 is meant to load no existing contacts. The recordset only serves
                 ' as the target for AddNew.
-                xSQL1 = "SELECT * FROM Ansprechpartner Where ALTATECNummer=-1;"
+                sSQL = "SELECT * FROM Ansprechpartner Where ALTATECNummer=-1;"
                 rs1.CursorLocation = CursorLocationEnum.adUseServer
-                rs1.Open(xSQL1, gCS1, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
+                rs1.Open(sSQL, gCS1, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
 
                 ' The counter is kept in sZähler1 because the group assignment below needs the
                 ' same value after the recordset is closed.
