@@ -388,13 +388,13 @@ Module mySQL_Backup_Restore
             If FileExists(sPfad & "mysql.exe") Then
                 altatecWriteLine("Starte Rücksicherung von '" & sSicherungsDatei & "' nach '" & sDB_Datenbank & "'!", "weiss", 0, True, 0, "", "", "mySQLRestore", False, True, False, "", "", sSpoolerID)
 
-                Dim proString As String
-                proString = String.Format("server={0};user id={1}; password={2}; port={3}; pooling=false; Connect Timeout=1000;", sDB_Server, sDB_User, If(bPWDEntschluesselnJN, Entschlüsseln(sDB_PWD, 1), sDB_PWD), sDB_Port)
+                Dim sServerConnString As String
+                sServerConnString = String.Format("server={0};user id={1}; password={2}; port={3}; pooling=false; Connect Timeout=1000;", sDB_Server, sDB_User, If(bPWDEntschluesselnJN, Entschlüsseln(sDB_PWD, 1), sDB_PWD), sDB_Port)
 
                 Try
                     ' A failed drop, e.g. when the database does not exist, is ignored. Backticks
                     ' inside the name are doubled so it stays one identifier.
-                    SQLExecute("DROP DATABASE `" & Replace(sDB_Datenbank, "`", "``") & "`;", proString, True)
+                    SQLExecute("DROP DATABASE `" & Replace(sDB_Datenbank, "`", "``") & "`;", sServerConnString, True)
                 Catch ex As Exception
 
                 End Try
@@ -402,7 +402,7 @@ Module mySQL_Backup_Restore
                 Try
                     ' A failed create is logged, but the import still runs and its errors show up
                     ' in the tool output.
-                    SQLExecute("CREATE DATABASE `" & Replace(sDB_Datenbank, "`", "``") & "`;", proString, False)
+                    SQLExecute("CREATE DATABASE `" & Replace(sDB_Datenbank, "`", "``") & "`;", sServerConnString, False)
                 Catch ex As Exception
                     altatecWriteLine("Konnte Datenbank '" & sDB_Datenbank & "' nicht anlegen!", "rot", 10000, True, 0, "", "", "mySQLRestore", False, True, False, "", "", sSpoolerID)
                 End Try
