@@ -103,11 +103,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(sGildeConnectString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT avis_pos_ID, bestellnummer, bestellposition, soll_menge, ist_menge From avis_positionen Where status_ID=3;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 While rs.EOF = False
@@ -176,11 +176,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT Nummer, Position, WareAufLagerGebucht, Menge, dblGesamtPreisDM, ArtikelnummerIntern FROM bestellpos WHERE Nummer=" & sBestellPOSNummer & ";"
 
-            rs.Open(sSQL, cn, 2, 3)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             If rs.RecordCount <> 0 Then
 
                 sMSGBestellpositionen = sMSGBestellpositionen & "Bestellnummer: " & sBestellkopf_ID & ", Pos: " & rs.Fields("Position").Value & ", Soll: " & dSOLL_Menge & ", Ist: " & dIST_Menge & vbNewLine
@@ -205,11 +205,11 @@ Public Class Gilde
                     Dim cn2 As New ADODB.Connection
 
                     cn2.Open(mySQL_ConnString)
-                    rs2.CursorLocation = 3
+                    rs2.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                     sSQL = "SELECT Nummer, Besand FROM artikellagerort WHERE Artikelnummer=" & sArtikelNummer & " and Stellplatz='Gilde';"
 
-                    rs2.Open(sSQL, cn2, 2, 3)
+                    rs2.Open(sSQL, cn2, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                     If rs2.RecordCount <> 0 Then
                         lStellplatzNo = rs2.Fields("Nummer").Value
                         rs2.Fields("Besand").Value = rs2.Fields("Besand").Value + dIST_Menge
@@ -260,12 +260,12 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(sGildeConnectString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT warenbestand_ID, gilde_kurznummer, bestand_verraeumlager, bestand_zwischenlager, bestand_zentrallager, "
             sSQL = sSQL & "auftrag_bestand, kommissiorierte_menge From bestandsabgleich Where status_ID=1;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 altatecWriteLine("Gilde-Bestände: '" & rs.RecordCount & "' Datensätze zum Einlesen vorhanden!", "weiß", 1000, False, 0, "", "", "GildeConnect(GildeBestandsabgleich)", False, True, False, "", "", 0)
@@ -378,11 +378,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(sGildeConnectString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT auftrag_pos_ID, Auftragskopf_ID_Ext, Auftragsposition_ID_Ext, pick_menge, gilde_kurznummer From auftrag_positionen Where auftrag_ID=" & sAuftrag_ID & " And (status_ID IS NULL Or status_ID<>6);"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 While rs.EOF = False
@@ -448,11 +448,11 @@ Public Class Gilde
                 Dim sSQL As String
 
                 cn2.Open(mySQL_ConnString)
-                rs2.CursorLocation = 3
+                rs2.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                 sSQL = "SELECT Nummer, Besand FROM artikellagerort WHERE Artikelnummer=" & siArtikelNummer & " and Stellplatz='Gilde reserviert';"
 
-                rs2.Open(sSQL, cn2, 2, 3)
+                rs2.Open(sSQL, cn2, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rs2.RecordCount <> 0 Then
                     lStellplatzNo = rs2.Fields("Nummer").Value
                     rs2.Fields("Besand").Value = rs2.Fields("Besand").Value - dPick_Menge
@@ -491,11 +491,11 @@ Public Class Gilde
                 Dim sSQL As String
 
                 cn.Open(mySQL_ConnString)
-                rs.CursorLocation = 3
+                rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                 sSQL = "SELECT Nummer, Menge, MengeLiefern, MengeSchonGeliefert, MengeNochzuliefern1, MengeNochzuliefern2, MengeLiefernText FROM auftragpos0 WHERE Nummer=" & sAuftragsPOSNummer & ";"
 
-                rs.Open(sSQL, cn, 2, 3)
+                rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rs.RecordCount <> 0 Then
 
                     Dim dMenge As Double = rs.Fields("Menge").Value
@@ -550,11 +550,11 @@ Public Class Gilde
 
 
             cn.Open(sGildeConnectString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT auftrag_ID, auftrag_num, sendungs_nummer From auftrag_kopf Where status_ID=3;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 While rs.EOF = False
@@ -598,11 +598,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(sGildeConnectString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT auftrag_ID, auftrag_num, sendungs_nummer From auftrag_kopf Where status_ID=6;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 While rs.EOF = False
@@ -647,11 +647,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT Nummer, Trackingnummer FROM auftrag0 WHERE Nummer=" & siAuftragsNummer & ";"
 
-            rs.Open(sSQL, cn, 2, 3)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             If rs.RecordCount <> 0 Then
                 If rs.Fields("Trackingnummer").Value <> sPaketNummer Then
                     rs.Fields("Trackingnummer").Value = sPaketNummer
@@ -704,11 +704,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT Nummer, DS_ID, Aktion, Notiz From s_Gilde_Spooler Where Tabelle='Bestellung' Limit 500;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount = 0 Then
                 altatecWriteLine("Keine Bestellung zu abgleichen vorhanden!", "weiß", 3000, False, 0, "", "", "GildeConnect(GildeBestellung)", False, True, False, "", "", 0)
             Else
@@ -753,11 +753,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT AngelegtAm, GeaendertAm, Lieferant From bestell Where Nummer=" & sBestellnummer & ";"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 bPrimKeyExistLocal = True
@@ -787,13 +787,13 @@ Public Class Gilde
                 Dim sSQL As String
 
                 cn.Open(sGildeConnectString)
-                rs.CursorLocation = 3
+                rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                 sSQL = "SELECT avis_ID, sendungsnummer, erstelldatum, versanddatum, lieferant, "
                 sSQL = sSQL & "lieferdatum, anzahl_packstuecke, status_ID, angelegt, letzte_aktualisierung "
                 sSQL = sSQL & "From dbo.avis_kopf Where sendungsnummer=" & sBestellnummer & ";"
 
-                rs.Open(sSQL, cn, 2, 3)
+                rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rs.RecordCount = 0 Then
                     rs.AddNew()
                     rs.Fields("sendungsnummer").Value = sBestellnummer
@@ -852,11 +852,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT Nummer, Artikelnummer, ArtikelnummerIntern, Artikelbezeichnung, Position, Menge, MengeVPE, TStamp FROM bestellpos WHERE BestellNummer=" & sBestellnummer & " ORDER BY Position, Nummer;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 While rs.EOF = False
@@ -882,11 +882,11 @@ Public Class Gilde
                         Dim sSQL2 As String
 
                         cn2.Open(mySQL_ConnString)
-                        rs2.CursorLocation = 3
+                        rs2.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                         sSQL2 = "SELECT EANCode From Artikel Where Nummer=" & lArtikelnummerIntern & ";"
 
-                        rs2.Open(sSQL2, cn2, 2, 1)
+                        rs2.Open(sSQL2, cn2, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
                         If rs2.RecordCount <> 0 Then
                             sEANCode = rs2.Fields("EANCode").Value & ""
                         End If
@@ -910,13 +910,13 @@ Public Class Gilde
                             Dim sSQL2 As String
 
                             cn2.Open(sGildeConnectString)
-                            rs2.CursorLocation = 3
+                            rs2.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                             sSQL2 = "SELECT avis_pos_ID, avis_ID, gilde_kurznummer, artikel_nummer, artikel_bezeichnung, ean, soll_menge, verpackungseinheit, anzahl_packstuecke, bestellnummer, "
                             sSQL2 = sSQL2 & "bestellposition, lieferschein_nummer, charge, status_ID, angelegt, letzte_aktualisierung "
                             sSQL2 = sSQL2 & "From dbo.avis_positionen Where bestellposition='" & sBestellungPOSNummer & "';"
 
-                            rs2.Open(sSQL2, cn2, 2, 3)
+                            rs2.Open(sSQL2, cn2, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                             If rs2.RecordCount = 0 Then
                                 rs2.AddNew()
 
@@ -997,12 +997,12 @@ Public Class Gilde
 
 
             cn.Open(sGildeConnectString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "Select avis_dokument_id, avis_id, dokument_id, filename, status_id FROM avis_dokumente WHERE status_id=1;"
 
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 While rs.EOF = False
@@ -1060,8 +1060,8 @@ Public Class Gilde
 
             sSQL = "select Nummer, ALTATECNummer, Betreff, Uhrzeit, WordPfad_TelefaxNummer, Cc, Anwender, Anwender_Telefon, Anwender_Telefax, KZ, ASP, Projektnummer, SicherheitsStufe, DruckArt from korrespondenz Where ALTATECNummer=-1;"
 
-            rs.CursorLocation = 3
-            rs.Open(sSQL, cn, 2, 3)
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             rs.AddNew()
 
@@ -1237,11 +1237,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(sGildeConnectString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "Select sendungsnummer From avis_kopf Where avis_ID=" & lID & ";"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 sReturn = rs.Fields("sendungsnummer").Value
@@ -1268,11 +1268,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT Nummer, DS_ID, Aktion, Notiz From s_Gilde_Spooler Where Tabelle='Auftrag' Limit 500;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount = 0 Then
                 altatecWriteLine("Kein Auftrag zu abgleichen vorhanden!", "weiß", 3000, False, 0, "", "", "GildeConnect(GildeAuftrag)", False, True, False, "", "", 0)
             Else
@@ -1374,11 +1374,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT Auftragsnummer, ALTATECNummer, dblDruckBruttoEuro, Zahlungsbedingungen, Lieferart, Liefertag, Angelegt_Am2, Geändert_Am, Bearbeiter, Angelegt_Von, Telefon, SonstigesText03 From Auftrag0 Where Nummer=" & siAuftragsnummer & ";"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 bPrimKeyExistLocal = True
@@ -1431,11 +1431,11 @@ Public Class Gilde
                 Dim sSQL As String
 
                 cn.Open(mySQL_ConnString)
-                rs.CursorLocation = 3
+                rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                 sSQL = "SELECT FB1, FB2, Strasse, Land, PLZ, Ort, Kundennummer From Adressen Where ALTATECNummer=" & sKundenID & ";"
 
-                rs.Open(sSQL, cn, 2, 1)
+                rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
                 If rs.RecordCount <> 0 Then
                     sKdNummer = DBNullConverterString(rs.Fields("Kundennummer").Value)
                     sLdName = DBNullConverterString(rs.Fields("FB1").Value)
@@ -1461,12 +1461,12 @@ Public Class Gilde
                 Dim sSQL As String
 
                 cn.Open(mySQL_ConnString)
-                rs.CursorLocation = 3
+                rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                 'Falls abweichende Lieferanschrift vorhanden ist!
                 sSQL = "SELECT Vers_Name1, Vers_Name2, Vers_Strasse, Vers_PLZ, Vers_Ort, Vers_Land, Anlieferungstag, AnlieferungsuhrzeitVon, AnlieferungsuhrzeitBis From auftrag0zusatz Where Nummer=" & siAuftragsnummer & ";"
 
-                rs.Open(sSQL, cn, 2, 1)
+                rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
                 If rs.RecordCount <> 0 Then
 
                     If rs.Fields("Vers_Name1").Value.ToString.Trim <> "" And rs.Fields("Vers_Strasse").Value.ToString.Trim <> "" And rs.Fields("Vers_PLZ").Value.ToString.Trim <> "" And rs.Fields("Vers_Ort").Value.ToString.Trim <> "" And rs.Fields("Vers_Land").Value.ToString.Trim <> "" Then
@@ -1505,7 +1505,7 @@ Public Class Gilde
                 Dim sSQL As String
 
                 cn.Open(sGildeConnectString)
-                rs.CursorLocation = 3
+                rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                 sSQL = "SELECT auftrag_ID, Verkaufspreis, order_ID, kunden_ID, prio, prio_zeit, versanddienstleister_ID, Ld_TelefAvis, Barnachnahme, "
                 sSQL = sSQL & "versanddienstleister_Bezeichnung, KdNummer, LdName, LdName1, LdStrasse, LdHausNr, LdTelefon, LdEmail, "
@@ -1513,7 +1513,7 @@ Public Class Gilde
                 sSQL = sSQL & "auftrag_num, angelegt, letzte_aktualisierung, Liefertermin  "
                 sSQL = sSQL & "From dbo.auftrag_kopf Where auftrag_num=" & siAuftragsnummer & ";"
 
-                rs.Open(sSQL, cn, 2, 3)
+                rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 If rs.RecordCount = 0 Then
                     rs.AddNew()
                     rs.Fields("auftrag_num").Value = siAuftragsnummer
@@ -1607,11 +1607,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT Nummer, InterneArtikelnummer, Menge, dblEK, dblGEK, TStamp, Positionsnummer FROM auftragpos0 WHERE InterneAuftragsnummer=" & siAuftragsnummer & " ORDER BY Positionsnummer, Nummer;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 While rs.EOF = False
@@ -1632,13 +1632,13 @@ Public Class Gilde
                             Dim sSQL2 As String
 
                             cn2.Open(sGildeConnectString)
-                            rs2.CursorLocation = 3
+                            rs2.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                             sSQL2 = "SELECT auftrag_pos_ID, auftrag_ID, status_id, gilde_kurznummer, soll_menge, pick_menge, Einzelpreis, "
                             sSQL2 = sSQL2 & "angelegt, letzte_aktualisierung, Auftragskopf_ID_Ext, Auftragsposition_ID_Ext "
                             sSQL2 = sSQL2 & "From dbo.auftrag_positionen Where Auftragsposition_ID_Ext=" & sAuftragsPOSNummer & ";"
 
-                            rs2.Open(sSQL2, cn2, 2, 3)
+                            rs2.Open(sSQL2, cn2, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                             If rs2.RecordCount = 0 Then
                                 rs2.AddNew()
 
@@ -1709,7 +1709,7 @@ Public Class Gilde
             Dim cn As New ADODB.Connection
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             If L_R = "L" Then
                 'Aktuellen Lieferschein holen!
@@ -1721,7 +1721,7 @@ Public Class Gilde
                 sSQL = "SELECT Uhrzeit, Anwender_Telefax, KZ FROM korrespondenz WHERE Cc='" & siAuftragsnummer & "' And KZ IN ('RE') ORDER BY Nummer DESC Limit 1;"
             End If
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 While rs.EOF = False
@@ -1831,11 +1831,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT Nummer, DS_ID, Aktion, Notiz, Notiz2 From s_Gilde_Spooler Where Tabelle='Stueli' Limit 500;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount = 0 Then
                 altatecWriteLine("Keine Stüli zu abgleichen vorhanden!", "weiß", 3000, False, 0, "", "", "GildeConnect(GildeStueli)", False, True, False, "", "", 0)
             Else
@@ -1883,11 +1883,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT StammArtikelNummer, TeilArtikelNummer, UnterartikelMenge, TStamp From stammartikel Where Nummer=" & sDSNummer & ";"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
                 bPrimKeyExistLocal = True
                 stammartikel_ID = rs.Fields("StammArtikelNummer").Value
@@ -1912,13 +1912,13 @@ Public Class Gilde
                 Dim sSQL As String
 
                 cn.Open(sGildeConnectString)
-                rs.CursorLocation = 3
+                rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                 'dbo.set_artikel
                 sSQL = "SELECT set_artikel_kurznummer, artikel_kurznummer, set_ID, menge, status_ID, vorgang_ID, angelegt, letzte_aktualisierung "
                 sSQL = sSQL & "From dbo.set_artikel Where set_ID=-1;"
 
-                rs.Open(sSQL, cn, 2, 3)
+                rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                 rs.AddNew()
 
@@ -1979,11 +1979,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT Nummer, DS_ID, Aktion, Notiz From s_Gilde_Spooler Where Tabelle='Artikel' Limit 500;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount = 0 Then
                 altatecWriteLine("Keine Artikel zu abgleichen vorhanden!", "weiß", 3000, False, 0, "", "", "GildeConnect(GildeArtikel)", False, True, False, "", "", 0)
             Else
@@ -2035,11 +2035,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(mySQL_ConnString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT ArtikelNummerKunde, Artikelbezeichnung, EANCode, MengeVPE, AnzPackstuecke, Geändert_Am, Angelegt_Am From Artikel Where Nummer=" & siArtikelnummer & ";"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
                 bPrimKeyExistLocal = True
                 sArtNummerKunden = rs.Fields("ArtikelNummerKunde").Value & ""
@@ -2067,7 +2067,7 @@ Public Class Gilde
                 Dim sSQL As String
 
                 cn.Open(sGildeConnectString)
-                rs.CursorLocation = 3
+                rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
                 'Die SatzID ist NICHT die gleiche ID wie in der altatec.crm (altatec.artikel --> satz_artikel.ID)
 
@@ -2075,7 +2075,7 @@ Public Class Gilde
                 sSQL = "SELECT artikel_ID,fehler,vorgang_ID, status_ID, gilde_kurznummer, artikel_nummer, artikel_bezeichnung, packstuecke, ean, menge, verpackungseinheit, angelegt, letzte_aktualisierung "
                 sSQL = sSQL & "From dbo.artikel Where artikel_ID=-1;"
 
-                rs.Open(sSQL, cn, 2, 3)
+                rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                 rs.AddNew()
 
@@ -2177,11 +2177,11 @@ Public Class Gilde
             Dim sSQL As String
 
             cn.Open(sGildeConnectString)
-            rs.CursorLocation = 3
+            rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 
             sSQL = "SELECT status_ID, status, label From dbo.status;"
 
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             If rs.RecordCount <> 0 Then
 
                 bBoolean = True
