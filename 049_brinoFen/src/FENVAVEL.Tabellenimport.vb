@@ -208,7 +208,7 @@ Partial Public Class FENVAVEL
             mySQL_RS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             ' CursorType 2 with LockType 4 (batch optimistic) keeps AddNew rows in the client-side
             ' recordset until UpdateBatch sends them.
-            mySQL_RS.Open(mySQL_String, mySQL_Connection, 2, 4)
+            mySQL_RS.Open(mySQL_String, mySQL_Connection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
             'TextDatei einlesen und jede Zeile splitten
             For Each myLine As String In allLines
@@ -294,7 +294,7 @@ Partial Public Class FENVAVEL
             mySQL_Connection.Open(mySQL_ConnString)
             mySQL_String = "SELECT * FROM fenvavel_artikelpreise;"
             mySQL_RS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            mySQL_RS.Open(mySQL_String, mySQL_Connection, 2, 4)
+            mySQL_RS.Open(mySQL_String, mySQL_Connection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
             'TextDatei einlesen und jede Zeile splitten
             For Each myLine As String In allLines
@@ -375,7 +375,7 @@ Partial Public Class FENVAVEL
             mySQL_RS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             ' LockType 3 is optimistic, not batch. Each Update below goes to the database at once,
             ' so no UpdateBatch follows the loop.
-            mySQL_RS.Open(mySQL_String, mySQL_Connection, 2, 3)
+            mySQL_RS.Open(mySQL_String, mySQL_Connection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             'TextDatei einlesen und jede Zeile splitten
             For Each myLine As String In allLines
@@ -491,7 +491,7 @@ Partial Public Class FENVAVEL
             mySQL_Connection.Open(mySQL_ConnString)
             mySQL_String = "SELECT * FROM fenvavel_auftragsbestand;"
             mySQL_RS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            mySQL_RS.Open(mySQL_String, mySQL_Connection, 2, 4)
+            mySQL_RS.Open(mySQL_String, mySQL_Connection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
             'TextDatei einlesen und jede Zeile splitten
             For Each myLine As String In allLines
@@ -574,7 +574,7 @@ Partial Public Class FENVAVEL
             mySQL_Connection.Open(mySQL_ConnString)
             mySQL_String = "SELECT * from fenvavel_statistik;"
             mySQL_RS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            mySQL_RS.Open(mySQL_String, mySQL_Connection, 2, 4)
+            mySQL_RS.Open(mySQL_String, mySQL_Connection, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockBatchOptimistic)
 
             'TextDatei einlesen und jede Zeile splitten
             For Each myLine As String In allLines

@@ -72,8 +72,8 @@ Partial Public Class FENVAVEL
             adocon.Open(mySQL_ConnString, "", "", -1)
             ' Addresses whose customer number is NULL or 0 are left out.
             sSQL = "SELECT ALTATECNummer, Kundennummer FROM adressen WHERE (Kundennummer IS NOT NULL AND Kundennummer <> 0);"
-            adoAdressen.CursorLocation = 3
-            adoAdressen.Open(sSQL, adocon, 2, 1)
+            adoAdressen.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+            adoAdressen.Open(sSQL, adocon, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 
             sSQL_ZusatzDaten = "SELECT ALTATECNummer, kunden_klasse, sb FROM fenvavel_adressenzusatz WHERE ALTATECNummer=?;"
             Dim cmdZusatz As New ADODB.Command
@@ -85,8 +85,8 @@ Partial Public Class FENVAVEL
             Do While adoAdressen.EOF = False
                 Console.WriteLine("  ALTATECNummer: " & adoAdressen.Fields("ALTATECNummer").Value & "...")
                 cmdZusatz.Parameters(0).Value = CStr(adoAdressen.Fields("ALTATECNummer").Value)
-                adoZusatz.CursorLocation = 3
-                adoZusatz.Open(cmdZusatz, , 2, 1)
+                adoZusatz.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                adoZusatz.Open(cmdZusatz, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
                 ' RecordCount is reliable here because the cursor is client-side. An address
                 ' without a fenvavel_adressenzusatz row is skipped, and if it has several such rows
                 ' only the first is written.
@@ -169,8 +169,8 @@ Partial Public Class FENVAVEL
             ' A custom query must return ALTATECNummer and Kundennummer without NULL Kundennummer.
             ' The call below converts it to String, which throws on NULL and ends the whole run.
             If sSQL.Trim = "" Then sSQL = "SELECT ALTATECNummer, Kundennummer FROM adressen WHERE (Kundennummer IS NOT NULL AND Kundennummer <> 0);"
-            adoHauptSQL.CursorLocation = 3
-            adoHauptSQL.Open(sSQL, adocon, 2, 1)
+            adoHauptSQL.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+            adoHauptSQL.Open(sSQL, adocon, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 
             Do While adoHauptSQL.EOF = False
                 Console.WriteLine("  ALTATECNummer: " & adoHauptSQL.Fields("ALTATECNummer").Value & "...")
@@ -253,10 +253,10 @@ Partial Public Class FENVAVEL
 
             adocon.Open(mySQL_ConnString, "", "", -1)
             sSQL = "SELECT * FROM fenvavel_kredpl;"
-            adoLieferant.CursorLocation = 3
+            adoLieferant.CursorLocation = ADODB.CursorLocationEnum.adUseClient
             ' Optimistic locking with a client cursor on the just-truncated table. The recordset
             ' starts empty and each Update writes one row.
-            adoLieferant.Open(sSQL, adocon, 2, 3)
+            adoLieferant.Open(sSQL, adocon, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             For Each sHeaderArr As String In allData
 
@@ -323,8 +323,8 @@ Partial Public Class FENVAVEL
 
             ' ALTATECNummer -1 must match no row, because the empty recordset only serves AddNew.
             sSQL = "SELECT * FROM Adressen Where ALTATECNummer=-1;"
-            adoAdressen.CursorLocation = 3
-            adoAdressen.Open(sSQL, adocon, 2, 3)
+            adoAdressen.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+            adoAdressen.Open(sSQL, adocon, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             adoAdressen.AddNew()
             iNextID = getZählerID("Adressenzaehler", "")
 
@@ -385,8 +385,8 @@ Partial Public Class FENVAVEL
             sSQL = "SELECT * FROM fenvavel_adressenzusatz Where ALTATECNummer=-1;"
             ' The two inserts are separate. If this part fails, the address stays without its
             ' fenvavel_adressenzusatz row, and FENVAVEL_KundenDatenExport then leaves it out.
-            adoAdressen.CursorLocation = 3
-            adoAdressen.Open(sSQL, adocon, 2, 3)
+            adoAdressen.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+            adoAdressen.Open(sSQL, adocon, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             adoAdressen.AddNew()
             adoAdressen.Fields("ALTATECNummer").Value = iNextID
             ' Non-numeric tour numbers are not written and leave the column at its default.

@@ -167,7 +167,7 @@ Partial Public Class FENVAVEL
             ' A client-side cursor makes RecordCount the real row count. A server-side cursor can
             ' report -1, which would pass the check below even with no rows.
             rsNAV.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            rsNAV.Open(cmdNAV, , 2, 1)
+            rsNAV.Open(cmdNAV, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 
             ' If several rows match, only the current first row is read.
             If rsNAV.RecordCount <> 0 Then
@@ -227,7 +227,7 @@ Partial Public Class FENVAVEL
             cmdNAV.Parameters.Append(cmdNAV.CreateParameter("No_", ADODB.DataTypeEnum.adVarWChar, ADODB.ParameterDirectionEnum.adParamInput, Math.Max(1, Len(sNAV_Lieferantennummer)), sNAV_Lieferantennummer))
 
             rsNAV.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            rsNAV.Open(cmdNAV, , 2, 1)
+            rsNAV.Open(cmdNAV, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 
             If rsNAV.RecordCount <> 0 Then
                 altatecSET_ADR.Instance.sLieferantennummer = DBNullConverterString(rsNAV.Fields("No_").Value)
@@ -279,7 +279,7 @@ Partial Public Class FENVAVEL
             sSQL = "SELECT No_ FROM ""CDSPROD"".""dbo"".""FENVAVEL GmbH$Customer"" WHERE No_=10101;"
 
             rsNAV.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            rsNAV.Open(sSQL, cnNAV, 2, 1)
+            rsNAV.Open(sSQL, cnNAV, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 
             If rsNAV.RecordCount <> 0 Then
                 ret = ""
@@ -332,7 +332,7 @@ Partial Public Class FENVAVEL
             'Zieldaten auslesen
             sSQL = "SELECT Nummer, Name1, Name3, Homepage FROM gruppen WHERE Gruppe='FENVAVEL_AGZuordnung' Order By Nummer;"
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             While rs.EOF = False
                 System.Console.WriteLine(" Ändere AG: " & rs.Fields("Name3").Value & ("..."))
 
@@ -372,7 +372,7 @@ Partial Public Class FENVAVEL
             cn.Open(mySQL_ConnString)
 
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 
             While rs.EOF = False
                 ' Option Compare Text makes this comparison case-insensitive, so a group that
@@ -436,7 +436,7 @@ Partial Public Class FENVAVEL
             End If
 
             rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            rs.Open(sSQL, cn, 2, 1)
+            rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             While rs.EOF = False
                 System.Console.WriteLine("  ALTATECNummer: " & rs.Fields("ALTATECNummer").Value & ("..."))
                 ' The report file name is fixed, and each address is handled one at a time.
