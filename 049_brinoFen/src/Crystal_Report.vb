@@ -32,7 +32,6 @@ Public Class Crystal_Report
         ' EXPORT, PRINTBUTTON and VORSCHAU entries.
         CR_Drucken = Nothing
 
-        Dim sTestString As String = ""
         Dim report As New ReportDocument()
 
         Dim sSortField As String = ""
@@ -104,8 +103,6 @@ Public Class Crystal_Report
 
                 For i = 1 To bCommand.Count() - 1
 
-
-                    sTestString &= bCommand(i) & vbNewLine '20181106
 
                     ' Only the text between the first and second "=" becomes the value, so a raw
                     ' "=" inside a value cuts it short. Callers therefore write "~" for "=" in
