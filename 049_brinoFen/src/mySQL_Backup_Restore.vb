@@ -286,7 +286,6 @@ Module mySQL_Backup_Restore
 
             System.IO.File.Delete(sDateiname)
         Catch ex As Exception
-            Dim x As String = ex.Message
         End Try
     End Sub
 
@@ -309,7 +308,6 @@ Module mySQL_Backup_Restore
         Try
             System.IO.File.Delete(sDateiname)
         Catch ex As Exception
-            Dim x As String = ex.Message
         End Try
 
         Crystal_Report.Drucken(gReportPfad & "Ausd_Sicherungslogbuch.rpt", sDateiname, "{s_db_sicherung_spooler1.Nummer} ~ " & s_SpoolerID, "", "", "", "", "", "", "", "", "", "", "", "", "", False, True)
