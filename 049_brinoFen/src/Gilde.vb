@@ -931,7 +931,7 @@ Public Class Gilde
                             rs2.Fields("artikel_nummer").Value = sArtikelNr
                             rs2.Fields("artikel_bezeichnung").Value = sArtikelbezeichnung
 
-                            sEANCode = Left(sEANCode.Replace(vbCr, "").Replace(vbLf, "").Trim.ToString(), 13)
+                            sEANCode = Left(sEANCode.Replace(vbCr, "").Replace(vbLf, "").Trim, 13)
                             sEANCode = NurZahlen(sEANCode, False)
 
                             If sEANCode.Length = 13 Then
@@ -2126,7 +2126,7 @@ Public Class Gilde
                 rs.Fields("artikel_bezeichnung").Value = sArtBez
 
                 'Bug wird durch AndereDB herbeigeführt!
-                sEANCode = Left(sEANCode.Replace(vbCr, "").Replace(vbLf, "").Trim.ToString(), 13)
+                sEANCode = Left(sEANCode.Replace(vbCr, "").Replace(vbLf, "").Trim, 13)
                 sEANCode = NurZahlen(sEANCode, False)
                 If sEANCode.Length = 13 Then
                     rs.Fields("ean").Value = sEANCode

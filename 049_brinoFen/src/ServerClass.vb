@@ -299,7 +299,7 @@ Partial Public Class ServerClass
             ' Takes only the last digit of the two-digit minute, e.g. minute 47 gives "7". Case
             ' "0" therefore runs every ten minutes, and "2"/"7" every five minutes (:02, :07, :12,
             ' …).
-            sMinutenZuo = Format(Format(dJetzt.Minute, "00"), "").Substring(1).ToString
+            sMinutenZuo = Format(Format(dJetzt.Minute, "00"), "").Substring(1)
 
             Select Case sMinutenZuo
                 Case "0"

@@ -104,7 +104,7 @@ Partial Public Class ServerClass
                 If dt.Rows.Count <> 0 Then
                     For i As Integer = 0 To dt.Rows.Count - 1
                         ' The stored value is used as a path relative to sDir.
-                        sDateiRPT = CStr(dt(i)("Anwender_Telefax").ToString & "").Trim
+                        sDateiRPT = dt(i)("Anwender_Telefax").ToString.Trim
 
                         ' Replaces every ".rpt" case-insensitively, e.g. "Brief.RPT" becomes
                         ' "Brief.pdf".
