@@ -364,12 +364,12 @@ Partial Public Class ServerClass
                 Dim sMinute As String = ""
                 Dim sALTATECNummer As String = ""
                 '// Dateien abziehen und nach Uhrzeit / ALTATEC-Nummer sortieren
-                Dim di As New System.IO.DirectoryInfo(sPfad)
-                Dim diar1 As System.IO.FileInfo() = di.GetFiles("S22C*.pdf")
+                Dim scanOrdner As New System.IO.DirectoryInfo(sPfad)
+                Dim scanDateien As System.IO.FileInfo() = scanOrdner.GetFiles("S22C*.pdf")
                 Thread.Sleep(1000)
-                For Each dra As System.IO.FileInfo In diar1
+                For Each scanDatei As System.IO.FileInfo In scanDateien
                     '// Vars zurückstellen
-                    sDateiname = dra.Name
+                    sDateiname = scanDatei.Name
 
                     If (InStr(1, sDateiname, "#")) Then
                         sJahr = Mid(sDateiname, 7, 2) ' Jahr  
