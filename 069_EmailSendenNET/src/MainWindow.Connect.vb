@@ -4,7 +4,7 @@ Imports System.Windows.Controls.Primitives
 
 ''' <summary>
 ''' Joins MainWindow.xaml to the code. The window's fields and InitializeComponent stand in the code
-''' files (MainWindow.xaml.vb, MainWindow.vb, MainWindow.2.vb, MainWindow.9.xaml.vb), so the XAML has
+''' files (MainWindow.xaml.vb, MainWindow.vb, MainWindow.Controls.vb, MainWindow.InitializeComponent.vb), so the XAML has
 ''' no x:Class (its root element is this class): InitializeComponent loads it into this window, and once
 ''' it is loaded each field gets the element of its name and the handlers are joined to their events.
 ''' </summary>

@@ -1,6 +1,6 @@
 Namespace My
     ''' <summary>
-    ''' The My.Application and My.Computer of this WPF program (MainWindow.2.xaml.vb uses the
+    ''' The My.Application and My.Computer of this WPF program (MainWindow.Setup.vb uses the
     ''' Application's Dispatcher, AddFavoritesToAttachmentsWindow My.Computer.FileSystem).
     ''' </summary>
     <Global.Microsoft.VisualBasic.HideModuleName()>
