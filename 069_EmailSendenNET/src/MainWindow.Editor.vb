@@ -327,8 +327,8 @@ Partial Public Class MainWindow
 
     Private Sub cbxFontSize_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles CbxFontSize.SelectionChanged
         ' The first SelectionChanged is never forwarded. Only later changes reach SizeCombo.
-        If b1 = False Then
-            b1 = True
+        If fontSizeSelectionSeen = False Then
+            fontSizeSelectionSeen = True
         Else
             Try
                 If Not SizeCombo Is Nothing Then
@@ -342,8 +342,8 @@ Partial Public Class MainWindow
 
     Private Sub cbxFontName_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles CbxFontName.SelectionChanged
         ' The first SelectionChanged is never forwarded. Only later changes reach FontCombo.
-        If b2 = False Then
-            b2 = True
+        If fontNameSelectionSeen = False Then
+            fontNameSelectionSeen = True
         Else
             Try
                 If Not FontCombo Is Nothing Then

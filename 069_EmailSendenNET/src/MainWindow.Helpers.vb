@@ -277,7 +277,7 @@ Partial Public Class MainWindow
     ''' Bubble sort by the FontFamily's ToString text. It works on an array copy and returns a new
     ''' list.
     ''' </summary>
-    Private Function b_sort2(fonts As List(Of FontFamily)) As List(Of FontFamily)
+    Private Function bubbleSortFonts(fonts As List(Of FontFamily)) As List(Of FontFamily)
         Dim fontArr() As FontFamily = fonts.ToArray
         Dim smallest As Object
         ' Num starts at UBound-1 because the inner loop reads i+1. An empty or one-element list

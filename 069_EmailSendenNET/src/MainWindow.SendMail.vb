@@ -249,49 +249,49 @@ Partial Public Class MainWindow
 
                     Dim vStartpos As Integer = 1
                     Dim myCompareHtml As String = Mail.HTML
-                    Dim zz As String = ""
-                    Dim zz3 As Integer = 0
+                    Dim imagePath As String = ""
+                    Dim passCount As Integer = 0
                     ' Walks every SRC= case-insensitively and is capped at 1000 passes so a
                     ' position that never advances cannot loop forever.
                     Do
                         If myCompareHtml.ToUpper.IndexOf("SRC=", vStartpos) = -1 Then Exit Do
-                        zz3 = zz3 + 1
-                        If zz3 > 1000 Then Exit Do
-                        zz = Strings.Right(myCompareHtml, Strings.Len(myCompareHtml) - Strings.InStr(vStartpos, UCase(myCompareHtml), "SRC=") - 4)
-                        zz = Strings.Left(zz, Math.Max(Strings.InStr(1, zz, """") - 1, 0))
-                        Dim srcText As String = zz
+                        passCount = passCount + 1
+                        If passCount > 1000 Then Exit Do
+                        imagePath = Strings.Right(myCompareHtml, Strings.Len(myCompareHtml) - Strings.InStr(vStartpos, UCase(myCompareHtml), "SRC=") - 4)
+                        imagePath = Strings.Left(imagePath, Math.Max(Strings.InStr(1, imagePath, """") - 1, 0))
+                        Dim srcText As String = imagePath
                         ' A path starting with ".." is mapped onto drive Z, so "../img/a.jpg"
                         ' becomes "Z:/img/a.jpg".
-                        If Strings.Left(zz, 2) = ".." Then
-                            zz = "Z:" & Strings.Right(zz, Strings.Len(zz) - 2)
+                        If Strings.Left(imagePath, 2) = ".." Then
+                            imagePath = "Z:" & Strings.Right(imagePath, Strings.Len(imagePath) - 2)
                         End If
                         ' change virtual path to server path
-                        If zz.Contains("about:") Then
-                            If Not zz.Contains("%%WAVPFAD%%") Then
-                                zz = zz.Replace("about:", "")
+                        If imagePath.Contains("about:") Then
+                            If Not imagePath.Contains("%%WAVPFAD%%") Then
+                                imagePath = imagePath.Replace("about:", "")
                             End If
                         End If
                         ' Only replace relative path links (not web url links like www..., http://...)
-                        If InStr(zz, "http://") = 0 And InStr(zz, "https://") = 0 AndAlso InStr(zz, altatecClass.gWAVPfad) = 0 Then
+                        If InStr(imagePath, "http://") = 0 And InStr(imagePath, "https://") = 0 AndAlso InStr(imagePath, altatecClass.gWAVPfad) = 0 Then
                             ' Spaces are removed from the target name, but "%20" is not decoded
                             ' yet, so "my pic.jpg" becomes "mypic.jpg" and "a%20b.jpg" keeps its
                             ' "%20".
-                            Dim filename = IO.Path.GetFileName(zz).Replace(" ", "")
+                            Dim filename = IO.Path.GetFileName(imagePath).Replace(" ", "")
                             Dim _target = IO.Path.Combine(pfad, filename)
 
-                            zz = Strings.Replace(zz, """", "")
-                            zz = Strings.Replace(zz, "%20", " ")
+                            imagePath = Strings.Replace(imagePath, """", "")
+                            imagePath = Strings.Replace(imagePath, "%20", " ")
 
-                            zz = zz.Replace("about:%%WAVPFAD%%", altatecClass.gWAVPfad)
+                            imagePath = imagePath.Replace("about:%%WAVPFAD%%", altatecClass.gWAVPfad)
 
                             ' A source file that does not exist is skipped and its src is left
                             ' unchanged.
-                            If IO.File.Exists(zz) = True Then
-                                FileCopy(zz, _target)
+                            If IO.File.Exists(imagePath) = True Then
+                                FileCopy(imagePath, _target)
                                 Strings.Replace(Strings.Replace(Strings.LCase(filename), "htmlemail", ""), ".jpg", "")
-                                If IO.File.Exists(_target) = False Then IO.File.Copy(zz, _target)
+                                If IO.File.Exists(_target) = False Then IO.File.Copy(imagePath, _target)
 
-                                Mail.HTML = Mail.HTML.Replace(zz, _target)
+                                Mail.HTML = Mail.HTML.Replace(imagePath, _target)
                                 mailHtml = mailHtml.Replace(srcText, _target)
                             End If
                         End If

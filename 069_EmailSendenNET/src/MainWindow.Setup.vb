@@ -578,7 +578,7 @@ Partial Public Class MainWindow
         End If
     End Sub
 
-    Dim b1 As Boolean = False
-    Dim b2 As Boolean = False
+    Dim fontSizeSelectionSeen As Boolean = False
+    Dim fontNameSelectionSeen As Boolean = False
 
 End Class
