@@ -15,10 +15,10 @@ namespace altatecSMTPMailerSRV.net
 	[DesignerGenerated]
 	public class altatecSMTPMailService : ServiceBase
 	{
-		private Timer oTimer1;
-		private Timer oTimer2;
-		private int xMinuten1;
-		private int xMinuten2;
+		private Timer mailerTimer;
+		private Timer adminCloseTimer;
+		private int mailerIntervalMs;
+		private int adminCloseIntervalMs;
 
 		private IContainer components;
 
@@ -30,19 +30,17 @@ namespace altatecSMTPMailerSRV.net
 
 		protected override void OnStart(string[] args)
 		{
-			TimerCallback timerCallback = OnTimedEvent1;
-			oTimer1 = new Timer(timerCallback, null, xMinuten1, xMinuten1);
-			TimerCallback timerCallback2 = OnTimedEvent2;
-			oTimer2 = new Timer(timerCallback2, null, xMinuten2, xMinuten2);
+			mailerTimer = new Timer(OnMailerTimedEvent, null, mailerIntervalMs, mailerIntervalMs);
+			adminCloseTimer = new Timer(OnAdminCloseTimedEvent, null, adminCloseIntervalMs, adminCloseIntervalMs);
 			altatecClass.gConsoleJN = false;
 			altatecClass.altatecWriteLine("SMTPMailer.NET wurde gestartet!", "rot", 0, false, Conversions.ToString(0), "", "", "StartSMTPMailer", true, true, false, "", "", 0L);
 		}
 
-		private void OnTimedEvent1(object state)
+		private void OnMailerTimedEvent(object state)
 		{
 			try
 			{
-				oTimer1.Change(-1, -1);
+				mailerTimer.Change(-1, -1);
 				string basePath = MyProject.Application.Info.DirectoryPath;
 				if (Operators.CompareString(Strings.Right(basePath, 1), "\\", false) != 0)
 				{
@@ -80,11 +78,11 @@ namespace altatecSMTPMailerSRV.net
 			}
 			finally
 			{
-				oTimer1.Change(xMinuten1, xMinuten1);
+				mailerTimer.Change(mailerIntervalMs, mailerIntervalMs);
 			}
 		}
 
-		private void OnTimedEvent2(object state)
+		private void OnAdminCloseTimedEvent(object state)
 		{
 			CloseAdmin();
 		}
@@ -95,8 +93,8 @@ namespace altatecSMTPMailerSRV.net
 
 		public altatecSMTPMailService()
 		{
-			xMinuten1 = 120000;
-			xMinuten2 = 59000;
+			mailerIntervalMs = 120000;
+			adminCloseIntervalMs = 59000;
 			InitializeComponent();
 		}
 

@@ -66,13 +66,13 @@ namespace altatecSMTPMailerSRVnet.Tests
                 WithIni(typeof(altatecSMTPMailService), "WAVPFAD=" + run + "\r\nUSERNAME=admin\r\n", () =>
                 {
                     altatecClass.gWAVPfad = "";
-                    SetField(service, "xMinuten1", 1500);
-                    SetField(service, "xMinuten2", 100);
+                    SetField(service, "mailerIntervalMs", 1500);
+                    SetField(service, "adminCloseIntervalMs", 100);
                     Call(service, "OnStart", new object[] { new string[0] });
                     var until = DateTime.Now.AddSeconds(90);
                     while (DateTime.Now < until && (string)Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", nummer) != "Gesendet!")
                         Thread.Sleep(300);
-                    StopTimers(service, "oTimer1", "oTimer2");
+                    StopTimers(service, "mailerTimer", "adminCloseTimer");
                 });
                 Assert.Equal("Gesendet!", Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", nummer));
                 Assert.Equal("Gesendete Objekte", Scalar("SELECT ePfad FROM korrespondenz WHERE Nummer = @p0", nummer));
@@ -83,7 +83,7 @@ namespace altatecSMTPMailerSRVnet.Tests
             }
             finally
             {
-                StopTimers(service, "oTimer1", "oTimer2");
+                StopTimers(service, "mailerTimer", "adminCloseTimer");
                 Exec("DELETE FROM korrespondenz WHERE Nummer = @p0", nummer);
                 Exec("DELETE FROM gruppen WHERE Gruppe = 'POP3' AND TEMP = @p0", user);
                 altatecClass.gWAVPfad = "";
@@ -111,14 +111,14 @@ namespace altatecSMTPMailerSRVnet.Tests
                 WithIni(typeof(altatecSMTPMailService), "WAVPFAD=" + run + "\r\nUSERNAME=admin\r\n", () =>
                 {
                     altatecClass.gWAVPfad = "";
-                    SetField(service, "xMinuten1", 1500);
-                    SetField(service, "xMinuten2", 100);
+                    SetField(service, "mailerIntervalMs", 1500);
+                    SetField(service, "adminCloseIntervalMs", 100);
                     Call(service, "OnStart", new object[] { new string[0] });
                     var until = DateTime.Now.AddSeconds(90);
                     while (DateTime.Now < until && ((string)Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", fifth) != "Fehler!"
                            || Convert.ToInt32(Scalar("SELECT SendeFehler FROM korrespondenz WHERE Nummer = @p0", first)) == 0))
                         Thread.Sleep(300);
-                    StopTimers(service, "oTimer1", "oTimer2");
+                    StopTimers(service, "mailerTimer", "adminCloseTimer");
                 });
                 Assert.Equal("Fehler!", Scalar("SELECT `STATUS` FROM korrespondenz WHERE Nummer = @p0", fifth));
                 Assert.Equal("Fehler", Scalar("SELECT ePfad FROM korrespondenz WHERE Nummer = @p0", fifth));
@@ -128,7 +128,7 @@ namespace altatecSMTPMailerSRVnet.Tests
             }
             finally
             {
-                StopTimers(service, "oTimer1", "oTimer2");
+                StopTimers(service, "mailerTimer", "adminCloseTimer");
                 Exec("DELETE FROM korrespondenz WHERE Nummer IN (@p0, @p1)", first, fifth);
                 Exec("DELETE FROM gruppen WHERE Gruppe = 'POP3' AND TEMP = @p0", user);
                 altatecClass.gWAVPfad = "";
