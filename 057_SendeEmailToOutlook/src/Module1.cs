@@ -285,9 +285,9 @@ namespace SendeEmailToOutlook
 			return Interaction.GetSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", Key, DefaultVal);
 		}
 
-		public static void WriteReg(string sValue, string sWert)
+		public static void WriteReg(string sKey, string sWert)
 		{
-			Interaction.SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", sValue, sWert);
+			Interaction.SaveSetting("Lantelix EDV - Dienstleistungen", "ALTATEC", sKey, sWert);
 		}
 
 		public static bool FileExists(string sDatei)
