@@ -107,7 +107,7 @@ Partial Public Class MyColorDialog
         ' Reads the on-screen pixel under the cursor in screen coordinates, so the color is what
         ' is actually drawn, including the interpolated gradient.
         Dim mouseLocation As Point = New Point(Forms.Control.MousePosition.X, Forms.Control.MousePosition.Y)
-        Dim pixelColor = Win32_2.GetPixelColor(mouseLocation.X, mouseLocation.Y)
+        Dim pixelColor = Win32Pixel.GetPixelColor(mouseLocation.X, mouseLocation.Y)
         Return Color.FromArgb(pixelColor.A, pixelColor.R, pixelColor.G, pixelColor.B)
     End Function
     ''' <summary>

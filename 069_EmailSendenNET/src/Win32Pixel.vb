@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports System.Runtime.InteropServices
 
-Friend NotInheritable Class Win32_2
+Friend NotInheritable Class Win32Pixel
 
     <DllImport("user32.dll")>
     Private Shared Function GetDC(hwnd As IntPtr) As IntPtr
