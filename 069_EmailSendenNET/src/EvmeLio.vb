@@ -693,7 +693,7 @@ Public Class EvmeLio
 	''' Stores one 'EmailAddi' row per address and user, with the address in Gruppenname and the
 	''' user in GruppennameE. An existing row, or a failed lookup, means nothing is added.
 	''' </summary>
-	Private Shared Sub addEmailAddi2(ByVal address As String)
+	Private Shared Sub addOneEmailAddi(ByVal address As String)
 		Dim strSQL As String =
 				"SELECT Nummer, Gruppe, Gruppenname, GruppennameE " & _
 				"From Gruppen"
@@ -737,14 +737,14 @@ Public Class EvmeLio
 			If address.IndexOf(";") <> 0 Then
 
 				While address.IndexOf(";") > -1
-					addEmailAddi2(Trim(Left(address, InStr(1, address, ";") - 1)))
+					addOneEmailAddi(Trim(Left(address, InStr(1, address, ";") - 1)))
 					' Drops everything up to and including the first ';'.
 					address = Right(address, Len(address) - InStr(1, address, ";"))
 				End While
-				If address.Trim <> "" Then addEmailAddi2(Trim(address))
+				If address.Trim <> "" Then addOneEmailAddi(Trim(address))
 
 			Else
-				addEmailAddi2(Trim(address))
+				addOneEmailAddi(Trim(address))
 			End If
 		Catch ex As Exception
 			Dim sErr As String = ex.Message
@@ -754,8 +754,8 @@ Public Class EvmeLio
 
 	Public Shared Function E_View2(ByVal html As String, ByVal userMailAccount As String, ByVal altatecNumber As String, ByVal textType As Integer, Optional ByVal aspNumber As String = "") As String
 		Dim tmpText As String = ""
-		Dim sTemp0 As String = ""
-		Dim sTemp01 As String = ""
+		Dim sVorlage As String = ""
+		Dim sGruss As String = ""
 
 		Try
 			Dim i As Integer
@@ -954,11 +954,11 @@ Public Class EvmeLio
 					If dr.Rows.Count > 0 Then
 
 						If sSpr = "Deutsch" Then
-							sTemp0 = dr(0)("SonstigesMemo01").ToString
-							sTemp01 = dr(0)("SonstigesMemo02").ToString
+							sVorlage = dr(0)("SonstigesMemo01").ToString
+							sGruss = dr(0)("SonstigesMemo02").ToString
 						Else
-							sTemp0 = dr(0)("SonstigesMemo03").ToString
-							sTemp01 = dr(0)("SonstigesMemo04").ToString
+							sVorlage = dr(0)("SonstigesMemo03").ToString
+							sGruss = dr(0)("SonstigesMemo04").ToString
 						End If
 					Else
 
@@ -973,11 +973,11 @@ Public Class EvmeLio
 								If dr2.Rows.Count = 0 Then
 								Else
 									If sSpr = "Deutsch" Then
-										sTemp0 = dr2(0)("SonstigesMemo01").ToString
-										sTemp01 = dr2(0)("SonstigesMemo02").ToString
+										sVorlage = dr2(0)("SonstigesMemo01").ToString
+										sGruss = dr2(0)("SonstigesMemo02").ToString
 									Else
-										sTemp0 = dr2(0)("SonstigesMemo03").ToString
-										sTemp01 = dr2(0)("SonstigesMemo04").ToString
+										sVorlage = dr2(0)("SonstigesMemo03").ToString
+										sGruss = dr2(0)("SonstigesMemo04").ToString
 									End If
 
 								End If
@@ -987,27 +987,27 @@ Public Class EvmeLio
 				End If
 			End Using
 			' A template without the text placeholder, or a missing one, gets the body in front of it.
-			If InStr(1, sTemp0, "@#@Text@#@", CompareMethod.Binary) = 0 Then sTemp0 = "@#@Text@#@" & sTemp0
+			If InStr(1, sVorlage, "@#@Text@#@", CompareMethod.Binary) = 0 Then sVorlage = "@#@Text@#@" & sVorlage
 			Select Case altatecClass.gAnpassungsnummer
 				Case "LANTELIX"
 					' Random.Next(1, 9) excludes 9, so the logo reference becomes one of
 					' HTMLEmail1.png to HTMLEmail8.png.
-					sTemp0 = Replace(sTemp0, "logoink.jpg", "HTMLEmail" & New Random().Next(1, 9) & ".png")
+					sVorlage = Replace(sVorlage, "logoink.jpg", "HTMLEmail" & New Random().Next(1, 9) & ".png")
 			End Select
 
 			Try
 				' With an empty body the template is reduced to the bare placeholder, so the
 				' result is empty and no signature is added.
-				If html.Trim = "" Then sTemp0 = "@#@Text@#@"
+				If html.Trim = "" Then sVorlage = "@#@Text@#@"
 			Catch ex As Exception
 			End Try
 
 			' Only the first @#@Text@#@ receives the body and only the first @#@MFG@#@ receives
 			' the second memo. Any further copies are removed.
-			tmpText = Replace(sTemp0, "@#@Text@#@", html, , 1)
+			tmpText = Replace(sVorlage, "@#@Text@#@", html, , 1)
 			tmpText = Replace(tmpText, "@#@Text@#@", "")
 
-			tmpText = Replace(tmpText, "@#@MFG@#@", sTemp01, , 1)
+			tmpText = Replace(tmpText, "@#@MFG@#@", sGruss, , 1)
 			tmpText = Replace(tmpText, "@#@MFG@#@", "")
 
 			' The marker is matched case-sensitively. It is removed when no address row was found.
