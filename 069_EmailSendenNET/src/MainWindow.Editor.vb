@@ -399,9 +399,7 @@ Partial Public Class MainWindow
                 wpfHtmlEditor1.Content.ClearContent()
                 wpfHtmlEditor1.Content.InsertHtml(RückgabeWert, False)
                 ' For example, "##" at 10 with AutotextLaenge 25 puts the caret at 35.
-                Dim b As Integer = AutotextLaenge + c
-
-                wpfHtmlEditor1.Caret.SetCaretByIndex(b)
+                wpfHtmlEditor1.Caret.SetCaretByIndex(AutotextLaenge + c)
                 wpfHtmlEditor1.ForceInlineSpellCheck()
             End If
 

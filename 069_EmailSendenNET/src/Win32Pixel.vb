@@ -26,9 +26,8 @@ Friend NotInheritable Class Win32Pixel
         ReleaseDC(IntPtr.Zero, hdc)
         ' GetPixel returns a COLORREF laid out as 0x00BBGGRR, so red is the lowest byte. Example:
         ' 0x00FF8000 gives R=0, G=128, B=255.
-        Dim pixelColor As Color = Color.FromArgb(CInt((pixel And &HFF)),
+        Return Color.FromArgb(CInt((pixel And &HFF)),
         CInt((pixel And &HFF00) >> 8),
         CInt((pixel And &HFF0000) >> 16))
-        Return pixelColor
     End Function
 End Class

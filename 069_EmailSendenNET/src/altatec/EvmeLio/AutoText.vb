@@ -4,8 +4,7 @@ Namespace altatec.EvmeLio
     Public Class AutoText
         Public ReadOnly Property Result() As String
             Get
-                Dim _res As String = altatecClass.getREG("ResultAT", "-1")
-                Return _res
+                Return altatecClass.getREG("ResultAT", "-1")
             End Get
         End Property
 
