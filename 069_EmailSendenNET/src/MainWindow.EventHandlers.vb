@@ -64,9 +64,9 @@ Partial Public Class MainWindow
         End Try
         altatecClass.WriteReg("WVTEXT", Text)
         altatecClass.WriteReg("WVBETREFF", "Email: " & tbxSubject.Text)
-        Dim G As Long = CLng(Val(altatecClass.gASPNummer))
-        Const CV1 As Long = 0
-        altatecClass.WriteReg("WVASP", altatecClass.getASPName(G, CV1, ""))
+        Dim aspNummer As Long = CLng(Val(altatecClass.gASPNummer))
+        Const lALTATECNummer As Long = 0
+        altatecClass.WriteReg("WVASP", altatecClass.getASPName(aspNummer, lALTATECNummer, ""))
 
         altatecClass.WriteReg("WVTYP", "email")
 
@@ -302,7 +302,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnDocumentsmanagement_Click(sender As Object, e As RoutedEventArgs)
-        Dim l As New List(Of String)
+        Dim missingFiles As New List(Of String)
         Dim altatecNummer As String = CStr(altatecClass.GetAltatecNummerByEmail(altatecClass.gUserEMail, Nothing, altatecClass.gALTATECNummer))
         Dim myImage As System.Windows.Media.ImageSource
 
@@ -313,7 +313,7 @@ Partial Public Class MainWindow
             For Each filename As String In files
                 If filename.Trim <> "" Then
                     If Not altatecClass.FileExists(filename) Then
-                        l.Add(filename)
+                        missingFiles.Add(filename)
                     Else
                         myImage = FileAssociation.GetImageFromFile(Application.Current, filename, True, False)
                         addAttachment(New ListBoxAttachmentItem(myImage, filename))
@@ -322,12 +322,12 @@ Partial Public Class MainWindow
             Next
         End If
 
-        If l.Count > 0 Then
+        If missingFiles.Count > 0 Then
             Dim sb As New System.Text.StringBuilder
             ' The heading is singular for one missing file and plural for more.
-            If l.Count = 1 Then sb.AppendLine("Folgende Datei wurde nicht gefunden:")
-            If l.Count > 1 Then sb.AppendLine("Folgende Dateien wurden nicht gefunden:")
-            For Each Value As String In l
+            If missingFiles.Count = 1 Then sb.AppendLine("Folgende Datei wurde nicht gefunden:")
+            If missingFiles.Count > 1 Then sb.AppendLine("Folgende Dateien wurden nicht gefunden:")
+            For Each Value As String In missingFiles
                 sb.AppendLine(Value)
             Next
             altatecClass.MsgBox2(sb.ToString, MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
@@ -335,7 +335,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnDocumentsmanagementProjekt_Click(sender As Object, e As RoutedEventArgs)
-        Dim l As New List(Of String)
+        Dim missingFiles As New List(Of String)
         Dim myImage As System.Windows.Media.ImageSource
 
         If EvmeLio.DocumentsManagement.GetFilesProjekt(_ProjectNumber) Then
@@ -343,7 +343,7 @@ Partial Public Class MainWindow
             For Each filename As String In files
                 If filename.Trim <> "" Then
                     If Not altatecClass.FileExists(filename) Then
-                        l.Add(filename)
+                        missingFiles.Add(filename)
                     Else
                         myImage = FileAssociation.GetImageFromFile(Application.Current, filename, True, False)
                         addAttachment(New ListBoxAttachmentItem(myImage, filename))
@@ -352,11 +352,11 @@ Partial Public Class MainWindow
             Next
         End If
 
-        If l.Count > 0 Then
+        If missingFiles.Count > 0 Then
             Dim sb As New System.Text.StringBuilder
-            If l.Count = 1 Then sb.AppendLine("Folgende Datei wurde nicht gefunden:")
-            If l.Count > 1 Then sb.AppendLine("Folgende Dateien wurden nicht gefunden:")
-            For Each Value As String In l
+            If missingFiles.Count = 1 Then sb.AppendLine("Folgende Datei wurde nicht gefunden:")
+            If missingFiles.Count > 1 Then sb.AppendLine("Folgende Dateien wurden nicht gefunden:")
+            For Each Value As String In missingFiles
                 sb.AppendLine(Value)
             Next
             altatecClass.MsgBox2(sb.ToString, MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
