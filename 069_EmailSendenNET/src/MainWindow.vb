@@ -279,8 +279,8 @@ Partial Public Class MainWindow
 
         If tbxAddresseeTo.Text.Length > 0 Then
             Dim frst_email As String = tbxAddresseeTo.Text.Split(";"c)(0).Trim()
-            Dim asp_zane As Long = 0
-            altatecClass.gALTATECNummer = altatecClass.GetAltatecNummerByEmail(frst_email, asp_zane, altatecClass.gALTATECNummer)
+            Dim lASPNummer As Long = 0
+            altatecClass.gALTATECNummer = altatecClass.GetAltatecNummerByEmail(frst_email, lASPNummer, altatecClass.gALTATECNummer)
         End If
 
         If altatecClass.gASPNummer = "" And altatecClass.gALTATECNummer = "" Then
@@ -456,9 +456,9 @@ Partial Public Class MainWindow
             altatecClass.gMakeEmailBackup = True
         End If
 
-        Dim airy = New ImageHelper()
+        Dim picHelper = New ImageHelper()
         ' An empty contact number is read as 0; the company number must be a numeric string here.
-        imgLogo.Source = airy.getASPPic(CLng(Val(altatecClass.gASPNummer)), 10, CLng(altatecClass.gALTATECNummer), True)
+        imgLogo.Source = picHelper.getASPPic(CLng(Val(altatecClass.gASPNummer)), 10, CLng(altatecClass.gALTATECNummer), True)
 
         dtpSendDate.DateTimeText = DateTime.Now.ToString("dd.MM.yyyy")
 
