@@ -1233,7 +1233,7 @@ Public Class EvmeLio
 	''' </summary>
 	Private Shared Sub KorrAttachments(ByVal lKorrNummer As Long, ByVal sDateien As String, ByVal sPfad As String, ByVal sHTMLText As String)
 		On Error Resume Next
-		Dim ap As Object
+		Dim aDateien As Object
 		Dim i As Integer
 
 		Dim embeddedjn As Boolean = False
@@ -1250,7 +1250,7 @@ Public Class EvmeLio
 			' '%%WAVPFAD%%Mail\Anhang'. The marker is swapped back for gWAVPfad when the file size
 			' is read.
 			sPfad = "%%WAVPFAD%%" & Right(sPfad, Len(sPfad) - InStr(UCase(sPfad), "\WAV\") - 4)
-			ap = Split(sDateien, "|")
+			aDateien = Split(sDateien, "|")
 
 			strSQL = "SELECT * FROM attachments Where Nummer=-1;"
 			Dim fehler As String = ""
@@ -1260,11 +1260,11 @@ Public Class EvmeLio
 
 					' The loop stops at UBound - 1, so the part after the final '|' is never
 					' recorded. Every file name must therefore be followed by '|'.
-					For i = 0 To UBound(ap, 1) - 1
-						If Trim(ap(i)) <> "" Then
+					For i = 0 To UBound(aDateien, 1) - 1
+						If Trim(aDateien(i)) <> "" Then
 							sql.Add("L", "KorrNummer", lKorrNummer)
 
-							sFilename2 = ap(i)
+							sFilename2 = aDateien(i)
 
 							If InStr(1, sFilename2, ":", 0) <> 0 Then
 								sFilename2 = Right(sFilename2, Len(sFilename2) - InStrRev(sFilename2, ":"))
@@ -1329,27 +1329,27 @@ Public Class EvmeLio
 				End If
 			End Using
 		Else
-			ap = Split(sDateien, "|")
+			aDateien = Split(sDateien, "|")
 			strSQL = "SELECT Nummer FROM attachments Where Nummer=-1;"
 			Dim fehler As String = ""
 
 			Using dr As DataTable = altatecClass.getDataTable(strSQL, fehler)
 				If Not dr Is Nothing Then
-					For i = 0 To UBound(ap, 1) - 1
+					For i = 0 To UBound(aDateien, 1) - 1
 						Dim tmpSQLPath As String = ""
 						Dim tmpSQLName As String = ""
 						Dim tmpSQLPathPure As String = ""
-						If Trim(ap(i)) <> "" Then
+						If Trim(aDateien(i)) <> "" Then
 							' Paths below a \WAV\ folder are stored relative to it, as above;
 							' others keep their absolute folder. This branch does not look into
 							' the HTML text.
-							If InStr(UCase(ap(i)), "\WAV\") <> 0 Then
-								tmpSQLPath = "%%WAVPFAD%%" & Right(ap(i), Len(ap(i)) - InStr(UCase(ap(i)), "\WAV\") - 4)
+							If InStr(UCase(aDateien(i)), "\WAV\") <> 0 Then
+								tmpSQLPath = "%%WAVPFAD%%" & Right(aDateien(i), Len(aDateien(i)) - InStr(UCase(aDateien(i)), "\WAV\") - 4)
 								tmpSQLName = Right(tmpSQLPath, Len(tmpSQLPath) - InStrRev(tmpSQLPath, "\"))
 								tmpSQLPathPure = Left(tmpSQLPath, InStrRev(tmpSQLPath, "\"))
 							Else
-								tmpSQLName = Right(ap(i), Len(ap(i)) - InStrRev(ap(i), "\"))
-								tmpSQLPathPure = Left(ap(i), InStrRev(ap(i), "\"))
+								tmpSQLName = Right(aDateien(i), Len(aDateien(i)) - InStrRev(aDateien(i), "\"))
+								tmpSQLPathPure = Left(aDateien(i), InStrRev(aDateien(i), "\"))
 							End If
 							If Trim(tmpSQLName) <> "" Then
 								sql.Add("L", "KorrNummer", lKorrNummer)
@@ -1366,32 +1366,32 @@ Public Class EvmeLio
 
 								embeddedjn = False
 
-								If InStr(1, UCase(ap(i)), "HTMLEMAIL1.JPG") Then
+								If InStr(1, UCase(aDateien(i)), "HTMLEMAIL1.JPG") Then
 									embeddedjn = True
 								End If
-								If InStr(1, UCase(ap(i)), "HTMLEMAIL2.JPG") Then
+								If InStr(1, UCase(aDateien(i)), "HTMLEMAIL2.JPG") Then
 									embeddedjn = True
 								End If
-								If InStr(1, UCase(ap(i)), "HTMLEMAIL3.JPG") Then
+								If InStr(1, UCase(aDateien(i)), "HTMLEMAIL3.JPG") Then
 									embeddedjn = True
 								End If
-								If InStr(1, UCase(ap(i)), "HTMLEMAIL4.JPG") Then
+								If InStr(1, UCase(aDateien(i)), "HTMLEMAIL4.JPG") Then
 									embeddedjn = True
 								End If
 
-								If InStr(1, UCase(ap(i)), "IMAGE001.JPG") Then
+								If InStr(1, UCase(aDateien(i)), "IMAGE001.JPG") Then
 									embeddedjn = True
 								End If
-								If InStr(1, UCase(ap(i)), "IMAGE002.JPG") Then
+								If InStr(1, UCase(aDateien(i)), "IMAGE002.JPG") Then
 									embeddedjn = True
 								End If
-								If InStr(1, UCase(ap(i)), "IMAGE003.JPG") Then
+								If InStr(1, UCase(aDateien(i)), "IMAGE003.JPG") Then
 									embeddedjn = True
 								End If
-								If InStr(1, UCase(ap(i)), "IMAGE004.JPG") Then
+								If InStr(1, UCase(aDateien(i)), "IMAGE004.JPG") Then
 									embeddedjn = True
 								End If
-								If InStr(1, UCase(ap(i)), "IMAGE005.JPG") Then
+								If InStr(1, UCase(aDateien(i)), "IMAGE005.JPG") Then
 									embeddedjn = True
 								End If
 								sql.Add("L", "embeddedjn", embeddedjn)

@@ -508,8 +508,8 @@ Partial Public Class MainWindow
         ' now.
         If e.AddedItems.Count = 0 Then Return
         Dim SelectDate As DateTime = CDate(e.AddedItems.Item(0))
-        Dim KM As DateTime = DateTime.Now
-        If SelectDate.Date < KM.Date Then
+        Dim dtmNow As DateTime = DateTime.Now
+        If SelectDate.Date < dtmNow.Date Then
             altatecClass.MsgBox2("Das angegebene Datum zum Verschicken der E-Mail darf nicht in der Vergangenheit liegen.", MessageBoxButton.OK, "Information!", MessageBoxImage.Information, MessageBoxOptions.None)
             dtpSendDate.DateTimeText = DateTime.Now
         End If

@@ -37,16 +37,16 @@ Partial Public Class MainWindow
             EvmeLio.AddEmailAddi(mBccReceivers)
 
             mErrString = "02"
-            Dim taV = (From item In Me.Attachment Select item.CompleteFilePath).ToList
+            Dim attachmentPaths = (From item In Me.Attachment Select item.CompleteFilePath).ToList
 
-            Dim att As String = String.Join("|", taV)
+            Dim att As String = String.Join("|", attachmentPaths)
 
             mErrString = "03"
             ' Runs only when a correspondence number is stored and the action type is "1". It
             ' comes before sending, so the answered flag is set even if the send later fails.
             If altatecClass.getREG("SendEmail_Korrnummer", "0") <> "0" Then
-                Dim EAA = altatecClass.getREG("SendEmail_EmailAktionArt", "0")
-                If EAA = "1" Then
+                Dim emailAktionArt = altatecClass.getREG("SendEmail_EmailAktionArt", "0")
+                If emailAktionArt = "1" Then
                     '[GeantwortetJN]
                     Dim mKorrNummer As Long
                     ' TryParse makes sure only a number is put into the SQL text. A non-numeric

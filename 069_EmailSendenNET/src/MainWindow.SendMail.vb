@@ -404,17 +404,17 @@ Partial Public Class MainWindow
                 Try
                     Dim allRec As String = String.Empty
                     Dim BemerkungText As String = Me.tbxBemerkungen.Text.Trim
-                    Dim sqt As String = ""
+                    Dim sqlText As String = ""
 
                     ' Only Nothing skips this update, so an empty note still overwrites
                     ' InterneBemerkungen with "".
                     If Not BemerkungText Is Nothing Then
-                        sqt = "UPDATE korrespondenz SET InterneBemerkungen='" & altatecClass.getSQLConvert(BemerkungText) & "' WHERE Nummer=" & Mail.CorrespondenceNumber & ";"
+                        sqlText = "UPDATE korrespondenz SET InterneBemerkungen='" & altatecClass.getSQLConvert(BemerkungText) & "' WHERE Nummer=" & Mail.CorrespondenceNumber & ";"
                     Else
-                        sqt = ""
+                        sqlText = ""
                     End If
 
-                    If sqt <> "" Then altatecClass.SQLExecute(sqt)
+                    If sqlText <> "" Then altatecClass.SQLExecute(sqlText)
                 Catch ex As Exception
                     altatecClass.WriteLineToDBLog("Zeile: " & e & vbNewLine & altatecClass.getErr(ex), Mail.CorrespondenceNumber)
                 End Try
