@@ -184,7 +184,7 @@ Partial Public Class MainWindow
       Dim _anhänge As List(Of String) = ComcenterSQL.getAttachments(Email.Nummer)
 
       If _anhänge.Count > 0 Then
-        Label1.Visibility = Visibility.Visible
+        lblAnlagen.Visibility = Visibility.Visible
         listviewAttachments.Visibility = Visibility.Visible
         txtVon.SetValue(Grid.ColumnSpanProperty, 1)
         txtAn.SetValue(Grid.ColumnSpanProperty, 1)
