@@ -70,7 +70,7 @@ Partial Public Class CleverReachWindow
 
             BusyJaNein(False)
 
-            txtLabel1.Text = "altatec-Adressen/Ansprechpartner (0):"
+            txtAdressenLabel.Text = "altatec-Adressen/Ansprechpartner (0):"
             Try
                 Dim sSQL As String
                 sSQL = "Select Nummer, Strasse, Name2, Name3, Ort, Name1, URL, Gruppennummer, Gruppennummer2, Gruppe, Gruppenname, GruppennameE From Gruppen where Gruppenname=@Username And Gruppe='CleverReach' Order By Gruppennummer2;"
@@ -84,7 +84,7 @@ Partial Public Class CleverReachWindow
                         Dim ds As New DataSet
                         da.Fill(ds)
                         Me.tblemisDaten.ItemsSource = ds
-                        txtLabel1.Text = "altatec-Adressen/Ansprechpartner (" & tblemisDaten.Items.Count & "):"
+                        txtAdressenLabel.Text = "altatec-Adressen/Ansprechpartner (" & tblemisDaten.Items.Count & "):"
                     End Using
                 End Using
                 cnct.Close()
@@ -384,7 +384,7 @@ Partial Public Class CleverReachWindow
     Private Sub GruppenEinlesen()
         Dim uri As Uri
 
-        txtLabel3.Text = "Gruppen (0):"
+        txtGruppenLabel.Text = "Gruppen (0):"
 
         Dim bSollDaten As Boolean = False
 
@@ -404,7 +404,7 @@ Partial Public Class CleverReachWindow
 
             tblGruppen.ItemsSource = returnList
 
-            txtLabel3.Text = "Gruppen (" & tblGruppen.Items.Count & "):"
+            txtGruppenLabel.Text = "Gruppen (" & tblGruppen.Items.Count & "):"
 
             bSollDaten = True
 
@@ -430,7 +430,7 @@ Partial Public Class CleverReachWindow
         If OptionBounces.IsChecked Then sLevelParam = "bounce"
         If OptionInaktive.IsChecked Then sLevelParam = "inactive"
 
-        txtLabel2.Text = "Empfänger der markierten Gruppe (0):"
+        txtEmpfaengerLabel.Text = "Empfänger der markierten Gruppe (0):"
 
         BtnReceiverInfo.IsEnabled = False
         BtnReceiverDel.IsEnabled = False
@@ -480,7 +480,7 @@ Partial Public Class CleverReachWindow
 
             tblReceiver.ItemsSource = returnList
 
-            txtLabel2.Text = "Empfänger der markierten Gruppe (" & tblReceiver.Items.Count & "):"
+            txtEmpfaengerLabel.Text = "Empfänger der markierten Gruppe (" & tblReceiver.Items.Count & "):"
 
             System.Windows.Forms.Application.DoEvents()
             BtnReceiverInfo.IsEnabled = True
