@@ -425,7 +425,7 @@ namespace drarirex.Tools.Libraries.SharedComponents.Support.PainVersion
                         prevChar4 = prevChar3;
                         prevChar3 = prevChar2;
                         prevChar2 = prevChar1;
-                        prevChar1 = (int)curChar;
+                        prevChar1 = curChar;
 
                         // At the last byte of each chunk the history is cleared, so a version
                         // string split across two chunks is not matched.
