@@ -501,8 +501,7 @@ namespace drarirex.Tools.Libraries.General.Support.FISpt
             // BigInteger is needed because the 28-digit string exceeds the range of ulong; the
             // remainder is always between 0 and 96, so the cast to int below cannot overflow.
             ll = ll % 97;
-            int n = (int)ll;
-            return n;
+            return (int)ll;
         }
 
         /// <summary>
