@@ -18,7 +18,6 @@ namespace valmeVan.net
                 // A failure to create the logger is swallowed, so the server still starts without
                 // a log file.
                 Microsoft.VisualBasic.CompilerServices.ProjectData.SetProjectError(ex);
-                var str = ex.Message;
                 Microsoft.VisualBasic.CompilerServices.ProjectData.ClearProjectError();
             }
             // Subscribed before the server starts so that status messages raised during startup

@@ -262,7 +262,6 @@ namespace normeRel.net
 			}
 			catch (Exception ex)
 			{
-				string sMessage = ex.Message;
 			}
 		}
 		
@@ -279,7 +278,6 @@ namespace normeRel.net
 			}
 			catch (Exception ex)
 			{
-				string sMessage = ex.Message;
 			}
 		}
 
@@ -297,7 +295,6 @@ namespace normeRel.net
 			}
 			catch (Exception ex)
 			{
-				string sMessage = ex.Message;
 			}
 		}
 
