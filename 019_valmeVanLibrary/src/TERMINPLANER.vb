@@ -289,7 +289,7 @@ Public Class TerminplanerEntity
     Public ReadOnly Property Kategorie As String
         Get
             If Row("Kategorie") IsNot Nothing Then
-                If Row("Kategorie").ToString().ToString.Length > 1 Then
+                If Row("Kategorie").ToString().Length > 1 Then
                     Return altatecClass.TerminplanerGruppe(Convert.ToInt32(Row("Kategorie").ToString.Substring(1, 1)))
                 Else
                     Return altatecClass.TerminplanerGruppe(Convert.ToInt32(Row("Kategorie").ToString))

@@ -432,9 +432,7 @@ Partial Public Class altatecClass
         Dim c As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
         Dim s As Integer = c.CompareInfo.IndexOf(sqlString, StartString, Globalization.CompareOptions.IgnoreCase) + StartString.Length
         Dim l As Integer = c.CompareInfo.IndexOf(sqlString, EndString, Globalization.CompareOptions.IgnoreCase) - EndString.Length - s + EndString.Length
-        Dim value = sqlString.Substring(s, l)
-
-        Return value
+        Return sqlString.Substring(s, l)
 
     End Function
 
