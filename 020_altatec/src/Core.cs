@@ -104,8 +104,7 @@ namespace altatec
             double testDouble;
             // Parsing uses the invariant culture with NumberStyles.Any, so "1,234.5" counts as
             // numeric. Null becomes "" and gives false.
-            bool isNum =  double.TryParse(Convert.ToString(Expression), System.Globalization.NumberStyles.Any, System.Globalization.NumberFormatInfo.InvariantInfo, out testDouble);
-            return isNum;
+            return double.TryParse(Convert.ToString(Expression), System.Globalization.NumberStyles.Any, System.Globalization.NumberFormatInfo.InvariantInfo, out testDouble);
         }
 
         public static void ShutDown()

@@ -239,7 +239,7 @@ namespace altatec.DBObjects
             // The total is formatted the same way as the unit price. Only these strings are
             // rounded to NachKommastellen, so a total of 37.456 still reaches the Double columns
             // as 37.456.
-            string auf2 = gesamt.ToCurrencyFormat(NachKommastellen, "€");
+            string gesamtText = gesamt.ToCurrencyFormat(NachKommastellen, "€");
 
             // Chained assignment evaluates right to left, and all three text fields receive the
             // identical string instance. EinzelPreis therefore always matches EinzelPreisEuro
@@ -247,7 +247,7 @@ namespace altatec.DBObjects
             Data["EinzelPreis"] = Data["EinzelPreisEuro"] = Data["DruckBetragEinzel"] = pos;
             // The total appears in three text fields. For the example above, all three get the
             // 37.5 total formatted with 2 decimals.
-            Data["GesamtPreis"] = Data["GesamtPreisEuro"] = Data["DruckBetragGesamt"] = auf2;
+            Data["GesamtPreis"] = Data["GesamtPreisEuro"] = Data["DruckBetragGesamt"] = gesamtText;
 
             // dblEinzelPreisEuro is written back with the value it was read from. This keeps it
             // consistent with the DM and LK copies while leaving the input unchanged.

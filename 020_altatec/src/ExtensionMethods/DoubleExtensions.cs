@@ -20,8 +20,7 @@ namespace ExtensionMethods
             if (o.ToString() == "")
                 return 0;
             PriceHelper helper = new PriceHelper();
-            double returner = helper.ReplaceAllNonNumerics(o.ToString());
-            return returner;
+            return helper.ReplaceAllNonNumerics(o.ToString());
         }
     }
 }
