@@ -189,8 +189,7 @@ namespace altatec
 
             // NumberStyles.Any with invariant culture accepts "1,234.5" and "$3", but not
             // "1.234,5"; null becomes an empty string and yields false.
-            bool isNum = Double.TryParse(Convert.ToString(Expression), System.Globalization.NumberStyles.Any, System.Globalization.NumberFormatInfo.InvariantInfo, out retNum);
-            return isNum;
+            return Double.TryParse(Convert.ToString(Expression), System.Globalization.NumberStyles.Any, System.Globalization.NumberFormatInfo.InvariantInfo, out retNum);
         }
 
         public static void ShutDown()
