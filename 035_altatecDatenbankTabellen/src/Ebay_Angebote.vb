@@ -118,42 +118,42 @@ Public Class ebay_angebote
 				
 				Do While Verbindung.Reader.Read
 		
-					Dim neueBuchtau = New ebay_angebote()
+					Dim neuerEintrag = New ebay_angebote()
 					
 					If sFelder = "*" Then
 		
-						If Verbindung.Reader.IsDBNull(0) = False Then neueBuchtau.ID = Verbindung.Reader("ID")
-						If Verbindung.Reader.IsDBNull(1) = False Then neueBuchtau.angebotsnummer = Verbindung.Reader("angebotsnummer").ToString
-						If Verbindung.Reader.IsDBNull(2) = False Then neueBuchtau.artikelnummer = Verbindung.Reader("artikelnummer")
-						If Verbindung.Reader.IsDBNull(3) = False Then neueBuchtau.provision = Verbindung.Reader("provision")
-						If Verbindung.Reader.IsDBNull(4) = False Then neueBuchtau.datum = Verbindung.Reader.GetDateTime("datum")
-						If Verbindung.Reader.IsDBNull(5) = False Then neueBuchtau.TSTAMP = Verbindung.Reader.GetDateTime("TSTAMP")
+						If Verbindung.Reader.IsDBNull(0) = False Then neuerEintrag.ID = Verbindung.Reader("ID")
+						If Verbindung.Reader.IsDBNull(1) = False Then neuerEintrag.angebotsnummer = Verbindung.Reader("angebotsnummer").ToString
+						If Verbindung.Reader.IsDBNull(2) = False Then neuerEintrag.artikelnummer = Verbindung.Reader("artikelnummer")
+						If Verbindung.Reader.IsDBNull(3) = False Then neuerEintrag.provision = Verbindung.Reader("provision")
+						If Verbindung.Reader.IsDBNull(4) = False Then neuerEintrag.datum = Verbindung.Reader.GetDateTime("datum")
+						If Verbindung.Reader.IsDBNull(5) = False Then neuerEintrag.TSTAMP = Verbindung.Reader.GetDateTime("TSTAMP")
 						
 					Else
 		
 						For Each Feld In aFelder
 							Select Case Feld.Trim
 								Case "ID"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("ID")) = False Then neueBuchtau.ID = Verbindung.Reader("ID")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("ID")) = False Then neuerEintrag.ID = Verbindung.Reader("ID")
 								Case "ANGEBOTSNUMMER"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("angebotsnummer")) = False Then neueBuchtau.angebotsnummer = Verbindung.Reader("angebotsnummer").ToString
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("angebotsnummer")) = False Then neuerEintrag.angebotsnummer = Verbindung.Reader("angebotsnummer").ToString
 								Case "ARTIKELNUMMER"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("artikelnummer")) = False Then neueBuchtau.artikelnummer = Verbindung.Reader("artikelnummer")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("artikelnummer")) = False Then neuerEintrag.artikelnummer = Verbindung.Reader("artikelnummer")
 								Case "PROVISION"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("provision")) = False Then neueBuchtau.provision = Verbindung.Reader("provision")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("provision")) = False Then neuerEintrag.provision = Verbindung.Reader("provision")
 								Case "DATUM"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("datum")) = False Then neueBuchtau.datum = Verbindung.Reader.GetDateTime("datum")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("datum")) = False Then neuerEintrag.datum = Verbindung.Reader.GetDateTime("datum")
 								Case "TSTAMP"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("TSTAMP")) = False Then neueBuchtau.TSTAMP = Verbindung.Reader.GetDateTime("TSTAMP")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("TSTAMP")) = False Then neuerEintrag.TSTAMP = Verbindung.Reader.GetDateTime("TSTAMP")
 							End Select
 						Next Feld
 					
 					End If
 					
-					neueBuchtau.Database = Datenbank
+					neuerEintrag.Database = Datenbank
 					
 
-					rÜckgabe.Add(neueBuchtau)
+					rÜckgabe.Add(neuerEintrag)
 					
 				Loop
 		

@@ -129,45 +129,45 @@ Public Class ecommerce_artikel
 				
 				Do While Verbindung.Reader.Read
 		
-					Dim neueBuchtau = New ecommerce_artikel()
+					Dim neuerEintrag = New ecommerce_artikel()
 					
 					If sFelder = "*" Then
 		
-						If Verbindung.Reader.IsDBNull(0) = False Then neueBuchtau.Nummer = Verbindung.Reader("Nummer")
-						If Verbindung.Reader.IsDBNull(1) = False Then neueBuchtau.InterneArtikelNummer = Verbindung.Reader("InterneArtikelNummer")
-						If Verbindung.Reader.IsDBNull(2) = False Then neueBuchtau.TradoriaID = Verbindung.Reader("TradoriaID").ToString
-						If Verbindung.Reader.IsDBNull(3) = False Then neueBuchtau.AmazonID = Verbindung.Reader("AmazonID").ToString
-						If Verbindung.Reader.IsDBNull(4) = False Then neueBuchtau.EbayID = Verbindung.Reader("EbayID").ToString
-						If Verbindung.Reader.IsDBNull(5) = False Then neueBuchtau.YategoID = Verbindung.Reader("YategoID").ToString
-						If Verbindung.Reader.IsDBNull(6) = False Then neueBuchtau.TStamp = Verbindung.Reader.GetDateTime("TStamp")
+						If Verbindung.Reader.IsDBNull(0) = False Then neuerEintrag.Nummer = Verbindung.Reader("Nummer")
+						If Verbindung.Reader.IsDBNull(1) = False Then neuerEintrag.InterneArtikelNummer = Verbindung.Reader("InterneArtikelNummer")
+						If Verbindung.Reader.IsDBNull(2) = False Then neuerEintrag.TradoriaID = Verbindung.Reader("TradoriaID").ToString
+						If Verbindung.Reader.IsDBNull(3) = False Then neuerEintrag.AmazonID = Verbindung.Reader("AmazonID").ToString
+						If Verbindung.Reader.IsDBNull(4) = False Then neuerEintrag.EbayID = Verbindung.Reader("EbayID").ToString
+						If Verbindung.Reader.IsDBNull(5) = False Then neuerEintrag.YategoID = Verbindung.Reader("YategoID").ToString
+						If Verbindung.Reader.IsDBNull(6) = False Then neuerEintrag.TStamp = Verbindung.Reader.GetDateTime("TStamp")
 						
 					Else
 		
 						For Each Feld In aFelder
 							Select Case Feld.Trim
 								Case "NUMMER"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("Nummer")) = False Then neueBuchtau.Nummer = Verbindung.Reader("Nummer")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("Nummer")) = False Then neuerEintrag.Nummer = Verbindung.Reader("Nummer")
 								Case "INTERNEARTIKELNUMMER"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("InterneArtikelNummer")) = False Then neueBuchtau.InterneArtikelNummer = Verbindung.Reader("InterneArtikelNummer")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("InterneArtikelNummer")) = False Then neuerEintrag.InterneArtikelNummer = Verbindung.Reader("InterneArtikelNummer")
 								Case "TRADORIAID"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("TradoriaID")) = False Then neueBuchtau.TradoriaID = Verbindung.Reader("TradoriaID").ToString
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("TradoriaID")) = False Then neuerEintrag.TradoriaID = Verbindung.Reader("TradoriaID").ToString
 								Case "AMAZONID"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("AmazonID")) = False Then neueBuchtau.AmazonID = Verbindung.Reader("AmazonID").ToString
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("AmazonID")) = False Then neuerEintrag.AmazonID = Verbindung.Reader("AmazonID").ToString
 								Case "EBAYID"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("EbayID")) = False Then neueBuchtau.EbayID = Verbindung.Reader("EbayID").ToString
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("EbayID")) = False Then neuerEintrag.EbayID = Verbindung.Reader("EbayID").ToString
 								Case "YATEGOID"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("YategoID")) = False Then neueBuchtau.YategoID = Verbindung.Reader("YategoID").ToString
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("YategoID")) = False Then neuerEintrag.YategoID = Verbindung.Reader("YategoID").ToString
 								Case "TSTAMP"
-									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("TStamp")) = False Then neueBuchtau.TStamp = Verbindung.Reader.GetDateTime("TStamp")
+									If Verbindung.Reader.IsDBNull(Verbindung.Reader.GetOrdinal("TStamp")) = False Then neuerEintrag.TStamp = Verbindung.Reader.GetDateTime("TStamp")
 							End Select
 						Next Feld
 					
 					End If
 					
-					neueBuchtau.Database = Datenbank
+					neuerEintrag.Database = Datenbank
 					
 
-					rÜckgabe.Add(neueBuchtau)
+					rÜckgabe.Add(neuerEintrag)
 					
 				Loop
 		

@@ -109,7 +109,7 @@ Public Class artikelzusatztext
 			altatecClient.Init(Nothing)
 			
 			Dim sSql As String = String.Empty
-			Dim enArt() As String = split(sFelder.ToUpper().Replace("ARTIKELZUSATZTEXT.", ""), ",")
+			Dim felder() As String = split(sFelder.ToUpper().Replace("ARTIKELZUSATZTEXT.", ""), ",")
 			If  sFelder = "*" Then
 
 				If WhereBediengung = String.Empty Then
@@ -140,68 +140,68 @@ Public Class artikelzusatztext
 
 					While dc.Reader.Read()
 
-						Dim mAnza As New artikelzusatztext 
+						Dim neuerEintrag As New artikelzusatztext 
 						
 						If sFelder = "*" Then
 							
 							If Not dc.Reader.IsDBNull(0)  Then
-									mAnza.Nummer = CLng(dc.Reader("Nummer"))
+									neuerEintrag.Nummer = CLng(dc.Reader("Nummer"))
 							End If
 							If Not dc.Reader.IsDBNull(1)  Then
-									mAnza.IArtNr = CLng(dc.Reader("IArtNr"))
+									neuerEintrag.IArtNr = CLng(dc.Reader("IArtNr"))
 							End If
 							If Not dc.Reader.IsDBNull(2)  Then
-									mAnza.ZText1 = dc.Reader("ZText1").ToString()
+									neuerEintrag.ZText1 = dc.Reader("ZText1").ToString()
 							End If
 							If Not dc.Reader.IsDBNull(3)  Then
-									mAnza.ZText2 = dc.Reader("ZText2").ToString()
+									neuerEintrag.ZText2 = dc.Reader("ZText2").ToString()
 							End If
 							If Not dc.Reader.IsDBNull(4)  Then
-									mAnza.ZText3 = dc.Reader("ZText3").ToString()
+									neuerEintrag.ZText3 = dc.Reader("ZText3").ToString()
 							End If
 							If Not dc.Reader.IsDBNull(5)  Then
-									mAnza.ZText4 = dc.Reader("ZText4").ToString()
+									neuerEintrag.ZText4 = dc.Reader("ZText4").ToString()
 							End If
 							If Not dc.Reader.IsDBNull(6)  Then
-									mAnza.TStamp = dc.Reader.GetDateTime("TStamp")
+									neuerEintrag.TStamp = dc.Reader.GetDateTime("TStamp")
 							End If
                            Else
 
-							For Each sneedle As String in enArt 
+							For Each sneedle As String in felder 
 								Select Case sneedle.trim()
 									Case "NUMMER"
 										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("Nummer")) Then
-											mAnza.Nummer = CLng(dc.Reader("Nummer"))
+											neuerEintrag.Nummer = CLng(dc.Reader("Nummer"))
 										End If
 									
 									Case "IARTNR"
 										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("IArtNr")) Then
-											mAnza.IArtNr = CLng(dc.Reader("IArtNr"))
+											neuerEintrag.IArtNr = CLng(dc.Reader("IArtNr"))
 										End If
 									
 									Case "ZTEXT1"
 										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText1")) Then
-											mAnza.ZText1 = dc.Reader("ZText1").ToString()
+											neuerEintrag.ZText1 = dc.Reader("ZText1").ToString()
 										End If
 									
 									Case "ZTEXT2"
 										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText2")) Then
-											mAnza.ZText2 = dc.Reader("ZText2").ToString()
+											neuerEintrag.ZText2 = dc.Reader("ZText2").ToString()
 										End If
 									
 									Case "ZTEXT3"
 										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText3")) Then
-											mAnza.ZText3 = dc.Reader("ZText3").ToString()
+											neuerEintrag.ZText3 = dc.Reader("ZText3").ToString()
 										End If
 									
 									Case "ZTEXT4"
 										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("ZText4")) Then
-											mAnza.ZText4 = dc.Reader("ZText4").ToString()
+											neuerEintrag.ZText4 = dc.Reader("ZText4").ToString()
 										End If
 									
 									Case "TSTAMP"
 										If Not dc.Reader.IsDBNull(dc.Reader.GetOrdinal("TStamp")) Then
-											mAnza.TStamp = dc.Reader.GetDateTime("TStamp")
+											neuerEintrag.TStamp = dc.Reader.GetDateTime("TStamp")
 										End If
 									
 								End Select
@@ -209,8 +209,8 @@ Public Class artikelzusatztext
 						End If
 
 
-						mAnza.Database = Datenbank
-						mC.Add(mAnza)
+						neuerEintrag.Database = Datenbank
+						mC.Add(neuerEintrag)
 					End While
 				End If
 			End Using

@@ -112,7 +112,7 @@ Public Class dateianhang_ordner   ' TABLE
         altatecClient.Init(Nothing)
 
         Dim SqlBefehl As String = String.Empty
-        Dim defin() As String = Split(sFelder.ToUpper.Replace("DATEIANHANG_ORDNER.", ""), ",")
+        Dim felder() As String = Split(sFelder.ToUpper.Replace("DATEIANHANG_ORDNER.", ""), ",")
         Select Case sFelder
             Case "*"
                 If WhereBediengung = String.Empty Then
@@ -174,7 +174,7 @@ Public Class dateianhang_ordner   ' TABLE
                         End If
 
                     Else
-                        For Each item As String In defin
+                        For Each item As String In felder
                             Select Case item.Trim
                                 Case "NUMMER"
 

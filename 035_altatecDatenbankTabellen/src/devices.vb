@@ -79,7 +79,7 @@ Public Class devices   ' TABLE
         altatecClient.Init(Nothing)
 
         Dim SqlBefehl As String = String.Empty
-        Dim defin() As String = Split(sFelder.ToUpper.Replace("DEVICES.", ""), ",")
+        Dim felder() As String = Split(sFelder.ToUpper.Replace("DEVICES.", ""), ",")
         Select Case sFelder
             Case "*"
                 If WhereBediengung = String.Empty Then
@@ -129,7 +129,7 @@ Public Class devices   ' TABLE
                         End If
 
                     Else
-                        For Each item As String In defin
+                        For Each item As String In felder
                             Select Case item.Trim
                                 Case "ID"
 

@@ -100,7 +100,7 @@ Public Class terminplanerdays
         altatecClient.Init(Nothing)
 
         Dim sSQL As String = String.Empty
-        Dim vTEST() As String = Split(sFelder.ToUpper.Replace("TERMINPLANERDAYS.", ""), ",")
+        Dim felder() As String = Split(sFelder.ToUpper.Replace("TERMINPLANERDAYS.", ""), ",")
 
         If sFelder = "*" Then
             If WhereBediengung = String.Empty Then
@@ -140,7 +140,7 @@ Public Class terminplanerdays
 
                     Else
 
-                        For Each sWert As String In vTEST
+                        For Each sWert As String In felder
                             Select Case sWert.Trim
                                 Case "NUMMER"
                                     If DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("Nummer")) Then Continue For
@@ -299,7 +299,7 @@ Public Class terminplanergruppen
         altatecClient.Init(Nothing)
 
         Dim sSQL As String = String.Empty
-        Dim vTEST() As String = Split(sFelder.ToUpper.Replace("TERMINPLANERGRUPPEN.", ""), ",")
+        Dim felder() As String = Split(sFelder.ToUpper.Replace("TERMINPLANERGRUPPEN.", ""), ",")
 
         If sFelder = "*" Then
             If WhereBediengung = String.Empty Then
@@ -338,7 +338,7 @@ Public Class terminplanergruppen
 
                     Else
 
-                        For Each sWert As String In vTEST
+                        For Each sWert As String In felder
                             Select Case sWert.Trim
                                 Case "NUMMER"
                                     If DBC.Reader.IsDBNull(DBC.Reader.GetOrdinal("Nummer")) Then Continue For

@@ -179,49 +179,49 @@ Public Class kilometergeld
         Using DB As DisposableContainer = GetContainer(SQL, Datenbank)
             If DB.Reader.HasRows Then
                 While DB.Reader.Read
-                    Dim Astelle As New kilometergeld
+                    Dim neuerEintrag As New kilometergeld
                     If sFelder = "*" Then
-                        If Not DB.Reader.IsDBNull(0) Then Astelle.Nummer = DB.Reader.Item("Nummer")
-                        If Not DB.Reader.IsDBNull(1) Then Astelle.Datum = DB.Reader.GetDateTime("Datum")
-                        If Not DB.Reader.IsDBNull(2) Then Astelle.Kilometer = DB.Reader.Item("Kilometer").ToString
-                        If Not DB.Reader.IsDBNull(3) Then Astelle.Betrag = DB.Reader.Item("Betrag")
-                        If Not DB.Reader.IsDBNull(4) Then Astelle.Ort = DB.Reader.Item("Ort").ToString
-                        If Not DB.Reader.IsDBNull(5) Then Astelle.Kundennummer = DB.Reader.Item("Kundennummer")
-                        If Not DB.Reader.IsDBNull(6) Then Astelle.Mitarbeiter = DB.Reader.Item("Mitarbeiter").ToString
-                        If Not DB.Reader.IsDBNull(7) Then Astelle.Beschreibung = DB.Reader.Item("Beschreibung").ToString
-                        If Not DB.Reader.IsDBNull(8) Then Astelle.Projektnummer = DB.Reader.Item("Projektnummer").ToString
-                        If Not DB.Reader.IsDBNull(9) Then Astelle.TStamp = DB.Reader.GetDateTime("TStamp")
-                        If Not DB.Reader.IsDBNull(10) Then Astelle.Gedruckt = DB.Reader.Item("Gedruckt")
+                        If Not DB.Reader.IsDBNull(0) Then neuerEintrag.Nummer = DB.Reader.Item("Nummer")
+                        If Not DB.Reader.IsDBNull(1) Then neuerEintrag.Datum = DB.Reader.GetDateTime("Datum")
+                        If Not DB.Reader.IsDBNull(2) Then neuerEintrag.Kilometer = DB.Reader.Item("Kilometer").ToString
+                        If Not DB.Reader.IsDBNull(3) Then neuerEintrag.Betrag = DB.Reader.Item("Betrag")
+                        If Not DB.Reader.IsDBNull(4) Then neuerEintrag.Ort = DB.Reader.Item("Ort").ToString
+                        If Not DB.Reader.IsDBNull(5) Then neuerEintrag.Kundennummer = DB.Reader.Item("Kundennummer")
+                        If Not DB.Reader.IsDBNull(6) Then neuerEintrag.Mitarbeiter = DB.Reader.Item("Mitarbeiter").ToString
+                        If Not DB.Reader.IsDBNull(7) Then neuerEintrag.Beschreibung = DB.Reader.Item("Beschreibung").ToString
+                        If Not DB.Reader.IsDBNull(8) Then neuerEintrag.Projektnummer = DB.Reader.Item("Projektnummer").ToString
+                        If Not DB.Reader.IsDBNull(9) Then neuerEintrag.TStamp = DB.Reader.GetDateTime("TStamp")
+                        If Not DB.Reader.IsDBNull(10) Then neuerEintrag.Gedruckt = DB.Reader.Item("Gedruckt")
                     Else
                         For Each Feld In Felder
                             Select Case Feld.Trim
                                 Case "NUMMER"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) Then Astelle.Nummer = DB.Reader.Item("Nummer")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Nummer")) Then neuerEintrag.Nummer = DB.Reader.Item("Nummer")
                                 Case "DATUM"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Datum")) Then Astelle.Datum = DB.Reader.GetDateTime("Datum")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Datum")) Then neuerEintrag.Datum = DB.Reader.GetDateTime("Datum")
                                 Case "KILOMETER"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kilometer")) Then Astelle.Kilometer = DB.Reader.Item("Kilometer").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kilometer")) Then neuerEintrag.Kilometer = DB.Reader.Item("Kilometer").ToString
                                 Case "BETRAG"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Betrag")) Then Astelle.Betrag = DB.Reader.Item("Betrag")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Betrag")) Then neuerEintrag.Betrag = DB.Reader.Item("Betrag")
                                 Case "ORT"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Ort")) Then Astelle.Ort = DB.Reader.Item("Ort").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Ort")) Then neuerEintrag.Ort = DB.Reader.Item("Ort").ToString
                                 Case "KUNDENNUMMER"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kundennummer")) Then Astelle.Kundennummer = DB.Reader.Item("Kundennummer")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Kundennummer")) Then neuerEintrag.Kundennummer = DB.Reader.Item("Kundennummer")
                                 Case "MITARBEITER"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Mitarbeiter")) Then Astelle.Mitarbeiter = DB.Reader.Item("Mitarbeiter").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Mitarbeiter")) Then neuerEintrag.Mitarbeiter = DB.Reader.Item("Mitarbeiter").ToString
                                 Case "BESCHREIBUNG"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Beschreibung")) Then Astelle.Beschreibung = DB.Reader.Item("Beschreibung").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Beschreibung")) Then neuerEintrag.Beschreibung = DB.Reader.Item("Beschreibung").ToString
                                 Case "PROJEKTNUMMER"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Projektnummer")) Then Astelle.Projektnummer = DB.Reader.Item("Projektnummer").ToString
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Projektnummer")) Then neuerEintrag.Projektnummer = DB.Reader.Item("Projektnummer").ToString
                                 Case "TSTAMP"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) Then Astelle.TStamp = DB.Reader.GetDateTime("TStamp")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("TStamp")) Then neuerEintrag.TStamp = DB.Reader.GetDateTime("TStamp")
                                 Case "GEDRUCKT"
-                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Gedruckt")) Then Astelle.Gedruckt = DB.Reader.Item("Gedruckt")
+                                    If Not DB.Reader.IsDBNull(DB.Reader.GetOrdinal("Gedruckt")) Then neuerEintrag.Gedruckt = DB.Reader.Item("Gedruckt")
                             End Select
                         Next
                     End If
-                    Astelle.Database = Datenbank
-                    Lista.Add(Astelle)
+                    neuerEintrag.Database = Datenbank
+                    Lista.Add(neuerEintrag)
                 End While
             End If
         End Using
