@@ -355,8 +355,8 @@ Partial Public Class altatecClass
     Public Shared Function RepairHTMLTag(str As String) As String
         Dim s As String = str
         Try
-            str = str.Replace("<BR>", Chr(13) + Chr(10))
-            str = str.Replace("<br>", Chr(13) + Chr(10))
+            str = str.Replace("<BR>", vbCrLf)
+            str = str.Replace("<br>", vbCrLf)
             str = str.Replace("&lt;", "<")
             str = str.Replace("&LT;", "<")
             str = str.Replace("&gt;", ">")
