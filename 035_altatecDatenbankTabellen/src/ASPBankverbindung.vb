@@ -312,8 +312,6 @@ Public Class aspbankverbindung
 
         Dim SQL As String = "DELETE FROM aspbankverbindung WHERE Nummer = " & Nummer
 
-        Dim Result As Boolean = Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))
-
-        Return Result
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))
     End Function
 End Class

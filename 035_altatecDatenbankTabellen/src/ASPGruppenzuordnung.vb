@@ -167,8 +167,6 @@ Public Class aspgruppenzuordnung
 
         Dim SQL As String = "DELETE FROM aspgruppenzuordnung WHERE Nummer = " & Nummer
 
-        Dim Result As Boolean = Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))
-
-        Return Result
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery(SQL, Datenbank))
     End Function
 End Class

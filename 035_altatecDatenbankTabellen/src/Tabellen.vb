@@ -189,8 +189,7 @@ Public Class angebotposzusatztext
     End Function
 
     Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
-        Dim Result As Boolean = altatec.Database.MySql.ExecuteNonQuery("DELETE FROM angebotposzusatztext WHERE " & "Nummer" & " = " & Me.Nummer, Datenbank)
-        Return Result
+        Return altatec.Database.MySql.ExecuteNonQuery("DELETE FROM angebotposzusatztext WHERE " & "Nummer" & " = " & Me.Nummer, Datenbank)
     End Function
 
     Private Shared Function SqlText(ByVal value As String) As String
@@ -374,8 +373,7 @@ Public Class anredeasp
     End Function
 
     Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
-        Dim Result As Boolean = altatec.Database.MySql.ExecuteNonQuery("DELETE FROM anredeasp WHERE " & "Nummer" & " = " & Me.Nummer, Datenbank)
-        Return Result
+        Return altatec.Database.MySql.ExecuteNonQuery("DELETE FROM anredeasp WHERE " & "Nummer" & " = " & Me.Nummer, Datenbank)
     End Function
 
     Private Shared Function SqlText(ByVal value As String) As String

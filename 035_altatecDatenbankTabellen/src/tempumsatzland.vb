@@ -288,8 +288,7 @@ Public Class tempumsatzland
     ''' </summary>
     ''' <param name="Datenbank"></param>
     Public Function Delete(ByVal Datenbank As Database.Database) As Boolean
-        Dim Erg As Boolean = Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM tempumsatzland WHERE Nummer = " & Nummer, Datenbank))
-        Return Erg
+        Return Convert.ToBoolean(altatec.Database.MySql.ExecuteNonQuery("DELETE FROM tempumsatzland WHERE Nummer = " & Nummer, Datenbank))
     End Function
 
     Private Shared Function SqlText(ByVal Wert As String) As String
