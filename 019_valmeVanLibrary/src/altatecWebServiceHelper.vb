@@ -115,8 +115,7 @@ Public NotInheritable Class altatecWebServiceHelper
     Public Shared Function BlobToByteArray(ByVal stringBytes As String) As Byte()
         ' The input must be Base64 text. Anything else makes Convert.FromBase64String throw a
         ' FormatException.
-        Dim convertedByteArray As Byte() = Convert.FromBase64String(stringBytes)
-        Return convertedByteArray
+        Return Convert.FromBase64String(stringBytes)
 
     End Function
     ''' <summary>
