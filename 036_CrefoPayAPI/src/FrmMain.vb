@@ -33,7 +33,7 @@ Public Class company
     Public Property email As String
 End Class
 
-Public Class FrmMain
+Partial Public Class FrmMain
     Public Sub New()
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
