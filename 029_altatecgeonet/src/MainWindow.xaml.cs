@@ -78,17 +78,16 @@ namespace altatec.geo.net
                 connection.Close();
             } catch (Exception ex) {
                 ProjectData.SetProjectError(ex);
-                Exception ex2 = ex;
-                string Message = ex2.Message;
+                string Message = ex.Message;
                 ProjectData.ClearProjectError();
             }
         }
 
-        private void SetPin(double X1, double Y1, string sNummer, string sToolTip)
+        private void SetPin(double latitude, double longitude, string sNummer, string sToolTip)
         {
             try
             {
-                Location location = new Location(X1, Y1);
+                Location location = new Location(latitude, longitude);
                 // Every pin recentres the map at zoom 13, so after the loop the view sits on the
                 // last row until the saved view is applied.
                 myMap.SetView(location, 13.0);
@@ -101,8 +100,7 @@ namespace altatec.geo.net
                 myMap.Children.Add(pushpin);
             } catch (Exception ex) {
                 ProjectData.SetProjectError(ex);
-                Exception ex2 = ex;
-                string Message = ex2.Message;
+                string Message = ex.Message;
                 ProjectData.ClearProjectError();
             }
         }
