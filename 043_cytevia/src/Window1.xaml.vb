@@ -105,20 +105,20 @@ Public Class Window1
     Dim dVideoZeit As Date
     Private Sub Hotkeydefinitionen()
 
-        Dim cmd17 As New RoutedCommand
-        Dim cmd18 As New RoutedCommand
-        Dim cmd19 As New RoutedCommand
-        Dim cmd20 As New RoutedCommand
+        Dim cmdNewDevice As New RoutedCommand
+        Dim cmdDelDevice As New RoutedCommand
+        Dim cmdConnect As New RoutedCommand
+        Dim cmdEigenschaften As New RoutedCommand
 
-        cmd17.InputGestures.Add(New KeyGesture(Key.N, ModifierKeys.Alt)) 'New Device
-        cmd18.InputGestures.Add(New KeyGesture(Key.D, ModifierKeys.Alt)) 'Delete Device
-        cmd19.InputGestures.Add(New KeyGesture(Key.C, ModifierKeys.Alt)) 'Connect Device
-        cmd20.InputGestures.Add(New KeyGesture(Key.S, ModifierKeys.Alt)) 'Settings/Eigenschaften Device
+        cmdNewDevice.InputGestures.Add(New KeyGesture(Key.N, ModifierKeys.Alt)) 'New Device
+        cmdDelDevice.InputGestures.Add(New KeyGesture(Key.D, ModifierKeys.Alt)) 'Delete Device
+        cmdConnect.InputGestures.Add(New KeyGesture(Key.C, ModifierKeys.Alt)) 'Connect Device
+        cmdEigenschaften.InputGestures.Add(New KeyGesture(Key.S, ModifierKeys.Alt)) 'Settings/Eigenschaften Device
 
-        Me.CommandBindings.Add(New CommandBinding(cmd17, AddressOf NewDevice_Click))
-        Me.CommandBindings.Add(New CommandBinding(cmd18, AddressOf DelDevice_Click))
-        Me.CommandBindings.Add(New CommandBinding(cmd19, AddressOf Connect_Click))
-        Me.CommandBindings.Add(New CommandBinding(cmd20, AddressOf OpenEigenschaften_Click))
+        Me.CommandBindings.Add(New CommandBinding(cmdNewDevice, AddressOf NewDevice_Click))
+        Me.CommandBindings.Add(New CommandBinding(cmdDelDevice, AddressOf DelDevice_Click))
+        Me.CommandBindings.Add(New CommandBinding(cmdConnect, AddressOf Connect_Click))
+        Me.CommandBindings.Add(New CommandBinding(cmdEigenschaften, AddressOf OpenEigenschaften_Click))
 
     End Sub
 
@@ -745,12 +745,12 @@ Public Class Window1
     ''' check also accepts the tray notification window.
     ''' </summary>
     Public Sub TeamViewerStartWatcher(ByVal sender As Object, ByVal e As EventArgs)
-        Dim bX As Boolean = CheckRunning
+        Dim bRunning As Boolean = CheckRunning
 
-        If bX = False Then
+        If bRunning = False Then
             Threading.Thread.Sleep(1000) 'Laufen manchmal nicht zeitgleich gerade beim Start
-            Dim bY As Boolean = CheckRunning(True) 'Check 2nd Option
-            If bY = False Then
+            Dim bStillRunning As Boolean = CheckRunning(True) 'Check 2nd Option
+            If bStillRunning = False Then
                 logdispatcherTimer.Stop()
                 LOGUhrzeitbis = DateTime.Now().ToString("yyyy-MM-dd HH:mm:ss")
                 RemoveHandler logdispatcherTimer.Tick, AddressOf TeamViewerStartWatcher
@@ -786,14 +786,14 @@ Public Class Window1
     ''' QuickSupport entry.
     ''' </summary>
     Public Sub TeamViewerStartWatcherQS(ByVal sender As Object, ByVal e As EventArgs)
-        Dim bX As Boolean = CheckRunning
+        Dim bRunning As Boolean = CheckRunning
 
         Threading.Thread.Sleep(15)
 
-        If bX = False Then
+        If bRunning = False Then
             Threading.Thread.Sleep(15)
-            Dim bY As Boolean = CheckRunning(True) 'Check 2nd Option
-            If bY = False Then
+            Dim bStillRunning As Boolean = CheckRunning(True) 'Check 2nd Option
+            If bStillRunning = False Then
                 logdispatcherTimerQS.Stop()
                 LOGUhrzeitbis = DateTime.Now().ToString("yyyy-MM-dd HH:mm:ss")
                 RemoveHandler logdispatcherTimerQS.Tick, AddressOf TeamViewerStartWatcherQS
