@@ -21,11 +21,11 @@ Public Class Form1
 
         mSchonGeladenJN = False
 
-        Dim aa As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Application.CommandLineArgs
-        For ll = 0 To aa.Count - 1
+        Dim args As System.Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Application.CommandLineArgs
+        For ll = 0 To args.Count - 1
             ' Arguments are trimmed and compared without case, so " auto" also starts unattended
             ' mode.
-            Select Case UCase(Trim(aa(ll)))
+            Select Case UCase(Trim(args(ll)))
                 Case "AUTO"
                     bAutoStartJN = True
             End Select
