@@ -30,11 +30,11 @@ Partial Class MainWindow
         Me.BtnLayoutSave = New System.Windows.Forms.Button()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.BtnInfo = New System.Windows.Forms.Button()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
-        Me.Button3 = New System.Windows.Forms.Button()
-        Me.Button4 = New System.Windows.Forms.Button()
-        Me.Button5 = New System.Windows.Forms.Button()
+        Me.BtnHoehe = New System.Windows.Forms.Button()
+        Me.BtnBreite = New System.Windows.Forms.Button()
+        Me.Btn200 = New System.Windows.Forms.Button()
+        Me.Btn150 = New System.Windows.Forms.Button()
+        Me.Btn100 = New System.Windows.Forms.Button()
         Me.SuspendLayout()
         '
         'BtnLayoutDel
@@ -82,76 +82,76 @@ Partial Class MainWindow
         Me.BtnInfo.Text = "!"
         Me.BtnInfo.UseVisualStyleBackColor = True
         '
-        'Button1
+        'BtnHoehe
         '
-        Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button1.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
-        Me.Button1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.Button1.Location = New System.Drawing.Point(770, 10)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(82, 34)
-        Me.Button1.TabIndex = 4
-        Me.Button1.Text = "Ganze Höhe"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.BtnHoehe.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnHoehe.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        Me.BtnHoehe.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.BtnHoehe.Location = New System.Drawing.Point(770, 10)
+        Me.BtnHoehe.Name = "BtnHoehe"
+        Me.BtnHoehe.Size = New System.Drawing.Size(82, 34)
+        Me.BtnHoehe.TabIndex = 4
+        Me.BtnHoehe.Text = "Ganze Höhe"
+        Me.BtnHoehe.UseVisualStyleBackColor = True
         '
-        'Button2
+        'BtnBreite
         '
-        Me.Button2.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button2.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
-        Me.Button2.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.Button2.Location = New System.Drawing.Point(681, 10)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(82, 34)
-        Me.Button2.TabIndex = 5
-        Me.Button2.Text = "Ganze Breite"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.BtnBreite.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnBreite.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        Me.BtnBreite.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.BtnBreite.Location = New System.Drawing.Point(681, 10)
+        Me.BtnBreite.Name = "BtnBreite"
+        Me.BtnBreite.Size = New System.Drawing.Size(82, 34)
+        Me.BtnBreite.TabIndex = 5
+        Me.BtnBreite.Text = "Ganze Breite"
+        Me.BtnBreite.UseVisualStyleBackColor = True
         '
-        'Button3
+        'Btn200
         '
-        Me.Button3.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button3.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
-        Me.Button3.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.Button3.Location = New System.Drawing.Point(625, 10)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(50, 34)
-        Me.Button3.TabIndex = 6
-        Me.Button3.Text = "200%"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.Btn200.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn200.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        Me.Btn200.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.Btn200.Location = New System.Drawing.Point(625, 10)
+        Me.Btn200.Name = "Btn200"
+        Me.Btn200.Size = New System.Drawing.Size(50, 34)
+        Me.Btn200.TabIndex = 6
+        Me.Btn200.Text = "200%"
+        Me.Btn200.UseVisualStyleBackColor = True
         '
-        'Button4
+        'Btn150
         '
-        Me.Button4.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button4.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
-        Me.Button4.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.Button4.Location = New System.Drawing.Point(569, 10)
-        Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(50, 34)
-        Me.Button4.TabIndex = 7
-        Me.Button4.Text = "150%"
-        Me.Button4.UseVisualStyleBackColor = True
+        Me.Btn150.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn150.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        Me.Btn150.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.Btn150.Location = New System.Drawing.Point(569, 10)
+        Me.Btn150.Name = "Btn150"
+        Me.Btn150.Size = New System.Drawing.Size(50, 34)
+        Me.Btn150.TabIndex = 7
+        Me.Btn150.Text = "150%"
+        Me.Btn150.UseVisualStyleBackColor = True
         '
-        'Button5
+        'Btn100
         '
-        Me.Button5.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button5.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
-        Me.Button5.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.Button5.Location = New System.Drawing.Point(513, 10)
-        Me.Button5.Name = "Button5"
-        Me.Button5.Size = New System.Drawing.Size(50, 34)
-        Me.Button5.TabIndex = 8
-        Me.Button5.Text = "100%"
-        Me.Button5.UseVisualStyleBackColor = True
+        Me.Btn100.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.Btn100.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!)
+        Me.Btn100.ForeColor = System.Drawing.Color.FromArgb(CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.Btn100.Location = New System.Drawing.Point(513, 10)
+        Me.Btn100.Name = "Btn100"
+        Me.Btn100.Size = New System.Drawing.Size(50, 34)
+        Me.Btn100.TabIndex = 8
+        Me.Btn100.Text = "100%"
+        Me.Btn100.UseVisualStyleBackColor = True
         '
         'MainWindow
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1004, 566)
-        Me.Controls.Add(Me.Button5)
-        Me.Controls.Add(Me.Button4)
-        Me.Controls.Add(Me.Button3)
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.Btn100)
+        Me.Controls.Add(Me.Btn150)
+        Me.Controls.Add(Me.Btn200)
+        Me.Controls.Add(Me.BtnBreite)
+        Me.Controls.Add(Me.BtnHoehe)
         Me.Controls.Add(Me.BtnInfo)
         Me.Controls.Add(Me.BtnLayoutSave)
         Me.Controls.Add(Me.BtnLayoutDel)
@@ -169,10 +169,10 @@ Partial Class MainWindow
     Friend WithEvents BtnLayoutSave As System.Windows.Forms.Button
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents BtnInfo As System.Windows.Forms.Button
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
-    Friend WithEvents Button4 As System.Windows.Forms.Button
-    Friend WithEvents Button5 As System.Windows.Forms.Button
+    Friend WithEvents BtnHoehe As System.Windows.Forms.Button
+    Friend WithEvents BtnBreite As System.Windows.Forms.Button
+    Friend WithEvents Btn200 As System.Windows.Forms.Button
+    Friend WithEvents Btn150 As System.Windows.Forms.Button
+    Friend WithEvents Btn100 As System.Windows.Forms.Button
 
 End Class

@@ -65,22 +65,22 @@ Public Class MainWindow
                     ToolTip1.SetToolTip(BtnLayoutDel, "Fensterposition zurücksetzen")
                     ToolTip1.SetToolTip(BtnLayoutSave, "Fensterposition speichern")
                     ToolTip1.SetToolTip(BtnInfo, "Informationen zum Beleg")
-                    ToolTip1.SetToolTip(Button2, "Beleg in ganzer Breite anzeigen")
-                    ToolTip1.SetToolTip(Button1, "Beleg in ganzer Höhe anzeigen")
-                    ToolTip1.SetToolTip(Button3, "Beleg in 200% anzeigen")
-                    ToolTip1.SetToolTip(Button4, "Beleg in 150% anzeigen")
-                    ToolTip1.SetToolTip(Button5, "Beleg in 100% anzeigen")
+                    ToolTip1.SetToolTip(BtnBreite, "Beleg in ganzer Breite anzeigen")
+                    ToolTip1.SetToolTip(BtnHoehe, "Beleg in ganzer Höhe anzeigen")
+                    ToolTip1.SetToolTip(Btn200, "Beleg in 200% anzeigen")
+                    ToolTip1.SetToolTip(Btn150, "Beleg in 150% anzeigen")
+                    ToolTip1.SetToolTip(Btn100, "Beleg in 100% anzeigen")
                 Case Else
                     ToolTip1.SetToolTip(BtnLayoutDel, "Reset Window Position")
                     ToolTip1.SetToolTip(BtnLayoutSave, "Save window position")
                     ToolTip1.SetToolTip(BtnInfo, "Information Document")
-                    ToolTip1.SetToolTip(Button2, "View document in full width")
-                    ToolTip1.SetToolTip(Button1, "View document in full height")
-                    ToolTip1.SetToolTip(Button3, "View document in 200%")
-                    ToolTip1.SetToolTip(Button4, "View document in 150%")
-                    ToolTip1.SetToolTip(Button5, "View document in 100%")
-                    Button2.Text = "Full width"
-                    Button1.Text = "Full height"
+                    ToolTip1.SetToolTip(BtnBreite, "View document in full width")
+                    ToolTip1.SetToolTip(BtnHoehe, "View document in full height")
+                    ToolTip1.SetToolTip(Btn200, "View document in 200%")
+                    ToolTip1.SetToolTip(Btn150, "View document in 150%")
+                    ToolTip1.SetToolTip(Btn100, "View document in 100%")
+                    BtnBreite.Text = "Full width"
+                    BtnHoehe.Text = "Full height"
             End Select
         Catch ex As Exception
         End Try
@@ -246,27 +246,27 @@ Public Class MainWindow
         End Try
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub BtnHoehe_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnHoehe.Click
         ' In the Crystal viewer, zoom factor 2 fits the whole page, which matches the "full
         ' height" button.
         CrystalReportViewer1.Zoom(2)
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
+    Private Sub BtnBreite_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBreite.Click
         ' Zoom factor 1 fits the page width.
         CrystalReportViewer1.Zoom(1)
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub Btn200_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn200.Click
         ' Values other than 1 and 2 are percentages.
         CrystalReportViewer1.Zoom(200)
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+    Private Sub Btn150_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn150.Click
         CrystalReportViewer1.Zoom(150)
     End Sub
 
-    Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
+    Private Sub Btn100_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn100.Click
         CrystalReportViewer1.Zoom(100)
     End Sub
 
