@@ -28,8 +28,8 @@ Partial Class Form1
         Dim DataGridViewCellStyle11 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim DataGridViewCellStyle12 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Button3 = New System.Windows.Forms.Button()
+        Me.BtnBeenden = New System.Windows.Forms.Button()
+        Me.BtnReOrgStarten = New System.Windows.Forms.Button()
         Me.DataGridView2 = New System.Windows.Forms.DataGridView()
         Me.Tabelle = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.Aktion = New System.Windows.Forms.DataGridViewTextBoxColumn()
@@ -41,27 +41,27 @@ Partial Class Form1
         CType(Me.DataGridView2, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'Button1
+        'BtnBeenden
         '
-        Me.Button1.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button1.ForeColor = System.Drawing.Color.Navy
-        Me.Button1.Location = New System.Drawing.Point(633, 571)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(91, 31)
-        Me.Button1.TabIndex = 0
-        Me.Button1.Text = "Beenden"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.BtnBeenden.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnBeenden.ForeColor = System.Drawing.Color.Navy
+        Me.BtnBeenden.Location = New System.Drawing.Point(633, 571)
+        Me.BtnBeenden.Name = "BtnBeenden"
+        Me.BtnBeenden.Size = New System.Drawing.Size(91, 31)
+        Me.BtnBeenden.TabIndex = 0
+        Me.BtnBeenden.Text = "Beenden"
+        Me.BtnBeenden.UseVisualStyleBackColor = True
         '
-        'Button3
+        'BtnReOrgStarten
         '
-        Me.Button3.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.Button3.ForeColor = System.Drawing.Color.Navy
-        Me.Button3.Location = New System.Drawing.Point(459, 571)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(168, 31)
-        Me.Button3.TabIndex = 4
-        Me.Button3.Text = "ReOrg starten..."
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.BtnReOrgStarten.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.BtnReOrgStarten.ForeColor = System.Drawing.Color.Navy
+        Me.BtnReOrgStarten.Location = New System.Drawing.Point(459, 571)
+        Me.BtnReOrgStarten.Name = "BtnReOrgStarten"
+        Me.BtnReOrgStarten.Size = New System.Drawing.Size(168, 31)
+        Me.BtnReOrgStarten.TabIndex = 4
+        Me.BtnReOrgStarten.Text = "ReOrg starten..."
+        Me.BtnReOrgStarten.UseVisualStyleBackColor = True
         '
         'DataGridView2
         '
@@ -155,8 +155,8 @@ Partial Class Form1
         Me.Controls.Add(Me.Label1)
         Me.Controls.Add(Me.ProgressBar1)
         Me.Controls.Add(Me.DataGridView2)
-        Me.Controls.Add(Me.Button3)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.BtnReOrgStarten)
+        Me.Controls.Add(Me.BtnBeenden)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "Form1"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
@@ -166,8 +166,8 @@ Partial Class Form1
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents BtnBeenden As System.Windows.Forms.Button
+    Friend WithEvents BtnReOrgStarten As System.Windows.Forms.Button
     Friend WithEvents DataGridView2 As System.Windows.Forms.DataGridView
     Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
     Friend WithEvents Label1 As System.Windows.Forms.Label

@@ -5,7 +5,7 @@ Public Class Form1
     Public bAutoStartJN As Boolean
     Public mSchonGeladenJN As Boolean
     '--------------------'
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub BtnBeenden_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBeenden.Click
         End
     End Sub
 
@@ -33,7 +33,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
+    Private Sub BtnReOrgStarten_Click(sender As Object, e As EventArgs) Handles BtnReOrgStarten.Click
         RunReOrg()
 
 
@@ -117,7 +117,7 @@ Public Class Form1
     Sub RunReOrg()
         ' Application.DoEvents runs inside the loops, so the button stays disabled to stop a
         ' second click from starting a nested run.
-        Button3.Enabled = False
+        BtnReOrgStarten.Enabled = False
         Dim iTables As Integer
         WriteToEventLog("Start Datenbank ReOrg", EventLogEntryType.Information, "altatec.mysql.dbreorg")
         Try
@@ -192,7 +192,7 @@ Public Class Form1
         WriteToEventLog("Datenbank ReOrg Beendet", EventLogEntryType.Information, "altatec.mysql.dbreorg")
         ' In AUTO mode the process ends after the run, with no dialog.
         If bAutoStartJN = False Then
-            Button3.Enabled = True
+            BtnReOrgStarten.Enabled = True
             MsgBox("Fertig!")
         Else
             End
