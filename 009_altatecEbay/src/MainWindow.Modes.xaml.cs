@@ -105,7 +105,7 @@ namespace altatec.Ebay
             }
         }
 
-        private void button1_Click_1(object sender, RoutedEventArgs e)
+        private void btnStarten_Click(object sender, RoutedEventArgs e)
         {
             // The wait cursor is reset only on normal return; an exception escaping a handler
             // leaves it set.
@@ -227,12 +227,12 @@ namespace altatec.Ebay
            listBox1.Items.Add("");
         }
 
-        private void button2_Click(object sender, RoutedEventArgs e)
+        private void btnBeenden_Click(object sender, RoutedEventArgs e)
         {
             Application.Current.Shutdown();
         }
 
-        private void button3_Click(object sender, RoutedEventArgs e)
+        private void btnImport_Click(object sender, RoutedEventArgs e)
         {
             _orderImport();
         }
@@ -267,43 +267,43 @@ namespace altatec.Ebay
                 }
 
                 listBox1.Items.Add("'Export starten' klicken, um den Export zu beginnen...");
-                button1.Content = "Export starten";
+                btnStarten.Content = "Export starten";
             }
             else if (EbayCore.Mode == EbayInterfaceMode.categories)
             {
                 listBox1.Items.Add("ebay Kategorien-Schnittstelle geladen.");
                 listBox1.Items.Add("'Kategorien laden' klicken, um die Kategorien zu laden...");
-                button1.Content = "Kategorien laden";
+                btnStarten.Content = "Kategorien laden";
             }
             else if (EbayCore.Mode == EbayInterfaceMode.getListedItems)
             {
                 listBox1.Items.Add("ebay Gelistete Artikel Schnittstelle geladen.");
                 listBox1.Items.Add("'Artikel aktualisieren' klicken, um den Vorgang zu starten...");
-                button1.Content = "Artikel aktualisieren";
+                btnStarten.Content = "Artikel aktualisieren";
             }
             else if (EbayCore.Mode == EbayInterfaceMode.itemUpdate)
             {
                 listBox1.Items.Add("ebay Artikel Update Schnittstelle geladen.");
                 listBox1.Items.Add("'Artikel aktualisieren' klicken, um den Vorgang zu starten...");
-                button1.Content = "Artikel aktualisieren";
+                btnStarten.Content = "Artikel aktualisieren";
             }
             else if (EbayCore.Mode == EbayInterfaceMode.setShipped)
             {
                 listBox1.Items.Add("ebay Trackingnummern geladen.");
                 listBox1.Items.Add("'Export starten' klicken, Trackingnummern zu senden...");
-                button1.Content = "Export starten";
+                btnStarten.Content = "Export starten";
             }
             else if (EbayCore.Mode == EbayInterfaceMode.info || EbayCore.Mode == EbayInterfaceMode.itemInfo)
             {
                 listBox1.Items.Add("ebay Info-Schnittstelle geladen.");
                 listBox1.Items.Add("'Info laden' klicken, um die Informationen zu laden...");
-                button1.Content = "Info laden";
+                btnStarten.Content = "Info laden";
             }
             else       // Import
             {
                 listBox1.Items.Add("ebay Bestellimport-Schnittstelle geladen.");
                 listBox1.Items.Add("'Import starten' klicken, um den Import zu beginnen...");
-                button1.Content = "Import starten";
+                btnStarten.Content = "Import starten";
 
                 // Unattended mode imports orders as soon as the window has loaded and then shuts
                 // the application down, so no button click is needed.
