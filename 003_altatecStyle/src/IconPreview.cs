@@ -246,7 +246,7 @@ namespace altatec.Style
             }
         }
 
-        private void button1_Click(object sender, RoutedEventArgs e)
+        private void btnFilter_Click(object sender, RoutedEventArgs e)
         {
             // The filter applies only when the button is clicked, not as the user types.
             FilterString = txtFilter.Text;
