@@ -110,29 +110,29 @@ Public Class MainWindow
         std.Begin(Me)
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As RoutedEventArgs) Handles Button1.Click
+    Private Sub BtnWebsite_Click(sender As Object, e As RoutedEventArgs) Handles BtnWebsite.Click
         System.Diagnostics.Process.Start("http://www.product-site.example")
     End Sub
 
-    Private Sub Button2_Click(sender As Object, e As RoutedEventArgs) Handles Button2.Click
+    Private Sub BtnWiki_Click(sender As Object, e As RoutedEventArgs) Handles BtnWiki.Click
         System.Diagnostics.Process.Start("http://wiki.product-site.example/index.php/Hauptseite")
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As RoutedEventArgs) Handles Button3.Click
+    Private Sub BtnWindowsStore_Click(sender As Object, e As RoutedEventArgs) Handles BtnWindowsStore.Click
         System.Diagnostics.Process.Start("http://apps.microsoft.com/windows/de-de/app/altatec-to-go/6632a338-7289-4c67-84b0-83725e0e6d01")
     End Sub
 
-    Private Sub Button4_Click(sender As Object, e As RoutedEventArgs) Handles Button4.Click
+    Private Sub BtnPresse_Click(sender As Object, e As RoutedEventArgs) Handles BtnPresse.Click
         System.Diagnostics.Process.Start("http://www.pcwelt.de/apps/altatec_to_go-7888387.html")
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As RoutedEventArgs) Handles Button5.Click
+    Private Sub BtnScreenshots_Click(sender As Object, e As RoutedEventArgs) Handles BtnScreenshots.Click
         ' Non-modal, so music keeps playing. Each click opens another gallery window.
         Dim frm As New Screenshots
         frm.Show()
     End Sub
 
-    Private Sub Button6_Click(sender As Object, e As RoutedEventArgs) Handles Button6.Click
+    Private Sub BtnVideo_Click(sender As Object, e As RoutedEventArgs) Handles BtnVideo.Click
         ' Music stops before the modal video. ShowDialog blocks until it closes, and reactivation
         ' then restarts the music.
         Media1.Stop()
@@ -143,7 +143,7 @@ Public Class MainWindow
 
     End Sub
 
-    Private Sub Button7_Click(sender As Object, e As RoutedEventArgs) Handles Button7.Click
+    Private Sub BtnVideo2_Click(sender As Object, e As RoutedEventArgs) Handles BtnVideo2.Click
         Media1.Stop()
         Dim sc As New Video2
 
