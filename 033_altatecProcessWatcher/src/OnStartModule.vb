@@ -25,7 +25,7 @@ Module OnStartModule
         Dim HelferID = List.ElementAtOrDefault(2) & ""
         Dim ProcessName As String = ""
 
-        'BUG 81 Löschen der Leerzeichen bei der Nummer
+        'Löschen der Leerzeichen bei der Nummer
         TvName = TvName.Replace(" ", "").Trim
         '111 111 111
         If TvName.Length = 9 Then
@@ -39,8 +39,8 @@ Module OnStartModule
         Do While _continue = True
             Dim OneProcess As New Process
             Dim ProcessCount As Integer = 0
-            Dim List2 = GetOpenWindows().ToList
-            For Each s In List2 'Prozesse durchlaufen
+            Dim windowTitles = GetOpenWindows().ToList
+            For Each s In windowTitles 'Prozesse durchlaufen
                 If Not s.Contains(TvName) Then Continue For
                 ProcessCount += 1
 
@@ -52,7 +52,7 @@ Module OnStartModule
 
             Next s
             Threading.Thread.Sleep(1000)
-            List2.Clear()
+            windowTitles.Clear()
 
             If ProcessCount = 0 And _processFound = True Then
 
