@@ -85,7 +85,7 @@ Public Class MainWindow
 
 
     ''' <summary>
-    ''' Builds the action menu. The Name values are the keys ListView2_SelectionChanged switches on.
+    ''' Builds the action menu. The Name values are the keys lvMenue_SelectionChanged switches on.
     ''' </summary>
     Private Sub PopulateMenue()
         Dim lbSource2 As New ObservableCollection(Of Menue)
@@ -208,7 +208,7 @@ Public Class MainWindow
 
     Private _lastSelection As Object
 
-    Private Sub ListView2_SelectionChanged(sender As Object, e As Controls.SelectionChangedEventArgs) Handles ListView2.SelectionChanged
+    Private Sub lvMenue_SelectionChanged(sender As Object, e As Controls.SelectionChangedEventArgs) Handles lvMenue.SelectionChanged
         Try
             ' Late-bound access to SelectedItem. Every Case label below must match a Name from
             ' PopulateMenue exactly, or the entry does nothing.
@@ -234,7 +234,7 @@ Public Class MainWindow
                 Case "Zur Adresse (Korrespondenz)"
                     Try
                         If brinoFen.altatecClass.gWAVPfad = "" Then brinoFen.altatecClass.InitAltatec(True)
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             Dim name As String = ausgewaehlt.Dateipfad
                             Dim art As String
@@ -288,7 +288,7 @@ Public Class MainWindow
                     End Try
                 Case "Zur Adresse"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             If brinoFen.altatecClass.gWAVPfad = "" Then brinoFen.altatecClass.InitAltatec(True)
                             brinoFen.altatecClass.SaveDokumentInDokument("Adresse", ausgewaehlt.Dateipfad, Nothing, "betreff")
@@ -300,7 +300,7 @@ Public Class MainWindow
 
                 Case "Zur Infodatenbank"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             If brinoFen.altatecClass.gWAVPfad = "" Then brinoFen.altatecClass.InitAltatec(True)
                             brinoFen.altatecClass.SaveDokumentInInfoDB("InfoDB", ausgewaehlt.Dateipfad, Nothing)
@@ -312,7 +312,7 @@ Public Class MainWindow
 
                 Case "Zum Angebot"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             If brinoFen.altatecClass.gWAVPfad = "" Then brinoFen.altatecClass.InitAltatec(True)
                             brinoFen.altatecClass.SaveDokumentInDokument("Angebot", ausgewaehlt.Dateipfad, Nothing, "betreff")
@@ -323,7 +323,7 @@ Public Class MainWindow
                     End Try
                 Case "Zum Auftrag"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             If brinoFen.altatecClass.gWAVPfad = "" Then brinoFen.altatecClass.InitAltatec(True)
                             brinoFen.altatecClass.SaveDokumentInDokument("Auftrag", ausgewaehlt.Dateipfad, Nothing, "betreff")
@@ -334,7 +334,7 @@ Public Class MainWindow
                     End Try
                 Case "Zur Bestellung"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             If brinoFen.altatecClass.gWAVPfad = "" Then brinoFen.altatecClass.InitAltatec(True)
                             brinoFen.altatecClass.SaveDokumentInDokument("Bestell", ausgewaehlt.Dateipfad, Nothing, "betreff")
@@ -345,7 +345,7 @@ Public Class MainWindow
                     End Try
                 Case "Zum Artikel"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             If brinoFen.altatecClass.gWAVPfad = "" Then brinoFen.altatecClass.InitAltatec(True)
                             brinoFen.altatecClass.SaveDokumentInDokument("Artikel", ausgewaehlt.Dateipfad, Nothing, "betreff")
@@ -356,7 +356,7 @@ Public Class MainWindow
                     End Try
                 Case "Zum Projekt"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             If brinoFen.altatecClass.gWAVPfad = "" Then brinoFen.altatecClass.InitAltatec(True)
                             brinoFen.altatecClass.SaveDokumentInDokument("Projekt", ausgewaehlt.Dateipfad, Nothing, "betreff")
@@ -370,7 +370,7 @@ Public Class MainWindow
                 Case "E-Mail"
                     Try
                         If brinoFen.altatecClass.gWAVPfad = "" Then brinoFen.altatecClass.InitAltatec(True)
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             Dim art As String
                             art = brinoFen.altatecClass.getREG("SUCHE", "")
@@ -401,7 +401,7 @@ Public Class MainWindow
 
                 Case "Datev Online"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             Dim name As String = InputBox("Bitte geben Sie einen neuen Dateiname ein!", "Abfrage!")
                             If name.Trim <> "" Then
@@ -419,7 +419,7 @@ Public Class MainWindow
                     End Try
                 Case "Speichern unter"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             Dim sfd As New SaveFileDialog
                             sfd.Filter = "PDF-Dokument|*.pdf"
@@ -438,7 +438,7 @@ Public Class MainWindow
                     End Try
                 Case "Löschen"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             If brinoFen.altatecClass.MsgBox2("Wollen Sie die markierte Datei wirklich löschen?", MessageBoxButton.YesNo, "Abfrage!", MessageBoxImage.Question, System.Windows.MessageBoxOptions.None) = MessageBoxResult.Yes Then
                                 ' The list is rebuilt after deleting so the removed file
@@ -453,7 +453,7 @@ Public Class MainWindow
                     End Try
                 Case "Drucken"
                     Try
-                        ausgewaehlt = ListView1.SelectedItem
+                        ausgewaehlt = lvDateien.SelectedItem
                         If Not ausgewaehlt Is Nothing Then
                             ' Prints whatever the viewer currently shows. The list selection is
                             ' only checked for being non-empty.
@@ -488,7 +488,7 @@ Public Class MainWindow
         ' Clearing the selection lets the same menu entry be picked again, since SelectionChanged
         ' fires only on a change. It also raises this handler once more with no item: m is then
         ' Nothing, m.Name throws, and the outer Catch ends that call.
-        ListView2.SelectedItem = Nothing
+        lvMenue.SelectedItem = Nothing
     End Sub
 
     'überfallende Prozedur zum Vergrößern des Fensters. 
@@ -532,7 +532,7 @@ Public Class MainWindow
         Me.WindowState = System.Windows.WindowState.Minimized
     End Sub
 
-    Private Sub ListView1_MouseLeftButtonUp(sender As Object, e As Input.MouseButtonEventArgs) Handles ListView1.MouseLeftButtonUp
+    Private Sub lvDateien_MouseLeftButtonUp(sender As Object, e As Input.MouseButtonEventArgs) Handles lvDateien.MouseLeftButtonUp
         AusgewaehltePDFoeffnen()
     End Sub
 
@@ -541,7 +541,7 @@ Public Class MainWindow
     ''' </summary>
     Private Sub AusgewaehltePDFoeffnen()
         Try
-            ausgewaehlt = ListView1.SelectedItem
+            ausgewaehlt = lvDateien.SelectedItem
             If Not ausgewaehlt Is Nothing Then
                 mainWindowViewModel.DocumentUri = New Uri(ausgewaehlt.Dateipfad)
                 mainWindowViewModel.Dateiname = ausgewaehlt.Dateiname
