@@ -95,13 +95,13 @@ namespace altatec.scan
         }
         #endregion
 
-        private void listBox1_SelectionChanged_1(object sender, SelectionChangedEventArgs e)
+        private void lbBilder_SelectionChanged(object sender, SelectionChangedEventArgs e)
         {
             // The preview shows the old image first; setting Global_CurrentImage then fires
             // Refresher, which replaces it, and that happens only when the selection really
             // changed.
             ImgPreview.Source = Global.StaticProperties.Global_CurrentImage;
-            Global.StaticProperties.Global_CurrentImage = (WriteableBitmap)listBox1.SelectedItem;
+            Global.StaticProperties.Global_CurrentImage = (WriteableBitmap)lbBilder.SelectedItem;
 
         }
 
@@ -113,7 +113,7 @@ namespace altatec.scan
         private void Refresher()
         {
             ImgPreview.Source = Global.StaticProperties.Global_CurrentImage;
-            listBox1.SelectedItem = Global.StaticProperties.Global_CurrentImage;
+            lbBilder.SelectedItem = Global.StaticProperties.Global_CurrentImage;
         }
 
         /// <summary>

@@ -54,7 +54,7 @@ namespace altatec.scan.View
                 WriteableBitmap bild;
                 using (Bitmap bitmap = new Bitmap(path))
                     bild = NativeFunktionen.ToBitmapSource(bitmap);
-                Hauptfenster.listBox1.Items.Add(bild);
+                Hauptfenster.lbBilder.Items.Add(bild);
                 Global.StaticProperties.Global_CurrentImage = bild;
                 Global.StaticProperties.NoImgs = false;
             }
@@ -87,9 +87,9 @@ namespace altatec.scan.View
             if (alt == null)
                 return;
             WriteableBitmap neu = new WriteableBitmap(new TransformedBitmap(alt, transform));
-            int index = Hauptfenster.listBox1.Items.IndexOf(alt);
+            int index = Hauptfenster.lbBilder.Items.IndexOf(alt);
             if (index >= 0)
-                Hauptfenster.listBox1.Items[index] = neu;
+                Hauptfenster.lbBilder.Items[index] = neu;
             Global.StaticProperties.Global_CurrentImage = neu;
             Global.StaticProperties.Global_Rotation = rotation;
         }
