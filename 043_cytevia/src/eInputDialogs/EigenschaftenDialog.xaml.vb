@@ -37,8 +37,8 @@ Partial Public Class EigenschaftenDialog
             cnn2.Open(altatecClass.mySQL_ConnString)
             sSQL = String.Format("SELECT passwort, tv_id, emisnummer, aspnummer, Firma, Ansprechpartner FROM teamviewer WHERE tv_id={0};", SqlText(Window1.eigenschaften.TvRID))
             ' A client-side cursor gives a real RecordCount; a server-side cursor can report -1.
-            sel.CursorLocation = 3   'ad_UseClient
-            sel.Open(sSQL, cnn2, 2, 3) 'ad_OpenDynamic, ad_LockOptimistic
+            sel.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+            sel.Open(sSQL, cnn2, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
             If sel.RecordCount <> 0 Then
                 Me.txtTVID.Text = sel.Fields("tv_id").Value.ToString
                 Me.txtALTATECNr.Text = sel.Fields("emisnummer").Value.ToString
@@ -122,9 +122,9 @@ Partial Public Class EigenschaftenDialog
                 logstext = "1010"
                 strsel = "select tv_id, emisnummer, aspnummer, passwort, Firma, Ansprechpartner from teamviewer Where tv_id=" & SqlText(Window1.eigenschaften.TvRID) & ";"
                 logstext = "1020"
-                upd.CursorLocation = 3
+                upd.CursorLocation = ADODB.CursorLocationEnum.adUseClient
                 logstext = "1030"
-                upd.Open(strsel, cnn, 2, 3)
+                upd.Open(strsel, cnn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                 logstext = "1040"
                 ' If no row exists, nothing is saved and no error is logged.
                 If upd.RecordCount <> 0 Then
