@@ -15,7 +15,7 @@ Partial Public Class Screenshots
     ''' Storyboard1 first completes 4 seconds after Loaded (3 s hold, 1 s fade), so the list is
     ''' filled before it is read.
     ''' </summary>
-    Private Sub MainWindow_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub Screenshots_Loaded(sender As Object, e As RoutedEventArgs) Handles Me.Loaded
 
         Me.images.Add(New BitmapImage(New Uri("Screenshots/Screen1.png", UriKind.Relative)))
         Me.images.Add(New BitmapImage(New Uri("Screenshots/Screen2.png", UriKind.Relative)))
