@@ -17,7 +17,7 @@ Public Class Screenshots
     ''' Storyboard1's 3-second BeginTime lets this fill the list before its Completed handler reads
     ''' it.
     ''' </summary>
-    Private Sub MainWindow_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
+    Private Sub Screenshots_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles Me.Loaded
         ' Load the images
         images.Add(New BitmapImage(New Uri("Screenshots/screenshot_01.png", UriKind.Relative)))
         images.Add(New BitmapImage(New Uri("Screenshots/screenshot_02.png", UriKind.Relative)))
