@@ -172,8 +172,8 @@ namespace altatec.Style
             }
             // Filtering runs on the default view of iconList, the same view the ListView shows, so
             // Refresh on it re-filters the tiles.
-            _customerView = CollectionViewSource.GetDefaultView(iconList);
-            _customerView.Filter = CustomerFilter;
+            _iconView = CollectionViewSource.GetDefaultView(iconList);
+            _iconView.Filter = IconFilter;
         }
 
         private static BitmapSource ToBitmapSource(System.Drawing.Bitmap bitmap)
@@ -193,7 +193,7 @@ namespace altatec.Style
         private static extern bool DeleteObject(IntPtr hObject);
 
         #region filtering
-        private ICollectionView _customerView;
+        private ICollectionView _iconView;
         private string _filterString;
 
         public string FilterString
@@ -206,20 +206,20 @@ namespace altatec.Style
             set
             {
                 _filterString = value;
-                // Setting this before the constructor assigns _customerView would throw, since the
+                // Setting this before the constructor assigns _iconView would throw, since the
                 // view is created last in the constructor.
-                _customerView.Refresh();
+                _iconView.Refresh();
 
             }
         }
-        private bool CustomerFilter(object item)
+        private bool IconFilter(object item)
         {
-            var customerItem = item as IconClass;
+            var iconItem = item as IconClass;
             // Null means no filter has been applied yet, so every icon stays visible.
             if (_filterString == null) { return true;} // we want to leave it be before the user types anything
             // The match is case-sensitive and ordinal, so "Save" does not match "save.png"; an
             // empty filter string matches every name.
-            return customerItem.filename.Contains(_filterString);
+            return iconItem.filename.Contains(_filterString);
         }
         #endregion
         #region INotifyPropertyChanged Members
