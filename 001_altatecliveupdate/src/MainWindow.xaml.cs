@@ -176,7 +176,7 @@ namespace altatec.liveupdate
             
         }
 
-        private void button1_Click(object sender, RoutedEventArgs e)
+        private void btnAbort_Click(object sender, RoutedEventArgs e)
         {
             client.CancelAsync();
             bAbort = true;
