@@ -33,8 +33,8 @@ Partial Class frmCreateTransaction
         Me.txt_locale = New System.Windows.Forms.TextBox()
         Me.Label8 = New System.Windows.Forms.Label()
         Me.txt_amount = New System.Windows.Forms.TextBox()
-        Me.Button1 = New System.Windows.Forms.Button()
-        Me.Button2 = New System.Windows.Forms.Button()
+        Me.btnGuteBoni = New System.Windows.Forms.Button()
+        Me.btnSchlechteBoni = New System.Windows.Forms.Button()
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         Me.txt_Land = New System.Windows.Forms.TextBox()
         Me.Label12 = New System.Windows.Forms.Label()
@@ -51,7 +51,7 @@ Partial Class frmCreateTransaction
         Me.lblcompanyName = New System.Windows.Forms.Label()
         Me.cb_userType = New System.Windows.Forms.ComboBox()
         Me.lblStoreID = New System.Windows.Forms.Label()
-        Me.Button3 = New System.Windows.Forms.Button()
+        Me.btnGenIDs = New System.Windows.Forms.Button()
         Me.GroupBox3 = New System.Windows.Forms.GroupBox()
         Me.txt_dateOfBirth = New System.Windows.Forms.TextBox()
         Me.Label3 = New System.Windows.Forms.Label()
@@ -163,23 +163,23 @@ Partial Class frmCreateTransaction
         Me.txt_amount.TabIndex = 12
         Me.txt_amount.Text = "20000"
         '
-        'Button1
+        'btnGuteBoni
         '
-        Me.Button1.Location = New System.Drawing.Point(189, 380)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(189, 23)
-        Me.Button1.TabIndex = 16
-        Me.Button1.Text = "Gib gute Boni (vordefinierte Daten)"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.btnGuteBoni.Location = New System.Drawing.Point(189, 380)
+        Me.btnGuteBoni.Name = "btnGuteBoni"
+        Me.btnGuteBoni.Size = New System.Drawing.Size(189, 23)
+        Me.btnGuteBoni.TabIndex = 16
+        Me.btnGuteBoni.Text = "Gib gute Boni (vordefinierte Daten)"
+        Me.btnGuteBoni.UseVisualStyleBackColor = True
         '
-        'Button2
+        'btnSchlechteBoni
         '
-        Me.Button2.Location = New System.Drawing.Point(384, 380)
-        Me.Button2.Name = "Button2"
-        Me.Button2.Size = New System.Drawing.Size(189, 23)
-        Me.Button2.TabIndex = 17
-        Me.Button2.Text = "Gib schlechte Boni (vordef. Daten)"
-        Me.Button2.UseVisualStyleBackColor = True
+        Me.btnSchlechteBoni.Location = New System.Drawing.Point(384, 380)
+        Me.btnSchlechteBoni.Name = "btnSchlechteBoni"
+        Me.btnSchlechteBoni.Size = New System.Drawing.Size(189, 23)
+        Me.btnSchlechteBoni.TabIndex = 17
+        Me.btnSchlechteBoni.Text = "Gib schlechte Boni (vordef. Daten)"
+        Me.btnSchlechteBoni.UseVisualStyleBackColor = True
         '
         'GroupBox1
         '
@@ -342,14 +342,14 @@ Partial Class frmCreateTransaction
         Me.lblStoreID.TabIndex = 21
         Me.lblStoreID.Text = "StoreID: "
         '
-        'Button3
+        'btnGenIDs
         '
-        Me.Button3.Location = New System.Drawing.Point(109, 380)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(75, 23)
-        Me.Button3.TabIndex = 21
-        Me.Button3.Text = "Gen IDs"
-        Me.Button3.UseVisualStyleBackColor = True
+        Me.btnGenIDs.Location = New System.Drawing.Point(109, 380)
+        Me.btnGenIDs.Name = "btnGenIDs"
+        Me.btnGenIDs.Size = New System.Drawing.Size(75, 23)
+        Me.btnGenIDs.TabIndex = 21
+        Me.btnGenIDs.Text = "Gen IDs"
+        Me.btnGenIDs.UseVisualStyleBackColor = True
         '
         'GroupBox3
         '
@@ -494,9 +494,9 @@ Partial Class frmCreateTransaction
         Me.Controls.Add(Me.GroupBox3)
         Me.Controls.Add(Me.GroupBox2)
         Me.Controls.Add(Me.GroupBox1)
-        Me.Controls.Add(Me.Button3)
-        Me.Controls.Add(Me.Button2)
-        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.btnGenIDs)
+        Me.Controls.Add(Me.btnSchlechteBoni)
+        Me.Controls.Add(Me.btnGuteBoni)
         Me.Name = "frmCreateTransaction"
         Me.Text = "frmCreateTransaction"
         Me.GroupBox1.ResumeLayout(False)
@@ -521,8 +521,8 @@ Partial Class frmCreateTransaction
     Friend WithEvents txt_locale As System.Windows.Forms.TextBox
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents txt_amount As System.Windows.Forms.TextBox
-    Friend WithEvents Button1 As System.Windows.Forms.Button
-    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents btnGuteBoni As System.Windows.Forms.Button
+    Friend WithEvents btnSchlechteBoni As System.Windows.Forms.Button
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents Label9 As System.Windows.Forms.Label
     Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
@@ -543,7 +543,7 @@ Partial Class frmCreateTransaction
     Friend WithEvents txt_Geschlecht As System.Windows.Forms.TextBox
     Friend WithEvents Label16 As System.Windows.Forms.Label
     Friend WithEvents btnAbfrage As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
+    Friend WithEvents btnGenIDs As System.Windows.Forms.Button
     Friend WithEvents lblStoreID As System.Windows.Forms.Label
     Friend WithEvents cb_userType As System.Windows.Forms.ComboBox
     Friend WithEvents txt_company_email As System.Windows.Forms.TextBox

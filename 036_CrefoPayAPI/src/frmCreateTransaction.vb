@@ -21,10 +21,10 @@ Public Class frmCreateTransaction
     End Sub
 
     ''' <summary>
-    ''' Sends fixed sample data. It differs from Button2_Click only in risk class 1, the person data
+    ''' Sends fixed sample data. It differs from btnSchlechteBoni_Click only in risk class 1, the person data
     ''' and userID 10000, and it ignores every text box on the form.
     ''' </summary>
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub btnGuteBoni_Click(sender As Object, e As EventArgs) Handles btnGuteBoni.Click
         ' This applies to the whole process and must be set before the client connects. It
         ' replaces the protocols allowed before rather than adding to them.
         Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
@@ -136,10 +136,10 @@ Public Class frmCreateTransaction
     End Sub
 
     ''' <summary>
-    ''' Same request as Button1_Click, but with risk class 2, another person and userID 123456. The
+    ''' Same request as btnGuteBoni_Click, but with risk class 2, another person and userID 123456. The
     ''' userID must appear both in the MAC source and in the posted list.
     ''' </summary>
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
+    Private Sub btnSchlechteBoni_Click(sender As Object, e As EventArgs) Handles btnSchlechteBoni.Click
         Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls12
 
         Dim generator As New Random()
@@ -233,7 +233,7 @@ Public Class frmCreateTransaction
         End Try
     End Sub
 
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
+    Private Sub btnGenIDs_Click(sender As Object, e As EventArgs) Handles btnGenIDs.Click
         Dim generator As New Random()
         ' Both IDs come from one generator and carry the user type as a suffix, e.g.
         ' "1804289383_PRIVATE". Changing the type afterwards does not update them.
