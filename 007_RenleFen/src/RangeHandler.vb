@@ -232,9 +232,7 @@ Public Class RangeHandler
                             ' lastLineStartIndex. Both end values are inclusive.
                             AddRange(myStart + lastLineStartIndex, m.Index - 1 + lastLineStartIndex, myNStart, reducedString.Length + str.Length - 1)
 
-                            Dim reducedString1 = str
-
-                            reducedString &= reducedString1
+                            reducedString &= str
                             Dim rs2 = originalString.Substring(myStart + lastLineStartIndex, myLength)
                         End If
                     End If
@@ -266,9 +264,9 @@ Public Class RangeHandler
             ' Ende stay valid. The placeholders are stripped at the end, so the input must not
             ' already contain Chr(8).
             For Each d As StringRange In removedRangeList
-                Dim nS As Integer = d.Ende
-                Dim nE As Integer = d.Start
-                For i = nS To nE Step -1
+                Dim nE As Integer = d.Ende
+                Dim nS As Integer = d.Start
+                For i = nE To nS Step -1
                     originalString = originalString.Remove(i, 1)
                     originalString = originalString.Insert(i, specialChar)
                 Next
