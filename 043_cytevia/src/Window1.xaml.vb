@@ -404,19 +404,19 @@ Public Class Window1
 
         If sVideoPfadComputer = "" Then
 
-            Dim defX As String = InputBox("Bitte geben Sie den TeamViewer-Sitzungsvideospfad an", "TeamViewer-Sitzungsvideos Einstellungen")
+            Dim sVideoPfad As String = InputBox("Bitte geben Sie den TeamViewer-Sitzungsvideospfad an", "TeamViewer-Sitzungsvideos Einstellungen")
 
-            If defX <> "" Then
+            If sVideoPfad <> "" Then
 
                 ' A trailing backslash is added because TeamViewerLogEintragerstellen appends the
                 ' file name directly. "D:\Videos" becomes "D:\Videos\".
-                If (defX.Substring(defX.Length - 1) = "\") Then
+                If (sVideoPfad.Substring(sVideoPfad.Length - 1) = "\") Then
                 Else
-                    defX = defX & "\"
+                    sVideoPfad = sVideoPfad & "\"
                 End If
 
-                brinoFen.altatecClass.WriteReg("teamviewer_sitzungsvideospfad", defX) 'In die Registry den Pfad eintragen
-                sVideoPfadComputer = defX
+                brinoFen.altatecClass.WriteReg("teamviewer_sitzungsvideospfad", sVideoPfad) 'In die Registry den Pfad eintragen
+                sVideoPfadComputer = sVideoPfad
 
             Else
                 'Keine Eingabe und kein Pfad?
@@ -425,17 +425,17 @@ Public Class Window1
 
         Else
 
-            Dim defX As String = InputBox("Bitte geben Sie den TeamViewer-Sitzungsvideospfad an", "TeamViewer-Sitzungsvideos Einstellungen", sVideoPfadComputer)
+            Dim sVideoPfad As String = InputBox("Bitte geben Sie den TeamViewer-Sitzungsvideospfad an", "TeamViewer-Sitzungsvideos Einstellungen", sVideoPfadComputer)
 
-            If defX <> "" Then
+            If sVideoPfad <> "" Then
 
-                If (defX.Substring(defX.Length - 1) = "\") Then
+                If (sVideoPfad.Substring(sVideoPfad.Length - 1) = "\") Then
                 Else
-                    defX = defX & "\"
+                    sVideoPfad = sVideoPfad & "\"
                 End If
 
-                brinoFen.altatecClass.WriteReg("teamviewer_sitzungsvideospfad", defX) 'In die Registry den Pfad eintragen
-                sVideoPfadComputer = defX
+                brinoFen.altatecClass.WriteReg("teamviewer_sitzungsvideospfad", sVideoPfad) 'In die Registry den Pfad eintragen
+                sVideoPfadComputer = sVideoPfad
 
 
 
