@@ -19,7 +19,7 @@ Partial Public Class AddressSelectionWindow
     ''' distinct stored values into Criterion10Combo3 as suggestions. A database error is shown in a
     ''' message box, and values read before it stay in the list.
     ''' </summary>
-    Private Sub C10B1_SelectionChanged(sender As System.Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles FieldCombo10.SelectionChanged 'Combobox Dropdown Feldauswahl
+    Private Sub FieldCombo10_SelectionChanged(sender As System.Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles FieldCombo10.SelectionChanged 'Combobox Dropdown Feldauswahl
 
         ' A cleared selection leaves no field to query. The handler stops before touching the
         ' operator, sort or suggestion lists.

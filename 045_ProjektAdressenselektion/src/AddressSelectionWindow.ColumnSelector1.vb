@@ -16,7 +16,7 @@ Partial Public Class AddressSelectionWindow
     ''' of the lists below contains the field, Criterion1Value is not cleared and keeps the
     ''' operators of the field chosen before.
     ''' </summary>
-    Private Sub C1B1_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles ColumnSelector1.SelectionChanged
+    Private Sub ColumnSelector1_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles ColumnSelector1.SelectionChanged
         ' Without a selected field the handler stops here. Sort entries, operators and values then
         ' keep their previous state.
         If ColumnSelector1.SelectedValue = Nothing Then

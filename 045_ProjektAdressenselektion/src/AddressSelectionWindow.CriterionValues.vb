@@ -30,7 +30,7 @@ Partial Public Class AddressSelectionWindow
 #End If
 
     'Bearbeitungsbedingung 1
-    Private Sub C1B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion1Value.SelectionChanged
+    Private Sub Criterion1Value_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion1Value.SelectionChanged
         ' SelectedValue is the selected item itself unless SelectedValuePath is set. The cases
         ' below can only match when that value is one of these plain strings. A ComboBoxItem or
         ' any other object falls through every case.
@@ -112,7 +112,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 2
-    Private Sub C2B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion2Value.SelectionChanged
+    Private Sub Criterion2Value_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion2Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion2Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -167,7 +167,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 3
-    Private Sub C3B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion3Value.SelectionChanged
+    Private Sub Criterion3Value_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion3Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion3Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -222,7 +222,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 4
-    Private Sub C4B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion4Value.SelectionChanged
+    Private Sub Criterion4Value_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion4Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion4Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -277,7 +277,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 5
-    Private Sub C5B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion5Value.SelectionChanged
+    Private Sub Criterion5Value_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion5Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion5Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -332,7 +332,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 6
-    Private Sub C6B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion6Value.SelectionChanged
+    Private Sub Criterion6Value_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion6Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion6Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -387,7 +387,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 7
-    Private Sub C7B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion7Value.SelectionChanged
+    Private Sub Criterion7Value_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion7Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion7Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"
@@ -442,7 +442,7 @@ Partial Public Class AddressSelectionWindow
     End Sub
 
     'Bearbeitungsbedingung 8
-    Private Sub C8B2_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion8Value.SelectionChanged
+    Private Sub Criterion8Value_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles Criterion8Value.SelectionChanged
         Dim Eigenschaft As Object = Criterion8Value.SelectedValue
         Select Case Eigenschaft
             Case "ist gleich"

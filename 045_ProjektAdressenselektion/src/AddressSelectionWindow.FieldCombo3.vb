@@ -11,7 +11,7 @@ Partial Public Class AddressSelectionWindow
     ''' field, loads the field's distinct stored values as choices, and takes the two group fields
     ''' out of the sort choices.
     ''' </summary>
-    Private Sub C3B1_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles FieldCombo3.SelectionChanged
+    Private Sub FieldCombo3_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles FieldCombo3.SelectionChanged
 
         ' Nothing to do without a chosen field. The rest of the method uses the selection as a
         ' column name.

@@ -14,7 +14,7 @@ Partial Public Class AddressSelectionWindow
     ''' Criterion4Value, points Comboeintrag4 at the column to read, takes the group fields out of
     ''' the three sort boxes, and loads that column's distinct stored values into Criterion4Combo3.
     ''' </summary>
-    Private Sub C4B1_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles FieldCombo4.SelectionChanged
+    Private Sub FieldCombo4_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles FieldCombo4.SelectionChanged
 
         ' Nothing happens when no field is selected, so the operator list and the value list keep
         ' their previous contents.

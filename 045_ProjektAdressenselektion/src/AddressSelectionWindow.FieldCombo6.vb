@@ -21,7 +21,7 @@ Imports ADODB.ObjectStateEnum
 Partial Public Class AddressSelectionWindow
     Inherits System.Windows.Window
 
-    Private Sub C6B1_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles FieldCombo6.SelectionChanged
+    Private Sub FieldCombo6_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles FieldCombo6.SelectionChanged
         ' With no selection, nothing changes: Comboeintrag6 and both value lists keep what they
         ' held before.
         If FieldCombo6.SelectedValue = Nothing Then Exit Sub

@@ -11,7 +11,7 @@ Partial Public Class AddressSelectionWindow
     ''' suit the field's type and loads the field's distinct values into Criterion7Combo3. It also
     ''' takes "Adressgruppe 2" and "Adressgruppe 3" out of the sort-field lists.
     ''' </summary>
-    Private Sub C7B1_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles FieldCombo7.SelectionChanged
+    Private Sub FieldCombo7_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles FieldCombo7.SelectionChanged
         ' No field selected leaves both lists as they were. With late binding, Visual Basic also
         ' treats an empty string as equal to Nothing here.
         If FieldCombo7.SelectedValue = Nothing Then Exit Sub

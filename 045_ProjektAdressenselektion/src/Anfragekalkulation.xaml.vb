@@ -12,7 +12,7 @@ Partial Public Class AddressSelectionWindow
     ''' field's type, loads the field's distinct values into Criterion9Combo3, and drops the group
     ''' fields from the sort list.
     ''' </summary>
-    Private Sub C9B1_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles FieldCombo9.SelectionChanged
+    Private Sub FieldCombo9_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles FieldCombo9.SelectionChanged
 
         ' With no field selected the handler does nothing and leaves both lists as they were.
         If FieldCombo9.SelectedValue = Nothing Then

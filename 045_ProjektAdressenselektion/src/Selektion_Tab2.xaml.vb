@@ -14,7 +14,7 @@ Partial Public Class AddressSelectionWindow
     ''' that field's kind, removes "Adressgruppe 2" and "Adressgruppe 3" from the sort choices, and
     ''' loads the field's distinct database values into Criterion2Combo3.
     ''' </summary>
-    Private Sub C2B1_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles FieldCombo2.SelectionChanged
+    Private Sub FieldCombo2_SelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs) Handles FieldCombo2.SelectionChanged
         If FieldCombo2.SelectedValue = Nothing Then
             Exit Sub
         End If

@@ -12,7 +12,7 @@ Partial Public Class AddressSelectionWindow
     ''' loads that field's distinct stored values as value choices, and trims the three sort lists.
     ''' It writes the shared fields Comboeintrag8, Symbol8 and sSQLString.
     ''' </summary>
-    Private Sub C8B1_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles FieldCombo8.SelectionChanged
+    Private Sub FieldCombo8_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles FieldCombo8.SelectionChanged
         ' Returning here leaves the operator list, the value list and the sort lists exactly as
         ' they were.
         If FieldCombo8.SelectedValue = Nothing Then Exit Sub

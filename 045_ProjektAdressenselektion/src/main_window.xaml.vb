@@ -4,7 +4,7 @@ Partial Public Class AddressSelectionWindow
     Inherits System.Windows.Window
 
     'Wenn in der ersten Combobox FieldCombo5 ein Wert ausgewählt wird, erscheinen zuerst die vorhandenen Vergleichsarten (zum Beispiel Like zum Vergleichen mit Text oder Datum), dann die Inhalte von Criterion5Combo3
-    Private Sub C5B1_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles FieldCombo5.SelectionChanged
+    Private Sub FieldCombo5_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles FieldCombo5.SelectionChanged
         ' Fills the comparison list Criterion5Value for the chosen field, reloads that field's
         ' existing values into Criterion5Combo3 and removes the group entries from the sort lists.
         ' With nothing selected, both lists stay as they were. The late-bound = also treats an
