@@ -186,8 +186,8 @@ Partial Public Class MainWindow
             .End = neuerEndZeitpunkt,
             .Subject = ""
         }
-        Dim pateischeiß As New TerminAnlegenFenster(Me, newAltatecTermin, userCBItems, _gruppe, "NEU")
-        pateischeiß.ShowDialog()
+        Dim terminAnlegen As New TerminAnlegenFenster(Me, newAltatecTermin, userCBItems, _gruppe, "NEU")
+        terminAnlegen.ShowDialog()
         hasSelectionChanged = False
         update(False)
         isReturnSuppressed = False

@@ -137,7 +137,7 @@ Partial Public Class MainWindow
 #Region "Telerik RadCalendar  Eigenschaften"
 
 #Region "Eventhandler zum Kalender"
-    Private Sub Velvovan_MouseUp(sender As Object, e As MouseButtonEventArgs) Handles Karl.MouseUp
+    Private Sub Karl_MouseUp(sender As Object, e As MouseButtonEventArgs) Handles Karl.MouseUp
 
         ' The schedule moves to the chosen date before the connection check, so navigation still
         ' works without a connection; reloading data needs one.
@@ -287,7 +287,7 @@ Partial Public Class MainWindow
 
 #Region "Darstellung eines Termin im ScheduleView"
 
-    Private Sub Velvovan_IsStylusCaptureWithinChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles Karl.IsStylusCaptureWithinChanged
+    Private Sub Karl_IsStylusCaptureWithinChanged(sender As Object, e As DependencyPropertyChangedEventArgs) Handles Karl.IsStylusCaptureWithinChanged
 
     End Sub
 

@@ -649,13 +649,13 @@ Public Class TermineModel
                 'ansprechpartnerNummer zuweisen
                 brinoFen.altatecSET_TP.Instance.laspNummer = terminP.AnsprechpartnerNummer
             End If
-            Dim omsr As String = "-"
+            Dim ausgefuehrtesSql As String = "-"
             Try
                 Dim str As String = brinoFen.altatecSET_TP.Instance.RunSaveTP
                 ' The statement text is read after RunSaveTP so the protocol records what was
                 ' executed.
-                omsr = brinoFen.altatecSET_TP.Instance.sqlString
-                SchreibeProtokoll(terminP, omsr & If(Not String.IsNullOrEmpty(str), vbNewLine & str, ""))
+                ausgefuehrtesSql = brinoFen.altatecSET_TP.Instance.sqlString
+                SchreibeProtokoll(terminP, ausgefuehrtesSql & If(Not String.IsNullOrEmpty(str), vbNewLine & str, ""))
                 'Benachrichtigung an Anwender senden:
                 SendeBenachrichtigung(terminP)
                 Return str
