@@ -136,7 +136,7 @@ Partial Public Class Window1
             Do Until rs1.EOF
 
                 'Combobox mit Datenbankdaten füllen
-                MainWindow.lstGruppen.Add(New Test1Class(rs1.Fields("Gruppenname").Value.ToString))
+                MainWindow.lstGruppen.Add(New GruppenEintrag(rs1.Fields("Gruppenname").Value.ToString))
 
                 rs1.MoveNext()
             Loop

@@ -13,7 +13,7 @@ Partial Public Class MainWindow
     ''' <summary>
     ''' Shared, so every instance of this window works on the same group list.
     ''' </summary>
-    Public Shared lstGruppen As New ObservableCollection(Of Test1Class)
+    Public Shared lstGruppen As New ObservableCollection(Of GruppenEintrag)
 
     ''' <summary>
     ''' Name of the group shown in the form, taken from the selected item's ToString. Lesen reads
@@ -54,7 +54,7 @@ Partial Public Class MainWindow
 
             While rsread.EOF = False
 
-                lstGruppen.Add(New Test1Class(rsread.Fields("Gruppenname").Value.ToString))
+                lstGruppen.Add(New GruppenEintrag(rsread.Fields("Gruppenname").Value.ToString))
                 rsread.MoveNext()
             End While
             rsread.Close()

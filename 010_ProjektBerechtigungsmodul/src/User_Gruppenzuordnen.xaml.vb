@@ -12,7 +12,7 @@ Public Class Window2
 	''' <summary>
 	''' Shared by all Window2 instances. It is bound to lbUser and searched by txtsuche_TextChanged.
 	''' </summary>
-	Public Shared lstUser As New ObservableCollection(Of Test2Class)
+	Public Shared lstUser As New ObservableCollection(Of UserEintrag)
 	Dim query As String = ""
 	Public Sub New()
 		' Dieser Aufruf ist für den Designer erforderlich.
@@ -42,7 +42,7 @@ Public Class Window2
 			rs.CursorLocation = ADODB.CursorLocationEnum.adUseClient
 			rs.Open(query, cn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 			While Not rs.EOF
-				lstUser.Add(New Test2Class(rs("Username").Value.ToString()))
+				lstUser.Add(New UserEintrag(rs("Username").Value.ToString()))
 				rs.MoveNext()
 			End While
 			rs.Close()

@@ -38,8 +38,8 @@ Public Class GruppenrechteTests
 
             Dim w = CType(FormatterServices.GetUninitializedObject(GetType(Window2)), Window2)
             Dim liste As New ListBox
-            liste.SelectedItems.Add(New Test2Class(benutzer(0)))
-            liste.SelectedItems.Add(New Test2Class(benutzer(1)))
+            liste.SelectedItems.Add(New UserEintrag(benutzer(0)))
+            liste.SelectedItems.Add(New UserEintrag(benutzer(1)))
             Feld(w, "lbUser", liste)
             Feld(w, "txtGruppenAnz", New TextBox With {.Text = tag})
             Feld(w, "cmdFertig", New Button With {.IsEnabled = False})

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Holds one group name. ToString returns it, so lists show the name directly.
 ''' </summary>
-Public Class Test1Class
+Public Class GruppenEintrag
     Private m_Gruppen As String
 
     Public Property Gruppen() As String

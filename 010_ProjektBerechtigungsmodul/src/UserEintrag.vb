@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Holds one user name. ToString supplies the display text in lists.
 ''' </summary>
-Public Class Test2Class
+Public Class UserEintrag
     Private m_Username As String
     Public Property Username() As String
         Get
