@@ -3,7 +3,7 @@ Imports brinoFen
 Imports System.Windows
 Imports System.Windows.Controls
 
-Partial Public Class Window1
+Partial Public Class GruppenBearbeitenFenster
 
     ''' <summary>
     ''' Shared by the delete handler and ComboBoxLoad; each reload overwrites it with the select

@@ -31,7 +31,7 @@ Partial Public Class MainWindow
     Public Shared abfragen As String = ""
 
 
-    Dim zuordnen As New Window2
+    Dim zuordnen As New UserGruppenZuordnenFenster
 
 
     Private Sub Berechtigungsmodul_Loaded(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles Berechtigungsmodul.Loaded
@@ -182,7 +182,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub cmdneu_Click(ByVal sender As Object, ByVal e As System.Windows.RoutedEventArgs) Handles cmdneu.Click
-        Dim window1 As New Projekt_Berechtigungsmodul.Window1
+        Dim window1 As New Projekt_Berechtigungsmodul.GruppenBearbeitenFenster
         window1.Show()
         ' Hide keeps this window and its form state alive. Closing is not raised, so Beenden does
         ' not run.
@@ -334,9 +334,9 @@ Partial Public Class MainWindow
     End Sub
 
     Public Sub Weiter()
-        Dim win2 As New Projekt_Berechtigungsmodul.Window2
+        Dim win2 As New Projekt_Berechtigungsmodul.UserGruppenZuordnenFenster
         win2.Show()
-        ' A new Window2 is created on each call, and this window is only hidden.
+        ' A new UserGruppenZuordnenFenster is created on each call, and this window is only hidden.
         Me.Hide()
     End Sub
 

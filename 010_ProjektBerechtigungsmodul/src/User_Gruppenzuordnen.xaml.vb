@@ -8,9 +8,9 @@ Imports brinoFen.altatecClass
 ''' Copies the rights of one group onto the users selected in lbUser. The window's Closing event is
 ''' bound to Beenden, so closing it ends the whole program.
 ''' </summary>
-Public Class Window2
+Partial Public Class UserGruppenZuordnenFenster
 	''' <summary>
-	''' Shared by all Window2 instances. It is bound to lbUser and searched by txtsuche_TextChanged.
+	''' Shared by all UserGruppenZuordnenFenster instances. It is bound to lbUser and searched by txtsuche_TextChanged.
 	''' </summary>
 	Public Shared lstUser As New ObservableCollection(Of UserEintrag)
 	Dim query As String = ""

@@ -6,7 +6,7 @@ Imports brinoFen
 Imports Projekt_Berechtigungsmodul
 
 ''' <summary>
-''' "Speichern" in the window that assigns users to a group (Window2.cmdSpeichern_Click): the rights of the
+''' "Speichern" in the window that assigns users to a group (UserGruppenZuordnenFenster.cmdSpeichern_Click): the rights of the
 ''' group in s_gruppen_berechtigungen are copied onto each chosen user in s_user and s_userzusatz. The test
 ''' starts behind the password mask. The window is not built (Mono has no WPF): its controls are set as the
 ''' user leaves them; the confirmation takes its default answer (Yes).
@@ -21,7 +21,7 @@ Public Class GruppenrechteTests
     End Sub
 
     Private Shared Sub Feld(ByVal w As Object, ByVal name As String, ByVal wert As Object)
-        GetType(Window2).GetField("_" & name, Alle).SetValue(w, wert)
+        GetType(UserGruppenZuordnenFenster).GetField("_" & name, Alle).SetValue(w, wert)
     End Sub
 
     <Fact>
@@ -36,14 +36,14 @@ Public Class GruppenrechteTests
                 Sql("INSERT INTO s_userzusatz (Nummer, BestellungenFreigebenJN, Mandanten) SELECT Nummer, 0, 'alt' FROM s_user WHERE Username = @p0", b)
             Next
 
-            Dim w = CType(FormatterServices.GetUninitializedObject(GetType(Window2)), Window2)
+            Dim w = CType(FormatterServices.GetUninitializedObject(GetType(UserGruppenZuordnenFenster)), UserGruppenZuordnenFenster)
             Dim liste As New ListBox
             liste.SelectedItems.Add(New UserEintrag(benutzer(0)))
             liste.SelectedItems.Add(New UserEintrag(benutzer(1)))
             Feld(w, "lbUser", liste)
             Feld(w, "txtGruppenAnz", New TextBox With {.Text = tag})
             Feld(w, "cmdFertig", New Button With {.IsEnabled = False})
-            GetType(Window2).GetMethod("cmdSpeichern_Click", Alle).Invoke(w, {Nothing, Nothing})
+            GetType(UserGruppenZuordnenFenster).GetMethod("cmdSpeichern_Click", Alle).Invoke(w, {Nothing, Nothing})
 
             Const Spalten As String = "u.SicherheitsStufe, u.SSicherheitsstufe, u.FaxEingangJN, u.cp30JN, u.AuftragEditJN, u.Recht1, u.Recht30, u.Recht41, z.BestellungenFreigebenJN, z.Mandanten"
             For Each b In benutzer.Take(2)
@@ -51,7 +51,7 @@ Public Class GruppenrechteTests
             Next
             ' The user not chosen keeps his rights.
             Assert.Equal({"1", "", "0", "", "0", "0", "0", "-1", "0", "alt"}, Zeile(Spalten, benutzer(2)))
-            Assert.True(CType(GetType(Window2).GetField("_cmdFertig", Alle).GetValue(w), Button).IsEnabled)
+            Assert.True(CType(GetType(UserGruppenZuordnenFenster).GetField("_cmdFertig", Alle).GetValue(w), Button).IsEnabled)
         Finally
             Sql("DELETE z FROM s_userzusatz z JOIN s_user u ON u.Nummer = z.Nummer WHERE u.Username LIKE @p0", tag & "_")
             Sql("DELETE FROM s_user WHERE Username LIKE @p0", tag & "_")
