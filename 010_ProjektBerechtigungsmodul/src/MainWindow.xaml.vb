@@ -20,7 +20,7 @@ Partial Public Class MainWindow
     ''' and Speichern writes the row whose Gruppenname matches it; it is passed through SqlText
     ''' first.
     ''' </summary>
-    Public Shared meineVariable As String = ""
+    Public Shared gewaehlteGruppe As String = ""
     Public Shared Result As String = ""
     ''' <summary>
     ''' Follows cb1. It becomes "2" whenever a handler has just checked cb1 and "1" whenever one has
@@ -222,7 +222,7 @@ Partial Public Class MainWindow
         Dim check As String = ""
 
         Try
-            ' This checks the list box, not meineVariable. After a search that dropped the
+            ' This checks the list box, not gewaehlteGruppe. After a search that dropped the
             ' selection, saving is refused although the form still shows the last loaded group.
             If lbGruppenname.SelectedItem Is Nothing Then
 
@@ -350,9 +350,9 @@ Partial Public Class MainWindow
 
     Private Sub lbGruppenname_SelectionChanged(sender As Object, e As SelectionChangedEventArgs) Handles lbGruppenname.SelectionChanged
         If lbGruppenname.SelectedItem IsNot Nothing Then
-            meineVariable = lbGruppenname.SelectedItem.ToString
+            gewaehlteGruppe = lbGruppenname.SelectedItem.ToString
         End If
-        ' Runs even when nothing is selected. It then reloads whatever group meineVariable still
+        ' Runs even when nothing is selected. It then reloads whatever group gewaehlteGruppe still
         ' holds, or fails in Lesen if none was ever chosen.
         Lesen()
     End Sub
@@ -379,7 +379,7 @@ Partial Public Class MainWindow
 
         ' Replacing ItemsSource detaches the list box from lstGruppen, so later Adds to lstGruppen
         ' don't appear until the filter runs again. If the selection is lost,
-        ' lbGruppenname_SelectionChanged keeps the previous meineVariable and reloads that group
+        ' lbGruppenname_SelectionChanged keeps the previous gewaehlteGruppe and reloads that group
         ' through Lesen.
         lbGruppenname.ItemsSource = test
     End Sub
@@ -396,7 +396,7 @@ Partial Public Class MainWindow
     Public Sub Lesen()
 
 
-        ' Fills the whole form from the row of the group in meineVariable. Setting the checkboxes
+        ' Fills the whole form from the row of the group in gewaehlteGruppe. Setting the checkboxes
         ' runs their Checked and Unchecked handlers as well.
         Dim rsread As New ADODB.Recordset
         Dim conread As New ADODB.Connection
@@ -420,7 +420,7 @@ Partial Public Class MainWindow
             query += "s_gruppen_berechtigungen.KreditwJN, s_gruppen_berechtigungen.ASPBildJN,s_gruppen_berechtigungen.ArtNoAendernJN, s_gruppen_berechtigungen.VerkaufmitarbeiterJN,  s_gruppen_berechtigungen.SeriennummernEditJN, "
             query += "s_gruppen_berechtigungen.CrystalExportJN, s_gruppen_berechtigungen.ZVJN, s_gruppen_berechtigungen.AussendienstJN, s_gruppen_berechtigungen.KernzeitIgnorierenJN, s_gruppen_berechtigungen.PersZeitErfAdmin,"
             query += "s_gruppen_berechtigungen.AnwenderInaktiv, s_gruppen_berechtigungen.LoeschenMoeglich, s_gruppen_berechtigungen.AdressenEditieren, s_gruppen_berechtigungen.NewsJN, s_gruppen_berechtigungen.FaxAusgangJN, "
-            query += "s_gruppen_berechtigungen.FaxEingangJN FROM s_gruppen_berechtigungen WHERE Gruppenname='" & SqlText(meineVariable) & "' "
+            query += "s_gruppen_berechtigungen.FaxEingangJN FROM s_gruppen_berechtigungen WHERE Gruppenname='" & SqlText(gewaehlteGruppe) & "' "
 
 
             conread.Open(altatecClass.mySQL_ConnString)
@@ -824,12 +824,12 @@ Partial Public Class MainWindow
         Dim conread As New ADODB.Connection
 
 
-        ' Writes every field of the form to the row of meineVariable, one UPDATE per column.
+        ' Writes every field of the form to the row of gewaehlteGruppe, one UPDATE per column.
         ' Reused for every statement below.
         Dim meinquery As String = ""
 
         REM Gruppenname für die SQL-Anweisungen maskieren
-        Dim meineVariable As String = SqlText(MainWindow.meineVariable)
+        Dim gewaehlteGruppe As String = SqlText(MainWindow.gewaehlteGruppe)
 
 
         Try
@@ -838,7 +838,7 @@ Partial Public Class MainWindow
             ' A level is written only when an item of the list is selected. Text typed into the
             ' editable box without matching an item is not saved, and the column keeps its value.
             If cbBStufeS.SelectedItem IsNot Nothing Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET SSicherheitsstufe='" & cbBStufeS.SelectedItem.ToString & "' WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET SSicherheitsstufe='" & cbBStufeS.SelectedItem.ToString & "' WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 ' A non-blank return of SQLExecute is treated as an error text and shown. A blank
                 ' one counts as success.
                 Dim SQLSS As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
@@ -849,7 +849,7 @@ Partial Public Class MainWindow
 
 
             If cbBerStufe.SelectedItem IsNot Nothing Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET SicherheitsStufe='" & cbBerStufe.SelectedItem.ToString & "' WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET SicherheitsStufe='" & cbBerStufe.SelectedItem.ToString & "' WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLSt As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLSt.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLSt)
@@ -860,7 +860,7 @@ Partial Public Class MainWindow
             ' A WPF TextBox gives an empty string, not Nothing, when blank. So this update runs on
             ' every save and writes an empty Mandanten for an empty box.
             If txtMandant.Text IsNot Nothing Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Mandanten='" & SqlText(txtMandant.Text) & "' WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Mandanten='" & SqlText(txtMandant.Text) & "' WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLMAN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLMAN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLMAN)
@@ -872,13 +872,13 @@ Partial Public Class MainWindow
             ' both back. Each UPDATE runs on its own. A failing one shows its message and the
             ' following ones still run, so a row can end up partly written.
             If cb2.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET UrlaubAdmin=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET UrlaubAdmin=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLua As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLua.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLua)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET UrlaubAdmin=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET UrlaubAdmin=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLuba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLuba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLuba)
@@ -887,13 +887,13 @@ Partial Public Class MainWindow
 
 
             If cb3.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht9=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht9=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr9 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr9.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr9)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht9=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht9=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr9ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr9ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr9ba)
@@ -902,13 +902,13 @@ Partial Public Class MainWindow
 
 
             If cb4.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht30=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht30=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr30 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr30.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr30)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht30=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht30=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr30ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr30ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr30ba)
@@ -917,13 +917,13 @@ Partial Public Class MainWindow
 
 
             If cb5.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht16=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht16=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr16 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr16.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr16)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht16=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht16=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr16ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr16ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr16ba)
@@ -932,13 +932,13 @@ Partial Public Class MainWindow
 
 
             If cb6.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht20=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht20=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr20 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr20.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr20)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht20=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht20=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr20ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr20ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr20ba)
@@ -947,13 +947,13 @@ Partial Public Class MainWindow
 
 
             If cb7.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht25=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht25=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr25 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr25.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr25)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht25=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht25=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr25ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr25ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr25ba)
@@ -962,13 +962,13 @@ Partial Public Class MainWindow
 
 
             If cb8.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht24=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht24=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr24 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr24.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr24)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht24=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht24=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr24ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr24ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr24ba)
@@ -977,13 +977,13 @@ Partial Public Class MainWindow
 
 
             If cb9.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht1=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht1=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr1 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr1.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr1)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht1=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht1=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr1ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr1ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr1ba)
@@ -992,13 +992,13 @@ Partial Public Class MainWindow
 
 
             If cb10.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET AdressenEditieren=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET AdressenEditieren=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLAE As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLAE.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLAE)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET AdressenEditieren=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET AdressenEditieren=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLAEb As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLAEb.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLAEb)
@@ -1007,13 +1007,13 @@ Partial Public Class MainWindow
 
 
             If cb11.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht5=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht5=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr5 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr5.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr5)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht5=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht5=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr5b As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr5b.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr5b)
@@ -1022,13 +1022,13 @@ Partial Public Class MainWindow
 
 
             If cb12.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht22=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht22=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr22 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr22.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr22)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht22=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht22=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr22ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr22ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr22ba)
@@ -1037,13 +1037,13 @@ Partial Public Class MainWindow
 
 
             If cb13.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht31=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht31=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr31 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr31.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr31)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht31=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht31=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr31ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr31ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr31ba)
@@ -1052,13 +1052,13 @@ Partial Public Class MainWindow
 
 
             If cb14.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAdressenJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAdressenJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLRNVAJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLRNVAJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLRNVAJN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAdressenJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAdressenJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLRNVAJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLRNVAJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLRNVAJNa)
@@ -1067,13 +1067,13 @@ Partial Public Class MainWindow
 
 
             If cb15.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht18=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht18=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr18 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr18.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr18)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht18=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht18=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr18a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr18a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr18a)
@@ -1082,13 +1082,13 @@ Partial Public Class MainWindow
 
 
             If cb16.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAuftragJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAuftragJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLRNVAudJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLRNVAudJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLRNVAudJN).ToString
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAuftragJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAuftragJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLRNVAudJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLRNVAudJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLRNVAudJNa)
@@ -1097,13 +1097,13 @@ Partial Public Class MainWindow
 
 
             If cb17.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET ArtikelstammReadOnly=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET ArtikelstammReadOnly=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLASRO As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLASRO.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLASRO)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET ArtikelstammReadOnly=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET ArtikelstammReadOnly=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLASROa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLASROa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLASROa)
@@ -1112,13 +1112,13 @@ Partial Public Class MainWindow
 
 
             If cb18.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht21=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht21=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr21 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr21.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr21)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht21=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht21=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr21ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr21ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr21ba)
@@ -1127,13 +1127,13 @@ Partial Public Class MainWindow
 
 
             If cb19.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET ArtNoAendernJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET ArtNoAendernJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLARAJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLARAJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLARAJN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET ArtNoAendernJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET ArtNoAendernJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLARAJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLARAJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLARAJNa)
@@ -1142,13 +1142,13 @@ Partial Public Class MainWindow
 
 
             If cb20.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET NewsJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET NewsJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLNjN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLNjN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLNjN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET NewsJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET NewsJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLNjNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLNjNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLNjNa)
@@ -1157,13 +1157,13 @@ Partial Public Class MainWindow
 
 
             If cb21.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET CrystalExportJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET CrystalExportJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLCEJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLCEJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLCEJN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET CrystalExportJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET CrystalExportJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLCEJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLCEJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLCEJNa)
@@ -1172,13 +1172,13 @@ Partial Public Class MainWindow
 
 
             If cb22.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht32=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht32=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr32 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr32.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr32)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht32=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht32=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr32ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr32ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr32ba)
@@ -1187,13 +1187,13 @@ Partial Public Class MainWindow
 
 
             If cb23.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET AnwenderInaktiv=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET AnwenderInaktiv=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLAI As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLAI.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLAI)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET AnwenderInaktiv=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET AnwenderInaktiv=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLAIa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLAIa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLAIa)
@@ -1202,13 +1202,13 @@ Partial Public Class MainWindow
 
 
             If cb24.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglich=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglich=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLlm As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLlm.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLlm)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglich=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglich=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLlma As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLlma.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLlma)
@@ -1217,13 +1217,13 @@ Partial Public Class MainWindow
 
 
             If cb25.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglichAdr=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglichAdr=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLlma As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLlma.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLlma)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglichAdr=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglichAdr=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLlmaa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLlmaa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLlmaa)
@@ -1232,13 +1232,13 @@ Partial Public Class MainWindow
 
 
             If cb26.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglichASP=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglichASP=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLrlma As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLrlma.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLrlma)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglichASP=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET LoeschenMoeglichASP=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLrlmaa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLrlmaa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLrlmaa)
@@ -1247,13 +1247,13 @@ Partial Public Class MainWindow
 
 
             If cb27.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET AuftragEditJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET AuftragEditJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLafER As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLafER.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLafER)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET AuftragEditJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET AuftragEditJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLafERa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLafERa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLafERa)
@@ -1262,13 +1262,13 @@ Partial Public Class MainWindow
 
 
             If cb28.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET AuftragViewJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET AuftragViewJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLav As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLav.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLav)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET AuftragViewJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET AuftragViewJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLava As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLava.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLava)
@@ -1277,13 +1277,13 @@ Partial Public Class MainWindow
 
 
             If cb29.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht6=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht6=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr6 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr6.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr6)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht6=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht6=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr6a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr6a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr6a)
@@ -1292,13 +1292,13 @@ Partial Public Class MainWindow
 
 
             If cb30.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht8=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht8=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr8 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr8.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr8)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht8=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht8=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr8a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr8a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr8a)
@@ -1307,13 +1307,13 @@ Partial Public Class MainWindow
 
 
             If cb31.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht12=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht12=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr12 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr12.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr12)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht12=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht12=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr12a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr12a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr12a)
@@ -1322,13 +1322,13 @@ Partial Public Class MainWindow
 
 
             If cb32.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht10=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht10=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr10 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr10.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr10)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht10=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht10=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr10a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr10a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr10a)
@@ -1337,13 +1337,13 @@ Partial Public Class MainWindow
 
 
             If cb33.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht3=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht3=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr3 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr3.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr3)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht3=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht3=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr3a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr3a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr3a)
@@ -1352,13 +1352,13 @@ Partial Public Class MainWindow
 
 
             If cb34.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht4=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht4=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr4 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr4.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr4)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht4=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht4=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr4a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr4a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr4a)
@@ -1367,13 +1367,13 @@ Partial Public Class MainWindow
 
 
             If cb35.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht13=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht13=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr13 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr13.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr13)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht13=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht13=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr13a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr13a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr13a)
@@ -1382,13 +1382,13 @@ Partial Public Class MainWindow
 
 
             If cb36.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht26=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht26=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr26 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr26.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr26)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht26=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht26=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr26a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr26a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr26a)
@@ -1397,13 +1397,13 @@ Partial Public Class MainWindow
 
 
             If cb37.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht23=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht23=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr23 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr23.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr23)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht23=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht23=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr23ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr23ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr23ba)
@@ -1412,13 +1412,13 @@ Partial Public Class MainWindow
 
 
             If cb38.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht35=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht35=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr35 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr35.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr35)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht35=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht35=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr35ba As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr35ba.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr35ba)
@@ -1427,13 +1427,13 @@ Partial Public Class MainWindow
 
 
             If cb39.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAngebotJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAngebotJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLNVAngeJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLNVAngeJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLNVAngeJN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAngebotJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET NurVtrAngebotJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLNVAngeJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLNVAngeJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLNVAngeJNa)
@@ -1442,13 +1442,13 @@ Partial Public Class MainWindow
 
 
             If cb40.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht39=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht39=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr39 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr39.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr39)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht39=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht39=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr39a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr39a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr39a)
@@ -1457,13 +1457,13 @@ Partial Public Class MainWindow
 
 
             If cb41.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET KreditwJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET KreditwJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLkwJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLkwJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLkwJN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET KreditwJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET KreditwJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLkwJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLkwJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLkwJNa)
@@ -1472,13 +1472,13 @@ Partial Public Class MainWindow
 
 
             If cb42.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET ZVJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET ZVJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLZvJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLZvJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLZvJN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET ZVJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET ZVJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLZvJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLZvJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLZvJNa)
@@ -1487,13 +1487,13 @@ Partial Public Class MainWindow
 
 
             If cb44.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET PersZeitErfAdmin=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET PersZeitErfAdmin=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLpzea As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLpzea.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLpzea)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET PersZeitErfAdmin=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET PersZeitErfAdmin=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLpzeaa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLpzeaa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLpzeaa)
@@ -1502,13 +1502,13 @@ Partial Public Class MainWindow
 
 
             If cb46.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht17=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht17=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLR17 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLR17.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLR17)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht17=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht17=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLR17a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLR17a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLR17a)
@@ -1517,13 +1517,13 @@ Partial Public Class MainWindow
 
 
             If cb47.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET BestellungenFreigebenJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET BestellungenFreigebenJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLbfJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLbfJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLbfJN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET BestellungenFreigebenJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET BestellungenFreigebenJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLbfJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLbfJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLbfJNa)
@@ -1532,13 +1532,13 @@ Partial Public Class MainWindow
 
 
             If cb48.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET FaxEingangJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET FaxEingangJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLfeJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLfeJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLfeJN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET FaxEingangJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET FaxEingangJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLfeJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLfeJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLfeJNa)
@@ -1547,13 +1547,13 @@ Partial Public Class MainWindow
 
 
             If cb49.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET FaxAusgangJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET FaxAusgangJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLfaJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLfaJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLfaJN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET FaxAusgangJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET FaxAusgangJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLfaJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLfaJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLfaJNa)
@@ -1562,13 +1562,13 @@ Partial Public Class MainWindow
 
 
             If cb50.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET SeriennummernEditJN=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET SeriennummernEditJN=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLSNEJN As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLSNEJN.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLSNEJN)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET SeriennummernEditJN=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET SeriennummernEditJN=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLSNEJNa As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLSNEJNa.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLSNEJNa)
@@ -1577,13 +1577,13 @@ Partial Public Class MainWindow
 
 
             If cb51.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht34=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht34=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr34 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr34.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr34)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht34=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht34=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr34a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr34a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr34a)
@@ -1592,13 +1592,13 @@ Partial Public Class MainWindow
 
 
             If cb52.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht41=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht41=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLR41 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLR41.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLR41)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht41 =0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht41 =0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLR41a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLR41a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLR41a)
@@ -1607,13 +1607,13 @@ Partial Public Class MainWindow
 
 
             If cb53.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht36=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht36=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr36 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr36.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr36)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht36=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht36=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr36a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr36a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr36a)
@@ -1622,13 +1622,13 @@ Partial Public Class MainWindow
 
 
             If cb57.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht37=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht37=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr37 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr37.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr37)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht37=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht37=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr37a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr37a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr37a)
@@ -1637,13 +1637,13 @@ Partial Public Class MainWindow
 
 
             If cb58.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht38=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht38=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr38 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr38.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr38)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht38=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht38=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr38a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr38a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr38a)
@@ -1652,13 +1652,13 @@ Partial Public Class MainWindow
 
 
             If cbAnw_d.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht11=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht11=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr11 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr11.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr11)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht11=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht11=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr11a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr11a.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr11a)
@@ -1669,13 +1669,13 @@ Partial Public Class MainWindow
             ' cbvoll is stored as Recht2. cbConfig has no column of its own: it is kept only
             ' through Recht7 (via check) and shows again on load because cb1's handlers check it.
             If cbvoll.IsChecked = True Then
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht2=-1 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht2=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr2 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr2.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr2)
                 End If
             Else
-                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht2=0 WHERE Gruppenname='" & meineVariable & "' "
+                meinquery = "UPDATE s_gruppen_berechtigungen SET Recht2=0 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                 Dim SQLr2l As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                 If SQLr2l.Trim <> "" Then
                     MessageBox.Show("Fehler:" & SQLr2l)
@@ -1689,14 +1689,14 @@ Partial Public Class MainWindow
             Select Case check
 
                 Case "1"
-                    meinquery = "UPDATE s_gruppen_berechtigungen SET Recht7=0 WHERE Gruppenname='" & meineVariable & "';"
+                    meinquery = "UPDATE s_gruppen_berechtigungen SET Recht7=0 WHERE Gruppenname='" & gewaehlteGruppe & "';"
                     Dim SQLr7 As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                     If SQLr7.Trim <> "" Then
                         MessageBox.Show("Fehler:" & SQLr7)
                     End If
 
                 Case "2"
-                    meinquery = "UPDATE s_gruppen_berechtigungen SET Recht7=-1 WHERE Gruppenname='" & meineVariable & "' "
+                    meinquery = "UPDATE s_gruppen_berechtigungen SET Recht7=-1 WHERE Gruppenname='" & gewaehlteGruppe & "' "
                     Dim SQLr7a As String = brinoFen.altatecClass.SQLExecute(meinquery, "", False)
                     If SQLr7a.Trim <> "" Then
                         MessageBox.Show("Fehler:" & SQLr7a)

@@ -68,7 +68,7 @@ Partial Public Class UserGruppenZuordnenFenster
 	Private Sub lbGruppen_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles lbGruppen.Loaded
 		' Preselects the group passed on from MainWindow. A non-empty value unlocks lbUser through
 		' txtGruppenAnz_TextChanged.
-		txtGruppenAnz.Text = MainWindow.meineVariable
+		txtGruppenAnz.Text = MainWindow.gewaehlteGruppe
 	End Sub
 	Private Sub txtGruppenAnz_Loaded(ByVal sender As Object, ByVal e As RoutedEventArgs) Handles txtGruppenAnz.Loaded
 		' Binds the same list as lbUser_Loaded, so lbGruppen shows MainWindow.lstGruppen whichever
