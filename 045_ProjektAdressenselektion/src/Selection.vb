@@ -81,12 +81,12 @@ Public Class Selection
                     'A2-Gruppe erstellen
                     A2 = "CREATE TEMPORARY TABLE IF Not EXISTS A2 AS (Select KdnGruppenzuordnung.Gruppe As Adressengruppe2, " & Zusatz & "From adressen JOIN KdnGruppenzuordnung On Adressen.ALTATECNummer =kdnGruppenzuordnung.ALTATECNummer); "
                     A2.Trim()
-                    Adrag2.Open(A2, myConn, 2, 3)
+                    Adrag2.Open(A2, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                     'A3-Gruppe erstellen
                     A3 = "CREATE TEMPORARY TABLE IF Not EXISTS A3 AS (Select aspgruppenzuordnung.Gruppe AS Adressengruppe3 From adressen Join ansprechpartner On adressen.ALTATECNummer = ansprechpartner.ALTATECNummer Join aspgruppenzuordnung On ansprechpartner.Zähler = aspgruppenzuordnung.ASPNummer); "
                     A3.Trim()
-                    Adrag2.Open(A3, myConn, 2, 3)
+                    Adrag2.Open(A3, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                 Case Speicherstring.Contains("A3") And Speicherstring.Contains("Artikelnummer") And Speicherstring.Contains("A2") = False
                     'A3 wählen
@@ -105,12 +105,12 @@ Public Class Selection
                     'A3-Gruppe erstellen
                     A3 = "CREATE TEMPORARY TABLE IF Not EXISTS A3 AS (Select aspgruppenzuordnung.Gruppe AS Adressengruppe3, " & Zusatz & "From adressen Join ansprechpartner On adressen.ALTATECNummer = ansprechpartner.ALTATECNummer Join aspgruppenzuordnung On ansprechpartner.Zähler = aspgruppenzuordnung.ASPNummer); "
                     A3.Trim()
-                    Adrag2.Open(A3, myConn, 2, 3)
+                    Adrag2.Open(A3, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                     'Artikelnummer-Tabelle erstellen
                     Artikel = "CREATE TEMPORARY TABLE IF Not EXISTS Artikelnummer AS (SELECT DISTINCT artikel.ArtikelNummerKunde AS ArtikelNR FROM adressen Join auftrag0 ON adressen.ALTATECNummer = auftrag0.ALTATECNummer Join auftragpos0 ON auftrag0.Nummer = auftragpos0.Nummer Join artikel ON auftragpos0.Nummer = artikel.Nummer); "
                     Artikel.Trim()
-                    Adrag2.Open(Artikel, myConn, 2, 3)
+                    Adrag2.Open(Artikel, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                 Case Speicherstring.Contains("A2") And Speicherstring.Contains("Artikelnummer") And Speicherstring.Contains("A3") = False
                     Select Case Speicherstring
@@ -129,11 +129,11 @@ Public Class Selection
                     'Artikelnummer-Tabelle erstellen
                     Artikel = "CREATE TEMPORARY TABLE IF Not EXISTS Artikelnummer AS (SELECT DISTINCT artikel.ArtikelNummerKunde AS ArtikelNR, " & Zusatz & "FROM adressen Join auftrag0 ON adressen.ALTATECNummer = auftrag0.ALTATECNummer Join auftragpos0 ON auftrag0.Nummer = auftragpos0.Nummer Join artikel ON auftragpos0.Nummer = artikel.Nummer); "
                     Artikel.Trim()
-                    Adrag2.Open(Artikel, myConn, 2, 3)
+                    Adrag2.Open(Artikel, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
                     'A2-Gruppe erstellen
                     A2 = "CREATE TEMPORARY TABLE IF Not EXISTS A2 AS (Select KdnGruppenzuordnung.Gruppe As Adressengruppe2 From adressen JOIN KdnGruppenzuordnung On Adressen.ALTATECNummer =kdnGruppenzuordnung.ALTATECNummer); "
                     A2.Trim()
-                    Adrag2.Open(A2, myConn, 2, 3)
+                    Adrag2.Open(A2, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                 Case Speicherstring.Contains("A2") And Speicherstring.Contains("A3") And Speicherstring.Contains("Artikelnummer")
                     If Speicherstring IsNot Nothing Then
@@ -154,17 +154,17 @@ Public Class Selection
                     'A2-Gruppe erstellen
                     A2 = "CREATE TEMPORARY TABLE IF Not EXISTS A2 AS (Select KdnGruppenzuordnung.Gruppe As Adressengruppe2, " & Zusatz & "From adressen JOIN KdnGruppenzuordnung On Adressen.ALTATECNummer =kdnGruppenzuordnung.ALTATECNummer); "
                     A2.Trim()
-                    Adrag2.Open(A2, myConn, 2, 3)
+                    Adrag2.Open(A2, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                     'Artikelnummer-Tabelle erstellen
                     Artikel = "CREATE TEMPORARY TABLE IF Not EXISTS Artikelnummer AS (SELECT DISTINCT artikel.ArtikelNummerKunde AS ArtikelNR FROM adressen Join auftrag0 ON adressen.ALTATECNummer = auftrag0.ALTATECNummer Join auftragpos0 ON auftrag0.Nummer = auftragpos0.Nummer Join artikel ON auftragpos0.Nummer = artikel.Nummer); "
                     Artikel.Trim()
-                    Adrag2.Open(Artikel, myConn, 2, 3)
+                    Adrag2.Open(Artikel, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
                     'A3-Gruppe erstellen
                     A3 = "CREATE TEMPORARY TABLE IF Not EXISTS A3 AS (Select aspgruppenzuordnung.Gruppe AS Adressengruppe3 From adressen Join ansprechpartner On adressen.ALTATECNummer = ansprechpartner.ALTATECNummer Join aspgruppenzuordnung On ansprechpartner.Zähler = aspgruppenzuordnung.ASPNummer); "
                     A3.Trim()
-                    Adrag2.Open(A3, myConn, 2, 3)
+                    Adrag2.Open(A3, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockOptimistic)
 
             End Select
 
@@ -173,7 +173,7 @@ Public Class Selection
             kontrolle = A2 & A3 & Artikel & Speicherstring
 
             Try
-                Adrag2.Open(Speicherstring, myConn, 2, 1)
+                Adrag2.Open(Speicherstring, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
                 If Adrag2.RecordCount = 0 Then
                     Return True
                 Else
@@ -229,7 +229,7 @@ Public Class Selection
                 query = "SELECT Beschreibung, SQL_Code, Nummer FROM sql_selects WHERE Beschreibung='" & SqlText(Row) & "' "
                 conn.Open(brinoFen.altatecClass.mySQL_ConnString)
                 RSSelection.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-                RSSelection.Open(query, conn, 2, 1)
+                RSSelection.Open(query, conn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
                 Using adapter As New OleDb.OleDbDataAdapter()
                     txtName.Text = RSSelection.Fields("Beschreibung").Value.ToString
                     Dim Select_string As String = RSSelection.Fields("SQL_Code").Value.ToString
@@ -365,7 +365,7 @@ Public Class Selection
             query = "SELECT Beschreibung FROM sql_selects;"
             myConn.Open(brinoFen.altatecClass.mySQL_ConnString)
             RST.CursorLocation = ADODB.CursorLocationEnum.adUseClient
-            RST.Open(query, myConn, 2, 1)
+            RST.Open(query, myConn, ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
             AddressSelectionWindow.sListBeschreibung.Clear()
 
             Do While Not RST.EOF
