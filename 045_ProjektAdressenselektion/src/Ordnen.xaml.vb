@@ -66,8 +66,8 @@ Partial Public Class AddressSelectionWindow
     ''' and are not seen by the caller.
     ''' </summary>
     Public Function SQLCheck(ByVal DatenGibSQL As String) As Boolean  'Prüfung ob in sSQLgesamt Werte gefunden werden, wenn ja wird DatenSQLgibSQL verändert.
-        Dim xyyz As New ADODB.Recordset
-        Dim xyyy As New Connection
+        Dim rs As New ADODB.Recordset
+        Dim con As New Connection
         Dim Schalter As Boolean = True
 
         ' The rewrite runs only when exactly one of Adressgruppe2, Adressgruppe3 or ArtikelNR
@@ -236,11 +236,11 @@ Partial Public Class AddressSelectionWindow
         ' True means only that the database accepted and opened the query, whether or not rows
         ' came back. Any exception, from the connection or from the SQL, gives False.
         Try
-            xyyy.Open(mySQL_ConnString)
+            con.Open(mySQL_ConnString)
             ' A client-side cursor is used, so RecordCount is filled in after Open.
-            xyyz.CursorLocation = CursorLocationEnum.adUseClient
-            xyyz.Open(DatenGibSQL, xyyy, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockReadOnly)
-            If xyyz.RecordCount <> 0 Then
+            rs.CursorLocation = CursorLocationEnum.adUseClient
+            rs.Open(DatenGibSQL, con, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockReadOnly)
+            If rs.RecordCount <> 0 Then
                 Return True
             Else
                 Return True
