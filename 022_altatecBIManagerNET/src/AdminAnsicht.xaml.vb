@@ -359,9 +359,9 @@ Public Class AdminAnsicht
         ' the Nummer of ausw itself, also when ausw is an imported one.
         If eintrag > -1 And eintrag <> ausw.Nummer Then
             'Bezeichnung wurde bereits angelegt!
-            Dim ath As New AlternativerBezeichnungstitelFenster(ausw.Bezeichnung, Me.orignalBezeichnung)
-            ath.ShowDialog()
-            Return ath.Bezeichnung
+            Dim titelFenster As New AlternativerBezeichnungstitelFenster(ausw.Bezeichnung, Me.orignalBezeichnung)
+            titelFenster.ShowDialog()
+            Return titelFenster.Bezeichnung
         Else
             Return ausw.Bezeichnung
         End If
@@ -417,22 +417,22 @@ Public Class AdminAnsicht
     End Sub
 
     Private Sub TestFormat()
-        Dim axl As altatec.BIManager.NET.Auswertungen.Auswertung
+        Dim testAuswertung As altatec.BIManager.NET.Auswertungen.Auswertung
 
 
         ' As in Speichern, a new definition is read from the controls. An existing one is cloned
         ' so where-tag substitution cannot alter the saved SQL.
         If Neu Then
-            axl = New altatec.BIManager.NET.Auswertungen.Auswertung With {
+            testAuswertung = New altatec.BIManager.NET.Auswertungen.Auswertung With {
                 .Bezeichnung = txtBezeichnung.Text,
                 .Beschreibung = txtBeschreibung.Text,
                 .Modul = comboModul.SelectedValue,
                 .SQL = txtSQL.Text}
         Else
-            axl = DirectCast(Auswertung.Clone(), altatec.BIManager.NET.Auswertungen.Auswertung)
+            testAuswertung = DirectCast(Auswertung.Clone(), altatec.BIManager.NET.Auswertungen.Auswertung)
         End If
 
-        Dim wtr As WhereTag_Result = NutzerAnsicht.Call_WhereTagFenster(axl)
+        Dim wtr As WhereTag_Result = NutzerAnsicht.Call_WhereTagFenster(testAuswertung)
 
 
         If Not wtr Is Nothing Then
@@ -455,7 +455,7 @@ Public Class AdminAnsicht
                 Return
             End If
 
-            axl.SQL = wtr.SQL 'damit die originalquelle nicht korrumpiert wird
+            testAuswertung.SQL = wtr.SQL 'damit die originalquelle nicht korrumpiert wird
 
             'Abnahme der SpaltenFormatierung zur ExcelUmrechnung
 
@@ -463,13 +463,13 @@ Public Class AdminAnsicht
 
             ' The Excel export runs on its own thread so the busy indicator can show while it
             ' works.
-            Dim ththr As New Thread(
+            Dim excelThread As New Thread(
             Sub()
                 Application.SetLanguage()
 
-                If Not axl Is Nothing And Not String.IsNullOrEmpty(axl.SQL) Then
+                If Not testAuswertung Is Nothing And Not String.IsNullOrEmpty(testAuswertung.SQL) Then
                     Dim excelFunk As New ExcelFunktionen
-                    excelFunk.exportTableToExcel(axl, wtr, True, False, formatTable, True)
+                    excelFunk.exportTableToExcel(testAuswertung, wtr, True, False, formatTable, True)
                     ' Controls may only be changed on the UI thread, hence the Dispatcher.
                     Me.Dispatcher.Invoke(New StuffDelegate(Sub()
                                                                Me.TelerikBusyIndicator.IsBusy = False
@@ -478,10 +478,10 @@ Public Class AdminAnsicht
             End Sub)
             ' Same condition as inside the thread, so the indicator is only switched on when the
             ' thread will also switch it off.
-            If Not axl Is Nothing And Not String.IsNullOrEmpty(axl.SQL) Then
+            If Not testAuswertung Is Nothing And Not String.IsNullOrEmpty(testAuswertung.SQL) Then
                 Me.TelerikBusyIndicator.IsBusy = True
 
-                ththr.Start()
+                excelThread.Start()
             End If
         Else
             Me.TelerikBusyIndicator.IsBusy = False

@@ -266,26 +266,25 @@ Public Class ExcelFunktionen
                             Dim rColor As New Regex("(#)([A-Fa-f0-9]{6})", RegexOptions.IgnoreCase)
 
                             If Not String.IsNullOrEmpty(frmCurrent.Hintergrundfarbe) Then
-                                Dim foo As New ColorConverter
+                                Dim farbConverter As New ColorConverter
                                 If rColor.IsMatch(frmCurrent.Hintergrundfarbe) Then
-                                    xlRangeALL.Interior.Color = ColorTranslator.ToOle(CType(foo.ConvertFromString(frmCurrent.Hintergrundfarbe), System.Drawing.Color))
+                                    xlRangeALL.Interior.Color = ColorTranslator.ToOle(CType(farbConverter.ConvertFromString(frmCurrent.Hintergrundfarbe), System.Drawing.Color))
                                 End If
 
                             End If
                             If Not String.IsNullOrEmpty(frmCurrent.Schriftfarbe) Then
-                                Dim foo As New ColorConverter
+                                Dim farbConverter As New ColorConverter
                                 If rColor.IsMatch(frmCurrent.Schriftfarbe) Then
-                                    xlRangeALL.Font.Color = ColorTranslator.ToOle(CType(foo.ConvertFromString(frmCurrent.Schriftfarbe), System.Drawing.Color))
+                                    xlRangeALL.Font.Color = ColorTranslator.ToOle(CType(farbConverter.ConvertFromString(frmCurrent.Schriftfarbe), System.Drawing.Color))
                                 End If
                             End If
                             If CheckBoxListe.Contains(i) Then
                                 xlRangeALL.Font.Name = "WingDings"
-                                Dim foo As New ColorConverter
-                                xlRangeALL.Font.Color = ColorTranslator.ToOle(CType(Color.Green, System.Drawing.Color))
+                                xlRangeALL.Font.Color = ColorTranslator.ToOle(Color.Green)
                                 ' Row 10 is the first data row. Excel shifts the relative row for
                                 ' each cell of the range. The literal û must stay the same
                                 ' character as Chk_Nein for the red colour to apply.
-                                CType(xlRangeALL.FormatConditions.Add(XlFormatConditionType.xlExpression, , "=$" & frmCurrent.SpaltenName & 10 & "=""û"""), Excel.FormatCondition).Font.Color = ColorTranslator.ToOle(CType(Color.Red, System.Drawing.Color))
+                                CType(xlRangeALL.FormatConditions.Add(XlFormatConditionType.xlExpression, , "=$" & frmCurrent.SpaltenName & 10 & "=""û"""), Excel.FormatCondition).Font.Color = ColorTranslator.ToOle(Color.Red)
                                 xlRangeALL.HorizontalAlignment = Microsoft.Office.Interop.Excel.XlHAlign.xlHAlignCenter
                             End If
 

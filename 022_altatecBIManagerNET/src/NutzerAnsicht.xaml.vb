@@ -234,15 +234,15 @@ Public Class NutzerAnsicht
 	Public Shared Function Call_WhereTagFenster(ByVal auswertung As Auswertungen.Auswertung) As WhereTag_Result
 		If auswertung IsNot Nothing Then
 			Dim result As New List(Of String())
-			Dim wds As String = auswertung.SQL
-			Dim columns As List(Of SQLColumn) = TagHelper.CreateSQLColumnsByTags(wds,
+			Dim sql As String = auswertung.SQL
+			Dim columns As List(Of SQLColumn) = TagHelper.CreateSQLColumnsByTags(sql,
 				AuswertungenSQL.GetTable(auswertung))
 
 
 
 			If columns.Count > 0 Then
 				Dim whereDialog As New WhereClauseControl(columns)
-				whereDialog.SQL = wds
+				whereDialog.SQL = sql
 				whereDialog.ShowDialog()
 				If Not whereDialog.Aborted Then
 					' Instanz übertragen - gesetzte Werte übertragen
@@ -250,7 +250,7 @@ Public Class NutzerAnsicht
 					For Each column As SQLColumn In columns
 
 						If Not String.IsNullOrEmpty(column.Value) Then
-							wds = TagHelper.ReplaceTag(column, wds)
+							sql = TagHelper.ReplaceTag(column, sql)
 
 							If column.Type.StartsWith("tinyint") Then
 
@@ -293,9 +293,9 @@ Public Class NutzerAnsicht
 
 			TagHelper.BetweenMapper.Clear()
 
-			wds = TagHelper.IgnoreTags(wds)
+			sql = TagHelper.IgnoreTags(sql)
 
-			Return New WhereTag_Result With {.SQL = wds, .Kriterien = result}
+			Return New WhereTag_Result With {.SQL = sql, .Kriterien = result}
 		Else
 			Return Nothing
 		End If
