@@ -57,7 +57,7 @@ Public Class InfoCenterController
             ' address. The property is a String over an Integer field, so the setter converts the
             ' text to a number and non-numeric text throws.
             If _startALTATECNummer = -1 Then
-                _startALTATECNummer = 999999999
+                _startALTATECNummer = ADMINISTRATIVE_ADRESSE_EMISNUMMER
             End If
 
             Return _startALTATECNummer
@@ -224,7 +224,7 @@ Public Class InfoCenterController
             RefreshAll()
             ' Any start number other than the administrative address switches the application to
             ' remote-maintenance mode. It then navigates to that customer's top-level folder.
-            If Not SelectedALTATECNummer = 999999999 Then
+            If Not SelectedALTATECNummer = ADMINISTRATIVE_ADRESSE_EMISNUMMER Then
                 Application.Mode = Common.ApplicationMode.Fernwartung
                 ' For customer number 12345 the clause is "WHERE ALTATECNummer =12345 AND ParentID =
                 ' 0", which returns only that customer's top-level folders.
@@ -389,7 +389,7 @@ Public Class InfoCenterController
                                 ' A top-level folder (ParentID 0) that belongs to a customer other
                                 ' than the administrative address cannot be dragged. Returning
                                 ' early leaves no effect set, so the drop is refused.
-                                If CType(CType(dropInfo.Data, TreeItemWrapper).Item, Ordner).ParentID = 0 And Not CType(CType(dropInfo.Data, TreeItemWrapper).Item, Ordner).ALTATECNummer = 999999999 Then
+                                If CType(CType(dropInfo.Data, TreeItemWrapper).Item, Ordner).ParentID = 0 And Not CType(CType(dropInfo.Data, TreeItemWrapper).Item, Ordner).ALTATECNummer = ADMINISTRATIVE_ADRESSE_EMISNUMMER Then
                                     Exit Sub
                                 End If
 
