@@ -35,11 +35,11 @@ Public Class MultiThreadingActionCollection(Of T)
                                    End If
                                End Sub)
             ThreadList = (From currentThread In ThreadList Where currentThread IsNot Nothing AndAlso currentThread.Name.ToLower() <> name.ToLower() Select currentThread).ToList()
-            Dim tzw As New Thread(New ThreadStart(AddressOf actionToThread.Invoke))
+            Dim neuerThread As New Thread(New ThreadStart(AddressOf actionToThread.Invoke))
             ' Background threads do not keep the process alive when it exits.
-            tzw.IsBackground = True
-            tzw.Name = name
-            ThreadList.Add(tzw)
+            neuerThread.IsBackground = True
+            neuerThread.Name = name
+            ThreadList.Add(neuerThread)
         End If
     End Sub
 
