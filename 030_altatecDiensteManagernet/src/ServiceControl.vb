@@ -32,11 +32,11 @@ Public Class ServiceControl
 
         ' sc.exe needs the space after "binpath=" and "displayname=". The quotes keep spaces
         ' intact, e.g. create Svc binpath= "C:\a b\s.exe" displayname= "My Svc".
-        Dim Amd As String = "create " & name & " binpath= " & ControlChars.Quote & path & """" &
+        Dim argumente As String = "create " & name & " binpath= " & ControlChars.Quote & path & """" &
                             " displayname= " & ControlChars.Quote & displayname & """"
 
         Using proc As Process = Process.Start(
-         New ProcessStartInfo("sc.exe", Amd) With {.WindowStyle = ProcessWindowStyle.Hidden, .UseShellExecute = False,
+         New ProcessStartInfo("sc.exe", argumente) With {.WindowStyle = ProcessWindowStyle.Hidden, .UseShellExecute = False,
             .RedirectStandardError = True, .CreateNoWindow = True})
 
         ' Reading stderr to the end waits until sc.exe closes it. Only stderr is shown, so success
@@ -149,12 +149,12 @@ Public Class ServiceControl
 
     Public Shared Sub SetDisplayName(serv As Service)
         Try
-            Dim Amd As String = "config " & serv.Name & " displayname= " & ControlChars.Quote & serv.DisplayName & """"
+            Dim argumente As String = "config " & serv.Name & " displayname= " & ControlChars.Quote & serv.DisplayName & """"
             ' The command is also put on the clipboard. sc.exe is not awaited, and its output is
             ' not read.
-            Clipboard.SetText(Amd)
+            Clipboard.SetText(argumente)
             Process.Start(
-                New ProcessStartInfo("sc.exe", Amd) With {.WindowStyle = ProcessWindowStyle.Hidden})
+                New ProcessStartInfo("sc.exe", argumente) With {.WindowStyle = ProcessWindowStyle.Hidden})
 
         Catch ex As Exception
             WriteErrLog(ex, "ServiceControl.SetDisplayName()", "")

@@ -174,8 +174,8 @@ Public Class ZeitAufgabeFenster
     ''' </summary>
     Private Function CheckPDFPfad(sPDFPfad As String) As Boolean
         Try
-            Dim adddas
-            adddas = Directory.GetFiles(sPDFPfad)
+            Dim dateien
+            dateien = Directory.GetFiles(sPDFPfad)
 
             Return True
         Catch ex As DirectoryNotFoundException
