@@ -1379,16 +1379,16 @@ Partial Public Class TerminAnlegenFenster
                 Select Case dt.Rows(0)("anrede")
                     Case "Herr"
                         If deutscherText Then
-                            rv = "Sehr geehrter Herr " & IIf(Not IsDBNull(dt.Rows(0)("ansprechpartnerNachname")), dt.Rows(0)("ansprechpartnerNachname"), CStr(String.Empty)) & ","
+                            rv = "Sehr geehrter Herr " & IIf(Not IsDBNull(dt.Rows(0)("ansprechpartnerNachname")), dt.Rows(0)("ansprechpartnerNachname"), String.Empty) & ","
                         Else
-                            rv = "Dear Sir " & IIf(Not IsDBNull(dt.Rows(0)("ansprechpartnerNachname")), dt.Rows(0)("ansprechpartnerNachname"), CStr(String.Empty)) & ","
+                            rv = "Dear Sir " & IIf(Not IsDBNull(dt.Rows(0)("ansprechpartnerNachname")), dt.Rows(0)("ansprechpartnerNachname"), String.Empty) & ","
                         End If
                         Return rv
                     Case "Frau"
                         If deutscherText Then
-                            rv = "Sehr geehrte Frau " & IIf(Not IsDBNull(dt.Rows(0)("ansprechpartnerNachname")), dt.Rows(0)("ansprechpartnerNachname"), CStr(String.Empty)) & ","
+                            rv = "Sehr geehrte Frau " & IIf(Not IsDBNull(dt.Rows(0)("ansprechpartnerNachname")), dt.Rows(0)("ansprechpartnerNachname"), String.Empty) & ","
                         Else
-                            rv = "Dear Madame " & IIf(Not IsDBNull(dt.Rows(0)("ansprechpartnerNachname")), dt.Rows(0)("ansprechpartnerNachname"), CStr(String.Empty)) & ","
+                            rv = "Dear Madame " & IIf(Not IsDBNull(dt.Rows(0)("ansprechpartnerNachname")), dt.Rows(0)("ansprechpartnerNachname"), String.Empty) & ","
                         End If
                         Return rv
                     Case "Damen und Herren"
