@@ -256,7 +256,7 @@ Public Class ImportExportManager
             Info &= AuswertungsSpaltenEigenschaften.column_background_color.ToString & SEMI & Spalte.Hintergrundfarbe & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_schrift_size.ToString & SEMI & Spalte.Schriftgroesse & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_schrift_color.ToString & SEMI & Spalte.Schriftfarbe & vbNewLine
-            Info &= AuswertungsSpaltenEigenschaften.column_sql.ToString.ToString & SEMI & breaksToTags(Spalte.SQL) & vbNewLine
+            Info &= AuswertungsSpaltenEigenschaften.column_sql.ToString & SEMI & breaksToTags(Spalte.SQL) & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.column_beschreibung.ToString & SEMI & Spalte.Nummer & vbNewLine
             Info &= AuswertungsSpaltenEigenschaften.SummeJN.ToString & SEMI & Spalte.HatSummenFeld & vbNewLine
 
