@@ -149,7 +149,7 @@ Partial Public Class UserGruppenZuordnenFenster
 		End If
 		Dim rs As ADODB.Recordset = New ADODB.RecordsetClass
 		Dim cn As ADODB.Connection = New ADODB.ConnectionClass
-		Dim xxName As String = ""
+		Dim benutzerName As String = ""
 		Dim fehler As Boolean = False
 		' With nothing selected the loop body never runs, yet the completion message still
 		' appears. Users are handled in SelectedItems order, each in its own Try, so one failure
@@ -157,7 +157,7 @@ Partial Public Class UserGruppenZuordnenFenster
 		For iX As Integer = 0 To lbUser.SelectedItems.Count - 1
 			' The item's ToString text is taken as the username and matched by equality, so it
 			' must equal s_user.Username exactly. Every row with that name is updated.
-			xxName = SqlText(lbUser.SelectedItems(iX).ToString)
+			benutzerName = SqlText(lbUser.SelectedItems(iX).ToString)
 			Try
 				query = "SELECT s_gruppen_berechtigungen.Mandanten, s_gruppen_berechtigungen.BestellungenFreigebenJN, s_gruppen_berechtigungen.AuftragEditJN, s_gruppen_berechtigungen.AuftragViewJN, s_gruppen_berechtigungen.cp30JN, "
 				query += "s_gruppen_berechtigungen.UrlaubAdmin, s_gruppen_berechtigungen.Recht1, s_gruppen_berechtigungen.Recht2, s_gruppen_berechtigungen.Recht3, s_gruppen_berechtigungen.Recht4, "
@@ -259,289 +259,289 @@ Partial Public Class UserGruppenZuordnenFenster
 				' throws, the fields already written for this user keep their new values and the
 				' rest keep the old ones.
 				query = ""
-				query += "UPDATE s_user SET AuftragEditJN='" + AuftragEditJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET AuftragEditJN='" + AuftragEditJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET AuftragViewJN='" + AuftragViewJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET AuftragViewJN='" + AuftragViewJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET UrlaubAdmin='" + UrlaubAdmin + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET UrlaubAdmin='" + UrlaubAdmin + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht1='" + Recht1 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht1='" + Recht1 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht2='" + Recht2 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht2='" + Recht2 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht3='" + Recht3 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht3='" + Recht3 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht4='" + Recht4 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht4='" + Recht4 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht5='" + Recht5 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht5='" + Recht5 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht6='" + Recht6 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht6='" + Recht6 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht7='" + Recht7 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht7='" + Recht7 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht8='" + Recht8 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht8='" + Recht8 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht9='" + Recht9 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht9='" + Recht9 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht10='" + Recht10 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht10='" + Recht10 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht11='" + Recht11 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht11='" + Recht11 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht12='" + Recht12 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht12='" + Recht12 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht13='" + Recht13 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht13='" + Recht13 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht14='" + Recht14 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht14='" + Recht14 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht15='" + Recht15 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht15='" + Recht15 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht16='" + Recht16 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht16='" + Recht16 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht17='" + Recht17 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht17='" + Recht17 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht18='" + Recht18 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht18='" + Recht18 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht19='" + Recht19 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht19='" + Recht19 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht20='" + Recht20 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht20='" + Recht20 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht21='" + Recht21 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht21='" + Recht21 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht22='" + Recht22 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht22='" + Recht22 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht23='" + Recht23 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht23='" + Recht23 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht24='" + Recht24 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht24='" + Recht24 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht25='" + Recht25 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht25='" + Recht25 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht26='" + Recht26 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht26='" + Recht26 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht27='" + Recht27 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht27='" + Recht27 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht28='" + Recht28 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht28='" + Recht28 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht29='" + Recht29 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht29='" + Recht29 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht30='" + Recht30 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht30='" + Recht30 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht31='" + Recht31 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht31='" + Recht31 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht32='" + Recht32 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht32='" + Recht32 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht33='" + Recht33 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht33='" + Recht33 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht34='" + Recht34 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht34='" + Recht34 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht35='" + Recht35 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht35='" + Recht35 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht36='" + Recht36 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht36='" + Recht36 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht37='" + Recht37 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht37='" + Recht37 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht38='" + Recht38 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht38='" + Recht38 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht39='" + Recht39 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht39='" + Recht39 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht40='" + Recht40 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht40='" + Recht40 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET Recht41='" + Recht41 + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET Recht41='" + Recht41 + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET SicherheitsStufe='" + SicherheitsStufe + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET SicherheitsStufe='" + SicherheitsStufe + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET SSicherheitsstufe='" + SSicherheitsstufe + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET SSicherheitsstufe='" + SSicherheitsstufe + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET NurVtrAdressenJN='" + NurVtrAdressenJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET NurVtrAdressenJN='" + NurVtrAdressenJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET NurVtrAuftragJN='" + NurVtrAuftragJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET NurVtrAuftragJN='" + NurVtrAuftragJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET LoeschenMoeglichASP='" + LoeschenMoeglichASP + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET LoeschenMoeglichASP='" + LoeschenMoeglichASP + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET LoeschenMoeglichAdr='" + LoeschenMoeglichAdr + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET LoeschenMoeglichAdr='" + LoeschenMoeglichAdr + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET ArtikelstammReadOnly='" + ArtikelstammReadOnly + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET ArtikelstammReadOnly='" + ArtikelstammReadOnly + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET NurVtrAngebotJN='" + NurVtrAngebotJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET NurVtrAngebotJN='" + NurVtrAngebotJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET KreditwJN='" + KreditwJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET KreditwJN='" + KreditwJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET ASPBildJN='" + ASPBildJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET ASPBildJN='" + ASPBildJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET ArtNoAendernJN='" + ArtNoAendernJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET ArtNoAendernJN='" + ArtNoAendernJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET VerkaufmitarbeiterJN='" + VerkaufmitarbeiterJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET VerkaufmitarbeiterJN='" + VerkaufmitarbeiterJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET CrystalExportJN='" + CrystalExportJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET CrystalExportJN='" + CrystalExportJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET ZVJN='" + ZVJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET ZVJN='" + ZVJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET AussendienstJN='" + AussendienstJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET AussendienstJN='" + AussendienstJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET KernzeitIgnorierenJN='" + KernzeitIgnorierenJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET KernzeitIgnorierenJN='" + KernzeitIgnorierenJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET SeriennummernEditJN='" + SeriennummernEditJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET SeriennummernEditJN='" + SeriennummernEditJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET PersZeitErfAdmin='" + PersZeitErfAdmin + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET PersZeitErfAdmin='" + PersZeitErfAdmin + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET LoeschenMoeglich='" + LoeschenMoeglich + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET LoeschenMoeglich='" + LoeschenMoeglich + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET AnwenderInaktiv='" + AnwenderInaktiv + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET AnwenderInaktiv='" + AnwenderInaktiv + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET NewsJN='" + NewsJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET NewsJN='" + NewsJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET AdressenEditieren='" + AdressenEditieren + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET AdressenEditieren='" + AdressenEditieren + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET FaxEingangJN='" + FaxEingangJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET FaxEingangJN='" + FaxEingangJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET FaxAusgangJN='" + FaxAusgangJN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET FaxAusgangJN='" + FaxAusgangJN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_user SET cp30JN='" + cp30JN + "' WHERE Username='" + xxName + "' "
+				query += "UPDATE s_user SET cp30JN='" + cp30JN + "' WHERE Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				' These two rights live in s_userzusatz. Because of the inner join on Nummer, a
 				' user without an s_userzusatz row gets neither value and no error is raised.
 				query = ""
-				query += "UPDATE s_userzusatz INNER JOIN s_user On s_user.Nummer = s_userzusatz.Nummer SET s_userzusatz.BestellungenFreigebenJN='" + BestellungenFreigebenJN + "' WHERE s_user.Username='" + xxName + "' "
+				query += "UPDATE s_userzusatz INNER JOIN s_user On s_user.Nummer = s_userzusatz.Nummer SET s_userzusatz.BestellungenFreigebenJN='" + BestellungenFreigebenJN + "' WHERE s_user.Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				query = ""
-				query += "UPDATE s_userzusatz INNER JOIN s_user On s_user.Nummer = s_userzusatz.Nummer Set s_userzusatz.Mandanten='" + Mandanten + "' WHERE s_user.Username='" + xxName + "' "
+				query += "UPDATE s_userzusatz INNER JOIN s_user On s_user.Nummer = s_userzusatz.Nummer Set s_userzusatz.Mandanten='" + Mandanten + "' WHERE s_user.Username='" + benutzerName + "' "
 				SQLExecute(query, "", False)
 
 				rs.Close()
