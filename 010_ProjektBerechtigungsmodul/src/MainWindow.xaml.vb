@@ -369,7 +369,7 @@ Partial Public Class MainWindow
         Dim tmpKlein As String = UCase(tmpGross)
         Dim tmpDoppelt As String = LCase(tmpGross)
 
-        Dim test = From Emp In lstGruppen _
+        Dim gefilterteGruppen = From Emp In lstGruppen _
              Let ename = Emp.Gruppen _
              Where (ename.Contains(tmpKlein, StringComparison.OrdinalIgnoreCase) OrElse
                     ename.Contains(tmpDoppelt, StringComparison.OrdinalIgnoreCase) OrElse
@@ -381,7 +381,7 @@ Partial Public Class MainWindow
         ' don't appear until the filter runs again. If the selection is lost,
         ' lbGruppenname_SelectionChanged keeps the previous gewaehlteGruppe and reloads that group
         ' through Lesen.
-        lbGruppenname.ItemsSource = test
+        lbGruppenname.ItemsSource = gefilterteGruppen
     End Sub
 
 
