@@ -112,20 +112,20 @@ Public Class ExcelFunktionen
             End If
             Dim Spaltenliste As New List(Of String)
             Dim CheckBoxListe As New List(Of Integer)
-            Dim dummy As String()
+            Dim spaltenTitel As String()
             If FormatierungsListe Is Nothing Then
-                dummy = TagHelper.GetFields(auswertung.SQL).Split(CType(",", Char()))
+                spaltenTitel = TagHelper.GetFields(auswertung.SQL).Split(CType(",", Char()))
             Else
                 Dim Ueberschriften As New List(Of String)
                 For Each x As SpaltenFormatierung In FormatierungsListe
                     Ueberschriften.Add(x.Ueberschrift)
                 Next
-                dummy = Ueberschriften.ToArray
+                spaltenTitel = Ueberschriften.ToArray
             End If
 
 
-            For Each Dummystring As String In dummy
-                Spaltenliste.Add(Dummystring.Trim())
+            For Each spaltenTitelText As String In spaltenTitel
+                Spaltenliste.Add(spaltenTitelText.Trim())
             Next
             ' Equals Rows.Count + 1. With 5 rows it is 6, the data block ends at row 6 + 9 = 15,
             ' and LastRowNumberInclusiveData is 15.
@@ -319,7 +319,7 @@ Public Class ExcelFunktionen
                 Dim z As Integer = 0
                 ' Without a formatting list, the headers come from the SQL field list split at
                 ' commas, so their order must match the result columns.
-                Array.ForEach(Of String)(dummy, Sub(id)
+                Array.ForEach(Of String)(spaltenTitel, Sub(id)
                                                     xlRangeD(dataStartRowNumber, z + 1) = id
                                                     z += 1
                                                 End Sub)
