@@ -64,7 +64,7 @@ Partial Public Class MainWindow
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub Button_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
+    Private Sub SpeichernUndBeenden_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
         Try
             ' Both paths are written before End. If a write throws, the message is shown and the
             ' window stays open.
@@ -76,7 +76,7 @@ Partial Public Class MainWindow
         End Try
     End Sub
    
-    Private Sub Button_Click_1(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
+    Private Sub Start_Click(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
         Start()
     End Sub
 
@@ -155,7 +155,7 @@ Partial Public Class MainWindow
 
 
             'Kunden-Tabelle
-            Label1.Text = "Kunden..."
+            StatusText.Text = "Kunden..."
             ' A count of 0, which is also what getRowCount returns after an error, skips the table
             ' entirely. The target table then stays empty.
             anzRowsACCDB = getRowCount("Kunden", sPfadACCDB)
@@ -206,7 +206,7 @@ Partial Public Class MainWindow
             End If
 
             'Lieferanten-Tabelle
-            Label1.Text = "Lieferanten..."
+            StatusText.Text = "Lieferanten..."
             anzRowsACCDB = getRowCount("Lieferanten", sPfadACCDB)
             Progress1.Maximum = anzRowsACCDB
             anzRowsCurrent = 0
@@ -247,7 +247,7 @@ Partial Public Class MainWindow
             End If
 
             'Personen-Tabelle
-            Label1.Text = "Personen..."
+            StatusText.Text = "Personen..."
             anzRowsACCDB = getRowCount("Personen", sPfadACCDB)
             Progress1.Maximum = anzRowsACCDB
             anzRowsCurrent = 0
@@ -312,7 +312,7 @@ Partial Public Class MainWindow
 
 
             'Auftraege-Tabelle
-            Label1.Text = "Aufträge..."
+            StatusText.Text = "Aufträge..."
             anzRowsACCDB = getRowCount("Aufträge", sPfadACCDB)
             Progress1.Maximum = anzRowsACCDB
             anzRowsCurrent = 0
@@ -361,7 +361,7 @@ Partial Public Class MainWindow
             End If
 
             'Auftragsdetails-Tabelle
-            Label1.Text = "Auftragsdetails..."
+            StatusText.Text = "Auftragsdetails..."
             anzRowsACCDB = getRowCount("Auftragsdetails", sPfadACCDB)
             Progress1.Maximum = anzRowsACCDB
             anzRowsCurrent = 0
@@ -409,7 +409,7 @@ Partial Public Class MainWindow
             End If
 
             'Statuszeile updaten
-            Label1.Text = "Fertig!"
+            StatusText.Text = "Fertig!"
 
 
         Catch ex As Exception
