@@ -213,13 +213,13 @@ Public Class ExcelFunktionen
                                 cell = Chk_Nein
                             End If
                         End If
-                        Dim test As Date
+                        Dim geparstesDatum As Date
                         If Not localisierteFormatierung Is Nothing Then
                             ' Any value that Date.TryParse accepts is reformatted, even a string.
                             ' Only columns with a non-empty Formatierung are affected, matched by
                             ' position j.
-                            If localisierteFormatierung.Count > j AndAlso Not String.IsNullOrEmpty(localisierteFormatierung(j).Formatierung) AndAlso Date.TryParse(cell.ToString(), test) Then
-                                cell = Format(test, localisierteFormatierung(j).Formatierung)
+                            If localisierteFormatierung.Count > j AndAlso Not String.IsNullOrEmpty(localisierteFormatierung(j).Formatierung) AndAlso Date.TryParse(cell.ToString(), geparstesDatum) Then
+                                cell = Format(geparstesDatum, localisierteFormatierung(j).Formatierung)
                             End If
                         End If
                         dattab(actTabellenlenge, j) = cell
