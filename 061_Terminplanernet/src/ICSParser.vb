@@ -252,8 +252,7 @@ Public Class ICSParser
         ' Digits are found anywhere after the code, so parameters such as ";VALUE=DATE:" before
         ' the date are skipped.
         Dim regexObj As New Regex("[0-9]{8}(T[0-9]{6})?")
-        Dim strMatch As String = regexObj.Match(text).Value
-        Return strMatch
+        Return regexObj.Match(text).Value
     End Function
 
     ''' <summary>

@@ -141,8 +141,7 @@ Public Class ZeitConverter
         Dim val = value.split(":")
         ' Expects "HH:mm" text, e.g. "14:30" gives 14:30:00. The parts convert to Integer
         ' implicitly.
-        Dim s As TimeSpan = New TimeSpan(val(0), val(1), 0)
-        Return s
+        Return New TimeSpan(val(0), val(1), 0)
     End Function
 
     Public Function ConvertBack(value As Object, targetType As Type, parameter As Object, culture As CultureInfo) As Object Implements IValueConverter.ConvertBack

@@ -411,8 +411,7 @@ Public Class TermineModel
             Dim datumString = dat.Split(" ")(0)
             Dim ty = datumString.Split(".")
             Dim tx = time.Split(":"c)
-            Dim cTime = New DateTime(ty(2), ty(1), ty(0), tx(0), tx(1), 0)
-            Return cTime
+            Return New DateTime(ty(2), ty(1), ty(0), tx(0), tx(1), 0)
         Catch ex As Exception
             WriteErrLog(ex, "TermineModel/combineDate", "")
             Return DateTime.MinValue
