@@ -20,8 +20,7 @@ Public Class TileCare
     ''' Counts positions only within the first favorites group.
     ''' </summary>
     Private Function getIndex2(ByVal tile As Telerik.Windows.Controls.Tile) As Integer
-        Dim result As Integer = MainWindow.Instance.RadTileListFav.Groups.ElementAt(0).Items.IndexOf(tile)
-        Return result
+        Return MainWindow.Instance.RadTileListFav.Groups.ElementAt(0).Items.IndexOf(tile)
     End Function
 
     Public Sub ModifyTile(ByVal tile As Telerik.Windows.Controls.Tile, ByVal tileType As TileType)
