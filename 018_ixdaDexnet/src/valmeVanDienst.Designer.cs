@@ -11,14 +11,14 @@ namespace ixdaDex.net
     public class valmeVanDienst : ServiceBase
     {
         //Dieser Timer wird zum Push-Versand genutzt
-        private System.Threading.Timer oTimer1;
+        private System.Threading.Timer pushTimer;
         //Der Push-Versand wird im eingestellten Intervall angestoßen
-        private int xMinuten1;
+        private int pushIntervalMs;
 
         //Hiermit wird das Admin beendet
-        private System.Threading.Timer oTimer2;
+        private System.Threading.Timer adminCloseTimer;
         //Das Admin wird im eingestelten Intervall geprüft
-        private int xMinuten2;
+        private int adminCloseIntervalMs;
 
         //WAVPfad
         private string gWAVPfad;
@@ -30,30 +30,28 @@ namespace ixdaDex.net
 
         public valmeVanDienst()
         {
-            xMinuten1 = 248000;
-            xMinuten2 = 59000;
+            pushIntervalMs = 248000;
+            adminCloseIntervalMs = 59000;
             gWAVPfad = "";
             InitializeComponent();
         }
 
         protected override void OnStart(string[] args)
         {
-            System.Threading.TimerCallback xTimerDelegate1 = new System.Threading.TimerCallback(OnTimedEvent1);
-            oTimer1 = new System.Threading.Timer(xTimerDelegate1, null, xMinuten1, xMinuten1);
+            pushTimer = new System.Threading.Timer(OnPushTimedEvent, null, pushIntervalMs, pushIntervalMs);
 
-            System.Threading.TimerCallback xTimerDelegate2 = new System.Threading.TimerCallback(OnTimedEvent2);
-            oTimer2 = new System.Threading.Timer(xTimerDelegate2, null, xMinuten2, xMinuten2);
+            adminCloseTimer = new System.Threading.Timer(OnAdminCloseTimedEvent, null, adminCloseIntervalMs, adminCloseIntervalMs);
         }
 
         protected override void OnStop()
         {
         }
 
-        private void OnTimedEvent1(object state)
+        private void OnPushTimedEvent(object state)
         {
             try
             {
-                oTimer1.Change(-1, -1);
+                pushTimer.Change(-1, -1);
                 valmeVan.Library.altatecClass.StartPushServer().Wait();
             }
             catch (Exception ex)
@@ -63,11 +61,11 @@ namespace ixdaDex.net
             }
             finally
             {
-                oTimer1.Change(xMinuten1, xMinuten1);
+                pushTimer.Change(pushIntervalMs, pushIntervalMs);
             }
         }
 
-        private void OnTimedEvent2(object state)
+        private void OnAdminCloseTimedEvent(object state)
         {
             CloseAdmin();
         }

@@ -24,8 +24,8 @@ namespace altatecExchangeSyncSRV
             this.InitializeComponent();
 
             // Timer auf 1mal pro Minute setzen die Anzeigen der Daten (1.Aufruf)
-            this.xMinuten1 = 59900;
-            this.xMinuten2 = 59880;
+            this.syncIntervalMs = 59900;
+            this.adminCloseIntervalMs = 59880;
             this.mWAVPfad = "";
 
         }
@@ -35,10 +35,10 @@ namespace altatecExchangeSyncSRV
         /// live reference can be garbage collected and stop firing. Callbacks run on thread-pool
         /// threads, and a new tick does not wait for a running callback to finish.
         /// </summary>
-        private Timer oTimer1;
-        private Timer oTimer2;
-        private int xMinuten1;
-        private int xMinuten2;
+        private Timer syncTimer;
+        private Timer adminCloseTimer;
+        private int syncIntervalMs;
+        private int adminCloseIntervalMs;
         private string mWAVPfad;
         /// <summary>
         /// Indexed by configuration number; the handlers only read indices 0 to 5.
@@ -103,8 +103,8 @@ namespace altatecExchangeSyncSRV
                     this.INI[5] = true;
                 }
 
-                this.oTimer1 = new Timer(this.OnTimedEvent1, null, this.xMinuten1, this.xMinuten1);
-                this.oTimer2 = new Timer(this.OnTimedEvent2, null, this.xMinuten2, this.xMinuten2);
+                this.syncTimer = new Timer(this.OnSyncTimedEvent, null, this.syncIntervalMs, this.syncIntervalMs);
+                this.adminCloseTimer = new Timer(this.OnAdminCloseTimedEvent, null, this.adminCloseIntervalMs, this.adminCloseIntervalMs);
             }
             catch (Exception ex)
             {
@@ -172,7 +172,7 @@ namespace altatecExchangeSyncSRV
         {
         }
 
-        private void OnTimedEvent1(object state)
+        private void OnSyncTimedEvent(object state)
         {
             try
             {
@@ -328,9 +328,9 @@ namespace altatecExchangeSyncSRV
 
         /// <summary>
         /// Runs on its own timer, so the shutdown check does not wait for a long sync in
-        /// OnTimedEvent1.
+        /// OnSyncTimedEvent.
         /// </summary>
-        private void OnTimedEvent2(object state)
+        private void OnAdminCloseTimedEvent(object state)
         {
             //Schließen falls das Admin Tool eine Datei erstellt hat.
             this.CloseAdmin();

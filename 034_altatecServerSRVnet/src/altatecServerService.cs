@@ -67,20 +67,20 @@ namespace altatecServerSRV.net
             }
         }
 
-        private System.Threading.Timer oTimer1;
-        private System.Threading.Timer oTimer2;
-        private System.Threading.Timer oTimer3;
+        private System.Threading.Timer serverTimer;
+        private System.Threading.Timer adminCloseTimer;
+        private System.Threading.Timer spoolerTimer;
         /// <summary>
         /// Intervals are in milliseconds: 60000 is one minute, 59990 is 10 ms shorter, 4000 is four
         /// seconds.
         /// </summary>
-        private int xMinuten1 = 60000;
+        private int serverIntervalMs = 60000;
         /// <summary>
-        /// Being 10 ms shorter, oTimer2 first fires 10 ms before oTimer1, and the gap grows by 10
+        /// Being 10 ms shorter, adminCloseTimer first fires 10 ms before serverTimer, and the gap grows by 10
         /// ms each period, e.g. 1 s after 100 periods.
         /// </summary>
-        private int xMinuten2 = 59990;
-        private int xMinuten3 = 4000;
+        private int adminCloseIntervalMs = 59990;
+        private int spoolerIntervalMs = 4000;
         private System.ServiceProcess.ServiceController _ServiceController1;
 
         private string mWAVPfad = "";
@@ -134,12 +134,12 @@ namespace altatecServerSRV.net
 
             // Each timer first fires after one full interval, not at start, and then repeats at
             // that interval on thread pool threads.
-            oTimer1 = new System.Threading.Timer(OnTimedEvent1, null, xMinuten1, xMinuten1);
-            oTimer2 = new System.Threading.Timer(OnTimedEvent2, null, xMinuten2, xMinuten2);
-            oTimer3 = new System.Threading.Timer(OnTimedEvent3, null, xMinuten3, xMinuten3);
+            serverTimer = new System.Threading.Timer(OnServerTimedEvent, null, serverIntervalMs, serverIntervalMs);
+            adminCloseTimer = new System.Threading.Timer(OnAdminCloseTimedEvent, null, adminCloseIntervalMs, adminCloseIntervalMs);
+            spoolerTimer = new System.Threading.Timer(OnSpoolerTimedEvent, null, spoolerIntervalMs, spoolerIntervalMs);
         }
 
-        private void OnTimedEvent1(object state)
+        private void OnServerTimedEvent(object state)
         {
             if (INI0)
             {
@@ -172,16 +172,16 @@ namespace altatecServerSRV.net
             }
         }
 
-        private void OnTimedEvent2(object state)
+        private void OnAdminCloseTimedEvent(object state)
         {
             CloseAdmin();
         }
 
-        private void OnTimedEvent3(object state)
+        private void OnSpoolerTimedEvent(object state)
         {
             // The timer is paused for the whole pass so slow passes cannot overlap; the next pass
             // starts 4 s after this one ends.
-            oTimer3.Change(-1, -1);
+            spoolerTimer.Change(-1, -1);
 
             if (INI0)
             {
@@ -239,7 +239,7 @@ namespace altatecServerSRV.net
                     KlickTel.KlickTelStarten();
                 }
             }
-            oTimer3.Change(xMinuten3, xMinuten3);
+            spoolerTimer.Change(spoolerIntervalMs, spoolerIntervalMs);
         }
 
         protected override void OnStop()

@@ -74,23 +74,22 @@ namespace normeRel.net
 	[DesignerGenerated()]
 	public class altatecAutostarterService : ServiceBase
 	{
-		private System.Threading.Timer oTimer1;
-		private int xMinuten1;
+		private System.Threading.Timer autostartTimer;
+		private int autostartIntervalMs;
 		private IContainer components = null;
 
 		public altatecAutostarterService()
 		{
-			this.xMinuten1 = 59900;
+			this.autostartIntervalMs = 59900;
 			InitializeComponent();
 		}
 
 		protected override void OnStart(string[] args)
 		{
-			TimerCallback TimerDelegate = OnTimedEvent1;
-			this.oTimer1 = new System.Threading.Timer(TimerDelegate, null, this.xMinuten1, this.xMinuten1);
+			this.autostartTimer = new System.Threading.Timer(OnAutostartTimedEvent, null, this.autostartIntervalMs, this.autostartIntervalMs);
 		}
 
-		private void OnTimedEvent1(object state)
+		private void OnAutostartTimedEvent(object state)
 		{
 			try
 			{

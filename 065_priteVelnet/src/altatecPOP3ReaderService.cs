@@ -8,10 +8,10 @@ namespace priteVel.net
 
     public partial class altatecPOP3ReaderService : ServiceBase
     {
-        private Timer oTimer1;
-        private Timer oTimer2;
-        private int xMinuten1;
-        private int xMinuten2;
+        private Timer readerTimer;
+        private Timer adminCloseTimer;
+        private int readerIntervalMs;
+        private int adminCloseIntervalMs;
 
         protected override void OnStart(string[] args)
         {
@@ -38,7 +38,7 @@ namespace priteVel.net
                                     // than 60000, so 5 gives 305000 ms. A value too large for an
                                     // int throws inside the checked block and is swallowed by the
                                     // catch below.
-                                    xMinuten1 = checked(61000 * Conversions.ToInteger(st[1].Trim()));
+                                    readerIntervalMs = checked(61000 * Conversions.ToInteger(st[1].Trim()));
                                     break;
                                 }
 
@@ -55,24 +55,24 @@ namespace priteVel.net
             }
 
             // Zero means the key was missing or could not be read. The fallback is 610000 ms.
-            if (xMinuten1 == 0)
-                xMinuten1 = 10000 * 61;
+            if (readerIntervalMs == 0)
+                readerIntervalMs = 10000 * 61;
 
-            oTimer1 = new Timer(new TimerCallback(OnTimedEvent1), null, xMinuten1, xMinuten1);
+            readerTimer = new Timer(new TimerCallback(OnReaderTimedEvent), null, readerIntervalMs, readerIntervalMs);
 
             // Erstelle Timer 2: Admin beenden, wenn eine Updateinstallaton vorliegt
-            oTimer2 = new Timer(new TimerCallback(OnTimedEvent2), null, xMinuten2, xMinuten2);
+            adminCloseTimer = new Timer(new TimerCallback(OnAdminCloseTimedEvent), null, adminCloseIntervalMs, adminCloseIntervalMs);
             brinoFen.altatecClass.gConsoleJN = false;
             brinoFen.altatecClass.altatecWriteLine("POP3Reader.NET wurde gestartet!", "rot", 0, false, "0", "", "", "StartPOP3Reader", true, true, false, "", "", 0L);
         }
 
-        private void OnTimedEvent1(object state)
+        private void OnReaderTimedEvent(object state)
         {
             try
             {
                 // Stops the timer while the mailboxes are read, so a slow read cannot overlap the
                 // next tick. It is re-armed with the full interval at the end, also after an error.
-                oTimer1.Change(-1, -1);
+                readerTimer.Change(-1, -1);
                 string path;
                 path = My.MyProject.Application.Info.DirectoryPath;
                 if (Strings.Right(path, 1) != @"\")
@@ -97,11 +97,11 @@ namespace priteVel.net
             }
             finally
             {
-                oTimer1.Change(xMinuten1, xMinuten1);
+                readerTimer.Change(readerIntervalMs, readerIntervalMs);
             }
         }
 
-        private void OnTimedEvent2(object state)
+        private void OnAdminCloseTimedEvent(object state)
         {
             CloseAdmin();
         }
@@ -112,9 +112,9 @@ namespace priteVel.net
 
         public altatecPOP3ReaderService()
         {
-            xMinuten1 = 0;
+            readerIntervalMs = 0;
             // This is the update-check interval of 59900 ms, a little under one minute.
-            xMinuten2 = 1000 * 59 + 900;
+            adminCloseIntervalMs = 1000 * 59 + 900;
             InitializeComponent();
         }
 

@@ -58,7 +58,7 @@ namespace ixdaDexnet.Tests
                 using (var receiver = new PushReceiver())
                 {
                     Interaction.SaveSetting(App, "ALTATEC", "PushServiceURL" + Suffix, receiver.Url);
-                    SetField(service, "xMinuten1", 200);
+                    SetField(service, "pushIntervalMs", 200);
                     typeof(valmeVanDienst).GetMethod("OnStart", BindingFlags.NonPublic | BindingFlags.Instance)
                         .Invoke(service, new object[] { new string[0] });
 
@@ -72,8 +72,8 @@ namespace ixdaDexnet.Tests
             }
             finally
             {
-                ((Timer)GetField(service, "oTimer1")).Dispose();
-                ((Timer)GetField(service, "oTimer2")).Dispose();
+                ((Timer)GetField(service, "pushTimer")).Dispose();
+                ((Timer)GetField(service, "adminCloseTimer")).Dispose();
                 Exec("DELETE FROM wiedervorlage WHERE an_mitarbeiter = @p0", user);
                 Exec("DELETE FROM s_user WHERE Username = @p0", user);
             }

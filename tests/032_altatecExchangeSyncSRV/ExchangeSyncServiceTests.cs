@@ -68,7 +68,7 @@ namespace altatecExchangeSyncSRV.Tests
             var service = new altatecExchangeSyncService();
             try
             {
-                service.GetType().GetField("xMinuten1", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(service, 300);
+                service.GetType().GetField("syncIntervalMs", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(service, 300);
                 typeof(altatecExchangeSyncService).GetMethod("OnStart", BindingFlags.NonPublic | BindingFlags.Instance)
                     .Invoke(service, new object[] { new string[0] });
 
@@ -81,8 +81,8 @@ namespace altatecExchangeSyncSRV.Tests
             }
             finally
             {
-                ((Timer)GetField(service, "oTimer1"))?.Dispose();
-                ((Timer)GetField(service, "oTimer2"))?.Dispose();
+                ((Timer)GetField(service, "syncTimer"))?.Dispose();
+                ((Timer)GetField(service, "adminCloseTimer"))?.Dispose();
                 File.Delete(ServiceIni());
                 Exec("DELETE FROM s_variablen WHERE Name = @p0 AND ComputerKonf = 0 AND Computername = ''", Schedule);
                 if (old != null)

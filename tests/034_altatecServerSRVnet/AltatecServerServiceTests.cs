@@ -27,14 +27,14 @@ namespace altatecServerSRVnet.Tests
         {
             WithIni(typeof(altatecServerService), "WAVPFAD=" + run + "\r\nREPORTPFAD=" + run + "/reports\r\nUSERNAME=admin\r\n", () =>
             {
-                SetField(service, "xMinuten1", Timeout.Infinite);
-                SetField(service, "xMinuten2", Timeout.Infinite);
-                SetField(service, "xMinuten3", 200);
+                SetField(service, "serverIntervalMs", Timeout.Infinite);
+                SetField(service, "adminCloseIntervalMs", Timeout.Infinite);
+                SetField(service, "spoolerIntervalMs", 200);
                 Call(service, "OnStart", new object[] { new string[0] });
                 var until = DateTime.Now.AddSeconds(60);
                 while (DateTime.Now < until && !done())
                     Thread.Sleep(200);
-                StopTimers(service, "oTimer1", "oTimer2", "oTimer3");
+                StopTimers(service, "serverTimer", "adminCloseTimer", "spoolerTimer");
             });
         }
 
@@ -59,7 +59,7 @@ namespace altatecServerSRVnet.Tests
             }
             finally
             {
-                StopTimers(service, "oTimer1", "oTimer2", "oTimer3");
+                StopTimers(service, "serverTimer", "adminCloseTimer", "spoolerTimer");
                 Exec("DELETE FROM s_druckspooler WHERE PDFDatei = @p0", pdf);
                 DeleteFolder(run);
             }
@@ -110,7 +110,7 @@ namespace altatecServerSRVnet.Tests
             }
             finally
             {
-                StopTimers(service, "oTimer1", "oTimer2", "oTimer3");
+                StopTimers(service, "serverTimer", "adminCloseTimer", "spoolerTimer");
                 listener.Stop();
                 Exec("DELETE FROM gruppen WHERE Gruppe = 'KTelSuche' AND Name3 = @p0", comp);
                 Exec("DELETE FROM klickteltemp WHERE Computername = @p0", comp);

@@ -62,20 +62,20 @@ namespace priteVelnet.Tests
                 WithIni(typeof(altatecPOP3ReaderService), "WAVPFAD=" + run + "\r\nUSERNAME=admin\r\n", () =>
                 {
                     altatecClass.gWAVPfad = "";
-                    SetField(service, "xMinuten1", 1500);
-                    SetField(service, "xMinuten2", 100);
+                    SetField(service, "readerIntervalMs", 1500);
+                    SetField(service, "adminCloseIntervalMs", 100);
                     Call(service, "OnStart", new object[] { new string[0] });
                     var until = DateTime.Now.AddSeconds(90);
                     while (DateTime.Now < until && Convert.ToInt64(Scalar("SELECT COUNT(*) FROM korrespondenz WHERE Betreff IN (@p0, @p1)", subject, offer)) < 2)
                         Thread.Sleep(300);
-                    StopTimers(service, "oTimer1", "oTimer2");
+                    StopTimers(service, "readerTimer", "adminCloseTimer");
                 });
                 Assert.Equal("Posteingang", Scalar("SELECT ePfad FROM korrespondenz WHERE Betreff = @p0 AND Anwender = @p1", subject, user));
                 Assert.Equal("Angebote", Scalar("SELECT ePfad FROM korrespondenz WHERE Betreff = @p0 AND Anwender = @p1", offer, user));
             }
             finally
             {
-                StopTimers(service, "oTimer1", "oTimer2");
+                StopTimers(service, "readerTimer", "adminCloseTimer");
                 Exec("DELETE FROM korrespondenz WHERE Betreff IN (@p0, @p1)", subject, offer);
                 Exec("DELETE FROM gruppen WHERE (Gruppe = 'POP3' AND TEMP = @p0) OR (Gruppe = 'Regelassistent' AND GruppennameE = @p0)", user);
                 altatecClass.gWAVPfad = "";
