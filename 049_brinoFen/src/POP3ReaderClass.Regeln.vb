@@ -137,9 +137,9 @@ Partial Public Class POP3ReaderClass
                             If MailRules(idx).ForwardMail.Contains("@") Then
                                 Dim ALTATECNr As Long = GetAltatecNummerByEmail(MailRules(idx).ForwardMail, idy, "0")
                                 Dim ASPNummer As Long = CLng(idy)
-                                Dim xxName As Long = 0
-                                Dim xxVorname As String = ""
-                                Call getASPName(ASPNummer, xxName, xxVorname)
+                                Dim lASPAltatecNummer As Long = 0
+                                Dim sASPEmail As String = ""
+                                Call getASPName(ASPNummer, lASPAltatecNummer, sASPEmail)
                                 Dim sBetreff As String = "AutoWG: " & MailSubject
                                 If sBetreff.Length > 250 Then
                                     sBetreff = sBetreff.Substring(0, 250)
@@ -267,7 +267,7 @@ Partial Public Class POP3ReaderClass
     Public Shared Sub LoadEigeneEmailAdressen()
         Dim sSQL As String
         Dim idx As Long
-        Dim idxx As Integer = 0
+        Dim iAnzahl As Integer = 0
         Try
             sSQL = "SELECT UserEMail FROM S_User;"
             Using DB_Connection As New MySqlConnection With {.ConnectionString = DB_ConnString}
@@ -276,12 +276,12 @@ Partial Public Class POP3ReaderClass
                 Using DB_Reader = DB_Command.ExecuteReader
                     While DB_Reader.Read
                         If NullConverter(DB_Reader, "UserEMail").Trim <> "" Then
-                            idxx = idxx + 1
+                            iAnzahl = iAnzahl + 1
                         End If
                     End While
                     ' One slot more than there are addresses, so the last entry stays Nothing.
                     ' EigeneEmailAdresseExists skips Nothing entries.
-                    ReDim EigeneEmailAdressen(idxx)
+                    ReDim EigeneEmailAdressen(iAnzahl)
                     DB_Reader.Close()
                     DB_Reader.Dispose()
                 End Using
