@@ -63,7 +63,6 @@ Public Class AddASP
             Txt_Titel.Text = ""
             Txt_Vorname.Focus()
         Catch ex As Exception
-            Dim a4 As String = ex.Message
         End Try
     End Sub
     '-------------------------------------------------------------------------

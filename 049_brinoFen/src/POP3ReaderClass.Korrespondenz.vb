@@ -310,7 +310,6 @@ Partial Public Class POP3ReaderClass
                         altatecClass.altatecWriteLine("   Attachment: " + name, "blau", 0, True, KorrId, "", Anwendername, "EmailInKorrSpeichern", False, False, False, "", "", 0)
                         Attachments &= name.Trim & "|"
                     Catch ex As Exception
-                        Dim aaa = ex.Message
                     End Try
                     If eText.Trim = "" Then
                         eText = "An dieser Email ist eine Kalenderdatei angehängt!"
@@ -320,7 +319,6 @@ Partial Public Class POP3ReaderClass
                     End If
                 End If
             Catch ex As Exception
-                Dim aaa = ex.Message
             End Try
 
 

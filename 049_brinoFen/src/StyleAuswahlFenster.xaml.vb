@@ -47,7 +47,6 @@ Public Class StyleAuswahlFenster
 
             End If
         Catch ex As Exception
-            Dim bl = ex.Message
 
         End Try
     End Sub

@@ -131,7 +131,6 @@ Public Class WiedervorlagenErstellFenster
             If WiedervorlageVariablen.sVonMA.Trim = "" Then vonMitarbRCB.Text = altatecClass.Username
             If WiedervorlageVariablen.sAnMA.Trim = "" Then anMitarbRCB.Text = altatecClass.Username
         Catch ex As Exception
-            Dim s As String = ex.Message
             vonMitarbRCB.ItemsSource = New ObservableCollection(Of UserSelectionItem)
             anMitarbRCB.ItemsSource = New ObservableCollection(Of UserSelectionItem)
             MsgBox2("Die Mitarbeiterliste konnte nicht geladen werden!", MessageBoxButton.OK, "Information!", MessageBoxImage.Asterisk, MessageBoxOptions.None)
@@ -148,7 +147,6 @@ Public Class WiedervorlagenErstellFenster
 
             LadeAnsprechpartner(WiedervorlageVariablen.sALTATECNummer, as_sp)
         Catch ex As Exception
-            Dim s As String = ex.Message
         End Try
 
         ' 1 checks high, 2 medium, 3 low, matching the values written on save. Any other value
@@ -365,7 +363,6 @@ Public Class WiedervorlagenErstellFenster
                                    "and ansprechpartnervorname = '" & MySqlHelper.EscapeString(Vorname) & "' and " &
                                    "ansprechpartnernachname = '" & MySqlHelper.EscapeString(Nachname) & "'", s, "").Rows(0)(0)
         Catch ex As Exception
-            Dim sf As String = ex.Message
         End Try
 
         Return ret
@@ -589,7 +586,6 @@ Public Class WiedervorlagenErstellFenster
 
             tabelle.ItemsSource = o
         Catch ex As Exception
-            Dim s As String = ex.Message
         End Try
     End Sub
 

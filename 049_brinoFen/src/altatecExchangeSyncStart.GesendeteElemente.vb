@@ -122,7 +122,6 @@ Partial Public Class altatecExchangeSyncStart
                             sSenderL = service.ResolveName(findResults.Items(i1).DisplayTo)(0).Mailbox.Address
                         End If
                     Catch ex As Exception
-                        Dim xxx = ex.Message
                     End Try
 
                     '########################### ALTATECNummer bestimmen ################################
