@@ -264,12 +264,10 @@ Public Class ZugFeRD
                     oCmd.CommandText = sSQL
                     oCmd.Parameters.Append(oCmd.CreateParameter("InterneAuftragsnummer", ADODB.DataTypeEnum.adVarChar, ADODB.ParameterDirectionEnum.adParamInput, 255, sIAuftragsnummer))
 
-                    ' 3 is adUseClient. A client cursor makes RecordCount available before the
-                    ' loop.
-                    oRS.CursorLocation = 3
-                    ' 2 and 1 are adOpenDynamic and adLockReadOnly. A client-side cursor is static
-                    ' regardless of the cursor type requested.
-                    oRS.Open(oCmd, , 2, 1)
+                    ' A client cursor makes RecordCount available before the loop.
+                    oRS.CursorLocation = ADODB.CursorLocationEnum.adUseClient
+                    ' A client-side cursor is static regardless of the cursor type requested.
+                    oRS.Open(oCmd, , ADODB.CursorTypeEnum.adOpenDynamic, ADODB.LockTypeEnum.adLockReadOnly)
 
                     If Not oRS.RecordCount = 0 Then
                         Do Until oRS.EOF

@@ -95,8 +95,8 @@ Public Class altatecSET_BB
             Dim mySQL As String = ""
             myConn.Open(mySQL_ConnString)
             mySQL = "SELECT * from besuchsbericht Where Nummer=-1;"
-            rec.CursorLocation = 3
-            rec.Open(mySQL, myConn, 2, 3)
+            rec.CursorLocation = CursorLocationEnum.adUseClient
+            rec.Open(mySQL, myConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             rec.AddNew()
             rec.Fields("Nummer").Value = RunSaveBB
             rec.Fields("ALTATECNummer").Value = sALTATECNummer

@@ -93,8 +93,8 @@ Public Class altatecSET_GN
             ' add one. 3 selects a client cursor, and 2, 3 select a dynamic cursor with optimistic
             ' locking.
             mySQL = "SELECT * from g_notizen Where Nummer=-1;"
-            rec.CursorLocation = 3
-            rec.Open(mySQL, myConn, 2, 3)
+            rec.CursorLocation = CursorLocationEnum.adUseClient
+            rec.Open(mySQL, myConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
             rec.AddNew()
             rec.Fields("Nummer").Value = RunSaveGN
             rec.Fields("ALTATECNummer").Value = sALTATECNummer
