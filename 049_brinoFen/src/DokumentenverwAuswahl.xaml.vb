@@ -18,7 +18,7 @@ Public Class DokumentenverwAuswahl
         Me.Close()
     End Sub
 
-    Private Sub Btn7_Click(sender As Object, e As RoutedEventArgs) Handles Btn7.Click
+    Private Sub AdresseButton_Click(sender As Object, e As RoutedEventArgs) Handles AdresseButton.Click
         BtnEnabled(False)
         Thread.Sleep(2)
         ' The flag is shared, so it is set on every open; otherwise it would keep the value from
@@ -67,7 +67,7 @@ Public Class DokumentenverwAuswahl
         End If
     End Sub
 
-    Private Sub Btn1_Click(sender As Object, e As RoutedEventArgs) Handles Btn1.Click
+    Private Sub AnsprechpartnerButton_Click(sender As Object, e As RoutedEventArgs) Handles AnsprechpartnerButton.Click
         BtnEnabled(False)
         Thread.Sleep(2)
         AdressSuchMaske.mASPAuswahlJN = True
@@ -102,26 +102,26 @@ Public Class DokumentenverwAuswahl
     End Sub
 
     Public Sub BtnEnabled(AnAus As Boolean)
-        Btn1.IsEnabled = AnAus
-        Btn2.IsEnabled = AnAus
-        Btn3.IsEnabled = AnAus
-        Btn4.IsEnabled = AnAus
-        Btn5.IsEnabled = AnAus
-        Btn6.IsEnabled = AnAus
+        AnsprechpartnerButton.IsEnabled = AnAus
+        InfoDBButton.IsEnabled = AnAus
+        ArtikelButton.IsEnabled = AnAus
+        AngebotButton.IsEnabled = AnAus
+        AuftragButton.IsEnabled = AnAus
+        BestellungButton.IsEnabled = AnAus
         WeiterButton.IsEnabled = AnAus
     End Sub
 
-    Private Sub Btn3_Click(sender As Object, e As RoutedEventArgs) Handles Btn3.Click
+    Private Sub ArtikelButton_Click(sender As Object, e As RoutedEventArgs) Handles ArtikelButton.Click
         SaveDokAsDokument("Artikel")
 
     End Sub
 
-    Private Sub Btn5_Click(sender As Object, e As RoutedEventArgs) Handles Btn5.Click
+    Private Sub AuftragButton_Click(sender As Object, e As RoutedEventArgs) Handles AuftragButton.Click
         SaveDokAsDokument("Auftrag")
 
     End Sub
 
-    Private Sub Btn2_Click(sender As Object, e As RoutedEventArgs) Handles Btn2.Click
+    Private Sub InfoDBButton_Click(sender As Object, e As RoutedEventArgs) Handles InfoDBButton.Click
         'Ziel ist InfoDB
         If sDateien IsNot Nothing Then
             SaveDokumentInInfoDB("InfoDB", Nothing, sDateien)
@@ -131,11 +131,11 @@ Public Class DokumentenverwAuswahl
         Me.Close()
     End Sub
 
-    Private Sub Btn4_Click(sender As Object, e As RoutedEventArgs) Handles Btn4.Click
+    Private Sub AngebotButton_Click(sender As Object, e As RoutedEventArgs) Handles AngebotButton.Click
         SaveDokAsDokument("Angebot")
     End Sub
 
-    Private Sub Btn6_Click(sender As Object, e As RoutedEventArgs) Handles Btn6.Click
+    Private Sub BestellungButton_Click(sender As Object, e As RoutedEventArgs) Handles BestellungButton.Click
         SaveDokAsDokument("Bestell")
     End Sub
 
@@ -162,7 +162,7 @@ Public Class DokumentenverwAuswahl
         End Select
     End Sub
 
-    Private Sub Btn8_Click(sender As Object, e As RoutedEventArgs) Handles Btn8.Click
+    Private Sub ProjektButton_Click(sender As Object, e As RoutedEventArgs) Handles ProjektButton.Click
         SaveDokAsDokument("Projekt")
     End Sub
 End Class

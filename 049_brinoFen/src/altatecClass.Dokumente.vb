@@ -47,7 +47,7 @@ Partial Public Class altatecClass
 
     ''' <summary>
     ''' Files documents to a record of sModul (Adresse, Angebot, Auftrag, Artikel, Bestell, Projekt) through
-    ''' altatecSET_Dokument.RunSaveDokument, as DokumentenverwAuswahl's Btn7 does: copied to gScannPfad\DA&lt;n&gt;\
+    ''' altatecSET_Dokument.RunSaveDokument, as DokumentenverwAuswahl's AdresseButton does: copied to gScannPfad\DA&lt;n&gt;\
     ''' and listed in dateianhang (DSNummer the record, WAS = sModul). The record is the caller's address
     ''' (gALTATECNummer) when it has one, else the one the user chooses. "" or the error text.
     ''' </summary>
@@ -69,7 +69,7 @@ Partial Public Class altatecClass
         End Try
     End Function
 
-    ''' <summary>The record the user chooses for sModul: an address (as Btn7), a project, else its number; "" when cancelled.</summary>
+    ''' <summary>The record the user chooses for sModul: an address (as AdresseButton), a project, else its number; "" when cancelled.</summary>
     Private Shared Function DatensatzWaehlen(ByVal sModul As String) As String
         Select Case sModul
             Case "Adresse"
