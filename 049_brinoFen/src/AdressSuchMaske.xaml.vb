@@ -677,7 +677,7 @@ Partial Public Class AdressSuchMaske
 
     End Sub
 
-    Private Sub AbbruchRB1_Click(sender As Object, e As Telerik.Windows.RadRoutedEventArgs) Handles AbbruchRB_Click.Click
+    Private Sub AbbruchMI_Click(sender As Object, e As Telerik.Windows.RadRoutedEventArgs) Handles AbbruchMI.Click
         Me.Close()
     End Sub
 
