@@ -327,13 +327,13 @@ Partial Public Class altatecExchangeSyncStart
 
                     ' The same precedence as above: the team mailbox if set, else the user's
                     ' address. It is passed on as the target mailbox.
-                    Dim sOL_TID As String = altatecClass.DBNullConverterString(rs.Fields("TeamMailboxEmailAdress").Value)
-                    If sOL_TID.Trim = "" Then sOL_TID = altatecClass.NullConverter3(rs.Fields("Emailadresse").Value)
+                    Dim sMailbox As String = altatecClass.DBNullConverterString(rs.Fields("TeamMailboxEmailAdress").Value)
+                    If sMailbox.Trim = "" Then sMailbox = altatecClass.NullConverter3(rs.Fields("Emailadresse").Value)
 
                     altatecClass.altatecWriteLine(" Anwender: " & rs.Fields("Anwender").Value & ", Emailadresse: " & rs.Fields("Emailadresse").Value,
                                             "gelb", 100, False, "0", "", rs.Fields("Anwender").Value, "altatecExchangeSync", False, True, False, "", "", 0)
 
-                    AdressenNeueInOLAnlegenEditDEL(rs.Fields("Anwender").Value, service, iExchangeVersion, CBool(iBilder), sOL_TID)
+                    AdressenNeueInOLAnlegenEditDEL(rs.Fields("Anwender").Value, service, iExchangeVersion, CBool(iBilder), sMailbox)
 
                 Else
 

@@ -402,11 +402,11 @@ Partial Public Class altatecExchangeSyncStart
                     End Try
 
                     Dim sMail_Ordner As String = ""
-                    Dim sTMEA As String = DBNullConverterString(rs.Fields("TeamMailboxEmailAdress").Value)
-                    If sTMEA.Trim = "" Then
+                    Dim sTeamMailbox As String = DBNullConverterString(rs.Fields("TeamMailboxEmailAdress").Value)
+                    If sTeamMailbox.Trim = "" Then
                         sMail_Ordner = altatecClass.NullConverter3(rs.Fields("Emailadresse").Value)
                     Else
-                        sMail_Ordner = sTMEA
+                        sMail_Ordner = sTeamMailbox
                     End If
 
                     'Emails in Gesendete Elemente

@@ -17,8 +17,8 @@ Partial Public Class altatecExchangeSyncStart
                                     ByVal sASP As String, ByVal sTeamMailboxEmailAdress As String)
         Try
             If bAddNewJN = True Then
-                Dim myMBSS As Microsoft.Exchange.WebServices.Data.FolderId
-                myMBSS = New Microsoft.Exchange.WebServices.Data.FolderId(WellKnownFolderName.Calendar, sTeamMailboxEmailAdress)
+                Dim folderIdTermine As Microsoft.Exchange.WebServices.Data.FolderId
+                folderIdTermine = New Microsoft.Exchange.WebServices.Data.FolderId(WellKnownFolderName.Calendar, sTeamMailboxEmailAdress)
                 Dim appointment As New Appointment(service)
                 appointment.Subject = sBetreff
                 Select Case sASP
@@ -38,12 +38,12 @@ Partial Public Class altatecExchangeSyncStart
                 If bPrivat = True Then
                     appointment.Sensitivity = Sensitivity.Private
                 End If
-                appointment.Save(myMBSS, SendInvitationsMode.SendToNone)
+                appointment.Save(folderIdTermine, SendInvitationsMode.SendToNone)
 
                 Dim itemView As ItemView = New ItemView(5000)
                 Dim results As FindItemsResults(Of Item)
                 results = Nothing
-                results = service.FindItems(myMBSS, itemView)
+                results = service.FindItems(folderIdTermine, itemView)
 
                 Dim i As Long = 0
                 For i = 0 To results.Count - 1
@@ -61,12 +61,12 @@ Partial Public Class altatecExchangeSyncStart
                 Next i
             Else
                 If sOLID.Trim <> "" Then
-                    Dim myMBSS As Microsoft.Exchange.WebServices.Data.FolderId
-                    myMBSS = New Microsoft.Exchange.WebServices.Data.FolderId(WellKnownFolderName.Calendar, sTeamMailboxEmailAdress)
+                    Dim folderIdTermine As Microsoft.Exchange.WebServices.Data.FolderId
+                    folderIdTermine = New Microsoft.Exchange.WebServices.Data.FolderId(WellKnownFolderName.Calendar, sTeamMailboxEmailAdress)
                     Dim itemView As ItemView = New ItemView(5000)
                     Dim results As FindItemsResults(Of Item)
                     results = Nothing
-                    results = service.FindItems(myMBSS, itemView)
+                    results = service.FindItems(folderIdTermine, itemView)
 
                     Dim i As Integer = 0
                     For i = 0 To results.Count - 1
@@ -195,15 +195,15 @@ Partial Public Class altatecExchangeSyncStart
                     End Try
 
 
-                    Dim mailboxETS As String = ""
-                    mailboxETS = DBNullConverterString(Recordset.Fields("TeamMailboxEmailAdress").Value)
-                    If mailboxETS.Trim = "" Then
-                        mailboxETS = NullConverter3(Recordset.Fields("Emailadresse").Value)
+                    Dim sMailbox As String = ""
+                    sMailbox = DBNullConverterString(Recordset.Fields("TeamMailboxEmailAdress").Value)
+                    If sMailbox.Trim = "" Then
+                        sMailbox = NullConverter3(Recordset.Fields("Emailadresse").Value)
                     End If
                     altatecWriteLine(" Anwender: " & Recordset.Fields("Anwender").Value & ", Emailadresse: " & Recordset.Fields("Emailadresse").Value, "gelb", 100, False, , , Recordset.Fields("Anwender").Value, "altatecExchangeSync")
 
-                    AufgabenNeueInALTATECAnlegenEditDEL(Recordset.Fields("Anwender").Value, service, mailboxETS)
-                    AufgabenNeueInOLAnlegenEditDEL(Recordset.Fields("Anwender").Value, service, iVersion, mailboxETS)
+                    AufgabenNeueInALTATECAnlegenEditDEL(Recordset.Fields("Anwender").Value, service, sMailbox)
+                    AufgabenNeueInOLAnlegenEditDEL(Recordset.Fields("Anwender").Value, service, iVersion, sMailbox)
 
                 Else
                     altatecWriteLine(" Authentifizierung '" & Recordset.Fields("Emailadresse").Value & "' Nicht OK!", , , False, , , Recordset.Fields("Anwender").Value, "altatecExchangeSync")
