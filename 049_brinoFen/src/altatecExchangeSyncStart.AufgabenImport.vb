@@ -23,20 +23,20 @@ Partial Public Class altatecExchangeSyncStart
             Dim targetFolderId As New FolderId(WellKnownFolderName.DeletedItems, sTeamMailboxEmailAdress)
             ' Each FindItems call returns at most 5000 items and there is no paging, so items past
             ' that count are not seen in this run.
-            Dim FiViewbAufgaben As New ItemView(5000)
+            Dim view As New ItemView(5000)
 
-            Dim FimyItemsAufgaben As Microsoft.Exchange.WebServices.Data.FindItemsResults(Of Microsoft.Exchange.WebServices.Data.Item) = Nothing
-            FimyItemsAufgaben = service.FindItems(targetFolderId, FiViewbAufgaben)
+            Dim results As Microsoft.Exchange.WebServices.Data.FindItemsResults(Of Microsoft.Exchange.WebServices.Data.Item) = Nothing
+            results = service.FindItems(targetFolderId, view)
 
             Dim i As Integer = 0
-            For i = 0 To FimyItemsAufgaben.Count - 1
+            For i = 0 To results.Count - 1
                 ' Deleted Items also holds mail, appointments and other items, so only tasks are
                 ' handled.
-                If FimyItemsAufgaben.Items(i).ItemClass = "IPM.Task" Then
-                    altatecClass.altatecWriteLine(" Wiedervorlage in altatec löschen (Erledigt setzen), Betreff: " & FimyItemsAufgaben.Items(i).Subject, "dunkelgelb", 0, False, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
-                    Dim sChangeKeyId As String = FimyItemsAufgaben.Items(i).Id.ChangeKey.ToString
-                    Dim sOLID As String = FimyItemsAufgaben.Items(i).Id.UniqueId
-                    AufgabenInAltatecDEL(FimyItemsAufgaben.Items(i), sChangeKeyId, sOLID, sAnwender)
+                If results.Items(i).ItemClass = "IPM.Task" Then
+                    altatecClass.altatecWriteLine(" Wiedervorlage in altatec löschen (Erledigt setzen), Betreff: " & results.Items(i).Subject, "dunkelgelb", 0, False, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
+                    Dim sChangeKeyId As String = results.Items(i).Id.ChangeKey.ToString
+                    Dim sOLID As String = results.Items(i).Id.UniqueId
+                    AufgabenInAltatecDEL(results.Items(i), sChangeKeyId, sOLID, sAnwender)
                 End If
             Next
         Catch ex As Exception
@@ -52,20 +52,20 @@ Partial Public Class altatecExchangeSyncStart
             Dim strSQL_aufgVor As String = ""
 
             Dim targetFolderId As New FolderId(WellKnownFolderName.Tasks, sTeamMailboxEmailAdress)
-            Dim FiView0 As New ItemView(5000)
-            Dim FimyItems As Microsoft.Exchange.WebServices.Data.FindItemsResults(Of Microsoft.Exchange.WebServices.Data.Item) = Nothing
+            Dim view As New ItemView(5000)
+            Dim results As Microsoft.Exchange.WebServices.Data.FindItemsResults(Of Microsoft.Exchange.WebServices.Data.Item) = Nothing
 
-            FimyItems = service.FindItems(targetFolderId, FiView0)
-            altatecClass.altatecWriteLine(" Anzahl OL-Aufgaben: " & FimyItems.Count, "", 100, False, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
+            results = service.FindItems(targetFolderId, view)
+            altatecClass.altatecWriteLine(" Anzahl OL-Aufgaben: " & results.Count, "", 100, False, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
 
             Dim iAufg As Integer = 0
 
-            For iAufg = 0 To FimyItems.Count - 1
+            For iAufg = 0 To results.Count - 1
 
-                Dim sBetreff As String = FimyItems.Items(iAufg).Subject
+                Dim sBetreff As String = results.Items(iAufg).Subject
                 ' An item in the Tasks folder that is not a Task throws here. That ends the whole
                 ' pass, and the remaining tasks wait for the next run.
-                Dim iStatus As Integer = DirectCast(FimyItems.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).Status
+                Dim iStatus As Integer = DirectCast(results.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).Status
 
                 Dim sDatumFrom As String = Format(CDate(Now), "dd.MM.yyyy")
                 Dim sUhrzeitFrom As String = "08:00"
@@ -73,7 +73,7 @@ Partial Public Class altatecExchangeSyncStart
 
                 ' Startdatum
                 Try
-                    sDatumFrom = Format(DirectCast(FimyItems.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).StartDate, "dd.MM.yyyy")
+                    sDatumFrom = Format(DirectCast(results.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).StartDate, "dd.MM.yyyy")
                     sUhrzeitFrom = "08:00"
                 Catch ex As Exception
                     sDatumFrom = Format(CDate(Now), "dd.MM.yyyy")
@@ -81,8 +81,8 @@ Partial Public Class altatecExchangeSyncStart
                 End Try
                 ' Erinnern am:
                 Try
-                    sDatumFrom = Format(CDate(DirectCast(FimyItems.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).ReminderDueBy), "dd.MM.yyyy")
-                    sUhrzeitFrom = Format(CDate(DirectCast(FimyItems.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).ReminderDueBy), "HH:mm")
+                    sDatumFrom = Format(CDate(DirectCast(results.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).ReminderDueBy), "dd.MM.yyyy")
+                    sUhrzeitFrom = Format(CDate(DirectCast(results.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).ReminderDueBy), "HH:mm")
                 Catch ex As Exception
                     sDatumFrom = Format(CDate(Now), "dd.MM.yyyy")
                     sUhrzeitFrom = "08:00"
@@ -95,7 +95,7 @@ Partial Public Class altatecExchangeSyncStart
 
                 ' fällig bis:
                 Try
-                    sDatumTo = Format(DirectCast(FimyItems.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).DueDate, "dd.MM.yyyy")
+                    sDatumTo = Format(DirectCast(results.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).DueDate, "dd.MM.yyyy")
                 Catch ex As Exception
                     sDatumTo = Format(CDate(Now), "dd.MM.yyyy")
                 End Try
@@ -107,13 +107,13 @@ Partial Public Class altatecExchangeSyncStart
                 Dim sAnAnwender As String = sAnwender
                 ' Holds the item's UniqueId. It is stored as EntryID on insert, which lets the
                 ' deleted-items pass find the row by that id.
-                Dim sICalUid As String = DirectCast(FimyItems.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).Id.UniqueId
+                Dim sICalUid As String = DirectCast(results.Items(iAufg), Microsoft.Exchange.WebServices.Data.Task).Id.UniqueId
 
                 Call cnAufgVor.Open(altatecClass.mySQL_ConnString)
 
                 ' binary makes the id match byte-wise and case-sensitive. Exchange ids are base64
                 ' and can differ only by letter case.
-                strSQL_aufgVor = "Select Nummer, AID from wiedervorlage Where OLID= binary '" & FimyItems.Items(iAufg).Id.UniqueId & "';"
+                strSQL_aufgVor = "Select Nummer, AID from wiedervorlage Where OLID= binary '" & results.Items(iAufg).Id.UniqueId & "';"
 
                 ' A client-side cursor is needed for RecordCount to return the real count rather
                 ' than -1.
@@ -125,22 +125,22 @@ Partial Public Class altatecExchangeSyncStart
                     ' AID holds the ChangeKey from the last sync, so an unchanged ChangeKey means
                     ' nothing in Outlook changed and the task is skipped. Under Option Compare
                     ' Text this comparison ignores case.
-                    If rs_aufgVor.Fields("AID").Value <> FimyItems.Items(iAufg).Id.ChangeKey Then
+                    If rs_aufgVor.Fields("AID").Value <> results.Items(iAufg).Id.ChangeKey Then
                         altatecClass.altatecWriteLine(" Wiedervorlage in altatec aktualisieren, Betreff: " & sBetreff, "blau", 0, False, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
 
                         ' FindItems does not return the Body, so the item is loaded before Body is
                         ' read.
-                        FimyItems.Items(iAufg).Load()
+                        results.Items(iAufg).Load()
 
-                        Call AufgabenAufgabeInALTATECAnlegenEdit("U", rs_aufgVor.Fields("Nummer").Value, sVonAnwender, sAnAnwender, sDatumFrom, sUhrzeitFrom, sDatumTo, FimyItems.Items(iAufg).DateTimeCreated, FimyItems.Items(iAufg).Id.UniqueId, FimyItems.Items(iAufg).Id.ChangeKey, FimyItems.Items(iAufg).Importance, sBetreff, FimyItems.Items(iAufg).Body, sICalUid, iStatus)
+                        Call AufgabenAufgabeInALTATECAnlegenEdit("U", rs_aufgVor.Fields("Nummer").Value, sVonAnwender, sAnAnwender, sDatumFrom, sUhrzeitFrom, sDatumTo, results.Items(iAufg).DateTimeCreated, results.Items(iAufg).Id.UniqueId, results.Items(iAufg).Id.ChangeKey, results.Items(iAufg).Importance, sBetreff, results.Items(iAufg).Body, sICalUid, iStatus)
                     End If
 
                 Else
 
                     altatecClass.altatecWriteLine(" Wiedervorlage in altatec anlegen, Betreff: " & sBetreff, "grau", 0, False, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
 
-                    FimyItems.Items(iAufg).Load()
-                    Call AufgabenAufgabeInALTATECAnlegenEdit("I", 0, sVonAnwender, sAnAnwender, sDatumFrom, sUhrzeitFrom, sDatumTo, FimyItems.Items(iAufg).DateTimeCreated, FimyItems.Items(iAufg).Id.UniqueId, FimyItems.Items(iAufg).Id.ChangeKey, FimyItems.Items(iAufg).Importance, sBetreff, FimyItems.Items(iAufg).Body, sICalUid, iStatus)
+                    results.Items(iAufg).Load()
+                    Call AufgabenAufgabeInALTATECAnlegenEdit("I", 0, sVonAnwender, sAnAnwender, sDatumFrom, sUhrzeitFrom, sDatumTo, results.Items(iAufg).DateTimeCreated, results.Items(iAufg).Id.UniqueId, results.Items(iAufg).Id.ChangeKey, results.Items(iAufg).Importance, sBetreff, results.Items(iAufg).Body, sICalUid, iStatus)
 
                 End If
                 rs_aufgVor.Close()
