@@ -177,14 +177,12 @@ Public Class WGS84Point
         ' Clamped to 1 because rounding can push Sqrt(a) slightly above 1, and Asin would then
         ' return NaN.
         Dim c = 2 * Math.Asin(Math.Min(1, Math.Sqrt(a)))
-        Dim d = R * c ' Distance in km
-        Return d
+        Return R * c ' Distance in km
     End Function
 
     Public Shared Function toRadian(val As Double) As Double
         ' Example: 180 becomes π.
-        Dim tmpRadians = val * (Math.PI / 180) ' Convert degree to radian
-        Return tmpRadians
+        Return val * (Math.PI / 180) ' Convert degree to radian
     End Function
 
 End Class
