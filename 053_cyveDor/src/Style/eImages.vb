@@ -12,8 +12,7 @@ Public Class eImages
 
     Public Function LoadImageFromImageList(ByVal sImageKey As String) As System.Drawing.Image
 
-        Dim b As System.Drawing.Image = New cyveDor.frmDummy().imgl.Images.Item(sImageKey)
-        Return b
+        Return New cyveDor.frmDummy().imgl.Images.Item(sImageKey)
 
     End Function
 
