@@ -191,7 +191,7 @@ Partial Public Class spellCheckWindow
 
     End Sub
 
-    Private Sub txtSpelling_MouseDoubleClick_1(sender As Object, e As MouseButtonEventArgs) Handles txtSpelling.MouseDoubleClick
+    Private Sub txtSpelling_MouseDoubleClick(sender As Object, e As MouseButtonEventArgs) Handles txtSpelling.MouseDoubleClick
 
         'Wenn auf einen Fehler geklickt wird
         ZeigeNaechstenFehler()
