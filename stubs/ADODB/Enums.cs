@@ -1,5 +1,5 @@
 // Stand-in for the ADODB interop assembly (Microsoft ActiveX Data Objects): the enums the parts name,
-// with ADO's numeric values (the code also passes plain numbers such as CursorLocation = 3).
+// with ADO's numeric values.
 namespace ADODB
 {
     public enum CursorTypeEnum { adOpenUnspecified = -1, adOpenForwardOnly = 0, adOpenKeyset = 1, adOpenDynamic = 2, adOpenStatic = 3 }
