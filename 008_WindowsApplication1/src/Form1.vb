@@ -67,7 +67,7 @@ Public Class Form1
                             Case "OK", "TABLE IS ALREADY UP TO DATE", "1 CLIENT IS USING OR HASN'T CLOSED THE TABLE PROPERLY"
 
                             Case Else
-                                WriteToEventLog("Fehler bei: " & sSQL & Chr(13) & Chr(10) & "Fehler: " & reader.Reader(3), EventLogEntryType.Error, "altatec.mysql.dbreorg")
+                                WriteToEventLog("Fehler bei: " & sSQL & vbCrLf & "Fehler: " & reader.Reader(3), EventLogEntryType.Error, "altatec.mysql.dbreorg")
                         End Select
                         Application.DoEvents()
                         ' Setting the current cell to the last row scrolls the grid to the newest
@@ -78,7 +78,7 @@ Public Class Form1
                 End If
             End Using
         Catch ex As MySqlException
-            WriteToEventLog("Fehler bei: " & sSQL & Chr(13) & Chr(10) & "Fehler: " &
+            WriteToEventLog("Fehler bei: " & sSQL & vbCrLf & "Fehler: " &
                                   "Fehlerhafte Bindung zum Server: " & ex.Message, EventLogEntryType.Error, "altatec.mysql.dbreorg")
         Catch ex As Exception
             MsgBox(altatecClass.getFullException(ex).ToString)

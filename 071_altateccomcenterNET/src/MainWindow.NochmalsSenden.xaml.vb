@@ -178,7 +178,7 @@ Partial Public Class MainWindow
                 End If
 
                 ' Line breaks are kept as a placeholder token and restored after the image scan.
-                strOutlook = Replace(oMail.HTML, Chr(13) & Chr(10), "[% newline %]")
+                strOutlook = Replace(oMail.HTML, vbCrLf, "[% newline %]")
                 strOutlook = Replace(strOutlook, "file:///", "")
 
                 oMail.HTML = Replace(oMail.HTML, "file:///", "")
@@ -260,7 +260,7 @@ Partial Public Class MainWindow
                 Loop
 
                 ' Turns the newline placeholder back into CR LF pairs.
-                oMail.HTML = strOutlook.Replace("[% newline %]", Chr(13) + Chr(10))
+                oMail.HTML = strOutlook.Replace("[% newline %]", vbCrLf)
 
             Catch ex As Exception
                 WriteLineToDBLog("Zeile: 16020" & vbNewLine & getErr(ex), oMail.CorrespondenceNumber, "Fehler", "SendMail", Username, True, False, "", "", 0)
