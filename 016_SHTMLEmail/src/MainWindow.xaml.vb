@@ -394,7 +394,6 @@ Partial Public Class CleverReachWindow
         Try
             tblGruppen.ItemsSource = Nothing
         Catch ex As Exception
-            Dim s As String = ex.Message
         End Try
 
         Try
@@ -410,7 +409,6 @@ Partial Public Class CleverReachWindow
 
             System.Windows.Forms.Application.DoEvents()
         Catch ex As Exception
-            Dim s As String = ex.Message
         End Try
 
         BtnAktualisieren.IsEnabled = True
@@ -440,7 +438,6 @@ Partial Public Class CleverReachWindow
         Try
             tblReceiver.ItemsSource = Nothing
         Catch ex As Exception
-            Dim s As String = ex.Message
         End Try
 
         Try
@@ -487,7 +484,6 @@ Partial Public Class CleverReachWindow
             BtnReceiverDel.IsEnabled = True
             BtnReceiverDelAll.IsEnabled = True
         Catch ex As Exception
-            Dim s As String = ex.Message
         End Try
     End Sub
 
@@ -788,7 +784,6 @@ Partial Public Class CleverReachWindow
                                 "ALTATECNummer: " + sANRBEMISNummer + vbCrLf +
                                 "ASPNummer: " + sANRBASPNummer, MessageBoxButton.OK, "Weitere Informationen:", MessageBoxImage.Information, MessageBoxOptions.None)
                 Catch ex As Exception
-                    Dim s As String = ex.Message
                 End Try
 
                 BusyJaNein(False)
@@ -967,7 +962,6 @@ Partial Public Class CleverReachWindow
                         SQLExecute("UPDATE ansprechpartner SET CleverreachGesperrtJN=-1 WHERE `Zähler`=" + sFirmenNummer + ";", "", False)
                     End If
                 Catch ex As Exception
-                    Dim s As String = ex.Message
                 End Try
                 System.Windows.Forms.Application.DoEvents()
             Next

@@ -134,7 +134,6 @@ Module Module1
                 System.Console.ReadLine()
             End If
         Catch ex As Exception
-            Dim st As String = ex.Message
             ' The error is only written to the console. Main then returns normally, so the process
             ' exit code does not signal the failure to a caller or scheduler.
             System.Console.WriteLine(altatecClass.getErr(ex))

@@ -78,7 +78,6 @@ namespace altatec.geo.net
                 connection.Close();
             } catch (Exception ex) {
                 ProjectData.SetProjectError(ex);
-                string Message = ex.Message;
                 ProjectData.ClearProjectError();
             }
         }
@@ -100,7 +99,6 @@ namespace altatec.geo.net
                 myMap.Children.Add(pushpin);
             } catch (Exception ex) {
                 ProjectData.SetProjectError(ex);
-                string Message = ex.Message;
                 ProjectData.ClearProjectError();
             }
         }

@@ -381,7 +381,6 @@ Public Class DBSicherungsFenster
             End With
         Catch ex As Exception
             ' With no selected time, .Value throws and the catch ends this step without a message.
-            Dim s = ex.Message
         End Try
 
         Try
@@ -395,12 +394,10 @@ Public Class DBSicherungsFenster
                 timeUhrzeit.SelectedValue = .Value.AddMinutes(0 - timeUhrzeit.SelectedValue.Value.Minute + (CDbl(s) * 10))
             End With
         Catch ex As Exception
-            Dim s = ex.Message
         End Try
         Try
             Dim regex As New Regex("[0-9][0-9][0-5][0-9]")
         Catch ex As Exception
-            Dim s = ex.Message
         End Try
 
     End Sub

@@ -108,7 +108,6 @@ namespace altatecExchangeSyncSRV
             }
             catch (Exception ex)
             {
-                var tmpEx = ex;
             }
         }
 
@@ -164,7 +163,6 @@ namespace altatecExchangeSyncSRV
             }
             catch (Exception ex)
             {
-                var tmpEx = ex;
             }
         }
 
@@ -206,7 +204,6 @@ namespace altatecExchangeSyncSRV
             }
             catch (Exception ex)
             {
-                var tmpEx = ex;
             }
         }
 
@@ -235,7 +232,6 @@ namespace altatecExchangeSyncSRV
             }
             catch (Exception ex)
             {
-                var tmpEx = ex;
             }
         }
 
@@ -257,7 +253,6 @@ namespace altatecExchangeSyncSRV
             }
             catch (Exception ex)
             {
-                var tmpEx = ex;
             }
         }
 
@@ -279,7 +274,6 @@ namespace altatecExchangeSyncSRV
             }
             catch (Exception ex)
             {
-                var tmpEx = ex;
             }
         }
 
@@ -301,7 +295,6 @@ namespace altatecExchangeSyncSRV
             }
             catch (Exception ex)
             {
-                var tmpEx = ex;
             }
         }
         private void Wiedervorlagen(int DBKonfigNr)
@@ -322,7 +315,6 @@ namespace altatecExchangeSyncSRV
             }
             catch (Exception ex)
             {
-                var tmpEx = ex;
             }
         }
 

@@ -325,7 +325,6 @@ Public Class AnsprechpartnerAuswahlFenster
             Try
                 aspCollection.Clear()
             Catch ex As Exception
-                Dim msg As String = ex.Message
             End Try
             LoadData()
 
@@ -339,7 +338,6 @@ Public Class AnsprechpartnerAuswahlFenster
                         tabelle.ScrollIntoView(tabelle.Items.Item(i))
                         Exit For
                     Catch ex As Exception
-                        Dim msg As String = ex.Message
                     End Try
                 End If
             Next

@@ -1800,7 +1800,6 @@ GS_OK:
             Call Shell3("CRViewer.NET.Form.exe", sCommand.Trim, "", "ThunderRT6FormDC", True, ProcessWindowStyle.Normal, True)
 
         Catch ex As Exception
-            Dim e As String = ex.Message
 
         End Try
 
@@ -1837,7 +1836,6 @@ GS_OK:
 
         Catch ex As Exception
 
-            Dim e As String = ex.Message
         End Try
 
         If sqlQuerformat.ToLower = "true" Then

@@ -330,7 +330,6 @@ Public Class Gilde
             Catch ex As Exception
                 'Meldung
                 bBoolean = False
-                Dim sMSg As String = ex.Message
             End Try
 
             Try
@@ -340,7 +339,6 @@ Public Class Gilde
             Catch ex As Exception
                 'Meldung
                 bBoolean = False
-                Dim sMSg As String = ex.Message
             End Try
 
             Try
@@ -350,7 +348,6 @@ Public Class Gilde
             Catch ex As Exception
                 'Meldung
                 bBoolean = False
-                Dim sMSg As String = ex.Message
             End Try
 
             altatecWriteLine(" Bestandsabgleich wurde eingelesen! (iArtikelnummer: '" & siArtikelNummer & "')", "gelb", 0, False, 0, "", "", "GildeConnect(GildeBestandsabgleich2)", False, True, False, "", "", 0)
@@ -1200,7 +1197,6 @@ Public Class Gilde
 
         Catch ex As Exception
             sReturn = ""
-            Dim Msg As String = ex.Message
         Finally
             If bw IsNot Nothing Then bw.Close()
             If fs IsNot Nothing Then fs.Close()

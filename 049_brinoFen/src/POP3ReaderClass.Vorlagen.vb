@@ -437,7 +437,6 @@ Partial Public Class POP3ReaderClass
         Catch ex As Exception
             ' A failing existence check ends the search, and the original name is returned. The
             ' error is neither logged nor rethrown.
-            Dim sErrMessage = ex.Message
         End Try
 
         Return sNewName

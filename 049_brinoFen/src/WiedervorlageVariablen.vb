@@ -80,7 +80,6 @@ Public Class WiedervorlageVariablen
                 MsgBox2(ex.Message, MessageBoxButton.OK, "Fehler!", MessageBoxImage.Error, MessageBoxOptions.None)
             End Try
         Catch ex As Exception
-            Dim Fehler As String = ex.Message
         End Try
     End Sub
 

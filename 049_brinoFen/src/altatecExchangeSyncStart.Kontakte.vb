@@ -109,7 +109,6 @@ Partial Class altatecExchangeSyncStart
             Catch ex As Exception
                 ' An error in the lookup or the update is caught and logged here. The
                 ' b1 rule above then decides whether a new contact is created.
-                Dim sErrorInfo = ex.Message
                 altatecClass.altatecWriteLine("AdresseInOLAnlegenEdit(1) | " & altatecClass.getErr(ex), "drot", 15000, True, 0, "", sAnwender, "altatecExchangeSync", False, True, False, "", "", 0)
             End Try
             If Not b1 Then

@@ -168,7 +168,6 @@ Partial Public Class altatecExchangeSyncStart
             ' If the lookup throws, the result is True, so the entry is neither recorded nor
             ' imported on this run.
             OLEntryIDVorhandenJN = True
-            Dim sMeldung As String = ex.Message
         End Try
 
         If OLEntryIDVorhandenJN = False And lALTATECNummer <> 0 Then
@@ -179,7 +178,6 @@ Partial Public Class altatecExchangeSyncStart
                                                        "'" & EscapeSqlWert(sAnwender) & "', " & _
                                                        "'E');", "", False)
             Catch ex As Exception
-                Dim sMeldung As String = ex.Message
             End Try
         End If
     End Function

@@ -93,7 +93,6 @@ Partial Public Class altatecExchangeSyncStart
                     Mail1.Body = New MessageBody(sText.Replace(vbCrLf, "<BR>"))
                 End If
             Catch ex As Exception
-                Dim sErr As String = ex.Message
             End Try
 
             If sVon.Trim <> "" Then

@@ -315,7 +315,6 @@ Partial Public Class altatecExchangeSyncStart
 
 
         Catch ex As Exception
-            Dim sErr As String = ex.Message
         End Try
 
     End Sub

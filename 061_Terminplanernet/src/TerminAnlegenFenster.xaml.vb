@@ -525,7 +525,6 @@ Partial Public Class TerminAnlegenFenster
                 btnTerminSpeichern.IsEnabled = True
             End If
         Catch ex As Exception
-            Dim s As String = ex.Message
         End Try
     End Sub
     Private Sub SomeSelectionChanged(sender As Object, e As System.Windows.Controls.SelectionChangedEventArgs)

@@ -88,7 +88,6 @@ Public Class EvmeLio
 			End Using
 			Return asp_emailausgang1 & asp_emailausgang2
 		Catch ex As Exception
-			Dim _sErr As String = ex.Message
 		End Try
 		Return ""
 	End Function
@@ -145,7 +144,6 @@ Public Class EvmeLio
 				End Using
 			End If
 		Catch ex As Exception
-			Dim Fehler As String = ex.Message
 		End Try
 		Return False
 	End Function
@@ -174,7 +172,6 @@ Public Class EvmeLio
 				Return location
 			End If
 		Catch ex As Exception
-			Dim sErr As String = ex.Message
 		End Try
 		Return ""
 	End Function
@@ -226,7 +223,6 @@ Public Class EvmeLio
 				End If
 			End Using
 		Catch ex As Exception
-			Dim sErr As String = ex.Message
 		End Try
 		Return Nothing
 	End Function
@@ -683,7 +679,6 @@ Public Class EvmeLio
 					End If
 			End Select
 		Catch ex As Exception
-			Dim sFehler As String = ex.Message
 		End Try
 
 		Return tmpText
@@ -747,7 +742,6 @@ Public Class EvmeLio
 				addOneEmailAddi(Trim(address))
 			End If
 		Catch ex As Exception
-			Dim sErr As String = ex.Message
 		End Try
 
 	End Sub
@@ -1047,7 +1041,6 @@ Public Class EvmeLio
 				End If
 			Next
 		Catch ex As Exception
-			Dim sErr As String = ex.Message
 		End Try
 		' On any exception the text built so far is returned, which may be empty.
 		Return tmpText

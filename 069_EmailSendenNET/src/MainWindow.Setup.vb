@@ -226,7 +226,6 @@ Partial Public Class MainWindow
                 RSDeutsch()
             End If
         Catch ex As Exception
-            Dim message As String = ex.Message
             RSDeutsch()
         End Try
     End Sub
@@ -246,7 +245,6 @@ Partial Public Class MainWindow
                 tbxFirma.Text = Firma
             End If
         Catch ex As Exception
-            Dim message As String = ex.Message
         End Try
     End Sub
 

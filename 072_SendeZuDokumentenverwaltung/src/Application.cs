@@ -35,7 +35,6 @@ namespace SendeZuDokumentenverwaltung
                 }
                 catch (Exception ex)
                 {
-                    string sMessage = ex.Message;
                 }
             }
         }
