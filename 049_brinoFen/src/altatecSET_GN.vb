@@ -90,8 +90,7 @@ Public Class altatecSET_GN
             Dim mySQL As String = ""
             myConn.Open(mySQL_ConnString)
             ' The filter Nummer=-1 is meant to match no rows, because the recordset only serves to
-            ' add one. 3 selects a client cursor, and 2, 3 select a dynamic cursor with optimistic
-            ' locking.
+            ' add one.
             mySQL = "SELECT * from g_notizen Where Nummer=-1;"
             rec.CursorLocation = CursorLocationEnum.adUseClient
             rec.Open(mySQL, myConn, CursorTypeEnum.adOpenDynamic, LockTypeEnum.adLockOptimistic)
