@@ -13,7 +13,7 @@ Imports brinoFen
 ''' Static cache of the lock entries (group "KontenSperren") for the logged-in user. Both lists are
 ''' loaded once and kept until they are set to Nothing.
 ''' </summary>
-Partial Public Class KontenVerwaltung
+Public Class KontenVerwaltung
 
 
     Private Shared _Konten As List(Of Konto)

@@ -6,7 +6,7 @@ Imports brinoFen
 ''' Shared cache and settings for mailbox access. Every member is Shared, so all instances see the
 ''' same values.
 ''' </summary>
-Partial Public Class KontenVerwaltung
+Public Class KontenVerwaltung
     Private Shared Konten As New Dictionary(Of String, List(Of Konto))
 
     Public Shared Gruppen As ObservableCollection(Of Konto)
