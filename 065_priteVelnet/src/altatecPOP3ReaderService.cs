@@ -58,10 +58,10 @@ namespace priteVel.net
             if (readerIntervalMs == 0)
                 readerIntervalMs = 10000 * 61;
 
-            readerTimer = new Timer(new TimerCallback(OnReaderTimedEvent), null, readerIntervalMs, readerIntervalMs);
+            readerTimer = new Timer(OnReaderTimedEvent, null, readerIntervalMs, readerIntervalMs);
 
             // Erstelle Timer 2: Admin beenden, wenn eine Updateinstallaton vorliegt
-            adminCloseTimer = new Timer(new TimerCallback(OnAdminCloseTimedEvent), null, adminCloseIntervalMs, adminCloseIntervalMs);
+            adminCloseTimer = new Timer(OnAdminCloseTimedEvent, null, adminCloseIntervalMs, adminCloseIntervalMs);
             brinoFen.altatecClass.gConsoleJN = false;
             brinoFen.altatecClass.altatecWriteLine("POP3Reader.NET wurde gestartet!", "rot", 0, false, "0", "", "", "StartPOP3Reader", true, true, false, "", "", 0L);
         }
