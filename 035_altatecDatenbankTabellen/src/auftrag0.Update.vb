@@ -271,39 +271,39 @@ Partial Public Class auftrag0
             Nummer & ", " &
             Auftragsnummer & ", '" &
             SqlDatum(BestellDatumKunde) & "', '" &
-            Rechnungsnummer & "', " &
+            altatec.Database.MySql.QuoteMySql(Rechnungsnummer) & "', " &
             Mahnstufe & ", '" &
-            Auftragstext1 & "', " &
+            altatec.Database.MySql.QuoteMySql(Auftragstext1) & "', " &
             ALTATECNummer & ", '" &
-            FB1 & "', '" &
-            ASP & "', '" &
-            Adresse & "', '" &
-            Anrede & "', '" &
-            Telefon & "', '" &
-            Telefax & "', '" &
-            TelefaxAnwahlString & "', '" &
-            OrtUndDatum & "', '" &
-            DruckAnwender & "', '" &
-            Zahlungsbedingungen & "', " &
+            altatec.Database.MySql.QuoteMySql(FB1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(ASP) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Adresse) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Anrede) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Telefon) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Telefax) & "', '" &
+            altatec.Database.MySql.QuoteMySql(TelefaxAnwahlString) & "', '" &
+            altatec.Database.MySql.QuoteMySql(OrtUndDatum) & "', '" &
+            altatec.Database.MySql.QuoteMySql(DruckAnwender) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Zahlungsbedingungen) & "', " &
             SqlZahl(Rabatt1) & ", " &
             Rabatt2 & ", " &
             Rabatt3 & ", " &
             Rabatt4 & ", '" &
-            Kundenbestellnummer & "', '" &
-            Lieferbedingungen & "', '" &
-            Lieferart & "', '" &
-            Lieferwoche & "', '" &
+            altatec.Database.MySql.QuoteMySql(Kundenbestellnummer) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Lieferbedingungen) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Lieferart) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Lieferwoche) & "', '" &
             SqlDatum(Liefertag) & "', '" &
-            Nettowert & "', '" &
-            NettowertEuro & "', '" &
-            Portowert & "', '" &
-            PortowertEuro & "', '" &
-            Bruttowert & "', '" &
-            Eurowert & "', '" &
-            MwSt & "', '" &
-            MwStBetragDM & "', '" &
-            MwStBetragEuro & "', '" &
-            Bearbeiter & "', '" &
+            altatec.Database.MySql.QuoteMySql(Nettowert) & "', '" &
+            altatec.Database.MySql.QuoteMySql(NettowertEuro) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Portowert) & "', '" &
+            altatec.Database.MySql.QuoteMySql(PortowertEuro) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Bruttowert) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Eurowert) & "', '" &
+            altatec.Database.MySql.QuoteMySql(MwSt) & "', '" &
+            altatec.Database.MySql.QuoteMySql(MwStBetragDM) & "', '" &
+            altatec.Database.MySql.QuoteMySql(MwStBetragEuro) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Bearbeiter) & "', '" &
             SqlDatum(RngDruckDatum) & "', '" &
             SqlDatum(AuftragsbDruckDatum) & "', '" &
             SqlDatum(LieferDruckDatum) & "', '" &
@@ -316,57 +316,57 @@ Partial Public Class auftrag0
             Geliefert & ", " &
             Berechnet & ", " &
             Bezahlt & ", '" &
-            Geändert_Von & "', '" &
+            altatec.Database.MySql.QuoteMySql(Geändert_Von) & "', '" &
             SqlDatum(Geändert_Am) & "', '" &
-            Angelegt_Von & "', '" &
+            altatec.Database.MySql.QuoteMySql(Angelegt_Von) & "', '" &
             SqlDatum(Angelegt_Am) & "', '" &
             SqlDatum(Angelegt_Am2) & "', '" &
-            Angebot1 & "', '" &
-            Angebot2 & "', '" &
-            Auftrag1 & "', '" &
-            Auftrag2 & "', '" &
-            Lieferschein1 & "', '" &
-            Lieferschein2 & "', '" &
-            Rechnung1 & "', '" &
-            Rechnung2 & "', '" &
-            Gutschrift1 & "', '" &
-            Gutschrift2 & "', '" &
-            Mahnung1_1 & "', '" &
-            Mahnung1_2 & "', '" &
-            Mahnung2_1 & "', '" &
-            Mahnung2_2 & "', '" &
-            Mahnung3_1 & "', '" &
-            Mahnung3_2 & "', '" &
-            Mahnung4_1 & "', '" &
-            Mahnung4_2 & "', '" &
+            altatec.Database.MySql.QuoteMySql(Angebot1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Angebot2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Auftrag1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Auftrag2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Lieferschein1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Lieferschein2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Rechnung1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Rechnung2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Gutschrift1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Gutschrift2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Mahnung1_1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Mahnung1_2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Mahnung2_1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Mahnung2_2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Mahnung3_1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Mahnung3_2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Mahnung4_1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Mahnung4_2) & "', '" &
             SqlDatum(Bezahlt_Am) & "', '" &
-            BezahltBetragDM & "', '" &
-            BezahltBetragEuro & "', '" &
-            BezahltBetragProzent & "', '" &
-            Waehrung & "', '" &
-            Kostenstelle & "', '" &
-            KundeMatchCode & "', '" &
-            LiefAdresse & "', '" &
-            LiefAnrede & "', '" &
-            Vertreter & "', " &
+            altatec.Database.MySql.QuoteMySql(BezahltBetragDM) & "', '" &
+            altatec.Database.MySql.QuoteMySql(BezahltBetragEuro) & "', '" &
+            altatec.Database.MySql.QuoteMySql(BezahltBetragProzent) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Waehrung) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Kostenstelle) & "', '" &
+            altatec.Database.MySql.QuoteMySql(KundeMatchCode) & "', '" &
+            altatec.Database.MySql.QuoteMySql(LiefAdresse) & "', '" &
+            altatec.Database.MySql.QuoteMySql(LiefAnrede) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Vertreter) & "', " &
             Packliste & ", " &
             Gefertigt & ", '" &
-            RechAdresse & "', '" &
-            RechAnrede & "', '" &
-            AnzahlPackStuecke & "', '" &
-            AnzahlPaletten & "', '" &
-            GewichtDerSendung & "', " &
+            altatec.Database.MySql.QuoteMySql(RechAdresse) & "', '" &
+            altatec.Database.MySql.QuoteMySql(RechAnrede) & "', '" &
+            altatec.Database.MySql.QuoteMySql(AnzahlPackStuecke) & "', '" &
+            altatec.Database.MySql.QuoteMySql(AnzahlPaletten) & "', '" &
+            altatec.Database.MySql.QuoteMySql(GewichtDerSendung) & "', " &
             Mandant & ", " &
             AuftragNrAlt & ", '" &
-            DruckBetragNetto & "', '" &
-            DruckBetragBrutto & "', '" &
-            DruckBetragMwSt & "', '" &
-            DruckBetragPorto & "', " &
+            altatec.Database.MySql.QuoteMySql(DruckBetragNetto) & "', '" &
+            altatec.Database.MySql.QuoteMySql(DruckBetragBrutto) & "', '" &
+            altatec.Database.MySql.QuoteMySql(DruckBetragMwSt) & "', '" &
+            altatec.Database.MySql.QuoteMySql(DruckBetragPorto) & "', " &
             Kundenart & ", '" &
-            Bezahlung & "', '" &
-            OffenBetragDM & "', '" &
-            OffenBetragEuro & "', '" &
-            Trackingnummer & "', " &
+            altatec.Database.MySql.QuoteMySql(Bezahlung) & "', '" &
+            altatec.Database.MySql.QuoteMySql(OffenBetragDM) & "', '" &
+            altatec.Database.MySql.QuoteMySql(OffenBetragEuro) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Trackingnummer) & "', " &
             Ueberfaellig & ", " &
             SqlZahl(dblDruckBrutto) & ", " &
             SqlZahl(dblDruckNetto) & ", " &
@@ -374,56 +374,56 @@ Partial Public Class auftrag0
             SqlZahl(dblDruckBruttoEuro) & ", " &
             SqlZahl(dblDruckNettoEuro) & ", " &
             SqlZahl(dblDruckOffenEuro) & ", '" &
-            Bemerkung & "', " &
+            altatec.Database.MySql.QuoteMySql(Bemerkung) & "', " &
             Lieferscheinnummer & ", '" &
             SqlDatum(A1DruckDatum) & "', '" &
             SqlDatum(A2DruckDatum) & "', '" &
             SqlDatum(SRDruckDatum) & "', '" &
             SqlDatum(PDruckDatum) & "', '" &
-            PRechnung1 & "', '" &
-            PRechnung2 & "', '" &
-            A1Rechnung1 & "', '" &
-            A1Rechnung2 & "', '" &
-            A2Rechnung1 & "', '" &
-            A2Rechnung2 & "', '" &
-            SRRechnung1 & "', '" &
-            SRRechnung2 & "', '" &
-            A1RechnungsNummer & "', '" &
-            A2RechnungsNummer & "', '" &
-            SRRechnungsNummer & "', '" &
-            A1RechnungBetrag & "', '" &
-            A2RechnungBetrag & "', '" &
-            SRRechnungBetrag & "', '" &
-            A1RechnungBezahlt & "', '" &
-            A2RechnungBezahlt & "', '" &
-            SRRechnungBezahlt & "', '" &
-            A1RechnungBetragMwSt & "', '" &
-            A2RechnungBetragMwSt & "', '" &
-            SRRechnungBetragMwSt & "', '" &
-            Mahngebühren & "', '" &
-            MahngebührenPlusOffen & "', '" &
-            ZahlscheinWaehrung & "', '" &
-            ZahlscheinBetrag & "', '" &
-            Skonto1 & "', '" &
-            Skonto2 & "', " &
+            altatec.Database.MySql.QuoteMySql(PRechnung1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(PRechnung2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A1Rechnung1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A1Rechnung2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A2Rechnung1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A2Rechnung2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SRRechnung1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SRRechnung2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A1RechnungsNummer) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A2RechnungsNummer) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SRRechnungsNummer) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A1RechnungBetrag) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A2RechnungBetrag) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SRRechnungBetrag) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A1RechnungBezahlt) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A2RechnungBezahlt) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SRRechnungBezahlt) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A1RechnungBetragMwSt) & "', '" &
+            altatec.Database.MySql.QuoteMySql(A2RechnungBetragMwSt) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SRRechnungBetragMwSt) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Mahngebühren) & "', '" &
+            altatec.Database.MySql.QuoteMySql(MahngebührenPlusOffen) & "', '" &
+            altatec.Database.MySql.QuoteMySql(ZahlscheinWaehrung) & "', '" &
+            altatec.Database.MySql.QuoteMySql(ZahlscheinBetrag) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Skonto1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Skonto2) & "', " &
             DruckSelektion & ", " &
             DruckMahnung & ", " &
             Sammelrechnung & ", " &
             ProvisionJN & ", '" &
-            ProvisionFuer & "', " &
+            altatec.Database.MySql.QuoteMySql(ProvisionFuer) & "', " &
             SqlZahl(ProvisionProzent) & ", " &
             FIBU & ", '" &
-            AuftragZusatzText & "', " &
+            altatec.Database.MySql.QuoteMySql(AuftragZusatzText) & "', " &
             SammelrechnungJN & ", " &
             ALTATECNummerLieferanschrift & ", " &
             SteuerSchluessel & ", " &
             SqlZahl(Skonto1Betrag) & ", " &
             SqlZahl(Skonto2Betrag) & ", '" &
-            Tage1 & "', '" &
-            Tage2 & "', " &
+            altatec.Database.MySql.QuoteMySql(Tage1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Tage2) & "', " &
             Skonto1AnzeigenJN & ", " &
             Skonto2AnzeigenJN & ", '" &
-            UstIDNr_Kunde & "', " &
+            altatec.Database.MySql.QuoteMySql(UstIDNr_Kunde) & "', " &
             SqlZahl(Kurs) & ", " &
             SqlZahl(LK_Netto) & ", " &
             SqlZahl(LK_Brutto) & ", " &
@@ -439,86 +439,86 @@ Partial Public Class auftrag0
             SonstigesJN08 & ", " &
             SonstigesJN09 & ", " &
             SonstigesJN10 & ", '" &
-            SonstigesText01 & "', '" &
-            SonstigesText02 & "', '" &
-            SonstigesText03 & "', '" &
-            SonstigesText04 & "', '" &
-            SonstigesText05 & "', '" &
-            SonstigesText06 & "', '" &
-            SonstigesText07 & "', '" &
-            SonstigesText08 & "', '" &
-            SonstigesText09 & "', '" &
-            SonstigesText10 & "', '" &
-            SonstigesMemo01 & "', '" &
-            SonstigesMemo02 & "', '" &
-            SonstigesMemo03 & "', '" &
-            SonstigesMemo04 & "', '" &
-            SonstigesMemo05 & "', '" &
-            SonstigesMemo06 & "', '" &
-            SonstigesMemo07 & "', '" &
-            SonstigesMemo08 & "', '" &
-            SonstigesMemo09 & "', '" &
-            SonstigesMemo10 & "', '" &
-            Projektnummer & "', " &
+            altatec.Database.MySql.QuoteMySql(SonstigesText01) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesText02) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesText03) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesText04) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesText05) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesText06) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesText07) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesText08) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesText09) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesText10) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesMemo01) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesMemo02) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesMemo03) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesMemo04) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesMemo05) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesMemo06) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesMemo07) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesMemo08) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesMemo09) & "', '" &
+            altatec.Database.MySql.QuoteMySql(SonstigesMemo10) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Projektnummer) & "', " &
             BackeinzugJobNr & ", '" &
-            Sprache & "', " &
+            altatec.Database.MySql.QuoteMySql(Sprache) & "', " &
             DruckLogo & ", " &
             SqlZahl(BankeinzugBetrag) & ", '" &
             SqlDatum(BankeinzugDatum) & "', '" &
-            BankeinzugText1 & "', '" &
-            BankeinzugText2 & "', " &
+            altatec.Database.MySql.QuoteMySql(BankeinzugText1) & "', '" &
+            altatec.Database.MySql.QuoteMySql(BankeinzugText2) & "', " &
             Status & ", " &
             WasDrucken & ", " &
             DruckenMandant & ", " &
             SqlZahl(ProvisionProzent1) & ", '" &
-            ProvisionFuer1 & "', " &
+            altatec.Database.MySql.QuoteMySql(ProvisionFuer1) & "', " &
             SqlZahl(ProvisionProzent2) & ", '" &
-            ProvisionFuer2 & "', " &
+            altatec.Database.MySql.QuoteMySql(ProvisionFuer2) & "', " &
             SqlZahl(ProvisionProzent3) & ", '" &
-            ProvisionFuer3 & "', " &
+            altatec.Database.MySql.QuoteMySql(ProvisionFuer3) & "', " &
             SqlZahl(ProvisionProzent4) & ", '" &
-            ProvisionFuer4 & "', " &
+            altatec.Database.MySql.QuoteMySql(ProvisionFuer4) & "', " &
             SqlZahl(ProvisionProzent5) & ", '" &
-            ProvisionFuer5 & "', '" &
-            RabattBetrag & "', " &
+            altatec.Database.MySql.QuoteMySql(ProvisionFuer5) & "', '" &
+            altatec.Database.MySql.QuoteMySql(RabattBetrag) & "', " &
             SqlZahl(LK_RabattBetrag) & ", " &
             SqlZahl(MwSt1) & ", " &
             SqlZahl(MwSt2) & ", " &
             AuftragsNummerAlt & ", '" &
-            strAuftragsNummer & "', '" &
-            LiefRechAbw & "', '" &
-            WEBBestellNr & "', " &
+            altatec.Database.MySql.QuoteMySql(strAuftragsNummer) & "', '" &
+            altatec.Database.MySql.QuoteMySql(LiefRechAbw) & "', '" &
+            altatec.Database.MySql.QuoteMySql(WEBBestellNr) & "', " &
             BestellNo & ", " &
             AngebotNo & ", '" &
-            IRT & "', " &
+            altatec.Database.MySql.QuoteMySql(IRT) & "', " &
             SqlZahl(BStatus) & ", " &
             SqlZahl(dblEK) & ", " &
             SqlZahl(dblMarsche) & ", '" &
-            PortowertEuro2 & "', '" &
-            PortowertEuro3 & "', '" &
-            PortowertEuro4 & "', '" &
-            Zollnummer & "', " &
+            altatec.Database.MySql.QuoteMySql(PortowertEuro2) & "', '" &
+            altatec.Database.MySql.QuoteMySql(PortowertEuro3) & "', '" &
+            altatec.Database.MySql.QuoteMySql(PortowertEuro4) & "', '" &
+            altatec.Database.MySql.QuoteMySql(Zollnummer) & "', " &
             LiefAdr & ", " &
             RechAdr & ", '" &
-            Erzeugnisgruppe & "', '" &
-            IhreNachricht & "', '" &
-            IhrZeichen & "', '" &
-            KommissionsNo & "', '" &
-            RngDuplikat & "', " &
+            altatec.Database.MySql.QuoteMySql(Erzeugnisgruppe) & "', '" &
+            altatec.Database.MySql.QuoteMySql(IhreNachricht) & "', '" &
+            altatec.Database.MySql.QuoteMySql(IhrZeichen) & "', '" &
+            altatec.Database.MySql.QuoteMySql(KommissionsNo) & "', '" &
+            altatec.Database.MySql.QuoteMySql(RngDuplikat) & "', " &
             SqlZahl(TransportversProzenz) & ", " &
             SqlZahl(LK_Porto1) & ", " &
             SqlZahl(LK_Porto2) & ", " &
             SqlZahl(LK_Porto3) & ", " &
             SqlZahl(LK_Porto4) & ", " &
             ASPNummer & ", '" &
-            Kommissionskiste & "', " &
+            altatec.Database.MySql.QuoteMySql(Kommissionskiste) & "', " &
             AuftragGestoppt & ", " &
             SqlZahl(dblDurchschnittsGPreis) & ", '" &
             SqlDatum(Faellig_Ab) & "', " &
             SqlZahl(dblBetragErhalten) & ", '" &
-            Prio & "', '" &
-            sAuftragsnummer & "', '" &
-            TelefaxBuchhaltung & "', " &
+            altatec.Database.MySql.QuoteMySql(Prio) & "', '" &
+            altatec.Database.MySql.QuoteMySql(sAuftragsnummer) & "', '" &
+            altatec.Database.MySql.QuoteMySql(TelefaxBuchhaltung) & "', " &
             SqlZahl(LStatus) & ", " &
             SqlZahl(MwSt3) & ", '" &
             SqlDatum(Fertigstellungstermin) &
