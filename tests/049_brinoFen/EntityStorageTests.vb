@@ -42,4 +42,18 @@ Public Class EntityStorageTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' The remote desktop file of a connection has RDP warn when the server can't be authenticated (level 2).
+    ''' </summary>
+    <Fact>
+    Public Sub RemoteDesktopFileAsksForServerAuthentication()
+        TestDatabase.Konfig()
+        IO.Directory.CreateDirectory(IO.Path.Combine(altatecClass.gWAVPfad, "FEDI"))
+        Dim fw As New Fernwartung With {.ID = 4711, .IPAdresse = "server.altatec.test"}
+        fw.CreateRemoteDesktopFile()
+
+        Dim text = IO.File.ReadAllText(IO.Path.Combine(altatecClass.gWAVPfad, "FEDI", "4711.RDP"))
+        Assert.Contains("authentication level:i:2" & vbNewLine, text)
+    End Sub
+
 End Class

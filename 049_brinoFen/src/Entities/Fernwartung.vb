@@ -451,7 +451,7 @@ Namespace Entities
             rdpFile += "redirectclipboard:i:1" & vbNewLine
             rdpFile += "redirectposdevices:i:0" & vbNewLine
             rdpFile += "autoreconnection enabled:i:1" & vbNewLine
-            rdpFile += "authentication level:i:0" & vbNewLine
+            rdpFile += "authentication level:i:2" & vbNewLine
             rdpFile += "prompt for credentials:i:0" & vbNewLine
             rdpFile += "negotiate security layer:i:1" & vbNewLine
             rdpFile += "remoteapplicationmode:i:0" & vbNewLine
