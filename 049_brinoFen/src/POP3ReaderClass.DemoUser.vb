@@ -277,7 +277,7 @@ Partial Public Class POP3ReaderClass
 
             ' The dump is fed to the mysql client through input redirection. It needs the database
             ' created above. Any non-empty return is treated as a failure.
-            sAns1 = altatecClass.DOSAnwendungStarten(altatecClass.gWAVPfad & "mysql.exe -h" & sDB_Server & " -uroot -p" & sDB_Kennwort & " -P" & sDB_Port & " altatec" & sALTATECNummer & " < """ & sDatei_Backup & """")
+            sAns1 = altatecClass.DOSAnwendungStarten(altatecClass.gWAVPfad & "mysql.exe -h" & sDB_Server & " -uroot -P" & sDB_Port & " altatec" & sALTATECNummer & " < """ & sDatei_Backup & """", sDB_Kennwort)
 
             sZeile = "1310"
             ' A failure does not stop processing. It becomes a follow-up task on a fixed internal

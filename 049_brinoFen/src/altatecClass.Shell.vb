@@ -193,12 +193,14 @@ Partial Public Class altatecClass
         Return DBNullConverterBoolean(WertP("SELECT Recht" & CInt(sRecht) & " FROM s_user WHERE Username=@p0;", "", Username))
     End Function
 
-    ''' <summary>Runs a command line through the command interpreter and returns its output.</summary>
-    Public Shared Function DOSAnwendungStarten(ByVal sBefehl As String) As String
+    ''' <summary>Runs a command line through the command interpreter and returns its output. A MySQL password in
+    ''' sMySQLKennwort goes to the started process as MYSQL_PWD, not on its command line.</summary>
+    Public Shared Function DOSAnwendungStarten(ByVal sBefehl As String, Optional ByVal sMySQLKennwort As String = "") As String
         Try
             Dim bWin As Boolean = Environment.OSVersion.Platform = PlatformID.Win32NT
             Dim psi As New ProcessStartInfo(If(bWin, Environ("COMSPEC"), "/bin/sh"), If(bWin, "/c ", "-c ") & If(bWin, sBefehl, """" & sBefehl.Replace("""", "\""") & """")) With {
                 .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .CreateNoWindow = True}
+            If sMySQLKennwort <> "" Then psi.EnvironmentVariables("MYSQL_PWD") = sMySQLKennwort
             Using p = Process.Start(psi)
                 Dim sOut = p.StandardOutput.ReadToEnd & p.StandardError.ReadToEnd
                 p.WaitForExit()
