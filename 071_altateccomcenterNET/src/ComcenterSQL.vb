@@ -24,12 +24,13 @@ Public Class ComcenterSQL
     Private Const DELETE_ONE_MSG = "Soll die ausgewählte Nachricht gelöscht werden?" & vbCrLf & vbCrLf & "!!!!! Achtung: Dabei werden die Emails auch aus der Korrespondenz gelöscht und gehen unwiederbringlich verloren. Sie sollten wirklich sicher sein, dass Sie die Emails nicht mehr benötigen !!!!!"
     Private Const DELETE_MANY_MSG = "Sollen die ausgewählten Nachrichten wirklich gelöscht werden?" & vbCrLf & vbCrLf & "!!!!! Achtung: Dabei werden die Emails auch aus der Korrespondenz gelöscht und gehen unwiederbringlich verloren. Sie sollten wirklich sicher sein, dass Sie die Emails nicht mehr benötigen !!!!!"
 
-    ' Hochkommas in Textwerten für SQL verdoppeln
+    ' Hochkommas und Backslashes in Textwerten für SQL maskieren
     Private Shared Function SqlText(value As String) As String
-        ' Nothing passes through unchanged. Example: O'Neil becomes O''Neil. Backslashes are not
-        ' touched.
+        ' Nothing passes through unchanged. Example: O'Neil becomes O\'Neil and a\b becomes a\\b, so
+        ' MySQL reads the text as given. Folder paths in the SQL form of SQL_Ordnerpfad (with \\)
+        ' are passed with single backslashes.
         If value Is Nothing Then Return value
-        Return value.Replace("'", "''")
+        Return MySql.Data.MySqlClient.MySqlHelper.EscapeString(value)
     End Function
 
 #Region "Konten"
@@ -454,7 +455,7 @@ Public Class ComcenterSQL
             ' An archive node shares ePfad with its parent. Example: "Gesendete Objekte\\Archiv"
             ' queries "Gesendete Objekte", and the two views are told apart only by the 30-day
             ' date bounds.
-            sSQL &= IIf(Not ordner.IstArchiv, "ePfad='" & SqlText(ordner.SQL_Ordnerpfad) & "' ", "ePfad='" & SqlText(ordner.SQL_Ordnerpfad.Replace("\\Archiv", String.Empty)) & "' ")
+            sSQL &= IIf(Not ordner.IstArchiv, "ePfad='" & SqlText(ordner.SQL_Ordnerpfad.Replace("\\", "\")) & "' ", "ePfad='" & SqlText(ordner.SQL_Ordnerpfad.Replace("\\Archiv", String.Empty).Replace("\\", "\")) & "' ")
 
             ' Wenn der Ordner ein Archiv hat, dann sollen nur die Emails von den letzten 30 Tagen angezeigt werden.
             If ordner.HatArchiv Then sSQL &= "AND Uhrzeit > ADDDATE(CURDATE(), INTERVAL -30 DAY) "
@@ -556,7 +557,7 @@ Public Class ComcenterSQL
 
 
             If Not setting.Ordner = "Alle Ordner" And Not String.IsNullOrEmpty(pathSelected) Then
-                sSql &= $"AND ePfad = '{SqlText(pathSelected)}' "
+                sSql &= $"AND ePfad = '{SqlText(pathSelected.Replace("\\", "\"))}' "
             End If
 
             ' Rows with Status 'Backup' are excluded only in this cross-folder search.
@@ -604,7 +605,7 @@ Public Class ComcenterSQL
             ' number used by Fill.
             sSQL &= "attachmentjn,UnGelesenJN,GeantwortetJN,WeitergeleitetJN,FB1,FB2,FB3,ecc,Projektnummer,Sicherheitsstufe,Anwender_Telefon,kz,ebcc,cc FROM korrespondenz LEFT JOIN adressen ON adressen.ALTATECNummer = korrespondenz.ALTATECNummer  WHERE True "
 
-            sSQL &= $"AND ePfad = '{SqlText(pfad)}' "
+            sSQL &= $"AND ePfad = '{SqlText(pfad.Replace("\\", "\"))}' "
             sSQL &= "AND KZ IN ('FF','OF') "
 
             If Not isCentral Then sSQL &= $"AND (anwender = '{SqlText(anwender)}' OR anwender = 'Zentrale') "
@@ -661,7 +662,7 @@ Public Class ComcenterSQL
                 sSQL &= $"(Anwender='{SqlText(username)}' OR Anwender='Zentrale') AND "
             End If
 
-            sSQL &= IIf(Not ordner.IstArchiv, "ePfad='" & SqlText(ordner.SQL_Ordnerpfad) & "' ", "ePfad='" & SqlText(ordner.SQL_Ordnerpfad.Replace("\\Archiv", String.Empty)) & "' ")
+            sSQL &= IIf(Not ordner.IstArchiv, "ePfad='" & SqlText(ordner.SQL_Ordnerpfad.Replace("\\", "\")) & "' ", "ePfad='" & SqlText(ordner.SQL_Ordnerpfad.Replace("\\Archiv", String.Empty).Replace("\\", "\")) & "' ")
 
             ' Wenn der Ordner ein Archiv hat, dann sollen nur die Emails von den letzten 30 Tagen angezeigt werden.
             If ordner.HatArchiv Then sSQL &= "AND Uhrzeit > ADDDATE(CURDATE(), INTERVAL -30 DAY) "

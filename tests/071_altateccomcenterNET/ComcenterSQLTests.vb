@@ -70,6 +70,16 @@ Public Class ComcenterSQLTests
     End Sub
 
     <Fact>
+    Public Sub FolderList_OfASubfolder_FiltersBySenderAsStored_ABackslashBeforeAQuoteToo()
+        Mail(1, "Posteingang\Rechnungen")
+        Mail(2, "Posteingang\Rechnungen")
+        Sql("UPDATE korrespondenz SET eFrom = @p0 WHERE Nummer = @p1;", "o\'neil@x.de", Basis + 1)
+        Dim rechnungen As New TreeViewModel.Archiv With {.Name = "Rechnungen", .Parent = New TreeViewModel.Ordner("Posteingang", Anwender)}
+        Dim liste = ComcenterSQL.GetMainListX(FilterOptionen.alle.GetDescription(), "", False, Anwender, "", 0, New FilterSetting With {.Absender = "o\'neil@x.de"}, rechnungen, -1, False)
+        Assert.Equal({Basis + 1}, liste.Select(Function(m) m.Nummer))
+    End Sub
+
+    <Fact>
     Public Sub FolderTree_OwnMailboxWithSelectedPosteingang_ItsStoredSubfoldersAndTheirArchive()
         Sql("INSERT INTO gruppen (Nummer, Gruppe, Gruppenname, GruppennameE) VALUES (@p0, 'Emailordner', @p1, @p3), (@p0 + 1, 'Emailordner', @p2, @p3);",
             Basis, "Posteingang\Erledigt", "Posteingang\Rechnungen", Anwender)
