@@ -325,7 +325,7 @@ Public Class TagHelper
                 If col.AddBetween Then
                     text = text.Replace(match.Value, "BETWEEN '" & col.Value)
                 Else
-                    text = text.Replace(match.Value, col.Value)
+                    text = text.Replace(match.Value, MySql.Data.MySqlClient.MySqlHelper.EscapeString(col.Value))
                 End If
 
             Next

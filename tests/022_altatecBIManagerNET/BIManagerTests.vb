@@ -130,6 +130,9 @@ Public Class BIManagerTests
         ' A tag whose title holds parentheses gets the typed value.
         Dim spalte As New SQLColumn With {.Type = "varchar", .TagFound = "#|#1|Preis (netto)#\#", .Value = "5"}
         Assert.Equal("SELECT a FROM t WHERE p = '5'", TagHelper.ReplaceTag(spalte, "SELECT a FROM t WHERE p = '#|#1|Preis (netto)#\#'"))
+        ' A typed quote stays inside the literal.
+        spalte.Value = "O'Neill"
+        Assert.Equal("SELECT a FROM t WHERE p = 'O\'Neill'", TagHelper.ReplaceTag(spalte, "SELECT a FROM t WHERE p = '#|#1|Preis (netto)#\#'"))
     End Sub
 
     <Fact>
