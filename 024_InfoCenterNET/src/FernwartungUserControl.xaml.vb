@@ -256,7 +256,7 @@ Public Class FernwartungUserControl
                 SP.FileName = "mstsc"
                 ' mstsc /edit opens the file in the Remote Desktop client's editor instead of
                 ' connecting.
-                SP.Arguments = "/edit " & DirectCast(Me.DataContext, Fernwartung).RemoteDesktopFile.Path
+                SP.Arguments = "/edit """ & DirectCast(Me.DataContext, Fernwartung).RemoteDesktopFile.Path & """"
                 SP.Start()
             End If
 
