@@ -138,8 +138,8 @@ namespace altatec.scan
         private void RotateInk(System.Drawing.RotateFlipType rotation)
         {
             {
-                // The strokes are copied and cleared before the switch, so the default branch
-                // returns with the canvas empty, and the Rotate180 branch leaves it empty too.
+                // The strokes are copied and cleared before the switch; the default and Rotate180
+                // branches put the copy back unchanged.
                 StrokeCollection tempSketch = InkCanvas.Strokes.Clone();
                 InkCanvas.Strokes.Clear();
                 Matrix tempTransMat = new Matrix();
@@ -156,6 +156,7 @@ namespace altatec.scan
                     //Rotationswert einmalig korrigieren
                     default:
                         {
+                            InkCanvas.Strokes = tempSketch;
                             return;
                         }
                     case System.Drawing.RotateFlipType.Rotate90FlipNone:
@@ -223,6 +224,7 @@ namespace altatec.scan
                     //Nicht Supportete Options
                     case System.Drawing.RotateFlipType.Rotate180FlipNone:
                         {
+                            InkCanvas.Strokes = tempSketch;
                             break;
                         }
                 }
