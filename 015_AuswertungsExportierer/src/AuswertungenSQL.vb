@@ -62,7 +62,7 @@ Public Class AuswertungenSQL
     End Property
 #End Region
 
-    Private Shared Function SQLText(ByVal text As String) As String
+    Friend Shared Function SQLText(ByVal text As String) As String
         If text Is Nothing Then Return ""
         Return text.Replace("'", "''").Replace("\", "\\")
     End Function

@@ -234,7 +234,7 @@ Public Class TagHelper
         Dim search As String = "#|#" & col.Position & "#\#"
         Dim wert As String = col.Value
         If wert IsNot Nothing Then
-            wert = wert.Replace("'", "''").Replace("\", "\\")
+            wert = AuswertungenSQL.SQLText(wert)
         End If
         Return text.Replace(search, wert)
     End Function
