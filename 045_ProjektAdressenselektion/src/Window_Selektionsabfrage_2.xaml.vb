@@ -677,7 +677,7 @@ Partial Public Class AddressSelectionWindow
         ' before the loop. An empty string read from the column stays a choice, and a NULL value
         ' does not compare equal to "". This line also runs after a failed query.
         Criterion8Combo3.Items.Remove("")
-        Criterion7Combo3.SelectedValue = ""
+        Criterion8Combo3.SelectedValue = ""
     End Sub
 #End Region
 
