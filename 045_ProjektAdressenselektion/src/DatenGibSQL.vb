@@ -85,7 +85,8 @@ Partial Public Class AddressSelectionWindow
                 sFrom = "SELECT * FROM adressen"
         End Select
 
-        ' The radius search leaves "AND PLZ IN (...) AND ".
+        ' The radius search leaves "AND PLZ IN (...) AND ", or "AND FALSE AND " for a postcode
+        ' without coordinates.
         Dim sUmkreis As String = Umkreis.Trim
         If sUmkreis.StartsWith("AND ") Then sUmkreis = sUmkreis.Substring(4).Trim
         If sUmkreis.EndsWith(" AND") Then sUmkreis = sUmkreis.Substring(0, sUmkreis.Length - 4).Trim

@@ -87,12 +87,14 @@ Public Class Umkreissuche
         ' A blank postcode sets no filter, yet both callers still hide the dialog.
         If txtPLZ.Text.Trim <> "" Then
             WGS84Point.AllePLZimUmkreisVonKM(txtPLZ.Text.Trim, comboLand.SelectedItem, txtkm.Text)
-            ' Only a non-empty list replaces the filter; otherwise any earlier value of Umkreis
-            ' stays.
+            ' Each search replaces the filter. An empty list (the postcode has no coordinates) leaves
+            ' a filter that no address passes, not an earlier search's area.
             If WGS84Point.sPLZList <> "" Then
                 ' The fragment starts and ends with AND so it can sit between other conditions of
                 ' the address query. Each code is quoted, since a postcode may hold letters.
                 AddressSelectionWindow.Umkreis = "AND PLZ IN ('" & WGS84Point.sPLZList.Replace("\", "\\").Replace("'", "''").Replace(",", "','") & "') AND "
+            Else
+                AddressSelectionWindow.Umkreis = "AND FALSE AND "
             End If
         End If
 
