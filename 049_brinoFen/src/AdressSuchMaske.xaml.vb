@@ -836,7 +836,7 @@ Partial Public Class AdressSuchMaske
         End Select
     End Sub
     Private Sub tabelle_RowLoaded(ByVal sender As System.Object, ByVal e As Telerik.Windows.Controls.GridView.RowLoadedEventArgs) Handles tabelle.RowLoaded
-        If Not (e.GetType() Is GetType(Telerik.Windows.Controls.GridView.GridViewHeaderRow) And e.GetType() Is GetType(Telerik.Windows.Controls.GridView.GridViewNewRow)) Then
+        If Not (TypeOf e.Row Is Telerik.Windows.Controls.GridView.GridViewHeaderRow OrElse TypeOf e.Row Is Telerik.Windows.Controls.GridView.GridViewNewRow) Then
             Dim multiBinding As New MultiBinding()
             multiBinding.Converter = New ValueToColorConverter() With {
                 .Background = DirectCast(e.Row, Telerik.Windows.Controls.GridView.GridViewRow).Background
