@@ -1145,7 +1145,7 @@ GS_OK:
             Dim bSortDirection As Boolean = True
             Dim aFD As DatabaseFieldDefinition = Nothing
 
-            If TableName.Contains("+") = True Then
+            If TableName.Contains("-") = True Then
                 bSortDirection = True
 
             Else
@@ -1153,8 +1153,7 @@ GS_OK:
 
             End If
 
-            ' A "-" and no sign at all lead to the same direction, because only "+" is tested
-            ' above.
+            ' A "+" and no sign at all both sort ascending, because only "-" is tested above.
             TableName = TableName.Replace("+", "").Replace("-", "")
 
             If Report.DataDefinition.SortFields.Count > mSortIndex Then
