@@ -396,7 +396,7 @@ Partial Public Class FENVAVEL
             If IsDate(Data_INT(86)) = True Then adoAdressen.Fields("Letztes_Fax_Datum").Value = Data_INT(86)
             adoAdressen.Fields("Letztes_Fax_Von").Value = Data_INT(87)
             adoAdressen.Fields("Letzter_Anruf_Datum").Value = Data_INT(81)
-            adoAdressen.Fields("Letzter_Anruf_Von").Value = Data_INT(75)
+            adoAdressen.Fields("Letzter_Anruf_Von").Value = Data_INT(82)
             ' Only "NEIN", in any case and with surrounding blanks, gives False. Empty or any
             ' other text gives True, and the same holds for Besuch_vor_Ort below.
             If Data_INT(90).ToUpper.Trim = "NEIN" Then
