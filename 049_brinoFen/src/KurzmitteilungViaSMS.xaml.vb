@@ -199,7 +199,7 @@ Public Class KurzmitteilungViaSMS
         Dim res As New SMSModel With {.Ansprechpartner = aspName, .ALTATECNummer = altatecNr}
         res.Firmenbezeichnung = altatecClass.getFirmaName(altatecNr, "", "")
         res.Anwender = anwenderName
-        res.AnsprechpartnerMobilnummer = anwenderMobil
+        res.AnsprechpartnerMobilnummer = versender.gibMobilnummerVonAnsprechpartner(aspNr)
         res.Antwortmobilnummer = antwortMobil
         Return res
     End Function

@@ -92,7 +92,7 @@ Public Class SMSVersender
     End Sub
 
     Public Function gibMobilnummerVonAnsprechpartner(aspNr As Long) As String
-        Dim dataTable = getDataTable("SELECT Mobiltelefon FROM ansprechpartner WHERE " & DBFelderUmlauteConverter("Zähler") & " = " & aspNr, s)
+        Dim dataTable = getDataTable("SELECT coalesce(Mobiltelefon, '') FROM ansprechpartner WHERE " & DBFelderUmlauteConverter("Zähler") & " = " & aspNr, s)
         If dataTable IsNot Nothing AndAlso dataTable.Rows.Count > 0 Then
             Return dataTable.Rows(0).Item(0)
         Else
