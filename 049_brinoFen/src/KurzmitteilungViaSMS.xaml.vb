@@ -194,7 +194,6 @@ Public Class KurzmitteilungViaSMS
             altatecNr = 999999999
         End If
         Dim antwortMobil As String = CStr(versender.gibMobilnummerVomUser(Nothing))
-        Dim anwenderMobil As String = CStr(versender.gibMobilnummerVomUser(anwenderName))
 
         Dim res As New SMSModel With {.Ansprechpartner = aspName, .ALTATECNummer = altatecNr}
         res.Firmenbezeichnung = altatecClass.getFirmaName(altatecNr, "", "")
