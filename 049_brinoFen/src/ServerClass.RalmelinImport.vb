@@ -70,7 +70,7 @@ Partial Public Class ServerClass
                             altatecClass.altatecWriteLine("Neuer Auftrag inkl. Position(en) fehlgeschlagen!", "rot", 0, False, 0, "", "", "RALMELIN_TP_CSV_Einlesen_Importieren", False, True, False, "", "", 0L)
                         End If
                     End If
-                Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
+                Catch ex As Exception
                     altatecClass.altatecWriteLine(altatecClass.getErr(ex), "rot", 100, True, 0, "", "", "RALMELIN_TP_CSV_Einlesen_Importieren", False, True, False, "", "", 0L)
                 End Try
             End While
