@@ -83,14 +83,14 @@ Partial Public Class altatecExchangeSyncStart
                         sText = RemoveUnerlaubteZeihen(DBNullConverterString(gRS1.Fields("eHTMLText").Value).Trim)
                         Mail1.Body = New MessageBody(BodyType.HTML, sText)
                     Else
-                        sText = RemoveUnerlaubteZeihen(DBNullConverterString(gRS1.Fields("eText").Value))
                         ' The single-argument MessageBody is an HTML body, so line breaks are
-                        ' turned into <BR>.
-                        Mail1.Body = New MessageBody(sText.Replace(vbCrLf, "<BR>"))
+                        ' turned into <BR>, before RemoveUnerlaubteZeihen makes them dots.
+                        sText = RemoveUnerlaubteZeihen(DBNullConverterString(gRS1.Fields("eText").Value).Replace(vbCrLf, "<BR>"))
+                        Mail1.Body = New MessageBody(sText)
                     End If
                 Else
-                    sText = RemoveUnerlaubteZeihen(DBNullConverterString(gRS1.Fields("eText").Value))
-                    Mail1.Body = New MessageBody(sText.Replace(vbCrLf, "<BR>"))
+                    sText = RemoveUnerlaubteZeihen(DBNullConverterString(gRS1.Fields("eText").Value).Replace(vbCrLf, "<BR>"))
+                    Mail1.Body = New MessageBody(sText)
                 End If
             Catch ex As Exception
             End Try
