@@ -265,14 +265,14 @@ Partial Public Class altatecExchangeSyncStart
                     ' change check.
                     Select Case sImportance
                         Case "0"
-                            ' Hohe Priorität
-                            ' (1=niedrig, 3=hoch)
+                            ' niedrige Priorität (Importance.Low)
+                            ' (1=hoch, 3=niedrig, wie im Wiedervorlage-Fenster)
                             If altatecClass.NullConverterZahl3(rs_aufgVor.Fields("Ue50").Value) <> 3 Then bUpdate = True
                         Case "1"
                             ' mittelwertige Priorität
                             If altatecClass.NullConverterZahl3(rs_aufgVor.Fields("Ue50").Value) <> 2 Then bUpdate = True
                         Case "2"
-                            ' niedrige Priorität
+                            ' Hohe Priorität (Importance.High)
                             If altatecClass.NullConverterZahl3(rs_aufgVor.Fields("Ue50").Value) <> 1 Then bUpdate = True
                     End Select
                 End If
@@ -301,13 +301,13 @@ Partial Public Class altatecExchangeSyncStart
 
                     Select Case sImportance
                         Case "0"
-                            ' Hohe Priorität
+                            ' niedrige Priorität (Importance.Low)
                             sArray(5) = "L" & ChrW(7) & "Ue50" & ChrW(7) & 3
                         Case "1"
                             ' mittelwertige Priorität
                             sArray(5) = "L" & ChrW(7) & "Ue50" & ChrW(7) & 2
                         Case "2"
-                            ' niedrige Priorität
+                            ' Hohe Priorität (Importance.High)
                             sArray(5) = "L" & ChrW(7) & "Ue50" & ChrW(7) & 1
                     End Select
 
@@ -357,13 +357,13 @@ Partial Public Class altatecExchangeSyncStart
 
                 Select Case sImportance
                     Case "0"
-                        ' Hohe Priorität
+                        ' niedrige Priorität (Importance.Low)
                         altatecSET_WV.Instance.iPrio = 3
                     Case "1"
                         ' mittelwertige Priorität
                         altatecSET_WV.Instance.iPrio = 2
                     Case "2"
-                        ' niedrige Priorität
+                        ' Hohe Priorität (Importance.High)
                         altatecSET_WV.Instance.iPrio = 1
                 End Select
 
