@@ -58,14 +58,13 @@ namespace altatec.Database
         }
 
         /// <summary>
-        /// The row is read before loadMasterDatabase runs, so MasterDatabase is still null at this
-        /// point. GetContainer then falls back to altatecClient.CurrentDatabase.
+        /// The master database is loaded first, so the row is read from the cluster master.
         /// </summary>
         public ClusterDatabase(int clusterId)
         {
-            this.loadByClusterId(clusterId);
-
             this.loadMasterDatabase();
+
+            this.loadByClusterId(clusterId);
         }
 
         /// <summary>
