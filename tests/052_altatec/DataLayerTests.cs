@@ -36,6 +36,15 @@ namespace altatec.Tests
         }
 
         [Fact]
+        public void ZaehlerIdGivesCallersAtTheSameTimeEachTheirOwnNumber()
+        {
+            var ids = new System.Collections.Concurrent.ConcurrentBag<long>();
+            System.Threading.Tasks.Parallel.For(0, 40, new System.Threading.Tasks.ParallelOptions { MaxDegreeOfParallelism = 8 },
+                i => ids.Add(new Database.Database().ZählerID("s_plz")));
+            Assert.Equal(40, new System.Collections.Generic.HashSet<long>(ids).Count);
+        }
+
+        [Fact]
         public void ExistsTableTellsPresentFromMissingTables()
         {
             Assert.True(Db.existsTable("s_plz"));

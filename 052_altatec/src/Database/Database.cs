@@ -66,15 +66,15 @@ namespace altatec.Database
         }
 
         /// <summary>
-        /// Reads the counter column named by tabelle and then increments it, on this database when it
-        /// has connection settings, else on CurrentDatabase. The read and the update are two separate statements, so two callers can
-        /// get the same id. Returns -1 when the table has no row.
+        /// Increments the counter column named by tabelle and returns its value before the increment, on this database when it
+        /// has connection settings, else on CurrentDatabase. The update and the read run as one batch on one connection
+        /// (LAST_INSERT_ID), so two callers never get the same id. Returns -1 when the table has no row.
         /// </summary>
         public Int64 ZählerID(String tabelle)
         {
             Int64 id = -1;
             Database database = _connectionString == null ? null : this;
-            using (DisposableContainer container = MySql.GetContainer(String.Format("SELECT {0} FROM zaehlerid", tabelle), database))
+            using (DisposableContainer container = MySql.GetContainer(String.Format("UPDATE zaehlerid SET {0} = LAST_INSERT_ID({0} + 1); SELECT CAST(LAST_INSERT_ID() - 1 AS SIGNED) AS {0} FROM zaehlerid", tabelle), database))
             {
                 if(container.Reader.HasRows)
                 { 
@@ -84,8 +84,6 @@ namespace altatec.Database
                     }
                 }
             }
-
-            MySql.ExecuteNonQuery(String.Format("UPDATE zaehlerid SET {0} = {0} + 1;", tabelle), database);
 
             return id;
         }
