@@ -462,7 +462,7 @@ Partial Public Class MainWindow
                     Dim link As String = [dtRow].Item("Homepage").ToString()
                     Dim rawDescription As String = [dtRow].Item("Beschreibung").ToString()
 
-                    rawDescription = rawDescription.Replace("//", "/").Replace("//t", "http://t")
+                    rawDescription = rawDescription.Replace("http://", "//").Replace("//t", "http://t")
 
                     Dim strStartPart As String = "<img src="""
                     ' Each description is expected to contain an img src attribute and two font
