@@ -92,7 +92,7 @@ Partial Public Class MainWindow
         If Not Me._AttachmentReminder Then
             Dim words As New List(Of String)() From {"anhang", "anhänge", "angehängt", "attachment", "anbei"}
 
-            Dim s = ""
+            Dim s = (tbxSubject.Text & " " & wpfHtmlEditor1.Content.GetBodyText()).ToLower()
             Dim numWordsFound As Integer = 0
 
             For Each word In words
