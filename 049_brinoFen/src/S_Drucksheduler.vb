@@ -248,9 +248,9 @@ Public Class altatecSET_DB_DruckSheduler
         sU(31) = "T" & ChrW(7) & "EmailBody" & ChrW(7) & sEmailBody & ChrW(7) & "255"
 
 
-        ' The value returned by SQLExecute is not used. Whatever the insert did, the query below
-        ' decides the return value.
-        altatecClass.SQLExecute(altatecClass.MakeInsertString("s_drucksheduler", sU), "", False)
+        ' A failed insert (SQLExecute returns its error text) gives "", so no other row is taken
+        ' for the new one. Otherwise the query below decides the return value.
+        If altatecClass.SQLExecute(altatecClass.MakeInsertString("s_drucksheduler", sU), "", False) <> "" Then Return ""
 
         Dim rMySQLRead As DataTable
         ' The new record number is read back as the highest Nummer in the table. It matches the
