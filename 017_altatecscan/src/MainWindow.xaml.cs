@@ -203,17 +203,17 @@ namespace altatec.scan
                                 StylusPointCollection positionPoints = new StylusPointCollection();
                                 foreach (var s in v.StylusPoints)
                                 {
-                                    // Only X and Y are copied; pressure falls back to the
-                                    // StylusPoint default, and the original drawing attributes
-                                    // such as colour and width are lost.
+                                    // X is mirrored; Y and the pressure are kept, and the
+                                    // stroke keeps its drawing attributes (colour, width).
                                     var mirrorPoint = new StylusPoint
                                     {
                                         X = image_width - s.X,
-                                        Y = s.Y
+                                        Y = s.Y,
+                                        PressureFactor = s.PressureFactor
                                     };
                                     positionPoints.Add(mirrorPoint);
                                 }
-                                Stroke s2 = new Stroke(positionPoints);
+                                Stroke s2 = new Stroke(positionPoints, v.DrawingAttributes.Clone());
                                 mirror.Add(s2);
                             }
                             tempSketch = null;
