@@ -17,7 +17,8 @@ Partial Public Class TableTypeControl
     Public Event PropertyChanged As PropertyChangedEventHandler Implements INotifyPropertyChanged.PropertyChanged
 
     Public Property dt1 As DateTime
-    Public Property dt2 As DateTime
+    ' An upper bound not yet picked stays open (DateTime.MaxValue).
+    Public Property dt2 As DateTime = DateTime.MaxValue
 
     Private Sub myPropertyChanged(ByVal name As String)
         RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(name))
@@ -100,9 +101,10 @@ Partial Public Class TableTypeControl
             Else
                 dt2 = rdtp.SelectedValue.Value
             End If
-            ' Rebuilds both bounds on every pick, so the bound not yet picked stays at DateTime's
-            ' default of year 1, written "1-1-1 0:0:0". Parts are not zero-padded, so 9:07:00
-            ' becomes "9:7:0". The value carries only the inner "' AND '" quotes.
+            ' Rebuilds both bounds on every pick, so a lower bound not yet picked stays at DateTime's
+            ' default of year 1, written "1-1-1 0:0:0", and an upper bound at DateTime.MaxValue.
+            ' Parts are not zero-padded, so 9:07:00 becomes "9:7:0". The value carries only the
+            ' inner "' AND '" quotes.
             Column.Value = String.Format("{0}-{1}-{2} {3}:{4}:{5}' AND '{6}-{7}-{8} {9}:{10}:{11}", dt1.Year, dt1.Month, dt1.Day, dt1.Hour, dt1.Minute, dt1.Second, dt2.Year, dt2.Month, dt2.Day, dt2.Hour, dt2.Minute, dt2.Second)
         End If
     End Sub
