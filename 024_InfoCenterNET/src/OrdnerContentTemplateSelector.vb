@@ -28,11 +28,7 @@ Public Class OrdnerContentTemplateSelector
             ElseIf OrderListViewItem.Item.GetType = GetType(Infodb) Then
                 Return CType(container, FrameworkElement).FindResource("InfodbDataTemplate")
             ElseIf OrderListViewItem.Item.GetType = GetType(Dateianhang) Then
-
-                ' The attachment's OpenCommand runs every time a template is chosen for it, not
-                ' only when the user asks.
-                CType(OrderListViewItem.Item, Dateianhang).OpenCommand.Execute(Nothing)
-
+                ' The attachment is opened only when the user asks (its OpenCommand), not here.
                 Return CType(container, FrameworkElement).FindResource("DateianhangDataTemplate")
 
             End If
